@@ -1,0 +1,5 @@
+Namespace ACTExpo
+Public Class cbactcriteriacolumns
+
+End Class
+End Namespace

@@ -1,0 +1,144 @@
+Option Explicit On
+Option Strict On
+
+Public Class frmAttachmentFileTypes
+
+    ''' <summary>
+    ''' curFileTypes is the saved comma-separated list. An empty value leaves every box unticked and
+    ''' the text box blank.
+    ''' </summary>
+    Public Sub New(ByVal curFileTypes As String)
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call
+
+        Me._curFileTypes = curFileTypes
+
+    End Sub
+
+    Private _curFileTypes As String
+    ''' <summary>
+    ''' This is set only when OK passes validation. It holds the ticked item texts followed by the
+    ''' manual entries, joined by commas.
+    ''' </summary>
+    Friend ReturnedTypes As String
+
+    Private liBMP As ListViewItem
+    Private liGIF As ListViewItem
+    Private liJPEG As ListViewItem
+    Private liPNG As ListViewItem
+    Private liDOC As ListViewItem
+    Private liPPT As ListViewItem
+    Private liXLS As ListViewItem
+    Private liPDF As ListViewItem
+    Private liZIP As ListViewItem
+
+    ''' <summary>
+    ''' Each constant is both the text shown in the list and the text searched for on load, so a
+    ''' group like "JPEG,JPG" is only ticked again if it was saved as that same comma-joined text.
+    ''' </summary>
+    Private Const BMP As String = "BMP"
+    Private Const GIF As String = "GIF"
+    Private Const JPEG As String = "JPEG,JPG"
+    Private Const PNG As String = "PNG"
+    Private Const DOC As String = "DOC,DOCX"
+    Private Const PPT As String = "PPT,PPS,PPTX"
+    Private Const XLS As String = "XLS,XLSX"
+    Private Const PDF As String = "PDF"
+    Private Const ZIP As String = "ZIP"
+
+    Private Sub frmAttachmentFileTypes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        Me.LoadKnownFormats()
+
+        If Me._curFileTypes <> String.Empty Then
+            Dim PartiallyClear As String = Me._curFileTypes.ToUpper()
+            ' Each test reads the original list, while removals build up in PartiallyClear. So
+            ' "BMP,PDF,TXT" ticks BMP and PDF and leaves ",,TXT", which becomes "TXT" after the
+            ' commas are turned into spaces and the result is trimmed.
+            If Me._curFileTypes.ToUpper().Contains(BMP) Then Me.liBMP.Checked = True : PartiallyClear = PartiallyClear.Replace(BMP, "")
+            If Me._curFileTypes.ToUpper().Contains(JPEG) Then Me.liJPEG.Checked = True : PartiallyClear = PartiallyClear.Replace(JPEG, "")
+            If Me._curFileTypes.ToUpper().Contains(GIF) Then Me.liGIF.Checked = True : PartiallyClear = PartiallyClear.Replace(GIF, "")
+            If Me._curFileTypes.ToUpper().Contains(PNG) Then Me.liPNG.Checked = True : PartiallyClear = PartiallyClear.Replace(PNG, "")
+            If Me._curFileTypes.ToUpper().Contains(DOC) Then Me.liDOC.Checked = True : PartiallyClear = PartiallyClear.Replace(DOC, "")
+            If Me._curFileTypes.ToUpper().Contains(PPT) Then Me.liPPT.Checked = True : PartiallyClear = PartiallyClear.Replace(PPT, "")
+            If Me._curFileTypes.ToUpper().Contains(XLS) Then Me.liXLS.Checked = True : PartiallyClear = PartiallyClear.Replace(XLS, "")
+            If Me._curFileTypes.ToUpper().Contains(PDF) Then Me.liPDF.Checked = True : PartiallyClear = PartiallyClear.Replace(PDF, "")
+            If Me._curFileTypes.ToUpper().Contains(ZIP) Then Me.liZIP.Checked = True : PartiallyClear = PartiallyClear.Replace(ZIP, "")
+
+            PartiallyClear = PartiallyClear.Replace(",", " ")
+            PartiallyClear = Trim(PartiallyClear)
+
+            If PartiallyClear <> String.Empty Then
+                Dim Parts As String() = Split(PartiallyClear, " ")
+                Dim Dudes As New List(Of String)
+                For Each Part In Parts : Dudes.Add(Trim(Part)) : Next
+
+                If Dudes.Count > 0 Then Me.txtManualTypes.Text = Join(Dudes.ToArray(), ",")
+            End If
+        End If
+
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        ' Dots are stripped and the text upper-cased so ".txt" is stored as "TXT". The cleaned
+        ' text is written back into the box.
+        Me.txtManualTypes.Text = Trim(Me.txtManualTypes.Text.Replace(".", "").ToUpper())
+
+        If Me.txtManualTypes.Text = String.Empty AndAlso Me.lvw.CheckedItems.Count = 0 Then
+            MessageBox.Show("You need to select at least one type of file!", Plugin.ThisAddon.Name, MessageBoxButtons.OK)
+        Else
+            Dim Dudes As New List(Of String)
+            For Each Item As ListViewItem In Me.lvw.CheckedItems : Dudes.Add(Item.Text) : Next
+
+            If Me.txtManualTypes.Text <> String.Empty Then
+                Dim Parts As String() = Split(Me.txtManualTypes.Text, ",")
+                For Each Part In Parts : Dudes.Add(Trim(Part)) : Next
+            End If
+
+            If Dudes.Count > 0 Then
+                Me.ReturnedTypes = Join(Dudes.ToArray(), ",")
+            Else
+                MessageBox.Show("You need to select at least one type of file!", Plugin.ThisAddon.Name, MessageBoxButtons.OK)
+                Exit Sub
+            End If
+
+            ' Setting DialogResult closes the modal dialog. The early exits leave it open so the
+            ' user can correct the entry.
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        End If
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+    End Sub
+
+    ''' <summary>
+    ''' The add order here sets the order of the ticked types in ReturnedTypes.
+    ''' </summary>
+    Private Sub LoadKnownFormats()
+        liBMP = New ListViewItem(New String() {BMP, "Picture or Image"})
+        liGIF = New ListViewItem(New String() {GIF, "Picture or Image"})
+        liJPEG = New ListViewItem(New String() {JPEG, "Picture or Image"})
+        liPNG = New ListViewItem(New String() {PNG, "Picture or Image"})
+        liDOC = New ListViewItem(New String() {DOC, "Word Document"})
+        liPPT = New ListViewItem(New String() {PPT, "Powerpoint Document"})
+        liXLS = New ListViewItem(New String() {XLS, "Excel Document"})
+        liPDF = New ListViewItem(New String() {PDF, "Portable Document"})
+        liZIP = New ListViewItem(New String() {ZIP, "Compressed File"})
+
+        Me.lvw.Items.Add(Me.liBMP)
+        Me.lvw.Items.Add(Me.liGIF)
+        Me.lvw.Items.Add(Me.liJPEG)
+        Me.lvw.Items.Add(Me.liPNG)
+        Me.lvw.Items.Add(Me.liDOC)
+        Me.lvw.Items.Add(Me.liPPT)
+        Me.lvw.Items.Add(Me.liXLS)
+        Me.lvw.Items.Add(Me.liPDF)
+        Me.lvw.Items.Add(Me.liZIP)
+    End Sub
+
+End Class

@@ -1,0 +1,30 @@
+''' <summary>
+''' Name is the registry value name; DefaultValue is what a read returns while that value is absent.
+''' </summary>
+Public MustInherit Class RegistrySetting
+    Private _Name As String
+    Private _defaultValue As Object
+
+    Public Sub New(ByVal Name As String, ByVal DefaultValue As Object)
+        _Name = Name
+        _defaultValue = DefaultValue
+    End Sub
+
+    Public Property Name() As String
+        Get
+            Return _Name
+        End Get
+        Set(ByVal Value As String)
+            _Name = Value
+        End Set
+    End Property
+
+    Public Property DefaultValue() As Object
+        Get
+            Return _defaultValue
+        End Get
+        Set(ByVal Value As Object)
+            _defaultValue = Value
+        End Set
+    End Property
+End Class

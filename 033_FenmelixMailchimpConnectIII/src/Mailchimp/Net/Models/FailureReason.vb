@@ -1,0 +1,2 @@
+Namespace Mailchimp.Net.Models
+End Namespace

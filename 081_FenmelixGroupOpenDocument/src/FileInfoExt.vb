@@ -1,0 +1,80 @@
+Public Class FileInfoExt
+    Private m_fFile As IO.FileInfo
+
+    Public Sub New(ByVal File As String)
+        m_fFile = New IO.FileInfo(File)
+    End Sub
+
+    Public ReadOnly Property CoreFileName() As String
+        Get
+
+            ' Strips the folder, the extension and the separator from the full name. For example,
+            ' C:\docs\report.pdf gives "report". Any repeat of those texts inside the name is
+            ' stripped too.
+            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(CStr(GetFolderSeparator(m_fFile.DirectoryName)), "")
+        End Get
+    End Property
+
+    Public Sub Delete()
+        m_fFile.Delete()
+    End Sub
+
+    Public ReadOnly Property Exists() As Boolean
+        Get
+            Return m_fFile.Exists
+        End Get
+    End Property
+
+    Public ReadOnly Property Name() As String
+        Get
+            Return m_fFile.Name
+        End Get
+    End Property
+
+    Public ReadOnly Property ToString() As String
+        Get
+            Return CoreFileName
+        End Get
+    End Property
+
+    Public ReadOnly Property Extension() As String
+        Get
+            Return m_fFile.Extension
+        End Get
+    End Property
+
+    Public ReadOnly Property Fullname() As String
+        Get
+            Return m_fFile.FullName
+        End Get
+    End Property
+
+
+    Public ReadOnly Property DirectoryName() As String
+        Get
+            Return m_fFile.DirectoryName
+        End Get
+    End Property
+
+    Public ReadOnly Property GetDriveLetter() As String
+        Get
+            ' Without a colon in the path nothing is returned.
+            If m_fFile.FullName.IndexOf(":") > -1 Then
+                Return (m_fFile.FullName.Substring(0, 1))
+            Else
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property FullNameWithoutDriveLetter() As String
+        Get
+            If m_fFile.FullName.IndexOf(":") > -1 Then
+                ' Drops the first two characters, for example "C:", and keeps the leading
+                ' separator.
+                Return (m_fFile.FullName.Substring(2))
+            Else
+                Return (m_fFile.FullName)
+            End If
+        End Get
+    End Property
+End Class

@@ -1,0 +1,6 @@
+Module AppSettings
+    ''' <summary>
+    ''' Setting named "DataPath", created with the add-on's own data folder.
+    ''' </summary>
+    Friend DATAPATH As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("DataPath", Plugin.thisAddon.DataFolder)
+End Module

@@ -1,0 +1,84 @@
+Imports System.IO
+
+''' <summary>
+''' Wraps a FileInfo and adds name pieces taken from its full path.
+''' </summary>
+Public Class FileInfoExt
+
+    Private m_fFile As FileInfo
+    Public Sub New(ByVal File As String)
+        m_fFile = New FileInfo(File)
+    End Sub
+
+    Public ReadOnly Property CoreFileName() As String
+        Get
+            ' Removes the directory, the extension and the separator from the full path. For
+            ' example, "C:\Data\report.txt" gives "report".
+            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+        End Get
+    End Property
+
+    Public Sub Delete()
+        m_fFile.Delete()
+    End Sub
+
+    Public ReadOnly Property Exists() As Boolean
+        Get
+            Return m_fFile.Exists
+        End Get
+    End Property
+
+    Public ReadOnly Property Name() As String
+        Get
+            Return m_fFile.Name
+        End Get
+    End Property
+
+    Public ReadOnly Property ToString() As String
+        Get
+            Return CoreFileName
+        End Get
+    End Property
+
+    Public ReadOnly Property Extension() As String
+        Get
+            Return m_fFile.Extension
+        End Get
+    End Property
+
+    Public ReadOnly Property Fullname() As String
+        Get
+            Return m_fFile.FullName
+        End Get
+    End Property
+
+    Public ReadOnly Property DirectoryName() As String
+        Get
+            Return m_fFile.DirectoryName
+        End Get
+    End Property
+
+    Public ReadOnly Property GetDriveLetter() As String
+        Get
+            ' A colon anywhere in the full path counts as a drive path, and only the first
+            ' character is returned. With no colon the property returns Nothing.
+            If m_fFile.FullName.IndexOf(":") > -1 Then
+                Return m_fFile.FullName.Substring(0, 1)
+            Else
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property FullNameWithoutDriveLetter() As String
+        Get
+            If m_fFile.FullName.IndexOf(":") > -1 Then
+                ' Substring(2) drops the letter and the colon, so "C:\Data\a.txt" becomes
+                ' "\Data\a.txt".
+                Return m_fFile.FullName.Substring(2)
+            Else
+                Return m_fFile.FullName
+            End If
+        End Get
+    End Property
+
+End Class

@@ -1,0 +1,37 @@
+Partial Class CLinkButtons
+    Inherits System.Windows.Forms.UserControl
+
+    Public WithEvents btnDummyBack As System.Windows.Forms.Button
+    Public WithEvents btnDummyGo As System.Windows.Forms.Button
+    Public WithEvents btnDummyBrowse As System.Windows.Forms.Button
+
+    'UserControl overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+
+        If disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        'CLinkButtons
+        '
+        Me.SuspendLayout()
+        CreateButtons()
+        Me.Name = "CLinkButtons"
+        Me.Size = New System.Drawing.Size(112, 48)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,14 @@
+Namespace CustomComponent
+
+    Partial Class ContactLinksButton
+
+        Private Sub InitializeComponent()
+            '
+            'ContactLinksButton
+            '
+
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,14 @@
+''' <summary>
+''' Thrown by clsLock when the trial dates are inconsistent or the clock went back.
+''' </summary>
+Public Class RegistrationException
+
+    Inherits System.ApplicationException
+
+    Public Sub New(ByVal message As String)
+
+        MyBase.New(message)
+
+    End Sub
+
+End Class
