@@ -1,0 +1,55 @@
+' Stand-in for the host's Act.Framework.ComponentModel.DBFieldDescriptor: one column of a table of
+' the stand-in database ("TBL_CONTACT.FULLNAME"); GetValue and SetValue read and change a record.
+Namespace Act.Framework.ComponentModel
+    Public Class DBFieldDescriptor
+        Public ReadOnly Property TableName As String
+        Public ReadOnly Property ColumnName As String
+        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property FieldType As String
+        Public ReadOnly Property PickListName As String
+
+        Friend Sub New(ByVal table As String, ByVal column As String, ByVal display As String, ByVal type As String, ByVal pickList As String)
+            TableName = table : ColumnName = column : DisplayName = display
+            FieldType = If(type, "Character") : PickListName = pickList
+        End Sub
+
+        Friend Sub New(ByVal other As DBFieldDescriptor)
+            Me.New(other.TableName, other.ColumnName, other.DisplayName, other.FieldType, other.PickListName)
+        End Sub
+
+        ''' <summary>The real name, TABLE.COLUMN.</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return TableName & "." & ColumnName
+            End Get
+        End Property
+
+        Friend ReadOnly Property ClrType As Type
+            Get
+                Select Case FieldType
+                    Case "Date", "DateTime" : Return GetType(DateTime)
+                    Case "YesNo" : Return GetType(Boolean)
+                    Case "Number", "Currency", "Decimal" : Return GetType(Decimal)
+                    Case Else : Return GetType(String)
+                End Select
+            End Get
+        End Property
+
+        Public Function GetValue(ByVal entity As Object) As Object
+            Dim row = CType(entity, MutableEntities.MutableEntity).Row
+            If Not row.Table.Columns.Contains(ColumnName) Then Return Nothing
+            Dim v = row(ColumnName)
+            Return If(v Is DBNull.Value, Nothing, v)
+        End Function
+
+        Public Sub SetValue(ByVal entity As Object, ByVal value As Object)
+            Dim row = CType(entity, MutableEntities.MutableEntity).Row
+            If Not row.Table.Columns.Contains(ColumnName) Then row.Table.Columns.Add(ColumnName, ClrType)
+            row(ColumnName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, Convert.ChangeType(value, ClrType))
+        End Sub
+
+        Public Overrides Function ToString() As String
+            Return DisplayName
+        End Function
+    End Class
+End Namespace

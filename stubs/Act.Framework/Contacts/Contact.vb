@@ -1,0 +1,22 @@
+' Stand-in for the host's Act.Framework.Contacts.Contact: one row of TBL_CONTACT in the stand-in database.
+Namespace Act.Framework.Contacts
+    Public Class Contact
+        Inherits MutableEntities.MutableEntity
+
+        Friend Sub New(ByVal framework As ActFramework, ByVal row As DataRow)
+            MyBase.New(framework, row)
+        End Sub
+
+        Public ReadOnly Property FullName As String
+            Get
+                Return Text("FULLNAME")
+            End Get
+        End Property
+
+        Public ReadOnly Property Company As String
+            Get
+                Return Text("COMPANYNAME")
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,50 @@
+' Stand-in for the host's Act.Framework.MutableEntities.MutableEntity: a record (one row of a table
+' of the stand-in database) whose fields are read and written by name.
+Namespace Act.Framework.MutableEntities
+    Public MustInherit Class MutableEntity
+        Friend ReadOnly Row As DataRow
+        Friend ReadOnly Framework As ActFramework
+
+        Friend Sub New(ByVal framework As ActFramework, ByVal row As DataRow)
+            Me.Framework = framework : Me.Row = row
+        End Sub
+
+        Public ReadOnly Property ID As Guid
+            Get
+                Return CType(Row("ID"), Guid)
+            End Get
+        End Property
+
+        ''' <summary>A field by real name (TBL_CONTACT.COMPANY) or display name.</summary>
+        Public Property Fields(ByVal name As String, Optional ByVal realName As Boolean = False) As Object
+            Get
+                Return Descriptor(name).GetValue(Me)
+            End Get
+            Set(ByVal value As Object)
+                Descriptor(name).SetValue(Me, value)
+            End Set
+        End Property
+
+        Private Function Descriptor(ByVal name As String) As ComponentModel.DBFieldDescriptor
+            If Not name.Contains(".") OrElse Not name.StartsWith("TBL_", StringComparison.OrdinalIgnoreCase) Then
+                ' "Contact.Company" or "Company": the display name within this entity's table
+                Dim display = name.Substring(name.LastIndexOf("."c) + 1)
+                Dim byDisplay = Framework.Store.Fields.FirstOrDefault(Function(f) f.TableName = Row.Table.TableName AndAlso String.Equals(f.DisplayName, display, StringComparison.OrdinalIgnoreCase))
+                If byDisplay IsNot Nothing Then Return byDisplay
+            End If
+            Dim fd = Framework.Store.Field(name)
+            If fd Is Nothing Then Throw New ArgumentException("Unknown field: " & name)
+            Return fd
+        End Function
+
+        ''' <summary>Stores the changes; the stand-in keeps them in memory.</summary>
+        Public Overridable Sub Update()
+            Row.AcceptChanges()
+        End Sub
+
+        Protected Function Text(ByVal column As String) As String
+            If Not Row.Table.Columns.Contains(column) OrElse Row(column) Is DBNull.Value Then Return ""
+            Return CStr(Row(column))
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,37 @@
+' Part of the stand-in for the host's Act.Framework: the common base of ContactList, CompanyList,
+' GroupList and OpportunityList, records of the stand-in database in a fixed order.
+Namespace Act.Framework.MutableEntities
+    Public MustInherit Class MutableEntityList(Of T As MutableEntity)
+        Implements IEnumerable(Of T)
+
+        Protected ReadOnly Items As List(Of T)
+
+        Protected Sub New(ByVal items As IEnumerable(Of T))
+            Me.Items = items.ToList()
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Items.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As T
+            Get
+                Return Items(index)
+            End Get
+        End Property
+
+        Public Function ToArray() As T()
+            Return Items.ToArray()
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return Items.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Items.GetEnumerator()
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,10 @@
+' Stand-in for the host's Act.Framework.Opportunities.OpportunityList: records of TBL_OPPORTUNITY in the stand-in database.
+Namespace Act.Framework.Opportunities
+    Public Class OpportunityList
+        Inherits MutableEntities.MutableEntityList(Of Opportunity)
+
+        Friend Sub New(ByVal items As IEnumerable(Of Opportunity))
+            MyBase.New(items)
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,52 @@
+' Part of the stand-in for the host's Act.Framework: the in-memory database. LogOn reads the data
+' file (XML) into one DataTable per host table (TBL_CONTACT, TBL_COMPANY, ...); the managers and
+' field descriptors read and change those rows. Nothing is written back to the file.
+Namespace Act.Framework
+    Friend Class StandInStore
+        Friend ReadOnly Tables As New DataSet("ActDatabase")
+        Friend ReadOnly Fields As New List(Of ComponentModel.DBFieldDescriptor)
+        Friend ReadOnly Users As New List(Of Users.User)
+        Friend Property DatabaseName As String
+        Friend Property SerialNumber As String
+        Friend Property FilePath As String
+
+        Friend Sub New(ByVal path As String)
+            FilePath = IO.Path.GetFullPath(path)
+            Dim doc = XDocument.Load(FilePath)
+            Dim root = doc.Root
+            DatabaseName = CStr(root.@Name)
+            SerialNumber = CStr(root.@Serial)
+            For Each f In root.<Fields>.<Field>
+                Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList))
+            Next
+            For Each t In root.<Table>
+                Dim table = Tables.Tables.Add(t.@Name)
+                table.Columns.Add("ID", GetType(Guid))
+                table.PrimaryKey = {table.Columns("ID")}
+                For Each fd In Fields.Where(Function(x) x.TableName = table.TableName)
+                    If Not table.Columns.Contains(fd.ColumnName) Then table.Columns.Add(fd.ColumnName, fd.ClrType)
+                Next
+                For Each r In t.<Row>
+                    Dim row = table.NewRow()
+                    For Each a In r.Attributes
+                        If Not table.Columns.Contains(a.Name.LocalName) Then table.Columns.Add(a.Name.LocalName, GetType(String))
+                        Dim col = table.Columns(a.Name.LocalName)
+                        row(col) = If(col.DataType Is GetType(Guid), CObj(New Guid(a.Value)), Convert.ChangeType(a.Value, col.DataType, Globalization.CultureInfo.InvariantCulture))
+                    Next
+                    table.Rows.Add(row)
+                Next
+            Next
+            For Each u In root.<Users>.<User>
+                Users.Add(New Users.User(New Guid(u.@ID), u.@Logon, u.@Display, u.@Password, New Users.Role(u.@Role), If(u.@ContactID Is Nothing, Guid.Empty, New Guid(u.@ContactID))))
+            Next
+        End Sub
+
+        Friend Function Table(ByVal name As String) As DataTable
+            Return Tables.Tables(name)
+        End Function
+
+        Friend Function Field(ByVal name As String) As ComponentModel.DBFieldDescriptor
+            Return Fields.FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, name, StringComparison.OrdinalIgnoreCase))
+        End Function
+    End Class
+End Namespace

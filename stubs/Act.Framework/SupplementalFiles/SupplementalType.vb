@@ -1,0 +1,11 @@
+' Stand-in for the host's Act.Framework.SupplementalFiles.SupplementalType: kinds of files kept beside
+' a database.
+Namespace Act.Framework.SupplementalFiles
+    Public Enum SupplementalType
+        Template
+        Layout
+        Report
+        Query
+        Document
+    End Enum
+End Namespace

@@ -1,0 +1,128 @@
+' Stand-in for the host's Act.UI.ActApplication: the host's main window. It logs on to the stand-in
+' database, shows "Connected Menus" as a menu bar and the current view's toolbar, runs the commands
+' registered for their URNs, switches views and raises the host's events.
+Namespace Act.UI
+    Public Class ActApplication
+        Inherits Form
+
+        Public Shared Property Instance As ActApplication
+
+        Public ReadOnly Property ActFramework As New Act.Framework.ActFramework()
+        Public ReadOnly Property Explorer As New Explorer()
+        Public ReadOnly Property ApplicationState As ApplicationState
+        Public ReadOnly Property PADFileToOpen As String
+        Public ReadOnly Property CurrentView As Control
+
+        Public Event AfterLogon As EventHandler
+        Public Event BeforeLogoff As EventHandler
+        Public Event ViewLoaded(ByVal sender As Object, ByVal e As ViewEventArgs)
+        Public Event CurrentViewChanged As EventHandler
+        Public Event CurrentContactChanged As EventHandler
+
+        ''' <summary>The detail views by record type: Contact, Company, Group, Opportunity.</summary>
+        Public ReadOnly Property DetailViews As New Dictionary(Of String, DetailView)(StringComparer.OrdinalIgnoreCase)
+
+        Private ReadOnly Commands As New Dictionary(Of String, CommandHandler)(StringComparer.OrdinalIgnoreCase)
+        Private ReadOnly Menu As New MenuStrip() With {.Name = "MainMenu"}
+        Private ReadOnly ToolBar As New ToolStrip() With {.Name = "ViewToolbar"}
+        Private ReadOnly ViewHost As New Panel() With {.Name = "ViewHost", .Dock = DockStyle.Fill}
+
+        Public Sub New()
+            Instance = Me
+            _ApplicationState = New ApplicationState(Me)
+            Text = "Host (stand-in)"
+            Size = New Size(1000, 720)
+            Controls.Add(ViewHost)
+            Controls.Add(ToolBar)
+            Controls.Add(Menu)
+            MainMenuStrip = Menu
+            Dim menus = Explorer.CommandBarCollection("Connected Menus").ControlCollection
+            For Each menuName In {"File", "Edit", "View", "Lookup", "Contacts", "Groups", "Companies", "Write", "Reports", "Tools", "Help"}
+                menus.Add(New Core.CommandBarControl(menuName, "act-ui://com.act/application/menu/" & menuName.ToLowerInvariant()))
+            Next
+            menus("act-ui://com.act/application/menu/file").AddSubItem(New Core.CommandBarButton("Save", "Save", Nothing, "act-ui://com.act/application/menu/file/save", Nothing))
+            For i As Integer = 0 To Explorer.CommandBarCollection.Count - 1
+                AddHandler Explorer.CommandBarCollection(i).ControlCollection.Changed, Sub() ShowCommandBars()
+            Next
+            DetailViews.Add("Contact", New ContactViews.ContactDetailView())
+            DetailViews.Add("Company", New Companies.Views.CompanyDetailView())
+            DetailViews.Add("Group", New Groups.Views.GroupDetailView())
+            DetailViews.Add("Opportunity", New OpportunityView.OpportunityDetailView())
+            ShowCommandBars()
+        End Sub
+
+        ''' <summary>Logs on to the database file; the current lists hold all its records.</summary>
+        Public Sub LogOn(ByVal databasePath As String, ByVal userName As String, ByVal password As String)
+            ActFramework.LogOn(databasePath, userName, password)
+            _PADFileToOpen = IO.Path.GetFullPath(databasePath)
+            ApplicationState.LoadAll(ActFramework)
+            RaiseEvent AfterLogon(Me, EventArgs.Empty)
+        End Sub
+
+        Public Sub LogOff()
+            RaiseEvent BeforeLogoff(Me, EventArgs.Empty)
+            ActFramework.LogOff()
+        End Sub
+
+        ''' <summary>Shows the detail view of a record type and raises ViewLoaded and CurrentViewChanged.</summary>
+        Public Sub ShowDetailView(ByVal recordType As String)
+            Dim view = DetailViews(recordType)
+            ViewHost.Controls.Clear()
+            ViewHost.Controls.Add(view)
+            _CurrentView = view
+            ShowCommandBars()
+            RaiseEvent ViewLoaded(Me, New ViewEventArgs(view))
+            RaiseEvent CurrentViewChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Public Sub RegisterCommand(ByVal urn As String, ByVal handler As CommandHandler, Optional ByVal type As RegisterType = RegisterType.None)
+            If Commands.ContainsKey(urn) AndAlso type <> RegisterType.OverWrite Then
+                Commands(urn) = CType([Delegate].Combine(Commands(urn), handler), CommandHandler)
+            Else
+                Commands(urn) = handler
+            End If
+        End Sub
+
+        ''' <summary>Runs the command registered for a URN, as a click on its menu item does.</summary>
+        Public Function RunCommand(ByVal urn As String) As Boolean
+            Dim handler As CommandHandler = Nothing
+            If Not Commands.TryGetValue(urn, handler) Then Return False
+            handler(urn)
+            Return True
+        End Function
+
+        Friend Sub OnCurrentContactChanged()
+            RaiseEvent CurrentContactChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            If ActFramework.IsLoggedOn Then LogOff()
+            MyBase.OnFormClosing(e)
+        End Sub
+
+        Private Sub ShowCommandBars()
+            Menu.Items.Clear()
+            For Each c In Explorer.CommandBarCollection("Connected Menus").ControlCollection
+                Menu.Items.Add(MakeItem(Of ToolStripMenuItem)(c))
+            Next
+            ToolBar.Items.Clear()
+            Dim view = TryCast(CurrentView, DetailView)
+            If view Is Nothing Then Return
+            For Each c In Explorer.CommandBarCollection(view.RecordType & " Detail Toolbar").ControlCollection
+                ToolBar.Items.Add(MakeItem(Of ToolStripButton)(c))
+            Next
+        End Sub
+
+        Private Function MakeItem(Of T As {ToolStripItem, New})(ByVal c As Core.CommandBarControl) As ToolStripItem
+            Dim item As New T With {.Text = c.Caption, .ToolTipText = c.ToolTip, .Image = c.Icon, .Enabled = c.Enabled, .Visible = c.Visible, .Name = c.Urn}
+            Dim menuItem = TryCast(item, ToolStripMenuItem)
+            If menuItem IsNot Nothing Then
+                For Each s In c.SubItems
+                    menuItem.DropDownItems.Add(MakeItem(Of ToolStripMenuItem)(s))
+                Next
+            End If
+            If c.Urn IsNot Nothing Then AddHandler item.Click, Sub() RunCommand(c.Urn)
+            Return item
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,91 @@
+' The launcher (the host program's part): creates the main window, loads every part assembly from a
+' folder, creates each IPlugin class (public or not) and calls OnLoad, logs on (which raises
+' AfterLogon), places each control type marked CustomControl on the detail layout of its record type
+' bound to the current record, and shows the contact detail view. Closing the window raises
+' BeforeLogoff and calls OnUnLoad.
+Imports System.Reflection
+Imports Act.Shared.ComponentModel
+Imports Act.UI
+
+Public Class Launcher
+    Public ReadOnly Property App As ActApplication
+    Public ReadOnly Property Plugins As New List(Of IPlugin)
+    Public ReadOnly Property LayoutControls As New List(Of Control)
+    ''' <summary>What failed to load or start, one line each.</summary>
+    Public ReadOnly Property Failures As New List(Of String)
+
+    Public Shared Function Start(ByVal folder As String, ByVal database As String, ByVal user As String, ByVal password As String) As Launcher
+        Dim host As New Launcher(New ActApplication())
+        Dim types = LoadPartTypes(folder, host.Failures)
+        For Each t In types.Where(Function(x) GetType(IPlugin).IsAssignableFrom(x) AndAlso x.IsClass AndAlso Not x.IsAbstract)
+            host.StartPlugin(t)
+        Next
+        host.App.LogOn(database, user, password)
+        For Each t In types.Where(AddressOf IsLayoutControl)
+            host.PlaceLayoutControl(t)
+        Next
+        host.App.ShowDetailView("Contact")
+        Return host
+    End Function
+
+    Private Sub New(ByVal app As ActApplication)
+        Me.App = app
+        AddHandler app.FormClosed, Sub() Plugins.ForEach(Sub(p) p.OnUnLoad())
+    End Sub
+
+    ''' <summary>Every type of every assembly in the folder but the host's own (Act.*, ActHost); other
+    ''' libraries hold no plug-in or layout control, so they add nothing.</summary>
+    Public Shared Function LoadPartTypes(ByVal folder As String, ByVal failures As List(Of String)) As List(Of Type)
+        Dim types As New List(Of Type)
+        For Each file In IO.Directory.GetFiles(folder, "*.dll").OrderBy(Function(f) f)
+            Dim name = IO.Path.GetFileNameWithoutExtension(file)
+            If name.StartsWith("Act.", StringComparison.OrdinalIgnoreCase) OrElse name = "ActHost" Then Continue For
+            Try
+                Dim asm = Assembly.LoadFrom(file)
+                Try
+                    types.AddRange(asm.GetTypes())
+                Catch ex As ReflectionTypeLoadException
+                    types.AddRange(ex.Types.Where(Function(t) t IsNot Nothing))
+                    failures.Add(name & ": " & ex.LoaderExceptions.FirstOrDefault()?.Message)
+                End Try
+            Catch ex As Exception
+                failures.Add(name & ": " & ex.Message)
+            End Try
+        Next
+        Return types
+    End Function
+
+    Public Shared Function IsLayoutControl(ByVal t As Type) As Boolean
+        If Not GetType(Control).IsAssignableFrom(t) OrElse t.IsAbstract OrElse t.ContainsGenericParameters Then Return False
+        Dim a = CType(Attribute.GetCustomAttribute(t, GetType(CustomControlAttribute), False), CustomControlAttribute)
+        Return a IsNot Nothing AndAlso a.IsCustomControl
+    End Function
+
+    ''' <summary>The layout a control type belongs on, from its name: Company, Group, Opportunity, else Contact.</summary>
+    Public Shared Function RecordTypeOf(ByVal t As Type) As String
+        For Each kind In {"Company", "Group", "Opportunity"}
+            If t.FullName.IndexOf(kind, StringComparison.OrdinalIgnoreCase) >= 0 Then Return kind
+        Next
+        Return "Contact"
+    End Function
+
+    Private Sub StartPlugin(ByVal t As Type)
+        Try
+            Dim plugin = CType(Activator.CreateInstance(t, nonPublic:=True), IPlugin)
+            plugin.OnLoad(App)
+            Plugins.Add(plugin)
+        Catch ex As Exception
+            Failures.Add(t.FullName & ".OnLoad: " & ex.ToString())
+        End Try
+    End Sub
+
+    Private Sub PlaceLayoutControl(ByVal t As Type)
+        Try
+            Dim control = CType(Activator.CreateInstance(t, nonPublic:=True), Control)
+            App.DetailViews(RecordTypeOf(t)).PlaceLayoutControl(control)
+            LayoutControls.Add(control)
+        Catch ex As Exception
+            Failures.Add(t.FullName & ".New: " & ex.ToString())
+        End Try
+    End Sub
+End Class

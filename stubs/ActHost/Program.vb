@@ -1,0 +1,14 @@
+' The launcher's entry: ActHost.exe [database file] [user] [password]
+Module Program
+    <STAThread>
+    Sub Main(ByVal args As String())
+        Application.EnableVisualStyles()
+        Dim folder = AppDomain.CurrentDomain.BaseDirectory
+        Dim database = If(args.Length > 0, args(0), IO.Path.Combine(folder, "ActDemo.pad"))
+        Dim user = If(args.Length > 1, args(1), "Chris Huffman")
+        Dim password = If(args.Length > 2, args(2), "")
+        Dim host = Launcher.Start(folder, database, user, password)
+        Console.WriteLine("Started {0} plug-ins and {1} layout controls.", host.Plugins.Count, host.LayoutControls.Count)
+        Application.Run(host.App)
+    End Sub
+End Module

@@ -1,0 +1,41 @@
+' Test helper: starts the launcher once per test class, as ActHost.exe does, on the stand-in
+' database beside the part assemblies that the test project references, and closes the window after.
+Imports ActHost
+Imports Act.UI
+
+Public Class HostFixture
+    Implements IDisposable
+
+    Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+    Public ReadOnly Host As Launcher
+
+    Public Sub New()
+        Host = Launcher.Start(Folder, IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "")
+    End Sub
+
+    Public ReadOnly Property App As ActApplication
+        Get
+            Return Host.App
+        End Get
+    End Property
+
+    ''' <summary>The placed layout control of a type, by its full name.</summary>
+    Public Function LayoutControl(ByVal typeName As String) As Control
+        Return Host.LayoutControls.Single(Function(c) c.GetType().FullName = typeName)
+    End Function
+
+    ''' <summary>The started plug-in of a type, by its full name.</summary>
+    Public Function Plugin(ByVal typeName As String) As IPlugin
+        Return Host.Plugins.Single(Function(p) p.GetType().FullName = typeName)
+    End Function
+
+    ''' <summary>A placed control type hosted on the layout designer stand-in.</summary>
+    Public Function Designer(ByVal typeName As String) As LayoutDesigner
+        Return New LayoutDesigner(LayoutControl(typeName).GetType())
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Host.App.Close()
+        Host.App.Dispose()
+    End Sub
+End Class
