@@ -146,7 +146,7 @@ Public Class Plugin
 
             ' The buttons are created by CurrentViewChanged and AfterLogon
             ' They are removed by the BeforeLogoff event
-            Dim sPluginPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase.Substring(8))
+            Dim sPluginPath As String = IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
 
             Dim Icon As Icon = New Icon(sPluginPath & "\\" & "Fenmelix\\" & cAppName & "\\" & cAppName & ".ico")
             Dim Icon1 As CommandBar = ACTAPP.Explorer.CommandBarCollection.Item("Contact Detail Toolbar")

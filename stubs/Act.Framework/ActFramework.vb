@@ -11,6 +11,8 @@ Namespace Act.Framework
         Public ReadOnly Property Opportunities As New Opportunities.OpportunityManager(Me)
         Public ReadOnly Property SupplementalFileManager As New SupplementalFiles.SupplementalFileManager(Me)
         Public ReadOnly Property LicenseManager As New Licensing.LicenseManager(Me)
+        Public ReadOnly Property Database As New Database.DatabaseHelper()
+        Public ReadOnly Property ActDatabase As New Database.ActDatabase(Me)
 
         Public ReadOnly Property IsLoggedOn As Boolean
             Get
@@ -20,9 +22,10 @@ Namespace Act.Framework
 
         ''' <summary>Opens the database file and logs the user on; a wrong name or password throws.</summary>
         Public Sub LogOn(ByVal databasePath As String, ByVal userName As String, ByVal password As String)
-            Dim store As New StandInStore(databasePath)
+            Dim store = StandInStore.Attach(databasePath)
             Dim user = store.Users.FirstOrDefault(Function(u) String.Equals(u.UserLogOn, userName, StringComparison.OrdinalIgnoreCase))
             If user Is Nothing OrElse user.Password <> If(password, "") Then
+                store.Detach()
                 Throw New UnauthorizedAccessException("The user name or password is not valid.")
             End If
             Me.Store = store
@@ -31,6 +34,7 @@ Namespace Act.Framework
 
         Public Sub LogOff()
             _CurrentUser = Nothing
+            If Store IsNot Nothing Then Store.Detach()
             Store = Nothing
         End Sub
     End Class

@@ -10,7 +10,31 @@ Namespace Act.Framework
         Friend Property SerialNumber As String
         Friend Property FilePath As String
 
-        Friend Sub New(ByVal path As String)
+        Private Shared ReadOnly OpenStores As New Dictionary(Of String, StandInStore)(StringComparer.OrdinalIgnoreCase)
+        Private LogOns As Integer
+
+        ''' <summary>The database of a file, one in memory for every logon to it (as the host's
+        ''' frameworks share one server database) until the last logs off.</summary>
+        Friend Shared Function Attach(ByVal path As String) As StandInStore
+            SyncLock OpenStores
+                Dim store As StandInStore = Nothing
+                If Not OpenStores.TryGetValue(IO.Path.GetFullPath(path), store) Then
+                    store = New StandInStore(path)
+                    OpenStores(store.FilePath) = store
+                End If
+                store.LogOns += 1
+                Return store
+            End SyncLock
+        End Function
+
+        Friend Sub Detach()
+            SyncLock OpenStores
+                LogOns -= 1
+                If LogOns <= 0 Then OpenStores.Remove(FilePath)
+            End SyncLock
+        End Sub
+
+        Private Sub New(ByVal path As String)
             FilePath = IO.Path.GetFullPath(path)
             Dim doc = XDocument.Load(FilePath)
             Dim root = doc.Root
@@ -40,6 +64,24 @@ Namespace Act.Framework
                 Users.Add(New Users.User(New Guid(u.@ID), u.@Logon, u.@Display, u.@Password, New Users.Role(u.@Role), If(u.@ContactID Is Nothing, Guid.Empty, New Guid(u.@ContactID))))
             Next
         End Sub
+
+        ''' <summary>Rows in the order of the sort criteria (one SortCriteria or an array), else as given.</summary>
+        Friend Shared Function Sorted(ByVal rows As IEnumerable(Of DataRow), ByVal criteria As Object) As IEnumerable(Of DataRow)
+            Dim list = If(TypeOf criteria Is Act.Shared.Collections.SortCriteria, {CType(criteria, Act.Shared.Collections.SortCriteria)}, TryCast(criteria, IEnumerable(Of Act.Shared.Collections.SortCriteria)))
+            If list Is Nothing Then Return rows
+            Dim ordered As IOrderedEnumerable(Of DataRow) = Nothing
+            For Each c In list.Where(Function(x) x IsNot Nothing AndAlso TypeOf x.Field Is ComponentModel.DBFieldDescriptor)
+                Dim col = CType(c.Field, ComponentModel.DBFieldDescriptor).ColumnName
+                Dim key As Func(Of DataRow, Object) = Function(r) If(r.Table.Columns.Contains(col) AndAlso r(col) IsNot DBNull.Value, r(col), Nothing)
+                Dim down = c.SortDirection = System.ComponentModel.ListSortDirection.Descending
+                If ordered Is Nothing Then
+                    ordered = If(down, rows.OrderByDescending(key), rows.OrderBy(key))
+                Else
+                    ordered = If(down, ordered.ThenByDescending(key), ordered.ThenBy(key))
+                End If
+            Next
+            Return If(ordered, rows)
+        End Function
 
         Friend Function Table(ByVal name As String) As DataTable
             Return Tables.Tables(name)

@@ -11,7 +11,7 @@ Namespace Act.UI
         Public ReadOnly Property Explorer As New Explorer()
         Public ReadOnly Property ApplicationState As ApplicationState
         Public ReadOnly Property PADFileToOpen As String
-        Public ReadOnly Property CurrentView As Control
+        Public ReadOnly Property CurrentView As ActView
 
         Public Event AfterLogon As EventHandler
         Public Event BeforeLogoff As EventHandler
@@ -81,6 +81,10 @@ Namespace Act.UI
             Else
                 Commands(urn) = handler
             End If
+        End Sub
+
+        Public Sub RevokeCommand(ByVal urn As String)
+            Commands.Remove(urn)
         End Sub
 
         ''' <summary>Runs the command registered for a URN, as a click on its menu item does.</summary>

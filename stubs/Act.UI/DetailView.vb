@@ -3,7 +3,7 @@
 ' host places layout controls; "Tabs" holds the view's tabs.
 Namespace Act.UI
     Public MustInherit Class DetailView
-        Inherits UserControl
+        Inherits ActView
 
         Public ReadOnly Property PanelDetail As New Panel With {.Name = "PanelDetail", .Dock = DockStyle.Fill, .AutoScroll = True}
         Public ReadOnly Property Tabs As New TabControl With {.Name = "Tabs", .Dock = DockStyle.Bottom, .Height = 160}

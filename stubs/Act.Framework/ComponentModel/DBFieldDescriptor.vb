@@ -35,6 +35,17 @@ Namespace Act.Framework.ComponentModel
             End Get
         End Property
 
+        ''' <summary>The field's attributes: the decimals of a currency field (two), the size of a
+        ''' text field that has one.</summary>
+        Public ReadOnly Property Attributes As System.ComponentModel.AttributeCollection
+            Get
+                Dim list As New List(Of Attribute)
+                If FieldType = "Currency" Then list.Add(New MutableEntities.DecimalPrecisionAttribute(2))
+                If Size > 0 Then list.Add(New MutableEntities.StringSizeAttribute(Size))
+                Return New System.ComponentModel.AttributeCollection(list.ToArray())
+            End Get
+        End Property
+
         Public Function GetValue(ByVal entity As Object) As Object
             Dim row = CType(entity, MutableEntities.MutableEntity).Row
             If Not row.Table.Columns.Contains(ColumnName) Then Return Nothing

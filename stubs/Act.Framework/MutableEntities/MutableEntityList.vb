@@ -22,6 +22,11 @@ Namespace Act.Framework.MutableEntities
             End Get
         End Property
 
+        ''' <summary>Whether the list holds the record (the same ID).</summary>
+        Public Function Contains(ByVal item As T) As Boolean
+            Return item IsNot Nothing AndAlso Items.Any(Function(x) x.ID = item.ID)
+        End Function
+
         Public Function ToArray() As T()
             Return Items.ToArray()
         End Function

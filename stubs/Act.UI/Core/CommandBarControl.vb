@@ -6,6 +6,8 @@ Namespace Act.UI.Core
             [Default] = 0
             ShowImageOnly = 1
             ShowCaptionAlways = 2
+            TextOnlyInMenus = 3
+            TextOnly = 4
         End Enum
 
         Public Property Caption As String

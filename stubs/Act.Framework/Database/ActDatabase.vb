@@ -1,0 +1,17 @@
+' Stand-in for the host's Act.Framework.Database.ActDatabase (ActFramework.ActDatabase): the open
+' database; its path is the stand-in data file's.
+Namespace Act.Framework.Database
+    Public Class ActDatabase
+        Private ReadOnly Framework As ActFramework
+
+        Friend Sub New(ByVal framework As ActFramework)
+            Me.Framework = framework
+        End Sub
+
+        Public ReadOnly Property DatabasePath As String
+            Get
+                Return Framework.Store.FilePath
+            End Get
+        End Property
+    End Class
+End Namespace

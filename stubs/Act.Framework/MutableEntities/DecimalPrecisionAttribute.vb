@@ -1,0 +1,13 @@
+' Stand-in for the host's Act.Framework.MutableEntities.DecimalPrecisionAttribute: the number of
+' decimals (Right) of a numeric field, among the field descriptor's Attributes.
+Namespace Act.Framework.MutableEntities
+    Public Class DecimalPrecisionAttribute
+        Inherits Attribute
+
+        Public ReadOnly Property Right As Integer
+
+        Public Sub New(ByVal right As Integer)
+            Me.Right = right
+        End Sub
+    End Class
+End Namespace
