@@ -41,7 +41,7 @@ Namespace Act.Framework
             DatabaseName = CStr(root.@Name)
             SerialNumber = CStr(root.@Serial)
             For Each f In root.<Fields>.<Field>
-                Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList))
+                Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList) With {.Size = CInt(If(f.@Size, "0"))})
             Next
             For Each t In root.<Table>
                 Dim table = Tables.Tables.Add(t.@Name)

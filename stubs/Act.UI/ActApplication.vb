@@ -22,6 +22,16 @@ Namespace Act.UI
         ''' <summary>The detail views by record type: Contact, Company, Group, Opportunity.</summary>
         Public ReadOnly Property DetailViews As New Dictionary(Of String, DetailView)(StringComparer.OrdinalIgnoreCase)
 
+        ''' <summary>The list views by record type: Contact, Company, Group, Opportunity.</summary>
+        Public ReadOnly Property ListViews As New Dictionary(Of String, RecordListView)(StringComparer.OrdinalIgnoreCase) From {
+            {"Contact", New ContactViews.ContactListView()}, {"Company", New Companies.Views.CompanyListView()},
+            {"Group", New Groups.Views.GroupListView()}, {"Opportunity", New OpportunityView.OpportunityListView()}}
+
+        Public ReadOnly Property UIContactManager As New UIContactManager(Me)
+        Public ReadOnly Property UICompanyManager As New UICompanyManager(Me)
+        Public ReadOnly Property UIGroupManager As New UIGroupManager(Me)
+        Public ReadOnly Property UIOpportunityManager As New UIOpportunityManager(Me)
+
         Private ReadOnly Commands As New Dictionary(Of String, CommandHandler)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Menu As New MenuStrip() With {.Name = "MainMenu"}
         Private ReadOnly ToolBar As New ToolStrip() With {.Name = "ViewToolbar"}
@@ -66,7 +76,22 @@ Namespace Act.UI
 
         ''' <summary>Shows the detail view of a record type and raises ViewLoaded and CurrentViewChanged.</summary>
         Public Sub ShowDetailView(ByVal recordType As String)
-            Dim view = DetailViews(recordType)
+            ShowView(DetailViews(recordType))
+        End Sub
+
+        ''' <summary>Shows the list view of a record type with the current list of that type, its
+        ''' current record selected, and raises ViewLoaded and CurrentViewChanged.</summary>
+        Public Sub ShowListView(ByVal recordType As String)
+            Dim view = ListViews(recordType)
+            Dim current As Object = CallByName(ApplicationState, "Current" & recordType, CallType.Get)
+            view.ShowList(CType(CallByName(ApplicationState, "Current" & recordType & "List", CallType.Get), IEnumerable(Of Act.Framework.MutableEntities.MutableEntity)))
+            For Each row As DataGridViewRow In view.Grid.Rows
+                If row.Tag Is current Then view.Grid.CurrentCell = row.Cells(0)
+            Next
+            ShowView(view)
+        End Sub
+
+        Private Sub ShowView(ByVal view As ActView)
             ViewHost.Controls.Clear()
             ViewHost.Controls.Add(view)
             _CurrentView = view
@@ -110,9 +135,9 @@ Namespace Act.UI
                 Menu.Items.Add(MakeItem(Of ToolStripMenuItem)(c))
             Next
             ToolBar.Items.Clear()
-            Dim view = TryCast(CurrentView, DetailView)
-            If view Is Nothing Then Return
-            For Each c In Explorer.CommandBarCollection(view.RecordType & " Detail Toolbar").ControlCollection
+            Dim bar = If(TypeOf CurrentView Is DetailView, CType(CurrentView, DetailView).RecordType & " Detail Toolbar", If(TypeOf CurrentView Is RecordListView, CType(CurrentView, RecordListView).RecordType & " List Toolbar", Nothing))
+            If bar Is Nothing OrElse Explorer.CommandBarCollection(bar) Is Nothing Then Return
+            For Each c In Explorer.CommandBarCollection(bar).ControlCollection
                 ToolBar.Items.Add(MakeItem(Of ToolStripButton)(c))
             Next
         End Sub

@@ -7,6 +7,8 @@ Namespace Act.Framework.ComponentModel
         Public ReadOnly Property DisplayName As String
         Public ReadOnly Property FieldType As String
         Public ReadOnly Property PickListName As String
+        ''' <summary>The characters a text field holds (the data file's Size), 0 for no limit.</summary>
+        Friend Property Size As Integer
 
         Friend Sub New(ByVal table As String, ByVal column As String, ByVal display As String, ByVal type As String, ByVal pickList As String)
             TableName = table : ColumnName = column : DisplayName = display
@@ -15,6 +17,7 @@ Namespace Act.Framework.ComponentModel
 
         Friend Sub New(ByVal other As DBFieldDescriptor)
             Me.New(other.TableName, other.ColumnName, other.DisplayName, other.FieldType, other.PickListName)
+            Size = other.Size
         End Sub
 
         ''' <summary>The real name, TABLE.COLUMN.</summary>

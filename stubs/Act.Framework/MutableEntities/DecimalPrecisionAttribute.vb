@@ -5,6 +5,8 @@ Namespace Act.Framework.MutableEntities
         Inherits Attribute
 
         Public ReadOnly Property Right As Integer
+        ''' <summary>The digits the field holds left of the point, 0 for no limit.</summary>
+        Public Property Left As Integer
 
         Public Sub New(ByVal right As Integer)
             Me.Right = right

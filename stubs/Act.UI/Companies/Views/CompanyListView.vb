@@ -1,0 +1,9 @@
+' Stand-in for the host's Act.UI.Companies.Views.CompanyListView: the company list view.
+Namespace Act.UI.Companies.Views
+    Public Class CompanyListView
+        Inherits RecordListView
+        Implements ICompanyListView
+
+        Public Overrides ReadOnly Property RecordType As String = "Company"
+    End Class
+End Namespace

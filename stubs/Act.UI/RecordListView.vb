@@ -1,0 +1,50 @@
+' Part of the stand-in for the host's Act.UI: the common base of the record list views (contact,
+' company, group, opportunity). Its grid "Grid" shows the current list of its record type, a row a
+' record; the selected rows are the view's selection and the row with the focus is the current record.
+Namespace Act.UI
+    Public MustInherit Class RecordListView
+        Inherits ActView
+
+        Public ReadOnly Property Grid As New DataGridView With {.Name = "Grid", .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+
+        ''' <summary>The record type the list shows: "Contact", "Company", "Group" or "Opportunity".</summary>
+        Public MustOverride ReadOnly Property RecordType As String
+
+        Protected Sub New()
+            Dock = DockStyle.Fill
+            Grid.Columns.Add("Name", "Name")
+            Controls.Add(Grid)
+            AddHandler Grid.CurrentCellChanged, AddressOf OnCurrentRowChanged
+        End Sub
+
+        ''' <summary>Shows the records of a list, a row each.</summary>
+        Public Sub ShowList(ByVal list As IEnumerable(Of Act.Framework.MutableEntities.MutableEntity))
+            Grid.Rows.Clear()
+            If list Is Nothing Then Return
+            For Each record In list
+                Dim i = Grid.Rows.Add(CStr(CallByName(record, If(RecordType = "Contact", "FullName", "Name"), CallType.Get)))
+                Grid.Rows(i).Tag = record
+            Next
+        End Sub
+
+        ''' <summary>The records of the selected rows, in the list's order.</summary>
+        Public ReadOnly Property SelectedRecords As List(Of Act.Framework.MutableEntities.MutableEntity)
+            Get
+                Return Grid.SelectedRows.Cast(Of DataGridViewRow)().OrderBy(Function(r) r.Index).Select(Function(r) CType(r.Tag, Act.Framework.MutableEntities.MutableEntity)).ToList()
+            End Get
+        End Property
+
+        ''' <summary>The row with the focus is the current record of its type.</summary>
+        Private Sub OnCurrentRowChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If Grid.CurrentRow Is Nothing OrElse ActApplication.Instance Is Nothing Then Return
+            Dim record = Grid.CurrentRow.Tag
+            Dim state = ActApplication.Instance.ApplicationState
+            Select Case RecordType
+                Case "Contact" : state.CurrentContact = CType(record, Act.Framework.Contacts.Contact)
+                Case "Company" : state.CurrentCompany = CType(record, Act.Framework.Companies.Company)
+                Case "Group" : state.CurrentGroup = CType(record, Act.Framework.Groups.Group)
+                Case "Opportunity" : state.CurrentOpportunity = CType(record, Act.Framework.Opportunities.Opportunity)
+            End Select
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,17 @@
+' Stand-in for the host's Act.UI UICompanyManager (ActApplication.UICompanyManager): shows the company
+' list and detail views.
+Namespace Act.UI
+    Public Class UICompanyManager
+        Inherits UIRecordManager
+
+        Friend Sub New(ByVal app As ActApplication)
+            MyBase.New(app, "Company")
+        End Sub
+
+        ''' <summary>Makes the company current and shows it in the company detail view.</summary>
+        Public Sub ShowCompany(ByVal company As Act.Framework.Companies.Company)
+            App.ApplicationState.CurrentCompany = company
+            ShowDetailView()
+        End Sub
+    End Class
+End Namespace

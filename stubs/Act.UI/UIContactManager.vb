@@ -1,0 +1,17 @@
+' Stand-in for the host's Act.UI UIContactManager (ActApplication.UIContactManager): shows the contact
+' list and detail views.
+Namespace Act.UI
+    Public Class UIContactManager
+        Inherits UIRecordManager
+
+        Friend Sub New(ByVal app As ActApplication)
+            MyBase.New(app, "Contact")
+        End Sub
+
+        ''' <summary>Makes the contact current and shows it in the contact detail view.</summary>
+        Public Sub ShowContact(ByVal contact As Act.Framework.Contacts.Contact)
+            App.ApplicationState.CurrentContact = contact
+            ShowDetailView()
+        End Sub
+    End Class
+End Namespace

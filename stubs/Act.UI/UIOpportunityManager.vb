@@ -1,0 +1,11 @@
+' Stand-in for the host's Act.UI UIOpportunityManager (ActApplication.UIOpportunityManager): shows the opportunity
+' list and detail views.
+Namespace Act.UI
+    Public Class UIOpportunityManager
+        Inherits UIRecordManager
+
+        Friend Sub New(ByVal app As ActApplication)
+            MyBase.New(app, "Opportunity")
+        End Sub
+    End Class
+End Namespace
