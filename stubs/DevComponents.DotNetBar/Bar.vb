@@ -1,0 +1,31 @@
+' Stand-in for DevComponents.DotNetBar.Bar: a toolbar (a WinForms ToolStrip) whose items are
+' BaseItems; a click on one raises ItemClick.
+Namespace DevComponents.DotNetBar
+    Public Class Bar
+        Inherits ToolStrip
+
+        Public Shadows ReadOnly Property Items As SubItemsCollection
+
+        Public Event ItemClick As EventHandler
+
+        Public Sub New()
+            MyBase.New(New ToolStripItem() {})
+            _Items = New SubItemsCollection(Me)
+        End Sub
+
+        Friend ReadOnly Property ShownItems As ToolStripItemCollection
+            Get
+                Return MyBase.Items
+            End Get
+        End Property
+
+        Friend Sub OnItemClick(ByVal item As BaseItem)
+            RaiseEvent ItemClick(item, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Lays the bar out anew; the size asked for is not kept.</summary>
+        Public Sub SetSize(ByVal size As Size)
+            PerformLayout()
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,71 @@
+' Stand-in for DevComponents.DotNetBar.BaseItem: an item of a bar, shown on it as a plain WinForms
+' ToolStrip item, with the members the parts call.
+Namespace DevComponents.DotNetBar
+    Public Class BaseItem
+        ''' <summary>The WinForms item that shows this item on its bar.</summary>
+        Public ReadOnly Property ToolStripItem As ToolStripItem
+
+        Public Property Tag As Object
+
+        Public Event Click As EventHandler
+
+        Public Sub New(ByVal toolStripItem As ToolStripItem, ByVal name As String, ByVal text As String)
+            Me.ToolStripItem = toolStripItem
+            toolStripItem.Name = name
+            toolStripItem.Text = text
+            AddHandler toolStripItem.Click, Sub() RaiseClick()
+        End Sub
+
+        Public Property Name As String
+            Get
+                Return ToolStripItem.Name
+            End Get
+            Set(ByVal value As String)
+                ToolStripItem.Name = value
+            End Set
+        End Property
+
+        Public Property Text As String
+            Get
+                Return ToolStripItem.Text
+            End Get
+            Set(ByVal value As String)
+                ToolStripItem.Text = value
+            End Set
+        End Property
+
+        Public Property Tooltip As String
+            Get
+                Return ToolStripItem.ToolTipText
+            End Get
+            Set(ByVal value As String)
+                ToolStripItem.ToolTipText = value
+            End Set
+        End Property
+
+        Public Property Visible As Boolean
+            Get
+                Return ToolStripItem.Available
+            End Get
+            Set(ByVal value As Boolean)
+                ToolStripItem.Available = value
+            End Set
+        End Property
+
+        Public Property Enabled As Boolean
+            Get
+                Return ToolStripItem.Enabled
+            End Get
+            Set(ByVal value As Boolean)
+                ToolStripItem.Enabled = value
+            End Set
+        End Property
+
+        ''' <summary>Clicks the item: raises Click here and ItemClick on its bar.</summary>
+        Public Sub RaiseClick()
+            RaiseEvent Click(Me, EventArgs.Empty)
+            Dim bar = TryCast(ToolStripItem.Owner, Bar)
+            If bar IsNot Nothing Then bar.OnItemClick(Me)
+        End Sub
+    End Class
+End Namespace

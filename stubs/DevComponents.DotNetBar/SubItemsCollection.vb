@@ -1,0 +1,38 @@
+' Stand-in for DevComponents.DotNetBar.SubItemsCollection: the items of a bar, kept in step with
+' the WinForms items the bar shows.
+Namespace DevComponents.DotNetBar
+    Public Class SubItemsCollection
+        Private ReadOnly Owner As Bar
+        Private ReadOnly List As New List(Of BaseItem)
+
+        Friend Sub New(ByVal owner As Bar)
+            Me.Owner = owner
+        End Sub
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return List.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As BaseItem
+            Get
+                Return List(index)
+            End Get
+        End Property
+
+        Public Function Add(ByVal item As BaseItem) As Integer
+            Return Add(item, List.Count)
+        End Function
+
+        Public Function Add(ByVal item As BaseItem, ByVal position As Integer) As Integer
+            List.Insert(position, item)
+            Owner.ShownItems.Insert(position, item.ToolStripItem)
+            Return position
+        End Function
+
+        Public Sub Remove(ByVal item As BaseItem)
+            If List.Remove(item) Then Owner.ShownItems.Remove(item.ToolStripItem)
+        End Sub
+    End Class
+End Namespace
