@@ -15,14 +15,14 @@ Friend Module modGroupTrealList
     Public Sub DisplayGroupDDList()
         If GroupListsManager Is Nothing Then GroupListsManager = LoadSaveSettings.LoadLists(sGroupListFile)
         If GroupListsManager Is Nothing Then Exit Sub
-        If gv Is Nothing Then gv = New Fenmelix.UI.clsGroupView(ACTAPP)
+        If gv Is Nothing Then gv = New Fenmelix.UI.clsGroupView(ACTAPPL)
         Dim i As Integer
         Dim lists() As clsList = GroupListsManager.GetLists
         Dim ctrlTarget As Object
         Dim gFieldDescriptor As Act.Framework.Groups.GroupFieldDescriptor
         If Not (lists Is Nothing) Then
             For i = 0 To lists.GetUpperBound(0)
-                gFieldDescriptor = ACTAPP.ActFramework.Groups.GetGroupFieldDescriptor(lists(i).TargetField)
+                gFieldDescriptor = ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor(lists(i).TargetField)
                 ctrlTarget = GetGroupControl(gv, gFieldDescriptor)
                 If Not ctrlTarget Is Nothing Then
                     ShowGroupDDButton(ctrlTarget, gFieldDescriptor.Name, lists(i).IsActivated)
@@ -65,7 +65,7 @@ Friend Module modGroupTrealList
             li = GroupListsManager.GetList(mvField.Name)
             If Not li Is Nothing Then
                 Try
-                    fieldDescr = ACTAPP.ActFramework.Groups.GetGroupFieldDescriptor(li.ReferenceField, True)
+                    fieldDescr = ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor(li.ReferenceField, True)
                 Catch ex As Exception
                     ErrorLog.Write("Unable to get reference field descriptor in GroupButton_Click")
                 End Try
@@ -76,7 +76,7 @@ Friend Module modGroupTrealList
                         If Not (menaxhuesiKontrollitFushave Is Nothing) Then referenceValue = menaxhuesiKontrollitFushave.Value
                     Catch ex As Exception
                     End Try
-                    If menaxhuesiKontrollitFushave Is Nothing Then referenceValue = fieldDescr.GetValue(ACTAPP.ApplicationState.CurrentGroup)
+                    If menaxhuesiKontrollitFushave Is Nothing Then referenceValue = fieldDescr.GetValue(ACTAPPL.ApplicationState.CurrentGroup)
                     slistnames = li.GetListNames(referenceValue)
                     If slistnames Is Nothing Then
                         If Not (li.DefaultList = String.Empty) Then
@@ -444,7 +444,7 @@ Public Class clsRegBySerialNumber
         End Try
     End Function
     Public Shared Function Registered() As Boolean
-        Dim app As Object = ACTAPP
+        Dim app As Object = ACTAPPL
         Dim serialNumber As String = app.ActFramework.LicenseManager.SerialNumber
         Dim strFile As String = sPath
         Dim bReturn As Boolean = False

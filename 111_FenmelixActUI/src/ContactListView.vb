@@ -82,10 +82,10 @@ Public Class ContactListView
         End Get
     End Property
     Sub HideMenuItem(ByVal Text As String)
-        TraceLog.Write("HideMenuItem")
+        modGeneral.TraceLog.Write("HideMenuItem")
         Dim mi, thisMenu As MenuItem
         If Not _grid Is Nothing Then
-            TraceLog.Write("Trying to hide")
+            modGeneral.TraceLog.Write("Trying to hide")
             ' thisMenu is set only by this call, so it is hidden only when GetMenuItem fills it.
             mi = GetMenuItem(_grid.ContextMenu, Text, thisMenu)
             If Not mi Is Nothing Then
@@ -94,10 +94,10 @@ Public Class ContactListView
                     thisMenu.Visible = False
                 End If
             Else
-                TraceLog.Write("mi is nothing")
+                modGeneral.TraceLog.Write("mi is nothing")
             End If
         Else
-            TraceLog.Write("Grid is nothing")
+            modGeneral.TraceLog.Write("Grid is nothing")
         End If
     End Sub
 End Class

@@ -1,4 +1,3 @@
-Imports ACT = Act
 Imports Act.UI
 Imports Act.UI.Core
 Imports Act.Framework.Core

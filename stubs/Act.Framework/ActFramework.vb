@@ -3,6 +3,9 @@
 Namespace Act.Framework
     Public Class ActFramework
         Friend Store As StandInStore
+        ''' <summary>The session logged on last; the host's own field pickers read its fields.</summary>
+        Friend Shared LastLogOn As ActFramework
+        Private Shared ReadOnly Sessions As New List(Of ActFramework)
 
         Public ReadOnly Property CurrentUser As Users.User
         Public ReadOnly Property Contacts As New Contacts.ContactManager(Me)
@@ -13,12 +16,21 @@ Namespace Act.Framework
         Public ReadOnly Property LicenseManager As New Licensing.LicenseManager(Me)
         Public ReadOnly Property Database As New Database.DatabaseHelper()
         Public ReadOnly Property ActDatabase As New Database.ActDatabase(Me)
+        Public ReadOnly Property Activities As New Activities.ActivityManager(Me)
+        Public ReadOnly Property Lookups As New Lookups.LookupManager()
+        Public ReadOnly Property PickLists As New PickLists.PickListManager(Me)
+        Public ReadOnly Property Users As New Users.UserManager(Me)
 
         Public ReadOnly Property IsLoggedOn As Boolean
             Get
                 Return CurrentUser IsNot Nothing
             End Get
         End Property
+
+        ''' <summary>The field of any record type with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+            Return Store.Field(name)
+        End Function
 
         ''' <summary>Opens the database file and logs the user on; a wrong name or password throws.</summary>
         Public Sub LogOn(ByVal databasePath As String, ByVal userName As String, ByVal password As String)
@@ -30,10 +42,15 @@ Namespace Act.Framework
             End If
             Me.Store = store
             _CurrentUser = user
+            LastLogOn = Me
+            Sessions.Add(Me)
         End Sub
 
         Public Sub LogOff()
             _CurrentUser = Nothing
+            ' An add-on's own session logging off leaves the host's session, still logged on, as the last.
+            Sessions.Remove(Me)
+            If LastLogOn Is Me Then LastLogOn = Sessions.LastOrDefault()
             If Store IsNot Nothing Then Store.Detach()
             Store = Nothing
         End Sub

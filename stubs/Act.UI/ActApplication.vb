@@ -18,6 +18,21 @@ Namespace Act.UI
         Public Event ViewLoaded(ByVal sender As Object, ByVal e As ViewEventArgs)
         Public Event CurrentViewChanged As EventHandler
         Public Event CurrentContactChanged As EventHandler
+        Public Event CurrentCompanyChanged As EventHandler
+        Public Event CurrentGroupChanged As EventHandler
+        Public Event CurrentOpportunityChanged As EventHandler
+        Public Event AfterLogoff As EventHandler
+
+        Public ReadOnly Property UILayoutDesignerManager As New LayoutDesigner.UILayoutDesignerManager(Me)
+
+        ''' <summary>The name of the current view's own interface, e.g. "Act.UI.IContactDetailView".</summary>
+        Public ReadOnly Property CurrentViewName As String
+            Get
+                If CurrentView Is Nothing Then Return ""
+                Dim own = CurrentView.GetType().GetInterfaces().Where(Function(i) i.Namespace = "Act.UI" AndAlso i IsNot GetType(IView)).ToList()
+                Return own.FirstOrDefault(Function(i) Not own.Any(Function(o) o IsNot i AndAlso i.IsAssignableFrom(o)))?.FullName
+            End Get
+        End Property
 
         ''' <summary>The detail views by record type: Contact, Company, Group, Opportunity.</summary>
         Public ReadOnly Property DetailViews As New Dictionary(Of String, DetailView)(StringComparer.OrdinalIgnoreCase)
@@ -35,7 +50,8 @@ Namespace Act.UI
         Private ReadOnly Commands As New Dictionary(Of String, CommandHandler)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Menu As New MenuStrip() With {.Name = "MainMenu"}
         Private ReadOnly ToolBar As New ToolStrip() With {.Name = "ViewToolbar"}
-        Private ReadOnly ViewHost As New Panel() With {.Name = "ViewHost", .Dock = DockStyle.Fill}
+        Private ReadOnly ViewHost As New Panel() With {.Dock = DockStyle.Fill} ' unnamed, as the host's view panel
+        Private ReadOnly ViewBar As New Core.ViewBar()
 
         Public Sub New()
             Instance = Me
@@ -43,11 +59,12 @@ Namespace Act.UI
             Text = "Host (stand-in)"
             Size = New Size(1000, 720)
             Controls.Add(ViewHost)
+            Controls.Add(ViewBar)
             Controls.Add(ToolBar)
             Controls.Add(Menu)
             MainMenuStrip = Menu
             Dim menus = Explorer.CommandBarCollection("Connected Menus").ControlCollection
-            For Each menuName In {"File", "Edit", "View", "Lookup", "Contacts", "Groups", "Companies", "Write", "Reports", "Tools", "Help"}
+            For Each menuName In {"File", "Edit", "View", "Lookup", "Contacts", "Groups", "Companies", "Schedule", "Write", "Reports", "Tools", "Help"}
                 menus.Add(New Core.CommandBarControl(menuName, "act-ui://com.act/application/menu/" & menuName.ToLowerInvariant()))
             Next
             menus("act-ui://com.act/application/menu/file").AddSubItem(New Core.CommandBarButton("Save", "Save", Nothing, "act-ui://com.act/application/menu/file/save", Nothing))
@@ -59,6 +76,9 @@ Namespace Act.UI
             DetailViews.Add("Group", New Groups.Views.GroupDetailView())
             DetailViews.Add("Opportunity", New OpportunityView.OpportunityDetailView())
             ShowCommandBars()
+            RegisterCommand("act-ui://com.act/application/menu/file/save", Sub(urn) TryCast(CurrentView, DetailView)?.SaveRecord())
+            menus("act-ui://com.act/application/menu/schedule").AddSubItem(New Core.CommandBarButton("Activity...", "Activity...", Nothing, "act-ui://com.act/application/menu/schedule/activity", Nothing))
+            RegisterCommand("act-ui://com.act/application/menu/schedule/activity", Sub(urn) ScheduleActivity())
         End Sub
 
         ''' <summary>Logs on to the database file; the current lists hold all its records.</summary>
@@ -66,12 +86,16 @@ Namespace Act.UI
             ActFramework.LogOn(databasePath, userName, password)
             _PADFileToOpen = IO.Path.GetFullPath(databasePath)
             ApplicationState.LoadAll(ActFramework)
+            For Each view In DetailViews.Values
+                view.LoadLayout(ActFramework)
+            Next
             RaiseEvent AfterLogon(Me, EventArgs.Empty)
         End Sub
 
         Public Sub LogOff()
             RaiseEvent BeforeLogoff(Me, EventArgs.Empty)
             ActFramework.LogOff()
+            RaiseEvent AfterLogoff(Me, EventArgs.Empty)
         End Sub
 
         ''' <summary>Shows the detail view of a record type and raises ViewLoaded and CurrentViewChanged.</summary>
@@ -96,7 +120,10 @@ Namespace Act.UI
             ViewHost.Controls.Add(view)
             _CurrentView = view
             ShowCommandBars()
+            ViewBar.ShowTitle(CType(view, IView).InterfaceDisplayName)
             RaiseEvent ViewLoaded(Me, New ViewEventArgs(view))
+            Dim detail = TryCast(view, DetailView)
+            If detail IsNot Nothing Then ApplicationState.OnLayoutLoaded(New LayoutDesigner.LayoutFileInfo(CType([Enum].Parse(GetType(LayoutDesigner.LayoutType), detail.RecordType), LayoutDesigner.LayoutType), detail.LayoutName))
             RaiseEvent CurrentViewChanged(Me, EventArgs.Empty)
         End Sub
 
@@ -106,6 +133,15 @@ Namespace Act.UI
             Else
                 Commands(urn) = handler
             End If
+        End Sub
+
+        ''' <summary>Opens the schedule dialog on the current contact's first activity.</summary>
+        Public Sub ScheduleActivity()
+            Dim activity = ActFramework.Activities.GetActivitiesForContact(ApplicationState.CurrentContact, Nothing).FirstOrDefault()
+            If activity Is Nothing Then Return
+            Using dialog As New SchedDialogOwnerEdit(activity)
+                dialog.ShowDialog(Me)
+            End Using
         End Sub
 
         Public Sub RevokeCommand(ByVal urn As String)
@@ -122,6 +158,14 @@ Namespace Act.UI
 
         Friend Sub OnCurrentContactChanged()
             RaiseEvent CurrentContactChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Friend Sub OnCurrentRecordChanged(ByVal recordType As String)
+            Select Case recordType
+                Case "Company" : RaiseEvent CurrentCompanyChanged(Me, EventArgs.Empty)
+                Case "Group" : RaiseEvent CurrentGroupChanged(Me, EventArgs.Empty)
+                Case "Opportunity" : RaiseEvent CurrentOpportunityChanged(Me, EventArgs.Empty)
+            End Select
         End Sub
 
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)

@@ -5,7 +5,7 @@ Namespace Act.UI
     Public MustInherit Class RecordListView
         Inherits ActView
 
-        Public ReadOnly Property Grid As New DataGridView With {.Name = "Grid", .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+        Public ReadOnly Property Grid As New Act.Shared.Windows.Forms.ActFlexGrid With {.Name = "Grid", .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
 
         ''' <summary>The record type the list shows: "Contact", "Company", "Group" or "Opportunity".</summary>
         Public MustOverride ReadOnly Property RecordType As String
@@ -13,7 +13,21 @@ Namespace Act.UI
         Protected Sub New()
             Dock = DockStyle.Fill
             Grid.Columns.Add("Name", "Name")
-            Controls.Add(Grid)
+            ' The grid in the panel "panelMain", the options bar in the dock site "barTopDockSite" above it.
+            Dim panelMain As New Panel With {.Name = "panelMain", .Dock = DockStyle.Fill}
+            panelMain.Controls.Add(Grid)
+            Controls.Add(panelMain)
+            Dim bar As New DevComponents.DotNetBar.Bar With {.Name = If(TypeOf Me Is IContactListView, "optionsBar", "bar1")}
+            bar.Items.Add(New DevComponents.DotNetBar.ControlContainerItem("findContainer", New TextBox With {.Name = "lookForTextBox"}))
+            bar.Items.Add(New DevComponents.DotNetBar.ControlContainerItem("editModeCheckBox", New CheckBox With {.Text = "Edit Mode"}))
+            bar.Items.Add(New DevComponents.DotNetBar.ControlContainerItem("tagModeCheckBox", New CheckBox With {.Text = "Enable Tag Mode"}))
+            For Each b In {"tagAllButton:Tag All", "untagAllButton:Untag All", "lookupSelected:Lookup Selected", "omitSelected:Omit Selected"}
+                bar.Items.Add(New DevComponents.DotNetBar.ButtonItem(b.Split(":"c)(0), b.Split(":"c)(1)))
+            Next
+            Dim dockSite As New DevComponents.DotNetBar.DockSite With {.Name = "barTopDockSite", .Dock = DockStyle.Top, .Height = 28}
+            dockSite.Controls.Add(bar)
+            Controls.Add(dockSite)
+            Grid.ContextMenu = New ContextMenu((From t In {"&Lookup Selected", "&Omit Selected", "-", "&Tag All", "&Untag All", "-", "&Export to Excel..."} Select New MenuItem(t)).ToArray())
             AddHandler Grid.CurrentCellChanged, AddressOf OnCurrentRowChanged
         End Sub
 

@@ -6,6 +6,13 @@ Namespace DevComponents.DotNetBar
 
         Public Shadows ReadOnly Property Items As SubItemsCollection
 
+        ''' <summary>An item by its index (Items(i), as callers write it late-bound).</summary>
+        Public Shadows ReadOnly Property Items(ByVal index As Integer) As BaseItem
+            Get
+                Return _Items(index)
+            End Get
+        End Property
+
         Public Event ItemClick As EventHandler
 
         Public Sub New()

@@ -12,5 +12,33 @@ Namespace Act.Framework.Companies
         Public Function GetCompanies(ByVal sortCriteria As Object) As CompanyList
             Return New CompanyList(From r In Framework.Store.Table("TBL_COMPANY").Rows.Cast(Of DataRow)() Select New Company(Framework, r))
         End Function
+
+        ''' <summary>The field of the company records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetCompanyFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As CompanyFieldDescriptor
+            Dim fd = Framework.Store.Field(name)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, New CompanyFieldDescriptor(fd))
+        End Function
+
+        ''' <summary>The fields of the company records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetCompanyFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As CompanyFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_COMPANY", types).Select(Function(f) New CompanyFieldDescriptor(f)).ToArray()
+        End Function
+
+        ''' <summary>The records with these IDs, in the order of the IDs.</summary>
+        Public Function GetCompaniesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As CompanyList
+            Dim table = Framework.Store.Table("TBL_COMPANY")
+            Return New CompanyList(From id In ids Let r = table.Rows.Find(id) Where r IsNot Nothing Select New Company(Framework, r))
+        End Function
+
+        ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_COMPANY", types).ToArray()
+        End Function
+
+        ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+            Dim fd = Framework.Store.Field(name)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, fd)
+        End Function
     End Class
 End Namespace

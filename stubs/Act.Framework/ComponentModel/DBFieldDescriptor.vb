@@ -27,6 +27,33 @@ Namespace Act.Framework.ComponentModel
             End Get
         End Property
 
+        ''' <summary>Two descriptors of the same field are equal (as keys of a field-to-control table).</summary>
+        Public Overrides Function Equals(ByVal obj As Object) As Boolean
+            Return TypeOf obj Is DBFieldDescriptor AndAlso String.Equals(CType(obj, DBFieldDescriptor).Name, Name, StringComparison.OrdinalIgnoreCase)
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return Name.ToUpperInvariant().GetHashCode()
+        End Function
+
+        ''' <summary>The data type the field's type name in the data file stands for.</summary>
+        Friend ReadOnly Property DataType As Database.FieldDataType
+            Get
+                Select Case FieldType
+                    Case "Date" : Return Database.FieldDataType.DateOnly
+                    Case "Phone" : Return Database.FieldDataType.PhoneNumber
+                    Case "Email" : Return Database.FieldDataType.EmailAddress
+                    Case Else : Return CType([Enum].Parse(GetType(Database.FieldDataType), FieldType, True), Database.FieldDataType)
+                End Select
+            End Get
+        End Property
+
+        Public ReadOnly Property ACTFieldType As Database.FieldDataType
+            Get
+                Return DataType
+            End Get
+        End Property
+
         Friend ReadOnly Property ClrType As Type
             Get
                 Select Case FieldType
@@ -65,5 +92,19 @@ Namespace Act.Framework.ComponentModel
         Public Overrides Function ToString() As String
             Return DisplayName
         End Function
+
+        ''' <summary>Whether users can't change the field: the record manager and the record's dates.</summary>
+        Public ReadOnly Property IsReadOnly As Boolean
+            Get
+                Return ColumnName = "CREATEDATE" OrElse ColumnName = "EDITDATE"
+            End Get
+        End Property
+
+        ''' <summary>The largest number of characters the field holds (0 when not limited).</summary>
+        Public ReadOnly Property Length As Integer
+            Get
+                Return Size
+            End Get
+        End Property
     End Class
 End Namespace

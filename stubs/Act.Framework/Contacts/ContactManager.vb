@@ -23,5 +23,27 @@ Namespace Act.Framework.Contacts
         Public Function GetContactAsContactList(ByVal contact As Contact) As ContactList
             Return New ContactList({contact})
         End Function
+
+        ''' <summary>The field of the contact records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetContactFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ContactFieldDescriptor
+            Dim fd = Framework.Store.Field(name)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_CONTACT", Nothing, New ContactFieldDescriptor(fd))
+        End Function
+
+        ''' <summary>The fields of the contact records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetContactFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ContactFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_CONTACT", types).Select(Function(f) New ContactFieldDescriptor(f)).ToArray()
+        End Function
+
+        ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_CONTACT", types).ToArray()
+        End Function
+
+        ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+            Dim fd = Framework.Store.Field(name)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_CONTACT", Nothing, fd)
+        End Function
     End Class
 End Namespace

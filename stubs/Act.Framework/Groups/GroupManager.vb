@@ -21,9 +21,25 @@ Namespace Act.Framework.Groups
         End Function
 
         ''' <summary>A field of the group records by real name (TBL_GROUP.NAME) or display name.</summary>
-        Public Function GetGroupFieldDescriptor(ByVal name As String) As GroupFieldDescriptor
+        Public Function GetGroupFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As GroupFieldDescriptor
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_GROUP", Nothing, New GroupFieldDescriptor(fd))
+        End Function
+
+        ''' <summary>The fields of the group records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetGroupFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As GroupFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_GROUP", types).Select(Function(f) New GroupFieldDescriptor(f)).ToArray()
+        End Function
+
+        ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_GROUP", types).ToArray()
+        End Function
+
+        ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+            Dim fd = Framework.Store.Field(name)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_GROUP", Nothing, fd)
         End Function
     End Class
 End Namespace
