@@ -60,6 +60,15 @@ Partial Public Class LayoutDesignerMonitor
 		
 	End Sub
 	
+	Private Sub TimerClose_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerClose.Tick
+		' An empty title means the designer window found by TimerOpen has closed.
+		If GetWindowTitle(hWndLayoutDesigner) = String.Empty Then
+			hWndLayoutDesigner = IntPtr.Zero
+			Me.StartTimer(MonitorState.Open)
+			RaiseEvent LayoutDesignerClose()
+		End If
+	End Sub
+
        Private Function GetWindowTitle(ByVal hwnd) As String
            Dim Buffer As New System.Text.StringBuilder(256)
            GetWindowText(hwnd, Buffer, Buffer.Capacity)

@@ -12,7 +12,7 @@ Friend Class TraceLog
 
         _FileName = FileName
 
-        _TracingOn = True
+        _TracingOn = TracingOn
 
         ' When we create the log file, put db info at the top.
         InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)

@@ -5,6 +5,13 @@ Namespace Act.UI
         Private ReadOnly App As ActApplication
         Private _CurrentContact As Act.Framework.Contacts.Contact
 
+        ''' <summary>Raised when a detail view shows its layout.</summary>
+        Public Event LayoutLoaded(ByVal e As LayoutDesigner.LayoutFileInfo)
+
+        Friend Sub OnLayoutLoaded(ByVal e As LayoutDesigner.LayoutFileInfo)
+            RaiseEvent LayoutLoaded(e)
+        End Sub
+
         Friend Sub New(ByVal app As ActApplication)
             Me.App = app
         End Sub
@@ -13,9 +20,43 @@ Namespace Act.UI
         Public Property CurrentCompanyList As Act.Framework.Companies.CompanyList
         Public Property CurrentGroupList As Act.Framework.Groups.GroupList
         Public Property CurrentOpportunityList As Act.Framework.Opportunities.OpportunityList
+        Private _CurrentCompany As Act.Framework.Companies.Company
+        Private _CurrentGroup As Act.Framework.Groups.Group
+        Private _CurrentOpportunity As Act.Framework.Opportunities.Opportunity
+
+        ''' <summary>The current company; its detail view shows it.</summary>
         Public Property CurrentCompany As Act.Framework.Companies.Company
+            Get
+                Return _CurrentCompany
+            End Get
+            Set(ByVal value As Act.Framework.Companies.Company)
+                _CurrentCompany = value
+                App.DetailViews("Company").ShowRecord(CurrentCompanyList, value)
+                App.OnCurrentRecordChanged("Company")
+            End Set
+        End Property
+
         Public Property CurrentGroup As Act.Framework.Groups.Group
+            Get
+                Return _CurrentGroup
+            End Get
+            Set(ByVal value As Act.Framework.Groups.Group)
+                _CurrentGroup = value
+                App.DetailViews("Group").ShowRecord(CurrentGroupList, value)
+                App.OnCurrentRecordChanged("Group")
+            End Set
+        End Property
+
         Public Property CurrentOpportunity As Act.Framework.Opportunities.Opportunity
+            Get
+                Return _CurrentOpportunity
+            End Get
+            Set(ByVal value As Act.Framework.Opportunities.Opportunity)
+                _CurrentOpportunity = value
+                App.DetailViews("Opportunity").ShowRecord(CurrentOpportunityList, value)
+                App.OnCurrentRecordChanged("Opportunity")
+            End Set
+        End Property
 
         Public Property CurrentContact As Act.Framework.Contacts.Contact
             Get
@@ -23,9 +64,16 @@ Namespace Act.UI
             End Get
             Set(ByVal value As Act.Framework.Contacts.Contact)
                 _CurrentContact = value
+                App.DetailViews("Contact").ShowRecord(CurrentContactList, value)
                 App.OnCurrentContactChanged()
             End Set
         End Property
+
+        ''' <summary>Makes the list (of a lookup, the source) the current contact list, and its first contact current.</summary>
+        Public Sub SetCurrentContactList(ByVal list As Act.Framework.Contacts.ContactList, ByVal source As Act.Framework.Contacts.IContactSource)
+            CurrentContactList = list
+            CurrentContact = list?.FirstOrDefault()
+        End Sub
 
         ''' <summary>Makes every record of the database current lists, the first of each current.</summary>
         Friend Sub LoadAll(ByVal framework As Act.Framework.ActFramework)

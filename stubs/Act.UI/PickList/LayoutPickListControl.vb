@@ -1,0 +1,46 @@
+' Part of the stand-in for the host's record layouts: the common part of the field boxes
+' (NuPicklistControl, CompanyPickListControl, GroupPickListControl), a text box bound to a field.
+Namespace Act.UI.PickList
+    Public MustInherit Class LayoutPickListControl
+        Inherits UserControl
+        Implements Act.Framework.ComponentModel.IUpdateableComponent
+
+        Public ReadOnly Property Textbox As New TextBox With {.Dock = DockStyle.Fill}
+        Public ReadOnly Property Binding As Act.Framework.ComponentModel.FieldControlBinding
+
+        Protected Sub New(ByVal field As Act.Framework.ComponentModel.DBFieldDescriptor)
+            Height = Textbox.PreferredHeight
+            Controls.Add(New Act.Shared.Windows.Forms.GenericComboBox(Textbox) With {.Dock = DockStyle.Fill})
+            _Binding = New Act.Framework.ComponentModel.FieldControlBinding(Me, field, Sub(v) Textbox.Text = If(TypeOf v Is Date, CDate(v).ToShortDateString(), CStr(If(v, ""))), Function() Textbox.Text)
+        End Sub
+
+        Public ReadOnly Property FieldDescriptor As Act.Framework.ComponentModel.DBFieldDescriptor
+            Get
+                Return Binding.Field
+            End Get
+        End Property
+
+        ''' <summary>The record the box shows.</summary>
+        Public ReadOnly Property Component As Object
+            Get
+                Return Binding.Record
+            End Get
+        End Property
+
+        Public ReadOnly Property Value As Object
+            Get
+                Return GetCurrentValue()
+            End Get
+        End Property
+
+        ''' <summary>The value typed in the box; a PhoneNumber for a phone field.</summary>
+        Public Function GetCurrentValue() As Object
+            If FieldDescriptor.FieldType = "Phone" Then Return New Act.Framework.Phones.PhoneNumber(Textbox.Text)
+            Return Textbox.Text
+        End Function
+
+        Public Sub UpdateValue() Implements Act.Framework.ComponentModel.IUpdateableComponent.UpdateValue
+            Binding.UpdateValue()
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,126 @@
+' 004 ActMonitor and 138 Monitor: the field-trigger monitors on the launcher's detail layouts.
+Imports Act.UI
+Imports Microsoft.Win32
+Imports AM = Fenmelix.ActMonitor
+Imports M = Fenmelix.Monitor
+
+<Collection("Monitor")>
+Public Class MonitorTests
+    Private ReadOnly App As ActApplication
+    Private ReadOnly Fixture As MonitorHost
+
+    Public Sub New(ByVal fixture As MonitorHost)
+        Me.Fixture = fixture
+        App = fixture.App
+        App.ShowDetailView("Contact")
+        Pump(200)
+    End Sub
+
+    <Fact>
+    Public Sub LayoutLoadOfEachDetailViewScansItsFieldControls()
+        For Each recordType In {"Company", "Group", "Contact"}
+            App.ShowDetailView(recordType)
+            Pump(200)
+        Next
+        Assert.Equal("Chris", AM.LayoutFieldManager.GetControl("TBL_CONTACT", "FIRSTNAME").Value)
+        Assert.Equal("Demo Corp", AM.LayoutFieldManager.GetControl("TBL_COMPANY", "NAME").Value)
+        Assert.Equal("Buying customers", AM.LayoutFieldManager.GetControl("TBL_GROUP", "DESCRIPTION").Value)
+        Assert.Equal("Huffman", M.LayoutFieldManager.GetControl("TBL_CONTACT", "LASTNAME").Value)
+        Assert.Equal("Software", M.LayoutFieldManager.GetControl("TBL_COMPANY", "INDUSTRY").Value)
+        Assert.Equal("Customers", M.LayoutFieldManager.GetControl("TBL_GROUP", "NAME").Value)
+    End Sub
+
+    <Fact>
+    Public Sub EachKindOfFieldControlCountsAndGivesItsValue()
+        For Each lookUp In {Function(t As String, c As String) CObj(AM.LayoutFieldManager.GetControl(t, c)), Function(t As String, c As String) CObj(M.LayoutFieldManager.GetControl(t, c))}
+            Assert.Equal("True", lookUp("TBL_CONTACT", "CUSTOMER").Value)
+            Assert.Equal("+1 (480) 555-0101", lookUp("TBL_CONTACT", "BUSINESS_PHONE").Value)
+            Assert.Equal("", lookUp("TBL_CONTACT", "CUST_LINKS").Value)
+            Assert.Null(lookUp("TBL_OTHER", "NAME"))
+        Next
+        ' A descriptor is looked up on the contact layout only, whatever its table.
+        Dim companyName = App.ActFramework.Companies.GetCompanyFieldDescriptors().First(Function(f) f.ColumnName = "NAME")
+        Assert.Null(AM.LayoutFieldManager.GetControl(companyName))
+        Assert.NotNull(AM.LayoutFieldManager.GetControl("TBL_COMPANY", "NAME"))
+    End Sub
+
+    ''' <summary>Subscribes to both monitors' TriggerMonitor and records "kind TABLE.COLUMN".</summary>
+    Private Shared Function Listen() As List(Of String)
+        Dim seen As New List(Of String)
+        Dim am As New AM.TriggerMonitor("Monitor.Tests")
+        AddHandler am.EntryEvent, Sub(ac) seen.Add("entry " & ac.Name)
+        AddHandler am.ExitEvent, Sub(ac) seen.Add("exit " & ac.Name)
+        AddHandler am.ChangeEvent, Sub(ac) seen.Add("change " & ac.Name)
+        Dim m As New M.TriggerMonitor("Monitor.Tests")
+        AddHandler m.EntryEvent, Sub(ac) seen.Add("138 entry " & ac.Name)
+        AddHandler m.ExitEvent, Sub(ac) seen.Add("138 exit " & ac.Name)
+        AddHandler m.ChangeEvent, Sub(ac) seen.Add("138 change " & ac.Name)
+        Return seen
+    End Function
+
+    <Fact>
+    Public Sub EnteringEditingAndLeavingAFieldReachSubscribers()
+        Dim seen = Listen()
+        Dim title = FieldControl(App, "Contact", "JOBTITLE")
+        Focus(title)
+        CType(title, PickList.LayoutPickListControl).Textbox.Text = "CEO"
+        Focus(FieldControl(App, "Contact", "EMAIL"))
+        For Each e In {"entry", "exit", "change", "138 entry", "138 exit", "138 change"}
+            Assert.Contains(e & " TBL_CONTACT.JOBTITLE", seen)
+        Next
+        Assert.Equal("CEO", App.ApplicationState.CurrentContact.Fields("TBL_CONTACT.JOBTITLE", True))
+    End Sub
+
+    <Fact>
+    Public Sub LeavingWithoutChangeOrAfterMovingToAnotherRecordRaisesNoChange()
+        Dim seen = Listen()
+        Dim memo = FieldControl(App, "Contact", "CUST_LINKS")
+        Focus(memo)
+        Focus(FieldControl(App, "Contact", "WEBSITE"))
+        Assert.Contains("exit TBL_CONTACT.CUST_LINKS", seen)
+        Assert.Contains("138 exit TBL_CONTACT.CUST_LINKS", seen)
+        Assert.DoesNotContain(seen, Function(s) s.Contains("change"))
+
+        Dim first = App.ApplicationState.CurrentContact
+        Focus(memo)
+        memo.Text = "typed"
+        App.ApplicationState.CurrentContact = App.ApplicationState.CurrentContactList(1)
+        Focus(FieldControl(App, "Contact", "WEBSITE"))
+        App.ApplicationState.CurrentContact = first
+        Assert.DoesNotContain(seen, Function(s) s.Contains("change"))
+    End Sub
+
+    <Fact>
+    Public Sub FlashControlShowsTheColoursThenRestoresThem()
+        Dim box = FieldControl(App, "Contact", "LASTNAME")
+        Dim before = box.BackColor
+        AM.LayoutFieldManager.GetControl("TBL_CONTACT", "LASTNAME").FlashControl(Color.Red, Color.White)
+        Assert.Equal(Color.Red, box.BackColor)
+        Assert.Equal(Color.White, box.ForeColor)
+        Pump(3500)
+        Assert.Equal(before, box.BackColor)
+    End Sub
+
+    ''' <summary>How often a trace log holds a line, read while the monitor holds it open.</summary>
+    Private Shared Function Count(ByVal path As String, ByVal line As String) As Integer
+        If Not IO.File.Exists(path) Then Return 0
+        Using r As New IO.StreamReader(New IO.FileStream(path, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+            Return r.ReadToEnd().Split({vbLf}, StringSplitOptions.None).Count(Function(l) l.Contains(line))
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub WithTracingOnScansGoToMonitorTraceLogAndOffStopsThem()
+        ' The host was started with TracingOn set (MonitorHost).
+        Dim before004 = Count(MonitorHost.Log004, "Scanning contact screen")
+        Dim before138 = Count(MonitorHost.Log138, "Scanning contact screen")
+        Call New AM.TriggerMonitor().RefreshScan()
+        Call New M.TriggerMonitor().RefreshScan()
+        Assert.Equal(before004 + 1, Count(MonitorHost.Log004, "Scanning contact screen"))
+        Assert.Equal(before138 + 1, Count(MonitorHost.Log138, "Scanning contact screen"))
+        ' Loaded again with the switch off (missing), 138 writes no more.
+        Fixture.Plugin("Fenmelix.Monitor.Plugin").OnLoad(App)
+        Call New M.TriggerMonitor().RefreshScan()
+        Assert.Equal(before138 + 1, Count(MonitorHost.Log138, "Scanning contact screen"))
+    End Sub
+End Class
