@@ -8,6 +8,9 @@ Namespace Act.Framework
         Friend ReadOnly Users As New List(Of Users.User)
         Friend Property DatabaseName As String
         Friend Property SerialNumber As String
+        ''' <summary>The database server's connection string: the data file's Server (a name on this
+        ''' machine), its database named as the file's.</summary>
+        Friend Property ConnectionString As String
         Friend Property FilePath As String
 
         Private Shared ReadOnly OpenStores As New Dictionary(Of String, StandInStore)(StringComparer.OrdinalIgnoreCase)
@@ -40,6 +43,7 @@ Namespace Act.Framework
             Dim root = doc.Root
             DatabaseName = CStr(root.@Name)
             SerialNumber = CStr(root.@Serial)
+            ConnectionString = String.Format("Provider=SQLOLEDB;Data Source={0};Initial Catalog={1};Integrated Security=SSPI;Connect Timeout=3", root.@Server, DatabaseName)
             For Each f In root.<Fields>.<Field>
                 Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList) With {.Size = CInt(If(f.@Size, "0"))})
             Next

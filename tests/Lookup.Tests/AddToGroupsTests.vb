@@ -32,7 +32,7 @@ Public Class AddToGroupsTests
             Assert.Equal("Customers(Key Accounts),Newsletter,Vendors", tree)
             Assert.Equal("Customers,Key Accounts,Newsletter", listed)
             Assert.Equal("Customers,Key Accounts,Vendors", GroupsOf(fixture, "Chris Huffman"))
-            Assert.Equal("Newsletter", GroupsOf(fixture, "Allison Mikola"))
+            Assert.Equal("Customers", GroupsOf(fixture, "Brian Dunn"))
         End Using
     End Sub
 End Class

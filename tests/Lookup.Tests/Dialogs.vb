@@ -1,13 +1,17 @@
 ' Test helper: runs a command that shows a modal window and acts on that window, found by its type
-' name, from a timer of the UI thread as a user would; the action closes it.
+' name, from a timer of the UI thread as a user would (once ready says the window is set up, at
+' most 5 s); the action closes it.
 Public Module Dialogs
-    Public Sub Run(ByVal formType As String, ByVal act As Action(Of Form), ByVal command As Action)
+    Public Sub Run(ByVal formType As String, ByVal act As Action(Of Form), ByVal command As Action, Optional ByVal ready As Func(Of Form, Boolean) = Nothing)
+        Dim since As Date = Date.MaxValue
         Dim failure As Exception = Nothing
         Dim done = False
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
                                        Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = formType AndAlso x.Visible)
                                        If f Is Nothing OrElse done Then Return
+                                       If since = Date.MaxValue Then since = Date.Now
+                                       If ready IsNot Nothing AndAlso Not ready(f) AndAlso Date.Now < since.AddSeconds(5) Then Return
                                        done = True
                                        Try
                                            act(f)
@@ -22,6 +26,20 @@ Public Module Dialogs
         If failure IsNot Nothing Then Throw New Exception("In " & formType, failure)
         Assert.True(done, formType & " was not shown")
     End Sub
+
+    ''' <summary>The URN of the menu command with that caption, at any depth of the menu bar.</summary>
+    Public Function CommandUrn(ByVal app As Act.UI.ActApplication, ByVal caption As String) As String
+        Dim found As Func(Of IEnumerable(Of Act.UI.Core.CommandBarControl), Act.UI.Core.CommandBarControl) =
+            Function(items) items.Select(Function(c) If(c.Caption = caption, c, found(c.SubItems))).FirstOrDefault(Function(c) c IsNot Nothing)
+        Dim item = found(app.Explorer.CommandBarCollection("Connected Menus").ControlCollection)
+        Return If(item Is Nothing, Nothing, item.Urn)
+    End Function
+
+    ''' <summary>The value of a shared field of a part's class, by the class's full name.</summary>
+    Public Function SharedField(ByVal typeName As String, ByVal field As String) As Object
+        Dim t = AppDomain.CurrentDomain.GetAssemblies().Select(Function(a) a.GetType(typeName)).First(Function(x) x IsNot Nothing)
+        Return t.GetField(field, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+    End Function
 
     ''' <summary>A control of the window by name, at any depth.</summary>
     Public Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T

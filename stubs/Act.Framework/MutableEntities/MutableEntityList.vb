@@ -6,8 +6,11 @@ Namespace Act.Framework.MutableEntities
 
         Protected ReadOnly Items As List(Of T)
 
+        Private ReadOnly dataSource As ListDataSource
+
         Protected Sub New(ByVal items As IEnumerable(Of T))
             Me.Items = items.ToList()
+            dataSource = New ListDataSource(Me.Items.Select(Function(x) x.Framework.Store?.ConnectionString).FirstOrDefault())
         End Sub
 
         Public ReadOnly Property Count As Integer

@@ -1,0 +1,56 @@
+' Stand-in for the host's Act.UI.SchedDialogOwnerEdit: the schedule-activity dialog of an activity.
+' Its alarm list (cboAlarm) is bound to the host's lead times with the activity's own selected; OK
+' stores the chosen lead time, an item or a text such as "1 day 2 hours", in the activity.
+Namespace Act.UI
+    Public Class SchedDialogOwnerEdit
+        Inherits Form
+
+        Private ReadOnly activity As Act.Framework.Activities.Activity
+        Private ReadOnly cboAlarm As New ComboBox With {.Name = "cboAlarm", .Location = New Point(96, 44), .Width = 200}
+        Private ReadOnly pnlBottom As New Panel With {.Name = "pnlBottom", .Dock = DockStyle.Bottom, .Height = 64}
+        Private ReadOnly btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(216, 8), .DialogResult = DialogResult.OK}
+        Private ReadOnly btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(300, 8), .DialogResult = DialogResult.Cancel}
+
+        Public Sub New(ByVal activity As Act.Framework.Activities.Activity)
+            Me.activity = activity
+            Text = "Schedule Activity"
+            ClientSize = New Size(384, 144)
+            FormBorderStyle = FormBorderStyle.FixedDialog
+            Controls.Add(New Label With {.Text = "Regarding: " & activity.Regarding, .Location = New Point(12, 14), .AutoSize = True})
+            Controls.Add(New Label With {.Text = "Alarm:", .Location = New Point(12, 47), .AutoSize = True})
+            Controls.Add(cboAlarm)
+            pnlBottom.Controls.AddRange(New Control() {btnOK, btnCancel})
+            Controls.Add(pnlBottom)
+            AcceptButton = btnOK : CancelButton = btnCancel
+            Dim times As New List(Of AlarmTime) From {New AlarmTime(CType(-1, Act.Framework.Activities.SchedulingPrefsTime), "No alarm")}
+            For Each m In {0, 5, 10, 15, 30, 60, 120, 1440}
+                times.Add(New AlarmTime(CType(m, Act.Framework.Activities.SchedulingPrefsTime), LeadTimeText(m)))
+            Next
+            cboAlarm.DataSource = times
+            cboAlarm.SelectedItem = times.FirstOrDefault(Function(t) CInt(t.Time) = activity.LeadMinutes)
+        End Sub
+
+        Private Shared Function LeadTimeText(ByVal minutes As Integer) As String
+            If minutes >= 1440 AndAlso minutes Mod 1440 = 0 Then Return String.Format("{0} day{1}", minutes \ 1440, If(minutes > 1440, "s", ""))
+            If minutes >= 60 AndAlso minutes Mod 60 = 0 Then Return String.Format("{0} hour{1}", minutes \ 60, If(minutes > 60, "s", ""))
+            Return String.Format("{0} minute{1}", minutes, If(minutes > 1, "s", ""))
+        End Function
+
+        ''' <summary>The lead time of a choice in minutes: an AlarmTime's, or a text of days, hours and
+        ''' minutes ("1 day 2 hours 5 minutes"); -1 for none or a text it can't read.</summary>
+        Friend Shared Function LeadMinutesOf(ByVal choice As Object) As Integer
+            If TypeOf choice Is AlarmTime Then Return CInt(CType(choice, AlarmTime).Time)
+            Dim total = 0, found = False
+            For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(If(choice, "").ToString(), "(\d+)\s*(day|hour|minute)", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                total += CInt(m.Groups(1).Value) * If(m.Groups(2).Value.ToLower() = "day", 1440, If(m.Groups(2).Value.ToLower() = "hour", 60, 1))
+                found = True
+            Next
+            Return If(found, total, -1)
+        End Function
+
+        Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            If DialogResult = DialogResult.OK Then activity.LeadMinutes = LeadMinutesOf(If(cboAlarm.SelectedIndex >= 0, cboAlarm.SelectedItem, cboAlarm.Text))
+            MyBase.OnFormClosing(e)
+        End Sub
+    End Class
+End Namespace
