@@ -116,6 +116,29 @@ Partial Public Class frmPreferences
 
     End Sub
 
+    ''' <summary>
+    ''' Keeps the data file of each record type, the reference label, the icon and the
+    ''' administrators-only setting in the preferences (saved at logoff) and tracing in the
+    ''' registry. A new data file for the current view is loaded at once.
+    ''' </summary>
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim Locations() As TextBox = {txtContactLocation, txtGroupLocation, txtCompanyLocation}
+        CurrentLocationHasChanged = Plugin.CurrentDBPrefs(Plugin.CurrentView) <> Locations(Plugin.CurrentView).Text
+        For i As Integer = 0 To Locations.GetUpperBound(0)
+            Plugin.CurrentDBPrefs(i) = Locations(i).Text
+        Next
+        If cboLabels.Enabled Then
+            Plugin.Preferences.ReferenceLabel = If(TypeOf cboLabels.SelectedItem Is Control, cboLabels.SelectedItem.Text, "")
+        End If
+        Plugin.Preferences.UseIcon = chkIcon.Checked
+        Plugin.Preferences.Code = If(chkAdmin.Checked, 0, Plugin.Preferences.AdminAuthorizationCode)
+        Key.SetValue("TracingOn", If(chkTracingOn.Checked, "1", "0"))
+        If CurrentLocationHasChanged Then
+            Plugin.FieldTooltipMgr = FieldTooltipManager.Load(Plugin.CurrentDBPrefs(Plugin.CurrentView))
+        End If
+        Me.DialogResult = DialogResult.OK
+    End Sub
+
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.DialogResult = DialogResult.Cancel
     End Sub

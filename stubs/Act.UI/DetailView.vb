@@ -60,6 +60,7 @@ Namespace Act.UI
         ''' <summary>Loads the view's layout: a label and a field control for each field of its record
         ''' type, bound to the record the view shows.</summary>
         Friend Sub LoadLayout(ByVal framework As Act.Framework.ActFramework)
+            If LayoutName IsNot Nothing Then Return
             Dim fields As IEnumerable(Of Act.Framework.ComponentModel.DBFieldDescriptor) = {}
             Select Case RecordType
                 Case "Contact" : fields = framework.Contacts.GetContactFieldDescriptors()
