@@ -30,6 +30,13 @@ Namespace Act.UI
             Controls.Add(PanelDetail)
             PanelTabs.Controls.Add(Tabs)
             Controls.Add(PanelTabs)
+            ' The view's toolbar ("Contact Detail Toolbar", ...) in the dock site above the layout; a click
+            ' on one of its buttons runs the command registered under the button's name.
+            Dim bar As New DevComponents.DotNetBar.Bar With {.Name = Me.GetType().Name.Replace("DetailView", "") & " Detail Toolbar"}
+            AddHandler bar.ItemClick, Sub(item, e) ActApplication.Instance?.RunCommand(CType(item, DevComponents.DotNetBar.BaseItem).Name)
+            Dim dockSite As New DevComponents.DotNetBar.DockSite With {.Name = "barTopDockSite", .Dock = DockStyle.Top, .Height = 28}
+            dockSite.Controls.Add(bar)
+            Controls.Add(dockSite)
             ' The host's system tabs of the view (by the view's type, as RecordType is not set yet).
             Dim pages = "notesTab:Notes historyTab:History activitiesTab:Activities opportunityTab:Opportunities"
             If Me.GetType().Name.StartsWith("Contact") Then
@@ -86,7 +93,7 @@ Namespace Act.UI
                 field.Location = New Point(124, y)
                 field.Width = 300
                 PanelDetail.Controls.Add(field)
-                CType(CObj(field).Binding, Act.Framework.ComponentModel.FieldControlBinding).Bind(ListComponent)
+                CType(CObj(field).CurrentBinder, Act.Framework.ComponentModel.FieldControlBinding).Bind(ListComponent)
                 y = field.Bottom + 6
             Next
             _LayoutName = RecordType & " Layout"

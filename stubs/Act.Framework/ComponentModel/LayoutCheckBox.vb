@@ -5,20 +5,20 @@ Namespace Act.Framework.ComponentModel
         Inherits System.Windows.Forms.CheckBox
         Implements IUpdateableComponent
 
-        Public ReadOnly Property Binding As FieldControlBinding
+        Public ReadOnly Property CurrentBinder As FieldControlBinding
 
         Protected Sub New(ByVal field As DBFieldDescriptor)
-            _Binding = New FieldControlBinding(Me, field, Sub(v) Checked = If(v Is Nothing, False, CBool(v)), Function() Checked)
+            _CurrentBinder = New FieldControlBinding(Me, field, Sub(v) Checked = If(v Is Nothing, False, CBool(v)), Function() Checked)
         End Sub
 
         Public ReadOnly Property FieldDescriptor As DBFieldDescriptor
             Get
-                Return Binding.Field
+                Return CurrentBinder.Field
             End Get
         End Property
 
         Public Sub UpdateValue() Implements IUpdateableComponent.UpdateValue
-            Binding.UpdateValue()
+            CurrentBinder.UpdateValue()
         End Sub
     End Class
 End Namespace

@@ -5,22 +5,22 @@ Namespace Act.Framework.ComponentModel
         Inherits System.Windows.Forms.TextBox
         Implements IUpdateableComponent
 
-        Public ReadOnly Property Binding As FieldControlBinding
+        Public ReadOnly Property CurrentBinder As FieldControlBinding
 
         Protected Sub New(ByVal field As DBFieldDescriptor)
             Multiline = True
             Height = 48
-            _Binding = New FieldControlBinding(Me, field, Sub(v) Text = CStr(If(v, "")), Function() Text)
+            _CurrentBinder = New FieldControlBinding(Me, field, Sub(v) Text = CStr(If(v, "")), Function() Text)
         End Sub
 
         Public ReadOnly Property FieldDescriptor As DBFieldDescriptor
             Get
-                Return Binding.Field
+                Return CurrentBinder.Field
             End Get
         End Property
 
         Public Sub UpdateValue() Implements IUpdateableComponent.UpdateValue
-            Binding.UpdateValue()
+            CurrentBinder.UpdateValue()
         End Sub
     End Class
 End Namespace

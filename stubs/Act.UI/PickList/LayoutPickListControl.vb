@@ -6,25 +6,35 @@ Namespace Act.UI.PickList
         Implements Act.Framework.ComponentModel.IUpdateableComponent
 
         Public ReadOnly Property Textbox As New TextBox With {.Dock = DockStyle.Fill}
-        Public ReadOnly Property Binding As Act.Framework.ComponentModel.FieldControlBinding
+        Public ReadOnly Property CurrentBinder As Act.Framework.ComponentModel.FieldControlBinding
 
         Protected Sub New(ByVal field As Act.Framework.ComponentModel.DBFieldDescriptor)
             Height = Textbox.PreferredHeight
             Controls.Add(New Act.Shared.Windows.Forms.GenericComboBox(Textbox) With {.Dock = DockStyle.Fill})
-            _Binding = New Act.Framework.ComponentModel.FieldControlBinding(Me, field, Sub(v) Textbox.Text = If(TypeOf v Is Date, CDate(v).ToShortDateString(), CStr(If(v, ""))), Function() Textbox.Text)
+            _CurrentBinder = New Act.Framework.ComponentModel.FieldControlBinding(Me, field, Sub(v) Textbox.Text = If(TypeOf v Is Date, CDate(v).ToShortDateString(), CStr(If(v, ""))), Function() Textbox.Text)
         End Sub
 
         Public ReadOnly Property FieldDescriptor As Act.Framework.ComponentModel.DBFieldDescriptor
             Get
-                Return Binding.Field
+                Return CurrentBinder.Field
             End Get
         End Property
 
         ''' <summary>The record the box shows.</summary>
         Public ReadOnly Property Component As Object
             Get
-                Return Binding.Record
+                Return CurrentBinder.Record
             End Get
+        End Property
+
+        ''' <summary>The text typed in the box.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return Textbox.Text
+            End Get
+            Set(ByVal value As String)
+                Textbox.Text = value
+            End Set
         End Property
 
         Public ReadOnly Property Value As Object
@@ -40,7 +50,7 @@ Namespace Act.UI.PickList
         End Function
 
         Public Sub UpdateValue() Implements Act.Framework.ComponentModel.IUpdateableComponent.UpdateValue
-            Binding.UpdateValue()
+            CurrentBinder.UpdateValue()
         End Sub
     End Class
 End Namespace
