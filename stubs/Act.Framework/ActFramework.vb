@@ -20,6 +20,22 @@ Namespace Act.Framework
         Public ReadOnly Property Lookups As New Lookups.LookupManager()
         Public ReadOnly Property PickLists As New PickLists.PickListManager(Me)
         Public ReadOnly Property Users As New Users.UserManager(Me)
+        Public ReadOnly Property Histories As New Histories.HistoryManager(Me)
+        Public ReadOnly Property Notes As New Notes.NoteManager(Me)
+        Public ReadOnly Property Products As New Opportunities.ProductManager(Me)
+        Public ReadOnly Property StageManager As New Opportunities.StageManager(Me)
+        Public ReadOnly Property PhoneManager As New Phones.PhoneMaskManager(Me)
+        Public ReadOnly Property CustomEntities As New CustomEntities.CustomEntitiesManager(Me)
+        Public ReadOnly Property Fields As New Database.FieldDescriptorManager(Me)
+        Public ReadOnly Property Preferences As New Preferences.PreferenceManager(Me)
+        Public ReadOnly Property CalendarDelegates As New CalendarDelegates.CalendarDelegateManager(Me)
+
+        ''' <summary>The OLE DB connection string of the open database for the logged-on user.</summary>
+        Public ReadOnly Property CurrentACTOLEDB2 As String
+            Get
+                Return "Provider=ACTOLEDB2.1;Data Source=" & Store.FilePath & ";User ID=" & CurrentUser.UserLogOn & ";Password=" & CurrentUser.Password & ";"
+            End Get
+        End Property
 
         Public ReadOnly Property IsLoggedOn As Boolean
             Get

@@ -6,8 +6,10 @@ Namespace Act.Framework
         Friend ReadOnly Tables As New DataSet("ActDatabase")
         Friend ReadOnly Fields As New List(Of ComponentModel.DBFieldDescriptor)
         Friend ReadOnly Users As New List(Of Users.User)
+        Friend ReadOnly PickLists As New List(Of PickLists.PickList)
         Friend Property DatabaseName As String
         Friend Property SerialNumber As String
+        Friend Property SchemaVersion As String
         ''' <summary>The database server's connection string: the data file's Server (a name on this
         ''' machine), its database named as the file's.</summary>
         Friend Property ConnectionString As String
@@ -43,6 +45,7 @@ Namespace Act.Framework
             Dim root = doc.Root
             DatabaseName = CStr(root.@Name)
             SerialNumber = CStr(root.@Serial)
+            SchemaVersion = CStr(root.@SchemaVersion)
             ConnectionString = String.Format("Provider=SQLOLEDB;Data Source={0};Initial Catalog={1};Integrated Security=SSPI;Connect Timeout=3", root.@Server, DatabaseName)
             For Each f In root.<Fields>.<Field>
                 Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList) With {.Size = CInt(If(f.@Size, "0"))})
@@ -65,7 +68,10 @@ Namespace Act.Framework
                 Next
             Next
             For Each u In root.<Users>.<User>
-                Users.Add(New Users.User(New Guid(u.@ID), u.@Logon, u.@Display, u.@Password, New Users.Role(u.@Role), If(u.@ContactID Is Nothing, Guid.Empty, New Guid(u.@ContactID))))
+                Users.Add(New Users.User(New Guid(u.@ID), u.@Logon, u.@Display, u.@Password, New Users.Role(u.@Role), If(u.@ContactID Is Nothing, Guid.Empty, New Guid(u.@ContactID))) With {.Status = If(u.@Status = "Inactive", Act.Framework.Users.UserStatus.Inactive, Act.Framework.Users.UserStatus.Active), .Store = Me})
+            Next
+            For Each p In root.<PickLists>.<PickList>
+                PickLists.Add(New PickLists.PickList(p.@Name, p.<Item>.Select(Function(i) i.Value)))
             Next
         End Sub
 
@@ -89,6 +95,11 @@ Namespace Act.Framework
 
         Friend Function Table(ByVal name As String) As DataTable
             Return Tables.Tables(name)
+        End Function
+
+        ''' <summary>The fields of a table whose data type is one of the types (all fields when none are given).</summary>
+        Friend Function FieldsOf(ByVal table As String, ByVal types As Database.FieldDataType()) As IEnumerable(Of ComponentModel.DBFieldDescriptor)
+            Return Fields.Where(Function(f) f.TableName = table AndAlso (types Is Nothing OrElse types.Length = 0 OrElse types.Contains(f.DataType)))
         End Function
 
         Friend Function Field(ByVal name As String) As ComponentModel.DBFieldDescriptor

@@ -106,6 +106,16 @@ Namespace ACTExpo
             End Set
         End Property
 
+        ''' <summary>
+        ''' The views the add-on works in, offered in the Integrate dialog: those its menu item is set
+        ''' to show in.
+        ''' </summary>
+        Public ReadOnly Property AllowedViews(ByVal view As ACTFunctions.ViewType) As Boolean
+            Get
+                Return _bShouldShowMenu(view)
+            End Get
+        End Property
+
 #End Region
 
 #Region " Toolbar Buttons "

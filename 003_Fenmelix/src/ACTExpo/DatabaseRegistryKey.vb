@@ -1,5 +1,5 @@
 Imports System.Text
-Imports DirectAccess
+Imports Fenmelix.ACTExpo.DirectAccess
 Imports Act.UI
 
 Namespace ACTExpo

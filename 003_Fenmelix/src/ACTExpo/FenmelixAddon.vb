@@ -50,6 +50,11 @@ Public Class FenmelixAddon
         ACTv19_v21 = 192
         ACTv19_v22 = 194
         ACTv24_v25 = 195
+        Act12 = ACT2010
+        ' The names other parts give these versions: ACT 2007 (v9), v14.3 and v15.3 (the 3-digit codes).
+        Act2007 = 9
+        ACT143 = ACT2011_to_v21
+        Version15_3 = ACT2013_to_v22
     End Enum
 
     Private _name As String
@@ -64,6 +69,20 @@ Public Class FenmelixAddon
     Private _accountSettings As ApplicationSettings
     Private _AddonStoreURL As String
     Private _alias As String
+
+    ''' <summary>
+    ''' An add-on known by its name alone: code 0, no version of the host asked for, 21 days of trial.
+    ''' </summary>
+    Sub New(ByVal Name As String)
+        _name = Name
+        Dim c As Reflection.Assembly = Nothing
+        Try
+            c = Reflection.Assembly.GetCallingAssembly
+        Catch ex As Exception
+        End Try
+        _assemblyInfo = New ExecutingAssemblyInformation(c)
+        _TrialDays = 21
+    End Sub
 
     <Obsolete("Use the one specifying the AddonStoreURL instead")>
     Sub New(ByVal Name As String, ByVal Code As Integer, ByVal ACTVersion As ActVersion, ByVal SageProductID As String)
@@ -227,6 +246,12 @@ Public Class FenmelixAddon
         End Get
     End Property
     Private _PurchaseURL As String
+    ReadOnly Property Copyright() As String
+        Get
+            Return _Copyright
+        End Get
+    End Property
+
     ReadOnly Property PurchaseURL() As String
         Get
             Return _PurchaseURL
@@ -257,7 +282,7 @@ Public Class FenmelixAddon
         End Get
     End Property
 
-    ReadOnly Property IsCorrectVersionOfAct(ByVal ACTAPPL As ActApplication) As Boolean
+    Default ReadOnly Property IsCorrectVersionOfAct(ByVal ACTAPPL As ActApplication) As Boolean
         Get
             ' The running product always reports one version. The configured value may be a range,
             ' so each case lists every range that covers that version.

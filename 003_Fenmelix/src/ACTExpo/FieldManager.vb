@@ -369,7 +369,7 @@ Public Class FieldManager
                         ' In a custom format string "." stands for the current culture's decimal
                         ' separator, and the result is converted back to Decimal under the same
                         ' culture. With numdec = 2, 3.14159 becomes "3.14" and then 3.14.
-                        newnumber = Format(CDec(NewValue), "0." & StrDup(numdec, "0"))
+                        newnumber = Strings.Format(CDec(NewValue), "0." & StrDup(numdec, "0"))
                     Else
                         newnumber = NewValue
                     End If
@@ -526,7 +526,7 @@ Public Class FieldManager
                     End Try
                     Dim newnumber As Decimal
                     If numdec <> -1 Then
-                        newnumber = Format(CDec(NewValue), "0" & Windows.Windows.NumberDecimalSeparator & StrDup(numdec, "0"))
+                        newnumber = Strings.Format(CDec(NewValue), "0" & Windows.Windows.NumberDecimalSeparator & StrDup(numdec, "0"))
                     Else
                         newnumber = NewValue
                     End If
@@ -684,7 +684,7 @@ Public Class FieldManager
 
                     Dim newnumber As Decimal
                     If numdec <> -1 Then
-                        newnumber = Format(CDec(NewValue), "0" & Windows.Windows.NumberDecimalSeparator & StrDup(numdec, "0"))
+                        newnumber = Strings.Format(CDec(NewValue), "0" & Windows.Windows.NumberDecimalSeparator & StrDup(numdec, "0"))
                     Else
                         newnumber = NewValue
                     End If

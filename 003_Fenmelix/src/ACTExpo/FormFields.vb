@@ -60,6 +60,38 @@ Public Class FormFields
         AddHandler Load, AddressOf Form1_Load
     End Sub
 
+    ''' <summary>
+    ''' Lists the fields of the table whose data type fits the field type asked for, and, when a
+    ''' minimum length is given, whose length reaches it.
+    ''' </summary>
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As EventArgs)
+        Dim manager As Object = Nothing
+        Select Case _Table
+            Case ACTFunctions.TableType.Contact : manager = _ACTAPP.ActFramework.Contacts
+            Case ACTFunctions.TableType.Company : manager = _ACTAPP.ActFramework.Companies
+            Case ACTFunctions.TableType.Group : manager = _ACTAPP.ActFramework.Groups
+            Case ACTFunctions.TableType.Opportunity : manager = _ACTAPP.ActFramework.Opportunities
+        End Select
+        If manager Is Nothing Then Return
+        Dim types As String()
+        Select Case _FieldType
+            Case FieldTypes.Text : types = {"Character", "Memo", "Email", "URL", "Initials"}
+            Case FieldTypes.TextNoMemo, FieldTypes.Character : types = {"Character"}
+            Case FieldTypes.TextOrNumeric : types = {"Character", "Memo", "Number", "Decimal", "Currency"}
+            Case FieldTypes.Memo : types = {"Memo"}
+            Case FieldTypes.Numeric : types = {"Number", "Decimal", "Currency"}
+            Case FieldTypes.Date : types = {"Date", "DateTime"}
+            Case FieldTypes.Picture : types = {"Picture"}
+            Case FieldTypes.Phone : types = {"Phone"}
+            Case Else : types = {"YesNo"}
+        End Select
+        If _MinLength > 0 Then lbMinLength.Text = String.Format("Only showing fields which length is longer than {0}.", _MinLength)
+        For Each field As DBFieldDescriptor In manager.GetFieldDescriptors()
+            If Array.IndexOf(types, field.ACTFieldType.ToString()) >= 0 AndAlso (_MinLength = 0 OrElse field.Length >= _MinLength) Then ListBox1.Items.Add(field)
+        Next
+        ListBox1.DisplayMember = "DisplayName"
+    End Sub
+
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' SelectedItem is Nothing when no row is selected, so ReturnedField can be Nothing even
         ' with an OK result.

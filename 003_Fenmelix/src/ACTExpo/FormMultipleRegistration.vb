@@ -74,7 +74,7 @@ Public Class FormMultipleRegistration
 
     Private Sub btnCancel_Click(sender As System.Object, e As System.EventArgs) Handles btnCancel.Click
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 
     End Sub
 
@@ -149,7 +149,7 @@ Public Class FormMultipleRegistration
         Next
 
         ' The dialog closes with OK even when some codes were reported invalid.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
     End Sub
 

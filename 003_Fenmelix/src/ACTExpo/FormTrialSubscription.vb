@@ -65,28 +65,28 @@ Public Class FormTrialSubscription
     Private Sub btnAccount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAccount.Click
         ' The designer gives btnAccount DialogResult Cancel, so the form closes with Cancel unless
         ' the details dialog returns OK.
-        If ACTExpo.Registration.AddonRegistration.ShowFormSubscriptionDetails(_Addon, _ACTAPPL.ActFramework.CurrentUser.UserLogOn, _ACTAPPL, _Log) = Windows.Forms.DialogResult.OK Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+        If ACTExpo.Registration.AddonRegistration.ShowFormSubscriptionDetails(_Addon, _ACTAPPL.ActFramework.CurrentUser.UserLogOn, _ACTAPPL, _Log) = System.Windows.Forms.DialogResult.OK Then
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 
     End Sub
 
     Private Sub btnTry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTry.Click
         ' Yes means continue the trial, apart from OK for registered and Cancel.
-        Me.DialogResult = Windows.Forms.DialogResult.Yes
+        Me.DialogResult = System.Windows.Forms.DialogResult.Yes
     End Sub
 
     Private Sub btnRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegister.Click
         Dim objWizardRegister As New Forms.FormRegistrationWizard(_ACTAPPL, _Addon, _Log)
 
-        If objWizardRegister.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+        If objWizardRegister.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
 
     End Sub

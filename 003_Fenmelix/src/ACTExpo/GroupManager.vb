@@ -1,7 +1,7 @@
 Imports Act.Framework.Groups
 Imports Act.Framework.Contacts
 Imports Act.Framework.MutableEntities
-Imports DirectAccess
+Imports Fenmelix.ACTExpo.DirectAccess
 Imports System.Data.SqlClient
 Imports System.Collections.Generic
 Imports Act.Shared.Collections

@@ -8,7 +8,7 @@ Imports Act.Framework.Groups
 Imports Act.Framework.ComponentModel
 Imports System.Text.RegularExpressions
 Imports Act.Framework.MutableEntities
-Imports DirectAccess
+Imports Fenmelix.ACTExpo.DirectAccess
 Imports System.Data.SqlClient
 Imports Act.Framework.Contacts
 Imports Act.Framework

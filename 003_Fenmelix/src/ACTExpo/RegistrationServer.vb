@@ -8,7 +8,9 @@ Public Class RegistrationServer
   ''' </summary>
   Public Shared Function GetServiceClient() As ExpoRegService.ExpoRegServiceSoapClient
     Dim Result As ExpoRegService.ExpoRegServiceSoapClient = Nothing
-    Dim ServerURL As String = "http://registration.example"
+    ' The setting RegistrationServerURL under HKCU\Software\Fenmelix names another server, else the maker's.
+    Dim ServerURL As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "RegistrationServerURL", Nothing))
+    If ServerURL = "" Then ServerURL = "http://registration.example"
 
     ' On that one machine, calls go to a local service instead of the public host.
     If My.Computer.Name = "DEVWORKSTATION" Then ServerURL = "http://localhost:50499"

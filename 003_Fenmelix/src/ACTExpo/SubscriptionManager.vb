@@ -75,6 +75,9 @@ Public Class SubscriptionManager
             If My.Computer.Name.ToUpper() = "DEVBOX2000" Then
                 isProduction = True
             End If
+            ' The setting SubscriptionServerURL under HKCU\Software\Fenmelix names another server (plain HTTP).
+            Dim serverURL As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\" & TOP_PATH, "SubscriptionServerURL", ""))
+            If serverURL <> "" Then isProduction = False
 
             Dim endpoint As EndpointAddress = Nothing
             If isProduction Then
@@ -84,7 +87,7 @@ Public Class SubscriptionManager
                 binding.Security.Mode = BasicHttpSecurityMode.Transport
                 endpoint = New EndpointAddress("https://subscriptions.example/ExpoSubscriptionService.asmx")
             Else
-                endpoint = New EndpointAddress("http://localhost:57605/ExpoSubscriptionService.asmx")
+                endpoint = New EndpointAddress(serverURL & "/ExpoSubscriptionService.asmx")
             End If
 
             client = New ExpoSubscriptionServiceSoapClient(binding, endpoint)
@@ -489,7 +492,7 @@ Public Class SubscriptionManager
         Dim lastServerCheck As DateTime? = GetLastServerCheck()
         If lastServerCheck IsNot Nothing Then
             ' The comparison is in hours, so 7 days means under 168 hours.
-            Return DateDiff(DateInterval.Hour, lastServerCheck, Now) < numberOfDays * 24
+            Return DateDiff(DateInterval.Hour, lastServerCheck.Value, Now) < numberOfDays * 24
         Else
             Return False
         End If

@@ -1,4 +1,4 @@
-Namespace MisaZo
+Namespace ACTExpo
 Public Class FenmelixCustomDatabase : Inherits FenmelixAddon
 
     Public Sub New(ByVal Name As String, ByVal Code As Integer, ByVal ACTVersion As FenmelixAddon.ActVersion, ByVal Copyright As String, ByVal SupportEmail As String, TrialDays As Integer)

@@ -1,4 +1,4 @@
-Namespace MisaZo
+Namespace ACTExpo
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FormCustomDatabaseRegistration
     Inherits System.Windows.Forms.Form

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-Namespace MisaZo
+Namespace ACTExpo
 Public Class FormCustomDatabaseRegistration
 
 #Region " Private Vars "

@@ -3,7 +3,7 @@ Imports Act.Framework
 Imports Act.UI
 Imports Act.UI.ExtendedEventArgs
 
-Namespace MisaZo
+Namespace ACTExpo
    Public Class ApplicationSettings
 
       ' For levels of administration
@@ -13,6 +13,11 @@ Namespace MisaZo
          LocalMachine = 0
          ' Current User
          CurrentUser = 1
+         ' The names other parts give them; a part's settings of a database are kept for the current user.
+         ForAllUsersOfThisComputer = LocalMachine
+         ForCurrentUserOnly = CurrentUser
+         User = CurrentUser
+         Database = CurrentUser
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting
@@ -428,7 +433,7 @@ Namespace MisaZo
          Get
             If Me.LastCheckDate Is Nothing OrElse Me.LastValidUntil Is Nothing Then
                Return True
-            ElseIf DateDiff(DateInterval.Day, Me.LastCheckDate, Now) > 7 Then
+            ElseIf DateDiff(DateInterval.Day, Me.LastCheckDate.Value, Now) > 7 Then
                Return True
             ElseIf Me.LastValidUntil < Now Then
                Return True

@@ -11,6 +11,11 @@ Namespace Act.Framework.Activities
             Me.Row = row
         End Sub
 
+        ''' <summary>Stores the changes; the stand-in keeps them in memory.</summary>
+        Public Overrides Sub Update()
+            Row.AcceptChanges()
+        End Sub
+
         Public ReadOnly Property ActivityId As Guid
             Get
                 Return CType(Row("ID"), Guid)

@@ -8,6 +8,16 @@ Namespace Act.Framework.Activities
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new activity for the logged-on user; Update schedules it.</summary>
+        Public Function CreateActivity() As ActivityTemplate
+            Return New ActivityTemplate With {.Framework = Framework, .Organizer = New CalendarDelegates.CalendarDelegateGrantor(Framework.CurrentUser), .StartTime = Now, .EndTime = Now}
+        End Function
+
+        ''' <summary>The fields of the activities (their names are the activity's properties, StartTime ...).</summary>
+        Public Function GetFieldDescriptors() As ComponentModel.DBFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_ACTIVITY", Nothing).ToArray()
+        End Function
+
         ''' <summary>The activities scheduled with the contact, in the data file's order.</summary>
         Public Function GetActivitiesForContact(ByVal contact As Contacts.Contact, ByVal sortCriteria As Object) As ActivityList
             Dim table = Framework.Store.Table("TBL_ACTIVITY")

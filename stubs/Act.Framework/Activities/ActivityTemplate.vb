@@ -1,5 +1,5 @@
 ' Stand-in for the host's Act.Framework.Activities.ActivityTemplate: a new activity being filled in
-' before it is scheduled (Update).
+' before it is scheduled (Update adds it to TBL_ACTIVITY of the stand-in database).
 Namespace Act.Framework.Activities
     Public Class ActivityTemplate
         Public Property Organizer As Object
@@ -17,6 +17,28 @@ Namespace Act.Framework.Activities
         Public ReadOnly Property Companies As New List(Of Object)
         Public ReadOnly Property Groups As New List(Of Object)
         Public ReadOnly Property Opportunities As New List(Of Object)
+
+        Friend Framework As ActFramework
+
+        ''' <summary>Schedules the activity: a new row of TBL_ACTIVITY for its first contact, with its
+        ''' regarding, times, alarm (LEADMINUTES, -1: none), organizer and series.</summary>
+        Public Overridable Sub Update()
+            Dim table = Framework.Store.Table("TBL_ACTIVITY")
+            Dim row = table.NewRow()
+            Dim grantor = TryCast(Organizer, CalendarDelegates.CalendarDelegateGrantor)
+            row("ID") = Guid.NewGuid()
+            For Each v In {New KeyValuePair(Of String, Object)("CONTACTID", ActivityContacts.Select(Function(c) c.ID.ToString()).FirstOrDefault()),
+                           New KeyValuePair(Of String, Object)("REGARDING", Regarding),
+                           New KeyValuePair(Of String, Object)("STARTTIME", StartTime),
+                           New KeyValuePair(Of String, Object)("ENDTIME", EndTime),
+                           New KeyValuePair(Of String, Object)("LEADMINUTES", If(IsAlarmed, LeadMinutes, -1).ToString()),
+                           New KeyValuePair(Of String, Object)("ORGANIZERID", If(grantor Is Nothing, Nothing, grantor.User.ID.ToString())),
+                           New KeyValuePair(Of String, Object)("SERIESID", If(ActivitySeriesAppliedId = Guid.Empty, Nothing, ActivitySeriesAppliedId.ToString()))}
+                If Not table.Columns.Contains(v.Key) Then table.Columns.Add(v.Key, If(v.Value Is Nothing, GetType(String), v.Value.GetType()))
+                row(v.Key) = If(v.Value, DBNull.Value)
+            Next
+            table.Rows.Add(row)
+        End Sub
 
         Public Sub SetCompanies(ByVal list As IEnumerable)
             Companies.Clear() : Companies.AddRange(list.Cast(Of Object)())

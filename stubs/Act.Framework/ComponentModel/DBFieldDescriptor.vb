@@ -20,9 +20,10 @@ Namespace Act.Framework.ComponentModel
             Size = other.Size
         End Sub
 
-        ''' <summary>The real name, TABLE.COLUMN.</summary>
+        ''' <summary>The real name, TABLE.COLUMN; an activity's field is named by the activity's property (StartTime).</summary>
         Public ReadOnly Property Name As String
             Get
+                If TableName = "TBL_ACTIVITY" Then Return ColumnName
                 Return TableName & "." & ColumnName
             End Get
         End Property

@@ -13,6 +13,18 @@ Namespace Act.Framework.Contacts
             End Get
         End Property
 
+        Public ReadOnly Property FirstName As String
+            Get
+                Return Text("FIRSTNAME")
+            End Get
+        End Property
+
+        Public ReadOnly Property LastName As String
+            Get
+                Return Text("LASTNAME")
+            End Get
+        End Property
+
         Public ReadOnly Property Company As String
             Get
                 Return Text("COMPANYNAME")

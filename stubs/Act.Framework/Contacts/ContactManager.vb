@@ -20,6 +20,13 @@ Namespace Act.Framework.Contacts
             Return New ContactList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Contact(Framework, r))
         End Function
 
+        ''' <summary>The company fields copied to the linked contacts' fields.</summary>
+        Public Function GetLinkedCompanyContactFieldsMap() As CompanyContactMapItem()
+            Dim table = Framework.Store.Table("TBL_COMPANY_CONTACT_MAP")
+            If table Is Nothing Then Return {}
+            Return table.Rows.Cast(Of DataRow)().Select(Function(r) New CompanyContactMapItem(r("COMPANYFIELD").ToString(), r("CONTACTFIELD").ToString())).ToArray()
+        End Function
+
         Public Function GetContactAsContactList(ByVal contact As Contact) As ContactList
             Return New ContactList({contact})
         End Function
@@ -44,6 +51,11 @@ Namespace Act.Framework.Contacts
         Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_CONTACT", Nothing, fd)
+        End Function
+
+        ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
+        Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+            Return Framework.Store.FieldsOf("TBL_CONTACT", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
         End Function
     End Class
 End Namespace

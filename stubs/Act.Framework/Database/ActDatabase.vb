@@ -8,6 +8,13 @@ Namespace Act.Framework.Database
             Me.Framework = framework
         End Sub
 
+        ''' <summary>The database's schema version (the data file's), "major.minor...".</summary>
+        Public ReadOnly Property SchemaVersion As String
+            Get
+                Return Framework.Store.SchemaVersion
+            End Get
+        End Property
+
         Public ReadOnly Property DatabasePath As String
             Get
                 Return Framework.Store.FilePath

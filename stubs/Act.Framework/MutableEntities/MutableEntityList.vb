@@ -2,7 +2,7 @@
 ' GroupList and OpportunityList, records of the stand-in database in a fixed order.
 Namespace Act.Framework.MutableEntities
     Public MustInherit Class MutableEntityList(Of T As MutableEntity)
-        Implements IEnumerable(Of T)
+        Implements IEnumerable(Of T), System.ComponentModel.IListSource
 
         Protected ReadOnly Items As List(Of T)
 
@@ -37,6 +37,17 @@ Namespace Act.Framework.MutableEntities
         Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
             Return Items.GetEnumerator()
         End Function
+
+        ''' <summary>The records as a list, so a layout binds to the list's currency manager.</summary>
+        Public Function GetList() As System.Collections.IList Implements System.ComponentModel.IListSource.GetList
+            Return Items
+        End Function
+
+        Public ReadOnly Property ContainsListCollection As Boolean Implements System.ComponentModel.IListSource.ContainsListCollection
+            Get
+                Return False
+            End Get
+        End Property
 
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Items.GetEnumerator()

@@ -12,5 +12,18 @@ Namespace Act.Framework.Opportunities
                 Return Text("NAME")
             End Get
         End Property
+
+        ''' <summary>Makes the products this opportunity's product lines (OPPORTUNITYID) and deletes the removed ones.</summary>
+        Public Sub UpdateProducts(ByVal products As OpportunityProduct(), ByVal removed As OpportunityProduct())
+            For Each p In If(products, {})
+                If Not p.Row.Table.Columns.Contains("OPPORTUNITYID") Then p.Row.Table.Columns.Add("OPPORTUNITYID", GetType(String))
+                p.Row("OPPORTUNITYID") = ID.ToString()
+                p.Update()
+            Next
+            For Each p In If(removed, {})
+                If p.Row.RowState <> DataRowState.Detached Then p.Row.Delete()
+                p.Row.Table.AcceptChanges()
+            Next
+        End Sub
     End Class
 End Namespace

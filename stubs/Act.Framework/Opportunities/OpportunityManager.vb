@@ -12,5 +12,36 @@ Namespace Act.Framework.Opportunities
         Public Function GetOpportunities(ByVal sortCriteria As Object) As OpportunityList
             Return New OpportunityList(From r In Framework.Store.Table("TBL_OPPORTUNITY").Rows.Cast(Of DataRow)() Select New Opportunity(Framework, r))
         End Function
+
+        ''' <summary>The fields of the opportunity records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetOpportunityFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As OpportunityFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", types).Select(Function(f) New OpportunityFieldDescriptor(f)).ToArray()
+        End Function
+
+        ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
+        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", types).ToArray()
+        End Function
+
+        ''' <summary>The field holding an opportunity's sales process.</summary>
+        Public Function GetProcessFieldDescriptor() As ComponentModel.DBFieldDescriptor
+            Return GetFieldDescriptor("TBL_OPPORTUNITY.PROCESS")
+        End Function
+
+        ''' <summary>The field holding an opportunity's stage (within its process).</summary>
+        Public Function GetStageFieldDescriptor(ByVal withProcess As Boolean) As ComponentModel.DBFieldDescriptor
+            Return GetFieldDescriptor("TBL_OPPORTUNITY.STAGE")
+        End Function
+
+        ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+            Dim fd = Framework.Store.Field(name)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_OPPORTUNITY", Nothing, fd)
+        End Function
+
+        ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
+        Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+            Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
+        End Function
     End Class
 End Namespace

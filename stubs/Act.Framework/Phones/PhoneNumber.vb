@@ -7,6 +7,11 @@ Namespace Act.Framework.Phones
             FormattedNumber = number
         End Sub
 
+        ''' <summary>A number as formatted by the mask of its country (the country code's).</summary>
+        Public Sub New(ByVal number As String, ByVal rawNumber As String, ByVal mask As Mask, ByVal countryCode As Integer)
+            FormattedNumber = number
+        End Sub
+
         Public Overrides Function ToString() As String
             Return FormattedNumber
         End Function

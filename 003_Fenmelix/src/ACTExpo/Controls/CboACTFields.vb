@@ -59,6 +59,15 @@ Namespace ACTExpo.Controls
 
         End Sub
 
+        ''' <summary>The data types whose flag is set, in data type order.</summary>
+        Private Function Get_Include_List() As FieldDataType()
+            Dim lst As New List(Of FieldDataType)
+            For Ctr As Integer = 0 To m_bShow.GetUpperBound(0)
+                If m_bShow(Ctr) Then lst.Add(CType(Ctr, FieldDataType))
+            Next
+            Return lst.ToArray()
+        End Function
+
 #Region "Public Methods"
 
         <Obsolete("Use Populate2 instead (obsolete for activities only).")> _
@@ -85,7 +94,7 @@ Namespace ACTExpo.Controls
                     If CustomTableName <> String.Empty Then
                         Dim toReturn As CustomTable = CustomTables.GetCustomTableByDisplayName(CustomTableName, ACTAPP)
                         If (toReturn IsNot Nothing) Then
-                            aFieldDescriptors = toReturn(aDataTypes).ToArray()
+                            aFieldDescriptors = toReturn.FieldDescriptors(aDataTypes).ToArray()
                         End If
                     End If
                 Case TableType.Activity
@@ -168,7 +177,7 @@ Namespace ACTExpo.Controls
                     If CustomTableName <> String.Empty Then
                         Dim toReturn As CustomTable = CustomTables.GetCustomTableByDisplayName(CustomTableName, ACTAPP)
                         If (toReturn IsNot Nothing) Then
-                            aFieldDescriptors = toReturn(aDataTypes).ToArray()
+                            aFieldDescriptors = toReturn.FieldDescriptors(aDataTypes).ToArray()
                         End If
                     End If
                 Case TableType.Activity

@@ -68,6 +68,15 @@ Partial Public Class CboACTFieldsMultiTable
         components = New System.ComponentModel.Container()
     End Sub
 
+        ''' <summary>The data types whose flag is set, in data type order.</summary>
+        Private Function Get_Include_List() As FieldDataType()
+            Dim lst As New List(Of FieldDataType)
+            For Ctr As Integer = 0 To _show.GetUpperBound(0)
+                If _show(Ctr) Then lst.Add(CType(Ctr, FieldDataType))
+            Next
+            Return lst.ToArray()
+        End Function
+
 #Region "Public Methods"
 
     Public Sub Populate2(ByVal ACTAPP As ActApplication)
@@ -196,7 +205,7 @@ Partial Public Class CboACTFieldsMultiTable
 
                     If Not (ctTemp Is Nothing) Then
                         Try
-                            objs = (ctTemp.Item(sInclude)).ToArray
+                            objs = (ctTemp.FieldDescriptors(sInclude)).ToArray
                         Catch ex As Exception
 
                         End Try
@@ -214,7 +223,7 @@ Partial Public Class CboACTFieldsMultiTable
 
                 If Not (ctCustom Is Nothing) Then
                     Try
-                        objs = (ctCustom.Item(sInclude)).ToArray
+                        objs = (ctCustom.FieldDescriptors(sInclude)).ToArray
                     Catch ex As Exception
 
                     End Try

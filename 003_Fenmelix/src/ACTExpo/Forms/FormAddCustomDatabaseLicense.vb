@@ -31,7 +31,7 @@ Public Class FormAddCustomDatabaseLicense
                 MessageBox.Show("Your new license has been added successfully.", "Registration", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' DialogResult is set only here, so a rejected or failed license leaves the dialog
                 ' open for another try.
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Else
                 MessageBox.Show("Unable to add the license. Please contact support.", "Registration", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
@@ -41,7 +41,7 @@ Public Class FormAddCustomDatabaseLicense
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     ''' <summary>

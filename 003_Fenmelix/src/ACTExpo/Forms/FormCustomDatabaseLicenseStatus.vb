@@ -44,9 +44,9 @@ Public Class FormCustomDatabaseLicenseStatus
         ' The result is Cancel when licenses are fewer than active users. For example, 3 users
         ' with 2 licenses gives Cancel, and 3 with 3 gives OK.
         If lstLicenses.Items.Count < assignable Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Else
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
 
     End Sub
@@ -58,7 +58,7 @@ Public Class FormCustomDatabaseLicenseStatus
 
     Private Sub btnAddLicense_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAddLicense.Click
         Dim frmLicenseAdder As New FormAddCustomDatabaseLicense(_customDatabase.Registration.LicenseManager.CurrentUserLicenses, Me.txtDatabaseID.Text, _customDatabase, _customDatabase.Registration.LicenseManager)
-        If frmLicenseAdder.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If frmLicenseAdder.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' Appends the new entry instead of reloading from the license manager.
             Me.lstLicenses.Items.Add(frmLicenseAdder.txtNewLicense.Text)
             Label2.Text = String.Format(_licenseCountFormat, Me.lstLicenses.Items.Count, IIf(lstLicenses.Items.Count > 1, "s", ""))

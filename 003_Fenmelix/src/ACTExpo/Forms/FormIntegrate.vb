@@ -81,7 +81,7 @@ Public Class FormIntegrate
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' This is the same value btnCancel.DialogResult already has from the designer. Either way
         ' the dialog closes without saving.
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
@@ -107,7 +107,7 @@ Public Class FormIntegrate
             _AddonCommandInterface.ShouldShowToolbarButton(ACTFunctions.ViewType.ReportList) = chkReports.Checked
             ' btnOK has no DialogResult of its own, so this line is what closes the dialog,
             ' whether by a click or by Enter through AcceptButton.
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 

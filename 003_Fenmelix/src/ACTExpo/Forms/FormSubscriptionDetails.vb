@@ -61,10 +61,10 @@ Public Class FormSubscriptionDetails
                 ' user can retry.
                 If _addon.Subscription.HasExpired Then
                     _addon.Registration.Information = New Registration.RegistrationInfo(Fenmelix.ACTExpo.Registration.RegistrationInfo.RegistrationType.SubscriptionIsExpired)
-                    DialogResult = Windows.Forms.DialogResult.OK
+                    DialogResult = System.Windows.Forms.DialogResult.OK
                 Else
                     _addon.Registration.Information = New Registration.RegistrationInfo(Fenmelix.ACTExpo.Registration.RegistrationInfo.RegistrationType.SubscriptionIsCurrent)
-                    DialogResult = Windows.Forms.DialogResult.OK
+                    DialogResult = System.Windows.Forms.DialogResult.OK
                 End If
             Else
                 If err <> String.Empty Then
@@ -83,7 +83,7 @@ Public Class FormSubscriptionDetails
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-        DialogResult = Windows.Forms.DialogResult.Cancel
+        DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
 End Class

@@ -84,7 +84,7 @@ Public Class FormSubscriptionStatus
 
     End Sub
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub btnCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopy.Click
@@ -112,7 +112,7 @@ Public Class FormSubscriptionStatus
     Private Sub FormSubscriptionStatus_Closing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closing
         Me._status.StatusNotification.RegisterDismissal(Me._ActAppl.ActFramework.CurrentUser, Me._day)
         If Me._addon.Registration.IsCurrentUserRegistered Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
     Private Sub ViewNotificationsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewNotificationsToolStripMenuItem.Click
@@ -123,19 +123,19 @@ Public Class FormSubscriptionStatus
     Private Sub BtnServerCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnServerCheck.Click
         Dim form As New FormSubscriptionDetails(Me._addon, Me._ActAppl.ActFramework.CurrentUser.UserLogOn)
         ' The details are refreshed only when the check dialog returns OK.
-        If form.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If form.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             PopulateSubscription()
         End If
     End Sub
 
     Private Sub btnRegister_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRegister.Click
         Dim wizard As New FormRegistrationWizard(Me._ActAppl, Me._addon, Me._log)
-        If wizard.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If wizard.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' Setting DialogResult closes this modal form, so the closing handler still runs
             ' afterwards.
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
     End Sub
 

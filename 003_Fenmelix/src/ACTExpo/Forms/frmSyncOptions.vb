@@ -41,11 +41,11 @@ Public Class frmSyncOptions
             ' An empty box removes the entry. False means no error is raised when no value exists.
             regkey.DeleteValue(ACTFunctions.GetCoreDatabaseName(_ACTAPPL), False)
         End If
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 End Class
 End Namespace

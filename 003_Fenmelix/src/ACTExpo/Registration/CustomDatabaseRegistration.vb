@@ -8,6 +8,11 @@ Namespace ACTExpo.Registration
 
         Public Property LicenseManager As CustomDatabaseLicenseManager
 
+        Public Sub New(ByVal ACTAPPL As Act.UI.ActApplication, ByVal CustomDatabase As FenmelixCustomDatabase, ByVal Key() As Byte, ByVal IV() As Byte)
+            MyBase.New(ACTAPPL, CustomDatabase, Key, IV)
+            _CustomDatase = CustomDatabase
+        End Sub
+
         ''' <summary>
         ''' True for a registered user with the add-on available, or when the trial dialog closes
         ''' with Yes or OK. Every other path ends False.

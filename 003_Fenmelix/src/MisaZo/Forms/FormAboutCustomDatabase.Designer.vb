@@ -1,4 +1,4 @@
-Namespace MisaZo.Forms
+Namespace ACTExpo.Forms
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FormAboutCustomDatabase
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,4 @@
-Namespace MisaZo.Forms
+Namespace ACTExpo.Forms
 Public Class FormAboutCustomDatabase
 
     Private _addon As FenmelixCustomDatabase

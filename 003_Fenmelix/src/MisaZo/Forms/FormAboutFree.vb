@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Namespace MisaZo.Forms
+Namespace ACTExpo.Forms
 ''' <summary>
 ''' Summary of FormAboutFree.
 ''' </summary>

@@ -1,6 +1,6 @@
 Imports Act.Framework.ComponentModel.Core
-Imports Fenmelix.MisaZo.Files
-Namespace MisaZo.Forms
+Imports Fenmelix.ACTExpo.Files
+Namespace ACTExpo.Forms
 Public Class FormAboutSubscription
 
     Private registeredByACC As Boolean
@@ -15,9 +15,9 @@ Public Class FormAboutSubscription
     Private _ACTAPPL As Act.UI.ActApplication
     Private _SageSolutionID As String
     Private _AddonStoreUrl As String
-    Private _Log As Fenmelix.MisaZo.Files.TraceLog
+    Private _Log As Fenmelix.ACTExpo.Files.TraceLog
 
-    Public Sub New(ByVal ACTAPPL As Act.UI.ActApplication, ByVal Addon As FenmelixAddon, ByVal Log As Fenmelix.MisaZo.Files.TraceLog)
+    Public Sub New(ByVal ACTAPPL As Act.UI.ActApplication, ByVal Addon As FenmelixAddon, ByVal Log As Fenmelix.ACTExpo.Files.TraceLog)
         InitializeComponent()
         _Addon = Addon
         _ACTAPPL = ACTAPPL
@@ -73,8 +73,8 @@ Public Class FormAboutSubscription
             End If
 
         Else
-            Dim Account As Fenmelix.MisaZo.Registration.ACC = Nothing
-            registeredByACC = Fenmelix.MisaZo.Registration.ACCRegistration.isRegistered(_ACTAPPL, Account)
+            Dim Account As Fenmelix.ACTExpo.Registration.ACC = Nothing
+            registeredByACC = Fenmelix.ACTExpo.Registration.ACCRegistration.isRegistered(_ACTAPPL, Account)
             If registeredByACC AndAlso Account IsNot Nothing Then
                 pnSubscription.Visible = False
                 LinkLabel2.Visible = False
@@ -104,27 +104,27 @@ Public Class FormAboutSubscription
     End Sub
 
     Private Sub btnCopyUsername_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyUsername.Click
-        Windows.Forms.Clipboard.SetDataObject(txtUsername.Text)
+        System.Windows.Forms.Clipboard.SetDataObject(txtUsername.Text)
     End Sub
 
     Private Sub btnEditAccount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditAccount.Click
         Dim formSubscriptionDetails As New FormSubscriptionDetails(_Addon, _ACTAPPL.ActFramework.CurrentUser.UserLogOn)
         ' The account fields are refreshed only when the details dialog returns OK.
-        If formSubscriptionDetails.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If formSubscriptionDetails.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             PopulateSubscription()
         End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If _Addon.Registration.IsCurrentUserRegistered AndAlso _Addon.Subscription IsNot Nothing Then
-            MessageBox.Show(String.Format("Your add-on is properly licensed until {0}.", _Addon.Subscription.ValidUntil.ToShortDateString), _Addon.Name, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
+            MessageBox.Show(String.Format("Your add-on is properly licensed until {0}.", _Addon.Subscription.ValidUntil.ToShortDateString), _Addon.Name, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
         End If
         ' OK is always set, even when the confirmation message above is skipped.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub SubcriptionNotificationsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SubcriptionNotificationsToolStripMenuItem.Click

@@ -1,6 +1,6 @@
 Imports System.IO
 
-Namespace MisaZo.Registration
+Namespace ACTExpo.Registration
 ''' <summary>
 ''' Decides how the logged-on user is licensed for one add-on. Information must be set by
 ''' InitializationAfterLogon or InitializationAfterCodeEntry before any member that reads it is

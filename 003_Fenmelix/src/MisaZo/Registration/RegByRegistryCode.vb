@@ -1,4 +1,4 @@
-Namespace MisaZo.Registration
+Namespace ACTExpo.Registration
 Friend Class RegByRegistryCode
 
     ''' <summary>

@@ -1,6 +1,6 @@
 Imports System.IO
 
-Namespace MisaZo.Registration
+Namespace ACTExpo.Registration
 Friend Class RegBySerialNumber
 
     ''' <summary>

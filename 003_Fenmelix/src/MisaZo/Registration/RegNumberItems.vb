@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-Namespace MisaZo.Registration
+Namespace ACTExpo.Registration
 ''' <summary>
 ''' Reads the fields of a decrypted code: {user or serial item}, &lt;comma list of deactivated
 ''' items&gt; and [version].

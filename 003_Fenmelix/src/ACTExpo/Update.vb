@@ -1,0 +1,73 @@
+Imports System.Text.RegularExpressions
+Imports Microsoft.Win32
+
+Namespace ACTExpo
+    ''' <summary>
+    ''' Asks the update page for the newest version of an add-on and compares it with the running
+    ''' one. The page's address is the setting UpdateServerURL under HKCU\Software\Fenmelix; without
+    ''' it the check isn't connected.
+    ''' </summary>
+    Public Class Update
+        Public Enum UpdateStatus
+            UpToDate
+            Obsolete
+            NotFoundError
+            NotConnectedError
+        End Enum
+
+        Private _UpdateStatus As UpdateStatus
+        Private _downloadURL As String
+        Private _NewestVersion As String
+
+        Sub New(ByVal Addon As FenmelixAddon)
+            Dim urlbase As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "UpdateServerURL", ""))
+            If urlbase = "" Then
+                _UpdateStatus = UpdateStatus.NotConnectedError
+                Return
+            End If
+            Dim strURL As String = urlbase & "/getaddoninfo.php?CODE=" & Addon.Code & "&ACT=" & CInt(Addon.VersionofAct)
+            Dim Content As String
+            Try
+                Dim request = System.Net.WebRequest.Create(strURL)
+                request.Timeout = 10000
+                Using response = request.GetResponse(), sn As New IO.StreamReader(response.GetResponseStream)
+                    Content = sn.ReadToEnd
+                End Using
+            Catch err As System.Net.WebException When TypeOf err.Response Is System.Net.HttpWebResponse AndAlso CType(err.Response, System.Net.HttpWebResponse).StatusCode = Net.HttpStatusCode.NotFound
+                _UpdateStatus = UpdateStatus.NotFoundError
+                Return
+            Catch err As Exception
+                _UpdateStatus = UpdateStatus.NotConnectedError
+                Return
+            End Try
+            Dim Match As Match = Regex.Match(Content, "<Version>(?<match>.*?)</Version>")
+            If Match.Success() Then _NewestVersion = Match.Groups("match").Value
+            Match = Regex.Match(Content, "<Link>(?<match>.*?)</Link>")
+            If Match.Success() Then _downloadURL = Match.Groups("match").Value
+            Dim newest As Version = Nothing, running As Version = Nothing
+            If Version.TryParse(_NewestVersion, newest) AndAlso Version.TryParse(Addon.Version, running) AndAlso newest > running Then
+                _UpdateStatus = UpdateStatus.Obsolete
+            Else
+                _UpdateStatus = UpdateStatus.UpToDate
+            End If
+        End Sub
+
+        Public ReadOnly Property GetUpdateStatus() As UpdateStatus
+            Get
+                Return _UpdateStatus
+            End Get
+        End Property
+
+        Public ReadOnly Property DownloadURL() As String
+            Get
+                Return _downloadURL
+            End Get
+        End Property
+
+        Public ReadOnly Property MostRecentVersion() As String
+            Get
+                Return _NewestVersion
+            End Get
+        End Property
+    End Class
+End Namespace

@@ -1,0 +1,26 @@
+' Stand-in for the host's Act.Framework.Database.FieldDataType: the data types of fields. Field
+' pickers keep one show flag per type and index it by these values (YesNo = 0 ... PhoneNumber = 17);
+' String, the type of custom-table text fields, comes after them.
+Namespace Act.Framework.Database
+    Public Enum FieldDataType
+        YesNo
+        Character
+        InitialCaps
+        Lowercase
+        Uppercase
+        Memo
+        URL
+        Number
+        Currency
+        [Decimal]
+        DateOnly
+        TimeOnly
+        DateTime
+        AnnualDate
+        Picture
+        Calculated
+        EmailAddress
+        PhoneNumber
+        [String]
+    End Enum
+End Namespace

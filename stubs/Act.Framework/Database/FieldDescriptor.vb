@@ -1,0 +1,17 @@
+' Stand-in for the host's Act.Framework.Database.FieldDescriptor: the definition of a new field of
+' a custom table, saved into the stand-in database by ActFramework.Fields.Save.
+Namespace Act.Framework.Database
+    Public Class FieldDescriptor
+        Friend ReadOnly DisplayName As String
+        Friend ReadOnly [Alias] As String
+        Friend ReadOnly Entity As CustomEntities.CustomEntityDescriptor
+        Friend ReadOnly DataType As FieldDataType
+
+        Public Property AllowEmpty As Boolean = True
+        Public ReadOnly Property Attributes As New Dictionary(Of FieldProperty, Attribute)
+
+        Public Sub New(ByVal displayName As String, ByVal [alias] As String, ByVal entity As CustomEntities.CustomEntityDescriptor, ByVal dataType As FieldDataType)
+            Me.DisplayName = displayName : Me.Alias = [alias] : Me.Entity = entity : Me.DataType = dataType
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,7 @@
+' Stand-in for the host's Act.Framework.Database.FieldProperty: the keys of a field definition's
+' attributes (FieldDescriptor.Attributes).
+Namespace Act.Framework.Database
+    Public Enum FieldProperty
+        Length
+    End Enum
+End Namespace
