@@ -8,7 +8,7 @@ Public Class Plugin
     Friend Shared ThisAddon As New Fenmelix.AlleVo.FenmelixAddon("Fenmelix Windows Monitor", 0, AlleVo.FenmelixAddon.ActVersion.v14, "", "")
     Friend Shared UserApplicationFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData)
     Friend Shared bTracingOn As Boolean
-    Friend Shared Log As Fenmelix.AlleVo.Files.TraceLog
+    Friend Shared Log As Fenmelix.ACTExpo.Files.TraceLog
 
     WithEvents OpenWindowMonitor As OpenWindowsMonitor
     Dim bRefreshOnceToSolveBugInACTWhenWritingToTheFirstOpenContactWithFieldSetValue As Boolean = True
@@ -23,7 +23,7 @@ Public Class Plugin
     Public Sub ACTAPP_AfterLogon(ByVal Sender As Object, ByVal e As System.EventArgs)
         ' Log is cleared at logoff, so each logon opens a fresh log.
         If Log Is Nothing Then
-            Log = New Files.TraceLog(ACTAPPL, ThisAddon, "WinMonitoringTrace.log", UserApplicationFolder & "\" & "Fenmelix" & "\", ThisAddon.ApplicationSettings.GetSetting(AppSettings.TRACING_ON, AlleVo.ApplicationSettings.Location.User))
+            Log = New ACTExpo.Files.TraceLog(ACTAPPL, ThisAddon, "WinMonitoringTrace.log", UserApplicationFolder & "\" & "Fenmelix" & "\", ThisAddon.ApplicationSettings.GetSetting(AppSettings.TRACING_ON, ACTExpo.ApplicationSettings.Location.CurrentUser))
         End If
         ' Removing before adding keeps exactly one BeforeLogoff handler across repeated
         ' logons. A second handler would find Log already Nothing and fail on Close.
@@ -39,17 +39,24 @@ Public Class Plugin
         Log = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Traces each host window that opens, by its kind and type, while tracing is on.
+    ''' </summary>
+    Private Sub OpenWindowMonitor_WindowOpen(ByVal sender As Object, ByVal e As EventOpenWindowsArgs) Handles OpenWindowMonitor.WindowOpen
+        Log.Write("Window opened: " & e.TypeOfForm.ToString() & " (" & e.Form.GetType().ToString() & ")")
+    End Sub
+
     Public Sub OnUnLoad() Implements IPlugin.OnUnLoad
 
     End Sub
 
     Public Shared Sub SetTracing(ByVal Status As Boolean)
         ' Stored per user.
-        ThisAddon.ApplicationSettings.SetSetting(AppSettings.TRACING_ON, Status, AlleVo.ApplicationSettings.Location.User)
+        ThisAddon.ApplicationSettings.SetSetting(AppSettings.TRACING_ON, Status, ACTExpo.ApplicationSettings.Location.CurrentUser)
     End Sub
 
 End Class
 
 Friend Module AppSettings
-    Public TRACING_ON As New AlleVo.ApplicationSettings.BooleanSetting("TracingOn", False)
+    Public TRACING_ON As New ACTExpo.ApplicationSettings.BooleanSetting("TracingOn", False)
 End Module

@@ -1,7 +1,7 @@
 Imports Act.Shared.ComponentModel
 Imports Fenmelix.AlleVo
 Imports Act.UI
-Imports Fenmelix.AlleVo.ACTFunctions
+Imports Fenmelix.ACTExpo.ACTFunctions
 Imports System.ComponentModel
 Imports System.Windows.Forms.Design
 Imports System.Drawing.Design

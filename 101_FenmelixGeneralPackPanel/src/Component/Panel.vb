@@ -272,7 +272,7 @@ Namespace Component
             ' le bouton a été cliqué, on bascule en entrée
             ToggleControlsReadonlyProperty(Not _currentReadonlyState)
             ' Updates the current record after the toggle.
-            AlleVo.ACTFunctions.GetCurrentRecord(Act.UI.ActApplication.Instance).Update()
+            ACTExpo.ACTFunctions.GetCurrentRecord(Act.UI.ActApplication.Instance).Update()
 
         End Sub
 
@@ -340,7 +340,7 @@ Namespace Component
             If e.ListChangedType = System.ComponentModel.ListChangedType.ItemDeleted Then
                 RecordChanged(Nothing, Nothing)
             Else
-                If AlleVo.ACTFunctions.GetCurrentViewType(Act.UI.ActApplication.Instance) = AlleVo.ACTFunctions.ViewType.Grid Then
+                If ACTExpo.ACTFunctions.GetCurrentViewType(Act.UI.ActApplication.Instance) = ACTExpo.ACTFunctions.ViewType.Grid Then
                     If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then
                         RecordChanged(Nothing, Nothing)
                     End If

@@ -124,7 +124,7 @@ Public Class HelpButton
         _HelpPanel.Visible = False
     End Sub
 
-    <Category("Behavior"), Editor(GetType(MultilineTextEditor), GetType(System.Drawing.Design.UITypeEditor)), DisplayName("Help Text"), Description("The text displayed when the icon is clicked")> Public Property HelpText() As String
+    <Category("Behavior"), Editor(GetType(System.ComponentModel.Design.MultilineStringEditor), GetType(System.Drawing.Design.UITypeEditor)), DisplayName("Help Text"), Description("The text displayed when the icon is clicked")> Public Property HelpText() As String
         Get
             Return _HelpText
         End Get
