@@ -48,6 +48,13 @@ Public Class AlleVoTests
     End Sub
 
     <Fact>
+    Public Sub FieldComboListsOnlyDropDownFieldsWhenAsked()
+        Dim combo As New Fenmelix.ACTExpo.Controls.CboACTFields With {.TypeOfField = TableType.Contact, .ShowDropDownFieldsOnly = True}
+        combo.Populate2(Fixture.App)
+        Assert.Equal({"ID/Status"}, combo.Items.Cast(Of Object)().Select(Function(i) CStr(CObj(i).DisplayName)).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub FieldsAlreadyOnTheLayoutAreNotOffered()
         Dim onLayout = Fixture.App.DetailViews("Contact").PanelDetail.Controls.OfType(Of Act.UI.PickList.NuPicklistControl)().Where(Function(c) c.FieldDescriptor.DisplayName = "Title")
         Dim offered = Layouts.ListOfAvailableACTFields(Fixture.App, FormFields.FieldTypes.TextNoMemo, TableType.Contact, New ComponentModel.ComponentCollection(onLayout.ToArray()))

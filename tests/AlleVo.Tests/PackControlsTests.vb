@@ -28,15 +28,34 @@ Public Class PackControlsTests
     End Sub
 
     <Fact>
+    Public Sub HelpTextVerbEditsTheTextOnlyWhenConfirmed()
+        Dim designer = Fixture.Designer("Fenmelix.GeneralPack.HelpButton.Component.HelpButton")
+        CObj(designer.Control).HelpText = "Old"
+        Dim edit = Function(button As String) Answering(Sub() designer.RunVerb("Help Text..."), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmHelpText", Sub(f)
+                                Assert.Equal("Old", Find(Of TextBox)(f, "txtHelpText").Text)
+                                Find(Of TextBox)(f, "txtHelpText").Text = "New"
+                                Find(Of Button)(f, button).PerformClick()
+                            End Sub}})
+        edit("btnCancel")
+        Assert.Equal("Old", CObj(designer.Control).HelpText)
+        Assert.Equal({"frmHelpText"}, edit("btnOK"))
+        Assert.Equal("New", CObj(designer.Control).HelpText)
+    End Sub
+
+    <Fact>
     Public Sub LockedPanelOpensByItsToggleUntilTheRecordChanges()
         Fixture.App.ShowDetailView("Contact")
         Dim panel = Fixture.LayoutControl("Fenmelix.GeneralPack.Panel.Component.Panel")
         Dim field As New TextBox()
+        Dim tabs = CType(Activator.CreateInstance(Fixture.LayoutControl("Fenmelix.GeneralPack.Tab.Component.Tab").GetType()), Control)
         panel.Controls.Add(field)
+        panel.Controls.Add(tabs)
         CObj(panel).ShowToogleButton = True
         CObj(panel).ReadonlyControls = True
         Dim toggle = panel.Controls.OfType(Of Button)().Single()
         Assert.False(field.Enabled)
+        Assert.True(tabs.Enabled)
         Assert.Equal(Color.Red, toggle.BackColor)
         Click(toggle)
         Assert.True(field.Enabled)
