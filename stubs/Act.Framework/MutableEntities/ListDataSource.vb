@@ -1,5 +1,5 @@
 ' Part of the stand-in for the host's Act.Framework: the data source behind a record list (its
-' private "dataSource"), whose keys command holds the connection string of the database's server.
+' non-public "dataSource"), whose keys command holds the connection string of the database's server.
 Namespace Act.Framework.MutableEntities
     Friend Class ListDataSource
         Private ReadOnly Property DataKeysCommand As KeysCommand

@@ -6,7 +6,8 @@ Namespace Act.Framework.MutableEntities
 
         Protected ReadOnly Items As List(Of T)
 
-        Private ReadOnly dataSource As ListDataSource
+        ''' <summary>Not private, so that reflection on a list's own type (ContactList ...) finds it.</summary>
+        Friend ReadOnly dataSource As ListDataSource
 
         Protected Sub New(ByVal items As IEnumerable(Of T))
             Me.Items = items.ToList()
