@@ -140,18 +140,16 @@ Public Class WinMonitoringToolsTests
         Me.Fixture = fixture
     End Sub
 
-    ''' <summary>Logs on again, opens a window and returns the log of that session once the window is seen.</summary>
-    Private Function TraceOfAWindowOpenedAfterLogon(ByVal tracing As Boolean) As String
+    ''' <summary>Logs on again, opens the window and returns the log of that session once the window is seen.</summary>
+    Private Function TraceOfAWindowOpenedAfterLogon(ByVal tracing As Boolean, ByVal window As Form) As String
         Plugin.SetTracing(tracing)
         Fixture.App.LogOff()
         Fixture.App.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "")
-        Using f As New Form With {.Text = "Opened"}
-            f.Show()
-            Dim until = Now.AddSeconds(1)
-            While Now < until
-                Application.DoEvents()
-            End While
-        End Using
+        window.Show()
+        Dim until = Now.AddSeconds(1)
+        While Now < until
+            Application.DoEvents()
+        End While
         Dim log = CType(GetType(Plugin).GetField("Log", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Fenmelix.ACTExpo.Files.TraceLog)
         Using reader As New IO.StreamReader(New IO.FileStream(log.FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
             Return reader.ReadToEnd()
@@ -161,8 +159,10 @@ Public Class WinMonitoringToolsTests
     <Fact>
     Public Sub WithTracingOnWindowsOpenedAfterLogonAreTracedOtherwiseNot()
         Try
-            Assert.Contains("Window opened: Unknown (System.Windows.Forms.Form)", TraceOfAWindowOpenedAfterLogon(True))
-            Assert.DoesNotContain("Window opened:", TraceOfAWindowOpenedAfterLogon(False))
+            Using traced As New Form(), other As New Form()
+                Assert.Contains("Window opened: Unknown (System.Windows.Forms.Form)", TraceOfAWindowOpenedAfterLogon(True, traced))
+                Assert.DoesNotContain("Window opened:", TraceOfAWindowOpenedAfterLogon(False, other))
+            End Using
         Finally
             Plugin.SetTracing(False)
         End Try
