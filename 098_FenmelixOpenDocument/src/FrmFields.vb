@@ -50,11 +50,11 @@ Public Class FrmFields
         End If
 
         Select Case _LayoutType
-            Case Fenmelix.OpenDocument.CustomComponent.MyControlDesigner.LayoutType.Contact
+            Case CustomComponent.MyControlDesigner.LayoutType.Contact
                 Fields = ActFM.Contacts.GetContactFieldDescriptors()
-            Case Fenmelix.OpenDocument.CustomComponent.MyControlDesigner.LayoutType.Company
+            Case CustomComponent.MyControlDesigner.LayoutType.Company
                 Fields = ActFM.Companies.GetCompanyFieldDescriptors()
-            Case Fenmelix.OpenDocument.CustomComponent.MyControlDesigner.LayoutType.Group
+            Case CustomComponent.MyControlDesigner.LayoutType.Group
                 Fields = ActFM.Groups.GetGroupFieldDescriptors()
         End Select
 

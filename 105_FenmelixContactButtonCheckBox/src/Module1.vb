@@ -8,7 +8,7 @@ Imports System.IO
 ''' Module-level globals hold the registry key, the current database path, user name and password,
 ''' shared by the helpers below.
 ''' </summary>
-Module Module1
+Public Module Module1
 
 #Region "Common"
     'global

@@ -1,9 +1,9 @@
 Partial Class ToggleButton
     Inherits System.Windows.Forms.UserControl
 
-    Friend WithEvents GroupBox1 As System.Windows.Forms.Panel
-    Friend WithEvents rbOff As System.Windows.Forms.RadioButton
-    Friend WithEvents rbOn As System.Windows.Forms.RadioButton
+    Protected Friend WithEvents GroupBox1 As System.Windows.Forms.Panel
+    Protected Friend WithEvents rbOff As System.Windows.Forms.RadioButton
+    Protected Friend WithEvents rbOn As System.Windows.Forms.RadioButton
 
     'ToggleButton overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -254,6 +254,9 @@ Namespace CustomComponent
             End Set
         End Property
 
+        Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements ICompanyFieldBoundControl.GetFieldTypeFilter
+        End Function
+
         ''' <summary>
         ''' Writes the toggle state into the bound field of the company at the current position.
         ''' With no binding yet nothing happens. A failed write is swallowed and the record keeps
