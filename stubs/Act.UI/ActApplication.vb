@@ -44,6 +44,9 @@ Namespace Act.UI
 
         Public ReadOnly Property UIContactManager As New UIContactManager(Me)
         Public ReadOnly Property UICompanyManager As New UICompanyManager(Me)
+        ''' <summary>The task list view.</summary>
+        Public ReadOnly Property TaskView As New ActivityViews.TaskView()
+
         Public ReadOnly Property UIGroupManager As New UIGroupManager(Me)
         Public ReadOnly Property UIOpportunityManager As New UIOpportunityManager(Me)
 
@@ -119,6 +122,11 @@ Namespace Act.UI
             ViewHost.Controls.Clear()
             ViewHost.Controls.Add(view)
             _CurrentView = view
+        ''' <summary>Shows the task list view and raises ViewLoaded and CurrentViewChanged.</summary>
+        Public Sub ShowTaskList()
+            ShowView(TaskView)
+        End Sub
+
             ShowCommandBars()
             ViewBar.ShowTitle(CType(view, IView).InterfaceDisplayName)
             RaiseEvent ViewLoaded(Me, New ViewEventArgs(view))

@@ -44,7 +44,7 @@ Public Class DropdownListsTests
         Return app.DetailViews(view).PanelDetail.Controls.Cast(Of Control)().Single(Function(c) c.GetType().Namespace = "Act.UI.PickList" AndAlso CObj(c).FieldDescriptor.ColumnName = column)
     End Function
 
-    <Fact(Skip:="Open: the click reaches user32 GetWindowRect, which has no entry point under Mono")>
+    <Fact(Skip:="Open: the click calls user32 GetWindowRect; Mono maps user32 to its libMonoSupportW, which lacks it, and a dllmap can target only a native library")>
     Public Sub ContactFieldButtonShowsTheListOfTheReferenceValueOrTheDefaultAndWritesTheChoice()
         WriteLists("ActDemo", "Contact", New clsList With {.TargetField = "TBL_CONTACT.JOBTITLE", .ReferenceField = "TBL_CONTACT.ID_STATUS", .DefaultList = "All", .IsActivated = True, .Associations = {New clsAssoc("Customer", "Buyers")}},
                    New clsStaticList("Buyers", "Purchaser;Buyer"), New clsStaticList("All", "CEO"))
@@ -65,7 +65,7 @@ Public Class DropdownListsTests
         End Using
     End Sub
 
-    <Fact(Skip:="Open: the click reaches user32 GetWindowRect, which has no entry point under Mono")>
+    <Fact(Skip:="Open: the click calls user32 GetWindowRect; Mono maps user32 to its libMonoSupportW, which lacks it, and a dllmap can target only a native library")>
     Public Sub CompanyAndGroupFieldsWithAListGetTheirButton()
         WriteLists("ActDemo", "Company", New clsList With {.TargetField = "TBL_COMPANY.INDUSTRY", .ReferenceField = "TBL_COMPANY.NAME", .DefaultList = "Industries", .IsActivated = True},
                    New clsStaticList("Industries", "Retail;Farming"))

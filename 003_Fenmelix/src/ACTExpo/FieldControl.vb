@@ -5,6 +5,15 @@ Namespace ACTExpo
     Public Class FieldControl
         Private ReadOnly _Control As Control
 
+        ''' <summary>The kinds of field control a layout holds (066's DetailsView.FieldList).</summary>
+        Public Enum Type
+            SingleControl
+            CheckboxControl
+            MemoControl
+            PictureControl
+            RoleSelectionControl
+        End Enum
+
         Public Sub New(ByVal Control As Control)
             _Control = Control
         End Sub
