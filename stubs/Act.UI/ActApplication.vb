@@ -118,15 +118,15 @@ Namespace Act.UI
             ShowView(view)
         End Sub
 
-        Private Sub ShowView(ByVal view As ActView)
-            ViewHost.Controls.Clear()
-            ViewHost.Controls.Add(view)
-            _CurrentView = view
         ''' <summary>Shows the task list view and raises ViewLoaded and CurrentViewChanged.</summary>
         Public Sub ShowTaskList()
             ShowView(TaskView)
         End Sub
 
+        Private Sub ShowView(ByVal view As ActView)
+            ViewHost.Controls.Clear()
+            ViewHost.Controls.Add(view)
+            _CurrentView = view
             ShowCommandBars()
             ViewBar.ShowTitle(CType(view, IView).InterfaceDisplayName)
             RaiseEvent ViewLoaded(Me, New ViewEventArgs(view))
