@@ -159,7 +159,7 @@ Namespace CustomComponent
 
         Dim List As Act.Framework.ComponentModel.ContactListComponent
 
-        Public Property ContactListComponent() As Act.Framework.ComponentModel.ContactListComponent
+        Public Property ContactListComponent() As Act.Framework.ComponentModel.ContactListComponent Implements Act.Framework.ComponentModel.IContactFieldBoundControl.ContactListComponent
             Get
                 Return List
             End Get
@@ -180,6 +180,10 @@ Namespace CustomComponent
 #End Region
 
 #Region "field"
+
+        Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements Act.Framework.ComponentModel.IContactFieldBoundControl.GetFieldTypeFilter
+            Return Nothing
+        End Function
 
         Dim Manager As CurrencyManager
         Dim Field As Act.Framework.Contacts.ContactFieldDescriptor

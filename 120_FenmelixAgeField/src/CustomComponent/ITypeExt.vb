@@ -427,7 +427,7 @@ Namespace CustomComponent
                 If Month(Now) < Month(Value) Then
                     Return Year(Now) - Year(Value) - 1
                 ElseIf Month(Now) = Month(Value) Then
-                    If Day(Now) < Day(Value) Then
+                    If DateAndTime.Day(Now) < DateAndTime.Day(Value) Then
                         Return Year(Now) - Year(Value) - 1
                     End If
                 End If

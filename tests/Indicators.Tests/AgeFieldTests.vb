@@ -1,0 +1,121 @@
+' 106 ContactAgeField and 120 AgeField: the whole years since a date field of the current record,
+' placed on a layout through the layout designer, which asks for the fields.
+Imports ActHost
+
+<Collection("Host")>
+Public Class AgeFieldTests
+    Implements IClassFixture(Of HostFixture), IDisposable
+
+    Private Const ContactAge As String = "Fenmelix.Contact_AgeField.CustomComponent.ContactAgeField"
+    Private Const AgeField As String = "Fenmelix.AgeField.CustomComponent.AgeField"
+    Private ReadOnly Fixture As HostFixture
+    ''' <summary>Design surfaces of the test, closed after it.</summary>
+    Private ReadOnly Designers As New List(Of LayoutDesigner)
+
+    ''' <summary>The ContactAgeField the launcher placed asks for its date field once its window is made.</summary>
+    Public Sub New(ByVal fixture As HostFixture)
+        Me.Fixture = fixture
+        Dim launched As Object = fixture.LayoutControl(ContactAge)
+        If launched.DateFieldDescriptor IsNot Nothing Then Return
+        Answer(Sub()
+                   Dim window = CType(launched, Control).Handle
+               End Sub, [When]("FrmFields", Pick("Birth Date")))
+    End Sub
+
+    <Fact>
+    Public Sub ContactAgePlacedByLauncherAskedForDateFieldAndShowsAge()
+        Dim launched As Object = Fixture.LayoutControl(ContactAge)
+        Assert.Equal("Birth Date", launched.DateFieldDescriptor.ToString())
+        Dim state = Fixture.App.ApplicationState
+        state.CurrentContact = state.CurrentContactList(1)
+        Assert.Equal(YearsSince(#11/2/1985#), launched.Text)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Designers.ForEach(Sub(d) d.Surface.Dispose())
+    End Sub
+
+    Private Shared Function YearsSince(ByVal d As Date) As String
+        Dim n = Date.Today.Year - d.Year
+        If Date.Today < d.AddYears(n) Then n -= 1
+        Return CStr(n)
+    End Function
+
+    ''' <summary>Places a ContactAgeField with the designer (date field Birth Date, target field Age)
+    ''' and saves it onto the contact layout.</summary>
+    Private Function PlaceContactAge(ByRef designer As LayoutDesigner) As Control
+        Dim d As LayoutDesigner = Nothing
+        Answer(Sub() d = Fixture.Designer(ContactAge), [When]("FrmFields", Pick("Birth Date")), [When]("ContactFieldDescriptorPickerForm", Pick("Age", "lstFields")))
+        designer = d
+        Dim placed = d.SaveTo(Fixture.App.DetailViews("Contact"))
+        Designers.Add(d)
+        Return placed
+    End Function
+
+    <Fact>
+    Public Sub ContactAgeAsksForDateAndTargetFieldsWhenPlacedAndAddsCaption()
+        Dim designer As LayoutDesigner = Nothing
+        PlaceContactAge(designer)
+        Dim placed As Object = designer.Control
+        Assert.Equal("Birth Date", placed.DateFieldDescriptor.ToString())
+        Assert.Equal("Age", placed.ContactFieldDescriptor.ToString())
+        Dim caption = designer.Host.Container.Components.OfType(Of Act.UI.Designer.Controls.Label)().Single()
+        Assert.Equal("Age", caption.Text)
+        Assert.Equal(designer.Control.Left - 20, caption.Right)
+    End Sub
+
+    <Fact>
+    Public Sub ContactAgeFollowsCurrentContactAndIsWrittenOnSave()
+        Dim state = Fixture.App.ApplicationState
+        Dim contacts = state.CurrentContactList
+        state.CurrentContact = contacts(0)
+        Dim box = PlaceContactAge(Nothing)
+        Assert.Equal(YearsSince(#5/14/1970#), box.Text)
+        state.CurrentContact = contacts(1)
+        Assert.Equal(YearsSince(#11/2/1985#), box.Text)
+        state.CurrentContact = contacts(2)
+        Assert.Equal("", box.Text)
+        state.CurrentContact = contacts(0)
+        Assert.True(Fixture.App.RunCommand("act-ui://com.act/application/menu/file/save"))
+        Assert.Equal(YearsSince(#5/14/1970#), CStr(contacts(0).Fields("Age")))
+        Assert.Null(contacts(1).Fields("Age"))
+    End Sub
+
+    <Fact>
+    Public Sub AgeCountsWholeYearsOnlyOnceTheBirthdayIsReached()
+        Dim state = Fixture.App.ApplicationState
+        Dim contacts = state.CurrentContactList
+        Dim box = PlaceContactAge(Nothing)
+        Dim born = contacts(0).Fields("Birth Date")
+        Try
+            For Each c In {New With {.Born = Date.Today.AddYears(-30).AddDays(1), .Age = "29"},
+                           New With {.Born = Date.Today.AddYears(-30), .Age = "30"},
+                           New With {.Born = Date.Today.AddYears(-30).AddDays(-1), .Age = "30"}}
+                contacts(0).Fields("Birth Date") = c.Born
+                state.CurrentContact = contacts(1)
+                state.CurrentContact = contacts(0)
+                Assert.Equal(c.Age, box.Text)
+            Next
+        Finally
+            contacts(0).Fields("Birth Date") = born
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AgeFieldOnCompanyLayoutAsksLayoutTypeThenDateField()
+        Dim d As LayoutDesigner = Nothing
+        Answer(Sub() d = Fixture.Designer(AgeField),
+               [When]("frmChooseLayoutType", Sub(f)
+                                                  CType(f.Controls.Find("rbCompany", True)(0), RadioButton).Checked = True
+                                                  CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                              End Sub),
+               [When]("FrmFields", Pick("Founded")))
+        Designers.Add(d)
+        Dim box = d.SaveTo(Fixture.App.DetailViews("Company"))
+        Dim state = Fixture.App.ApplicationState
+        state.CurrentCompany = state.CurrentCompanyList(0)
+        Assert.Equal(YearsSince(#3/1/1994#), box.Text)
+        state.CurrentCompany = state.CurrentCompanyList(1)
+        Assert.Equal(YearsSince(#12/31/2009#), box.Text)
+    End Sub
+End Class

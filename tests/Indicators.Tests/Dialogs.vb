@@ -1,0 +1,31 @@
+' Test helper: runs an action that opens modal dialogs, and answers each dialog (by its type name)
+' from a WinForms timer, as a user would.
+Module Dialogs
+    Public Sub Answer(ByVal action As Action, ByVal ParamArray answers As KeyValuePair(Of String, Action(Of Form))())
+        Dim seen As New HashSet(Of Form)
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not seen.Contains(x)).ToList()
+                                           Dim a = answers.FirstOrDefault(Function(p) p.Key = f.GetType().Name)
+                                           seen.Add(f)
+                                           If a.Value Is Nothing Then f.Close() Else a.Value.Invoke(f)
+                                       Next
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+    End Sub
+
+    Public Function [When](ByVal formType As String, ByVal answer As Action(Of Form)) As KeyValuePair(Of String, Action(Of Form))
+        Return New KeyValuePair(Of String, Action(Of Form))(formType, answer)
+    End Function
+
+    ''' <summary>Selects the list item shown as the text in the form's list box and clicks its button.</summary>
+    Public Function Pick(ByVal item As String, Optional ByVal list As String = "ListBox1", Optional ByVal button As String = "btnOK") As Action(Of Form)
+        Return Sub(f)
+                   Dim l = CType(f.Controls.Find(list, True)(0), ListBox)
+                   l.SelectedIndex = l.Items.Cast(Of Object)().Select(Function(o) o.ToString()).ToList().IndexOf(item)
+                   CType(f.Controls.Find(button, True)(0), Button).PerformClick()
+               End Sub
+    End Function
+End Module
