@@ -42,11 +42,11 @@ Namespace Act.UI
             {"Contact", New ContactViews.ContactListView()}, {"Company", New Companies.Views.CompanyListView()},
             {"Group", New Groups.Views.GroupListView()}, {"Opportunity", New OpportunityView.OpportunityListView()}}
 
-        Public ReadOnly Property UIContactManager As New UIContactManager(Me)
-        Public ReadOnly Property UICompanyManager As New UICompanyManager(Me)
         ''' <summary>The task list view.</summary>
         Public ReadOnly Property TaskView As New ActivityViews.TaskView()
 
+        Public ReadOnly Property UIContactManager As New UIContactManager(Me)
+        Public ReadOnly Property UICompanyManager As New UICompanyManager(Me)
         Public ReadOnly Property UIGroupManager As New UIGroupManager(Me)
         Public ReadOnly Property UIOpportunityManager As New UIOpportunityManager(Me)
 
