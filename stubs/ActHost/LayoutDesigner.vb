@@ -12,8 +12,18 @@ Public Class LayoutDesigner
 
     ''' <summary>Places a new control of the type on a layout form, as the designer's toolbox does.</summary>
     Public Sub New(ByVal controlType As Type)
+        Me.New(controlType, Nothing)
+    End Sub
+
+    ''' <summary>Opens a view's layout, with its field boxes, and places a new control of the type on it.</summary>
+    Public Sub New(ByVal controlType As Type, ByVal layout As Act.UI.DetailView)
         Surface.BeginLoad(GetType(Form))
         Host = CType(Surface.GetService(GetType(IDesignerHost)), IDesignerHost)
+        For Each field In If(layout?.PanelDetail.Controls.OfType(Of Act.UI.PickList.LayoutPickListControl)(), {})
+            Dim box = CType(Activator.CreateInstance(field.GetType(), field.FieldDescriptor), Control)
+            Host.Container.Add(box)
+            CType(Host.RootComponent, Form).Controls.Add(box)
+        Next
         Control = CType(Host.CreateComponent(controlType), Control)
         CType(Host.RootComponent, Form).Controls.Add(Control)
         Designer = Host.GetDesigner(Control)

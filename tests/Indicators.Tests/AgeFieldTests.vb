@@ -1,6 +1,7 @@
 ' 106 ContactAgeField and 120 AgeField: the whole years since a date field of the current record,
 ' placed on a layout through the layout designer, which asks for the fields.
 Imports ActHost
+Imports Microsoft.Win32
 
 <Collection("Host")>
 Public Class AgeFieldTests
@@ -117,5 +118,52 @@ Public Class AgeFieldTests
         Assert.Equal(YearsSince(#3/1/1994#), box.Text)
         state.CurrentCompany = state.CurrentCompanyList(1)
         Assert.Equal(YearsSince(#12/31/2009#), box.Text)
+    End Sub
+
+    ''' <summary>Places an AgeField on the group layout, which holds group field boxes.</summary>
+    Private Function PlaceGroupAge(ByRef asked As List(Of String)) As Control
+        Dim d As LayoutDesigner = Nothing
+        Dim groups = Fixture.App.DetailViews("Group")
+        asked = Answer(Sub() d = New LayoutDesigner(Fixture.LayoutControl(AgeField).GetType(), groups), [When]("FrmFields", Pick("Created")))
+        Designers.Add(d)
+        Return d.SaveTo(groups)
+    End Function
+
+    <Fact>
+    Public Sub AgeFieldTakesLayoutTypeFromTheLayoutsFieldBoxes()
+        Dim asked As List(Of String) = Nothing
+        Dim box = PlaceGroupAge(asked)
+        Assert.Equal({"FrmFields"}, asked)
+        Dim state = Fixture.App.ApplicationState
+        state.CurrentGroup = state.CurrentGroupList(0)
+        Assert.Equal(YearsSince(#6/15/2015#), box.Text)
+        state.CurrentGroup = state.CurrentGroupList(1)
+        Assert.Equal("", box.Text)
+    End Sub
+
+    <Fact>
+    Public Sub OnceTheTrialIsOverAgesAreWithheldAndAClickOffersRegistration()
+        Const FirstRunKey As String = "Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"
+        Const LastRunKey As String = "Software\Classes\Software\Microsoft\Windows\CurrentVersion\"
+        Dim first = Registry.CurrentUser.CreateSubKey(FirstRunKey), last = Registry.CurrentUser.CreateSubKey(LastRunKey)
+        Dim firstName = Fenmelix.AdvancedLayoutControls.Crypto.EncryptString("FirstRunGLP"), lastName = Fenmelix.AdvancedLayoutControls.Crypto.EncryptString("LastRunGLP")
+        Dim firstRun = first.GetValue(firstName), lastRun = last.GetValue(lastName)
+        Dim asked As List(Of String) = Nothing
+        Try
+            first.SetValue(firstName, Fenmelix.AdvancedLayoutControls.Crypto.EncryptString(Now.AddDays(-22).ToString()))
+            last.SetValue(lastName, Fenmelix.AdvancedLayoutControls.Crypto.EncryptString(Now.AddMinutes(-1).ToString()))
+            Dim state = Fixture.App.ApplicationState
+            state.CurrentGroup = state.CurrentGroupList(0)
+            Dim box = PlaceGroupAge(asked)
+            Assert.Equal("Click to register", box.Text)
+            Dim click = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            asked = Answer(Sub() click.Invoke(box, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)}))
+            Assert.Equal({"FormAboutReg"}, asked)
+            state.CurrentContact = state.CurrentContactList(0)
+            Assert.Equal("", PlaceContactAge(Nothing).Text)
+        Finally
+            If firstRun Is Nothing Then first.DeleteValue(firstName, False) Else first.SetValue(firstName, firstRun)
+            If lastRun Is Nothing Then last.DeleteValue(lastName, False) Else last.SetValue(lastName, lastRun)
+        End Try
     End Sub
 End Class

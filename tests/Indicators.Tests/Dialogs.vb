@@ -1,8 +1,9 @@
 ' Test helper: runs an action that opens modal dialogs, and answers each dialog (by its type name)
 ' from a WinForms timer, as a user would.
 Module Dialogs
-    Public Sub Answer(ByVal action As Action, ByVal ParamArray answers As KeyValuePair(Of String, Action(Of Form))())
-        Dim seen As New HashSet(Of Form)
+    ''' <summary>Returns the type names of the dialogs that opened, in order.</summary>
+    Public Function Answer(ByVal action As Action, ByVal ParamArray answers As KeyValuePair(Of String, Action(Of Form))()) As List(Of String)
+        Dim seen As New List(Of Form)
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
                                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not seen.Contains(x)).ToList()
@@ -14,7 +15,8 @@ Module Dialogs
             timer.Start()
             action()
         End Using
-    End Sub
+        Return seen.Select(Function(f) f.GetType().Name).ToList()
+    End Function
 
     Public Function [When](ByVal formType As String, ByVal answer As Action(Of Form)) As KeyValuePair(Of String, Action(Of Form))
         Return New KeyValuePair(Of String, Action(Of Form))(formType, answer)
