@@ -39,6 +39,8 @@ Public Class ViewWrapperTests
         Dim lv As New Fenmelix.UI.clsContactListView(F.App)
         Assert.Same(F.App.ListViews("Contact").Grid, lv.Grid)
         Assert.Equal("findContainer", lv.OptionBar.LookForTextbox.Name)
+        F.App.ShowTaskList()
+        Assert.Equal("selectUserButton", New Fenmelix.UI.clsTaskListView(F.App).OptionBar.SelectUsersButton.Name)
     End Sub
 
     <Fact>
@@ -64,6 +66,8 @@ Public Class ViewWrapperTests
         Assert.Same(F.App.ListViews("Company").Grid, New Fenmelix.ActUI.CompanyListView(F.App).Grid)
         F.App.ShowListView("Group")
         Assert.Same(F.App.ListViews("Group").Grid, New Fenmelix.ActUI.GroupListView(F.App).Grid)
+        F.App.ShowTaskList()
+        Assert.Equal("dateComboBox", New Fenmelix.ActUI.TasklistView(F.App).OptionBar.DateDropdown.Name)
     End Sub
 
     ''' <summary>The visible texts of the detail layout's context menu.</summary>
