@@ -91,7 +91,7 @@ Public Class frmInterface
         Dim act As New Fenmelix.ACTExpo.DirectAccess.ACTConnection
         Dim reader As SqlClient.SqlDataReader = Nothing
 
-        sqlCmd.Connection = act.StartSession(Act.Ui.ActApplication.Instance)
+        sqlCmd.Connection = act.StartSession(Global.Act.UI.ActApplication.Instance)
         ' DISTINCT lists a contact once even when several of its addresses match.
         sqlCmd.CommandText = "SELECT DISTINCT CONTACTID FROM TBL_EMAIL WHERE CONTACTID IS NOT NULL AND ADDRESS IN(" & strInClause & ")"
         Try
@@ -170,7 +170,7 @@ Public Class frmInterface
         OpenFileDialog1.CheckFileExists = True
         ' Clears the designer default "OpenFileDialog1" so the dialog opens with no file name.
         OpenFileDialog1.FileName = ""
-        If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim objReader As System.IO.StreamReader = Nothing
             ' Errors while reading are ignored, and lines read before the error are kept.
             Try

@@ -51,7 +51,7 @@ Friend Class Plugin
     End Sub
 
     Private Sub WinMonitor_WindowOpen(ByVal sender As Object, ByVal e As EventOpenWindowsArgs) Handles WinMonitor.WindowOpen
-        If e.TypeOfForm = EventOpenWindowsArgs.FormType.SchedDialogForm Then
+        If e.TypeOfForm = EventOpenWindowsArgs.FormType.SchedDialogOwnerEdit Then
             schForm = CType(e.Form, SchedDialogOwnerEdit)
             ' Private dialog fields are read by name. If activity cannot be read, act stays
             ' Nothing and no entry is preselected.

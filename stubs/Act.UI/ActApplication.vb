@@ -22,6 +22,8 @@ Namespace Act.UI
         Public Event CurrentGroupChanged As EventHandler
         Public Event CurrentOpportunityChanged As EventHandler
         Public Event AfterLogoff As EventHandler
+        ''' <summary>Raised when the main window closes, before the logoff.</summary>
+        Public Event UIClosing As EventHandler
 
         Public ReadOnly Property UILayoutDesignerManager As New LayoutDesigner.UILayoutDesignerManager(Me)
 
@@ -176,7 +178,14 @@ Namespace Act.UI
             End Select
         End Sub
 
+        ''' <summary>The window goes with the host's session: a database still open is closed.</summary>
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso ActFramework.IsLoggedOn Then ActFramework.LogOff()
+            MyBase.Dispose(disposing)
+        End Sub
+
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+            RaiseEvent UIClosing(Me, EventArgs.Empty)
             If ActFramework.IsLoggedOn Then LogOff()
             MyBase.OnFormClosing(e)
         End Sub

@@ -1,0 +1,137 @@
+' 104 AdvLookupbyGroups: a contact lookup from included and excluded groups, the special lookups,
+' the lookup schemes and the preferences. The stand-in has no OLE/DB server, so the preference
+' "Do not use OLE/DB" makes the part work on the host's lists.
+<Collection("Host")>
+Public Class AdvLookupByGroupsTests
+    Private Const Name As String = "Advanced Lookup by Groups"
+    Private Shared ReadOnly SchemeFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "alg-tests")
+
+    Private Shared Sub Click(ByVal f As Form, ByVal ParamArray path As String())
+        Dim items = f.MainMenuStrip.Items
+        Dim item As ToolStripMenuItem = Nothing
+        For Each caption In path
+            item = items.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text.Replace("&", "") = caption)
+            items = item.DropDownItems
+        Next
+        item.PerformClick()
+    End Sub
+
+    ''' <summary>Sets the preferences: the scheme folder, no OLE/DB, never prompt to save.</summary>
+    Private Shared Sub SetPreferences(ByVal f As Form)
+        IO.Directory.CreateDirectory(SchemeFolder)
+        Dialogs.Run("frmPreferences", Sub(p)
+                                          Dialogs.Find(Of TextBox)(p, "txtFolder").Text = SchemeFolder
+                                          Dialogs.Find(Of CheckBox)(p, "chkDoNotUseOLE").Checked = True
+                                          Dialogs.Find(Of CheckBox)(p, "chkNeverSave").Checked = True
+                                          Dialogs.Find(Of Button)(p, "btnOK").PerformClick()
+                                      End Sub, Sub() Click(f, "Options", "Preferences..."))
+    End Sub
+
+    ''' <summary>Answers the lookup dialog: replace, add or narrow, shown in the contact list.</summary>
+    Private Shared Sub Answer(ByVal choice As String, ByVal run As Action)
+        Dialogs.Run("frmSelectLookup", Sub(s)
+                                           Dialogs.Find(Of RadioButton)(s, "rb" & choice).Checked = True
+                                           Dialogs.Find(Of CheckBox)(s, "chkContactList").Checked = True
+                                           Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
+                                       End Sub, run)
+    End Sub
+
+    Private Shared Sub Pick(ByVal f As Form, ByVal text As String, ByVal button As String)
+        Dim tvw = Dialogs.Find(Of TreeView)(f, "tvwGroups")
+        Dim all As Func(Of TreeNodeCollection, IEnumerable(Of TreeNode)) = Function(n) n.Cast(Of TreeNode)().SelectMany(Function(x) {x}.Concat(all(x.Nodes)))
+        tvw.SelectedNode = all(tvw.Nodes).First(Function(n) n.Text.StartsWith(text))
+        Dialogs.Find(Of Button)(f, button).PerformClick()
+    End Sub
+
+    ''' <summary>Runs the command as a user in trial: "Continue trial" in the licence check's window.</summary>
+    Private Shared Function InTrial(ByVal fixture As HostFixture, ByVal urn As String) As Action
+        Return Sub() Dialogs.Run("FormTrialSubscription", Sub(t) Dialogs.Find(Of Button)(t, "btnTry").PerformClick(), Sub() fixture.App.RunCommand(urn))
+    End Function
+
+    Private Shared Function Names(ByVal contacts As IEnumerable(Of Act.Framework.Contacts.Contact)) As String
+        Return String.Join(",", contacts.Select(Function(c) c.FullName.Split(" "c)(0)).OrderBy(Function(n) n))
+    End Function
+
+    Private Shared Function Items(ByVal f As Form, ByVal list As String) As String
+        Return String.Join(",", Dialogs.Find(Of ListBox)(f, list).Items.Cast(Of Object)().Select(Function(i) If(TypeOf i Is Act.Framework.Groups.Group, CType(i, Act.Framework.Groups.Group).Name, i.ToString())))
+    End Function
+
+    <Fact>
+    Public Sub CommandBuildsLookupFromIncludedLessExcludedGroupsAndKeepsSchemeAndPreferences()
+        Using fixture As New HostFixture()
+            Dim urn = Dialogs.CommandUrn(fixture.App, Name)
+            Assert.NotNull(urn)
+            Dialogs.Run("frmMain", Sub(f)
+                                       SetPreferences(f)
+                                       Pick(f, "Customers", "btnAddIn")
+                                       Pick(f, "Newsletter", "btnAddOut")
+                                       Answer("Replace", Sub() Dialogs.Find(Of Button)(f, "btnLookup").PerformClick())
+                                   End Sub, InTrial(fixture, urn))
+            Assert.Equal("Brian", Names(fixture.App.ApplicationState.CurrentContactList))
+            Assert.IsType(Of Act.UI.ContactViews.ContactListView)(fixture.App.CurrentView)
+            Dim reopened As String = Nothing
+            Dim noOle As Boolean
+            Dialogs.Run("frmMain", Sub(f)
+                                       reopened = Items(f, "lstIn") & "|" & Items(f, "lstOut")
+                                       Dialogs.Run("frmPreferences", Sub(p) noOle = Dialogs.Find(Of CheckBox)(p, "chkDoNotUseOLE").Checked, Sub() Click(f, "Options", "Preferences..."))
+                                   End Sub, InTrial(fixture, urn))
+            Assert.Equal("Customers|Newsletter", reopened)
+            Assert.True(noOle)
+            Assert.True(IO.File.Exists(IO.Path.Combine(SchemeFolder, "Last_ActDemo.ALG")))
+        End Using
+    End Sub
+
+    ''' <summary>The contacts the window's lists give, on the host's lists (no OLE/DB): each case is
+    ''' the included entries, the excluded ones, and whether each side intersects.</summary>
+    <Fact>
+    Public Sub IncludedGroupsCombineOrIntersectAndExcludedOnesAreTakenOut()
+        Using fixture As New HostFixture()
+            Dim app = fixture.App
+            Dim group = Function(n As String) CObj(app.ActFramework.Groups.GetGroups(Nothing).Single(Function(g) g.Name = n))
+            Dim others = app.ActFramework.Contacts.GetContacts(Nothing).Where(Function(c) c.FullName <> "Chris Huffman").Select(Function(c) c.ID).ToArray()
+            app.ApplicationState.SetCurrentContactList(app.ActFramework.Contacts.GetContactsByID(Nothing, others), Nothing)
+            Dim results As New List(Of String)
+            Dialogs.Run("frmMain", Sub(f)
+                                       SetPreferences(f)
+                                       Dim lookup = Function(inItems As Object(), outItems As Object(), intersectIn As Boolean, intersectOut As Boolean) As String
+                                                        Dim lstIn = Dialogs.Find(Of ListBox)(f, "lstIn"), lstOut = Dialogs.Find(Of ListBox)(f, "lstOut")
+                                                        lstIn.Items.Clear() : lstIn.Items.AddRange(inItems)
+                                                        lstOut.Items.Clear() : lstOut.Items.AddRange(outItems)
+                                                        Dialogs.Find(Of RadioButton)(f, If(intersectIn, "rbIntersectIn", "rbCombineIn")).Checked = True
+                                                        Dialogs.Find(Of RadioButton)(f, If(intersectOut, "rbIntersectOut", "rbCombineOut")).Checked = True
+                                                        Return Names(app.ActFramework.Contacts.GetContactsByID(Nothing, CType(CObj(f).GetLookupIDs(), Guid())))
+                                                    End Function
+                                       Dim all = "[ All contacts ]", current = "[ Current Lookup ]"
+                                       results.Add(lookup({group("Customers"), group("Newsletter")}, {}, False, False))
+                                       results.Add(lookup({group("Customers"), group("Newsletter")}, {}, True, False))
+                                       results.Add(lookup({all}, {group("Customers"), group("Newsletter")}, False, False))
+                                       results.Add(lookup({all}, {group("Customers"), group("Newsletter")}, False, True))
+                                       results.Add(lookup({all, current}, {}, True, False))
+                                       results.Add(lookup({all}, {current}, False, False))
+                                       results.Add(lookup({group("Key Accounts"), current}, {}, False, False))
+                                   End Sub, InTrial(fixture, Dialogs.CommandUrn(app, Name)))
+            Assert.Equal({"Brian,Chris", "Chris", "Allison", "Allison,Brian", "Allison,Brian", "Chris", "Allison,Brian,Chris"}, results.ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>Each special lookup, its result replacing, narrowing or added to the current lookup.</summary>
+    <Fact>
+    Public Sub SpecialLookupsReplaceNarrowOrAddToTheCurrentLookup()
+        Using fixture As New HostFixture()
+            Dim app = fixture.App
+            Dim urn = Dialogs.CommandUrn(app, Name)
+            Dim special = Function(caption As String, choice As String) As String
+                              Dialogs.Run("frmMain", Sub(f)
+                                                         SetPreferences(f)
+                                                         Answer(choice, Sub() Click(f, "Lookups", caption))
+                                                     End Sub, InTrial(fixture, urn))
+                              Return Names(app.ApplicationState.CurrentContactList)
+                          End Function
+            Assert.Equal("Allison", special("Contacts in no group", "Replace"))
+            Assert.Equal("Brian,Chris", special("Reverse the current lookup", "Replace"))
+            Assert.Equal("Chris", special("Contacts in more than one group", "Narrow"))
+            Assert.Equal("Allison,Chris", special("Contacts in no group", "Add"))
+            Assert.Equal("Brian,Chris", special("Contacts in at least one group", "Replace"))
+        End Using
+    End Sub
+End Class
