@@ -134,4 +134,33 @@ Public Class AdvLookupByGroupsTests
             Assert.Equal("Brian,Chris", special("Contacts in at least one group", "Replace"))
         End Using
     End Sub
+
+    ''' <summary>Schemes saved as .ALG files; the File menu lists the five last used, latest first,
+    ''' and opening one from it fills the lists and their options.</summary>
+    <Fact>
+    Public Sub RecentSchemesListTheFiveLatestFirstAndOpenIntoTheLists()
+        Using fixture As New HostFixture()
+            Dim groups = fixture.App.ActFramework.Groups.GetGroups(Nothing)
+            Dim id = Function(n As String) groups.Single(Function(g) g.Name = n).ID
+            Dim addMRU = AppDomain.CurrentDomain.GetAssemblies().Select(Function(a) a.GetType("Fenmelix.AdvLookupbyGroups.MRU")).First(Function(t) t IsNot Nothing).GetMethod("AddMRU", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            IO.Directory.CreateDirectory(SchemeFolder)
+            For Each n In {"s1", "s2", "s3", "s4", "s5", "s6", "s2"}
+                Dim file = IO.Path.Combine(SchemeFolder, n & ".ALG")
+                Dim scheme As New Fenmelix.AdvLookupbyGroups.Scheme With {.InGroupsList = New List(Of Guid) From {id("Customers"), New Guid(New String("1"c, 32))}, .OutGroupsList = New List(Of Guid) From {id(If(n = "s3", "Vendors", "Newsletter"))}, .IntersectIn = True}
+                Assert.True(Fenmelix.AdvLookupbyGroups.SchemeManager.Save(scheme, file))
+                addMRU.Invoke(Nothing, {file})
+            Next
+            Dim recent As String = Nothing, lists As String = Nothing, intersect As Boolean
+            Dialogs.Run("frmMain", Sub(f)
+                                       Dim file = CType(f.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems
+                                       recent = String.Join(",", file.OfType(Of ToolStripMenuItem)().Skip(2).Select(Function(i) i.Text))
+                                       file.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text = "s3").PerformClick()
+                                       lists = Items(f, "lstIn") & "|" & Items(f, "lstOut")
+                                       intersect = Dialogs.Find(Of RadioButton)(f, "rbIntersectIn").Checked
+                                   End Sub, InTrial(fixture, Dialogs.CommandUrn(fixture.App, Name)))
+            Assert.Equal("s2,s6,s5,s4,s3", recent)
+            Assert.Equal("[ Current Lookup ],Customers|Vendors", lists)
+            Assert.True(intersect)
+        End Using
+    End Sub
 End Class
