@@ -23,6 +23,7 @@ Partial Public Class Form1
     End Sub
 
     Private _IDs As String
+    Private CurrentCompany As Company
 
     ''' <summary>
     ''' Runs once a second while the form is open, so the first company is shown again on every

@@ -18,7 +18,7 @@ Partial Public Class frmContacts
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents lvwContacts As Fenmelix.ContactLinks.ListViewWCombo
+    Friend WithEvents lvwContacts As Global.ListViewWCombo
     Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
@@ -27,7 +27,7 @@ Partial Public Class frmContacts
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.lvwContacts = New Fenmelix.ContactLinks.ListViewWCombo
+        Me.lvwContacts = New Global.ListViewWCombo
         Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader

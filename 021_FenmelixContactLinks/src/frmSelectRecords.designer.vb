@@ -32,7 +32,7 @@
     Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents cboFloating As System.Windows.Forms.ComboBox
-    Friend WithEvents lvwIn As Fenmelix.ContactLinks.ListViewWCombo
+    Friend WithEvents lvwIn As Global.ListViewWCombo
     Friend WithEvents btnRelation As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txtLookFor As System.Windows.Forms.TextBox
@@ -57,7 +57,7 @@
         Me.btnMoveAll = New System.Windows.Forms.Button
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
-        Me.lvwIn = New Fenmelix.ContactLinks.ListViewWCombo
+        Me.lvwIn = New Global.ListViewWCombo
         Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader6 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader7 = New System.Windows.Forms.ColumnHeader

@@ -509,7 +509,9 @@ Public Class frmSelectRecords
     End Sub
 
     Private Sub cboFloating_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cboFloating.Validating
-        ' This is the only place where an edited relationship is written into the row.
+        ' This is the only place where an edited relationship is written into the row. Under Mono the
+        ' hidden editor is validated too when the form closes, before any row was edited.
+        If lvItem Is Nothing Then Exit Sub
         lvItem.SubItems(cColumnWithCombo).Text = cboFloating.Text
     End Sub
 

@@ -530,6 +530,21 @@ Partial Public Class CboACTFields
 
 #End Region
 
+#Region " Private Methods "
+
+    ''' <summary>
+    ''' The field data types whose show flag is set; a flag's slot is its FieldDataType value.
+    ''' </summary>
+    Private Function Get_Include_List() As FieldDataType()
+        Dim lst As New List(Of FieldDataType)
+        For Ctr As Integer = 0 To m_bShow.GetUpperBound(0)
+            If m_bShow(Ctr) Then lst.Add(CType(Ctr, FieldDataType))
+        Next
+        Return lst.ToArray()
+    End Function
+
+#End Region
+
 #Region " Public Properties "
 
     ''' <summary>

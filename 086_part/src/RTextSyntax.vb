@@ -113,7 +113,7 @@ Public Class RTextSyntax
         End If
 
         'Get end point
-        If InStr(lLinePos + 1, sLine, vbLf) > 0 Then
+        If InStr(CInt(lLinePos + 1), sLine, vbLf) > 0 Then
             ' This is the 1-based position of the next line break at or after the caret. The
             ' parsed segment runs up to and includes it.
             lNextCrLf = InStr(Me.SelectionStart + 1, sLine, vbLf)

@@ -66,4 +66,12 @@ Public Class FileInfoExt
             End If
         End Get
     End Property
+    Public Function GetFolderSeparator(ByVal Path As String) As Char
+        ' Any forward slash in the path makes "/" the separator.
+        If InStr(Path, "/") > 0 Then
+            Return ("/")
+        Else
+            Return ("\")
+        End If
+    End Function
 End Class

@@ -3,9 +3,9 @@ Namespace Act.UI
     Public Class ViewEventArgs
         Inherits EventArgs
 
-        Public ReadOnly Property View As Control
+        Public ReadOnly Property View As ActView
 
-        Public Sub New(ByVal view As Control)
+        Public Sub New(ByVal view As ActView)
             Me.View = view
         End Sub
     End Class

@@ -129,7 +129,7 @@ Namespace CustomComponent
 
         Private List As Act.Framework.ComponentModel.ContactListComponent
 
-        Public Property ContactListComponent() As Act.Framework.ComponentModel.ContactListComponent
+        Public Property ContactListComponent() As Act.Framework.ComponentModel.ContactListComponent Implements Act.Framework.ComponentModel.IContactFieldBoundControl.ContactListComponent
 
             Get
                 Return List
@@ -253,6 +253,13 @@ Namespace CustomComponent
             End Set
 
         End Property
+
+        ''' <summary>
+        ''' Any field type can hold the links.
+        ''' </summary>
+        Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements Act.Framework.ComponentModel.IContactFieldBoundControl.GetFieldTypeFilter
+            Return Nothing
+        End Function
 
 #End Region
 

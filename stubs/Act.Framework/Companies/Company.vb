@@ -12,5 +12,10 @@ Namespace Act.Framework.Companies
                 Return Text("NAME")
             End Get
         End Property
+
+        ''' <summary>The contacts of the company (their COMPANYID).</summary>
+        Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList
+            Return New Contacts.ContactList(From r In Framework.Store.Table("TBL_CONTACT").Rows.Cast(Of DataRow)() Where String.Equals(r("COMPANYID").ToString(), ID.ToString(), StringComparison.OrdinalIgnoreCase) Select New Contacts.Contact(Framework, r))
+        End Function
     End Class
 End Namespace
