@@ -70,6 +70,9 @@ Public Class Plugin
             bContactScanDone = False
             bCompanyScanDone = False
             bGroupScanDone = False
+            LastContactLayoutScanned = Nothing
+            LastCompanyLayoutScanned = Nothing
+            LastGroupLayoutScanned = Nothing
             MonitorDLL.Monitor.Clear()
         Catch ex As Exception
         End Try

@@ -39,7 +39,7 @@ Public Class Plugin
     ''' </summary>
     Private bAlreadyScanned(4) As Boolean
 
-    Friend Shared ThisAddon As Fenmelix.ACTExpo.FenmelixAddon = New FenmelixAddon("Fenmelix Monitor", 0, ActVersion.ACTVersion17, "", "") '11.17 - Used for traces
+    Friend Shared ThisAddon As Fenmelix.ACTExpo.FenmelixAddon = New FenmelixAddon("Fenmelix Monitor", 0, ActVersion.ACT2015, "", "") '11.17 - Used for traces
     Friend Shared UserApplicationFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
 
     ''' <summary>
@@ -98,7 +98,7 @@ Public Class Plugin
             ' triggers another scan.
             RemoveHandler ACTAPPL.ViewLoaded, AddressOf Me.ViewLoaded
             Try
-                Dim TimerScanControls As New Windows.Forms.Timer
+                Dim TimerScanControls As New System.Windows.Forms.Timer
                 TimerScanControls.Tag = e.View
                 AddHandler TimerScanControls.Tick, AddressOf Me.Timer_Tick
                 TimerScanControls.Enabled = True
@@ -114,7 +114,7 @@ Public Class Plugin
                 ' creation failed, so that view type is not tried again this logon.
                 If Not bAlreadyScanned(GetViewType(e.View)) Then
                     Try
-                        Dim TimerScanControls As New Windows.Forms.Timer
+                        Dim TimerScanControls As New System.Windows.Forms.Timer
                         TimerScanControls.Tag = e.View
                         AddHandler TimerScanControls.Tick, AddressOf Me.Timer_Tick
                         TimerScanControls.Enabled = True
@@ -191,7 +191,7 @@ Public Class Plugin
             Log.Write("Scan Problem on LayoutLoaded")
 
             ' On failure, the scan is retried once through a timer against the current view.
-            Dim TimerScanControls As New Windows.Forms.Timer
+            Dim TimerScanControls As New System.Windows.Forms.Timer
             TimerScanControls.Tag = ACTAPPL.CurrentView
             AddHandler TimerScanControls.Tick, AddressOf Me.Timer_Tick
             TimerScanControls.Enabled = True
@@ -204,6 +204,7 @@ Public Class Plugin
         ' Handlers are removed first so no scan starts during logoff.
         RemoveHandler ACTAPPL.ApplicationState.LayoutLoaded, AddressOf Me.OnLayoutLoaded
         RemoveHandler ACTAPPL.ViewLoaded, AddressOf Me.ViewLoaded
+        RemoveHandler ACTAPPL.BeforeLogoff, AddressOf Me.ACTAPP_BeforeLogoff
         Try
             Monitor.Clear()
         Catch ex As Exception

@@ -19,6 +19,11 @@ Public Class FieldMonitor
     Friend LastChange As String
     Private LastEntry As String
 
+    ''' <summary>For add-ons that create it by reflection and then set AppName.</summary>
+    Public Sub New()
+        Me.New("")
+    End Sub
+
     Public Sub New(ByVal AppName As String)
         RemoveHandler Monitor.ChangeEvent, AddressOf ChangeEv
         RemoveHandler Monitor.ExitEvent, AddressOf ExitEv

@@ -4,7 +4,7 @@ Public Class LayoutFieldManager
     ''' <summary>
     ''' Builds the "Table.Column" key from the descriptor; a missing descriptor returns Nothing.
     ''' </summary>
-    Public Shared Function GetControl(ByVal vt As ACTFunctions.ViewType, ByVal f As Act.Framework.ComponentModel.DBFieldDescriptor) As Fenmelix.AutoFieldCalculations.ACTFieldControl
+    Public Shared Function GetControl(ByVal vt As ACTFunctions.ViewType, ByVal f As Act.Framework.ComponentModel.DBFieldDescriptor) As ACTFieldControl
         If f Is Nothing = False Then
             Return Monitor.GetControl(vt, f.TableName & "." & f.ColumnName)
         End If

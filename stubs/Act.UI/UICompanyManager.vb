@@ -8,6 +8,10 @@ Namespace Act.UI
             MyBase.New(app, "Company")
         End Sub
 
+        Public Sub SelectCompanyColumn(ByVal tableName As String, ByVal columnName As String)
+            SelectColumn(tableName, columnName)
+        End Sub
+
         ''' <summary>Makes the company current and shows it in the company detail view.</summary>
         Public Sub ShowCompany(ByVal company As Act.Framework.Companies.Company)
             App.ApplicationState.CurrentCompany = company

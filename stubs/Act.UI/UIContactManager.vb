@@ -8,6 +8,10 @@ Namespace Act.UI
             MyBase.New(app, "Contact")
         End Sub
 
+        Public Sub SelectContactColumn(ByVal tableName As String, ByVal columnName As String)
+            SelectColumn(tableName, columnName)
+        End Sub
+
         ''' <summary>Makes the contact current and shows it in the contact detail view.</summary>
         Public Sub ShowContact(ByVal contact As Act.Framework.Contacts.Contact)
             App.ApplicationState.CurrentContact = contact

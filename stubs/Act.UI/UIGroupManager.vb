@@ -7,5 +7,9 @@ Namespace Act.UI
         Friend Sub New(ByVal app As ActApplication)
             MyBase.New(app, "Group")
         End Sub
+
+        Public Sub SelectGroupColumn(ByVal tableName As String, ByVal columnName As String)
+            SelectColumn(tableName, columnName)
+        End Sub
     End Class
 End Namespace

@@ -17,5 +17,15 @@ Namespace Act.UI
         Public Sub ShowDetailView()
             App.ShowDetailView(RecordType)
         End Sub
+
+        ''' <summary>Puts the focus in the field control of a column on the detail view's layout.</summary>
+        Protected Sub SelectColumn(ByVal tableName As String, ByVal columnName As String)
+            For Each c As Control In App.DetailViews(RecordType).PanelDetail.Controls
+                Dim fd = TryCast(c.GetType().GetProperty("FieldDescriptor")?.GetValue(c), Act.Framework.ComponentModel.DBFieldDescriptor)
+                If fd Is Nothing OrElse fd.TableName <> tableName OrElse fd.ColumnName <> columnName Then Continue For
+                If TypeOf c Is PickList.LayoutPickListControl Then CType(c, PickList.LayoutPickListControl).Textbox.Focus() Else c.Focus()
+                Return
+            Next
+        End Sub
     End Class
 End Namespace

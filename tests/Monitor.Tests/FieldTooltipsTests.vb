@@ -6,8 +6,10 @@ Imports Fenmelix.FieldTooltips
 Public Class FieldTooltipsTests
     Private Const Command As String = "act-ui://com.act/application/menu/tools/FieldTooltips"
     Private ReadOnly App As ActApplication
+    Private ReadOnly Fixture As MonitorHost
 
     Public Sub New(ByVal fixture As MonitorHost)
+        Me.Fixture = fixture
         App = fixture.App
         App.ShowDetailView("Contact")
         Pump(100)
@@ -100,17 +102,14 @@ Public Class FieldTooltipsTests
                      Find(Of Button)(f, "btnCancel").PerformClick()
                  End Sub)
         Try
-            App.LogOff()
-            App.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "")
+            Fixture.LogOnAgain()
             Dim prefs = Plugin.Preferences
             Assert.False(prefs.UseIcon)
             Assert.False(prefs.RestrictedToAdmin)
             Assert.Equal("First Name", prefs.ReferenceLabel)
             Assert.Equal(companyFile, prefs.GetCurrentDBSpecificPrefs(Plugin.sDBName).CompanyDataFileLocation)
         Finally
-            App.LogOff()
-            IO.File.Delete(Plugin.PrefLocation)
-            App.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "")
+            Fixture.LogOnAgain(Sub() IO.File.Delete(Plugin.PrefLocation))
         End Try
     End Sub
 End Class

@@ -28,5 +28,26 @@ Public Class MonitorHost
         End Using
         ' Focus moves need a shown window.
         App.Show()
+        TakeUser32Failure()
+    End Sub
+
+    ''' <summary>Logs off and on again; an action may run in between.</summary>
+    Public Sub LogOnAgain(Optional ByVal afterLogoff As Action = Nothing)
+        App.LogOff()
+        afterLogoff?.Invoke()
+        App.LogOn(IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "")
+        TakeUser32Failure()
+    End Sub
+
+    ''' <summary>
+    ''' 005 starts a layout-designer monitor at each logon, which polls user32 (GetForegroundWindow),
+    ''' absent under Mono: its first poll throws, and Mono ticks that timer no more. That one
+    ''' exception is taken here.
+    ''' </summary>
+    Private Sub TakeUser32Failure()
+        Try
+            Pump(300)
+        Catch ex As EntryPointNotFoundException
+        End Try
     End Sub
 End Class

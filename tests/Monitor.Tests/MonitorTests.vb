@@ -31,6 +31,15 @@ Public Class MonitorTests
     End Sub
 
     <Fact>
+    Public Sub AfterANewLogonTheLayoutIsScannedAgain()
+        Fixture.LogOnAgain()
+        App.ShowDetailView("Contact")
+        Pump(200)
+        Assert.Equal("Chris", AM.LayoutFieldManager.GetControl("TBL_CONTACT", "FIRSTNAME").Value)
+        Assert.Equal("Chris", M.LayoutFieldManager.GetControl("TBL_CONTACT", "FIRSTNAME").Value)
+    End Sub
+
+    <Fact>
     Public Sub EachKindOfFieldControlCountsAndGivesItsValue()
         For Each lookUp In {Function(t As String, c As String) CObj(AM.LayoutFieldManager.GetControl(t, c)), Function(t As String, c As String) CObj(M.LayoutFieldManager.GetControl(t, c))}
             Assert.Equal("True", lookUp("TBL_CONTACT", "CUSTOMER").Value)

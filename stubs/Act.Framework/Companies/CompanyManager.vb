@@ -40,5 +40,10 @@ Namespace Act.Framework.Companies
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, fd)
         End Function
+
+        ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
+        Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+            Return Framework.Store.FieldsOf("TBL_COMPANY", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
+        End Function
     End Class
 End Namespace

@@ -41,5 +41,10 @@ Namespace Act.Framework.Groups
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_GROUP", Nothing, fd)
         End Function
+
+        ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
+        Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+            Return Framework.Store.FieldsOf("TBL_GROUP", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
+        End Function
     End Class
 End Namespace
