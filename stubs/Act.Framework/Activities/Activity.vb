@@ -5,7 +5,7 @@ Namespace Act.Framework.Activities
     Public Class Activity
         Inherits ActivityTemplate
 
-        Private ReadOnly Row As DataRow
+        Friend ReadOnly Row As DataRow
 
         Friend Sub New(ByVal row As DataRow)
             Me.Row = row

@@ -77,15 +77,21 @@ Namespace Act.Framework.ComponentModel
             End Get
         End Property
 
+        ''' <summary>The record's row: a scheduled activity's or any other record's.</summary>
+        Private Shared Function RowOf(ByVal entity As Object) As DataRow
+            If TypeOf entity Is Activities.Activity Then Return CType(entity, Activities.Activity).Row
+            Return CType(entity, MutableEntities.MutableEntity).Row
+        End Function
+
         Public Function GetValue(ByVal entity As Object) As Object
-            Dim row = CType(entity, MutableEntities.MutableEntity).Row
+            Dim row = RowOf(entity)
             If Not row.Table.Columns.Contains(ColumnName) Then Return Nothing
             Dim v = row(ColumnName)
             Return If(v Is DBNull.Value, Nothing, v)
         End Function
 
         Public Sub SetValue(ByVal entity As Object, ByVal value As Object)
-            Dim row = CType(entity, MutableEntities.MutableEntity).Row
+            Dim row = RowOf(entity)
             If Not row.Table.Columns.Contains(ColumnName) Then row.Table.Columns.Add(ColumnName, ClrType)
             row(ColumnName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, Convert.ChangeType(value, ClrType))
         End Sub
