@@ -42,7 +42,7 @@ Partial Class FormMain
     Friend WithEvents mnuIntegrate As System.Windows.Forms.MenuItem
     Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents CboACTFields As ACTControls.CboACTFields
+    Friend WithEvents CboACTFields As Global.CboACTFields
     Friend WithEvents lvwLayouts As ListViewWCombo
     Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
@@ -71,7 +71,7 @@ Partial Class FormMain
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.cboView = New System.Windows.Forms.ComboBox()
         Me.gpbSettings = New System.Windows.Forms.GroupBox()
-        Me.CboACTFields = New ACTControls.CboACTFields()
+        Me.CboACTFields = New Global.CboACTFields()
         Me.btnSave = New System.Windows.Forms.Button()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.cboDefaultLayout = New System.Windows.Forms.ComboBox()
@@ -227,7 +227,7 @@ Partial Class FormMain
         Me.CboACTFields.Size = New System.Drawing.Size(440, 21)
         Me.CboACTFields.Sorted = True
         Me.CboACTFields.TabIndex = 13
-        Me.CboACTFields.TypeOfField = ACTControls.CboACTFields.ACTFieldType.Contact
+        Me.CboACTFields.TypeOfField = Global.CboACTFields.ACTFieldType.Contact
         '
         'btnSave
         '

@@ -55,7 +55,7 @@ Public Class FormMain
             Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\IniFile")
             ' A per-database registry value overrides the default path; with no value, database
             ' "Sales" uses cAppPath & "\Sales.ini".
-            IniFile = New IniReader(Key.GetValue(sDBName, cAppPath & "\" & sDBName & ".ini"))
+            IniFile = New IniReader(Key.GetValue(sDBName, cAppPath & "\" & sDBName & ".ini"), True)
             ' Loading continues after this message.
             If Not IniFile.isLoaded Then
                 MessageBox.Show("Unable to load or create the ini file!", cAppName, _
@@ -258,15 +258,15 @@ Public Class FormMain
             Select Case cboView.SelectedIndex
                 Case 2
                     gpbSettings.Text = "Enter your settings for the Companies view:"
-                    .TypeOfField = ACTControls.CboACTFields.ACTFieldType.Company
+                    .TypeOfField = Global.CboACTFields.ACTFieldType.Company
                     CboACTFields.Populate(ACTAPP, sValue)
                 Case 0
                     gpbSettings.Text = "Enter your settings for the Contacts view:"
-                    .TypeOfField = ACTControls.CboACTFields.ACTFieldType.Contact
+                    .TypeOfField = Global.CboACTFields.ACTFieldType.Contact
                     CboACTFields.Populate(ACTAPP, sValue)
                 Case 1
                     gpbSettings.Text = "Enter your settings for the Groups view:"
-                    .TypeOfField = ACTControls.CboACTFields.ACTFieldType.Group
+                    .TypeOfField = Global.CboACTFields.ACTFieldType.Group
                     CboACTFields.Populate(ACTAPP, sValue)
             End Select
         End With
@@ -721,7 +721,7 @@ Public Class FormMain
     End Sub
 
     ''' <summary>
-    ''' Which view Timer1 retries; separate from ACTControls.CboACTFields.ACTFieldType.
+    ''' Which view Timer1 retries; separate from Global.CboACTFields.ACTFieldType.
     ''' </summary>
     Public Enum ACTFieldType
         Contact

@@ -8,6 +8,10 @@ Public Class Plugin
 
 #Region "Menu Management"
     Private ACTAPP As ActApplication
+    ' The add-on's settings (FormBrowseForFile), where they are kept, and the timer delay set there.
+    Friend Shared ThisAddon As New ACTExpo.FenmelixAddon(cAppName)
+    Friend Shared AppSettingsLocation As ACTExpo.ApplicationSettings.Location
+    Friend Shared TimerDelay As Integer
     Public Sub New()
         MyBase.New()
     End Sub
@@ -131,7 +135,7 @@ Public Class Plugin
 
             ToolbarControl.AddSubItem(MenuControl)
 
-            MenuIcon = New System.Drawing.Icon(IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase.Substring(8)) & "\\Fenmelix\\" & Module1.cAppName & "\\" & cAppName & ".ico")
+            MenuIcon = New System.Drawing.Icon(IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\\Fenmelix\\" & Module1.cAppName & "\\" & cAppName & ".ico")
 
             tbContactDetail = ACTAPP.Explorer.CommandBarCollection("Contact Detail Toolbar")
             tbContactList = ACTAPP.Explorer.CommandBarCollection("Contact List Toolbar")

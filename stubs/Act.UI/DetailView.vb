@@ -64,6 +64,11 @@ Namespace Act.UI
         ''' <summary>The name of the layout the view shows; Nothing until it is loaded.</summary>
         Public ReadOnly Property LayoutName As String
 
+        ''' <summary>Shows another layout of the record type (the same fields, under the layout's name).</summary>
+        Friend Sub ShowLayout(ByVal name As String)
+            _LayoutName = name
+        End Sub
+
         ''' <summary>Loads the view's layout: a label and a field control for each field of its record
         ''' type, bound to the record the view shows.</summary>
         Friend Sub LoadLayout(ByVal framework As Act.Framework.ActFramework)

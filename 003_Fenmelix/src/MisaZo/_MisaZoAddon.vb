@@ -18,6 +18,8 @@ Namespace ACTExpo
          ForCurrentUserOnly = CurrentUser
          User = CurrentUser
          Database = CurrentUser
+         All = LocalMachine
+         Registry = CurrentUser
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

@@ -8,6 +8,7 @@ Namespace Act.UI.Core
             ShowCaptionAlways = 2
             TextOnlyInMenus = 3
             TextOnly = 4
+            Text = TextOnly
         End Enum
 
         Public Property Caption As String

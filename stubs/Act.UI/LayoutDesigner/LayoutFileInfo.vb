@@ -8,5 +8,9 @@ Namespace Act.UI.LayoutDesigner
         Public Sub New(ByVal type As LayoutType, ByVal name As String)
             layoutType = type : layoutName = name
         End Sub
+
+        Public Overrides Function ToString() As String
+            Return layoutName
+        End Function
     End Class
 End Namespace
