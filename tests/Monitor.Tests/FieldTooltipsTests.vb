@@ -80,6 +80,27 @@ Public Class FieldTooltipsTests
     End Sub
 
     <Fact>
+    Public Sub AdminWindowIsRefusedToOthersThanAdministratorsWhileRestricted()
+        Dim seen As New List(Of String)
+        Fixture.LogOnAgain(user:="Allison Mikola", password:="secret")
+        Try
+            WithDialogs(Sub() App.RunCommand(Command),
+                        Sub(f)
+                            seen.Add(f.GetType().Name)
+                            Select Case f.GetType().Name
+                                Case "FormTrial" : Find(Of Button)(f, "btnTry").PerformClick()
+                                Case "frmMain" : Find(Of Button)(f, "btnCancel").PerformClick()
+                                Case Else : f.Close()
+                            End Select
+                        End Sub)
+        Finally
+            Fixture.LogOnAgain()
+        End Try
+        Assert.DoesNotContain("frmMain", seen)
+        Assert.Contains(seen, Function(n) n <> "FormTrial")
+    End Sub
+
+    <Fact>
     Public Sub PreferencesAreSavedAtLogoffAndReadBackAtLogon()
         Dim companyFile = IO.Path.Combine(IO.Path.GetTempPath(), "FieldTooltipsCompany.xml")
         Dim shown = False

@@ -31,11 +31,11 @@ Public Class MonitorHost
         TakeUser32Failure()
     End Sub
 
-    ''' <summary>Logs off and on again; an action may run in between.</summary>
-    Public Sub LogOnAgain(Optional ByVal afterLogoff As Action = Nothing)
+    ''' <summary>Logs off and on again (as the launcher's user unless given); an action may run in between.</summary>
+    Public Sub LogOnAgain(Optional ByVal afterLogoff As Action = Nothing, Optional ByVal user As String = "Chris Huffman", Optional ByVal password As String = "")
         App.LogOff()
         afterLogoff?.Invoke()
-        App.LogOn(IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "")
+        App.LogOn(IO.Path.Combine(Folder, "ActDemo.pad"), user, password)
         TakeUser32Failure()
     End Sub
 
