@@ -159,4 +159,24 @@ Public Class ContactLinksTests
                                                            End Sub)
         Assert.Equal("Supplier" & vbTab & "Partner", IO.File.ReadAllText(file).TrimEnd())
     End Sub
+    <Fact>
+    Public Sub OnceTheTrialIsOverGoShowsTheTrialWindowAndDoesNothing()
+        Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion")
+        Dim name = Fenmelix.ContactLinks.Crypto.EncryptString("FirstRunCLK")
+        Dim firstRun = key.GetValue(name)
+        Show(Chris, LinksFixture.Entry(Brian, "Supplier"))
+        Dim before = State.CurrentContactList
+        F.Button.ControlKeyBehavior = CLinkButtons.CtrlBehavior.OpenContactWindow
+        Try
+            key.SetValue(name, Fenmelix.ContactLinks.Crypto.EncryptString(Now.AddDays(-30).ToString()))
+            Dim seen = Dialogs.Answer(Sub() F.Button.btnDummyGo.PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"FormTrial", Sub(t)
+                                                                                                                                                   Assert.False(Dialogs.Find(Of Button)(t, "btnTry").Enabled)
+                                                                                                                                                   Dialogs.Find(Of Button)(t, "btnCancel").PerformClick()
+                                                                                                                                               End Sub}})
+            Assert.Contains("FormTrial", seen)
+            Assert.Same(before, State.CurrentContactList)
+        Finally
+            If firstRun Is Nothing Then key.DeleteValue(name, False) Else key.SetValue(name, firstRun)
+        End Try
+    End Sub
 End Class
