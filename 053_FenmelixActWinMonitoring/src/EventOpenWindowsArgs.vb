@@ -323,6 +323,27 @@ Public Class EventOpenWindowsArgs
         ''' Appending a member with the next number, 80, leaves every existing value unchanged.
         ''' </summary>
         UserPickerDialog = 79
+        ' The names the add-ons give these windows.
+        HistoryRecord = NuRecordHistoryDialog
+        History = NuRecordHistoryDialog
+        EditHistory = NuRecordHistoryDialog
+        Activity = ClearActivityDialog
+        ClearAppointmentMultiple = ClearMultipleActivitiesDialog
+        Login = LoginWindow
+        ACT_MAIN = ActApplication
+        MDIForm = ActApplication
+        FrmLookup = LookupByEntityDialog
+        ' Windows no host window above stands for.
+        HistoryNew = 80
+        SchedDialogForm = 81
+        ActivityEdit = 82
+        ActivityEditor = 83
+        ActivityTemplate = 84
+        SAGECRM_LIAISON = 85
+        SAGECRM_CONTACTOP = 86
+        SAGECRM_OPPORTUNITY = 87
+        SAGECRM_COMPLIAISON = 88
+        SAGECRM_GROUPMEMBER = 89
     End Enum
 #End Region
 End Class

@@ -84,6 +84,8 @@ Namespace Act.UI
             RegisterCommand("act-ui://com.act/application/menu/file/save", Sub(urn) TryCast(CurrentView, DetailView)?.SaveRecord())
             menus("act-ui://com.act/application/menu/schedule").AddSubItem(New Core.CommandBarButton("Activity...", "Activity...", Nothing, "act-ui://com.act/application/menu/schedule/activity", Nothing))
             RegisterCommand("act-ui://com.act/application/menu/schedule/activity", Sub(urn) ScheduleActivity())
+            menus("act-ui://com.act/application/menu/contacts").AddSubItem(New Core.CommandBarButton("Record History...", "Record History...", Nothing, "act-ui://com.act/application/menu/contacts/recordhistory", Nothing))
+            RegisterCommand("act-ui://com.act/application/menu/contacts/recordhistory", Sub(urn) RecordHistory())
         End Sub
 
         ''' <summary>Logs on to the database file; the current lists hold all its records.</summary>
@@ -150,6 +152,13 @@ Namespace Act.UI
             Dim activity = ActFramework.Activities.GetActivitiesForContact(ApplicationState.CurrentContact, Nothing).FirstOrDefault()
             If activity Is Nothing Then Return
             Using dialog As New SchedDialogOwnerEdit(activity)
+                dialog.ShowDialog(Me)
+            End Using
+        End Sub
+
+        ''' <summary>Opens the record-history dialog for a new history.</summary>
+        Public Sub RecordHistory()
+            Using dialog As New History.NuRecordHistoryDialog()
                 dialog.ShowDialog(Me)
             End Using
         End Sub

@@ -7,8 +7,11 @@ Module Program
         Dim database = If(args.Length > 0, args(0), IO.Path.Combine(folder, "ActDemo.pad"))
         Dim user = If(args.Length > 1, args(1), "Chris Huffman")
         Dim password = If(args.Length > 2, args(2), "")
-        Dim host = Launcher.Start(folder, database, user, password)
-        Console.WriteLine("Started {0} plug-ins and {1} layout controls.", host.Plugins.Count, host.LayoutControls.Count)
-        Application.Run(host.App)
+        ' The add-on maker's web services stand in on this machine; the settings point the add-ons at them.
+        Using server = ExpoServices.ExpoServer.Start()
+            Dim host = Launcher.Start(folder, database, user, password)
+            Console.WriteLine("Started {0} plug-ins and {1} layout controls.", host.Plugins.Count, host.LayoutControls.Count)
+            Application.Run(host.App)
+        End Using
     End Sub
 End Module

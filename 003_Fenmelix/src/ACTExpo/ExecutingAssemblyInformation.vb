@@ -44,7 +44,8 @@ Public Class ExecutingAssemblyInformation
                 If f IsNot Nothing Then
                     Return f.Version
                 Else
-                    Return Nothing
+                    ' The version the assembly's name carries (its AssemblyVersion).
+                    Return _assembly.GetName().Version.ToString()
                 End If
             End If
 

@@ -45,7 +45,8 @@ Namespace ACTExpo
             Match = Regex.Match(Content, "<Link>(?<match>.*?)</Link>")
             If Match.Success() Then _downloadURL = Match.Groups("match").Value
             Dim newest As Version = Nothing, running As Version = Nothing
-            If Version.TryParse(_NewestVersion, newest) AndAlso Version.TryParse(Addon.Version, running) AndAlso newest > running Then
+            ' Versions compare by their numbers where both read as versions, else as text.
+            If If(Version.TryParse(_NewestVersion, newest) AndAlso Version.TryParse(Addon.Version, running), newest > running, _NewestVersion > Addon.Version) Then
                 _UpdateStatus = UpdateStatus.Obsolete
             Else
                 _UpdateStatus = UpdateStatus.UpToDate

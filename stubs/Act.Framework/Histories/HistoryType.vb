@@ -1,0 +1,15 @@
+' Stand-in for the host's Act.Framework.Histories.HistoryType: a result a history of an activity type
+' can have ("Call Completed", "Meeting Held", ...), shown by its name.
+Namespace Act.Framework.Histories
+    Public Class HistoryType
+        Public ReadOnly Property Name As String
+
+        Public Sub New(ByVal name As String)
+            Me.Name = name
+        End Sub
+
+        Public Overrides Function ToString() As String
+            Return Name
+        End Function
+    End Class
+End Namespace

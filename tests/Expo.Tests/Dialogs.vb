@@ -1,0 +1,58 @@
+' Test helper: answers the modal windows an action opens, from a WinForms timer started before it,
+' lists them ("type|caption", and "|text" for a message box) and disposes them after.
+Public Module Dialogs
+    Public Function Answer(ByVal action As Action, ByVal respond As Action(Of Form)) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                                           If handled.Add(f) Then
+                                               Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)
+                                               seen.Add(f.GetType().Name & "|" & f.Text & If(text Is Nothing, "", "|" & CStr(text)))
+                                               f.BeginInvoke(Sub() respond(f))
+                                           End If
+                                       Next
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+        For Each f In handled.Where(Function(x) Not x.IsDisposed)
+            f.Dispose()
+        Next
+        Return seen
+    End Function
+
+    ''' <summary>Lets the window's timers run until the condition holds (at most 5 s).</summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim until = Date.Now.AddSeconds(5)
+        While Not condition() AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
+
+    ''' <summary>Marks a window of the program as the active one on the X display, as a window manager
+    ''' does (Xvfb runs none): Mono's SendKeys sends keys to the focused control only while one is.</summary>
+    Public Sub MarkActive(ByVal f As Form)
+        Dim display = XOpenDisplay(IntPtr.Zero)
+        Dim window = f.Handle
+        XChangeProperty(display, XDefaultRootWindow(display), XInternAtom(display, "_NET_ACTIVE_WINDOW", 0), New IntPtr(33), 32, 0, window, 1)
+        XCloseDisplay(display)
+    End Sub
+
+    Private Declare Function XOpenDisplay Lib "libX11" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XInternAtom Lib "libX11" (ByVal display As IntPtr, ByVal name As String, ByVal onlyIfExists As Integer) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11" (ByVal display As IntPtr) As IntPtr
+    Private Declare Function XChangeProperty Lib "libX11" (ByVal display As IntPtr, ByVal window As IntPtr, ByVal [property] As IntPtr, ByVal type As IntPtr, ByVal format As Integer, ByVal mode As Integer, ByRef data As IntPtr, ByVal count As Integer) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11" (ByVal display As IntPtr) As Integer
+
+    Public Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True).First(), T)
+    End Function
+
+    Public Sub Click(ByVal f As Control, ByVal name As String)
+        Find(Of Button)(f, name).PerformClick()
+    End Sub
+End Module
