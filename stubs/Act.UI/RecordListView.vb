@@ -24,8 +24,13 @@ Namespace Act.UI
             For Each b In {"tagAllButton:Tag All", "untagAllButton:Untag All", "lookupSelected:Lookup Selected", "omitSelected:Omit Selected"}
                 bar.Items.Add(New DevComponents.DotNetBar.ButtonItem(b.Split(":"c)(0), b.Split(":"c)(1)))
             Next
-            Dim dockSite As New DevComponents.DotNetBar.DockSite With {.Name = "barTopDockSite", .Dock = DockStyle.Top, .Height = 28}
+            Dim dockSite As New DevComponents.DotNetBar.DockSite With {.Name = "barTopDockSite", .Dock = DockStyle.Top, .Height = 56}
             dockSite.Controls.Add(bar)
+            ' The view's toolbar ("Contact List Toolbar", ...) above the options bar; a click on one of
+            ' its buttons runs the command registered under the button's name.
+            Dim toolbar As New DevComponents.DotNetBar.Bar With {.Name = Me.GetType().Name.Replace("ListView", "") & " List Toolbar"}
+            AddHandler toolbar.ItemClick, Sub(item, e) ActApplication.Instance?.RunCommand(CType(item, DevComponents.DotNetBar.BaseItem).Name)
+            dockSite.Controls.Add(toolbar)
             Controls.Add(dockSite)
             Grid.ContextMenu = New ContextMenu((From t In {"&Lookup Selected", "&Omit Selected", "-", "&Tag All", "&Untag All", "-", "&Export to Excel..."} Select New MenuItem(t)).ToArray())
             AddHandler Grid.CurrentCellChanged, AddressOf OnCurrentRowChanged
