@@ -31,9 +31,12 @@ Public Class FenmelixAddon
     Private ReadOnly _Version As ActVersion
     Private ReadOnly _SubProductName As String
 
-    ''' <summary>An add-on of a pack: the pack's name and code, and the part's own name.</summary>
+    ''' <summary>
+    ''' An add-on of a pack: the pack's name and code, and the part's own name. 003's add-on gets the
+    ''' major version (its online manual is by major version).
+    ''' </summary>
     Sub New(ByVal Name As String, ByVal Code As Integer, ByVal SubProductName As String, ByVal ACTVersion As ActVersion, ByVal SageProductID As String, ByVal AddonStoreURL As String)
-        MyBase.New(Name, Code, Nothing, SageProductID, AddonStoreURL)
+        MyBase.New(Name, Code, CType(If(ACTVersion >= 100, CInt(ACTVersion) \ 10, CInt(ACTVersion)), ACTExpo.FenmelixAddon.ActVersion), SageProductID, AddonStoreURL)
         _Version = ACTVersion
         _SubProductName = SubProductName
     End Sub
@@ -60,8 +63,7 @@ Public Class FenmelixAddon
     ''' </summary>
     Default Shadows ReadOnly Property IsCorrectVersionOfAct(ByVal ACTAPPL As ActApplication) As Boolean
         Get
-            Dim major As Integer = If(_Version >= 100, CInt(_Version) \ 10, CInt(_Version))
-            Return ACTFunctions.GetCurrentVersionOfACT(ACTAPPL) >= major
+            Return ACTFunctions.GetCurrentVersionOfACT(ACTAPPL) >= MyBase.VersionofAct
         End Get
     End Property
 

@@ -122,7 +122,6 @@ Public Class AlleVoTests
         Dim later As New FenmelixAddon("Pack", 1, "Part", FenmelixAddon.ActVersion.Act2023, Nothing, "")
         Assert.False(later(Fixture.App))
         later.InitializeRegistration()
-        later.Registration.InitializationAfterLogon()
         Dim cleared = True
         Dim opened = Answering(Sub() cleared = later.Registration.HasUserClearedAccessShowNagScreenOnlyLast3Days())
         Assert.False(cleared)
