@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Watches the host's open windows after logon: every 250 ms it looks at the application's open
-''' forms and raises WindowOpen once for each window that has opened since the last look.
+''' forms and raises WindowOpen once for each window that has opened since the last look, until the
+''' host's main window is closed and gone.
 ''' </summary>
 Public Class OpenWindowsMonitor
     Implements IDisposable
@@ -13,6 +14,7 @@ Public Class OpenWindowsMonitor
     ''' <summary>The windows already open when the monitor starts are not reported.</summary>
     Public Sub New()
         _Seen.AddRange(Application.OpenForms.Cast(Of Form)())
+        If Act.UI.ActApplication.Instance IsNot Nothing Then AddHandler Act.UI.ActApplication.Instance.Disposed, Sub() _Timer.Stop()
         _Timer.Start()
     End Sub
 
