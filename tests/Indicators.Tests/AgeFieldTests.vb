@@ -16,11 +16,7 @@ Public Class AgeFieldTests
     ''' <summary>The ContactAgeField the launcher placed asks for its date field once its window is made.</summary>
     Public Sub New(ByVal fixture As HostFixture)
         Me.Fixture = fixture
-        Dim launched As Object = fixture.LayoutControl(ContactAge)
-        If launched.DateFieldDescriptor IsNot Nothing Then Return
-        Answer(Sub()
-                   Dim window = CType(launched, Control).Handle
-               End Sub, [When]("FrmFields", Pick("Birth Date")))
+        ContactAgeAsksForItsDateField(fixture)
     End Sub
 
     <Fact>

@@ -30,4 +30,14 @@ Module Dialogs
                    CType(f.Controls.Find(button, True)(0), Button).PerformClick()
                End Sub
     End Function
+
+    ''' <summary>The ContactAgeField the launcher placed asks for its date field once its window is
+    ''' made; Birth Date is picked (until then a change of contact fails in it).</summary>
+    Public Sub ContactAgeAsksForItsDateField(ByVal fixture As HostFixture)
+        Dim launched As Object = fixture.LayoutControl("Fenmelix.Contact_AgeField.CustomComponent.ContactAgeField")
+        If launched.DateFieldDescriptor IsNot Nothing Then Return
+        Answer(Sub()
+                   Dim window = CType(launched, Control).Handle
+               End Sub, [When]("FrmFields", Pick("Birth Date")))
+    End Sub
 End Module

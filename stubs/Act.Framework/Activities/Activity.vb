@@ -22,6 +22,48 @@ Namespace Act.Framework.Activities
             End Get
         End Property
 
+        ''' <summary>When it takes place (its start time).</summary>
+        Public ReadOnly Property OccurTime As Date
+            Get
+                Return If(Row.Table.Columns.Contains("StartTime") AndAlso Row("StartTime") IsNot DBNull.Value, CDate(Row("StartTime")), Date.MinValue)
+            End Get
+        End Property
+
+        ''' <summary>The type's ID in the data file's "Activity Types" pick list (0: none).</summary>
+        Public ReadOnly Property ActivityTypeId As Integer
+            Get
+                Dim type = If(Row.Table.Columns.Contains("Type"), Row("Type").ToString(), "")
+                Return If(Framework?.Activities.GetActivityTypes().FirstOrDefault(Function(t) t.Name = type)?.ActivityTypeId, 0)
+            End Get
+        End Property
+
+        ''' <summary>The name of the user it is scheduled for (its organizer, ORGANIZERID).</summary>
+        Public ReadOnly Property ScheduledFor As String
+            Get
+                Dim id = If(Row.Table.Columns.Contains("ORGANIZERID"), Row("ORGANIZERID").ToString(), "")
+                Return If(Framework?.Store.Users.FirstOrDefault(Function(u) u.ID.ToString() = id)?.DisplayName, "")
+            End Get
+        End Property
+
+        ''' <summary>The status number of the data file (STATUS, 0 when not set).</summary>
+        Public ReadOnly Property Status As Integer
+            Get
+                Return If(Row.Table.Columns.Contains("STATUS") AndAlso Row("STATUS") IsNot DBNull.Value, CInt(Row("STATUS")), 0)
+            End Get
+        End Property
+
+        ''' <summary>Done (cleared) already: CLEARED is true.</summary>
+        Public ReadOnly Property IsCleared As Boolean
+            Get
+                Return Row.Table.Columns.Contains("CLEARED") AndAlso String.Equals(Row("CLEARED").ToString(), "true", StringComparison.OrdinalIgnoreCase)
+            End Get
+        End Property
+
+        ''' <summary>The record (contact, company, group, opportunity) it is linked to by that ID column.</summary>
+        Friend Function IsFor(ByVal column As String, ByVal id As Guid) As Boolean
+            Return Row.Table.Columns.Contains(column) AndAlso String.Equals(Row(column).ToString(), id.ToString(), StringComparison.OrdinalIgnoreCase)
+        End Function
+
         Public ReadOnly Property Regarding As String
             Get
                 Return If(Row.Table.Columns.Contains("REGARDING"), Row("REGARDING").ToString(), "")

@@ -18,11 +18,58 @@ Namespace Act.Framework.Activities
             Return Framework.Store.FieldsOf("TBL_ACTIVITY", Nothing).ToArray()
         End Function
 
+        ''' <summary>The types of the data file's "Activity Types" pick list, IDs from 1 (the stand-in has
+        ''' no inactive types, so includeInactive changes nothing).</summary>
+        Public Function GetActivityTypes(Optional ByVal includeInactive As Boolean = True) As ActivityType()
+            Dim list = Framework.Store.PickLists.FirstOrDefault(Function(p) p.Name = "Activity Types")
+            If list Is Nothing Then Return {}
+            Return list.Items.Select(Function(name, i) New ActivityType(name, i + 1)).ToArray()
+        End Function
+
+        ''' <summary>The type of that name; Nothing when there is none.</summary>
+        Public Function GetActivityType(ByVal name As String) As ActivityType
+            Return GetActivityTypes().FirstOrDefault(Function(t) String.Equals(t.Name, Trim(name), StringComparison.OrdinalIgnoreCase))
+        End Function
+
+        Public Function GetActivitiesForContact(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal contact As Contacts.Contact, ByVal restriction As FirstInstanceRestriction) As ActivityList
+            Return Query(sort, filters, "CONTACTID", contact.ID, Date.MinValue, Date.MaxValue, restriction)
+        End Function
+
+        ''' <summary>The activities linked to the company (COMPANYID) from start to the end of the end date;
+        ''' the stand-in links activities to a record directly, so includeRelated changes nothing.</summary>
+        Public Function GetActivitiesForCompany(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal company As Companies.Company, ByVal start As Date, ByVal [end] As Date, ByVal restriction As FirstInstanceRestriction, ByVal includeRelated As Boolean) As ActivityList
+            Return Query(sort, filters, "COMPANYID", company.ID, start, [end], restriction)
+        End Function
+
+        Public Function GetActivitiesForGroups(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal group As Groups.Group, ByVal start As Date, ByVal [end] As Date, ByVal restriction As FirstInstanceRestriction, ByVal includeRelated As Boolean) As ActivityList
+            Return Query(sort, filters, "GROUPID", group.ID, start, [end], restriction)
+        End Function
+
+        Public Function GetActivitiesForOpportunities(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal opportunity As Opportunities.Opportunity, ByVal start As Date, ByVal [end] As Date, ByVal restriction As FirstInstanceRestriction, ByVal includeRelated As Boolean) As ActivityList
+            Return Query(sort, filters, "OPPORTUNITYID", opportunity.ID, start, [end], restriction)
+        End Function
+
+        ''' <summary>The activities linked to a record that fall in the dates and meet every filter,
+        ''' without the cleared ones for UndoneOnly, in the sort's order.</summary>
+        Private Function Query(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal column As String, ByVal id As Guid, ByVal start As Date, ByVal [end] As Date, ByVal restriction As FirstInstanceRestriction) As ActivityList
+            Dim table = Framework.Store.Table("TBL_ACTIVITY")
+            If table Is Nothing Then Return New ActivityList({})
+            Dim until = If([end] = Date.MaxValue, [end], [end].Date.AddDays(1))
+            Dim found = From r In table.Rows.Cast(Of DataRow)() Select a = New Activity(r) With {.Framework = Framework}
+                        Where a.IsFor(column, id) AndAlso a.OccurTime >= start AndAlso (a.OccurTime < until OrElse until = Date.MaxValue) _
+                            AndAlso Not (restriction = FirstInstanceRestriction.UndoneOnly AndAlso a.IsCleared) _
+                            AndAlso (filters Is Nothing OrElse filters.All(Function(f) f Is Nothing OrElse f.Matches(a)))
+            If sort IsNot Nothing Then
+                found = If(sort.Direction = System.ComponentModel.ListSortDirection.Descending, found.OrderByDescending(Function(a) sort.Field.GetValue(a)), found.OrderBy(Function(a) sort.Field.GetValue(a)))
+            End If
+            Return New ActivityList(found)
+        End Function
+
         ''' <summary>The activities scheduled with the contact, in the data file's order.</summary>
         Public Function GetActivitiesForContact(ByVal contact As Contacts.Contact, ByVal sortCriteria As Object) As ActivityList
             Dim table = Framework.Store.Table("TBL_ACTIVITY")
             If table Is Nothing OrElse contact Is Nothing Then Return New ActivityList({})
-            Return New ActivityList(From r In table.Rows.Cast(Of DataRow)() Where String.Equals(r("CONTACTID").ToString(), contact.ID.ToString(), StringComparison.OrdinalIgnoreCase) Select New Activity(r))
+            Return New ActivityList(From r In table.Rows.Cast(Of DataRow)() Where String.Equals(r("CONTACTID").ToString(), contact.ID.ToString(), StringComparison.OrdinalIgnoreCase) Select New Activity(r) With {.Framework = Framework})
         End Function
     End Class
 End Namespace

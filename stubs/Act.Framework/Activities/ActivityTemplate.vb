@@ -20,8 +20,8 @@ Namespace Act.Framework.Activities
 
         Friend Framework As ActFramework
 
-        ''' <summary>Schedules the activity: a new row of TBL_ACTIVITY for its first contact, with its
-        ''' regarding, times, alarm (LEADMINUTES, -1: none), organizer and series.</summary>
+        ''' <summary>Schedules the activity: a new row of TBL_ACTIVITY for its first contact (and first
+        ''' company, group, opportunity), with its type, regarding, times, alarm (LEADMINUTES, -1: none), organizer and series.</summary>
         Public Overridable Sub Update()
             Dim table = Framework.Store.Table("TBL_ACTIVITY")
             Dim row = table.NewRow()
@@ -29,6 +29,10 @@ Namespace Act.Framework.Activities
             row("ID") = Guid.NewGuid()
             For Each v In {New KeyValuePair(Of String, Object)("CONTACTID", ActivityContacts.Select(Function(c) c.ID.ToString()).FirstOrDefault()),
                            New KeyValuePair(Of String, Object)("REGARDING", Regarding),
+                           New KeyValuePair(Of String, Object)("Type", Type?.ToString()),
+                           New KeyValuePair(Of String, Object)("COMPANYID", Companies.OfType(Of MutableEntities.MutableEntity)().Select(Function(c) c.ID.ToString()).FirstOrDefault()),
+                           New KeyValuePair(Of String, Object)("GROUPID", Groups.OfType(Of MutableEntities.MutableEntity)().Select(Function(g) g.ID.ToString()).FirstOrDefault()),
+                           New KeyValuePair(Of String, Object)("OPPORTUNITYID", Opportunities.OfType(Of MutableEntities.MutableEntity)().Select(Function(o) o.ID.ToString()).FirstOrDefault()),
                            New KeyValuePair(Of String, Object)("STARTTIME", StartTime),
                            New KeyValuePair(Of String, Object)("ENDTIME", EndTime),
                            New KeyValuePair(Of String, Object)("LEADMINUTES", If(IsAlarmed, LeadMinutes, -1).ToString()),

@@ -6,13 +6,14 @@ Namespace Act.Framework.ComponentModel
     Public Class MutableEntityListComponent
         Inherits System.ComponentModel.Component
 
-        Public Event Connected As EventHandler
+        Public Delegate Sub ConnectedHandler()
+        Public Event Connected As ConnectedHandler
 
         Public ReadOnly Property MutableEntityList As Object
 
         Public Sub Connect(ByVal list As Object)
             _MutableEntityList = list
-            RaiseEvent Connected(Me, EventArgs.Empty)
+            RaiseEvent Connected()
         End Sub
     End Class
 End Namespace

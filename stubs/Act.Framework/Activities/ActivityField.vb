@@ -1,0 +1,12 @@
+' Stand-in for the host's Act.Framework.Activities.ActivityField: the fields of an activity that
+' sorts and filters name. Both spellings the parts use stand for the same field.
+Namespace Act.Framework.Activities
+    Public Enum ActivityField
+        adfID = 0
+        adfOccurTime = 1
+        adfTypeId = 2
+        ActivityStatus = 3
+        OccurTime = adfOccurTime
+        ActivityTypeID = adfTypeId
+    End Enum
+End Namespace
