@@ -200,6 +200,21 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub UpdateCheckComparesVersionsAndReportsMissingAndUnreachablePages()
+        Dim addon As New FenmelixAddon("Expo Test", TestPart.Code, FenmelixAddon.ActVersion.ACTv22, "", "")
+        Using server = ExpoServer.Start()
+            Assert.Equal(Update.UpdateStatus.NotFoundError, New Update(addon).GetUpdateStatus)
+            server.Published(CStr(TestPart.Code)) = {addon.Version, "http://localhost/download"}
+            Assert.Equal(Update.UpdateStatus.UpToDate, New Update(addon).GetUpdateStatus)
+            server.Published(CStr(TestPart.Code)) = {"10.0.0.0", "http://localhost/download"}
+            Dim newer As New Update(addon)
+            Assert.Equal(Update.UpdateStatus.Obsolete, newer.GetUpdateStatus)
+            Assert.Equal("http://localhost/download", newer.DownloadURL)
+        End Using
+        Assert.Equal(Update.UpdateStatus.NotConnectedError, New Update(addon).GetUpdateStatus)
+    End Sub
+
+    <Fact>
     Public Sub ViewsMapToTheirViewAndTableTypes()
         Dim expected = {"Contact:ContactDetails:Contact", "Company:CompanyDetails:Company", "Group:GroupDetails:Group", "Opportunity:OpportunityDetails:Opportunity"}
         Assert.Equal(expected, Host.App.DetailViews.Select(Function(v) v.Key & ":" & ACTFunctions.GetViewType(v.Value).ToString() & ":" & ACTFunctions.GetTableFromView(v.Value).ToString()))

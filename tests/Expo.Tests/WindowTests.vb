@@ -38,6 +38,15 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub WindowsNoHostTypeNamesAreUnknown()
+        Using f As New Form(), history As New Act.UI.History.NuRecordHistoryDialog()
+            Assert.Equal(EventOpenWindowsArgs.FormType.HistoryRecord, New EventOpenWindowsArgs(history).TypeOfForm)
+            Assert.Equal(EventOpenWindowsArgs.FormType.Unknown, New EventOpenWindowsArgs(f).TypeOfForm)
+            Assert.Equal(EventOpenWindowsArgs.FormType.Unknown, New EventOpenWindowsArgs(Nothing).TypeOfForm)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewHistoryGetsTheDefaultActivityAndResultAndTheLink()
         Dim file = IO.Path.Combine(New FenmelixAddon("History Window Fix").DataFolder.Replace("\", IO.Path.DirectorySeparatorChar), "DefaultActivity.txt")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
