@@ -151,6 +151,27 @@ Public Class ActivityIndicatorTests
         popUp.Close()
     End Sub
 
+    <Fact(Skip:="Open: 003's HasUserClearedAccess checks the host version against 003's own list, which holds no version for 044's pack add-ons (CurrentVersion, Act2023), so Edit stops at the version message")>
+    Public Sub DoubleClickEditsTheActivityOrSchedulesAMeetingWhenThereIsNone()
+        ScheduleAllisonsWeek()
+        Dim [next] = PlaceOn(NextType, "Contact")
+        Dim tryTrial = [When]("FormTrial", Sub(f) CType(f.Controls.Find("btnTry", True)(0), Button).PerformClick())
+        Show(1)
+        Assert.Contains("Follow-up meeting", Shown([next]))
+        Assert.Equal({"FormTrial", "SchedDialogOwnerEdit"}, Answer(Sub() Press([next], "OnDoubleClick", EventArgs.Empty), tryTrial))
+        Show(2)
+        Assert.Equal("No activity", Shown([next]))
+        Dim asked = Answer(Sub() Press([next], "OnDoubleClick", EventArgs.Empty), tryTrial,
+                           [When]("Form", Sub(f)
+                                              Assert.Equal("Schedule Meeting", f.Text)
+                                              f.Controls.Find("txtRegarding", True)(0).Text = "First meeting"
+                                              CType(f.Controls.Find("dtpStart", True)(0), DateTimePicker).Value = Date.Today.AddDays(-1)
+                                              CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                          End Sub))
+        Assert.Equal({"FormTrial", "Form"}, asked)
+        Assert.Contains("First meeting", Shown([next]))
+    End Sub
+
     <Fact>
     Public Sub OnceThePackTrialIsOverItAsksToRegister()
         Dim state = Fixture.App.ApplicationState
