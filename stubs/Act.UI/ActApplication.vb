@@ -117,7 +117,7 @@ Namespace Act.UI
             Dim view = ListViews(recordType)
             Dim current As Object = CallByName(ApplicationState, "Current" & recordType, CallType.Get)
             view.ShowList(CType(CallByName(ApplicationState, "Current" & recordType & "List", CallType.Get), IEnumerable(Of Act.Framework.MutableEntities.MutableEntity)))
-            For Each row As DataGridViewRow In view.Grid.Rows
+            For Each row As DataGridViewRow In CType(view.Grid, DataGridView).Rows
                 If row.Tag Is current Then view.Grid.CurrentCell = row.Cells(0)
             Next
             ShowView(view)

@@ -12,7 +12,7 @@ Namespace Act.UI
 
         Protected Sub New()
             Dock = DockStyle.Fill
-            Grid.Columns.Add("Name", "Name")
+            AddHandler Grid.GetUnboundValue, AddressOf OnGetUnboundValue
             ' The grid in the panel "panelMain", the options bar in the dock site "barTopDockSite" above it.
             Dim panelMain As New Panel With {.Name = "panelMain", .Dock = DockStyle.Fill}
             panelMain.Controls.Add(Grid)
@@ -37,13 +37,28 @@ Namespace Act.UI
         End Sub
 
         ''' <summary>Shows the records of a list, a row each.</summary>
+        ''' <summary>Shows the records of a list, a row each: the grid's data source is the list; its
+        ''' columns are the record type's fields but memos, named by field ("TBL_CONTACT.FULLNAME").</summary>
         Public Sub ShowList(ByVal list As IEnumerable(Of Act.Framework.MutableEntities.MutableEntity))
-            Grid.Rows.Clear()
-            If list Is Nothing Then Return
-            For Each record In list
-                Dim i = Grid.Rows.Add(CStr(CallByName(record, If(RecordType = "Contact", "FullName", "Name"), CallType.Get)))
-                Grid.Rows(i).Tag = record
+            If Grid.Columns.Count = 0 AndAlso ActApplication.Instance?.ActFramework IsNot Nothing Then
+                Dim manager As Object = CallByName(ActApplication.Instance.ActFramework, If(RecordType = "Company", "Companies", If(RecordType = "Opportunity", "Opportunities", RecordType & "s")), CallType.Get)
+                For Each fd As Act.Framework.ComponentModel.DBFieldDescriptor In manager.GetFieldDescriptors()
+                    If fd.FieldType = "Memo" OrElse fd.FieldType = "Picture" Then Continue For
+                    Dim col = Grid.Columns(Grid.Columns.Add(fd.Name, fd.DisplayName))
+                    col.Tag = fd
+                    col.ValueType = If(fd.FieldType.StartsWith("Date"), GetType(DateTime), If(fd.FieldType = "YesNo", GetType(Boolean), If(fd.FieldType = "Number" OrElse fd.FieldType = "Currency", GetType(Decimal), GetType(String))))
+                Next
+            End If
+            Grid.DataSource = list
+            For i = 1 To Grid.Rows.Count - 1
+                Grid.Rows(i).Tag = Grid.Rows(i).DataSource
             Next
+        End Sub
+
+        ''' <summary>A cell's value: its column's field of the row's record.</summary>
+        Private Sub OnGetUnboundValue(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.UnboundValueEventArgs)
+            Dim fd = TryCast(Grid.Columns(e.Col).Tag, Act.Framework.ComponentModel.DBFieldDescriptor)
+            If fd IsNot Nothing Then e.Value = fd.GetValue(CType(Grid.DataSource, Object)(e.Row - Grid.Rows.Fixed))
         End Sub
 
         ''' <summary>The records of the selected rows, in the list's order.</summary>
