@@ -32,7 +32,7 @@ Namespace Act.UI.History
             Next
             Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 36, .FlowDirection = FlowDirection.RightToLeft}
             Dim cancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel}
-            Dim ok As New Button With {.Name = "btnOK", .Text = "OK", .DialogResult = DialogResult.OK}
+            Dim ok As New Button With {.Name = "okButton", .Text = "OK", .DialogResult = DialogResult.OK}
             buttons.Controls.AddRange(New Control() {cancel, ok})
             Controls.Add(tableLayoutPanel1)
             Controls.Add(buttons)
