@@ -16,6 +16,9 @@ Public Class AddToGroupsTests
 
     <Fact>
     Public Sub CommandShowsGroupTreeAndContactGroupsAndOkStoresDroppedAndRemovedGroups()
+        ' A new user: no window size kept from an earlier run (the part stores it 20 px short of the
+        ' height, for the host's menu bar, which the stand-in's window doesn't add).
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\AddToGroups\Application").DeleteValue("Width", False)
         Using fixture As New HostFixture()
             Assert.Contains(fixture.App.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/tools").SubItems, Function(c) c.Urn = Command)
             Dim tree As String = Nothing, listed As String = Nothing
