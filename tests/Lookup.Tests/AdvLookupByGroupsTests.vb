@@ -163,4 +163,35 @@ Public Class AdvLookupByGroupsTests
             Assert.True(intersect)
         End Using
     End Sub
+
+    ''' <summary>A scheme saved from the File menu is a file that File > Open brings back into the
+    ''' lists, first in the recent list.</summary>
+    <Fact>
+    Public Sub SchemeSavedFromTheMenuOpensBackIntoTheLists()
+        Using fixture As New HostFixture()
+            IO.Directory.CreateDirectory(SchemeFolder)
+            Dim file = IO.Path.Combine(SchemeFolder, "Saved.ALG")
+            IO.File.Delete(file)
+            Dim before As String = Nothing, after As String = Nothing, first As String = Nothing
+            Dialogs.Run("frmMain", Sub(f)
+                                       Dialogs.Find(Of ListBox)(f, "lstIn").Items.Clear()
+                                       Dialogs.Find(Of ListBox)(f, "lstOut").Items.Clear()
+                                       Pick(f, "[ Current Lookup ]", "btnAddIn")
+                                       Pick(f, "Key Accounts", "btnAddIn")
+                                       Pick(f, "Vendors", "btnAddOut")
+                                       Dialogs.Find(Of RadioButton)(f, "rbIntersectOut").Checked = True
+                                       before = Items(f, "lstIn") & "|" & Items(f, "lstOut")
+                                       Dialogs.ChooseFile(file, Sub() Click(f, "File", "Save lookup scheme..."))
+                                       Dialogs.Find(Of ListBox)(f, "lstIn").Items.Clear()
+                                       Dialogs.Find(Of RadioButton)(f, "rbCombineOut").Checked = True
+                                       Dialogs.ChooseFile(file, Sub() Click(f, "File", "Open lookup scheme..."))
+                                       after = Items(f, "lstIn") & "|" & Items(f, "lstOut") & "|" & Dialogs.Find(Of RadioButton)(f, "rbIntersectOut").Checked
+                                       first = CType(f.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems.OfType(Of ToolStripMenuItem)().Skip(2).First().Text
+                                   End Sub, InTrial(fixture, Dialogs.CommandUrn(fixture.App, Name)))
+            Assert.True(IO.File.Exists(file))
+            Assert.Equal("[ Current Lookup ],Key Accounts|Vendors", before)
+            Assert.Equal(before & "|True", after)
+            Assert.Equal("Saved", first)
+        End Using
+    End Sub
 End Class

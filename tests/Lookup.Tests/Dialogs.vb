@@ -41,6 +41,16 @@ Public Module Dialogs
         Return t.GetField(field, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
     End Function
 
+    ''' <summary>Runs a command that asks for a file, and answers the file dialog (Mono's window: its
+    ''' file name box, then Open or Save) with the path.</summary>
+    Public Sub ChooseFile(ByVal path As String, ByVal command As Action)
+        Run("DialogForm", Sub(d)
+                              Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(all(x)))
+                              all(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not TypeOf c.Parent Is ToolBar).Text = path
+                              all(d).OfType(Of Button)().First(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+                          End Sub, command)
+    End Sub
+
     ''' <summary>A control of the window by name, at any depth.</summary>
     Public Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True).Single(), T)

@@ -21,19 +21,25 @@ Public Class EmailAddressesLookupTests
     End Function
 
     <Fact>
-    Public Sub CommandInCompanyListTakesPastedAddressesAndLooksThemUp()
+    Public Sub CommandInCompanyListTakesPastedAndImportedAddressesAndLooksThemUp()
         Using fixture As New HostFixture()
             Assert.Null(Dialogs.CommandUrn(fixture.App, Name))
             fixture.App.ShowListView("Company")
             Dim urn = Dialogs.CommandUrn(fixture.App, Name)
             Assert.NotNull(urn)
             Dim before = fixture.App.ApplicationState.CurrentContactList
-            Dim messages = 0, stayedOpen = False
+            Dim messages = 0, stayedOpen = False, imported As String = Nothing
             Dialogs.Run("frmInterface", Sub(f)
-                                            Dialogs.Find(Of TextBox)(f, "txtEmails").Text = "brian@example.org" & vbCrLf & "allison@example.com"
+                                            Dim emails = Dialogs.Find(Of TextBox)(f, "txtEmails")
+                                            emails.Text = "brian@example.org" & vbCrLf
+                                            Dim file = IO.Path.GetTempFileName()
+                                            IO.File.WriteAllLines(file, {"allison@example.com", "chris@example.com"})
+                                            Dialogs.ChooseFile(file, Sub() Dialogs.Find(Of Button)(f, "btnImport").PerformClick())
+                                            imported = emails.Text
                                             messages = MessagesDuring(Sub() Dialogs.Find(Of Button)(f, "btnLookup").PerformClick())
                                             stayedOpen = f.Visible
                                         End Sub, Sub() fixture.App.RunCommand(urn))
+            Assert.Equal("brian@example.org" & vbCrLf & "allison@example.com" & vbCrLf & "chris@example.com" & vbCrLf, imported)
             Assert.True(messages > 0)
             Assert.True(stayedOpen)
             Assert.Same(before, fixture.App.ApplicationState.CurrentContactList)
