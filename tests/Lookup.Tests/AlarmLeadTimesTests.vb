@@ -39,6 +39,8 @@ Public Class AlarmLeadTimesTests
     Public Sub LeadTimeMatchesItsLineByDaysAndHoursElseIsWrittenAsText()
         Assert.Equal("1 day 1 hour", Dialog("Allison Mikola", {"2 hours", "1 day 1 hour"})(1))
         Assert.Equal("text:1 day 1 hour", Dialog("Allison Mikola", {"2 hours", "25 hours"})(1))
+        ' No lead time with the activity: the one stored on the server, none without it.
+        Assert.Equal("No alarm", Dialog("Brian Dunn", {"2 hours"})(1))
     End Sub
 
     <Fact>
