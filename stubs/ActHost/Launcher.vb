@@ -1,7 +1,8 @@
 ' The launcher (the host program's part): creates the main window, loads every part assembly from a
 ' folder, creates each IPlugin class (public or not) and calls OnLoad, logs on (which raises
 ' AfterLogon), places each control type marked CustomControl on the detail layout of its record type
-' bound to the current record, and shows the contact detail view. Closing the window raises
+' bound to the current record, with the properties the database's layouts store for it (the fields
+' it shows: <LayoutControls> in the database file), and shows the contact detail view. Closing the window raises
 ' BeforeLogoff and calls OnUnLoad.
 Imports System.Reflection
 Imports Act.Shared.ComponentModel
@@ -21,8 +22,9 @@ Public Class Launcher
             host.StartPlugin(t)
         Next
         host.App.LogOn(database, user, password)
+        Dim layouts = XDocument.Load(database).Root.<LayoutControls>.<Control>
         For Each t In types.Where(AddressOf IsLayoutControl)
-            host.PlaceLayoutControl(t)
+            host.PlaceLayoutControl(t, layouts.FirstOrDefault(Function(c) c.@Type = t.FullName))
         Next
         host.App.ShowDetailView("Contact")
         Return host
@@ -79,13 +81,28 @@ Public Class Launcher
         End Try
     End Sub
 
-    Private Sub PlaceLayoutControl(ByVal t As Type)
+    Private Sub PlaceLayoutControl(ByVal t As Type, ByVal layout As XElement)
         Try
             Dim control = CType(Activator.CreateInstance(t, nonPublic:=True), Control)
+            If layout IsNot Nothing Then
+                For Each p In layout.<Property>
+                    Dim prop = t.GetProperty(p.@Name)
+                    prop.SetValue(control, If(p.@Field Is Nothing, System.ComponentModel.TypeDescriptor.GetConverter(prop.PropertyType).ConvertFromInvariantString(p.@Value), FieldDescriptor(prop.PropertyType, p.@Field)), Nothing)
+                Next
+            End If
             App.DetailViews(RecordTypeOf(t)).PlaceLayoutControl(control)
             LayoutControls.Add(control)
         Catch ex As Exception
             Failures.Add(t.FullName & ".New: " & ex.ToString())
         End Try
     End Sub
+
+    ''' <summary>The descriptor of a field (TABLE.COLUMN) of the kind a property takes.</summary>
+    Private Function FieldDescriptor(ByVal kind As Type, ByVal field As String) As Object
+        Select Case kind.Name
+            Case "CompanyFieldDescriptor" : Return App.ActFramework.Companies.GetCompanyFieldDescriptor(field, True)
+            Case "GroupFieldDescriptor" : Return App.ActFramework.Groups.GetGroupFieldDescriptor(field, True)
+            Case Else : Return App.ActFramework.Contacts.GetContactFieldDescriptor(field, True)
+        End Select
+    End Function
 End Class
