@@ -1,0 +1,33 @@
+' Test helpers: the windows a command opens, with a message box's text; a harmless local command
+' the tests start (touch on a file of their own), and waiting for what it leaves.
+Public Module Helpers
+    ''' <summary>The windows a command opens, by type name; a message box as "MessageBoxForm|its text".
+    ''' Each is answered by the action given for its type name, else closed.</summary>
+    Public Function Shown(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
+        Dim texts As New Queue(Of String)
+        answers = If(answers, New Dictionary(Of String, Action(Of Form)))
+        answers("MessageBoxForm") = Sub(f) texts.Enqueue(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+        Return Answering(command, answers).Select(Function(n) If(n = "MessageBoxForm", n & "|" & texts.Dequeue(), n)).ToList()
+    End Function
+
+    ''' <summary>A new file name under the temporary folder that nothing has made yet.</summary>
+    Public Function Mark() As String
+        Return IO.Path.Combine(IO.Path.GetTempPath(), "buttons-test-" & Guid.NewGuid().ToString("N"))
+    End Function
+
+    ''' <summary>True once the condition holds, within five seconds.</summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim until = Now.AddSeconds(5)
+        Do Until condition() OrElse Now > until
+            Threading.Thread.Sleep(50) : Application.DoEvents()
+        Loop
+        Return condition()
+    End Function
+
+    ''' <summary>Answers Mono's file dialog with a path: its file name box, then Open.</summary>
+    Public Sub ChooseFile(ByVal f As Form, ByVal path As String)
+        Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(all(x)))
+        all(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not TypeOf c.Parent Is ToolBar).Text = path
+        all(f).OfType(Of Button)().First(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+    End Sub
+End Module
