@@ -23,6 +23,16 @@ Public Class ScaleImage
         End Set
     End Property
 
+    ''' <summary>The picture, under the name most viewers set it by.</summary>
+    <Browsable(False)> Public Property a() As Image
+        Get
+            Return Me.Image
+        End Get
+        Set(ByVal Value As Image)
+            Me.Image = Value
+        End Set
+    End Property
+
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(pe)
         Dim bmp As Bitmap

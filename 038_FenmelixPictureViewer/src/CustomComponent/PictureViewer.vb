@@ -1220,7 +1220,7 @@ Namespace CustomComponent
     ''' <summary>
     ''' Intentionally empty; UpdateField writes the record on each change.
     ''' </summary>
-    Public Sub UpdateValue() Implements IContactFieldBoundControl.UpdateValue, ICompanyFieldBoundControl.UpdateValue, IGroupFieldBoundControl.UpdateValue
+    Public Sub UpdateValue() Implements IUpdateableComponent.UpdateValue
 
     End Sub
 
@@ -1240,7 +1240,7 @@ Namespace CustomComponent
             End If
         End Set
     End Property
-    Public Function GetFieldTypeFilter1() As Framework.Database.FieldDataType() Implements ACT.Framework.ComponentModel.ICompanyFieldBoundControl.GetFieldTypeFilter
+    Public Function GetFieldTypeFilter1() As Framework.Database.FieldDataType() Implements ACT.Framework.ComponentModel.ICompanyFieldBoundControl.GetFieldTypeFilter, IContactFieldBoundControl.GetFieldTypeFilter
 
     End Function
     Public Property CompanyListComponent() As Framework.ComponentModel.CompanyListComponent Implements ACT.Framework.ComponentModel.ICompanyFieldBoundControl.CompanyListComponent

@@ -1,0 +1,189 @@
+' 038 PictureViewer: the slideshow of the picture files listed in a contact field, placed by the
+' launcher on the contact layout bound to Pictures (the database's layout stores it).
+Imports System.Reflection
+Imports Microsoft.Win32
+
+<Collection("Host")>
+Public Class PictureViewerTests
+    Implements IClassFixture(Of HostFixture), IDisposable
+
+    Private Const Viewer As String = "Fenmelix.PictureViewer.CustomComponent.PictureViewer"
+    Private ReadOnly Fixture As HostFixture
+    Private ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "PictureViewerTests")
+    Private ReadOnly A, B As String
+    Private ReadOnly Contacts As Object
+
+    ''' <summary>Two small pictures (4x2 and 3x3) that the first contact's Pictures field lists.</summary>
+    Public Sub New(ByVal fixture As HostFixture)
+        Me.Fixture = fixture
+        IO.Directory.CreateDirectory(Folder)
+        A = Picture("a.png", 4, 2) : B = Picture("b.png", 3, 3)
+        Contacts = fixture.App.ApplicationState.CurrentContactList
+        Show("^^" & A & vbTab & "Front" & vbTab & "0|" & B & vbTab & "Back" & vbTab & "0")
+    End Sub
+
+    Private Function Picture(ByVal name As String, ByVal w As Integer, ByVal h As Integer) As String
+        Dim path = IO.Path.Combine(Folder, name)
+        Using bmp As New Bitmap(w, h)
+            bmp.Save(path, Imaging.ImageFormat.Png)
+        End Using
+        Return path
+    End Function
+
+    ''' <summary>Stores the field value on the first contact and moves the layout onto it.</summary>
+    Private Sub Show(ByVal pictures As String)
+        Dim state = Fixture.App.ApplicationState
+        Contacts(0).Fields("Pictures") = pictures
+        state.CurrentContact = Contacts(1)
+        state.CurrentContact = Contacts(0)
+    End Sub
+
+    ''' <summary>Clicks a button or the picture, as the mouse does.</summary>
+    Private Shared Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private ReadOnly Property Launched As Object
+        Get
+            Return Fixture.LayoutControl(Viewer)
+        End Get
+    End Property
+
+    Private ReadOnly Property Field As String
+        Get
+            Return CStr(Contacts(0).Fields("Pictures"))
+        End Get
+    End Property
+
+    ''' <summary>A menu item of the control's right-click menu, by its name.</summary>
+    Private Function Menu(ByVal name As String) As MenuItem
+        Return CType(Launched.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Launched), MenuItem)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Contacts(0).Fields("Pictures") = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheFirstPictureOfTheRecordsList()
+        Assert.Equal("1 of 2", Launched.lblScroller.Text)
+        Assert.Equal("Front", Launched.txtTitle.Text)
+        Assert.Equal(New Size(4, 2), CType(Launched.img.a, Image).Size)
+    End Sub
+
+    <Fact>
+    Public Sub ButtonsMoveThroughThePictures()
+        Click(Launched.btnLast)
+        Assert.Equal("2 of 2", Launched.lblScroller.Text)
+        Assert.Equal("Back", Launched.txtTitle.Text)
+        Assert.False(Launched.btnForward.Enabled)
+        Click(Launched.btnBackward)
+        Assert.Equal("1 of 2", Launched.lblScroller.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AddRemoveAndClearRewriteTheField()
+        Dim c = Picture("c.png", 2, 2)
+        ChooseFile(c, Sub() Menu("mnuAdd").PerformClick())
+        Assert.Equal("3 of 3", Launched.lblScroller.Text)
+        Assert.EndsWith("|" & c & vbTab & vbTab & "0", Field)
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu("mnuRemove").PerformClick())
+        Assert.DoesNotContain(c, Field)
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu("mnuClearAll").PerformClick())
+        Assert.Equal("", Field)
+    End Sub
+
+    <Fact>
+    Public Sub RotateIsKeptInTheFieldAndCopyRuns()
+        Menu("mnu90R").PerformClick()
+        Assert.StartsWith("^^" & A & vbTab & "Front" & vbTab & "1|", Field)
+        Assert.Equal(New Size(2, 4), CType(Launched.img.a, Image).Size)
+        Menu("mnuCopy").PerformClick()
+        ' Mono's X11 clipboard holds no pictures, so only the copy's run is seen here.
+    End Sub
+
+    <Fact>
+    Public Sub SortReordersThePictures()
+        Run("frmSort", Sub(f)
+                           Find(Of ListBox)(f, "lstImages").SelectedIndex = 1
+                           Find(Of Button)(f, "btnUp").PerformClick()
+                           Find(Of Button)(f, "btnOK").PerformClick()
+                       End Sub, Sub() Menu("mnuSort").PerformClick())
+        Assert.StartsWith("^^" & B & vbTab & "Back", Field)
+        Assert.Equal("Back", Launched.txtTitle.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PropertiesShowTheFileAndItsSize()
+        Dim size As String = Nothing
+        Run("frmProperties", Sub(f) size = Find(Of Label)(f, "lblSize").Text, Sub() Menu("mnuProperties").PerformClick())
+        Assert.Equal("4 X 2", size)
+    End Sub
+
+    <Fact>
+    Public Sub PictureClickOpensTheZoomWindow()
+        Dim title As String = Nothing
+        Run("frmView", Sub(f) title = f.Text, Sub() Click(Launched.img))
+        Assert.Contains("Front", title)
+    End Sub
+
+    <Fact>
+    Public Sub EditedTitleIsWrittenToTheField()
+        Launched.txtTitle.Text = "Entrance"
+        Assert.StartsWith("^^" & A & vbTab & "Entrance" & vbTab & "0|", Field)
+    End Sub
+
+    <Fact>
+    Public Sub AboutOpensTheRegistrationWindow()
+        Run("FormAboutReg", Sub(f) Assert.Contains("days left", f.Controls.Find("lblVersion", True)(0).Text), Sub() Menu("mnuAbout").PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub RotationTurnsRoundFromTheLastQuarter()
+        Menu("mnu90L").PerformClick()
+        Assert.StartsWith("^^" & A & vbTab & "Front" & vbTab & "3|", Field)
+        Menu("mnu90R").PerformClick()
+        Assert.StartsWith("^^" & A & vbTab & "Front" & vbTab & "0|", Field)
+    End Sub
+
+    <Fact>
+    Public Sub AFileNoLongerThereIsNamedInsteadOfShown()
+        Dim gone = IO.Path.Combine(Folder, "gone.png")
+        Show("^^" & gone & vbTab & vbTab & "0")
+        Assert.Equal("Unable to locate file: " & gone, Launched.lblMissing.Text)
+        Assert.Equal("1 of 1", Launched.lblScroller.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TextWithoutThePictureMarkIsNoListAndIsCleared()
+        Show("C:.png" & vbTab & "x" & vbTab & "0")
+        Assert.Equal("", Field)
+        Assert.Equal("", Launched.lblScroller.Text)
+    End Sub
+
+    <Fact>
+    Public Sub OnceTheTrialIsOverPicturesAreWithheldAndAClickOffersRegistration()
+        Const FirstRunKey As String = "Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"
+        Const LastRunKey As String = "Software\Classes\Software\Microsoft\Windows\CurrentVersion\"
+        Dim first = Registry.CurrentUser.CreateSubKey(FirstRunKey), last = Registry.CurrentUser.CreateSubKey(LastRunKey)
+        Dim firstName = Fenmelix.AdvancedLayoutControls.Crypto.EncryptString("FirstRunPVP"), lastName = Fenmelix.AdvancedLayoutControls.Crypto.EncryptString("LastRunPVP")
+        Dim firstRun = first.GetValue(firstName), lastRun = last.GetValue(lastName)
+        Dim placed As Control = CType(Activator.CreateInstance(Launched.GetType()), Control)
+        Try
+            first.SetValue(firstName, Fenmelix.AdvancedLayoutControls.Crypto.EncryptString(Now.AddDays(-22).ToString()))
+            last.SetValue(lastName, Fenmelix.AdvancedLayoutControls.Crypto.EncryptString(Now.AddMinutes(-1).ToString()))
+            CObj(placed).LayoutType = Launched.LayoutType
+            CObj(placed).ContactFieldDescriptor = Launched.ContactFieldDescriptor
+            Fixture.App.DetailViews("Contact").PlaceLayoutControl(placed)
+            Dim warning As Label = CObj(placed).lblMissing
+            Assert.Contains("The trial version is now expired.", warning.Text)
+            Assert.Null(CObj(placed).img)
+            Run("FormAboutReg", Sub(f) f.Close(), Sub() Click(warning))
+        Finally
+            placed.Parent?.Controls.Remove(placed)
+            placed.Dispose()
+            If firstRun Is Nothing Then first.DeleteValue(firstName, False) Else first.SetValue(firstName, firstRun)
+            If lastRun Is Nothing Then last.DeleteValue(lastName, False) Else last.SetValue(lastName, lastRun)
+        End Try
+    End Sub
+End Class
