@@ -30,4 +30,20 @@ Public Module Helpers
         all(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not TypeOf c.Parent Is ToolBar).Text = path
         all(f).OfType(Of Button)().First(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", ""))).PerformClick()
     End Sub
+
+    ''' <summary>The old General Pack's trial (clsLock, product code GLP) as first run that many days
+    ''' ago and last run now; Nothing starts it anew.</summary>
+    Public Sub PackTrialUsed(ByVal days As Integer?)
+        Dim crypt = Function(t As String) Fenmelix.AdvancedLayoutControls.Crypto.EncryptString(t)
+        Using first = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"),
+              last = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Classes\Software\Microsoft\Windows\CurrentVersion\")
+            If days Is Nothing Then
+                first.DeleteValue(crypt("FirstRunGLP"), False)
+                last.DeleteValue(crypt("LastRunGLP"), False)
+            Else
+                first.SetValue(crypt("FirstRunGLP"), crypt(Now.AddDays(-days.Value).ToString()))
+                last.SetValue(crypt("LastRunGLP"), crypt(Now.ToString()))
+            End If
+        End Using
+    End Sub
 End Module
