@@ -28,6 +28,7 @@ Public Class LaunchButtonTests
         Assert.True(CType(host.GetDesigner(designed), ParentControlDesigner).CanParent(field))
         Assert.Null(TypeDescriptor.GetProperties(designed)("Dock"))
         Assert.NotNull(TypeDescriptor.GetProperties(designed)("Text"))
+        surface.Dispose()
     End Sub
 
     Private ReadOnly Property Launch As Control
@@ -77,5 +78,6 @@ Public Class LaunchButtonTests
         Dim designer = Fixture.Designer(Launch.GetType().FullName)
         Shown(Sub() designer.RunVerb("Select the program or file to open..."), New Dictionary(Of String, Action(Of Form)) From {{"DialogForm", Sub(f) ChooseFile(f, "/usr/bin/touch")}})
         Assert.Equal("/usr/bin/touch", CObj(designer.Control).File)
+        designer.Surface.Dispose()
     End Sub
 End Class

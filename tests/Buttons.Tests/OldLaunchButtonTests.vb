@@ -59,5 +59,6 @@ Public Class OldLaunchButtonTests
         Assert.Equal({"Program or file to open", "Folder to open"}, designer.Verbs.Cast(Of ComponentModel.Design.DesignerVerb)().Select(Function(v) v.Text).ToArray())
         Shown(Sub() designer.RunVerb("Program or file to open"), New Dictionary(Of String, Action(Of Form)) From {{"DialogForm", Sub(f) ChooseFile(f, "/usr/bin/touch")}})
         Assert.Equal("/usr/bin/touch", CObj(designer.Control).File)
+        designer.Surface.Dispose()
     End Sub
 End Class

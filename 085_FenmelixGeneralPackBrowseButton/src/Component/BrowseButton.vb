@@ -63,7 +63,7 @@ Namespace Component
                                 ' Appends the separator to DefaultFolder itself, so the property
                                 ' keeps it afterwards. With "C:\Docs", a match cannot stop partway
                                 ' through a folder name such as "C:\Docs2".
-                                If Right$(Me.DefaultFolder, 1) <> CStr(Windows.Windows.GetFolderSeparator(Me.DefaultFolder)) Then
+                                If Strings.Right(Me.DefaultFolder, 1) <> CStr(Windows.Windows.GetFolderSeparator(Me.DefaultFolder)) Then
                                     Me.DefaultFolder = Me.DefaultFolder & CStr(Windows.Windows.GetFolderSeparator(Me.DefaultFolder))
                                 End If
                                 ' Removes every occurrence of the folder anywhere in the path,

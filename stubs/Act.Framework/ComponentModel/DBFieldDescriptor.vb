@@ -2,6 +2,7 @@
 ' the stand-in database ("TBL_CONTACT.FULLNAME"); GetValue and SetValue read and change a record.
 Namespace Act.Framework.ComponentModel
     Public Class DBFieldDescriptor
+        Inherits MutableEntities.MutableEntityFieldDescriptor
         Public ReadOnly Property TableName As String
         Public ReadOnly Property ColumnName As String
         Public ReadOnly Property DisplayName As String

@@ -5,5 +5,7 @@ Namespace Act.Framework.ComponentModel
     Public Interface IMutableEntityFieldBoundControl
         Property FieldDescriptor As MutableEntities.MutableEntityFieldDescriptor
         Property ListComponent As MutableEntityListComponent
+        ''' <summary>The kinds of field the control may be bound to (Nothing: any).</summary>
+        Function GetFieldTypeFilter() As Database.FieldDataType()
     End Interface
 End Namespace
