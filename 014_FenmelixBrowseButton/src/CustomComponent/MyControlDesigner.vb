@@ -110,7 +110,7 @@ Public Class MyControlDesigner
         End Get
     End Property
     Private Sub PickFolder(ByVal sender As Object, ByVal e As EventArgs)
-        Dim tcEx As Fenmelix.BrowseButton.BrowseButton = CType(Me.Control, Fenmelix.BrowseButton.BrowseButton)
+        Dim tcEx As BrowseButton = CType(Me.Control, BrowseButton)
         FolderBrowserDialog1 = New FolderBrowserDialog
 
         If Not (tcEx.DefaultFolder = "") Then
