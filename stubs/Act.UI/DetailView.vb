@@ -80,7 +80,8 @@ Namespace Act.UI
                 Case "Group" : fields = framework.Groups.GetGroupFieldDescriptors()
             End Select
             Dim y = PanelDetail.Controls.Cast(Of Control)().Select(Function(c) c.Bottom).DefaultIfEmpty(0).Max() + 8
-            For Each f In fields
+            ' Picture fields get no box here: the layout controls that show pictures show them.
+            For Each f In fields.Where(Function(x) x.FieldType <> "Picture")
                 Dim kind = If(f.FieldType = "Memo", "Memo", If(f.FieldType = "YesNo", "YesNo", ""))
                 Dim field As Control = Nothing
                 Select Case RecordType & kind

@@ -1,7 +1,6 @@
 ' 038 PictureViewer: the slideshow of the picture files listed in a contact field, placed by the
 ' launcher on the contact layout bound to Pictures (the database's layout stores it).
 Imports System.Reflection
-Imports Microsoft.Win32
 
 <Collection("Host")>
 Public Class PictureViewerTests
@@ -16,19 +15,10 @@ Public Class PictureViewerTests
     ''' <summary>Two small pictures (4x2 and 3x3) that the first contact's Pictures field lists.</summary>
     Public Sub New(ByVal fixture As HostFixture)
         Me.Fixture = fixture
-        IO.Directory.CreateDirectory(Folder)
-        A = Picture("a.png", 4, 2) : B = Picture("b.png", 3, 3)
+        A = PictureFile("a.png", 4, 2) : B = PictureFile("b.png", 3, 3)
         Contacts = fixture.App.ApplicationState.CurrentContactList
         Show("^^" & A & vbTab & "Front" & vbTab & "0|" & B & vbTab & "Back" & vbTab & "0")
     End Sub
-
-    Private Function Picture(ByVal name As String, ByVal w As Integer, ByVal h As Integer) As String
-        Dim path = IO.Path.Combine(Folder, name)
-        Using bmp As New Bitmap(w, h)
-            bmp.Save(path, Imaging.ImageFormat.Png)
-        End Using
-        Return path
-    End Function
 
     ''' <summary>Stores the field value on the first contact and moves the layout onto it.</summary>
     Private Sub Show(ByVal pictures As String)
@@ -36,11 +26,6 @@ Public Class PictureViewerTests
         Contacts(0).Fields("Pictures") = pictures
         state.CurrentContact = Contacts(1)
         state.CurrentContact = Contacts(0)
-    End Sub
-
-    ''' <summary>Clicks a button or the picture, as the mouse does.</summary>
-    Private Shared Sub Click(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
     Private ReadOnly Property Launched As Object
@@ -54,11 +39,6 @@ Public Class PictureViewerTests
             Return CStr(Contacts(0).Fields("Pictures"))
         End Get
     End Property
-
-    ''' <summary>A menu item of the control's right-click menu, by its name.</summary>
-    Private Function Menu(ByVal name As String) As MenuItem
-        Return CType(Launched.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Launched), MenuItem)
-    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Contacts(0).Fields("Pictures") = Nothing
@@ -83,22 +63,22 @@ Public Class PictureViewerTests
 
     <Fact>
     Public Sub AddRemoveAndClearRewriteTheField()
-        Dim c = Picture("c.png", 2, 2)
-        ChooseFile(c, Sub() Menu("mnuAdd").PerformClick())
+        Dim c = PictureFile("c.png", 2, 2)
+        ChooseFile(c, Sub() Menu(Launched, "mnuAdd").PerformClick())
         Assert.Equal("3 of 3", Launched.lblScroller.Text)
         Assert.EndsWith("|" & c & vbTab & vbTab & "0", Field)
-        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu("mnuRemove").PerformClick())
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu(Launched, "mnuRemove").PerformClick())
         Assert.DoesNotContain(c, Field)
-        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu("mnuClearAll").PerformClick())
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu(Launched, "mnuClearAll").PerformClick())
         Assert.Equal("", Field)
     End Sub
 
     <Fact>
     Public Sub RotateIsKeptInTheFieldAndCopyRuns()
-        Menu("mnu90R").PerformClick()
+        Menu(Launched, "mnu90R").PerformClick()
         Assert.StartsWith("^^" & A & vbTab & "Front" & vbTab & "1|", Field)
         Assert.Equal(New Size(2, 4), CType(Launched.img.a, Image).Size)
-        Menu("mnuCopy").PerformClick()
+        Menu(Launched, "mnuCopy").PerformClick()
         ' Mono's X11 clipboard holds no pictures, so only the copy's run is seen here.
     End Sub
 
@@ -108,7 +88,7 @@ Public Class PictureViewerTests
                            Find(Of ListBox)(f, "lstImages").SelectedIndex = 1
                            Find(Of Button)(f, "btnUp").PerformClick()
                            Find(Of Button)(f, "btnOK").PerformClick()
-                       End Sub, Sub() Menu("mnuSort").PerformClick())
+                       End Sub, Sub() Menu(Launched, "mnuSort").PerformClick())
         Assert.StartsWith("^^" & B & vbTab & "Back", Field)
         Assert.Equal("Back", Launched.txtTitle.Text)
     End Sub
@@ -116,7 +96,7 @@ Public Class PictureViewerTests
     <Fact>
     Public Sub PropertiesShowTheFileAndItsSize()
         Dim size As String = Nothing
-        Run("frmProperties", Sub(f) size = Find(Of Label)(f, "lblSize").Text, Sub() Menu("mnuProperties").PerformClick())
+        Run("frmProperties", Sub(f) size = Find(Of Label)(f, "lblSize").Text, Sub() Menu(Launched, "mnuProperties").PerformClick())
         Assert.Equal("4 X 2", size)
     End Sub
 
@@ -135,14 +115,14 @@ Public Class PictureViewerTests
 
     <Fact>
     Public Sub AboutOpensTheRegistrationWindow()
-        Run("FormAboutReg", Sub(f) Assert.Contains("days left", f.Controls.Find("lblVersion", True)(0).Text), Sub() Menu("mnuAbout").PerformClick())
+        Run("FormAboutReg", Sub(f) Assert.Contains("days left", f.Controls.Find("lblVersion", True)(0).Text), Sub() Menu(Launched, "mnuAbout").PerformClick())
     End Sub
 
     <Fact>
     Public Sub RotationTurnsRoundFromTheLastQuarter()
-        Menu("mnu90L").PerformClick()
+        Menu(Launched, "mnu90L").PerformClick()
         Assert.StartsWith("^^" & A & vbTab & "Front" & vbTab & "3|", Field)
-        Menu("mnu90R").PerformClick()
+        Menu(Launched, "mnu90R").PerformClick()
         Assert.StartsWith("^^" & A & vbTab & "Front" & vbTab & "0|", Field)
     End Sub
 
@@ -163,27 +143,16 @@ Public Class PictureViewerTests
 
     <Fact>
     Public Sub OnceTheTrialIsOverPicturesAreWithheldAndAClickOffersRegistration()
-        Const FirstRunKey As String = "Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"
-        Const LastRunKey As String = "Software\Classes\Software\Microsoft\Windows\CurrentVersion\"
-        Dim first = Registry.CurrentUser.CreateSubKey(FirstRunKey), last = Registry.CurrentUser.CreateSubKey(LastRunKey)
-        Dim firstName = Fenmelix.AdvancedLayoutControls.Crypto.EncryptString("FirstRunPVP"), lastName = Fenmelix.AdvancedLayoutControls.Crypto.EncryptString("LastRunPVP")
-        Dim firstRun = first.GetValue(firstName), lastRun = last.GetValue(lastName)
-        Dim placed As Control = CType(Activator.CreateInstance(Launched.GetType()), Control)
-        Try
-            first.SetValue(firstName, Fenmelix.AdvancedLayoutControls.Crypto.EncryptString(Now.AddDays(-22).ToString()))
-            last.SetValue(lastName, Fenmelix.AdvancedLayoutControls.Crypto.EncryptString(Now.AddMinutes(-1).ToString()))
-            CObj(placed).LayoutType = Launched.LayoutType
-            CObj(placed).ContactFieldDescriptor = Launched.ContactFieldDescriptor
-            Fixture.App.DetailViews("Contact").PlaceLayoutControl(placed)
-            Dim warning As Label = CObj(placed).lblMissing
-            Assert.Contains("The trial version is now expired.", warning.Text)
-            Assert.Null(CObj(placed).img)
-            Run("FormAboutReg", Sub(f) f.Close(), Sub() Click(warning))
-        Finally
-            placed.Parent?.Controls.Remove(placed)
-            placed.Dispose()
-            If firstRun Is Nothing Then first.DeleteValue(firstName, False) Else first.SetValue(firstName, firstRun)
-            If lastRun Is Nothing Then last.DeleteValue(lastName, False) Else last.SetValue(lastName, lastRun)
-        End Try
+        WithTrialOver("PVP", Sub()
+                                 Dim placed As Object = PlaceLike(Launched, Fixture.App.DetailViews("Contact"), "LayoutType", "ContactFieldDescriptor")
+                                 Try
+                                     Assert.Contains("The trial version is now expired.", placed.lblMissing.Text)
+                                     Assert.Null(placed.img)
+                                     Run("FormAboutReg", Sub(f) f.Close(), Sub() Click(placed.lblMissing))
+                                 Finally
+                                     placed.Parent.Controls.Remove(placed)
+                                     placed.Dispose()
+                                 End Try
+                             End Sub)
     End Sub
 End Class

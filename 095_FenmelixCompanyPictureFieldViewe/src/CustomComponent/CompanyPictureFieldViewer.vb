@@ -75,6 +75,9 @@ Namespace CustomComponent
 
         End Sub
 
+        Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements ICompanyFieldBoundControl.GetFieldTypeFilter
+        End Function
+
         Private Sub OnConnected()
             If List IsNot Nothing And Not Me.BindingContext Is Nothing And Not DesignMode Then
                 Try

@@ -62,6 +62,7 @@ Namespace Act.Framework.ComponentModel
                     Case "Date", "DateTime" : Return GetType(DateTime)
                     Case "YesNo" : Return GetType(Boolean)
                     Case "Number", "Currency", "Decimal" : Return GetType(Decimal)
+                    Case "Picture" : Return GetType(System.Drawing.Image)
                     Case Else : Return GetType(String)
                 End Select
             End Get
@@ -94,7 +95,7 @@ Namespace Act.Framework.ComponentModel
         Public Sub SetValue(ByVal entity As Object, ByVal value As Object)
             Dim row = RowOf(entity)
             If Not row.Table.Columns.Contains(ColumnName) Then row.Table.Columns.Add(ColumnName, ClrType)
-            row(ColumnName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, Convert.ChangeType(value, ClrType))
+            row(ColumnName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, If(ClrType.IsInstanceOfType(value), value, Convert.ChangeType(value, ClrType)))
         End Sub
 
         Public Overrides Function ToString() As String

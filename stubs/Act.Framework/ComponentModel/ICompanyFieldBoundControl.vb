@@ -2,9 +2,8 @@
 ' to one field of the company records, through the layout's CompanyListComponent.
 Namespace Act.Framework.ComponentModel
     Public Interface ICompanyFieldBoundControl
-        Inherits IUpdateableComponent
+        Inherits IUpdateableComponent, ICompanyListBoundControl
         Property CompanyFieldDescriptor As Companies.CompanyFieldDescriptor
-        Property CompanyListComponent As CompanyListComponent
         ''' <summary>The field types the control can show; Nothing for every type.</summary>
         Function GetFieldTypeFilter() As Database.FieldDataType()
     End Interface

@@ -2,9 +2,8 @@
 ' to one field of the contact records, through the layout's ContactListComponent.
 Namespace Act.Framework.ComponentModel
     Public Interface IContactFieldBoundControl
-        Inherits IUpdateableComponent
+        Inherits IUpdateableComponent, IContactListBoundControl
         Property ContactFieldDescriptor As Contacts.ContactFieldDescriptor
-        Property ContactListComponent As ContactListComponent
         ''' <summary>The field types the control can show; Nothing for every type.</summary>
         Function GetFieldTypeFilter() As Database.FieldDataType()
     End Interface

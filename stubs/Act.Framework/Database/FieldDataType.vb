@@ -22,5 +22,7 @@ Namespace Act.Framework.Database
         EmailAddress
         PhoneNumber
         [String]
+        ''' <summary>The picture type under the name later versions give it.</summary>
+        Image = Picture
     End Enum
 End Namespace
