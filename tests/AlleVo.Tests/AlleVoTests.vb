@@ -97,6 +97,7 @@ Public Class AlleVoTests
     <Fact>
     Public Sub TrialPassesSilentlyUntilItsLastThreeDaysThenAsksAndOnceOverRefuses()
         Dim asked As Boolean
+        Fixture.App.ShowDetailView("Contact")
         Try
             TrialUsed(17)
             Assert.True(HelpClickToggles(Nothing, asked))
@@ -145,14 +146,16 @@ Public Class WinMonitoringToolsTests
         Fixture.App.LogOff()
         Fixture.App.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "")
         window.Show()
-        Dim until = Now.AddSeconds(1)
-        While Now < until
-            Application.DoEvents()
-        End While
         Dim log = CType(GetType(Plugin).GetField("Log", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Fenmelix.ACTExpo.Files.TraceLog)
-        Using reader As New IO.StreamReader(New IO.FileStream(log.FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
-            Return reader.ReadToEnd()
-        End Using
+        Dim text = ""
+        Dim until = Now.AddSeconds(3)
+        While Now < until AndAlso Not text.Contains("Window opened")
+            Application.DoEvents()
+            Using reader As New IO.StreamReader(New IO.FileStream(log.FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+                text = reader.ReadToEnd()
+            End Using
+        End While
+        Return text
     End Function
 
     <Fact>

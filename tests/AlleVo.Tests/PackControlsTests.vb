@@ -13,6 +13,7 @@ Public Class PackControlsTests
 
     <Fact>
     Public Sub HelpButtonClickShowsTheHelpNoteAtItsPositionAndAgainHidesIt()
+        Fixture.App.ShowDetailView("Contact")
         Dim button = Fixture.LayoutControl("Fenmelix.GeneralPack.HelpButton.Component.HelpButton")
         CObj(button).HelpText = "Type the customer's code."
         CObj(button).HelpWindowPos = 1 ' BottomRight
