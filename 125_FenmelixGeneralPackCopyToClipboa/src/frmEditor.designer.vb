@@ -13,8 +13,8 @@
                 MyBase.Dispose(disposing)
             End Sub
     Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
-    Friend WithEvents CboACTFields As Fenmelix.AlleVo.Controls.CboACTFields
-    Friend WithEvents rtbSyntax As Fenmelix.AlleVo.Controls.RTextSyntax
+    Friend WithEvents CboACTFields As Fenmelix.ACTExpo.Controls.CboACTFields
+    Friend WithEvents rtbSyntax As Fenmelix.ACTExpo.Controls.RTextSyntax
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
@@ -29,8 +29,8 @@
             Private Sub InitializeComponent()
                 Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmEditor))
                 Me.ToolBar1 = New System.Windows.Forms.ToolBar()
-                Me.CboACTFields = New Fenmelix.AlleVo.Controls.CboACTFields()
-                Me.rtbSyntax = New Fenmelix.AlleVo.Controls.RTextSyntax()
+                Me.CboACTFields = New Fenmelix.ACTExpo.Controls.CboACTFields()
+                Me.rtbSyntax = New Fenmelix.ACTExpo.Controls.RTextSyntax()
                 Me.Label1 = New System.Windows.Forms.Label()
                 Me.btnOK = New System.Windows.Forms.Button()
                 Me.btnCancel = New System.Windows.Forms.Button()
@@ -74,7 +74,7 @@
                 Me.CboACTFields.Size = New System.Drawing.Size(169, 21)
                 Me.CboACTFields.Sorted = True
                 Me.CboACTFields.TabIndex = 1
-                Me.CboACTFields.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.Contacts
+                Me.CboACTFields.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Contacts
         '
         'rtbSyntax
         '

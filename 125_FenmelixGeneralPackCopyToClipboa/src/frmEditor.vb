@@ -1,6 +1,6 @@
 Imports Fenmelix.AlleVo
-Imports Fenmelix.AlleVo.ACTFunctions
-Imports Fenmelix.AlleVo.Controls
+Imports Fenmelix.ACTExpo.ACTFunctions
+Imports Fenmelix.ACTExpo.Controls
 Imports Act.Framework.ComponentModel
 Imports Act.UI
 

@@ -406,8 +406,9 @@ Namespace ACTExpo
             End Select
         End Function
 
-        Public Function GetTableTypeFromView(ByVal view As Object) As TableType
-            Return GetTableFromView(view)
+        ''' <summary>The table of the view the host shows.</summary>
+        Public Function GetTableTypeFromView(ByVal ACTAPPL As Act.UI.ActApplication) As TableType
+            Return GetTableFromView(ACTAPPL.CurrentView)
         End Function
 
         ''' <summary>The main entity (contact, company, group, opportunity) a view shows, else None.</summary>

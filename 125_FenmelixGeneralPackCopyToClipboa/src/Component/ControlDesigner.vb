@@ -95,7 +95,7 @@ Public Class ControlDesigner
     Private Sub EditSyntax(sender As Object, e As EventArgs)
         ' The layout's table type is found by scanning the components on the design surface and
         ' passed to the editor.
-        Dim ACTTableTYpe As AlleVo.ACTFunctions.TableType = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
+        Dim ACTTableTYpe As ACTExpo.ACTFunctions.TableType = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
         Dim LaunchButton As CopyToClipboardButton = CType(Me.Control, CopyToClipboardButton)
         Dim editorForm = New frmEditor(ACTTableTYpe, LaunchButton.Syntax)
         ' Cancelling leaves the existing template unchanged.

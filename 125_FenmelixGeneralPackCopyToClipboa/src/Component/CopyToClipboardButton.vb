@@ -33,7 +33,7 @@ Public Class CopyToClipboardButton
         If curRecord Is Nothing Then Exit Sub
         Dim FinalContents = Syntax
         'replace the content of the [DisplayName] with the corresponding value
-        Dim MatchesFound As List(Of Act.Framework.ComponentModel.DBFieldDescriptor) = AlleVo.Syntax.SyntaxManager.Extract_DisplayNamesInBetweenBrackets(Act.UI.ActApplication.Instance, Syntax, ACTFunctions.GetTableTypeFromView(Act.UI.ActApplication.Instance))
+        Dim MatchesFound As List(Of Act.Framework.ComponentModel.DBFieldDescriptor) = ACTExpo.Syntax.SyntaxManager.Extract_DisplayNamesInBetweenBrackets(Act.UI.ActApplication.Instance, Syntax, ACTFunctions.GetTableTypeFromView(Act.UI.ActApplication.Instance))
 
         If MatchesFound IsNot Nothing Then
             ' Each [DisplayName] token is replaced with its field value. A Nothing or empty value

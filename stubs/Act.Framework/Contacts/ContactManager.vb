@@ -47,10 +47,11 @@ Namespace Act.Framework.Contacts
             Return Framework.Store.FieldsOf("TBL_CONTACT", types).ToArray()
         End Function
 
-        ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name, also after
+        ''' the record type ("Contact.Title"); Nothing when none.</summary>
         Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
-            Dim fd = Framework.Store.Field(name)
-            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_CONTACT", Nothing, fd)
+            Dim shown = If(name.StartsWith("Contact."), name.Substring(8), name)
+            Return Framework.Store.FieldsOf("TBL_CONTACT", Nothing).FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, shown, StringComparison.OrdinalIgnoreCase))
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>

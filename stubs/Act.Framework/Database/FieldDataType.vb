@@ -22,6 +22,8 @@ Namespace Act.Framework.Database
         EmailAddress
         PhoneNumber
         [String]
+        ''' <summary>The time-only type under the name some versions give it.</summary>
+        Time = TimeOnly
         ''' <summary>The picture type under the name later versions give it.</summary>
         Image = Picture
     End Enum
