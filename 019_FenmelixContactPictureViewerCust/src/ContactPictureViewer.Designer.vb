@@ -1,5 +1,5 @@
 Partial Class ContactPictureViewer
-    Inherits Fenmelix.Contact_PictureViewer.CustomComponent.ImgCtrl
+    Inherits ImgCtrl
 
     Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
     Friend WithEvents mnuAdd As System.Windows.Forms.MenuItem
@@ -26,7 +26,7 @@ Partial Class ContactPictureViewer
     Public WithEvents lblScroller As System.Windows.Forms.Label
     Public WithEvents txtTitle As System.Windows.Forms.TextBox
     Friend WithEvents dlgOpen As System.Windows.Forms.OpenFileDialog
-    Public WithEvents img As Fenmelix.Contact_PictureViewer.CustomComponent.ScaleImage
+    Public WithEvents img As ScaleImage
 
     Private Sub InitializeComponent()
         Me.BackColor = BackgroundColor

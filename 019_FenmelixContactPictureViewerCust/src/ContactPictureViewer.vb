@@ -11,7 +11,7 @@ Imports System
  Act.Shared.ComponentModel.CustomControl(True), _
  System.ComponentModel.Designer(GetType(MyControlDesigner))> _
 Partial Public Class ContactPictureViewer
-    Inherits Fenmelix.Contact_PictureViewer.CustomComponent.ImgCtrl
+    Inherits ImgCtrl
     Implements Act.Framework.ComponentModel.IContactFieldBoundControl
     Implements Act.Framework.ComponentModel.IUpdateableComponent
 
@@ -63,6 +63,9 @@ Partial Public Class ContactPictureViewer
     Public Sub UpdateValue() Implements Act.Framework.ComponentModel.IUpdateableComponent.UpdateValue
 
     End Sub
+
+    Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements Act.Framework.ComponentModel.IContactFieldBoundControl.GetFieldTypeFilter
+    End Function
 
 #Region " Programme "
 

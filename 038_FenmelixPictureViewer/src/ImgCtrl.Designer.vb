@@ -11,7 +11,7 @@ Partial Public Class ImgCtrl
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Protected Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -50,6 +50,6 @@ Partial Public Class ImgCtrl
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents lblName As System.Windows.Forms.Label
+    Protected Friend WithEvents lblName As System.Windows.Forms.Label
 
 End Class

@@ -3,7 +3,7 @@ Imports Microsoft.Win32
 ''' Shared settings and state. Key is one shared RegistryKey that every routine reassigns, so after
 ''' any call it refers to whichever key that routine opened last.
 ''' </summary>
-Module Module1
+Public Module Module1
     Public cAppName As String = "Advanced Layout Tools PictureViewer Pack"
     Public cAppVersion As String = "5.5.2"
     Public cSoftwareCode As String = "PVP"

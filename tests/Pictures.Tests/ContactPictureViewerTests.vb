@@ -1,0 +1,79 @@
+' 019 ContactPictureViewer: the contact's picture album of the PictureViewer pack, on the contact
+' layout bound to the same Pictures field as 038's viewer.
+<Collection("Host")>
+Public Class ContactPictureViewerTests
+    Implements IClassFixture(Of HostFixture), IDisposable
+
+    Private Const Viewer As String = "Fenmelix.Contact_PictureViewer.CustomComponent.ContactPictureViewer"
+    Private ReadOnly Fixture As HostFixture
+    Private ReadOnly A, B As String
+    Private ReadOnly Contacts As Object
+
+    Public Sub New(ByVal fixture As HostFixture)
+        Me.Fixture = fixture
+        A = PictureFile("a.png", 4, 2) : B = PictureFile("b.png", 3, 3)
+        Contacts = fixture.App.ApplicationState.CurrentContactList
+        Contacts(0).Fields("Pictures") = "^^" & A & vbTab & "Front" & vbTab & "0|" & B & vbTab & "Back" & vbTab & "0"
+        fixture.App.ApplicationState.CurrentContact = Contacts(1)
+        fixture.App.ApplicationState.CurrentContact = Contacts(0)
+    End Sub
+
+    Private ReadOnly Property Launched As Object
+        Get
+            Return Fixture.LayoutControl(Viewer)
+        End Get
+    End Property
+
+    Private ReadOnly Property Field As String
+        Get
+            Return CStr(Contacts(0).Fields("Pictures"))
+        End Get
+    End Property
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Contacts(0).Fields("Pictures") = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheAlbumWithItsCounterAndMovesThroughIt()
+        Assert.Equal("1 of 2", Launched.lblScroller.Text)
+        Assert.Equal("Front", Launched.txtTitle.Text)
+        Click(Launched.btnForward)
+        Assert.Equal("2 of 2", Launched.lblScroller.Text)
+        Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
+    End Sub
+
+    <Fact>
+    Public Sub MenuAddsRotatesSortsAndRemovesPictures()
+        Dim c = PictureFile("c.png", 2, 2)
+        ChooseFile(c, Sub() Menu(Launched, "mnuAdd").PerformClick())
+        Assert.EndsWith("|" & c & vbTab & vbTab & "0", Field)
+        Menu(Launched, "mnu90R").PerformClick()
+        Assert.EndsWith("|" & c & vbTab & vbTab & "1", Field)
+        Run("frmSort", Sub(f)
+                           Find(Of ListBox)(f, "lstImages").SelectedIndex = 2
+                           Find(Of Button)(f, "btnUp").PerformClick()
+                           Find(Of Button)(f, "btnOK").PerformClick()
+                       End Sub, Sub() Menu(Launched, "mnuSort").PerformClick())
+        Assert.EndsWith("|" & c & vbTab & vbTab & "1|" & B & vbTab & "Back" & vbTab & "0", Field)
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu(Launched, "mnuRemove").PerformClick())
+        Assert.Equal("^^" & c & vbTab & vbTab & "1|" & B & vbTab & "Back" & vbTab & "0", Field)
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu(Launched, "mnuClearAll").PerformClick())
+        Assert.Equal("", Field)
+    End Sub
+
+    <Fact>
+    Public Sub PictureClickOpensTheViewer()
+        Dim title As String = Nothing
+        Run("frmView", Sub(f) title = f.Text, Sub() Click(Launched.img))
+        Assert.Equal("Front", title)
+    End Sub
+
+    <Fact>
+    Public Sub HelpOffersTheManualAndAbout()
+        Dim said As String = Nothing
+        Run("MessageBoxForm", Sub(f) said = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)), Sub() Menu(Launched, "mnuManual").PerformClick())
+        Assert.StartsWith("Unable to locate the User's manual", said)
+        Run("FormAboutReg", Sub(f) f.Close(), Sub() Menu(Launched, "mnuAbout").PerformClick())
+    End Sub
+End Class
