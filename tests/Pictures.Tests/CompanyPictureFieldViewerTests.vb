@@ -132,4 +132,11 @@ Public Class CompanyPictureFieldViewerTests
             GetType(Control).GetMethod("OnPaint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New PaintEventArgs(g, c.ClientRectangle)})
         End Using
     End Sub
+
+    <Fact>
+    Public Sub RefreshShowsAPictureChangedInTheRecord()
+        Companies(0).Fields("Logo") = New Bitmap(5, 1)
+        Menu(Launched, "mnuRefresh").PerformClick()
+        Assert.Equal(New Size(5, 1), CType(Launched.img.a, Image).Size)
+    End Sub
 End Class

@@ -76,4 +76,18 @@ Public Class ContactPictureViewerTests
         Assert.StartsWith("Unable to locate the User's manual", said)
         Run("FormAboutReg", Sub(f) f.Close(), Sub() Menu(Launched, "mnuAbout").PerformClick())
     End Sub
+
+    <Fact>
+    Public Sub OnceTheTrialIsOverTheAlbumIsWithheld()
+        WithTrialOver("PVP", Sub()
+                                 Dim placed As Object = PlaceLike(Launched, Fixture.App.DetailViews("Contact"), "ContactFieldDescriptor")
+                                 Try
+                                     Assert.Contains("The trial version is now expired.", placed.lblMissing.Text)
+                                     Assert.Null(placed.img)
+                                 Finally
+                                     placed.Parent.Controls.Remove(placed)
+                                     placed.Dispose()
+                                 End Try
+                             End Sub)
+    End Sub
 End Class

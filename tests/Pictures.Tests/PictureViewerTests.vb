@@ -155,4 +155,17 @@ Public Class PictureViewerTests
                                  End Try
                              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub DesignedBackgroundColourIsThePicturesBackground()
+        Dim before As Color = Launched.BackgroundColor
+        Try
+            Launched.BackgroundColor = Color.Navy
+            Show(Field)
+            Assert.Equal(Color.Navy, CType(Launched.img, Control).BackColor)
+            Assert.Equal(Color.Navy, CType(Launched.txtTitle, Control).BackColor)
+        Finally
+            Launched.BackgroundColor = before
+        End Try
+    End Sub
 End Class
