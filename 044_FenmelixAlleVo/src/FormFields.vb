@@ -88,6 +88,8 @@ Public Class FormFields
         YesNo = 8
         URL = 9
         All = 10
+        ''' <summary>No kind asked: every field, as All.</summary>
+        None = 11
     End Enum
 
     Private _ACTAPP As Act.UI.ActApplication

@@ -1,4 +1,4 @@
-Imports ACTFct = Fenmelix.AlleVo.ACTFunctions
+Imports ACTFct = Fenmelix.ACTExpo.ACTFunctions
 
 ''' <summary>
 ''' Fills the ID field of every record in RecordList on a background thread, reporting progress to

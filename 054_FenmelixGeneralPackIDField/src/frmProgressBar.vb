@@ -1,4 +1,4 @@
-Imports Fenmelix.AlleVo.ACTFunctions
+Imports Fenmelix.ACTExpo.ACTFunctions
 
 Friend Class frmProgressBar
     Dim RecordID As Component.IDField

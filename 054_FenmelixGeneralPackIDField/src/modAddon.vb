@@ -1,5 +1,5 @@
 Imports ActWin = Act.UI.ActApplication
-Imports mini = Fenmelix.AlleVo.ACTFunctions
+Imports mini = Fenmelix.ACTExpo.ACTFunctions
 Imports Act.Framework
 Imports Fenmelix.AlleVo
 

@@ -15,9 +15,9 @@ Public Module Helpers
         Return IO.Path.Combine(IO.Path.GetTempPath(), "buttons-test-" & Guid.NewGuid().ToString("N"))
     End Function
 
-    ''' <summary>True once the condition holds, within five seconds.</summary>
-    Public Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
-        Dim until = Now.AddSeconds(5)
+    ''' <summary>True once the condition holds, within the seconds given (five by default).</summary>
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Double = 5) As Boolean
+        Dim until = Now.AddSeconds(seconds)
         Do Until condition() OrElse Now > until
             Threading.Thread.Sleep(50) : Application.DoEvents()
         Loop

@@ -1,7 +1,7 @@
 Imports Act.UI
 Imports Act.Shared.ComponentModel
 Imports ACTComp = Act.Framework.ComponentModel
-Imports mini = Fenmelix.AlleVo.ACTFunctions
+Imports mini = Fenmelix.ACTExpo.ACTFunctions
 Imports Fenmelix.AlleVo
 Imports System.ComponentModel
 Imports Fenmelix.GeneralPack.IDField.modAddon

@@ -10,7 +10,7 @@ Public Class MyControlDesigner : Inherits LayoutControlDesigner
 #Region " Public methods "
 
     'Initialize properties 
-    Private curTable As Fenmelix.AlleVo.ACTFunctions.TableType
+    Private curTable As Fenmelix.ACTExpo.ACTFunctions.TableType
     Public Overrides Sub InitializeNewComponent(ByVal defaultValues As System.Collections.IDictionary)
         MyBase.InitializeNewComponent(defaultValues)
 
@@ -85,8 +85,8 @@ Public Class MyControlDesigner : Inherits LayoutControlDesigner
 
     Private Sub Intialize()
         curTable = Fenmelix.AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
-        If curTable = Fenmelix.AlleVo.ACTFunctions.TableType.none Then 'Not found
-            Dim dialog As New Fenmelix.AlleVo.FormChooseLayoutType
+        If curTable = Fenmelix.ACTExpo.ACTFunctions.TableType.none Then 'Not found
+            Dim dialog As New Fenmelix.ACTExpo.FormChooseLayoutType
             dialog.ShowDialog()
             curTable = dialog.Returned
         End If

@@ -5,7 +5,7 @@ Namespace Act.Framework.ComponentModel
         Inherits MutableEntities.MutableEntityFieldDescriptor
         Public ReadOnly Property TableName As String
         Public ReadOnly Property ColumnName As String
-        Public ReadOnly Property DisplayName As String
+        Public Overrides ReadOnly Property DisplayName As String
         Public ReadOnly Property FieldType As String
         Public ReadOnly Property PickListName As String
         ''' <summary>The characters a text field holds (the data file's Size), 0 for no limit.</summary>
@@ -85,14 +85,14 @@ Namespace Act.Framework.ComponentModel
             Return CType(entity, MutableEntities.MutableEntity).Row
         End Function
 
-        Public Function GetValue(ByVal entity As Object) As Object
+        Public Overrides Function GetValue(ByVal entity As Object) As Object
             Dim row = RowOf(entity)
             If Not row.Table.Columns.Contains(ColumnName) Then Return Nothing
             Dim v = row(ColumnName)
             Return If(v Is DBNull.Value, Nothing, v)
         End Function
 
-        Public Sub SetValue(ByVal entity As Object, ByVal value As Object)
+        Public Overrides Sub SetValue(ByVal entity As Object, ByVal value As Object)
             Dim row = RowOf(entity)
             If Not row.Table.Columns.Contains(ColumnName) Then row.Table.Columns.Add(ColumnName, ClrType)
             row(ColumnName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, If(ClrType.IsInstanceOfType(value), value, Convert.ChangeType(value, ClrType)))
