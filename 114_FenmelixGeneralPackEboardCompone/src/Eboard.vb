@@ -574,13 +574,13 @@ Public Class MyControlDesigner
         'Let the programmer select the Act Field
         layoutTableType = Fenmelix.AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(MyBase.Component.Site.Container.Components)
         If layoutTableType = ACTFunctions.TableType.UNKNOWN Then
-            Dim FormChooseLayoutType As New Fenmelix.AlleVo.FormChooseLayoutType
+            Dim FormChooseLayoutType As New Fenmelix.ACTExpo.FormChooseLayoutType
             FormChooseLayoutType.ShowDialog()
             layoutTableType = FormChooseLayoutType.Returned
         End If
 
 
-        Dim frmAField As New Fenmelix.AlleVo.FormFields(ActApplication.Instance, layoutTableType, FormFields.FieldTypes.AllField, "Select a field", "Field that contains the data you want displayed in the E-board")
+        Dim frmAField As New Fenmelix.AlleVo.FormFields(ActApplication.Instance, layoutTableType, FormFields.FieldTypes.All, "Select a field", "Field that contains the data you want displayed in the E-board")
 
         If frmAField.ShowDialog = DialogResult.OK Then
             'The Act field is automatically stored in the property Field (cfr. interface)

@@ -24,6 +24,16 @@ Namespace Act.Framework.Database
         [String]
         ''' <summary>The time-only type under the name some versions give it.</summary>
         Time = TimeOnly
+        ''' <summary>The types under the names earlier versions give them: text fields by length, numbers
+        ''' with or without a sign, dates.</summary>
+        VeryShortAlphaNumeric = Character
+        ShortAlphaNumeric = Character
+        MediumAlphaNumeric = Character
+        LongAlphaNumeric = Character
+        HugeAlphaNumeric = Memo
+        DecimalSigned = [Decimal]
+        DecimalUnsigned = Number
+        [Date] = DateOnly
         ''' <summary>The picture type under the name later versions give it.</summary>
         Image = Picture
     End Enum
