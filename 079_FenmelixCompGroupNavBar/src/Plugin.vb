@@ -11,7 +11,7 @@ Class Plugin
     Public Shared DataFile As ACTExpo.Files.OldIniFile
 
     Public Shared ThisAddon As New ACTExpo.FenmelixAddon("Navigation Bar for Companies-Groups", 791, _
-        195, "", "http://www.vendor.example/products/2005/navigationbar.asp")
+        CType(195, ACTExpo.FenmelixAddon.ActVersion), "", "http://www.vendor.example/products/2005/navigationbar.asp")
 
     Public Shared AddonCommandInterface As ACTExpo.Command
     Private AddonCommandLockMode As ACTExpo.Command

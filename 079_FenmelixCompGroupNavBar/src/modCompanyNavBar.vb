@@ -8,7 +8,7 @@ Imports System
 Imports System.ComponentModel
 
 
-Module modCompanyNavBar
+Module modCompanyDetailNavBar
 
 #Region "Variable declaration"
   ' the arraylists containing the groups selected
@@ -58,7 +58,7 @@ Module modCompanyNavBar
 #Region "Button declaration"
   Public Sub RemoveCompanyBar(ByVal Refresh As Boolean)
     Try
-      Dim TopW As New ACTExpo.ActTopWindow(ACTAPPL, ThisAddon, ThisAddonCaption)
+      Dim TopW As New ACTExpo.ActTopWindow(ACTAPPL, ThisAddon)
       ' The toolbars are looked up once and then reused.
       If barCompany Is Nothing Then
         barCompany = TopW.ViewSpecificToolbar(ACTExpo.ACTFunctions.ViewType.vwCompany)

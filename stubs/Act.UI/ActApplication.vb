@@ -21,6 +21,9 @@ Namespace Act.UI
         Public Event CurrentCompanyChanged As EventHandler
         Public Event CurrentGroupChanged As EventHandler
         Public Event CurrentOpportunityChanged As EventHandler
+        ''' <summary>Raised when the row with the focus of the company (group) list view changes.</summary>
+        Public Event CurrentListViewCompanyChanged As EventHandler
+        Public Event CurrentListViewGroupChanged As EventHandler
         Public Event AfterLogoff As EventHandler
         ''' <summary>Raised when the main window closes, before the logoff.</summary>
         Public Event UIClosing As EventHandler
@@ -129,8 +132,14 @@ Namespace Act.UI
         End Sub
 
         Private Sub ShowView(ByVal view As ActView)
-            ViewHost.Controls.Clear()
-            ViewHost.Controls.Add(view)
+            ' Views shown before stay in the view panel, hidden, as the host keeps them (their
+            ' toolbars can be found); the current one is in front.
+            For Each shown As Control In ViewHost.Controls
+                shown.Visible = False
+            Next
+            If Not ViewHost.Controls.Contains(view) Then ViewHost.Controls.Add(view)
+            view.Visible = True
+            view.BringToFront()
             _CurrentView = view
             ShowCommandBars()
             ViewBar.ShowTitle(CType(view, IView).InterfaceDisplayName)
@@ -186,6 +195,11 @@ Namespace Act.UI
                 Case "Group" : RaiseEvent CurrentGroupChanged(Me, EventArgs.Empty)
                 Case "Opportunity" : RaiseEvent CurrentOpportunityChanged(Me, EventArgs.Empty)
             End Select
+        End Sub
+
+        Friend Sub OnCurrentListViewRecordChanged(ByVal recordType As String)
+            If recordType = "Company" Then RaiseEvent CurrentListViewCompanyChanged(Me, EventArgs.Empty)
+            If recordType = "Group" Then RaiseEvent CurrentListViewGroupChanged(Me, EventArgs.Empty)
         End Sub
 
         ''' <summary>The window goes with the host's session: a database still open is closed.</summary>

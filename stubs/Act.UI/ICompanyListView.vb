@@ -2,5 +2,7 @@
 Namespace Act.UI
     Public Interface ICompanyListView
         Inherits ICompanyView
+        ''' <summary>The companies of the selected rows.</summary>
+        Function GetSelectedCompanies() As Act.Framework.Companies.Company()
     End Interface
 End Namespace

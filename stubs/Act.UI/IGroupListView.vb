@@ -2,5 +2,7 @@
 Namespace Act.UI
     Public Interface IGroupListView
         Inherits IGroupView
+        ''' <summary>The groups of the selected rows.</summary>
+        Function GetSelectedGroups() As Act.Framework.Groups.Group()
     End Interface
 End Namespace

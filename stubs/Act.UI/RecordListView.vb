@@ -79,6 +79,7 @@ Namespace Act.UI
                 Case "Group" : state.CurrentGroup = CType(record, Act.Framework.Groups.Group)
                 Case "Opportunity" : state.CurrentOpportunity = CType(record, Act.Framework.Opportunities.Opportunity)
             End Select
+            ActApplication.Instance.OnCurrentListViewRecordChanged(RecordType)
         End Sub
     End Class
 End Namespace

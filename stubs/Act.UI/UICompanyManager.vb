@@ -15,7 +15,8 @@ Namespace Act.UI
         ''' <summary>Makes the company current and shows it in the company detail view.</summary>
         Public Sub ShowCompany(ByVal company As Act.Framework.Companies.Company)
             App.ApplicationState.CurrentCompany = company
-            ShowDetailView()
+            ' The view already shown stays (no new ViewLoaded or CurrentViewChanged).
+            If App.CurrentView IsNot App.DetailViews("Company") Then ShowDetailView()
         End Sub
     End Class
 End Namespace

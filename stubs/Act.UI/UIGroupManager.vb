@@ -11,5 +11,12 @@ Namespace Act.UI
         Public Sub SelectGroupColumn(ByVal tableName As String, ByVal columnName As String)
             SelectColumn(tableName, columnName)
         End Sub
+
+        ''' <summary>Makes the group current and shows it in the group detail view.</summary>
+        Public Sub ShowGroup(ByVal group As Act.Framework.Groups.Group)
+            App.ApplicationState.CurrentGroup = group
+            ' The view already shown stays (no new ViewLoaded or CurrentViewChanged).
+            If App.CurrentView IsNot App.DetailViews("Group") Then ShowDetailView()
+        End Sub
     End Class
 End Namespace

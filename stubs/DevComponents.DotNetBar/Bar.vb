@@ -30,6 +30,19 @@ Namespace DevComponents.DotNetBar
             RaiseEvent ItemClick(item, EventArgs.Empty)
         End Sub
 
+        ''' <summary>The item of this name, Nothing if none.</summary>
+        Public Function GetItem(ByVal name As String) As BaseItem
+            For i = 0 To _Items.Count - 1
+                If _Items(i).Name = name Then Return _Items(i)
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>Lays the bar out anew after its items changed.</summary>
+        Public Sub RecalcSize()
+            PerformLayout()
+        End Sub
+
         ''' <summary>Lays the bar out anew; the size asked for is not kept.</summary>
         Public Sub SetSize(ByVal size As Size)
             PerformLayout()

@@ -25,11 +25,17 @@ Namespace DevComponents.DotNetBar
             Return Add(item, List.Count)
         End Function
 
+        ''' <summary>Inserts the item at the position; a position past the end appends it.</summary>
         Public Function Add(ByVal item As BaseItem, ByVal position As Integer) As Integer
+            position = Math.Min(position, List.Count)
             List.Insert(position, item)
             Owner.ShownItems.Insert(position, item.ToolStripItem)
             Return position
         End Function
+
+        Public Sub RemoveAt(ByVal index As Integer)
+            Remove(List(index))
+        End Sub
 
         Public Sub Remove(ByVal item As BaseItem)
             If List.Remove(item) Then Owner.ShownItems.Remove(item.ToolStripItem)

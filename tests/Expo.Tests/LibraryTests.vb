@@ -151,10 +151,10 @@ Public Class LibraryTests
         Assert.Equal("Expo Test", item.Text)
         Assert.Equal({"FormTrialSubscription|Expo Test"}, Answer(Sub() item.PerformClick(), Sub(f) Click(f, "btnCancel")))
         Dim bar = Find(Of DevComponents.DotNetBar.Bar)(Host.App, "Contact Detail Toolbar")
-        Assert.Equal(0, bar.Items.Count)
+        Dim hostItems = bar.Items.Count
         part.Command.ShouldShowToolbarButton(ACTFunctions.ViewType.ContactDetails) = True
         Host.App.ShowDetailView("Contact")
-        Dim button = CType(bar.Items(0), DevComponents.DotNetBar.ButtonItem)
+        Dim button = CType(bar.Items(hostItems), DevComponents.DotNetBar.ButtonItem)
         Assert.Equal("Fenmelix901", button.Tag)
         Assert.Equal({"FormTrialSubscription|Expo Test"}, Answer(Sub() button.ToolStripItem.PerformClick(), Sub(f) Click(f, "btnCancel")))
     End Sub

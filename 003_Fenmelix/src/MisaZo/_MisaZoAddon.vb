@@ -20,6 +20,10 @@ Namespace ACTExpo
          Database = CurrentUser
          All = LocalMachine
          Registry = CurrentUser
+         Server = CurrentUser
+         Just_Me = CurrentUser
+         File = CurrentUser
+         All_Users = LocalMachine
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

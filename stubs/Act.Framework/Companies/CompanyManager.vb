@@ -8,9 +8,9 @@ Namespace Act.Framework.Companies
             Me.Framework = framework
         End Sub
 
-        ''' <summary>Every record; the sort order is the data file's.</summary>
+        ''' <summary>Every record, in the order of the sort criteria (else the data file's).</summary>
         Public Function GetCompanies(ByVal sortCriteria As Object) As CompanyList
-            Return New CompanyList(From r In Framework.Store.Table("TBL_COMPANY").Rows.Cast(Of DataRow)() Select New Company(Framework, r))
+            Return New CompanyList(From r In StandInStore.Sorted(Framework.Store.Table("TBL_COMPANY").Rows.Cast(Of DataRow)(), sortCriteria) Select New Company(Framework, r))
         End Function
 
         ''' <summary>The field of the company records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
@@ -24,10 +24,26 @@ Namespace Act.Framework.Companies
             Return Framework.Store.FieldsOf("TBL_COMPANY", types).Select(Function(f) New CompanyFieldDescriptor(f)).ToArray()
         End Function
 
-        ''' <summary>The records with these IDs, in the order of the IDs.</summary>
+        ''' <summary>The tagged companies of a list, sorted.</summary>
+        Public Function GetTaggedCompanies(ByVal sortCriteria As Object, ByVal list As CompanyList) As CompanyList
+            Return GetCompaniesByID(sortCriteria, list.TaggedItems.Select(Function(c) c.ID).ToArray())
+        End Function
+
+        ''' <summary>The companies that are no division of another.</summary>
+        Public Function GetTopLevelCompanies(ByVal sortCriteria As Object) As CompanyList
+            Return New CompanyList(GetCompanies(sortCriteria).Where(Function(c) c.ParentID = Guid.Empty))
+        End Function
+
+        ''' <summary>The divisions of a company.</summary>
+        Public Function GetSubCompanies(ByVal company As Company, ByVal sortCriteria As Object) As CompanyList
+            Return New CompanyList(GetCompanies(sortCriteria).Where(Function(c) c.ParentID = company.ID))
+        End Function
+
+        ''' <summary>The records with these IDs, in the order of the sort criteria (else of the IDs).</summary>
         Public Function GetCompaniesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As CompanyList
             Dim table = Framework.Store.Table("TBL_COMPANY")
-            Return New CompanyList(From id In ids Let r = table.Rows.Find(id) Where r IsNot Nothing Select New Company(Framework, r))
+            Dim rows = From id In If(ids, {}).Distinct() Let r = table.Rows.Find(id) Where r IsNot Nothing Select r
+            Return New CompanyList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Company(Framework, r))
         End Function
 
         ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>

@@ -13,6 +13,21 @@ Namespace Act.Framework.Groups
             Return New GroupList(From r In StandInStore.Sorted(Framework.Store.Table("TBL_GROUP").Rows.Cast(Of DataRow)(), sortCriteria) Select New Group(Framework, r))
         End Function
 
+        ''' <summary>The tagged groups of a list, sorted.</summary>
+        Public Function GetTaggedGroups(ByVal sortCriteria As Object, ByVal list As GroupList) As GroupList
+            Return GetGroupsByID(sortCriteria, list.TaggedItems.Select(Function(g) g.ID).ToArray())
+        End Function
+
+        ''' <summary>The groups that are no subgroup of another.</summary>
+        Public Function GetTopLevelGroups(ByVal sortCriteria As Object) As GroupList
+            Return New GroupList(GetGroups(sortCriteria).Where(Function(g) g.ParentID = Guid.Empty))
+        End Function
+
+        ''' <summary>The subgroups of a group.</summary>
+        Public Function GetSubGroups(ByVal group As Group, ByVal sortCriteria As Object) As GroupList
+            Return New GroupList(GetGroups(sortCriteria).Where(Function(g) g.ParentID = group.ID))
+        End Function
+
         ''' <summary>The records with these IDs, in the order of the IDs (unknown IDs are skipped).</summary>
         Public Function GetGroupsByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As GroupList
             Dim table = Framework.Store.Table("TBL_GROUP")

@@ -26,6 +26,14 @@ Namespace Act.Framework.MutableEntities
             End Get
         End Property
 
+        ''' <summary>The records the user tagged in the list.</summary>
+        Public ReadOnly Property TaggedItems As New List(Of T)
+
+        ''' <summary>The place of the record (the same ID) in the list, -1 if it isn't in it.</summary>
+        Public Function IndexOf(ByVal item As T) As Integer
+            Return If(item Is Nothing, -1, Items.FindIndex(Function(x) x.ID = item.ID))
+        End Function
+
         ''' <summary>Whether the list holds the record (the same ID).</summary>
         Public Function Contains(ByVal item As T) As Boolean
             Return item IsNot Nothing AndAlso Items.Any(Function(x) x.ID = item.ID)

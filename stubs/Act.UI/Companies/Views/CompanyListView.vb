@@ -5,5 +5,9 @@ Namespace Act.UI.Companies.Views
         Implements ICompanyListView
 
         Public Overrides ReadOnly Property RecordType As String = "Company"
+
+        Public Function GetSelectedCompanies() As Act.Framework.Companies.Company() Implements ICompanyListView.GetSelectedCompanies
+            Return SelectedRecords.Cast(Of Act.Framework.Companies.Company)().ToArray()
+        End Function
     End Class
 End Namespace

@@ -5,5 +5,9 @@ Namespace Act.UI.Groups.Views
         Implements IGroupListView
 
         Public Overrides ReadOnly Property RecordType As String = "Group"
+
+        Public Function GetSelectedGroups() As Act.Framework.Groups.Group() Implements IGroupListView.GetSelectedGroups
+            Return SelectedRecords.Cast(Of Act.Framework.Groups.Group)().ToArray()
+        End Function
     End Class
 End Namespace

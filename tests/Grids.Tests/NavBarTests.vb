@@ -1,0 +1,98 @@
+' 079 CompGroupNavBar: the navigation bar on the company and group views steps through the records
+' with "n of m", with or without divisions and subgroups, and keeps list and detail in step.
+<Collection("Host")>
+Public Class NavBarTests
+    Implements IClassFixture(Of HostFixture)
+
+    Private ReadOnly F As HostFixture
+
+    Public Sub New(ByVal fixture As HostFixture)
+        F = fixture
+    End Sub
+
+    ''' <summary>The toolbar of a detail view ("Company") or list view ("Company List").</summary>
+    Private Function Bar(ByVal view As String) As DevComponents.DotNetBar.Bar
+        Dim v As Control = If(view.EndsWith(" List"), CType(F.App.ListViews(view.Split(" "c)(0)), Control), F.App.DetailViews(view))
+        Return v.Controls("barTopDockSite").Controls.OfType(Of DevComponents.DotNetBar.Bar)().Single(Function(b) b.Name.EndsWith("Toolbar"))
+    End Function
+
+    Private Shared Function Item(ByVal bar As DevComponents.DotNetBar.Bar, ByVal name As String) As DevComponents.DotNetBar.BaseItem
+        Return bar.GetItem(name & "FenmelixNavigator")
+    End Function
+
+    ''' <summary>Shows a view as a user in trial: the add-on asks the licence check on each view it
+    ''' puts its bar on.</summary>
+    Private Sub Show(ByVal view As Action)
+        Dialogs.InTrial(view)
+    End Sub
+
+    <Fact>
+    Public Sub CompanyBarStepsThroughTheCompaniesWithOrWithoutDivisions()
+        Dim state = F.App.ApplicationState
+        Show(Sub() F.App.ShowDetailView("Company"))
+        Dim companyBar = Bar("Company")
+        ' The bar walks the host's current company list.
+        Assert.Equal({"Demo Corp", "Circle Services", "Westside Services"}, state.CurrentCompanyList.Select(Function(c) c.Name))
+        Item(companyBar, "First").RaiseClick()
+        Assert.Equal("Demo Corp", state.CurrentCompany.Name)
+        Assert.Equal("1  of 3", Item(companyBar, "Position").Text.Trim())
+        Assert.False(Item(companyBar, "Previous").Enabled)
+        Item(companyBar, "Next").RaiseClick()
+        Assert.Equal("Circle Services", state.CurrentCompany.Name)
+        Assert.Equal("2  of 3", Item(companyBar, "Position").Text.Trim())
+        Item(companyBar, "Last").RaiseClick()
+        Assert.Equal("Westside Services", state.CurrentCompany.Name)
+        Assert.Equal("3  of 3", Item(companyBar, "Position").Text.Trim())
+        Assert.False(Item(companyBar, "Next").Enabled)
+        ' Without divisions the bar walks the top-level companies only, by name; with them again,
+        ' the divisions come back.
+        Item(companyBar, "Mode1").RaiseClick()
+        Assert.Equal({"Circle Services", "Demo Corp"}, state.CurrentCompanyList.Select(Function(c) c.Name))
+        Assert.Equal("Circle Services", state.CurrentCompany.Name)
+        Assert.Equal("1  of 2", Item(companyBar, "Position").Text.Trim())
+        Item(companyBar, "Mode1").RaiseClick()
+        Assert.Equal({"Circle Services", "Demo Corp", "Westside Services"}, state.CurrentCompanyList.Select(Function(c) c.Name))
+    End Sub
+
+    <Fact>
+    Public Sub GroupBarStepsThroughTheGroupsWithOrWithoutSubgroups()
+        Dim state = F.App.ApplicationState
+        Show(Sub() F.App.ShowDetailView("Group"))
+        Dim groupBar = Bar("Group")
+        Item(groupBar, "Last").RaiseClick()
+        Assert.Equal(state.CurrentGroupList.Count, state.CurrentGroupList.IndexOf(state.CurrentGroup) + 1)
+        Assert.False(Item(groupBar, "Last").Enabled)
+        Item(groupBar, "Previous").RaiseClick()
+        Assert.Equal(state.CurrentGroupList.Count - 1 & "  of " & state.CurrentGroupList.Count, Item(groupBar, "Position").Text.Trim())
+        ' The subgroup "Key Accounts" (of "Customers") goes and comes back, the list by name.
+        Item(groupBar, "Mode1").RaiseClick()
+        Assert.Equal({"Customers", "Newsletter", "Vendors"}, state.CurrentGroupList.Select(Function(g) g.Name))
+        Assert.Equal("1  of 3", Item(groupBar, "Position").Text.Trim())
+        Item(groupBar, "Mode1").RaiseClick()
+        Assert.Equal({"Customers", "Key Accounts", "Newsletter", "Vendors"}, state.CurrentGroupList.Select(Function(g) g.Name))
+    End Sub
+
+    <Fact>
+    Public Sub ListSelectionAndDetailPositionStayInStep()
+        Dim state = F.App.ApplicationState
+        Show(Sub() F.App.ShowDetailView("Company"))
+        Dim companyBar = Bar("Company")
+        Item(companyBar, "First").RaiseClick()
+        Item(companyBar, "Next").RaiseClick()
+        Dim second = state.CurrentCompany
+        ' The list selects the detail's company and counts with it.
+        Show(Sub() F.App.ShowListView("Company"))
+        Dim grid = F.App.ListViews("Company").Grid
+        Assert.Equal(2, grid.Selection.TopRow)
+        Dim listBar = Bar("Company List")
+        Assert.Equal("2 of 3", Item(listBar, "Position").Text)
+        Item(listBar, "Next").RaiseClick()
+        Assert.Equal("3 of 3", Item(listBar, "Position").Text)
+        Dim third = CType(grid.Rows(3).DataSource, Act.Framework.Companies.Company)
+        Assert.NotSame(second, third)
+        ' Back in the detail view, the company picked in the list is shown at its place.
+        Show(Sub() F.App.ShowDetailView("Company"))
+        Assert.Same(third, state.CurrentCompany)
+        Assert.Equal("3  of 3", Item(companyBar, "Position").Text.Trim())
+    End Sub
+End Class
