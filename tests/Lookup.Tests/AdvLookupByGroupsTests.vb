@@ -6,6 +6,13 @@ Public Class AdvLookupByGroupsTests
     Private Const Name As String = "Advanced Lookup by Groups"
     Private Shared ReadOnly SchemeFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "alg-tests")
 
+    ''' <summary>Each test starts as on a new computer, its 21-day trial not begun (the add-on's code
+    ''' is 129; the trial lock keeps its dates under these keys).</summary>
+    Public Sub New()
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion").DeleteValue(Fenmelix.ACTExpo.Crypto.EncryptString("FirstRun129"), False)
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Classes\Software\Microsoft\Windows\CurrentVersion\").DeleteValue(Fenmelix.ACTExpo.Crypto.EncryptString("LastRun129"), False)
+    End Sub
+
     Private Shared Sub Click(ByVal f As Form, ByVal ParamArray path As String())
         Dim items = f.MainMenuStrip.Items
         Dim item As ToolStripMenuItem = Nothing
