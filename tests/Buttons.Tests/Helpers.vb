@@ -46,4 +46,24 @@ Public Module Helpers
             End If
         End Using
     End Sub
+
+    ''' <summary>Presses the right button on a control (on the part that takes the press) and returns the
+    ''' menu it shows; the menu runs its own loop while shown, which another thread ends.</summary>
+    Public Function RightClickMenu(ByVal owner As Control, Optional ByVal pressed As Control = Nothing) As ContextMenu
+        Dim menu = owner.GetType().GetProperty("ContextMenu1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+        Using closer As New Threading.Timer(Sub()
+                                                Dim shown = CType(menu.GetValue(owner), ContextMenu)
+                                                If shown Is Nothing Then Return
+                                                Dim tracker = GetType(Menu).GetProperty("Tracker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shown)
+                                                tracker?.GetType().GetMethod("Deactivate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(tracker, Nothing)
+                                            End Sub, Nothing, 300, 300)
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(If(pressed, owner), {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+        End Using
+        Return CType(menu.GetValue(owner), ContextMenu)
+    End Function
+
+    ''' <summary>The texts of a menu's items.</summary>
+    Public Function Texts(ByVal items As Menu.MenuItemCollection) As String()
+        Return items.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray()
+    End Function
 End Module
