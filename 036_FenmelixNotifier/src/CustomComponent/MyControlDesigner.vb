@@ -80,7 +80,7 @@ Namespace CustomComponent
             If sDatabasePath = "" Then
                 Initialize_DBData()
             End If
-            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 ' Control must implement the interface for the chosen type, or the conversion
                 ' throws InvalidCastException. If the type is still Unknown, no Case matches and
                 ' the control stays unbound.

@@ -23,7 +23,7 @@ LayoutToolboxItemFriendlyName, _
 CustomControl(True), _
 Tabable(True)> _
 Public Class Notifier
-    Inherits Fenmelix.Notifier.CustomComponent.NotifierControl
+    Inherits Fenmelix.Notifier.NotifierControl
     Implements IContactFieldBoundControl
     Implements ICompanyFieldBoundControl
     Implements IGroupFieldBoundControl
