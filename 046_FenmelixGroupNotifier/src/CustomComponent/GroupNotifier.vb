@@ -67,7 +67,7 @@ Namespace CustomComponent
             Dim FieldChoice As New FrmFields
             ' Database data is loaded only while sDatabasePath is still empty.
             If sDatabasePath = "" Then Call Initialize_DBData()
-            If FieldChoice.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If FieldChoice.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 cBinder.GroupFieldDescriptor = FieldChoice.ReturnedField
 
                 Dim siteObject As IServiceProvider = Control.Site
@@ -294,7 +294,7 @@ Namespace CustomComponent
             ' unregistered. Nothing is shown when the product was already registered.
             Dim bRegBefore As Boolean = ExpReg.Registered
             Dim frm As New FormAboutReg(cAppName, cAppVersion, ExpReg, cTrialDays)
-            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 'Check the registration key
                 If Not bRegBefore Then
                     If ExpReg.Registered = True Then
@@ -495,7 +495,7 @@ Namespace CustomComponent
             Dim bRegBefore As Boolean = ExpReg.Registered
             Dim frm As New FormAboutReg(cAppName, cAppVersion, ExpReg, cTrialDays)
             frm.ShowDialog()
-            If frm.DialogResult = Windows.Forms.DialogResult.OK Then
+            If frm.DialogResult = System.Windows.Forms.DialogResult.OK Then
                 If Not bRegBefore Then
                     If ExpReg.Registered = True Then
                         MessageBox.Show("Congratulations. You are now fully registered." & vbCrLf & "Please restart the program and enjoy it!")
@@ -548,7 +548,7 @@ Namespace CustomComponent
         Private Sub Notifier_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
             Select Case e.Button
                 ' Only the right button opens the menu.
-                Case Windows.Forms.MouseButtons.Right
+                Case System.Windows.Forms.MouseButtons.Right
                     Call ShowMenu(sender, e)
             End Select
         End Sub

@@ -22,6 +22,8 @@ Namespace Act.Framework.Database
         EmailAddress
         PhoneNumber
         [String]
+        ''' <summary>A type none of the above names; no field descriptor is of it.</summary>
+        Unknown = -1
         ''' <summary>The time-only type under the name some versions give it.</summary>
         Time = TimeOnly
         ''' <summary>The types under the names earlier versions give them: text fields by length, numbers
