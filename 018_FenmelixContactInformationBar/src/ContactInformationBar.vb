@@ -80,6 +80,11 @@ Public Class ContactInformationBar : Implements IContactFieldBoundControl, IUpda
 
     End Sub
 
+    ''' <summary>No filter: every field type may be bound.</summary>
+    Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements IContactFieldBoundControl.GetFieldTypeFilter
+        Return Nothing
+    End Function
+
 
     Public Shared ReadOnly Property LayoutToolboxFriendlyName() As String
         Get
