@@ -406,7 +406,7 @@ Namespace CustomComponent
         Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements Act.Framework.ComponentModel.IContactFieldBoundControl.GetFieldTypeFilter
         End Function
 
-        Public Sub UpdateValue() Implements Act.Framework.ComponentModel.IContactFieldBoundControl.UpdateValue, Act.Framework.ComponentModel.ICompanyFieldBoundControl.UpdateValue, Act.Framework.ComponentModel.IGroupFieldBoundControl.UpdateValue
+        Public Sub UpdateValue() Implements Act.Framework.ComponentModel.IUpdateableComponent.UpdateValue
             'this function will only be called (1) By Act! or (2) by something outside Act. 
             'therefore, we Also need to check to be sure that the Manager is not null here...
             If Not Manager Is Nothing Then
