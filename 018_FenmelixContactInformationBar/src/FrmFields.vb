@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The Contact InformationBar designer's field picker: the contact fields, and whether to add a caption
-''' label beside the control. Logs on with the stored details first.
+''' label beside the control. Logs on with the stored details first (also for the Contact
+''' InfoBar UserRestricted's designer).
 ''' </summary>
 Public Class FrmFields
     Public ReturnedField As Act.Framework.Contacts.ContactFieldDescriptor
@@ -11,6 +12,7 @@ Public Class FrmFields
     End Sub
 
     Private Sub FrmFields_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If sDatabasePath = "" Then Initialize_DBData()
         If sDatabasePath = "" OrElse Not LogonFM(fACTdbFile, sDatabasePath, sCurrentUserName, sPassword) Then
             MessageBox.Show("Unable to logon to your database. Please try again later with the correct password!", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return

@@ -74,7 +74,7 @@ Public Class ContactUserRestrictedMemoFieldInfoBar
 
     End Sub
 
-    Public Property ContactListComponent() As Act.Framework.ComponentModel.ContactListComponent Implements Act.Framework.ComponentModel.IContactListBoundComponent.ContactListComponent
+    Public Property ContactListComponent() As Act.Framework.ComponentModel.ContactListComponent Implements Act.Framework.ComponentModel.IContactListBoundControl.ContactListComponent
         Get
             Return List
         End Get
@@ -84,6 +84,11 @@ Public Class ContactUserRestrictedMemoFieldInfoBar
             If Not List Is Nothing Then AddHandler List.Connected, AddressOf Me.OnConnected
         End Set
     End Property
+
+    ''' <summary>No filter: every field type may be bound.</summary>
+    Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements IContactFieldBoundControl.GetFieldTypeFilter
+        Return Nothing
+    End Function
 
     Public Property ContactFieldDescriptor() As Act.Framework.Contacts.ContactFieldDescriptor Implements Act.Framework.ComponentModel.IContactFieldBoundControl.ContactFieldDescriptor
         Get

@@ -36,6 +36,11 @@ Namespace Act.Framework.Database
         DecimalSigned = [Decimal]
         DecimalUnsigned = Number
         [Date] = DateOnly
+        Text = Character
+        MemoText = Memo
+        Logical = YesNo
+        [Double] = [Decimal]
+        [Integer] = Number
         ''' <summary>The picture type under the name later versions give it.</summary>
         Image = Picture
     End Enum
