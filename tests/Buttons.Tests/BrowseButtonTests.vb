@@ -4,11 +4,12 @@ Imports Act.Framework.ComponentModel
 
 <Collection("Host")>
 Public Class BrowseButtonTests
-    Implements IClassFixture(Of HostFixture)
+    Implements IClassFixture(Of ButtonsFixture)
 
     Private ReadOnly Fixture As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal launched As ButtonsFixture)
+        Dim fixture = launched.Host
         Me.Fixture = fixture
         fixture.App.Show()
         TrialUsed(Nothing)
@@ -56,7 +57,7 @@ Public Class BrowseButtonTests
     End Sub
 
     <Fact>
-    Public Sub PlacedOnALayoutInTheDesignerItAsksAFieldOfTheLayoutsRecordsForThePath()
+    Public Sub PlacedOnALayoutInTheDesignerItAsksAFieldOfTheLayoutsRecordsForThePathAndItsVerbTheDefaultFolder()
         Dim designer As LayoutDesigner = Nothing
         Dim seen = Shown(Sub() designer = New LayoutDesigner(Browse.GetType(), Fixture.App.DetailViews("Contact")), New Dictionary(Of String, Action(Of Form)) From {
             {"FormFields", Sub(f)
@@ -67,7 +68,8 @@ Public Class BrowseButtonTests
         Assert.Equal({"FormFields"}, seen)
         Assert.Equal("TBL_CONTACT.CUST_DOCUMENT", CType(CObj(designer.Control).FieldDescriptor, DBFieldDescriptor).Name)
         Assert.Equal("...", CObj(designer.Control).ButtonText)
-        Assert.True(designer.Verbs.Cast(Of ComponentModel.Design.DesignerVerb)().Any(Function(v) v.Text = "Select Default Folder"))
+        RunFolderVerb(designer, "Select Default Folder", IO.Path.GetTempPath())
+        Assert.Equal(IO.Path.GetTempPath(), CObj(designer.Control).DefaultFolder)
         designer.Surface.Dispose()
     End Sub
 End Class

@@ -4,11 +4,12 @@ Imports Act.Framework.ComponentModel
 
 <Collection("Host")>
 Public Class EBoardTests
-    Implements IClassFixture(Of HostFixture)
+    Implements IClassFixture(Of ButtonsFixture)
 
     Private ReadOnly Fixture As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal launched As ButtonsFixture)
+        Dim fixture = launched.Host
         Me.Fixture = fixture
         fixture.App.Show()
         fixture.App.ShowDetailView("Contact")

@@ -66,4 +66,31 @@ Public Module Helpers
     Public Function Texts(ByVal items As Menu.MenuItemCollection) As String()
         Return items.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray()
     End Function
+
+    ''' <summary>Runs a designer verb that asks a folder and answers Mono's folder dialog (the designer's
+    ''' FolderBrowserDialog1) with the path, as a pick in its tree does.</summary>
+    Public Sub RunFolderVerb(ByVal designer As ActHost.LayoutDesigner, ByVal verb As String, ByVal path As String)
+        Dim dialog = designer.Designer.GetType().GetProperty("FolderBrowserDialog1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Shown(Sub() designer.RunVerb(verb), New Dictionary(Of String, Action(Of Form)) From {
+            {"DialogForm", Sub(f)
+                               GetType(FolderBrowserDialog).GetField("selectedPath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(dialog.GetValue(designer.Designer), path)
+                               f.DialogResult = DialogResult.OK
+                           End Sub}})
+    End Sub
 End Module
+
+''' <summary>The launcher for a test class, started and closed as HostFixture does, answering the windows
+''' that open meanwhile, so that an error window a part shows while the host closes waits for no user.</summary>
+Public Class ButtonsFixture
+    Implements IDisposable
+
+    Public Host As HostFixture
+
+    Public Sub New()
+        Answering(Sub() Host = New HostFixture())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Answering(Sub() Host.Dispose())
+    End Sub
+End Class

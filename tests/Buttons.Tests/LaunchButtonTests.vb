@@ -5,11 +5,12 @@ Imports System.Windows.Forms.Design
 
 <Collection("Host")>
 Public Class LaunchButtonTests
-    Implements IClassFixture(Of HostFixture)
+    Implements IClassFixture(Of ButtonsFixture)
 
     Private ReadOnly Fixture As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal launched As ButtonsFixture)
+        Dim fixture = launched.Host
         Me.Fixture = fixture
         fixture.App.Show()
         TrialUsed(Nothing)
@@ -74,10 +75,12 @@ Public Class LaunchButtonTests
     End Sub
 
     <Fact>
-    Public Sub LaunchButtonVerbSetsTheFileFromTheFileDialog()
+    Public Sub LaunchButtonVerbsSetTheFileAndTheFolderFromTheirDialogs()
         Dim designer = Fixture.Designer(Launch.GetType().FullName)
         Shown(Sub() designer.RunVerb("Select the program or file to open..."), New Dictionary(Of String, Action(Of Form)) From {{"DialogForm", Sub(f) ChooseFile(f, "/usr/bin/touch")}})
         Assert.Equal("/usr/bin/touch", CObj(designer.Control).File)
+        RunFolderVerb(designer, "Select the folder to open...", IO.Path.GetTempPath())
+        Assert.Equal(IO.Path.GetTempPath(), CObj(designer.Control).Folder)
         designer.Surface.Dispose()
     End Sub
 End Class

@@ -1,11 +1,12 @@
 ' The right-click menus of the buttons and boards: help and About, which shows the registration.
 <Collection("Host")>
 Public Class MenuTests
-    Implements IClassFixture(Of HostFixture)
+    Implements IClassFixture(Of ButtonsFixture)
 
     Private ReadOnly Fixture As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal launched As ButtonsFixture)
+        Dim fixture = launched.Host
         Me.Fixture = fixture
         fixture.App.Show()
         fixture.App.ShowDetailView("Contact")

@@ -5,12 +5,13 @@ Imports Fenmelix.BrowseButton.CustomComponent
 
 <Collection("Host")>
 Public Class OldBrowseButtonTests
-    Implements IClassFixture(Of HostFixture)
+    Implements IClassFixture(Of ButtonsFixture)
 
     Private ReadOnly Fixture As HostFixture
     Private ReadOnly Folder As String = IO.Directory.CreateDirectory(Mark()).FullName
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal launched As ButtonsFixture)
+        Dim fixture = launched.Host
         Me.Fixture = fixture
         fixture.App.Show()
         fixture.App.ShowDetailView("Contact")
@@ -77,7 +78,7 @@ Public Class OldBrowseButtonTests
     End Sub
 
     <Fact>
-    Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
+    Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheFieldAndItsVerbTheDefaultFolder()
         Dim designer As LayoutDesigner = Nothing
         Dim seen = Shown(Sub() designer = New LayoutDesigner(GetType(BrowseButton)), New Dictionary(Of String, Action(Of Form)) From {
             {"frmChooseLayoutType", Sub(f)
@@ -96,6 +97,8 @@ Public Class OldBrowseButtonTests
             Assert.Equal("Category", button.GroupFieldDescriptor.DisplayName)
             Assert.Equal("...", button.Text_)
             Assert.Equal({"Select Default Folder"}, designer.Verbs.Cast(Of ComponentModel.Design.DesignerVerb)().Select(Function(v) v.Text).ToArray())
+            RunFolderVerb(designer, "Select Default Folder", Folder)
+            Assert.Equal(Folder, button.DefaultFolder)
         Finally
             designer.Surface.Dispose()
         End Try

@@ -2,11 +2,12 @@
 ' harmless local command that the test names (touch on a file of its own).
 <Collection("Host")>
 Public Class OldLaunchButtonTests
-    Implements IClassFixture(Of HostFixture)
+    Implements IClassFixture(Of ButtonsFixture)
 
     Private ReadOnly Fixture As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal launched As ButtonsFixture)
+        Dim fixture = launched.Host
         Me.Fixture = fixture
         fixture.App.Show()
         PackTrialUsed(Nothing)
@@ -54,11 +55,13 @@ Public Class OldLaunchButtonTests
     End Sub
 
     <Fact>
-    Public Sub FileVerbSetsTheProgramFromTheFileDialog()
+    Public Sub VerbsSetTheProgramAndTheFolderFromTheirDialogs()
         Dim designer = Fixture.Designer("Fenmelix.LaunchButton.Fenmelix.LaunchButton")
         Assert.Equal({"Program or file to open", "Folder to open"}, designer.Verbs.Cast(Of ComponentModel.Design.DesignerVerb)().Select(Function(v) v.Text).ToArray())
         Shown(Sub() designer.RunVerb("Program or file to open"), New Dictionary(Of String, Action(Of Form)) From {{"DialogForm", Sub(f) ChooseFile(f, "/usr/bin/touch")}})
         Assert.Equal("/usr/bin/touch", CObj(designer.Control).File)
+        RunFolderVerb(designer, "Folder to open", IO.Path.GetTempPath())
+        Assert.Equal(IO.Path.GetTempPath(), CObj(designer.Control).Folder)
         designer.Surface.Dispose()
     End Sub
 End Class
