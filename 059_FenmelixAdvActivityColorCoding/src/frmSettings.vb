@@ -97,11 +97,11 @@ Public Class frmSettings
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         SaveColors()
-        Me.DialogResult = Windows.Forms.DialogResult.OK  ' Tell Act! this form was closed with the OK button
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK  ' Tell Act! this form was closed with the OK button
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel  ' Tell Act! this form was closed with the Cancel button
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel  ' Tell Act! this form was closed with the Cancel button
     End Sub
 
     Private Sub ListView1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.Resize

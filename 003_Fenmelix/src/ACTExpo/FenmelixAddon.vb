@@ -56,6 +56,8 @@ Public Class FenmelixAddon
         ACT143 = ACT2011_to_v21
         Version15_3 = ACT2013_to_v22
         V2013 = ACT2013
+        ' An add-on for every version of the host.
+        AllActVersions = 1
     End Enum
 
     Private _name As String
@@ -288,6 +290,7 @@ Public Class FenmelixAddon
             ' The running product always reports one version. The configured value may be a range,
             ' so each case lists every range that covers that version.
             Dim v As ActVersion = ACTFunctions.GetCurrentVersionOfACT(ACTAPPL)
+            If _ACTVersion = ActVersion.AllActVersions Then Return True
 
             Select Case v
                 Case ActVersion.ACT2011, ActVersion.ACT2012

@@ -19,7 +19,10 @@ Namespace ACTExpo
         Private _downloadURL As String
         Private _NewestVersion As String
 
+        Private ReadOnly _AddonName As String
+
         Sub New(ByVal Addon As FenmelixAddon)
+            _AddonName = Addon.Name
             Dim urlbase As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "UpdateServerURL", ""))
             If urlbase = "" Then
                 _UpdateStatus = UpdateStatus.NotConnectedError
@@ -64,6 +67,19 @@ Namespace ACTExpo
                 Return _downloadURL
             End Get
         End Property
+
+        ''' <summary>Tells the user the outcome of the check; for a newer version, offers to open its
+        ''' download page.</summary>
+        Public Sub CheckForUpdate()
+            Select Case _UpdateStatus
+                Case UpdateStatus.UpToDate
+                    MessageBox.Show("You have the latest version.", _AddonName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Case UpdateStatus.Obsolete
+                    If MessageBox.Show("Version " & _NewestVersion & " is available. Open its download page?", _AddonName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes AndAlso _downloadURL <> "" Then Process.Start(_downloadURL)
+                Case Else
+                    MessageBox.Show("The update server could not be reached.", _AddonName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End Select
+        End Sub
 
         Public ReadOnly Property MostRecentVersion() As String
             Get

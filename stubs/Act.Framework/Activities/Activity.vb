@@ -16,6 +16,24 @@ Namespace Act.Framework.Activities
             Row.AcceptChanges()
         End Sub
 
+        ''' <summary>The colour of its banner in the calendar (BANNERCOLOR, an ARGB number; empty when not set).</summary>
+        Public Shadows Property BannerColor As System.Drawing.Color
+            Get
+                Return If(Row.Table.Columns.Contains("BANNERCOLOR") AndAlso Row("BANNERCOLOR") IsNot DBNull.Value, System.Drawing.Color.FromArgb(CInt(Row("BANNERCOLOR"))), System.Drawing.Color.Empty)
+            End Get
+            Set(ByVal value As System.Drawing.Color)
+                If Not Row.Table.Columns.Contains("BANNERCOLOR") Then Row.Table.Columns.Add("BANNERCOLOR", GetType(String))
+                Row("BANNERCOLOR") = value.ToArgb().ToString()
+            End Set
+        End Property
+
+        ''' <summary>Its priority (the Priority field), Nothing when not set.</summary>
+        Public Shadows ReadOnly Property Priority As ActivityPriority
+            Get
+                Return If(Row.Table.Columns.Contains("Priority"), Framework?.Activities.GetActivityPriority(Row("Priority").ToString()), Nothing)
+            End Get
+        End Property
+
         Public ReadOnly Property ActivityId As Guid
             Get
                 Return CType(Row("ID"), Guid)
@@ -38,7 +56,7 @@ Namespace Act.Framework.Activities
         End Property
 
         ''' <summary>The name of the user it is scheduled for (its organizer, ORGANIZERID).</summary>
-        Public ReadOnly Property ScheduledFor As String
+        Public Overrides ReadOnly Property ScheduledFor As String
             Get
                 Dim id = If(Row.Table.Columns.Contains("ORGANIZERID"), Row("ORGANIZERID").ToString(), "")
                 Return If(Framework?.Store.Users.FirstOrDefault(Function(u) u.ID.ToString() = id)?.DisplayName, "")

@@ -31,6 +31,31 @@ Namespace Act.Framework.Activities
             Return GetActivityTypes().FirstOrDefault(Function(t) String.Equals(t.Name, Trim(name), StringComparison.OrdinalIgnoreCase))
         End Function
 
+        ''' <summary>The type with that number; Nothing when there is none.</summary>
+        Public Function GetActivityType(ByVal id As Integer) As ActivityType
+            Return GetActivityTypes().FirstOrDefault(Function(t) t.ActivityTypeId = id)
+        End Function
+
+        ''' <summary>The host's priorities, Low (0), Medium (1) and High (2).</summary>
+        Public Function GetActivityPriorities(ByVal includeInactive As Boolean) As ActivityPriority()
+            Return {"Low", "Medium", "High"}.Select(Function(name, i) New ActivityPriority(name, i)).ToArray()
+        End Function
+
+        Public Function GetActivityPriority(ByVal id As Integer) As ActivityPriority
+            Return GetActivityPriorities(True).FirstOrDefault(Function(p) p.Id = id)
+        End Function
+
+        Public Function GetActivityPriority(ByVal name As String) As ActivityPriority
+            Return GetActivityPriorities(True).FirstOrDefault(Function(p) String.Equals(p.Name, name, StringComparison.OrdinalIgnoreCase))
+        End Function
+
+        ''' <summary>Every scheduled activity from start to the end of the end date, in the data file's order.</summary>
+        Public Function GetActivities(ByVal start As Date, ByVal [end] As Date) As ActivityList
+            Dim table = Framework.Store.Table("TBL_ACTIVITY")
+            If table Is Nothing Then Return New ActivityList({})
+            Return New ActivityList(From r In table.Rows.Cast(Of DataRow)() Select a = New Activity(r) With {.Framework = Framework} Where a.OccurTime >= start AndAlso a.OccurTime < [end].Date.AddDays(1))
+        End Function
+
         Public Function GetActivitiesForContact(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal contact As Contacts.Contact, ByVal restriction As FirstInstanceRestriction) As ActivityList
             Return Query(sort, filters, "CONTACTID", contact.ID, Date.MinValue, Date.MaxValue, restriction)
         End Function

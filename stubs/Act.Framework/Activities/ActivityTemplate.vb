@@ -20,6 +20,13 @@ Namespace Act.Framework.Activities
 
         Friend Framework As ActFramework
 
+        ''' <summary>The name of the user it is scheduled for (its organizer).</summary>
+        Public Overridable ReadOnly Property ScheduledFor As String
+            Get
+                Return If(Organizer?.ToString(), "")
+            End Get
+        End Property
+
         ''' <summary>Schedules the activity: a new row of TBL_ACTIVITY for its first contact (and first
         ''' company, group, opportunity), with its type, regarding, times, alarm (LEADMINUTES, -1: none), organizer and series.</summary>
         Public Overridable Sub Update()

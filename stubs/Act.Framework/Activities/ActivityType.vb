@@ -9,6 +9,9 @@ Namespace Act.Framework.Activities
             Me.Name = name : ActivityTypeId = id
         End Sub
 
+        ''' <summary>Whether the type can be scheduled (every type of the stand-in).</summary>
+        Public ReadOnly Property IsActive As Boolean = True
+
         Public Overrides Function ToString() As String
             Return Name
         End Function

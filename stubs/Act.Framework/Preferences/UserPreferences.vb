@@ -18,5 +18,26 @@ Namespace Act.Framework.Preferences
                          rows.FirstOrDefault(Function(r) Not table.Columns.Contains("USERID") OrElse r("USERID") Is DBNull.Value))
             Return row IsNot Nothing AndAlso Boolean.Parse(CStr(row("VALUE")))
         End Function
+
+        ''' <summary>Sets the user's own preference to the number.</summary>
+        Public Sub SetIntValue(ByVal name As String, ByVal value As Integer)
+            Dim table = Framework.Store.Table("TBL_PREFERENCE")
+            If table Is Nothing Then
+                table = Framework.Store.Tables.Tables.Add("TBL_PREFERENCE")
+                table.Columns.Add("ID", GetType(Guid))
+                table.PrimaryKey = {table.Columns("ID")}
+            End If
+            For Each col In {"NAME", "VALUE", "USERID"}
+                If Not table.Columns.Contains(col) Then table.Columns.Add(col, GetType(String))
+            Next
+            Dim user = Framework.CurrentUser.ID.ToString()
+            Dim row = table.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) String.Equals(CStr(r("NAME")), name, StringComparison.OrdinalIgnoreCase) AndAlso String.Equals(r("USERID").ToString(), user, StringComparison.OrdinalIgnoreCase))
+            If row Is Nothing Then
+                row = table.NewRow()
+                row("ID") = Guid.NewGuid() : row("NAME") = name : row("USERID") = user
+                table.Rows.Add(row)
+            End If
+            row("VALUE") = value.ToString()
+        End Sub
     End Class
 End Namespace

@@ -13,6 +13,11 @@ Namespace Act.Framework.Users
             End Get
         End Property
 
+        ''' <summary>The user with that ID; Nothing when there is none.</summary>
+        Public Function GetUser(ByVal id As Guid) As User
+            Return Framework.Store.Users.FirstOrDefault(Function(u) u.ID = id)
+        End Function
+
         Public ReadOnly Property Users As User()
             Get
                 Return Framework.Store.Users.ToArray()

@@ -4,24 +4,11 @@ Imports System.Text
 
 Namespace ACTExpo.Files
 ''' <summary>
-''' Wraps one INI file through the Win32 profile functions; each call passes the file path again, so
-''' nothing is held open between calls.
+''' Wraps one INI file through the profile functions (OldIniFile.Profile.vb); each call passes the
+''' file path again, so nothing is held open between calls.
 ''' </summary>
-Public Class OldIniFile
+Partial Public Class OldIniFile
     Private _FileFullPath As String
-    '/***************************** Declarations **************************************/
-    Private Declare Function GetPrivateProfileInt Lib "kernel32.dll" Alias "GetPrivateProfileIntA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal nDefault As Integer, ByVal lpFileName As String) As Integer
-    Private Declare Function WritePrivateProfileString Lib "kernel32.dll" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    Private Declare Function GetPrivateProfileString Lib "kernel32.dll" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As StringBuilder, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    Private Declare Function GetPrivateProfileSectionNames Lib "kernel32" Alias "GetPrivateProfileSectionNamesA" (ByVal lpszReturnBuffer() As Byte, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    Private Declare Function WritePrivateProfileSection Lib "kernel32.dll" Alias "WritePrivateProfileSectionA" (ByVal lpAppName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    ''' <summary>
-    ''' Char() overload used by GetSectionKeys: the key list is null-separated, and marshalling into
-    ''' a StringBuilder would cut it at the first null.
-    ''' </summary>
-    Public Declare Auto Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileString" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString() As Char, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-
-
     ''' <summary>
     ''' Buffer size in characters for values and section names; MAX_ENTRY1 sizes the key-name list.
     ''' </summary>
