@@ -103,6 +103,26 @@ Public Class InformationBarTests
         End Try
     End Sub
 
+    ''' <summary>The strip itself (also 110's): a left click on it is a click, a right click goes to
+    ''' InfoBarMouseDown, and its close link hides it.</summary>
+    <Fact>
+    Public Sub TheStripTellsClicksFromRightClicksAndItsCloseLinkHidesIt()
+        Using owner As New Form, strip As New InfoBar With {.Visible = False}
+            owner.Controls.Add(strip) : owner.Show()
+            Dim seen As New List(Of String)
+            AddHandler strip.InfoClick, Sub() seen.Add("click")
+            AddHandler strip.InfoBarMouseDown, Sub() seen.Add("right")
+            strip.ShowInfo()
+            Assert.True(Own(strip))
+            Press(Find(Of Control)(strip, "lblInfo"), MouseButtons.Left)
+            Press(Find(Of Control)(strip, "lblImage"), MouseButtons.Right)
+            Assert.Equal({"click", "right"}, seen)
+            Dim close = Find(Of LinkLabel)(strip, "cmdExit")
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(close, {New LinkLabelLinkClickedEventArgs(close.Links(0))})
+            Assert.False(Own(strip))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
         Fenmelix.Contact_ButtonCheckBox.Initialize_DBData()
