@@ -53,6 +53,20 @@ Public Class CompanyNotifierTests
     End Sub
 
     <Fact>
+    Public Sub OnceTheTrialIsOverItShowsNoIcon()
+        TrialUsed(22)
+        Dim n As New CompanyNotifier With {.CompanyFieldDescriptor = Fixture.App.ActFramework.Companies.GetCompanyFieldDescriptor("TBL_COMPANY.REVENUE", True),
+            .Condition1 = ">0", .ImageCondition1Met = Fenmelix.Notifier.NotifierControl.NotifierIcon.Red16}
+        Try
+            Fixture.App.DetailViews("Company").PlaceLayoutControl(n)
+            Show(0)
+            Assert.Null(n.Image)
+        Finally
+            n.Parent.Controls.Remove(n) : n.Dispose() : TrialUsed(Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DesignerAsksTheCompanyFieldAndAddsItsCaption()
         Dim d As LayoutDesigner = Nothing
         Dim seen = Answer(Sub()
