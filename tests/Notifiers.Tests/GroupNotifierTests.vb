@@ -31,7 +31,6 @@ Public Class GroupNotifierTests
 
     <Fact>
     Public Sub DesignerAsksTheGroupFieldAndAddsItsCaption()
-        Fenmelix.Contact_ButtonCheckBox.Initialize_DBData()
         Dim d As LayoutDesigner = Nothing
         Dim offered As String() = Nothing
         Dim seen = Answer(Sub()

@@ -125,7 +125,6 @@ Public Class InformationBarTests
 
     <Fact>
     Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
-        Fenmelix.Contact_ButtonCheckBox.Initialize_DBData()
         Dim d As LayoutDesigner = Nothing
         Dim seen = Answer(Sub() d = New LayoutDesigner(GetType(InformationBar)),
                           [When]("frmChooseLayoutType", Sub(f)

@@ -110,8 +110,6 @@ Public Class NotifierTests
 
     <Fact>
     Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
-        ' The pickers are the General Pack's (015), which log on with the General Pack's logon details.
-        Fenmelix.Contact_ButtonCheckBox.Initialize_DBData()
         Dim d As LayoutDesigner = Nothing
         Dim seen = Answer(Sub() d = New LayoutDesigner(GetType(Notifier)),
                           [When]("frmChooseLayoutType", Sub(f)

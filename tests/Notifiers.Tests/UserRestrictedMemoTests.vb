@@ -94,7 +94,6 @@ Public Class UserRestrictedMemoTests
 
     <Fact>
     Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
-        Fenmelix.Contact_ButtonCheckBox.Initialize_DBData()
         Dim d As LayoutDesigner = Nothing
         Dim seen = Answer(Sub() d = New LayoutDesigner(GetType(UserRestrictedMemoFieldInfoBar)),
                           [When]("frmChooseLayoutType", Sub(f)
