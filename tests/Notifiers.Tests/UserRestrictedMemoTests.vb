@@ -102,12 +102,12 @@ Public Class UserRestrictedMemoTests
                                                         End Sub),
                           [When]("FrmFields", Sub(f)
                                                   Dim list = Find(Of ListBox)(f, "ListBox1")
-                                                  list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Category")
+                                                  list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Description")
                                                   Find(Of Button)(f, "btnOK").PerformClick()
                                               End Sub))
         Try
             Assert.Equal({"frmChooseLayoutType", "FrmFields"}, seen)
-            Assert.Equal("Category", CType(d.Control, UserRestrictedMemoFieldInfoBar).GroupFieldDescriptor.DisplayName)
+            Assert.Equal("Description", CType(d.Control, UserRestrictedMemoFieldInfoBar).GroupFieldDescriptor.DisplayName)
         Finally
             d.Surface.Dispose()
         End Try
