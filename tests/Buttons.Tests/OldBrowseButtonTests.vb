@@ -54,6 +54,25 @@ Public Class OldBrowseButtonTests
     End Sub
 
     <Fact>
+    Public Sub OnACompanyLayoutItShowsAndWritesTheCurrentCompanysField()
+        Fixture.App.ShowDetailView("Company")
+        Dim industry = Fixture.App.ActFramework.Companies.GetCompanyFieldDescriptor("TBL_COMPANY.INDUSTRY", True)
+        Dim company = Fixture.App.ApplicationState.CurrentCompany
+        Dim before = industry.GetValue(company)
+        Dim button As New BrowseButton With {.LayoutType = MyControlDesigner.LayoutType.Company, .CompanyFieldDescriptor = industry, .DefaultFolder = Folder}
+        Fixture.App.DetailViews("Company").PlaceLayoutControl(button)
+        Try
+            Assert.Equal(before, button.GetType().GetProperty("FileName", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(button))
+            ClickChoosing(button, IO.Path.Combine(Folder, "offer.pdf"))
+            Assert.Equal("offer.pdf", industry.GetValue(company))
+        Finally
+            industry.SetValue(company, before)
+            Fixture.App.DetailViews("Company").PanelDetail.Controls.Remove(button)
+            Fixture.App.ShowDetailView("Contact")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ShowsTheFieldsFileOfTheCurrentContact()
         Dim button = Fixture.LayoutControl(GetType(BrowseButton).FullName)
         Document.SetValue(Contact(0), "a.pdf")
