@@ -30,6 +30,21 @@ Public Class GroupNotifierTests
     End Sub
 
     <Fact>
+    Public Sub PollsTheFieldAndRedrawsWhenItChanges()
+        Dim category = Fixture.App.ActFramework.Groups.GetGroupFieldDescriptor("TBL_GROUP.CATEGORY", True)
+        Dim n = CType(Fixture.LayoutControl(GetType(GroupNotifier).FullName), GroupNotifier)
+        Assert.Equal(0, Shown(2))
+        Dim keyAccounts = Fixture.App.ApplicationState.CurrentGroup
+        Try
+            category.SetValue(keyAccounts, "Marketing")
+            Assert.True(WaitFor(Function() n.Image IsNot Nothing AndAlso n.Image.Width = 32))
+        Finally
+            category.SetValue(keyAccounts, Nothing)
+        End Try
+        Assert.True(WaitFor(Function() n.Image Is Nothing))
+    End Sub
+
+    <Fact>
     Public Sub DesignerAsksTheGroupFieldAndAddsItsCaption()
         Dim d As LayoutDesigner = Nothing
         Dim offered As String() = Nothing
