@@ -51,6 +51,15 @@ Public Class OldBrowseButtonTests
         ' A file outside the default folder keeps its whole path.
         ClickChoosing(button, "/etc/hostname")
         Assert.Equal("/etc/hostname", Document.GetValue(Contact(1)))
+        ' Browsing for a folder keeps the chosen folder the same way.
+        button.BrowseFor = Fenmelix.BrowseButton.BrowseButtonCtl.BType.Folder
+        Dim dialog = CType(button.GetType().GetProperty("FolderBrowserDialog1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(button), FolderBrowserDialog)
+        Shown(Sub() Click(button.Controls.OfType(Of Button)().Single()), New Dictionary(Of String, Action(Of Form)) From {
+            {"DialogForm", Sub(f)
+                               GetType(FolderBrowserDialog).GetField("selectedPath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(dialog, IO.Path.Combine(Folder, "Offers"))
+                               f.DialogResult = DialogResult.OK
+                           End Sub}})
+        Assert.Equal("Offers", Document.GetValue(Contact(1)))
     End Sub
 
     <Fact>
