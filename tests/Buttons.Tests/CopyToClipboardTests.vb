@@ -34,8 +34,8 @@ Public Class CopyToClipboardTests
     <Fact>
     Public Sub ClickCopiesTheTemplateFilledWithTheCurrentRecordsFields()
         Fixture.App.ApplicationState.CurrentContact = Contact(1)
-        Assert.Empty(Copied("To: [Contact]" & vbLf & "[Title] (" & "[InternalID])"))
-        Assert.Equal("To: Allison Mikola" & vbCrLf & "Sales Manager (" & Contact(1).ID.ToString() & ")", Clipboard.GetText())
+        Assert.Empty(Copied("To: [Contact]" & vbLf & "[Title] (" & "[InternalID])" & vbLf & "[NowDate]"))
+        Assert.Equal("To: Allison Mikola" & vbCrLf & "Sales Manager (" & Contact(1).ID.ToString() & ")" & vbCrLf & Now.ToShortDateString(), Clipboard.GetText())
     End Sub
 
     <Fact>
