@@ -71,6 +71,20 @@ Public Class ContactUserRestrictedMemoTests
     End Sub
 
     <Fact>
+    Public Sub RightClickOffersHelpWithManualAndAbout()
+        Dim box As New ContactUserRestrictedMemoFieldInfoBar With {.ContactFieldDescriptor = Links()}
+        Fixture.App.DetailViews("Contact").PlaceLayoutControl(box)
+        Try
+            Show(0)
+            Dim help = MenuOf(box, box).MenuItems(2)
+            Assert.Equal({"User's manual", "-", "About..."}, help.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray())
+            Assert.Equal({"FormAboutReg"}, Answer(Sub() help.MenuItems(2).PerformClick()))
+        Finally
+            box.Parent.Controls.Remove(box) : box.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ShowsTheContactsMemoAndWritesItBack()
         Dim allison = Show(1)
         Dim before = Links().GetValue(allison)
