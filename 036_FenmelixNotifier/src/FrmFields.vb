@@ -2,7 +2,7 @@ Imports Act.Framework.ComponentModel
 
 ''' <summary>
 ''' The Notifier Pack designers' field picker: the fields of the layout's record type (contact,
-''' company or group), on the form of 046's group field picker. Logs on with the pack's stored logon
+''' company or group; contact when none is named), on the form of 046's group field picker. Logs on with the pack's stored logon
 ''' details first.
 ''' </summary>
 Public Class FrmFields
@@ -10,7 +10,7 @@ Public Class FrmFields
     Public ShouldAddLabel As Boolean
     Private ReadOnly Kind As CustomComponent.MyControlDesigner.LayoutType
 
-    Public Sub New(ByVal LayoutType As CustomComponent.MyControlDesigner.LayoutType)
+    Public Sub New(Optional ByVal LayoutType As CustomComponent.MyControlDesigner.LayoutType = CustomComponent.MyControlDesigner.LayoutType.Contact)
         InitializeComponent()
         Kind = LayoutType
     End Sub
