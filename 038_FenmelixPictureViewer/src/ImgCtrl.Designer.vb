@@ -50,6 +50,6 @@ Partial Public Class ImgCtrl
         Me.ResumeLayout(False)
 
     End Sub
-    Public WithEvents lblName As System.Windows.Forms.Label
+    Protected Friend WithEvents lblName As System.Windows.Forms.Label
 
 End Class
