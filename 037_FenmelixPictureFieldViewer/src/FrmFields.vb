@@ -41,7 +41,7 @@ Public Class FrmFields
         ' instead of trying the stored credentials.
         If sDatabasePath = "" Then
             Dim LogonForm As New FormLogon("", "", "")
-            If LogonForm.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
+            If LogonForm.ShowDialog() = DialogResult.Cancel Then
                 bClose = True
                 Exit Sub
             End If
@@ -73,7 +73,7 @@ Public Class FrmFields
 
         ' This is Nothing when no item is selected. Setting DialogResult closes the modal dialog.
         ReturnedField = CType(ListBox1.SelectedItem, DBFieldDescriptor)
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = DialogResult.OK
 
     End Sub
 
@@ -90,7 +90,7 @@ Public Class FrmFields
             ACTFM.LogOn(DBPath, User, Password)
         Catch ex As Exception
             Dim LogonForm As New FormLogon(DBName.CoreFileName, DBPath, sCurrentUserName)
-            If LogonForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If LogonForm.ShowDialog() = DialogResult.OK Then
                 DBName = New FileInfoExt(LogonForm.ReturnedDB)
 
                 'Open the DBs registry key

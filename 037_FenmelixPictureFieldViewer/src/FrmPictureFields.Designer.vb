@@ -20,7 +20,7 @@ Partial Class FrmPictureFields
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents btnClose As System.Windows.Forms.Button
-    Friend WithEvents sltFields As Fenmelix.PictureFieldViewer.SelectComboNotSorted
+    Friend WithEvents sltFields As SelectComboNotSorted
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -28,7 +28,7 @@ Partial Class FrmPictureFields
         Me.btnOK = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.btnClose = New System.Windows.Forms.Button
-        Me.sltFields = New Fenmelix.PictureFieldViewer.SelectComboNotSorted
+        Me.sltFields = New SelectComboNotSorted
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label3 = New System.Windows.Forms.Label
         Me.SuspendLayout()

@@ -50,6 +50,6 @@ Partial Public Class ImgCtrl
         Me.ResumeLayout(False)
 
     End Sub
-    Protected Friend WithEvents lblName As System.Windows.Forms.Label
+    Public WithEvents lblName As System.Windows.Forms.Label
 
 End Class

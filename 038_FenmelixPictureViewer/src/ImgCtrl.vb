@@ -115,6 +115,17 @@ Public Class ImgCtrl
             Me.m_Behavior = Value
         End Set
     End Property
+    Private m_UseFieldName As Boolean = True
+    <System.ComponentModel.Category("Behavior")> _
+    <System.ComponentModel.Description("Whether or not to display the field name as title for the image if no other title is set.")> _
+    Public Property UseFieldName() As Boolean
+        Get
+            Return m_UseFieldName
+        End Get
+        Set(ByVal Value As Boolean)
+            m_UseFieldName = Value
+        End Set
+    End Property
     ''' <summary>
     ''' Colors are applied on load even if they were never set. The label becomes white and the
     ''' group box black, while the control's own BackColor stays SystemColors.Control.

@@ -104,6 +104,15 @@ Public Module Module1
     Public RowFields(0) As Act.Framework.Contacts.ContactFieldDescriptor
     Public ColFields(0) As Act.Framework.Contacts.ContactFieldDescriptor
     Public vImages() As clsImage
+    ''' <summary>The pictures the sort window lists, under the name the field viewers hand them by.</summary>
+    Public Property Images() As clsImage()
+        Get
+            Return vImages
+        End Get
+        Set(ByVal value As clsImage())
+            vImages = value
+        End Set
+    End Property
     Public ExpReg As New FenmelixRegistrationInfo(1, 11, 2, "6,4,3,?,1,7,9,2,8,?,7", "PICTUREFIELDVIEWER")
     Public Log As clsTraceLog
     Public ACTFM As Act.Framework.ActFramework

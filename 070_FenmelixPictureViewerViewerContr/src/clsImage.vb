@@ -57,6 +57,29 @@ Public Class clsImage
         End If
 
     End Sub
+    ''' <summary>
+    ''' A picture held in a picture field of the record rather than in a file; it is named after the
+    ''' field.
+    ''' </summary>
+    Sub New(ByVal Field As Act.Framework.ComponentModel.DBFieldDescriptor, ByVal Image As Image, ByVal Title As String, ByVal Rotation As RotateFlipType)
+        m_Field = Field
+        m_image = Image
+        m_img = Field.ToString()
+        m_title = Title
+        m_Rotation = Rotation
+    End Sub
+    Private m_Field As Act.Framework.ComponentModel.DBFieldDescriptor
+    Private m_image As Image
+    ReadOnly Property Field() As Act.Framework.ComponentModel.DBFieldDescriptor
+        Get
+            Return m_Field
+        End Get
+    End Property
+    ReadOnly Property Image() As Image
+        Get
+            Return m_image
+        End Get
+    End Property
     ReadOnly Property FullPath() As String
         Get
             Return m_fullpath

@@ -84,6 +84,12 @@ Namespace Act.UI
             DetailViews.Add("Company", New Companies.Views.CompanyDetailView())
             DetailViews.Add("Group", New Groups.Views.GroupDetailView())
             DetailViews.Add("Opportunity", New OpportunityView.OpportunityDetailView())
+            ' The detail views sit in the window from the start, hidden until shown, so the layout
+            ' controls placed on them are in the window as the host's are.
+            For Each view In DetailViews.Values
+                view.Visible = False
+                ViewHost.Controls.Add(view)
+            Next
             ShowCommandBars()
             RegisterCommand("act-ui://com.act/application/menu/file/save", Sub(urn) TryCast(CurrentView, DetailView)?.SaveRecord())
             menus("act-ui://com.act/application/menu/schedule").AddSubItem(New Core.CommandBarButton("Activity...", "Activity...", Nothing, "act-ui://com.act/application/menu/schedule/activity", Nothing))

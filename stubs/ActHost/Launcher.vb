@@ -87,6 +87,13 @@ Public Class Launcher
             If layout IsNot Nothing Then
                 For Each p In layout.<Property>
                     Dim prop = t.GetProperty(p.@Name)
+                    ' A list property (the picture fields a viewer shows) is stored as its items.
+                    If p.<Item>.Any() Then
+                        For Each item In p.<Item>
+                            CType(prop.GetValue(control, Nothing), IList).Add(item.Value)
+                        Next
+                        Continue For
+                    End If
                     prop.SetValue(control, If(p.@Field Is Nothing, System.ComponentModel.TypeDescriptor.GetConverter(prop.PropertyType).ConvertFromInvariantString(p.@Value), FieldDescriptor(prop.PropertyType, p.@Field)), Nothing)
                 Next
             End If

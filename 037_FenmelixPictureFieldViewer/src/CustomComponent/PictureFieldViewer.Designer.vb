@@ -3,7 +3,7 @@ Imports Fenmelix.Act.Controls
 Namespace CustomComponent
 
     Partial Class PictureFieldViewer
-        Inherits Fenmelix.PictureFieldViewer.CustomComponent.ImgCtrl
+        Inherits ImgCtrl
 
         Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
         Friend WithEvents mnuSep As System.Windows.Forms.MenuItem

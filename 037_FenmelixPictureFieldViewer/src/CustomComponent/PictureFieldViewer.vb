@@ -1286,7 +1286,7 @@ Namespace CustomComponent
             End Set
         End Property
 
-        Public Function GetFieldTypeFilter1() As FieldDataType() Implements ICompanyFieldBoundControl.GetFieldTypeFilter
+        Public Function GetFieldTypeFilter1() As FieldDataType() Implements ICompanyFieldBoundControl.GetFieldTypeFilter, IContactFieldBoundControl.GetFieldTypeFilter
 
         End Function
 
