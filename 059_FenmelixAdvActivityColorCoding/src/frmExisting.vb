@@ -7,8 +7,8 @@ Imports Act.Framework.Activities
 Public Class frmExisting
     Inherits Form
 
-    Friend WithEvents dtpFrom As New DateTimePicker With {.Name = "dtpFrom", .Location = New Point(60, 36), .Width = 120, .Format = DateTimePickerFormat.Short}
-    Friend WithEvents dtpTo As New DateTimePicker With {.Name = "dtpTo", .Location = New Point(230, 36), .Width = 120, .Format = DateTimePickerFormat.Short}
+    Friend WithEvents txtFrom As New TextBox With {.Name = "txtFrom", .Location = New Point(60, 36), .Width = 120}
+    Friend WithEvents txtTo As New TextBox With {.Name = "txtTo", .Location = New Point(230, 36), .Width = 120}
     Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(194, 76)}
     Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(276, 76), .DialogResult = DialogResult.Cancel}
 
@@ -21,10 +21,10 @@ Public Class frmExisting
         Controls.Add(New Label With {.Text = String.Format("Color the activities scheduled in these dates by {0}:", currentColorCodeType.ToString.Replace("_", " ")), .Location = New Point(12, 12), .AutoSize = True})
         Controls.Add(New Label With {.Text = "From:", .Location = New Point(12, 40), .AutoSize = True})
         Controls.Add(New Label With {.Text = "To:", .Location = New Point(196, 40), .AutoSize = True})
-        Controls.AddRange(New Control() {dtpFrom, dtpTo, btnOK, btnCancel})
+        Controls.AddRange(New Control() {txtFrom, txtTo, btnOK, btnCancel})
         AcceptButton = btnOK : CancelButton = btnCancel
-        dtpFrom.Value = Today.AddYears(-1)
-        dtpTo.Value = Today.AddYears(1)
+        txtFrom.Text = Today.AddYears(-1).ToShortDateString()
+        txtTo.Text = Today.AddYears(1).ToShortDateString()
     End Sub
 
     ''' <summary>The scheme's key of an activity: its type's, priority's or user's name.</summary>
@@ -41,8 +41,12 @@ Public Class frmExisting
     End Function
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        If Not IsDate(txtFrom.Text) OrElse Not IsDate(txtTo.Text) Then
+            MessageBox.Show("Enter the first and the last date.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
         Dim count = 0
-        For Each acty As Activity In ACTAPPL.ActFramework.Activities.GetActivities(dtpFrom.Value.Date, dtpTo.Value.Date)
+        For Each acty As Activity In ACTAPPL.ActFramework.Activities.GetActivities(CDate(txtFrom.Text).Date, CDate(txtTo.Text).Date)
             Dim key = ColorKey(acty)
             If key IsNot Nothing AndAlso dicColors.ContainsKey(key) AndAlso acty.BannerColor.ToArgb() <> dicColors(key).ToArgb() Then
                 acty.BannerColor = dicColors(key)
