@@ -78,6 +78,7 @@ Friend Class ActivityThread
         If Not bStop Then
           Try
             If curActivity Is Nothing Then
+              _ActivityIndicator.curActivity = Nothing
               _ActivityIndicator.Text = _ActivityIndicator.NoActivityText
               _ActivityIndicator.mnuEdit.Text = "New..."
             Else

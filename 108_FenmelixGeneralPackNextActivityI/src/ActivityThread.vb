@@ -85,6 +85,7 @@ Class ActivityThread
                 'No (more) Events found
                 Try
                     If Me.curActivity Is Nothing Then
+                        _ActivityIndicator.curActivity = Nothing
                         _ActivityIndicator.Text = _ActivityIndicator.NoActivityText
                         _ActivityIndicator.mnuEdit.Text = "New..."
                     Else

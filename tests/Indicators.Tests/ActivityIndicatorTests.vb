@@ -151,7 +151,7 @@ Public Class ActivityIndicatorTests
         popUp.Close()
     End Sub
 
-    <Fact(Skip:="Open: 003's HasUserClearedAccess checks the host version against 003's own list, which holds no version for 044's pack add-ons (CurrentVersion, Act2023), so Edit stops at the version message")>
+    <Fact>
     Public Sub DoubleClickEditsTheActivityOrSchedulesAMeetingWhenThereIsNone()
         ScheduleAllisonsWeek()
         Dim [next] = PlaceOn(NextType, "Contact")
