@@ -14,6 +14,8 @@ Public Class FenmelixAddon
     ''' </summary>
     Public Shadows Enum ActVersion
         Act20XX = 0
+        Ver2005 = 7
+        Act2005SP3 = 7
         CurrentVersion = 0
         v14 = 14
         v142 = 142
@@ -25,6 +27,7 @@ Public Class FenmelixAddon
         v16Plus = 16
         v17 = 17
         ACT17 = 17
+        ACT19 = 19
         V2019R2 = 21
         Act2023 = 25
     End Enum

@@ -27,19 +27,24 @@ Namespace Act.UI
         ''' <summary>Asks for the regarding and the time of a new activity of the type with the current
         ''' contact; OK schedules it.</summary>
         Public Sub ScheduleNewActivity(ByVal type As Act.Framework.Activities.ActivityType)
+            ScheduleNewActivity(type, Now, Now.AddHours(1), If(App.ApplicationState.CurrentContact Is Nothing, Nothing, App.ActFramework.Contacts.GetContactAsContactList(App.ApplicationState.CurrentContact)))
+        End Sub
+
+        ''' <summary>The same with the contacts and the start and end it proposes; OK keeps that length.</summary>
+        Public Sub ScheduleNewActivity(ByVal type As Act.Framework.Activities.ActivityType, ByVal startTime As Date, ByVal endTime As Date, ByVal contacts As Act.Framework.Contacts.ContactList)
             Dim template = App.ActFramework.Activities.CreateActivity()
             template.Type = type
-            If App.ApplicationState.CurrentContact IsNot Nothing Then template.ActivityContacts.Add(App.ApplicationState.CurrentContact)
+            If contacts IsNot Nothing Then template.ActivityContacts.AddRange(contacts.Cast(Of Act.Framework.Contacts.Contact)())
             Using dialog As New Form With {.Name = "ScheduleActivity", .Text = "Schedule " & type.Name, .Size = New Size(320, 140)}
                 Dim regarding As New TextBox With {.Name = "txtRegarding", .Dock = DockStyle.Top}
-                Dim start As New DateTimePicker With {.Name = "dtpStart", .Dock = DockStyle.Top, .Format = DateTimePickerFormat.Custom, .CustomFormat = "g", .Value = Now}
+                Dim start As New DateTimePicker With {.Name = "dtpStart", .Dock = DockStyle.Top, .Format = DateTimePickerFormat.Custom, .CustomFormat = "g", .Value = startTime}
                 Dim ok As New Button With {.Name = "btnOK", .Text = "OK", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
                 dialog.Controls.AddRange(New Control() {start, regarding, ok})
                 dialog.AcceptButton = ok
                 If dialog.ShowDialog(App) <> DialogResult.OK Then Return
                 template.Regarding = regarding.Text
                 template.StartTime = start.Value
-                template.EndTime = start.Value.AddHours(1)
+                template.EndTime = start.Value.Add(endTime - startTime)
             End Using
             template.Update()
         End Sub
