@@ -14,6 +14,7 @@ Public Class FenmelixAddon
     ''' </summary>
     Public Shadows Enum ActVersion
         Act20XX = 0
+        Act2005SP3 = 7
         Ver2005 = 7
         Act2005SP3 = 7
         CurrentVersion = 0
