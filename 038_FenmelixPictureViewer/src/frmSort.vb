@@ -10,6 +10,12 @@ Public Class frmSort
         InitializeComponent()
     End Sub
 
+    ''' <summary>The sort window over the pictures a viewer hands it.</summary>
+    Public Sub New(ByVal images As clsImage())
+        Me.New()
+        vImages = images
+    End Sub
+
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub

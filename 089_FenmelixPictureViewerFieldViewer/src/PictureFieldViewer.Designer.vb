@@ -21,7 +21,7 @@ Partial Class PictureFieldViewer
     Public WithEvents lblMissing As System.Windows.Forms.Label
     Public WithEvents lblScroller As System.Windows.Forms.Label
     Public WithEvents txtTitle As System.Windows.Forms.TextBox
-    Public WithEvents img As Fenmelix.PictureViewer.FieldViewerControl.Component.ScaleImage
+    Public WithEvents img As Fenmelix.PictureViewer.ScaleImage
 
     Private Sub InitializeComponent()
 
