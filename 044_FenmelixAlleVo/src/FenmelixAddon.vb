@@ -26,6 +26,7 @@ Public Class FenmelixAddon
         ACT145 = 145
         ACT15 = 15
         v16Plus = 16
+        ACT2014 = 16
         v17 = 17
         ACT17 = 17
         ACT19 = 19

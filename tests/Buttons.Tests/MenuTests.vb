@@ -40,7 +40,8 @@ Public Class MenuTests
         ' The browse button's add-on is one of the host versions sold by subscription (v22 on).
         For Each about In {({"Fenmelix.GeneralPack.BrowseButton.Component.BrowseButton", "FormAboutSubscription"}),
                            ({"Fenmelix.GeneralPack.CopyToClipboardButton.Component.CopyToClipboardButton", "FormAboutReg"}),
-                           ({"Fenmelix.GeneralPack.Eboard.Component.EBoard", "FormAboutReg"})}
+                           ({"Fenmelix.GeneralPack.Eboard.Component.EBoard", "FormAboutReg"}),
+                           ({"Fenmelix.GeneralPack.GenerateDocument.Component.GenerateDocument", "FormAboutReg"})}
             Dim owner = Placed(about(0))
             Dim menu = Offered(owner, If(TypeOf owner Is UserControl, owner.Controls.OfType(Of Button)().Single(), Nothing))
             Assert.Equal({"Online help", "-", "About..."}, menu.Item1)

@@ -3,6 +3,7 @@
 Namespace Act.Framework.SupplementalFiles
     Public Enum SupplementalType
         Template
+        Templates
         Layout
         Report
         Query

@@ -8,9 +8,9 @@ Namespace Act.Framework.SupplementalFiles
             Me.Root = root
         End Sub
 
-        ''' <summary>The folder of a kind of file ("...\Templates"); create makes it when missing.</summary>
+        ''' <summary>The folder of a kind of file ("...\Templates" for Template and Templates); create makes it when missing.</summary>
         Public Function GetTypePath(ByVal type As SupplementalType, ByVal create As Boolean) As String
-            Dim path = IO.Path.Combine(Root, type.ToString() & "s")
+            Dim path = IO.Path.Combine(Root, type.ToString().TrimEnd("s"c) & "s")
             If create Then IO.Directory.CreateDirectory(path)
             Return path
         End Function

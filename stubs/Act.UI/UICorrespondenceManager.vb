@@ -1,0 +1,28 @@
+' Stand-in for the host's Act.UI UICorrespondenceManager (ActApplication.UICorrespondenceManager): the
+' host's Write menu. The host's word-processor merge is not rebuilt: a document written from a template
+' is the template's copy for the current contact, kept in the database's Documents folder.
+Namespace Act.UI
+    Public Class UICorrespondenceManager
+        Private ReadOnly App As ActApplication
+
+        Friend Sub New(ByVal app As ActApplication)
+            Me.App = app
+        End Sub
+
+        ''' <summary>The open dialog's filter of the template files the host writes from.</summary>
+        Public ReadOnly Property TemplateFilter As String
+            Get
+                Return "Templates (*.adt;*.tpl;*.rtf;*.docx;*.doc)|*.adt;*.tpl;*.rtf;*.docx;*.doc|All files (*.*)|*.*"
+            End Get
+        End Property
+
+        ''' <summary>Writes a document for the current contact from the template: "template - contact.ext"
+        ''' in the Documents folder. A missing template throws, as the host's does.</summary>
+        Public Sub WriteOther(ByVal template As String)
+            Dim contact = App.ApplicationState.CurrentContact
+            Dim folder = App.ActFramework.SupplementalFileManager.Workgroup.GetTypePath(Act.Framework.SupplementalFiles.SupplementalType.Document, True)
+            Dim name = IO.Path.GetFileNameWithoutExtension(template) & If(contact Is Nothing, "", " - " & contact.FullName) & IO.Path.GetExtension(template)
+            IO.File.Copy(template, IO.Path.Combine(folder, name), True)
+        End Sub
+    End Class
+End Namespace
