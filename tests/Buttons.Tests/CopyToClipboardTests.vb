@@ -70,7 +70,7 @@ Public Class CopyToClipboardTests
         End Try
     End Sub
 
-    <Fact(Skip:="Open: the editor's syntax box (003's RTextSyntax) calls user32 LockWindowUpdate on each change, which Mono lacks")>
+    <Fact>
     Public Sub CommandVerbEditsTheTemplateWithTheLayoutsFields()
         Dim designer = New LayoutDesigner(Copy.GetType(), Fixture.App.DetailViews("Contact"))
         Try

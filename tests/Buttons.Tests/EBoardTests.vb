@@ -65,7 +65,7 @@ Public Class EBoardTests
         End Try
     End Sub
 
-    <Fact(Skip:="Open: the edit box opens under the board at the window's place from user32 GetWindowRect, which Mono lacks")>
+    <Fact>
     Public Sub DoubleClickEditsTheValueAndSavesIt()
         Show(1)
         Shown(Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Board, {EventArgs.Empty}),
