@@ -200,11 +200,12 @@ Public Class DetailsView
         Get
             If _TextFieldList Is Nothing Then
                 Select Case Type
-                    Case ACTFunctions.TableType.NUTable
+                    Case ACTFunctions.TableType.NUTable, ACTFunctions.TableType.Contact
+                        ' The host's contact layout fields are NuPicklistControls.
                         Return ACTExpo.SearchLayout.FieldControlsByType("Act.UI.PickList.NuPicklistControl", _DetailsView)
                     Case ACTFunctions.TableType.Contact, ACTFunctions.TableType.Company, ACTFunctions.TableType.Group, ACTFunctions.TableType.Opportunity, ACTFunctions.TableType.Product, ACTFunctions.TableType.Promotion, ACTFunctions.TableType.Quote
                         ' The control type name is built from the entity type's enum name. For
-                        ' example, Contact gives "Act.UI.PickList.ContactPicklistControl".
+                        ' example, Company gives "Act.UI.PickList.CompanyPicklistControl".
                         Return ACTExpo.SearchLayout.FieldControlsByType("Act.UI.PickList." & Type.ToString & "PicklistControl", _DetailsView)
                     Case Else
                         ' Entity types without picklist controls yield Nothing, which callers must

@@ -24,6 +24,10 @@ Namespace Act.UI
             For Each b In {"tagAllButton:Tag All", "untagAllButton:Untag All", "lookupSelected:Lookup Selected", "omitSelected:Omit Selected"}
                 bar.Items.Add(New DevComponents.DotNetBar.ButtonItem(b.Split(":"c)(0), b.Split(":"c)(1)))
             Next
+            ' The company and group lists' check box that takes in divisions or subgroups; the options button.
+            If TypeOf Me Is ICompanyListView Then bar.Items.Add(New DevComponents.DotNetBar.ControlContainerItem("includeSubCompaniesContainer", New CheckBox With {.Text = "Include Divisions"}))
+            If TypeOf Me Is IGroupListView Then bar.Items.Add(New DevComponents.DotNetBar.ControlContainerItem("includeSubGroupsContainer", New CheckBox With {.Text = "Include Subgroups"}))
+            bar.Items.Add(New DevComponents.DotNetBar.ButtonItem("item_336", "Options"))
             Dim dockSite As New DevComponents.DotNetBar.DockSite With {.Name = "barTopDockSite", .Dock = DockStyle.Top, .Height = 56}
             dockSite.Controls.Add(bar)
             ' The view's toolbar ("Contact List Toolbar", ...) above the options bar; a click on one of

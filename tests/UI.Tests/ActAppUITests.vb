@@ -36,6 +36,8 @@ Public Class ActAppUITests
         Assert.Same(SearchLayout.ControlByType("Act.Shared.Windows.Forms.ActFlexGrid", cv.TabControl.TabPages("contactsTab")), cv.ContactsTab.TheGrid)
         F.App.ShowDetailView("Contact")
         Dim ctv As New ContactDetailsView(F.App.CurrentView)
+        Assert.Contains("Title", ctv.TextFieldList.Select(Function(c) CStr(CObj(c.Control).FieldDescriptor.DisplayName)))
+        Assert.Equal({"NuPicklistControl"}, Names(ctv.TextFieldList).Distinct())
         Assert.Equal({"ContactCheckBox"}, Names(ctv.CheckboxFieldList))
         Assert.Equal({"ContactMemoControl", "ContactMemoControl"}, Names(ctv.MemoFieldList))
         Assert.Equal("groupsCtrl", ctv.GroupsTab.GroupGrid.Parent.Name)
