@@ -426,7 +426,7 @@ Public Class GridGroup
 
                 Case Lookups.OperatorEnum.equalsTo, Lookups.OperatorEnum.greaterThan, Lookups.OperatorEnum.greaterThanOrEqualTo, Lookups.OperatorEnum.lessThan, Lookups.OperatorEnum.lessThanOrEqualTo, Lookups.OperatorEnum.notEqualsTo
 
-                  If RuleManager.compareValue(value, activeRuleSet.Rules.Item(rulePathIndex).Value(colType), colType, activeRuleSet.Rules.Item(rulePathIndex).FieldOperator) Then
+                  If RuleManager.compareValue(value, activeRuleSet.Rules.Item(rulePathIndex).CriteriaRealValue(colType), colType, activeRuleSet.Rules.Item(rulePathIndex).FieldOperator) Then
                     meetsCriteria = True
                   End If
 
@@ -451,7 +451,7 @@ Public Class GridGroup
                     Dim dayDiff As Integer = CInt(DateDiff(DateInterval.Day, Now.Date, CDate(value).Date))
 
                     ' As with inLastXDays, X = 3 matches today plus the next 3 days.
-                    If dayDiff >= 0 AndAlso dayDiff < activeRuleSet.Rules.Item(rulePathIndex).Value(colType) + 1 Then
+                    If dayDiff >= 0 AndAlso dayDiff < activeRuleSet.Rules.Item(rulePathIndex).CriteriaRealValue(colType) + 1 Then
                       meetsCriteria = True
                     End If
                   End If
@@ -459,7 +459,7 @@ Public Class GridGroup
                 Case Lookups.OperatorEnum.dayIs
 
                   If IsDate(value) Then
-                    If Day(CDate(value)) = activeRuleSet.Rules.Item(rulePathIndex).Value(colType) Then
+                    If DateAndTime.Day(CDate(value)) = activeRuleSet.Rules.Item(rulePathIndex).CriteriaRealValue(colType) Then
                       meetsCriteria = True
                     End If
                   End If
@@ -467,7 +467,7 @@ Public Class GridGroup
                 Case Lookups.OperatorEnum.monthIs
 
                   If IsDate(value) Then
-                    If Month(CDate(value)) = activeRuleSet.Rules.Item(rulePathIndex).Value(colType) Then
+                    If Month(CDate(value)) = activeRuleSet.Rules.Item(rulePathIndex).CriteriaRealValue(colType) Then
                       meetsCriteria = True
                     End If
                   End If
@@ -475,7 +475,7 @@ Public Class GridGroup
                 Case Lookups.OperatorEnum.yearIs
 
                   If IsDate(value) Then
-                    If Year(CDate(value)) = activeRuleSet.Rules.Item(rulePathIndex).Value(colType) Then
+                    If Year(CDate(value)) = activeRuleSet.Rules.Item(rulePathIndex).CriteriaRealValue(colType) Then
                       meetsCriteria = True
                     End If
                   End If
@@ -484,7 +484,7 @@ Public Class GridGroup
 
                   If IsDate(value) Then
                     ' The bound is inclusive, so a date equal to the criteria matches.
-                    If value >= CDate(activeRuleSet.Rules.Item(rulePathIndex).Value(colType)) Then
+                    If value >= CDate(activeRuleSet.Rules.Item(rulePathIndex).CriteriaRealValue(colType)) Then
                       meetsCriteria = True
                     End If
                   End If
@@ -492,7 +492,7 @@ Public Class GridGroup
 
                   If IsDate(value) Then
                     ' The bound is inclusive, so a date equal to the criteria matches.
-                    If value <= CDate(activeRuleSet.Rules.Item(rulePathIndex).Value(colType)) Then
+                    If value <= CDate(activeRuleSet.Rules.Item(rulePathIndex).CriteriaRealValue(colType)) Then
                       meetsCriteria = True
                     End If
                   End If

@@ -128,9 +128,9 @@ Imports Plugin
 
     Public Function GetFileName() As String
         Dim name As String = String.Format("{0}", Fenmelix.ACTExpo.Windows.Windows.RemoveCharactersIllegalForFileNaming(Me.Name))
-        ' The file name is the cleaned Name plus SCHEME_EXTENSION, placed in the add-on's data
-        ' folder.
-        Return String.Format("{0}{1}", IO.Path.Combine(ThisAddon.DataFolder, name), SCHEME_EXTENSION)
+        ' The file name is the cleaned Name plus SCHEME_EXTENSION, placed in the data folder of the
+        ' preferences, where the schemes are listed from.
+        Return String.Format("{0}{1}", IO.Path.Combine(ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.DATAPATH), name), SCHEME_EXTENSION)
     End Function
 
     Public Function Clone(Optional newName As String = Nothing) As GridScheme

@@ -72,10 +72,10 @@ Public Class frmMain
    ''' </summary>
    Private Sub PopulateRuleCombobox(Optional ByVal ruleDisplayNameToSelect As String = Nothing)
       cboRules.Items.Clear()
-      For Each kvp As KeyValuePair(Of String, Fenmelix.ColoringRule.RuleSet) In Plugin.databaseRules.RuleSetDictionary(currentRuleTableType)
+      For Each kvp As KeyValuePair(Of String, RuleSet) In Plugin.databaseRules.RuleSetDictionary(currentRuleTableType)
          cboRules.Items.Add(kvp.Value)
       Next
-      For Each kvp As KeyValuePair(Of String, Fenmelix.ColoringRule.Rule) In Plugin.databaseRules.RuleDictionary(currentRuleTableType)
+      For Each kvp As KeyValuePair(Of String, Rule) In Plugin.databaseRules.RuleDictionary(currentRuleTableType)
          cboRules.Items.Add(kvp.Value)
       Next
       cboRules.DisplayMember = "DisplayName"

@@ -185,7 +185,7 @@ Public Class frmRule
         Else
             ' Only new rules are checked for a name clash. The overwrite prompt defaults to No.
             If _currentRule Is Nothing Then
-                If databaseRules.RuleExists(txtName.Text.Trim, tableType) Then
+                If Plugin.databaseRules.RuleExists(txtName.Text.Trim, tableType) Then
                     If MessageBox.Show("A rule with the same name already exists! Do you want overwrite it?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                         txtName.Focus()
                         Exit Sub
@@ -206,7 +206,7 @@ Public Class frmRule
                 newRule.Scope = Rule.ScopeEnum.Row
             End If
 
-            If Not databaseRules.AddRule(newRule) Then
+            If Not Plugin.databaseRules.AddRule(newRule) Then
                 MessageBox.Show("Unable to save the rule to the data folder. Please check that the data folder exists as set under Options>Preferences and that you have read/write permissions to it.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 ' The old name is handled only after the new rule saved, so a failed save leaves
@@ -226,9 +226,9 @@ Public Class frmRule
         ' old rule is not deleted.
         If Not _currentRule Is Nothing AndAlso _currentRule.Name.ToLower <> newRule.Name.ToLower Then 'edit mode and the name has changed
             'delete old rule
-            databaseRules.DeleteRule(_currentRule)
+            Plugin.databaseRules.DeleteRule(_currentRule)
             'update potential rule sets
-            databaseRules.UpdateRuleSetsAfterRuleRenaming(newRule, _currentRule.Name)
+            Plugin.databaseRules.UpdateRuleSetsAfterRuleRenaming(newRule, _currentRule.Name)
         End If
     End Sub
 

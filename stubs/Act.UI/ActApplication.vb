@@ -62,6 +62,8 @@ Namespace Act.UI
         Private ReadOnly ToolBar As New ToolStrip() With {.Name = "ViewToolbar"}
         Private ReadOnly ViewHost As New Panel() With {.Dock = DockStyle.Fill} ' unnamed, as the host's view panel
         Private ReadOnly ViewBar As New Core.ViewBar()
+        ''' <summary>The window's status bar "statusBar" and its two panels; add-ons insert panels of their own.</summary>
+        Private ReadOnly StatusBar As New StatusBar() With {.Name = "statusBar", .ShowPanels = True}
 
         Public Sub New()
             Instance = Me
@@ -69,6 +71,8 @@ Namespace Act.UI
             Text = "Host (stand-in)"
             Size = New Size(1000, 720)
             Controls.Add(ViewHost)
+            StatusBar.Panels.AddRange({New StatusBarPanel With {.Name = "lookupPanel", .AutoSize = StatusBarPanelAutoSize.Spring}, New StatusBarPanel With {.Name = "userPanel", .AutoSize = StatusBarPanelAutoSize.Contents}})
+            Controls.Add(StatusBar)
             Controls.Add(ViewBar)
             Controls.Add(ToolBar)
             Controls.Add(Menu)

@@ -30,5 +30,13 @@ Namespace Act.Framework.Contacts
                 Return Text("COMPANYNAME")
             End Get
         End Property
+
+        ''' <summary>The ID of the company the contact is linked to (its COMPANYID), Guid.Empty if none.</summary>
+        Public ReadOnly Property CompanyID As Guid
+            Get
+                Dim id As Guid
+                Return If(Row.Table.Columns.Contains("COMPANYID") AndAlso Guid.TryParse(Row("COMPANYID").ToString(), id), id, Guid.Empty)
+            End Get
+        End Property
     End Class
 End Namespace

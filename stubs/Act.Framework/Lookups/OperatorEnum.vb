@@ -1,7 +1,41 @@
 ' Stand-in for the host's Act.Framework.Lookups.OperatorEnum: the comparison of a lookup condition
+' or of a colouring rule (073 offers these by number, by the kind of the column's values).
 Namespace Act.Framework.Lookups
     Public Enum OperatorEnum
-        EqualTo
-        ContainedInList
+        contains = 0
+        endsWith = 1
+        startsWith = 2
+        equalsTo = 3
+        notEqualsTo = 4
+        greaterThan = 5
+        greaterThanOrEqualTo = 6
+        lessThan = 7
+        lessThanOrEqualTo = 8
+        ' The two bounds of a date range: "between" the first and "and less than" the second.
+        between = 9
+        onOrAfterDate = 10
+        onOrBeforeDate = 11
+        inLastXDays = 12
+        inNextXDays = 13
+        doesNotContains = 14
+        andLessThan = 15
+        andGreaterThan = 16
+        monthIs = 17
+        dayIs = 18
+        yearIs = 19
+        alphaBetween = 20
+        alphaNotBetween = 21
+        EqualTo = 22
+        ContainedInList = 23
+        ' Has a value / has none.
+        srHasPattern = 100
+        srHasNoPattern = 101
+        ' The names 073's value comparison gives the comparisons.
+        Greater = greaterThan
+        GreaterEqual = greaterThanOrEqualTo
+        Less = lessThan
+        LessEqual = lessThanOrEqualTo
+        Equal = equalsTo
+        NotEqual = notEqualsTo
     End Enum
 End Namespace
