@@ -14,13 +14,13 @@ Public Class FenmelixAddon
     ''' </summary>
     Public Shadows Enum ActVersion
         Act20XX = 0
-        Act2005SP3 = 7
         Ver2005 = 7
         Act2005SP3 = 7
         CurrentVersion = 0
         v14 = 14
         v142 = 142
         ACT143 = 143
+        V14_3 = 143
         v14SP5 = 145
         v145 = 145
         ACT145 = 145
@@ -29,6 +29,7 @@ Public Class FenmelixAddon
         ACT2014 = 16
         v17 = 17
         ACT17 = 17
+        Versione17 = 17
         ACT19 = 19
         V2019R2 = 21
         Act2023 = 25
