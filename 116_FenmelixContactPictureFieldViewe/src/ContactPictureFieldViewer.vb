@@ -79,6 +79,9 @@ Public Class ContactPictureFieldViewer
     Public Sub UpdateValue() Implements IUpdateableComponent.UpdateValue
     End Sub
 
+    Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements IContactFieldBoundControl.GetFieldTypeFilter
+    End Function
+
     Private m_Fields() As ContactFieldDescriptor
     Private m_curPos As Integer
 
