@@ -90,6 +90,8 @@ Public Class FormFields
         All = 10
         ''' <summary>No kind asked: every field, as All.</summary>
         None = 11
+        ''' <summary>The text field that holds a control's own list (as the picture viewer's pictures).</summary>
+        BlobField = 13
     End Enum
 
     Private _ACTAPP As Act.UI.ActApplication

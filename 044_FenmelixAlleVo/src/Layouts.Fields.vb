@@ -17,6 +17,7 @@ Partial Public Class Layouts
             Case FormFields.FieldTypes.TextNoMemo : types = textTypes
             Case FormFields.FieldTypes.TextOrNumeric : types = textTypes.Concat({FieldDataType.Memo}).Concat(numericTypes).ToArray()
             Case FormFields.FieldTypes.Memo : types = {FieldDataType.Memo}
+            Case FormFields.FieldTypes.BlobField : types = {FieldDataType.Character, FieldDataType.Memo}
             Case FormFields.FieldTypes.Numeric : types = numericTypes
             Case FormFields.FieldTypes.Date : types = {FieldDataType.DateOnly, FieldDataType.DateTime, FieldDataType.AnnualDate}
             Case FormFields.FieldTypes.Picture : types = {FieldDataType.Picture}

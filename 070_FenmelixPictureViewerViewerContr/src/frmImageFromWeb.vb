@@ -1,4 +1,4 @@
-Imports Fenmelix.AlleVo.Windows.Windows
+Imports Fenmelix.ACTExpo.Windows.Windows
 
 Public Class frmImageFromWeb
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

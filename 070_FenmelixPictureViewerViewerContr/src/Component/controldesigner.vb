@@ -51,16 +51,16 @@ Public Class ControlDesigner
     End Sub
     Private Sub SelectField()
         Dim formField As Fenmelix.AlleVo.FormFields
-        Dim layout_type As Fenmelix.AlleVo.ACTFunctions.TableType
+        Dim layout_type As Fenmelix.ACTExpo.ACTFunctions.TableType
         Dim ctlBoundToField As Act.Framework.ComponentModel.IMutableEntityFieldBoundControl
-        Dim form As Fenmelix.AlleVo.FormChooseLayoutType
+        Dim form As Fenmelix.ACTExpo.FormChooseLayoutType
         ' The scan decides which table's fields are offered; the user is asked only when it yields
         ' NotDefined.
         layout_type = Fenmelix.AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
-        If layout_type = Fenmelix.AlleVo.ACTFunctions.TableType.NotDefined Then
+        If layout_type = Fenmelix.ACTExpo.ACTFunctions.TableType.NotDefined Then
             'We can't determina automatically which type of layout
             'is this one so we ask the user.
-            form = New Fenmelix.AlleVo.FormChooseLayoutType
+            form = New Fenmelix.ACTExpo.FormChooseLayoutType
             form.ShowDialog()
             layout_type = form.Returned
         End If

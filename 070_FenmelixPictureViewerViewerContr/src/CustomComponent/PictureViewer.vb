@@ -518,7 +518,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
 
                     If isPathImageURI(vImages(Index).FullPath) Then
                         Dim tmpImage As Image =
-                                Fenmelix.AlleVo.Windows.Windows.GetImageFromURL(vImages(Index).FullPath)
+                                Fenmelix.ACTExpo.Windows.Windows.GetImageFromURL(vImages(Index).FullPath)
 
                         If tmpImage Is Nothing = False Then
                             If vImages(Index).Rotation <> 0 Then
@@ -803,7 +803,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
         ' Web addresses are fetched through GetImageFromURL. Local paths are loaded only if the
         ' file exists, and otherwise nothing is shown.
         If isPathImageURI(tmpClsImage.FullPath) = True Then
-            tmpImage = Fenmelix.AlleVo.Windows.Windows.GetImageFromURL(tmpClsImage.FullPath)
+            tmpImage = Fenmelix.ACTExpo.Windows.Windows.GetImageFromURL(tmpClsImage.FullPath)
         Else
             tmpFile = New System.IO.FileInfo(tmpClsImage.FullPath)
             If tmpFile.Exists = True Then
@@ -927,7 +927,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
 
         If Not vImages(currentPosition - 1) Is Nothing Then
             If isPathImageURI(vImages(currentPosition - 1).FullPath) Then
-                tmpImage = Fenmelix.AlleVo.Windows.Windows.GetImageFromURL(vImages(currentPosition - 1).FullPath)
+                tmpImage = Fenmelix.ACTExpo.Windows.Windows.GetImageFromURL(vImages(currentPosition - 1).FullPath)
             Else
                 tmpImage = Image.FromFile(vImages(currentPosition - 1).FullPath)
             End If
@@ -990,7 +990,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
             Return DirectCast(Me._Field, Act.Framework.MutableEntities.MutableEntityFieldDescriptor)
         End Get
         Set(ByVal value As Act.Framework.MutableEntities.MutableEntityFieldDescriptor)
-            Me._Field = value
+            Me._Field = DirectCast(value, DBFieldDescriptor)
         End Set
     End Property
 

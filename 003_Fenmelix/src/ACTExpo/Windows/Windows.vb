@@ -335,6 +335,20 @@ ByVal cy As Integer, ByVal wFlags As Integer) As Integer
         If PosBackSlash > 0 Then Return CChar("/") Else Return CChar("\")
     End Function
 
+    ''' <summary>
+    ''' Downloads the picture at a web address; Nothing when it can't be had, with the reason in Err.
+    ''' </summary>
+    Public Function GetImageFromURL(ByVal URL As String, Optional ByRef Err As String = Nothing) As System.Drawing.Bitmap
+        Try
+            Using client As New System.Net.WebClient()
+                Return New System.Drawing.Bitmap(New System.IO.MemoryStream(client.DownloadData(URL)))
+            End Using
+        Catch ex As Exception
+            Err = ex.Message
+            Return Nothing
+        End Try
+    End Function
+
 
     ''' <summary>
     ''' Retourne un nom de fichier temporaire, par défaut avec l'extension ".tmp"
