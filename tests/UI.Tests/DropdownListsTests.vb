@@ -9,7 +9,9 @@ Public Class DropdownListsTests
     Private Shared ReadOnly DataFolder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Fenmelix", "Advanced Dropdown Lists")
     Private Const AppKey As String = "Software\Fenmelix\Advanced Dropdown Lists\Application"
 
-    ''' <summary>Writes the list files of a database as the setup saves them, and clears the sync option.</summary>
+    ''' <summary>Writes the list files of a database as the setup saves them, and clears the sync option.
+    ''' The add-on keeps its company and group view wrappers for the life of the process: they are
+    ''' forgotten, as the next host started here stands for a new process.</summary>
     Private Shared Sub WriteLists(ByVal db As String, ByVal table As String, ByVal l As clsList, ParamArray statics As clsStaticList())
         IO.Directory.CreateDirectory(DataFolder)
         For Each t In {"Contact", "Company", "Group"}
@@ -23,12 +25,17 @@ Public Class DropdownListsTests
             Call New XmlSerializer(GetType(clsStaticListManager)).Serialize(w, New clsStaticListManager With {.GetLists = statics})
         End Using
         Registry.CurrentUser.CreateSubKey(AppKey).DeleteValue("ActDemo", False)
+        Dim plugin = GetType(clsList).Assembly.GetType("Fenmelix.AdvDropdownLists.Plugin")
+        plugin.GetField("cyv").SetValue(Nothing, Nothing)
+        plugin.GetField("gv").SetValue(Nothing, Nothing)
     End Sub
 
     ''' <summary>Clicks a drop-down button and returns the values its window shows; picks one when asked.</summary>
     Private Shared Function ClickAndPick(ByVal button As Control, Optional ByVal pick As String = Nothing) As String()
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
         Dim dd = Application.OpenForms.Cast(Of Form)().Last(Function(f) f.GetType().Name = "frmDD")
+        ' Just under the field's box, as wide.
+        Assert.Equal(New Rectangle(button.Parent.PointToScreen(New Point(0, button.Parent.Height)), New Size(button.Parent.Width, dd.Height)), dd.Bounds)
         Dim lst = CType(dd.Controls("lstValues"), ListBox)
         Dim values = lst.Items.Cast(Of String)().ToArray()
         If pick Is Nothing Then
@@ -44,11 +51,12 @@ Public Class DropdownListsTests
         Return app.DetailViews(view).PanelDetail.Controls.Cast(Of Control)().Single(Function(c) c.GetType().Namespace = "Act.UI.PickList" AndAlso CObj(c).FieldDescriptor.ColumnName = column)
     End Function
 
-    <Fact(Skip:="Open: the click calls user32 GetWindowRect; Mono maps user32 to its libMonoSupportW, which lacks it, and a dllmap can target only a native library")>
+    <Fact>
     Public Sub ContactFieldButtonShowsTheListOfTheReferenceValueOrTheDefaultAndWritesTheChoice()
         WriteLists("ActDemo", "Contact", New clsList With {.TargetField = "TBL_CONTACT.JOBTITLE", .ReferenceField = "TBL_CONTACT.ID_STATUS", .DefaultList = "All", .IsActivated = True, .Associations = {New clsAssoc("Customer", "Buyers")}},
                    New clsStaticList("Buyers", "Purchaser;Buyer"), New clsStaticList("All", "CEO"))
         Using f As New HostFixture()
+            f.App.Show()
             Dim contact = f.App.ApplicationState.CurrentContact
             Dim status = f.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.ID_STATUS")
             Dim title = Box(f.App, "Contact", "JOBTITLE")
@@ -59,13 +67,13 @@ Public Class DropdownListsTests
             Assert.Equal("Buyer", title.Controls(0).Text)
             f.App.RunCommand("act-ui://com.act/application/menu/file/save")
             Assert.Equal("Buyer", f.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.JOBTITLE").GetValue(contact))
+            ' The value typed in the reference field decides, before it is saved.
             CObj(Box(f.App, "Contact", "ID_STATUS")).Textbox.Text = "Vendor"
-            status.SetValue(contact, "Vendor")
             Assert.Equal({"CEO"}, ClickAndPick(button))
         End Using
     End Sub
 
-    <Fact(Skip:="Open: the click calls user32 GetWindowRect; Mono maps user32 to its libMonoSupportW, which lacks it, and a dllmap can target only a native library")>
+    <Fact>
     Public Sub CompanyAndGroupFieldsWithAListGetTheirButton()
         WriteLists("ActDemo", "Company", New clsList With {.TargetField = "TBL_COMPANY.INDUSTRY", .ReferenceField = "TBL_COMPANY.NAME", .DefaultList = "Industries", .IsActivated = True},
                    New clsStaticList("Industries", "Retail;Farming"))
@@ -76,6 +84,8 @@ Public Class DropdownListsTests
         WriteLists("ActDemo", "Group", New clsList With {.TargetField = "TBL_GROUP.NAME", .ReferenceField = "TBL_GROUP.CREATED", .DefaultList = "Names", .IsActivated = True},
                    New clsStaticList("Names", "Team"))
         Using f As New HostFixture()
+            ' Shown, so that the field's own drop-down button, which the add-on shows, reads as visible.
+            f.App.Show()
             f.App.ShowDetailView("Group")
             Dim button = Box(f.App, "Group", "NAME").Controls(0).Controls(1)
             Assert.True(button.Visible)
