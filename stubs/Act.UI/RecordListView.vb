@@ -13,9 +13,17 @@ Namespace Act.UI
         Protected Sub New()
             Dock = DockStyle.Fill
             AddHandler Grid.GetUnboundValue, AddressOf OnGetUnboundValue
+            ' Each row, read anew or sorted, keeps its record.
+            AddHandler Grid.AfterDataRefresh, Sub()
+                                                  For i = 1 To Grid.Rows.Count - 1
+                                                      Grid.Rows(i).Tag = Grid.Rows(i).DataSource
+                                                  Next
+                                              End Sub
             ' The grid in the panel "panelMain", the options bar in the dock site "barTopDockSite" above it.
             Dim panelMain As New Panel With {.Name = "panelMain", .Dock = DockStyle.Fill}
             panelMain.Controls.Add(Grid)
+            ' The list's own tool strip above the grid, beside it in the same panel.
+            panelMain.Controls.Add(New ToolStrip With {.Name = "toolStrip", .Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden})
             Controls.Add(panelMain)
             Dim bar As New DevComponents.DotNetBar.Bar With {.Name = If(TypeOf Me Is IContactListView, "optionsBar", "bar1")}
             bar.Items.Add(New DevComponents.DotNetBar.ControlContainerItem("findContainer", New TextBox With {.Name = "lookForTextBox"}))
@@ -43,7 +51,7 @@ Namespace Act.UI
         ''' <summary>Shows the records of a list, a row each.</summary>
         ''' <summary>Shows the records of a list, a row each: the grid's data source is the list; its
         ''' columns are the record type's fields but memos, named by field ("TBL_CONTACT.FULLNAME").</summary>
-        Public Sub ShowList(ByVal list As IEnumerable(Of Act.Framework.MutableEntities.MutableEntity))
+        Public Overridable Sub ShowList(ByVal list As IEnumerable(Of Act.Framework.MutableEntities.MutableEntity))
             If Grid.Columns.Count = 0 AndAlso ActApplication.Instance?.ActFramework IsNot Nothing Then
                 Dim manager As Object = CallByName(ActApplication.Instance.ActFramework, If(RecordType = "Company", "Companies", If(RecordType = "Opportunity", "Opportunities", RecordType & "s")), CallType.Get)
                 For Each fd As Act.Framework.ComponentModel.DBFieldDescriptor In manager.GetFieldDescriptors()
@@ -54,15 +62,13 @@ Namespace Act.UI
                 Next
             End If
             Grid.DataSource = list
-            For i = 1 To Grid.Rows.Count - 1
-                Grid.Rows(i).Tag = Grid.Rows(i).DataSource
-            Next
         End Sub
 
         ''' <summary>A cell's value: its column's field of the row's record.</summary>
         Private Sub OnGetUnboundValue(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.UnboundValueEventArgs)
-            Dim fd = TryCast(Grid.Columns(e.Col).Tag, Act.Framework.ComponentModel.DBFieldDescriptor)
-            If fd IsNot Nothing Then e.Value = fd.GetValue(CType(Grid.DataSource, Object)(e.Row - Grid.Rows.Fixed))
+            ' A column added later is named after its field.
+            Dim fd = If(TryCast(Grid.Columns(e.Col).Tag, Act.Framework.ComponentModel.DBFieldDescriptor), ActApplication.Instance?.ActFramework?.GetFieldDescriptor(Grid.Columns(e.Col).Name))
+            If fd IsNot Nothing Then e.Value = fd.GetValue(Grid.Rows(e.Row).DataSource)
         End Sub
 
         ''' <summary>The records of the selected rows, in the list's order.</summary>

@@ -68,21 +68,80 @@ Namespace C1.Win.C1FlexGrid
             If TypeOf source Is System.ComponentModel.IListSource Then source = CType(source, System.ComponentModel.IListSource).GetList()
             _items = If(TryCast(source, IList), If(TypeOf source Is IEnumerable, CType(source, IEnumerable).Cast(Of Object)().ToList(), New List(Of Object)))
             Dim props = If(_dataSource Is Nothing, Nothing, ListBindingHelper.GetListItemProperties(_dataSource))
-            For i = 0 To _items.Count - 1
-                Dim values(Columns.Count - 1) As Object
-                For c = 0 To Columns.Count - 1
-                    Dim prop = props?.Find(Columns(c).Name, True)
-                    If prop IsNot Nothing Then
-                        values(c) = prop.GetValue(_items(i))
-                    Else
-                        Dim e As New UnboundValueEventArgs(i + Rows.Fixed, c)
-                        RaiseEvent GetUnboundValue(Me, e)
-                        values(c) = e.Value
-                    End If
-                Next
-                MyBase.Rows.Add(values)
-            Next
+            FillRows(props)
+            ' The records in the order of the sorted column, if any: a row shows record Index - 1.
+            Dim sortCol = If(SortColumnName Is Nothing, -1, If(Columns(SortColumnName)?.Index, -1))
+            If sortCol >= 0 Then
+                Dim keys = Enumerable.Range(0, _items.Count).Select(Function(i) New KeyValuePair(Of Object, Object)(_items(i), MyBase.Rows(i).Cells(sortCol).Value)).ToList()
+                keys.Sort(Function(a, b) If(SortDirection = SortFlags.Descending, -1, 1) * CompareValues(a.Value, b.Value))
+                _items = keys.Select(Function(k) k.Key).ToList()
+                FillRows(props)
+            End If
             RaiseEvent AfterDataRefresh(Me, New System.ComponentModel.ListChangedEventArgs(System.ComponentModel.ListChangedType.Reset, -1))
+        End Sub
+
+        ''' <summary>What record i shows in column c: its property of the column's name, else the owner's value.</summary>
+        Private Function CellValue(ByVal i As Integer, ByVal c As Integer, ByVal props As System.ComponentModel.PropertyDescriptorCollection) As Object
+            Dim prop = props?.Find(Columns(c).Name, True)
+            If prop IsNot Nothing Then Return prop.GetValue(_items(i))
+            Dim e As New UnboundValueEventArgs(i + Rows.Fixed, c)
+            RaiseEvent GetUnboundValue(Me, e)
+            Return e.Value
+        End Function
+
+        ''' <summary>A row for each record, each cell read.</summary>
+        Private Sub FillRows(ByVal props As System.ComponentModel.PropertyDescriptorCollection)
+            MyBase.Rows.Clear()
+            If Columns.Count > 0 AndAlso _items.Count > 0 Then MyBase.Rows.Add(_items.Count)
+            For c = 0 To Columns.Count - 1
+                FillColumn(c, props)
+            Next
+        End Sub
+
+        ''' <summary>Reads a column's values again for every row (a column named anew shows that field).</summary>
+        Friend Sub FillColumn(ByVal c As Integer, Optional ByVal props As System.ComponentModel.PropertyDescriptorCollection = Nothing)
+            If props Is Nothing AndAlso _dataSource IsNot Nothing Then props = ListBindingHelper.GetListItemProperties(_dataSource)
+            For Each row As DataGridViewRow In MyBase.Rows
+                row.Cells(c).Value = CellValue(row.Index, c, props)
+            Next
+        End Sub
+
+        Protected Overrides Sub OnColumnNameChanged(ByVal e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnNameChanged(e)
+            FillColumn(e.Column.Index)
+        End Sub
+
+        ''' <summary>The column the rows are sorted by (Nothing: the data source's order), and how.</summary>
+        Friend SortColumnName As String
+        Friend SortDirection As SortFlags
+
+        ''' <summary>Sorts the records by a column (None: back to the data source's order).</summary>
+        Public Overloads Sub Sort(ByVal flags As SortFlags, ByVal col As Integer)
+            For Each c As DataGridViewColumn In Columns
+                c.HeaderCell.SortGlyphDirection = Windows.Forms.SortOrder.None
+            Next
+            SortColumnName = If(flags = SortFlags.None, Nothing, Columns(col).Name)
+            SortDirection = flags
+            If flags <> SortFlags.None Then Columns(col).HeaderCell.SortGlyphDirection = If(flags = SortFlags.Descending, Windows.Forms.SortOrder.Descending, Windows.Forms.SortOrder.Ascending)
+            RefreshData()
+        End Sub
+
+        Private Shared Function CompareValues(ByVal a As Object, ByVal b As Object) As Integer
+            Dim noA = a Is Nothing OrElse IsDBNull(a), noB = b Is Nothing OrElse IsDBNull(b)
+            If noA OrElse noB Then Return If(noA, 0, 1) - If(noB, 0, 1)
+            If a.GetType() Is b.GetType() AndAlso TypeOf a Is IComparable Then Return CType(a, IComparable).CompareTo(b)
+            Return String.Compare(a.ToString(), b.ToString(), StringComparison.CurrentCultureIgnoreCase)
+        End Function
+
+        ''' <summary>A click on a column header sorts by it, ascending, then descending.</summary>
+        Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
+            e.Column.SortMode = DataGridViewColumnSortMode.Programmatic
+            MyBase.OnColumnAdded(e)
+        End Sub
+
+        Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+            MyBase.OnColumnHeaderMouseClick(e)
+            Sort(If(SortColumnName = Columns(e.ColumnIndex).Name AndAlso SortDirection = SortFlags.Ascending, SortFlags.Descending, SortFlags.Ascending), e.ColumnIndex)
         End Sub
 
         ''' <summary>The value of a cell; row 0 holds the column captions.</summary>

@@ -60,6 +60,14 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
+        ''' <summary>How the grid's rows are sorted by this column (None when by another or none).</summary>
+        Public ReadOnly Property Sort As SortFlags
+            Get
+                Dim grid = TryCast(_col.DataGridView, C1FlexGrid)
+                Return If(grid IsNot Nothing AndAlso grid.SortColumnName = _col.Name, grid.SortDirection, SortFlags.None)
+            End Get
+        End Property
+
         Public Property Visible As Boolean
             Get
                 Return _col.Visible

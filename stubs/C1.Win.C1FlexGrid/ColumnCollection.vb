@@ -41,6 +41,25 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
+        ''' <summary>Adds a column at the right; it shows what it is named after.</summary>
+        Public Function Add() As Column
+            Return Item(_grid.Columns.Add(New DataGridViewTextBoxColumn()))
+        End Function
+
+        Public Sub Remove(ByVal index As Integer)
+            _grid.Columns.RemoveAt(index)
+        End Sub
+
+        ''' <summary>Moves a column to another place; its values are read again there.</summary>
+        Public Sub Move(ByVal indexOld As Integer, ByVal indexNew As Integer)
+            If indexOld = indexNew Then Return
+            Dim col = _grid.Columns(indexOld)
+            col.Frozen = False
+            _grid.Columns.RemoveAt(indexOld)
+            _grid.Columns.Insert(indexNew, col)
+            CType(_grid, C1FlexGrid).FillColumn(indexNew)
+        End Sub
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Enumerable.Range(0, Count).Select(Function(i) Item(i)).GetEnumerator()
         End Function

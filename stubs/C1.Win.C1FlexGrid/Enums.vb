@@ -22,6 +22,12 @@ Namespace C1.Win.C1FlexGrid
         Dotted
     End Enum
 
+    Public Enum SortFlags
+        None = 0
+        Ascending = 1
+        Descending = 2
+    End Enum
+
     Public Enum HitTestTypeEnum
         None
         Cell

@@ -83,6 +83,7 @@ Namespace ACTExpo
             All_Opportunities = 8
             ViewOpportunityGrid = 8
             vtOpportunitiesList = 8
+            Sales = 8
             Tasks = 9
             TaskListView = 9
             TaskList = 9
@@ -198,7 +199,6 @@ Namespace ACTExpo
             ResourceMatrixView = 103
             ResourceOverview = 104
             ResourceView = 105
-            Sales = 106
             Schedule = 107
             SchedulerView = 108
             ScheduleView = 109

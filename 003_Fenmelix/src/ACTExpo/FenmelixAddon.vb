@@ -54,6 +54,7 @@ Public Class FenmelixAddon
         ' The names other parts give these versions: ACT 2007 (v9), v14.3, v15.3 and v19.5 (the 3-digit codes), 2013.
         Act2007 = 9
         ACT143 = ACT2011_to_v21
+        ACT17 = ACT2015
         Version15_3 = ACT2013_to_v22
         Act19_5 = ACTv24_v25
         V2013 = ACT2013

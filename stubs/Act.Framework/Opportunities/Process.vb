@@ -7,9 +7,11 @@ Namespace Act.Framework.Opportunities
         Inherits System.Diagnostics.Process
 
         Public ReadOnly Property Name As String
+        ''' <summary>The process's ID (the system process's Id stays under its own type).</summary>
+        Public Shadows ReadOnly Property ID As Guid
 
-        Friend Sub New(ByVal name As String)
-            Me.Name = name
+        Friend Sub New(ByVal name As String, Optional ByVal id As Guid = Nothing)
+            Me.Name = name : Me.ID = id
         End Sub
 
         Public Overrides Function ToString() As String
