@@ -1,6 +1,7 @@
 ' The launcher's stand-in for the host's layout designer: a design surface that hosts a layout
 ' control with its LayoutControlDesigner, as a newly placed control, so that the designer's verbs
-' can be run; SaveTo puts the designed control on a record layout as a saved layout would.
+' can be run; SaveTo puts the designed control on a record layout as a saved layout would; Show and
+' Close open and close the designer's window.
 Imports System.ComponentModel
 Imports System.ComponentModel.Design
 
@@ -15,6 +16,11 @@ Public Class LayoutDesigner
         Me.New(controlType, Nothing)
     End Sub
 
+    ''' <summary>Opens a view's layout, with its field boxes, as the host's Tools > Design Layouts does.</summary>
+    Public Sub New(ByVal layout As Act.UI.DetailView)
+        Me.New(Nothing, layout)
+    End Sub
+
     ''' <summary>Opens a view's layout, with its field boxes, and places a new control of the type on it.</summary>
     Public Sub New(ByVal controlType As Type, ByVal layout As Act.UI.DetailView)
         Surface.BeginLoad(GetType(Form))
@@ -24,6 +30,7 @@ Public Class LayoutDesigner
             Host.Container.Add(box)
             CType(Host.RootComponent, Form).Controls.Add(box)
         Next
+        If controlType Is Nothing Then Return
         Control = CType(Host.CreateComponent(controlType), Control)
         CType(Host.RootComponent, Form).Controls.Add(Control)
         Designer = Host.GetDesigner(Control)
@@ -44,6 +51,22 @@ Public Class LayoutDesigner
         view.PlaceLayoutControl(copy)
         Return copy
     End Function
+
+    ''' <summary>The designer's window, titled as the host's ("Layout Designer - " and the layout), showing
+    ''' the design surface; Show opens it in front, Close closes it.</summary>
+    Public ReadOnly Property Window As New Form With {.Text = "Layout Designer", .Size = New Size(640, 480)}
+
+    Public Sub Show(Optional ByVal layoutName As String = Nothing)
+        If layoutName IsNot Nothing Then Window.Text = "Layout Designer - " & layoutName
+        Dim view = CType(Surface.View, Control)
+        view.Dock = DockStyle.Fill
+        Window.Controls.Add(view)
+        Window.Show()
+    End Sub
+
+    Public Sub Close()
+        Window.Close()
+    End Sub
 
     Public ReadOnly Property Verbs As DesignerVerbCollection
         Get

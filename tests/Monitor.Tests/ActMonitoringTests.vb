@@ -36,6 +36,22 @@ Public Class ActMonitoringTests
     End Sub
 
     <Fact>
+    Public Sub LayoutLoadRescansOnlyWhenAnotherLayoutIsShown()
+        Dim scanned As New List(Of ACTFunctions.ViewType)
+        Dim monitor As New FieldMonitor("Monitor.Tests")
+        AddHandler monitor.LayoutScanCompleted, Sub(vt) scanned.Add(vt)
+        Dim layouts = App.UILayoutDesignerManager
+        Try
+            For Each name In {"Customer Layout", "Customer Layout"}
+                layouts.SetCurrentLayout(New Act.UI.LayoutDesigner.LayoutFileInfo(Act.UI.LayoutDesigner.LayoutType.Contact, name))
+            Next
+            Assert.Equal(ACTFunctions.ViewType.Contact, Assert.Single(scanned))
+        Finally
+            layouts.SetCurrentLayout(New Act.UI.LayoutDesigner.LayoutFileInfo(Act.UI.LayoutDesigner.LayoutType.Contact, "Contact Layout"))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FieldOfTheCurrentRecordIsReadAndWrittenThroughItsControl()
         Dim seen As New List(Of String)
         Dim monitor As New FieldMonitor("Monitor.Tests")

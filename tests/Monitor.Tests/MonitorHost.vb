@@ -28,7 +28,7 @@ Public Class MonitorHost
         End Using
         ' Focus moves need a shown window.
         App.Show()
-        TakeUser32Failure()
+        Pump(300)
     End Sub
 
     ''' <summary>Logs off and on again (as the launcher's user unless given); an action may run in between.</summary>
@@ -36,18 +36,6 @@ Public Class MonitorHost
         App.LogOff()
         afterLogoff?.Invoke()
         App.LogOn(IO.Path.Combine(Folder, "ActDemo.pad"), user, password)
-        TakeUser32Failure()
-    End Sub
-
-    ''' <summary>
-    ''' 005 starts a layout-designer monitor at each logon, which polls user32 (GetForegroundWindow),
-    ''' absent under Mono: its first poll throws, and Mono ticks that timer no more. That one
-    ''' exception is taken here.
-    ''' </summary>
-    Private Sub TakeUser32Failure()
-        Try
-            Pump(300)
-        Catch ex As EntryPointNotFoundException
-        End Try
+        Pump(300)
     End Sub
 End Class

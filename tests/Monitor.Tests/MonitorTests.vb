@@ -110,6 +110,32 @@ Public Class MonitorTests
         Assert.Equal(before, box.BackColor)
     End Sub
 
+    <Fact>
+    Public Sub OpeningAndClosingTheLayoutDesignerIsSeenAndTheLayoutRescanned()
+        ' Add-ons create either library's designer monitor; 005 starts its own at logon.
+        Dim seen As New List(Of String)
+        Dim am As New AM.LayoutDesignerMonitor()
+        AddHandler am.LayoutDesignerOpen, Sub() seen.Add("open")
+        AddHandler am.LayoutDesignerClose, Sub() seen.Add("close")
+        Dim m As New M.clsLayoutDesignerMonitor()
+        AddHandler m.LayoutDesignerOpen, Sub() seen.Add("138 open")
+        AddHandler m.LayoutDesignerClose, Sub() seen.Add("138 close")
+        Dim rescans = 0
+        AddHandler New Fenmelix.ActMonitoring.FieldMonitor("Monitor.Tests").LayoutScanCompleted, Sub(vt) rescans += 1
+        ' The main window in front is no designer.
+        Pump(1200)
+        Assert.Empty(seen)
+        Dim designer As New ActHost.LayoutDesigner(App.DetailViews("Contact"))
+        designer.Show(App.DetailViews("Contact").LayoutName)
+        Pump(1500)
+        Assert.Equal({"138 open", "open"}, seen.OrderBy(Function(s) s))
+        Assert.Equal(0, rescans)
+        designer.Close()
+        Pump(1500)
+        Assert.Equal({"138 close", "138 open", "close", "open"}, seen.OrderBy(Function(s) s))
+        Assert.Equal(1, rescans)
+    End Sub
+
     ''' <summary>How often a trace log holds a line, read while the monitor holds it open.</summary>
     Private Shared Function Count(ByVal path As String, ByVal line As String) As Integer
         If Not IO.File.Exists(path) Then Return 0
