@@ -76,7 +76,7 @@ Module modAddon
 
             ' An empty or null field counts as 0 against a numeric operand.
             If IsNumeric(strConditionvalue) AndAlso IsNumeric(Value) OrElse (IsNumeric(strConditionvalue) AndAlso Value = "") Then
-                If Value = "" Then Value = 0
+                If CStr(Value) = "" Then Value = 0
                 Select Case Comparator
                     Case "="
                         Return CDec(Value) = CDec(strConditionvalue)
