@@ -88,6 +88,8 @@ Public Class FormFields
         YesNo = 8
         URL = 9
         All = 10
+        ''' <summary>Date fields without a time.</summary>
+        DateOnlyField = 12
         ''' <summary>No kind asked: every field, as All.</summary>
         None = 11
         ''' <summary>The text field that holds a control's own list (as the picture viewer's pictures).</summary>

@@ -20,6 +20,7 @@ Partial Public Class Layouts
             Case FormFields.FieldTypes.BlobField : types = {FieldDataType.Character, FieldDataType.Memo}
             Case FormFields.FieldTypes.Numeric : types = numericTypes
             Case FormFields.FieldTypes.Date : types = {FieldDataType.DateOnly, FieldDataType.DateTime, FieldDataType.AnnualDate}
+            Case FormFields.FieldTypes.DateOnlyField : types = {FieldDataType.DateOnly}
             Case FormFields.FieldTypes.Picture : types = {FieldDataType.Picture}
             Case FormFields.FieldTypes.Phone : types = {FieldDataType.PhoneNumber}
             Case FormFields.FieldTypes.YesNo : types = {FieldDataType.YesNo}

@@ -41,7 +41,8 @@ Public Class MenuTests
         For Each about In {({"Fenmelix.GeneralPack.BrowseButton.Component.BrowseButton", "FormAboutSubscription"}),
                            ({"Fenmelix.GeneralPack.CopyToClipboardButton.Component.CopyToClipboardButton", "FormAboutReg"}),
                            ({"Fenmelix.GeneralPack.Eboard.Component.EBoard", "FormAboutReg"}),
-                           ({"Fenmelix.GeneralPack.GenerateDocument.Component.GenerateDocument", "FormAboutReg"})}
+                           ({"Fenmelix.GeneralPack.GenerateDocument.Component.GenerateDocument", "FormAboutReg"}),
+                           ({"Fenmelix.HistoryButton.Component.HistoryButton", "FormAboutReg"})}
             Dim owner = Placed(about(0))
             Dim menu = Offered(owner, If(TypeOf owner Is UserControl, owner.Controls.OfType(Of Button)().Single(), Nothing))
             Assert.Equal({"Online help", "-", "About..."}, menu.Item1)

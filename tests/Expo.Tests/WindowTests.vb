@@ -16,7 +16,7 @@ Public Class WindowTests
         Answer(Sub() host.App.RunCommand(RecordHistory), Sub(f)
                                                              WaitFor(Function() acted(f))
                                                              state = Find(Of ComboBox)(f, "activityTypeComboBox").Text & "|" & Find(Of ComboBox)(f, "typeComboBox").Text & "|" &
-                                                                     (Find(Of TableLayoutPanel)(f, "tableLayoutPanel1").Controls.Find("FenmelixLink", False).Length = 1) & "|" & Find(Of TextBox)(f, "regardingTextBox").Focused
+                                                                     (Find(Of TableLayoutPanel)(f, "tableLayoutPanel1").Controls.Find("FenmelixLink", False).Length = 1) & "|" & Find(Of Control)(f, "regardingTextBox").ContainsFocus
                                                              f.Close()
                                                          End Sub)
         Return state
@@ -66,7 +66,7 @@ Public Class WindowTests
         IO.File.WriteAllText(dialer, "")
         Try
             Using host As New HostFixture()
-                Assert.Equal("Call|Call Attempted|False|True", HistoryWindow(host, Function(f) Find(Of TextBox)(f, "regardingTextBox").Focused))
+                Assert.Equal("Call|Call Attempted|False|True", HistoryWindow(host, Function(f) Find(Of Control)(f, "regardingTextBox").ContainsFocus))
             End Using
         Finally
             IO.File.Delete(dialer)

@@ -42,7 +42,7 @@ TabableAttribute(True), CustomControlAttribute(True)> _
         Private IsDirty As Boolean = False
         Private bAlreadyDisplayed As Boolean = False
 
-        Private Table As AlleVo.ACTFunctions.TableType
+        Private Table As ACTExpo.ACTFunctions.TableType
         Private cboActivityType As ComboBox = Nothing
         Private cboResult As ComboBox = Nothing
         ''' <summary>
@@ -106,7 +106,7 @@ TabableAttribute(True), CustomControlAttribute(True)> _
                             Try
                                 Dim snd As System.IO.Stream
                                 snd = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(System.Reflection.Assembly.GetExecutingAssembly.FullName.Split(","c)(0) & ".radar.wav")
-                                Fenmelix.AlleVo.Sounds.PlaySound(snd)
+                                Fenmelix.ACTExpo.Sounds.PlaySound(snd)
                             Catch ex As Exception
 
                             End Try
@@ -564,12 +564,12 @@ TabableAttribute(True), CustomControlAttribute(True)> _
             ThisControl.Height = 21
             ThisControl.Width = 24
 
-            Dim Table As AlleVo.ACTFunctions.TableType
+            Dim Table As ACTExpo.ACTFunctions.TableType
             Table = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
             ' 0 means the layout type could not be found by scanning, so the user is asked to
             ' choose one.
             If Table = 0 Then
-                Dim frm As New AlleVo.FormChooseLayoutType
+                Dim frm As New ACTExpo.FormChooseLayoutType
                 frm.ShowDialog()
                 Table = frm.Returned
             End If

@@ -5,7 +5,7 @@ Namespace Act.Framework.Activities
         Public ReadOnly Property Name As String
         Public ReadOnly Property ActivityTypeId As Integer
 
-        Friend Sub New(ByVal name As String, ByVal id As Integer)
+        Public Sub New(ByVal name As String, ByVal id As Integer)
             Me.Name = name : ActivityTypeId = id
         End Sub
 

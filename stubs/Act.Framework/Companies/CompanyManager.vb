@@ -8,6 +8,11 @@ Namespace Act.Framework.Companies
             Me.Framework = framework
         End Sub
 
+        ''' <summary>The record as a list of one.</summary>
+        Public Function GetCompanyAsCompanyList(ByVal record As Company) As CompanyList
+            Return New CompanyList({record})
+        End Function
+
         ''' <summary>Every record, in the order of the sort criteria (else the data file's).</summary>
         Public Function GetCompanies(ByVal sortCriteria As Object) As CompanyList
             Return New CompanyList(From r In StandInStore.Sorted(Framework.Store.Table("TBL_COMPANY").Rows.Cast(Of DataRow)(), sortCriteria) Select New Company(Framework, r))

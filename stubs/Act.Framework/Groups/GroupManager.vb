@@ -8,6 +8,11 @@ Namespace Act.Framework.Groups
             Me.Framework = framework
         End Sub
 
+        ''' <summary>The record as a list of one.</summary>
+        Public Function GetGroupAsGroupList(ByVal record As Group) As GroupList
+            Return New GroupList({record})
+        End Function
+
         ''' <summary>Every record; the sort order is the data file's.</summary>
         Public Function GetGroups(ByVal sortCriteria As Object) As GroupList
             Return New GroupList(From r In StandInStore.Sorted(Framework.Store.Table("TBL_GROUP").Rows.Cast(Of DataRow)(), sortCriteria) Select New Group(Framework, r))

@@ -1,6 +1,43 @@
-' Stand-in for the host's Act.Framework.Histories.History: a recorded history. The host's history
-' dialog holds the one it edits (none for a new history); the parts only test for it.
+' Stand-in for the host's Act.Framework.Histories.History: a recorded history, one row of TBL_HISTORY
+' once updated (CONTACTID, COMPANYID, GROUPID or OPPORTUNITYID: the first record of its list; TYPE: the
+' activity type, RESULT: the history type, DURATION in minutes). The host's history dialog holds the one
+' it edits (none for a new history).
 Namespace Act.Framework.Histories
     Public Class History
+        Private ReadOnly Framework As ActFramework
+
+        Friend Sub New(ByVal framework As ActFramework)
+            Me.Framework = framework
+        End Sub
+
+        Public Property ContactList As Contacts.ContactList
+        Public Property CompanyList As Companies.CompanyList
+        Public Property GroupList As Groups.GroupList
+        Public Property OpportunityList As Opportunities.OpportunityList
+        Public Property HistoryType As HistoryType
+        Public Property StartTime As Date
+        Public Property EndTime As Date
+        Public Property ManageUserID As Guid
+        Public Property CreateUserID As Guid
+        Public Property Regarding As String
+
+        ''' <summary>Stores the history: a new row of TBL_HISTORY.</summary>
+        Public Sub Update()
+            Dim table = Framework.Store.Table("TBL_HISTORY")
+            Dim row = table.NewRow()
+            row("ID") = Guid.NewGuid()
+            Dim values As New Dictionary(Of String, Object) From {
+                {"CONTACTID", ContactList?.FirstOrDefault()?.ID}, {"COMPANYID", CompanyList?.FirstOrDefault()?.ID},
+                {"GROUPID", GroupList?.FirstOrDefault()?.ID}, {"OPPORTUNITYID", OpportunityList?.FirstOrDefault()?.ID},
+                {"HISTORY_DATE", StartTime.Date}, {"HISTORY_TIME", StartTime.ToString("HH:mm")},
+                {"TYPE", HistoryType?.ActivityTypeName}, {"RESULT", HistoryType?.Name}, {"REGARDING", Regarding},
+                {"DURATION", CInt((EndTime - StartTime).TotalMinutes)},
+                {"RECORD_MANAGER", Framework.Store.Users.FirstOrDefault(Function(u) u.ID = ManageUserID)?.DisplayName}}
+            For Each v In values.Where(Function(x) x.Value IsNot Nothing)
+                If Not table.Columns.Contains(v.Key) Then table.Columns.Add(v.Key, GetType(String))
+                row(v.Key) = If(table.Columns(v.Key).DataType Is GetType(String), v.Value.ToString(), Convert.ChangeType(v.Value, table.Columns(v.Key).DataType))
+            Next
+            table.Rows.Add(row)
+        End Sub
     End Class
 End Namespace

@@ -2,7 +2,7 @@
 ' GroupList and OpportunityList, records of the stand-in database in a fixed order.
 Namespace Act.Framework.MutableEntities
     Public MustInherit Class MutableEntityList(Of T As MutableEntity)
-        Implements IEnumerable(Of T), System.ComponentModel.IListSource
+        Implements IEnumerable(Of T), System.ComponentModel.IListSource, System.Collections.IList
 
         Protected ReadOnly Items As List(Of T)
 
@@ -61,5 +61,72 @@ Namespace Act.Framework.MutableEntities
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Items.GetEnumerator()
         End Function
+
+        ' The host's lists are read-only lists too: a control may take the currency manager of the list
+        ' cast to IList.
+        Private Property IListItem(ByVal index As Integer) As Object Implements System.Collections.IList.Item
+            Get
+                Return Items(index)
+            End Get
+            Set(ByVal value As Object)
+                Throw New NotSupportedException()
+            End Set
+        End Property
+
+        Private Function IListContains(ByVal value As Object) As Boolean Implements System.Collections.IList.Contains
+            Return Contains(TryCast(value, T))
+        End Function
+
+        Private Function IListIndexOf(ByVal value As Object) As Integer Implements System.Collections.IList.IndexOf
+            Return IndexOf(TryCast(value, T))
+        End Function
+
+        Private Function IListAdd(ByVal value As Object) As Integer Implements System.Collections.IList.Add
+            Throw New NotSupportedException()
+        End Function
+
+        Private Sub IListClear() Implements System.Collections.IList.Clear
+            Throw New NotSupportedException()
+        End Sub
+
+        Private Sub IListInsert(ByVal index As Integer, ByVal value As Object) Implements System.Collections.IList.Insert
+            Throw New NotSupportedException()
+        End Sub
+
+        Private Sub IListRemove(ByVal value As Object) Implements System.Collections.IList.Remove
+            Throw New NotSupportedException()
+        End Sub
+
+        Private Sub IListRemoveAt(ByVal index As Integer) Implements System.Collections.IList.RemoveAt
+            Throw New NotSupportedException()
+        End Sub
+
+        Private ReadOnly Property IListIsReadOnly As Boolean Implements System.Collections.IList.IsReadOnly, System.Collections.IList.IsFixedSize
+            Get
+                Return True
+            End Get
+        End Property
+
+        Private Sub ICollectionCopyTo(ByVal array As Array, ByVal index As Integer) Implements System.Collections.ICollection.CopyTo
+            CType(Items, System.Collections.ICollection).CopyTo(array, index)
+        End Sub
+
+        Private ReadOnly Property ICollectionCount As Integer Implements System.Collections.ICollection.Count
+            Get
+                Return Items.Count
+            End Get
+        End Property
+
+        Private ReadOnly Property ICollectionSyncRoot As Object Implements System.Collections.ICollection.SyncRoot
+            Get
+                Return CType(Items, System.Collections.ICollection).SyncRoot
+            End Get
+        End Property
+
+        Private ReadOnly Property ICollectionIsSynchronized As Boolean Implements System.Collections.ICollection.IsSynchronized
+            Get
+                Return False
+            End Get
+        End Property
     End Class
 End Namespace

@@ -8,6 +8,11 @@ Namespace Act.Framework.Opportunities
             Me.Framework = framework
         End Sub
 
+        ''' <summary>The record as a list of one.</summary>
+        Public Function GetOpportunityAsOpportunityList(ByVal record As Opportunity) As OpportunityList
+            Return New OpportunityList({record})
+        End Function
+
         ''' <summary>Every record; the sort order is the data file's.</summary>
         Public Function GetOpportunities(ByVal sortCriteria As Object) As OpportunityList
             Return New OpportunityList(From r In Framework.Store.Table("TBL_OPPORTUNITY").Rows.Cast(Of DataRow)() Select New Opportunity(Framework, r))
