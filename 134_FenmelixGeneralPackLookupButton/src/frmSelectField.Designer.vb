@@ -22,7 +22,7 @@ Partial Class frmSelectField
     ' Ne la modifiez pas à l'aide de l'éditeur de code.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.cboFields = New Fenmelix.AlleVo.Controls.CboACTFields()
+        Me.cboFields = New Fenmelix.ACTExpo.Controls.CboACTFields()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.btnOK = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
@@ -58,7 +58,7 @@ Partial Class frmSelectField
         Me.cboFields.Size = New System.Drawing.Size(223, 21)
         Me.cboFields.Sorted = True
         Me.cboFields.TabIndex = 0
-        Me.cboFields.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.Second
+        Me.cboFields.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Second
         '
         'Label1
         '
@@ -106,7 +106,7 @@ Partial Class frmSelectField
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents cboFields As Fenmelix.AlleVo.Controls.CboACTFields
+    Friend WithEvents cboFields As Fenmelix.ACTExpo.Controls.CboACTFields
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button

@@ -56,6 +56,7 @@ Namespace Act.UI
         Public ReadOnly Property UIOpportunityManager As New UIOpportunityManager(Me)
         Public ReadOnly Property UIActivityManager As New UIActivityManager(Me)
         Public ReadOnly Property UICorrespondenceManager As New UICorrespondenceManager(Me)
+        Public ReadOnly Property UILookupManager As New UILookupManager(Me)
 
         Private ReadOnly Commands As New Dictionary(Of String, CommandHandler)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Menu As New MenuStrip() With {.Name = "MainMenu"}

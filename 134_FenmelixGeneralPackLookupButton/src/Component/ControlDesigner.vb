@@ -110,7 +110,7 @@ Namespace Component
             InsControl = CType(Control, LookupButton)
             ' The layout type is found by scanning the components on the design surface and is
             ' passed to the field selector with the current field.
-            Dim ffield As New frmSelectField(InsControl.FieldDescriptor, Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components))
+            Dim ffield As New frmSelectField(CType(InsControl.FieldDescriptor, DBFieldDescriptor), Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components))
             If ffield.ShowDialog() = DialogResult.OK Then
                 If ffield.ReturnedField.Name = "TBL_CONTACT.COMPANYNAME" Then
                     InsControl.FieldDescriptorName = ffield.ReturnedField.Name

@@ -279,7 +279,7 @@ Namespace Component
             End Get
             Set
                 Try
-                    _Field = Value
+                    _Field = CType(Value, DBFieldDescriptor)
                 Catch ex As Exception
 
                 End Try
