@@ -58,6 +58,13 @@ Namespace Act.UI
         Public ReadOnly Property UICorrespondenceManager As New UICorrespondenceManager(Me)
         Public ReadOnly Property UILookupManager As New UILookupManager(Me)
 
+        ''' <summary>The commands of the menus as bar items, each under its menu's name (Category); a click
+        ''' runs the command.</summary>
+        Public ReadOnly Property MenuToolbarManager As New DevComponents.DotNetBar.DotNetBarManager()
+        ' The host's menu bar: the bar of the dock site "barTopDockSite" holds the menus ("&File" ...); the
+        ' stand-in shows the menus as its menu strip and keeps this bar hidden.
+        Private ReadOnly MenuBar As New DevComponents.DotNetBar.Bar()
+
         Private ReadOnly Commands As New Dictionary(Of String, CommandHandler)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Menu As New MenuStrip() With {.Name = "MainMenu"}
         Private ReadOnly ToolBar As New ToolStrip() With {.Name = "ViewToolbar"}
@@ -85,6 +92,12 @@ Namespace Act.UI
             menus("act-ui://com.act/application/menu/file").AddSubItem(New Core.CommandBarButton("Save", "Save", Nothing, "act-ui://com.act/application/menu/file/save", Nothing))
             For i As Integer = 0 To Explorer.CommandBarCollection.Count - 1
                 AddHandler Explorer.CommandBarCollection(i).ControlCollection.Changed, Sub() ShowCommandBars()
+            Next
+            Dim menuSite As New DevComponents.DotNetBar.DockSite With {.Name = "barTopDockSite", .Visible = False}
+            menuSite.Controls.Add(MenuBar)
+            Controls.Add(menuSite)
+            For Each c In menus
+                MenuBar.Items.Add(New DevComponents.DotNetBar.ButtonItem(c.Urn, "&" & c.Caption))
             Next
             DetailViews.Add("Contact", New ContactViews.ContactDetailView())
             DetailViews.Add("Company", New Companies.Views.CompanyDetailView())
@@ -189,6 +202,11 @@ Namespace Act.UI
             Commands.Remove(urn)
         End Sub
 
+        ''' <summary>Runs the command of the URN.</summary>
+        Public Sub ExecuteCommand(ByVal urn As String)
+            RunCommand(urn)
+        End Sub
+
         ''' <summary>Runs the command registered for a URN, as a click on its menu item does.</summary>
         Public Function RunCommand(ByVal urn As String) As Boolean
             Dim handler As CommandHandler = Nothing
@@ -231,6 +249,14 @@ Namespace Act.UI
             For Each c In Explorer.CommandBarCollection("Connected Menus").ControlCollection
                 Menu.Items.Add(MakeItem(Of ToolStripMenuItem)(c))
             Next
+            While MenuToolbarManager.Items.Count > 0
+                MenuToolbarManager.Items.RemoveAt(0)
+            End While
+            For Each c In Explorer.CommandBarCollection("Connected Menus").ControlCollection
+                For Each s In c.SubItems
+                    MenuToolbarManager.Items.Add(MakeBarItem(s, c.Caption))
+                Next
+            Next
             ToolBar.Items.Clear()
             Dim bar = If(TypeOf CurrentView Is DetailView, CType(CurrentView, DetailView).RecordType & " Detail Toolbar", If(TypeOf CurrentView Is RecordListView, CType(CurrentView, RecordListView).RecordType & " List Toolbar", Nothing))
             If bar Is Nothing OrElse Explorer.CommandBarCollection(bar) Is Nothing Then Return
@@ -238,6 +264,15 @@ Namespace Act.UI
                 ToolBar.Items.Add(MakeItem(Of ToolStripButton)(c))
             Next
         End Sub
+
+        Private Function MakeBarItem(ByVal c As Core.CommandBarControl, ByVal category As String) As DevComponents.DotNetBar.ButtonItem
+            Dim item As New DevComponents.DotNetBar.ButtonItem(c.Urn, c.Caption) With {.Category = category}
+            For Each s In c.SubItems
+                item.SubItems.Add(MakeBarItem(s, category))
+            Next
+            If c.Urn IsNot Nothing Then AddHandler item.Click, Sub() RunCommand(c.Urn)
+            Return item
+        End Function
 
         Private Function MakeItem(Of T As {ToolStripItem, New})(ByVal c As Core.CommandBarControl) As ToolStripItem
             Dim item As New T With {.Text = c.Caption, .ToolTipText = c.ToolTip, .Image = c.Icon, .Enabled = c.Enabled, .Visible = c.Visible, .Name = c.Urn}

@@ -6,6 +6,8 @@ Namespace DevComponents.DotNetBar
         Public ReadOnly Property ToolStripItem As ToolStripItem
 
         Public Property Tag As Object
+        ''' <summary>The name of the group of items it belongs to (a menu's name).</summary>
+        Public Property Category As String
 
         Public Event Click As EventHandler
 

@@ -5,6 +5,9 @@ Namespace DevComponents.DotNetBar
 
         Private _Icon As Icon
 
+        ''' <summary>The items of its drop-down (a sub-menu).</summary>
+        Public ReadOnly Property SubItems As New SubItemsCollection(Nothing)
+
         Public Sub New()
             Me.New("", "")
         End Sub

@@ -1,5 +1,5 @@
 ' Stand-in for DevComponents.DotNetBar.SubItemsCollection: the items of a bar, kept in step with
-' the WinForms items the bar shows.
+' the WinForms items the bar shows (the sub-items of an item, or a manager's items: kept without a bar).
 Namespace DevComponents.DotNetBar
     Public Class SubItemsCollection
         Private ReadOnly Owner As Bar
@@ -21,6 +21,13 @@ Namespace DevComponents.DotNetBar
             End Get
         End Property
 
+        ''' <summary>The item of this name, Nothing if none.</summary>
+        Default Public ReadOnly Property Item(ByVal name As String) As BaseItem
+            Get
+                Return List.FirstOrDefault(Function(i) i.Name = name)
+            End Get
+        End Property
+
         Public Function Add(ByVal item As BaseItem) As Integer
             Return Add(item, List.Count)
         End Function
@@ -29,7 +36,7 @@ Namespace DevComponents.DotNetBar
         Public Function Add(ByVal item As BaseItem, ByVal position As Integer) As Integer
             position = Math.Min(position, List.Count)
             List.Insert(position, item)
-            Owner.ShownItems.Insert(position, item.ToolStripItem)
+            If Owner IsNot Nothing Then Owner.ShownItems.Insert(position, item.ToolStripItem)
             Return position
         End Function
 
@@ -38,7 +45,7 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Public Sub Remove(ByVal item As BaseItem)
-            If List.Remove(item) Then Owner.ShownItems.Remove(item.ToolStripItem)
+            If List.Remove(item) AndAlso Owner IsNot Nothing Then Owner.ShownItems.Remove(item.ToolStripItem)
         End Sub
     End Class
 End Namespace

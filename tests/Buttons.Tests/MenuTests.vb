@@ -43,7 +43,8 @@ Public Class MenuTests
                            ({"Fenmelix.GeneralPack.Eboard.Component.EBoard", "FormAboutReg"}),
                            ({"Fenmelix.GeneralPack.GenerateDocument.Component.GenerateDocument", "FormAboutReg"}),
                            ({"Fenmelix.HistoryButton.Component.HistoryButton", "FormAboutReg"}),
-                           ({"Fenmelix.GeneralPack.LookupButton.Component.LookupButton", "FormAboutReg"})}
+                           ({"Fenmelix.GeneralPack.LookupButton.Component.LookupButton", "FormAboutReg"}),
+                           ({"Fenmelix.GeneralPack.ACTCommandButton.Component.ACTCommandButton", "FormAboutReg"})}
             Dim owner = Placed(about(0))
             Dim menu = Offered(owner, If(TypeOf owner Is UserControl, owner.Controls.OfType(Of Button)().Single(), Nothing))
             Assert.Equal({"Online help", "-", "About..."}, menu.Item1)

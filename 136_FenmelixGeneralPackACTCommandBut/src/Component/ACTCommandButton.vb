@@ -27,7 +27,7 @@ Namespace Component
 
         Private IsDirty As Boolean = False
         Private bAlreadyDisplayed As Boolean = False
-        Dim Table As Fenmelix.AlleVo.ACTFunctions.TableType
+        Dim Table As Fenmelix.ACTExpo.ACTFunctions.TableType
 
         Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
         Friend WithEvents mnuSep As System.Windows.Forms.MenuItem
