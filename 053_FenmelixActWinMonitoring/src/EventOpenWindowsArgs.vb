@@ -333,11 +333,11 @@ Public Class EventOpenWindowsArgs
         ACT_MAIN = ActApplication
         MDIForm = ActApplication
         FrmLookup = LookupByEntityDialog
+        ActivityEditor = SchedDialogOwnerEdit
         ' Windows no host window above stands for.
         HistoryNew = 80
         SchedDialogForm = 81
         ActivityEdit = 82
-        ActivityEditor = 83
         ActivityTemplate = 84
         SAGECRM_LIAISON = 85
         SAGECRM_CONTACTOP = 86

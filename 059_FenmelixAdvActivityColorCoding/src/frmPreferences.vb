@@ -93,7 +93,7 @@ Public Class frmPreferences
             Plugin.allowManualChanges = chkAllowManual.Checked
 
             Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.RESTRICTED_ADMIN, chkAdmin.Checked, Plugin.AppSettingsLocation)
-            Plugin.administrationIsRestricted = chkAdmin.Checked
+            Plugin.administrationIsRestricted = chkAdmin.Checked AndAlso Not Fenmelix.ACTExpo.UserRoles.isAdministrator(Plugin.ACTAPPL)
 
             ' Stores the location so that the calling procedure can use it without reading from registry
             ReturnedLocation = txtDataFolder.Text

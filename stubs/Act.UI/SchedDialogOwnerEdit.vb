@@ -1,25 +1,43 @@
 ' Stand-in for the host's Act.UI.SchedDialogOwnerEdit: the schedule-activity dialog of an activity.
 ' Its alarm list (cboAlarm) is bound to the host's lead times with the activity's own selected; OK
-' stores the chosen lead time, an item or a text such as "1 day 2 hours", in the activity.
+' stores the chosen lead time, an item or a text such as "1 day 2 hours", in the activity. Its type
+' (cboType) and priority (cboPriority) lists hold the host's types and priorities, the activity's
+' own selected (else the first); its colour box (cp) shows the activity's colour, which OK stores.
 Namespace Act.UI
     Public Class SchedDialogOwnerEdit
         Inherits Form
 
         Private ReadOnly activity As Act.Framework.Activities.Activity
         Private ReadOnly cboAlarm As New ComboBox With {.Name = "cboAlarm", .Location = New Point(96, 44), .Width = 200}
-        Private ReadOnly pnlBottom As New Panel With {.Name = "pnlBottom", .Dock = DockStyle.Bottom, .Height = 64}
+        Private ReadOnly cboType As New ComboBox With {.Name = "cboType", .Location = New Point(96, 73), .Width = 200, .DropDownStyle = ComboBoxStyle.DropDownList}
+        Private ReadOnly cboPriority As New ComboBox With {.Name = "cboPriority", .Location = New Point(96, 102), .Width = 200, .DropDownStyle = ComboBoxStyle.DropDownList}
+        Private ReadOnly cp As New Act.Shared.Windows.Forms.WindowsColorPicker With {.Name = "cp", .Location = New Point(96, 131)}
+        Private ReadOnly pnlBottom As New Panel With {.Name = "pnlBottom", .Dock = DockStyle.Bottom, .Height = 88}
+        Private ReadOnly cbIsPrivate As New CheckBox With {.Name = "cbIsPrivate", .Text = "Private", .Location = New Point(12, 56), .AutoSize = True}
         Private ReadOnly btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(216, 8), .DialogResult = DialogResult.OK}
         Private ReadOnly btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(300, 8), .DialogResult = DialogResult.Cancel}
 
         Public Sub New(ByVal activity As Act.Framework.Activities.Activity)
             Me.activity = activity
             Text = "Schedule Activity"
-            ClientSize = New Size(384, 144)
+            ClientSize = New Size(384, 255)
             FormBorderStyle = FormBorderStyle.FixedDialog
             Controls.Add(New Label With {.Text = "Regarding: " & activity.Regarding, .Location = New Point(12, 14), .AutoSize = True})
             Controls.Add(New Label With {.Text = "Alarm:", .Location = New Point(12, 47), .AutoSize = True})
             Controls.Add(cboAlarm)
-            pnlBottom.Controls.AddRange(New Control() {btnOK, btnCancel})
+            For Each row In {New KeyValuePair(Of String, Control)("Type:", cboType), New KeyValuePair(Of String, Control)("Priority:", cboPriority), New KeyValuePair(Of String, Control)("Color:", cp)}
+                Controls.Add(New Label With {.Text = row.Key, .Location = New Point(12, row.Value.Top + 3), .AutoSize = True})
+                Controls.Add(row.Value)
+            Next
+            Dim activities = ActApplication.Instance.ActFramework.Activities
+            cboType.Items.AddRange(activities.GetActivityTypes(False))
+            cboType.SelectedItem = cboType.Items.Cast(Of Act.Framework.Activities.ActivityType)().FirstOrDefault(Function(t) t.ActivityTypeId = activity.ActivityTypeId)
+            If cboType.SelectedIndex < 0 AndAlso cboType.Items.Count > 0 Then cboType.SelectedIndex = 0
+            cboPriority.Items.AddRange(activities.GetActivityPriorities(False))
+            cboPriority.SelectedItem = cboPriority.Items.Cast(Of Act.Framework.Activities.ActivityPriority)().FirstOrDefault(Function(p) activity.Priority IsNot Nothing AndAlso p.Id = activity.Priority.Id)
+            If cboPriority.SelectedIndex < 0 AndAlso cboPriority.Items.Count > 0 Then cboPriority.SelectedIndex = 0
+            cp.Color = activity.BannerColor
+            pnlBottom.Controls.AddRange(New Control() {cbIsPrivate, btnOK, btnCancel})
             Controls.Add(pnlBottom)
             AcceptButton = btnOK : CancelButton = btnCancel
             Dim times As New List(Of AlarmTime) From {New AlarmTime(CType(-1, Act.Framework.Activities.SchedulingPrefsTime), "No alarm")}
@@ -50,6 +68,7 @@ Namespace Act.UI
 
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
             If DialogResult = DialogResult.OK Then activity.LeadMinutes = LeadMinutesOf(If(cboAlarm.SelectedIndex >= 0, cboAlarm.SelectedItem, cboAlarm.Text))
+            If DialogResult = DialogResult.OK AndAlso Not cp.Color.IsEmpty Then activity.BannerColor = cp.Color
             MyBase.OnFormClosing(e)
         End Sub
     End Class

@@ -34,19 +34,128 @@ Public Class ActivityColorCodingTests
         Dialogs.Run("frmMain", act, Sub() Dialogs.InTrial(Sub() F.App.RunCommand(urn), "FormTrial"))
     End Sub
 
+    ''' <summary>In the main window: the colouring on, the scheme picked by its option, the colours
+    ''' of its items by name, and whether users may change an activity's colour by hand.</summary>
+    Private Sub Scheme(ByVal radio As String, ByVal colors As Dictionary(Of String, Color), ByVal allowManual As Boolean)
+        Main(Sub(m)
+                 Dialogs.Find(Of CheckBox)(m, "chkOn").Checked = True
+                 Dialogs.Find(Of RadioButton)(m, radio).Checked = True
+                 Dialogs.Run("frmSettings", Sub(s)
+                                                For Each item As ListViewItem In Dialogs.Find(Of ListView)(s, "ListView1").Items
+                                                    If colors.ContainsKey(item.Text) Then item.ForeColor = colors(item.Text)
+                                                Next
+                                                Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
+                                            End Sub, Sub() Dialogs.Find(Of Button)(m, "btnSettings").PerformClick())
+                 Dialogs.Run("frmPreferences", Sub(p)
+                                                   Dialogs.Find(Of TextBox)(p, "txtDataFolder").Text = DataFolder
+                                                   Dialogs.Find(Of CheckBox)(p, "chkAllowManual").Checked = allowManual
+                                                   Dialogs.Find(Of Button)(p, "btnOK").PerformClick()
+                                               End Sub, Sub() Dialogs.ClickMenu(m, "mnuPreferences"))
+                 Dialogs.Find(Of Button)(m, "btnOK").PerformClick()
+             End Sub)
+    End Sub
+
+    ''' <summary>Opens the host's schedule-activity window by a command and, once the add-on has seen
+    ''' it open (its note in the window's bottom panel), acts on it with that note.</summary>
+    Private Sub Schedule(ByVal command As Action, ByVal act As Action(Of Form, String))
+        Dialogs.Run("SchedDialogOwnerEdit", Sub(w)
+                                                Dim until = Date.Now.AddSeconds(5)
+                                                Dim note As Label = Nothing
+                                                Do While note Is Nothing AndAlso Date.Now < until
+                                                    Application.DoEvents()
+                                                    note = Dialogs.Find(Of Panel)(w, "pnlBottom").Controls.OfType(Of Label)().FirstOrDefault(Function(l) l.Text.StartsWith("Advanced Coloring"))
+                                                Loop
+                                                Assert.NotNull(note)
+                                                act(w, note.Text)
+                                            End Sub, command)
+    End Sub
+
+    ''' <summary>The current contact's first activity, which Schedule > Activity... opens.</summary>
+    Private Function FirstActivity() As Act.Framework.Activities.Activity
+        Return F.App.ActFramework.Activities.GetActivitiesForContact(F.App.ApplicationState.CurrentContact, Nothing).First()
+    End Function
+
+    Private Shared Sub PickType(ByVal w As Form, ByVal name As String)
+        Dim type = Dialogs.Find(Of ComboBox)(w, "cboType")
+        type.SelectedItem = type.Items.Cast(Of Object)().First(Function(t) t.ToString() = name)
+    End Sub
+
     <Fact>
-    Public Sub PreferencesKeepTheDataFolderAndManualChanges()
+    Public Sub ScheduleWindowTakesTheColourOfTheTypeAndFollowsItsChanges()
+        Dim colors As New Dictionary(Of String, Color) From {{"Call", Color.Blue}, {"Meeting", Color.Green}, {"To-do", Color.Orange}}
+        Scheme("rbActivityType", colors, False)
+        Dim otherType = ""
+        Schedule(Sub() F.App.RunCommand("act-ui://com.act/application/menu/schedule/activity"),
+                 Sub(w, note)
+                     Assert.Equal("Advanced Coloring is ON (by Type)", note)
+                     Dim cp = Dialogs.Find(Of Act.Shared.Windows.Forms.WindowsColorPicker)(w, "cp")
+                     Dim type = Dialogs.Find(Of ComboBox)(w, "cboType").Text
+                     Assert.Equal(colors(type), cp.Color)
+                     ' Not the user's to change: the colour button is off, and a colour set otherwise goes back.
+                     Assert.False(Dialogs.Find(Of Button)(cp, "btnColor").Enabled)
+                     cp.Color = Color.Yellow
+                     Assert.Equal(colors(type), cp.Color)
+                     otherType = colors.Keys.First(Function(t) t <> type)
+                     PickType(w, otherType)
+                     Assert.Equal(colors(otherType), cp.Color)
+                     Dialogs.Find(Of Button)(w, "btnOK").PerformClick()
+                 End Sub)
+        Assert.Equal(colors(otherType).ToArgb(), FirstActivity().BannerColor.ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleWindowTakesTheColourOfThePriorityOrOfTheScheduledForUser()
+        ' "Quarterly review": no priority (the window shows the first, Low), scheduled for Chris Huffman.
+        Dim review = F.App.ActFramework.Activities.GetActivitiesForContact(F.App.ApplicationState.CurrentContact, Nothing).Single(Function(a) a.Regarding = "Quarterly review")
+        For Each c In {Tuple.Create("rbPriority", "Low", Color.Purple, "(by Priority)"), Tuple.Create("rbUsers", "Chris Huffman", Color.Teal, "(by Scheduled for)")}
+            Scheme(c.Item1, New Dictionary(Of String, Color) From {{c.Item2, c.Item3}}, False)
+            Schedule(Sub() F.App.UIActivityManager.EditActivity(review, False),
+                     Sub(w, note)
+                         Assert.EndsWith(c.Item4, note)
+                         Assert.Equal(c.Item3, Dialogs.Find(Of Act.Shared.Windows.Forms.WindowsColorPicker)(w, "cp").Color)
+                     End Sub)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ManualChangesAllowedKeepTheUsersOwnPickAndColouringOffChangesNone()
+        Dim colors As New Dictionary(Of String, Color) From {{"Call", Color.Navy}, {"Meeting", Color.Maroon}, {"To-do", Color.Olive}}
+        Scheme("rbActivityType", colors, True)
+        Dim command As Action = Sub() F.App.RunCommand("act-ui://com.act/application/menu/schedule/activity")
+        Schedule(command, Sub(w, note)
+                              Dim cp = Dialogs.Find(Of Act.Shared.Windows.Forms.WindowsColorPicker)(w, "cp")
+                              Dim button = Dialogs.Find(Of Button)(cp, "btnColor")
+                              Assert.True(button.Enabled)
+                              ' The user's press on the colour button, then the colour picked: it stays.
+                              GetType(Button).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                              cp.Color = Color.Yellow
+                              Assert.Equal(Color.Yellow, cp.Color)
+                              Dialogs.Find(Of Button)(w, "btnOK").PerformClick()
+                          End Sub)
+        ' Colouring off: the window says so and the colour stays the activity's own.
+        Main(Sub(m) Dialogs.Find(Of CheckBox)(m, "chkOn").Checked = False)
+        Schedule(command, Sub(w, note)
+                              Assert.Equal("Advanced Coloring is OFF", note)
+                              PickType(w, colors.Keys.First(Function(t) t <> Dialogs.Find(Of ComboBox)(w, "cboType").Text))
+                              Assert.Equal(Color.Yellow.ToArgb(), Dialogs.Find(Of Act.Shared.Windows.Forms.WindowsColorPicker)(w, "cp").Color.ToArgb())
+                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PreferencesKeepTheDataFolderManualChangesAndAdministratorsOnly()
         For Each allow In {False, True}
             Main(Sub(m) Dialogs.Run("frmPreferences", Sub(p)
                                                             Dialogs.Find(Of TextBox)(p, "txtDataFolder").Text = DataFolder
                                                             Dialogs.Find(Of CheckBox)(p, "chkAllowManual").Checked = allow
+                                                            Dialogs.Find(Of CheckBox)(p, "chkAdmin").Checked = allow
                                                             Dialogs.Find(Of Button)(p, "btnOK").PerformClick()
                                                         End Sub, Sub() Dialogs.ClickMenu(m, "mnuPreferences")))
             Assert.Equal(allow, CBool(Dialogs.SharedField(PluginType, "allowManualChanges")))
-            ' Opened again, the window shows what was kept.
+            ' Opened again (administrators only: this user is one), the window shows what was kept.
             Main(Sub(m) Dialogs.Run("frmPreferences", Sub(p)
                                                             Assert.Equal(DataFolder, Dialogs.Find(Of TextBox)(p, "txtDataFolder").Text)
                                                             Assert.Equal(allow, Dialogs.Find(Of CheckBox)(p, "chkAllowManual").Checked)
+                                                            Assert.Equal(allow, Dialogs.Find(Of CheckBox)(p, "chkAdmin").Checked)
                                                         End Sub, Sub() Dialogs.ClickMenu(m, "mnuPreferences")))
         Next
         Assert.Equal(DataFolder, Dialogs.SharedField(PluginType, "sDataPath"))

@@ -1,6 +1,8 @@
 ' 079 CompGroupNavBar: the navigation bar on the company and group views steps through the records
 ' with "n of m", with or without divisions and subgroups, and keeps list and detail in step.
-<Collection("Host")>
+' Its own collection, named to run before "Host" (xunit orders collections by name): the add-on keeps
+' the host's bars from the first main window of the process, as it does in the host.
+<Collection("Grids")>
 Public Class NavBarTests
     Implements IClassFixture(Of HostFixture)
 
@@ -94,5 +96,27 @@ Public Class NavBarTests
         Show(Sub() F.App.ShowDetailView("Company"))
         Assert.Same(third, state.CurrentCompany)
         Assert.Equal("3  of 3", Item(companyBar, "Position").Text.Trim())
+    End Sub
+
+    <Fact>
+    Public Sub GroupListSelectionAndDetailPositionStayInStep()
+        Dim state = F.App.ApplicationState
+        Show(Sub() F.App.ShowDetailView("Group"))
+        Dim groupBar = Bar("Group")
+        Item(groupBar, "First").RaiseClick()
+        Item(groupBar, "Next").RaiseClick()
+        Show(Sub() F.App.ShowListView("Group"))
+        Dim grid = F.App.ListViews("Group").Grid
+        Assert.Equal(2, grid.Selection.TopRow)
+        Dim listBar = Bar("Group List")
+        Dim count = grid.Rows.Count - 1
+        Assert.Equal("2 of " & count, Item(listBar, "Position").Text)
+        Item(listBar, "Previous").RaiseClick()
+        Assert.Equal("1 of " & count, Item(listBar, "Position").Text)
+        Assert.False(Item(listBar, "Previous").Enabled)
+        Dim first = CType(grid.Rows(1).DataSource, Act.Framework.Groups.Group)
+        Show(Sub() F.App.ShowDetailView("Group"))
+        Assert.Same(first, state.CurrentGroup)
+        Assert.Equal("1  of " & count, Item(groupBar, "Position").Text.Trim())
     End Sub
 End Class
