@@ -115,7 +115,7 @@ Namespace Act.UI
             If Not control.Name.StartsWith("New ") Then control.Name = "New " & Act.Shared.ComponentModel.LayoutToolboxItemFriendlyNameAttribute.GetFriendlyName(control.GetType()) & PanelDetail.Controls.Cast(Of Control)().Count(Function(c) c.GetType() Is control.GetType())
             ' Binds the control to the layout's list component, as a loaded layout does.
             Dim bound = False
-            For Each p In control.GetType().GetProperties().Where(Function(x) x.CanWrite AndAlso x.PropertyType.IsInstanceOfType(ListComponent))
+            For Each p In control.GetType().GetProperties().Where(Function(x) x.CanWrite AndAlso x.PropertyType IsNot GetType(Object) AndAlso x.PropertyType.IsInstanceOfType(ListComponent))
                 p.SetValue(control, ListComponent) : bound = True
             Next
             If bound AndAlso ListComponent.MutableEntityList IsNot Nothing Then ListComponent.Connect(ListComponent.MutableEntityList)

@@ -9,16 +9,18 @@ Namespace Act.UI
             Me.App = app
         End Sub
 
-        ''' <summary>The open dialog's filter of the template files the host writes from.</summary>
+        ''' <summary>The open dialog's filter of the template files the host writes from (it ends with
+        ''' their extension).</summary>
         Public ReadOnly Property TemplateFilter As String
             Get
-                Return "Templates (*.adt;*.tpl;*.rtf;*.docx;*.doc)|*.adt;*.tpl;*.rtf;*.docx;*.doc|All files (*.*)|*.*"
+                Return "Templates (*.adt)|*.adt"
             End Get
         End Property
 
         ''' <summary>Writes a document for the current contact from the template: "template - contact.ext"
         ''' in the Documents folder. A missing template throws, as the host's does.</summary>
         Public Sub WriteOther(ByVal template As String)
+            template = template.Replace("\"c, IO.Path.DirectorySeparatorChar)
             Dim contact = App.ApplicationState.CurrentContact
             Dim folder = App.ActFramework.SupplementalFileManager.Workgroup.GetTypePath(Act.Framework.SupplementalFiles.SupplementalType.Document, True)
             Dim name = IO.Path.GetFileNameWithoutExtension(template) & If(contact Is Nothing, "", " - " & contact.FullName) & IO.Path.GetExtension(template)
