@@ -33,10 +33,10 @@ Namespace Global.Fenmelix
             End Set
         End Property
 
-        ''' <summary>The colour as HTML text; setting text that names no colour throws.</summary>
+        ''' <summary>The colour as HTML text ("#FF0000"); setting text that names no colour throws.</summary>
         Public Property HTMLColor As String
             Get
-                Return ColorTranslator.ToHtml(_color)
+                Return String.Format("#{0:X2}{1:X2}{2:X2}", _color.R, _color.G, _color.B)
             End Get
             Set(ByVal value As String)
                 Dim c = ColorTranslator.FromHtml(value)

@@ -323,7 +323,7 @@ Public Class RuleManager
 						'Only update the comboboxes for a certain Table type.
 						Dim selectedItemDisplayName As String = Nothing
 						Dim renameComboBoxItem As Boolean = False
-						If group.ToolstripComboBox.SelectedItem IsNot Nothing Then
+						If group.ToolstripComboBox.SelectedItem IsNot Nothing AndAlso Not TypeOf group.ToolstripComboBox.SelectedItem Is String Then
 							'Mem the comboboxItem.
 							selectedItemDisplayName = group.ToolstripComboBox.SelectedItem.DisplayName
 

@@ -1,0 +1,205 @@
+' 073 ColorCodedListViews: rules on a column's value colour the matching rows of a view's grid, the
+' status bar counts them and filters to them; schemes colour the grids; defaults per view; and the
+' value comparison the rules rest on.
+Imports Act.Framework.Lookups
+Imports Fenmelix.ColorCodedListViews
+
+''' <summary>The launcher with the add-on's data folder (schemes, rules) set to an empty folder.</summary>
+Public Class ColorCodedHost
+    Inherits HostFixture
+
+    Public Shared ReadOnly DataFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "cclv-tests")
+
+    Shared Sub New()
+        If IO.Directory.Exists(DataFolder) Then IO.Directory.Delete(DataFolder, True)
+        IO.Directory.CreateDirectory(DataFolder)
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Fenmelix\ColorCoded List Views\Application", "DataPath", DataFolder)
+    End Sub
+End Class
+
+<Collection("Host")>
+Public Class ColorCodedListViewsTests
+    Implements IClassFixture(Of ColorCodedHost)
+
+    Private ReadOnly F As HostFixture
+
+    Public Sub New(ByVal fixture As ColorCodedHost)
+        F = fixture
+    End Sub
+
+    ''' <summary>Opens the main window from the add-on's command as a user in trial and acts on it.</summary>
+    Private Sub Main(ByVal act As Action(Of Form))
+        Dialogs.Run("frmMain", act, Sub() Dialogs.InTrial(Sub() F.App.RunCommand("act-ui://com.act/application/menu/tools/ColorCoded List Views")))
+    End Sub
+
+    Private Function ContactGrid() As C1.Win.C1FlexGrid.C1FlexGrid
+        F.App.ShowListView("Contact")
+        Return F.App.ListViews("Contact").Grid
+    End Function
+
+    ''' <summary>The grid rows whose cell in the column has a style of that name.</summary>
+    Private Shared Function Styled(ByVal grid As C1.Win.C1FlexGrid.C1FlexGrid, ByVal column As String, ByVal style As String) As String()
+        Dim col = grid.Cols(column).Index
+        Return (From r In Enumerable.Range(1, grid.Rows.Count - 1) Where grid.GetCellStyle(r, col)?.Name = style Select CStr(grid(r, "TBL_CONTACT.FULLNAME"))).ToArray()
+    End Function
+
+    Private Function ExpoPanels() As StatusBarPanel()
+        Dim bar = CType(F.App.Controls.Find("statusBar", True).Single(), StatusBar)
+        Return bar.Panels.Cast(Of StatusBarPanel)().Where(Function(p) p.Name.StartsWith("Expo")).ToArray()
+    End Function
+
+    Private Function Click(ByVal panel As StatusBarPanel) As Boolean
+        Dim bar = CType(F.App.Controls.Find("statusBar", True).Single(), StatusBar)
+        bar.GetType().GetMethod("OnPanelClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {New StatusBarPanelClickEventArgs(panel, MouseButtons.Left, 1, 0, 0)})
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub RuleColoursTheMatchingRowsTheStatusBarFiltersToThemAndTheViewGetsItBack()
+        Dim grid = ContactGrid()
+        Main(Sub(m)
+                 Dialogs.Run("frmRule", Sub(r)
+                                            Dialogs.Find(Of TextBox)(r, "txtName").Text = "Demo"
+                                            Dialogs.Find(Of ComboBox)(r, "cboField").SelectedItem = "Company"
+                                            Dim op = Dialogs.Find(Of ComboBox)(r, "cboOperator")
+                                            op.SelectedItem = op.Items.Cast(Of CriteriaOperator)().Single(Function(o) o.Operator = OperatorEnum.equalsTo)
+                                            Dialogs.Find(Of ComboBox)(r, "cboValue").Text = "demo corp"
+                                            Dialogs.Find(Of Button)(r, "btnOK").PerformClick()
+                                        End Sub, Sub() Dialogs.ClickMenu(m, "mnuNewRule"))
+                 Dialogs.Find(Of Button)(m, "btnApplyRuleToView").PerformClick()
+             End Sub)
+        Assert.Equal({"Chris Huffman", "Allison Mikola"}, Styled(grid, "TBL_CONTACT.COMPANYNAME", "Demo"))
+        ' The status bar counts them; a click shows only them, another all rows again.
+        Dim panel = ExpoPanels().Single()
+        Assert.Equal("◌ 2 found", panel.Text)
+        Click(panel)
+        Assert.Equal({True, True, False}, Enumerable.Range(1, 3).Select(Function(i) grid.Rows(i).Visible))
+        Assert.Equal("● 2 found", panel.Text)
+        Click(panel)
+        Assert.All(Enumerable.Range(1, 3), Sub(i) Assert.True(grid.Rows(i).Visible))
+        ' The contact list loaded again (its wrapper dropped, as at logoff) gets the rule again.
+        CType(Dialogs.SharedField("Fenmelix.ColorCodedListViews.Plugin", "ViewsWithGrid"), Array).SetValue(Nothing, CInt(Fenmelix.ACTExpo.ACTFunctions.ViewType.ContactList))
+        F.App.ShowDetailView("Contact")
+        grid = ContactGrid()
+        Assert.Equal({"Chris Huffman", "Allison Mikola"}, Styled(grid, "TBL_CONTACT.COMPANYNAME", "Demo"))
+    End Sub
+
+    <Fact>
+    Public Sub RuleSetGroupsRulesAndTheHigherRuleWins()
+        Dim grid = ContactGrid()
+        Main(Sub(m)
+                 For Each rule In {"Chris:Contact:Chris Huffman", "Vendors:ID/Status:Vendor", "Customers:ID/Status:Customer"}
+                     Dialogs.Run("frmRule", Sub(r)
+                                                Dialogs.Find(Of TextBox)(r, "txtName").Text = rule.Split(":"c)(0)
+                                                Dialogs.Find(Of ComboBox)(r, "cboField").SelectedItem = rule.Split(":"c)(1)
+                                                Dialogs.Find(Of ComboBox)(r, "cboValue").Text = rule.Split(":"c)(2)
+                                                Dialogs.Find(Of RadioButton)(r, "rbRow").Checked = True
+                                                Dialogs.Find(Of Button)(r, "btnOK").PerformClick()
+                                            End Sub, Sub() Dialogs.ClickMenu(m, "mnuNewRule"))
+                 Next
+                 Dialogs.Run("frmRuleSet", Sub(s)
+                                               Dialogs.Find(Of TextBox)(s, "txtName").Text = "Status"
+                                               Dim list = Dialogs.Find(Of CheckedListBox)(s, "clbRules")
+                                               For Each name In {"Chris", "Vendors", "Customers"}
+                                                   list.SetItemChecked(list.Items.Cast(Of Rule)().ToList().FindIndex(Function(x) x.Name = name), True)
+                                               Next
+                                               Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
+                                           End Sub, Sub() Dialogs.ClickMenu(m, "mnuNewRuleSet"))
+                 Assert.Equal("[Status]", CType(Dialogs.Find(Of ComboBox)(m, "cboRules").SelectedItem, RuleSet).DisplayName)
+                 Dialogs.Find(Of Button)(m, "btnApplyRuleToView").PerformClick()
+             End Sub)
+        ' Row rules colour every column; Chris is a customer too, but the rule checked first wins.
+        Assert.Equal({"Chris Huffman"}, Styled(grid, "TBL_CONTACT.EMAIL", "Chris"))
+        Assert.Equal({"Brian Dunn"}, Styled(grid, "TBL_CONTACT.EMAIL", "Vendors"))
+        Assert.Empty(Styled(grid, "TBL_CONTACT.EMAIL", "Customers"))
+        Assert.Equal({"◌ 1 found", "◌ 1 found", "◌ 1 found"}, ExpoPanels().Select(Function(p) p.Text))
+    End Sub
+
+    <Fact>
+    Public Sub SchemesAreCreatedAppliedDuplicatedAndDeletedAndOneIsTheViewsDefault()
+        Dim grid = ContactGrid()
+        Dim file = IO.Path.Combine(ColorCodedHost.DataFolder, "Blue.sch")
+        ' No rule on the list (the blank entry of its tool strip's rule combo).
+        Dim toolStrip = CType(F.App.ListViews("Contact").Controls.Find("toolStrip", True).Single(), ToolStrip)
+        CType(toolStrip.Items.Find("ExpoLVWCombo", False).Last(), ToolStripComboBox).SelectedIndex = 0
+        Main(Sub(m)
+                 Dialogs.Find(Of TabControl)(m, "TabControl1").SelectedIndex = 1
+                 Dialogs.Run("frmScheme", Sub(s)
+                                              Dialogs.Find(Of TextBox)(s, "txtName").Text = "Blue"
+                                              Dialogs.Find(Of Fenmelix.ColorPicker)(s, "cpBackColor2Html").Color = Color.LightBlue
+                                              Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
+                                          End Sub, Sub() Dialogs.ClickMenu(m, "mnuNew"))
+                 Assert.Equal("Blue", CType(Dialogs.Find(Of ComboBox)(m, "cboSchemes").SelectedItem, GridScheme).Name)
+                 Dialogs.Find(Of Button)(m, "btnApplyToView").PerformClick()
+                 Dialogs.Run("frmScheme", Sub(s) Dialogs.Find(Of Button)(s, "btnOK").PerformClick(), Sub() Dialogs.ClickMenu(m, "mnuDuplicate"))
+                 Assert.True(IO.File.Exists(IO.Path.Combine(ColorCodedHost.DataFolder, "Blue_Duplicate.sch")))
+                 Dim combo = Dialogs.Find(Of ComboBox)(m, "cboSchemes")
+                 combo.SelectedItem = combo.Items.OfType(Of GridScheme)().Single(Function(x) x.Name = "Blue_Duplicate")
+                 Dialogs.Run("MessageBoxForm", Sub(b) b.DialogResult = DialogResult.Yes, Sub() Dialogs.ClickMenu(m, "mnuDelete"))
+                 Assert.False(IO.File.Exists(IO.Path.Combine(ColorCodedHost.DataFolder, "Blue_Duplicate.sch")))
+                 ' The contact list's default scheme.
+                 Dialogs.Run("MessageBoxForm", Sub(b) b.DialogResult = DialogResult.OK,
+                             Sub() Dialogs.Run("frmDefaults", Sub(d)
+                                                                  Dim list = Dialogs.Find(Of ComboBox)(d, "cboL0")
+                                                                  list.SelectedItem = list.Items.OfType(Of GridScheme)().Single()
+                                                                  Dialogs.Find(Of Button)(d, "btnOK").PerformClick()
+                                                              End Sub, Sub() Dialogs.Find(Of Button)(m, "btnDefaults").PerformClick()))
+             End Sub)
+        Assert.True(IO.File.Exists(file))
+        ' Odd rows take the alternate colours.
+        Assert.Equal(Color.LightBlue.ToArgb(), grid.GetCellStyle(1, 0).BackColor.ToArgb())
+        Assert.Equal(Color.White.ToArgb(), grid.GetCellStyle(2, 0).BackColor.ToArgb())
+        Assert.Equal("Blue.sch", SchemeManager.GetDefault(Fenmelix.ACTExpo.ACTFunctions.ViewType.None, SchemeManager.ListviewsEnum.ContactListView).Split("/"c, "\"c).Last())
+        Assert.Equal("Blue", SchemeManager.GetDefaultListviewScheme(Fenmelix.ACTExpo.ACTFunctions.ViewType.ContactList).Name)
+    End Sub
+
+    ' The rules' value comparison, by data type and operator.
+
+    <Fact>
+    Public Sub DatesCompareByDayOnly()
+        Dim value = New Date(2024, 3, 5, 14, 30, 0)
+        Assert.True(RuleManager.compareValue(value, "2024-03-05", RuleManager.DataTypeEnum.Date, OperatorEnum.equalsTo))
+        Assert.True(RuleManager.compareValue(value, "2024-03-05", RuleManager.DataTypeEnum.Date, OperatorEnum.lessThanOrEqualTo))
+        Assert.False(RuleManager.compareValue(value, "2024-03-05", RuleManager.DataTypeEnum.Date, OperatorEnum.greaterThan))
+        Assert.True(RuleManager.compareValue(value, "2024-03-04", RuleManager.DataTypeEnum.Date, OperatorEnum.greaterThan))
+        Assert.True(RuleManager.compareValue(value, "2024-03-06", RuleManager.DataTypeEnum.Date, OperatorEnum.notEqualsTo))
+    End Sub
+
+    <Fact>
+    Public Sub TextEqualityIgnoresCaseButOrderingDoesNot()
+        Assert.True(RuleManager.compareValue("Demo Corp", "DEMO CORP", RuleManager.DataTypeEnum.String, OperatorEnum.equalsTo))
+        Assert.False(RuleManager.compareValue("Demo Corp", "demo corp", RuleManager.DataTypeEnum.String, OperatorEnum.notEqualsTo))
+        Assert.True(RuleManager.compareValue("b", "a", RuleManager.DataTypeEnum.String, OperatorEnum.greaterThan))
+        Assert.False(RuleManager.compareValue("a", "b", RuleManager.DataTypeEnum.String, OperatorEnum.greaterThanOrEqualTo))
+    End Sub
+
+    <Fact>
+    Public Sub NumbersCompareAsNumbersAndTextTakesItsLeadingNumber()
+        Assert.True(RuleManager.compareValue(9D, "10", RuleManager.DataTypeEnum.Decimal, OperatorEnum.lessThan))
+        Assert.True(RuleManager.compareValue("12abc", "12", RuleManager.DataTypeEnum.Decimal, OperatorEnum.equalsTo))
+        Assert.True(RuleManager.compareValue("abc", "0", RuleManager.DataTypeEnum.Decimal, OperatorEnum.equalsTo))
+        Assert.False(RuleManager.compareValue(100, "20", RuleManager.DataTypeEnum.Decimal, OperatorEnum.lessThanOrEqualTo))
+    End Sub
+
+    <Fact>
+    Public Sub ColumnTypeDecidesTheComparison()
+        Dim grid As New C1.Win.C1FlexGrid.C1FlexGrid()
+        For Each t In {GetType(String), GetType(Date), GetType(Integer), GetType(Decimal), GetType(Boolean)}
+            grid.Columns.Add(t.Name, t.Name)
+            grid.Cols(t.Name).DataType = t
+        Next
+        grid.Cols("DateTime").Format = Globalization.CultureInfo.CurrentUICulture.DateTimeFormat.ShortDatePattern
+        Assert.Equal({RuleManager.DataTypeEnum.String, RuleManager.DataTypeEnum.Date, RuleManager.DataTypeEnum.Decimal, RuleManager.DataTypeEnum.Decimal, RuleManager.DataTypeEnum.String},
+                     Enumerable.Range(0, 5).Select(Function(i) RuleManager.GetColumnType(grid.Cols(i))).ToArray())
+        grid.Cols("DateTime").Format = Globalization.CultureInfo.CurrentUICulture.DateTimeFormat.ShortTimePattern
+        Assert.Equal(RuleManager.DataTypeEnum.Time, RuleManager.GetColumnType(grid.Cols("DateTime")))
+    End Sub
+
+    <Fact>
+    Public Sub DateRulesReadTodayYesterdayAndTomorrow()
+        Dim rule As New Rule("Due", ColoringRule.TableTypeEnum.Activity) With {.CriteriaValue = "Tomorrow"}
+        Assert.Equal(Now.AddDays(1).ToShortDateString(), rule.CriteriaRealValue(RuleManager.DataTypeEnum.Date))
+        Assert.Equal("Tomorrow", rule.CriteriaRealValue(RuleManager.DataTypeEnum.String))
+        Assert.Null(RuleManager.ConvertValueToString(Date.MinValue, RuleManager.DataTypeEnum.Date))
+    End Sub
+End Class
