@@ -1,7 +1,17 @@
 ' 079 CompGroupNavBar: the navigation bar on the company and group views steps through the records
 ' with "n of m", with or without divisions and subgroups, and keeps list and detail in step.
-' Its own collection, named to run before "Host" (xunit orders collections by name): the add-on keeps
-' the host's bars from the first main window of the process, as it does in the host.
+<Assembly: TestCollectionOrderer("Grids.Tests.CollectionsByName", "Grids.Tests")>
+
+''' <summary>Runs the test collections by name, so that 079's ("Grids") comes before "Host": the add-on
+''' keeps the host's bars from the first main window of the process, as it does in the host.</summary>
+Public Class CollectionsByName
+    Implements ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal collections As IEnumerable(Of Xunit.Abstractions.ITestCollection)) As IEnumerable(Of Xunit.Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return collections.OrderBy(Function(c) c.DisplayName, StringComparer.Ordinal)
+    End Function
+End Class
+
 <Collection("Grids")>
 Public Class NavBarTests
     Implements IClassFixture(Of HostFixture)
