@@ -64,6 +64,14 @@ Public Class NavBarTests
         Assert.Equal("1  of 2", Item(companyBar, "Position").Text.Trim())
         Item(companyBar, "Mode1").RaiseClick()
         Assert.Equal({"Circle Services", "Demo Corp", "Westside Services"}, state.CurrentCompanyList.Select(Function(c) c.Name))
+        ' A company outside the walked list (a division, shown from elsewhere) brings back every company
+        ' by name, divisions included.
+        Item(companyBar, "Mode1").RaiseClick()
+        Dim westside = F.App.ActFramework.Companies.GetCompanies(Nothing).Cast(Of Act.Framework.Companies.Company)().Single(Function(c) c.Name = "Westside Services")
+        F.App.UICompanyManager.ShowCompany(westside)
+        Assert.Equal({"Circle Services", "Demo Corp", "Westside Services"}, state.CurrentCompanyList.Select(Function(c) c.Name))
+        Assert.Equal("3  of 3", Item(companyBar, "Position").Text.Trim())
+        Assert.Equal("checked", Item(companyBar, "Mode1").Tag)
     End Sub
 
     <Fact>
