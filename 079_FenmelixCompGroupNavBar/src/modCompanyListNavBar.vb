@@ -226,7 +226,7 @@ Module modCompanyListNavBar
 				End Try
 
 				biPrevious.Enabled = (iTopRow <> 1)
-				biLast.Enabled = (iTopRow <> Plugin.CompanyListViewGrid.Rows.Count)
+				biLast.Enabled = (iTopRow <> Plugin.CompanyListViewGrid.Rows.Count - 1)
 			End If
 		Catch ex As Exception
 		End Try

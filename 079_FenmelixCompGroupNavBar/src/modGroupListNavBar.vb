@@ -225,7 +225,7 @@ Module modGroupListNavBar
 				End Try
 
 				biPrevious.Enabled = (iTopRow <> 1)
-				biLast.Enabled = (iTopRow <> Plugin.GroupListViewGrid.Rows.Count)
+				biLast.Enabled = (iTopRow <> Plugin.GroupListViewGrid.Rows.Count - 1)
 			End If
 		Catch ex As Exception
 		End Try

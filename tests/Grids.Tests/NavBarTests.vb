@@ -108,6 +108,7 @@ Public Class NavBarTests
         Assert.Equal("2 of 3", Item(listBar, "Position").Text)
         Item(listBar, "Next").RaiseClick()
         Assert.Equal("3 of 3", Item(listBar, "Position").Text)
+        Assert.False(Item(listBar, "Last").Enabled)
         Dim third = CType(grid.Rows(3).DataSource, Act.Framework.Companies.Company)
         Assert.NotSame(second, third)
         ' Back in the detail view, the company picked in the list is shown at its place.
