@@ -17,7 +17,7 @@ Namespace Act.Framework
         Public ReadOnly Property Database As New Database.DatabaseHelper()
         Public ReadOnly Property ActDatabase As New Database.ActDatabase(Me)
         Public ReadOnly Property Activities As New Activities.ActivityManager(Me)
-        Public ReadOnly Property Lookups As New Lookups.LookupManager()
+        Public ReadOnly Property Lookups As New Lookups.LookupManager(Me)
         Public ReadOnly Property PickLists As New PickLists.PickListManager(Me)
         Public ReadOnly Property Users As New Users.UserManager(Me)
         Public ReadOnly Property Histories As New Histories.HistoryManager(Me)

@@ -75,6 +75,38 @@ Namespace Act.UI
             CurrentContact = list?.FirstOrDefault()
         End Sub
 
+        ''' <summary>The lookups the current lists come from, which a new lookup adds to or narrows: the
+        ''' current lists themselves.</summary>
+        Public ReadOnly Property CurrentContactQuery As Act.Framework.Contacts.ContactList
+            Get
+                Return CurrentContactList
+            End Get
+        End Property
+
+        Public ReadOnly Property CurrentCompanyQuery As Act.Framework.Companies.CompanyList
+            Get
+                Return CurrentCompanyList
+            End Get
+        End Property
+
+        Public ReadOnly Property CurrentGroupQuery As Act.Framework.Groups.GroupList
+            Get
+                Return CurrentGroupList
+            End Get
+        End Property
+
+        Public ReadOnly Property CurrentOpportunityQuery As Act.Framework.Opportunities.OpportunityList
+            Get
+                Return CurrentOpportunityList
+            End Get
+        End Property
+
+        ''' <summary>Makes the list (of a lookup, the source) the current opportunity list, and its first opportunity current.</summary>
+        Public Sub SetCurrentOpportunityList(ByVal list As Act.Framework.Opportunities.OpportunityList, ByVal source As Act.Framework.Opportunities.IOpportunitySource)
+            CurrentOpportunityList = list
+            CurrentOpportunity = list?.FirstOrDefault()
+        End Sub
+
         ''' <summary>Makes every record of the database current lists, the first of each current.</summary>
         Friend Sub LoadAll(ByVal framework As Act.Framework.ActFramework)
             CurrentContactList = framework.Contacts.GetContacts(Nothing)

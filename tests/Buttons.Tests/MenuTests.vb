@@ -44,7 +44,8 @@ Public Class MenuTests
                            ({"Fenmelix.GeneralPack.GenerateDocument.Component.GenerateDocument", "FormAboutReg"}),
                            ({"Fenmelix.HistoryButton.Component.HistoryButton", "FormAboutReg"}),
                            ({"Fenmelix.GeneralPack.LookupButton.Component.LookupButton", "FormAboutReg"}),
-                           ({"Fenmelix.GeneralPack.ACTCommandButton.Component.ACTCommandButton", "FormAboutReg"})}
+                           ({"Fenmelix.GeneralPack.ACTCommandButton.Component.ACTCommandButton", "FormAboutReg"}),
+                           ({"Fenmelix.GeneralPack.LaunchQueryButton.Component.LaunchQueryButton", "FormAboutReg"})}
             Dim owner = Placed(about(0))
             Dim menu = Offered(owner, If(TypeOf owner Is UserControl, owner.Controls.OfType(Of Button)().Single(), Nothing))
             Assert.Equal({"Online help", "-", "About..."}, menu.Item1)

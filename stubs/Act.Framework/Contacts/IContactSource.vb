@@ -3,5 +3,6 @@
 Namespace Act.Framework.Contacts
     Public Interface IContactSource
         ReadOnly Property Contacts As ContactList
+        Function GetContacts(ByVal sortCriteria As Object) As ContactList
     End Interface
 End Namespace
