@@ -4,14 +4,13 @@
 Imports Act.Framework.Lookups
 Imports Fenmelix.ColorCodedListViews
 
-''' <summary>The launcher with the add-on's data folder (schemes, rules) set to an empty folder.</summary>
+''' <summary>The launcher with the add-on's data folder (schemes, rules) set to a new empty folder.</summary>
 Public Class ColorCodedHost
     Inherits HostFixture
 
-    Public Shared ReadOnly DataFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "cclv-tests")
+    Public Shared ReadOnly DataFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "cclv-" & Guid.NewGuid().ToString("N"))
 
     Shared Sub New()
-        If IO.Directory.Exists(DataFolder) Then IO.Directory.Delete(DataFolder, True)
         IO.Directory.CreateDirectory(DataFolder)
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Fenmelix\ColorCoded List Views\Application", "DataPath", DataFolder)
     End Sub
@@ -116,7 +115,7 @@ Public Class ColorCodedListViewsTests
     End Sub
 
     <Fact>
-    Public Sub SchemesAreCreatedAppliedDuplicatedAndDeletedAndOneIsTheViewsDefault()
+    Public Sub SchemesAreCreatedAppliedEditedDuplicatedAndDeletedAndDefaultsColourTheViewsGrids()
         Dim grid = ContactGrid()
         Dim file = IO.Path.Combine(ColorCodedHost.DataFolder, "Blue.sch")
         ' No rule on the list (the blank entry of its tool strip's rule combo).
@@ -131,6 +130,12 @@ Public Class ColorCodedListViewsTests
                                           End Sub, Sub() Dialogs.ClickMenu(m, "mnuNew"))
                  Assert.Equal("Blue", CType(Dialogs.Find(Of ComboBox)(m, "cboSchemes").SelectedItem, GridScheme).Name)
                  Dialogs.Find(Of Button)(m, "btnApplyToView").PerformClick()
+                 Assert.Equal(Color.LightBlue.ToArgb(), grid.GetCellStyle(1, 0).BackColor.ToArgb())
+                 ' Edited, it colours the grids that show it again.
+                 Dialogs.Run("frmScheme", Sub(s)
+                                              Dialogs.Find(Of Fenmelix.ColorPicker)(s, "cpBackColor2Html").Color = Color.LightGreen
+                                              Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
+                                          End Sub, Sub() Dialogs.ClickMenu(m, "mnuEdit"))
                  Dialogs.Run("frmScheme", Sub(s) Dialogs.Find(Of Button)(s, "btnOK").PerformClick(), Sub() Dialogs.ClickMenu(m, "mnuDuplicate"))
                  Assert.True(IO.File.Exists(IO.Path.Combine(ColorCodedHost.DataFolder, "Blue_Duplicate.sch")))
                  Dim combo = Dialogs.Find(Of ComboBox)(m, "cboSchemes")
@@ -140,17 +145,27 @@ Public Class ColorCodedListViewsTests
                  ' The contact list's default scheme.
                  Dialogs.Run("MessageBoxForm", Sub(b) b.DialogResult = DialogResult.OK,
                              Sub() Dialogs.Run("frmDefaults", Sub(d)
-                                                                  Dim list = Dialogs.Find(Of ComboBox)(d, "cboL0")
-                                                                  list.SelectedItem = list.Items.OfType(Of GridScheme)().Single()
+                                                                  For Each name In {"cboL0", "cbo5"}
+                                                                      Dim list = Dialogs.Find(Of ComboBox)(d, name)
+                                                                      list.SelectedItem = list.Items.OfType(Of GridScheme)().Single()
+                                                                  Next
                                                                   Dialogs.Find(Of Button)(d, "btnOK").PerformClick()
                                                               End Sub, Sub() Dialogs.Find(Of Button)(m, "btnDefaults").PerformClick()))
              End Sub)
         Assert.True(IO.File.Exists(file))
         ' Odd rows take the alternate colours.
-        Assert.Equal(Color.LightBlue.ToArgb(), grid.GetCellStyle(1, 0).BackColor.ToArgb())
+        Assert.Equal(Color.LightGreen.ToArgb(), grid.GetCellStyle(1, 0).BackColor.ToArgb())
         Assert.Equal(Color.White.ToArgb(), grid.GetCellStyle(2, 0).BackColor.ToArgb())
         Assert.Equal("Blue.sch", SchemeManager.GetDefault(Fenmelix.ACTExpo.ACTFunctions.ViewType.None, SchemeManager.ListviewsEnum.ContactListView).Split("/"c, "\"c).Last())
         Assert.Equal("Blue", SchemeManager.GetDefaultListviewScheme(Fenmelix.ACTExpo.ACTFunctions.ViewType.ContactList).Name)
+        ' The contact detail view loaded again (its wrapper dropped, as at logoff) colours its
+        ' opportunities tab's grid with its default when the grid's data comes.
+        CType(Dialogs.SharedField("Fenmelix.ColorCodedListViews.Plugin", "ViewsWithGrid"), Array).SetValue(Nothing, CInt(Fenmelix.ACTExpo.ACTFunctions.ViewType.ContactDetails))
+        F.App.ShowDetailView("Contact")
+        Dim tabGrid = CType(F.App.DetailViews("Contact").Tabs.TabPages("opportunityTab").Controls("grid"), C1.Win.C1FlexGrid.C1FlexGrid)
+        tabGrid.Columns.Add("Name", "Name")
+        tabGrid.DataSource = {"A", "B"}
+        Assert.Equal(Color.LightGreen.ToArgb(), tabGrid.GetCellStyle(1, 0).BackColor.ToArgb())
     End Sub
 
     ' The rules' value comparison, by data type and operator.
