@@ -168,6 +168,23 @@ Public Class ColorCodedListViewsTests
         Assert.Equal(Color.LightGreen.ToArgb(), tabGrid.GetCellStyle(1, 0).BackColor.ToArgb())
     End Sub
 
+    <Fact>
+    Public Sub PreferencesKeepTheDataFolder()
+        Dim key = "HKEY_CURRENT_USER\Software\Fenmelix\ColorCoded List Views\Application"
+        Dim other = ColorCodedHost.DataFolder & "-2"
+        Try
+            Main(Sub(m) Dialogs.Run("MessageBoxForm", Sub(b) b.DialogResult = DialogResult.OK,
+                                    Sub() Dialogs.Run("frmPreferences", Sub(p)
+                                                                            Assert.Equal(ColorCodedHost.DataFolder, Dialogs.Find(Of TextBox)(p, "txtDataFolder").Text)
+                                                                            Dialogs.Find(Of TextBox)(p, "txtDataFolder").Text = other
+                                                                            Dialogs.Find(Of Button)(p, "btnOK").PerformClick()
+                                                                        End Sub, Sub() Dialogs.ClickMenu(m, "PreferencesToolStripMenuItem"))))
+            Assert.Equal(other, Microsoft.Win32.Registry.GetValue(key, "DataPath", Nothing))
+        Finally
+            Microsoft.Win32.Registry.SetValue(key, "DataPath", ColorCodedHost.DataFolder)
+        End Try
+    End Sub
+
     ' The rules' value comparison, by data type and operator.
 
     <Fact>
