@@ -24,12 +24,12 @@ Partial Class frmSelectRefFields
     Private Sub InitializeComponent()
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
-        Me.cboField1 = New Fenmelix.AlleVo.Controls.CboACTFields
+        Me.cboField1 = New Fenmelix.ACTExpo.Controls.CboACTFields
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
-        Me.cboField2 = New Fenmelix.AlleVo.Controls.CboACTFields
+        Me.cboField2 = New Fenmelix.ACTExpo.Controls.CboACTFields
         Me.Label3 = New System.Windows.Forms.Label
-        Me.cboField3 = New Fenmelix.AlleVo.Controls.CboACTFields
+        Me.cboField3 = New Fenmelix.ACTExpo.Controls.CboACTFields
         Me.SuspendLayout()
         '
         'btnOK
@@ -85,7 +85,7 @@ Partial Class frmSelectRefFields
         Me.cboField1.Size = New System.Drawing.Size(270, 21)
         Me.cboField1.Sorted = True
         Me.cboField1.TabIndex = 3
-        Me.cboField1.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.Contacts
+        Me.cboField1.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Contacts
         '
         'Label1
         '
@@ -136,7 +136,7 @@ Partial Class frmSelectRefFields
         Me.cboField2.Size = New System.Drawing.Size(270, 21)
         Me.cboField2.Sorted = True
         Me.cboField2.TabIndex = 5
-        Me.cboField2.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.Contacts
+        Me.cboField2.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Contacts
         '
         'Label3
         '
@@ -178,7 +178,7 @@ Partial Class frmSelectRefFields
         Me.cboField3.Size = New System.Drawing.Size(270, 21)
         Me.cboField3.Sorted = True
         Me.cboField3.TabIndex = 7
-        Me.cboField3.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.Contacts
+        Me.cboField3.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Contacts
         '
         'frmSelectRefFields
         '
@@ -207,10 +207,10 @@ Partial Class frmSelectRefFields
     End Sub
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents cboField1 As Fenmelix.AlleVo.Controls.CboACTFields
+    Friend WithEvents cboField1 As Fenmelix.ACTExpo.Controls.CboACTFields
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents cboField2 As Fenmelix.AlleVo.Controls.CboACTFields
+    Friend WithEvents cboField2 As Fenmelix.ACTExpo.Controls.CboACTFields
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents cboField3 As Fenmelix.AlleVo.Controls.CboACTFields
+    Friend WithEvents cboField3 As Fenmelix.ACTExpo.Controls.CboACTFields
 End Class

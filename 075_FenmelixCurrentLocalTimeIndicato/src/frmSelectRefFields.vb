@@ -1,14 +1,14 @@
 Public Class frmSelectRefFields
 
     Private _pn As Fenmelix.CurrentLocalTimeIndicator.Component.CurrentLocalTimeIndicator
-    Private _tt As Fenmelix.AlleVo.ACTFunctions.TableType
+    Private _tt As Fenmelix.ACTExpo.ACTFunctions.TableType
 
 
     Friend ReturnedRefField1 As Act.Framework.ComponentModel.DBFieldDescriptor = Nothing
     Friend ReturnedRefField2 As Act.Framework.ComponentModel.DBFieldDescriptor = Nothing
     Friend ReturnedRefField3 As Act.Framework.ComponentModel.DBFieldDescriptor = Nothing
 
-    Public Sub New(ByVal pn As Fenmelix.CurrentLocalTimeIndicator.Component.CurrentLocalTimeIndicator, ByVal tt As Fenmelix.AlleVo.ACTFunctions.TableType)
+    Public Sub New(ByVal pn As Fenmelix.CurrentLocalTimeIndicator.Component.CurrentLocalTimeIndicator, ByVal tt As Fenmelix.ACTExpo.ACTFunctions.TableType)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -32,9 +32,9 @@ Public Class frmSelectRefFields
         ' their business country field, and any other table type starts with no preselection.
         If _pn.FirstReferenceField() IsNot Nothing Then
             cboField1.Populate(Act.UI.ActApplication.Instance, _pn.FirstReferenceField().Name)
-        ElseIf _tt = Fenmelix.AlleVo.ACTFunctions.TableType.Contacts Then
+        ElseIf _tt = Fenmelix.ACTExpo.ACTFunctions.TableType.Contacts Then
             cboField1.Populate(Act.UI.ActApplication.Instance, "TBL_CONTACT.BUSINESS_COUNTRYNAME")
-        ElseIf _tt = Fenmelix.AlleVo.ACTFunctions.TableType.Companies Then
+        ElseIf _tt = Fenmelix.ACTExpo.ACTFunctions.TableType.Companies Then
             cboField1.Populate(Act.UI.ActApplication.Instance, "TBL_COMPANY.BUSINESS_COUNTRYNAME")
         Else
             cboField1.Populate(Act.UI.ActApplication.Instance)

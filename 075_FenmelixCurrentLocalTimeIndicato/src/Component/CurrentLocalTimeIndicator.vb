@@ -88,7 +88,7 @@ Namespace Component
     Friend WithEvents mnuRefresh As System.Windows.Forms.MenuItem
 
     Private WithEvents Timer As New System.Windows.Forms.Timer
-    Friend ini As Fenmelix.AlleVo.Files.OldIniFile
+    Friend ini As Fenmelix.ACTExpo.Files.OldIniFile
     ''' <summary>
     ''' 99 is the "no offset yet" marker. RecordChanged sets it on every record move, and Timer_Tick
     ''' leaves the text alone while it holds, so a record with no zone keeps showing "Unknown". Real
@@ -97,7 +97,7 @@ Namespace Component
     Dim CurrentRecordHourOffset As Integer = 99
 
     <Browsable(False)>
-    Public Property TableType As AlleVo.ACTFunctions.TableType
+    Public Property TableType As ACTExpo.ACTFunctions.TableType
 
     Dim _FirstRefField As DBFieldDescriptor
     Dim _SecondRefField As DBFieldDescriptor
@@ -112,25 +112,25 @@ Namespace Component
       If _FirstRefField Is Nothing Then
         If FirstReferenceFieldName <> String.Empty Then
           Select Case Me.TableType
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Contact
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Contact
               Try
                 _FirstRefField = ActApplication.Instance.ActFramework.Contacts.GetFieldDescriptor(FirstReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Company
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Company
               Try
                 _FirstRefField = ActApplication.Instance.ActFramework.Companies.GetFieldDescriptor(FirstReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Group
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Group
               Try
                 _FirstRefField = ActApplication.Instance.ActFramework.Groups.GetFieldDescriptor(FirstReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Opportunity
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Opportunity
               Try
                 _FirstRefField = ActApplication.Instance.ActFramework.Opportunities.GetFieldDescriptor(FirstReferenceFieldName, True)
               Catch ex As Exception
@@ -147,25 +147,25 @@ Namespace Component
       If _SecondRefField Is Nothing Then
         If SecondReferenceFieldName <> String.Empty Then
           Select Case Me.TableType
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Contact
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Contact
               Try
                 _SecondRefField = ActApplication.Instance.ActFramework.Contacts.GetFieldDescriptor(SecondReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Company
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Company
               Try
                 _SecondRefField = ActApplication.Instance.ActFramework.Companies.GetFieldDescriptor(SecondReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Group
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Group
               Try
                 _SecondRefField = ActApplication.Instance.ActFramework.Groups.GetFieldDescriptor(SecondReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Opportunity
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Opportunity
               Try
                 _SecondRefField = ActApplication.Instance.ActFramework.Opportunities.GetFieldDescriptor(SecondReferenceFieldName, True)
               Catch ex As Exception
@@ -184,25 +184,25 @@ Namespace Component
       If _ThirdRefField Is Nothing Then
         If ThirdReferenceFieldName <> String.Empty Then
           Select Case Me.TableType
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Contact
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Contact
               Try
                 _ThirdRefField = ActApplication.Instance.ActFramework.Contacts.GetFieldDescriptor(ThirdReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Company
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Company
               Try
                 _ThirdRefField = ActApplication.Instance.ActFramework.Companies.GetFieldDescriptor(ThirdReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Group
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Group
               Try
                 _ThirdRefField = ActApplication.Instance.ActFramework.Groups.GetFieldDescriptor(ThirdReferenceFieldName, True)
               Catch ex As Exception
               End Try
 
-            Case Fenmelix.AlleVo.ACTFunctions.TableType.Opportunity
+            Case Fenmelix.ACTExpo.ACTFunctions.TableType.Opportunity
               Try
                 _ThirdRefField = ActApplication.Instance.ActFramework.Opportunities.GetFieldDescriptor(ThirdReferenceFieldName, True)
               Catch ex As Exception
@@ -227,7 +227,7 @@ Namespace Component
     <Category("Data")>
     Public Property ThirdReferenceFieldName As String
 
-    Private Sub OnConnected() Implements IMutableEntityListBoundControl.OnConnected
+    Private Sub OnConnected()
       If ThisAddon.Registration Is Nothing Then
         ThisAddon.InitializeRegistration()
         ThisAddon.Registration.InitializationAfterLogon()
@@ -245,9 +245,9 @@ Namespace Component
       If DataFolder <> String.Empty Then
         ' TimeZones.txt is read from DataFolder when that is set, otherwise from the add-in's own
         ' data folder.
-        ini = New Fenmelix.AlleVo.Files.OldIniFile(DataFolder & "\TimeZones.txt")
+        ini = New Fenmelix.ACTExpo.Files.OldIniFile(DataFolder & "\TimeZones.txt")
       Else
-        ini = New Fenmelix.AlleVo.Files.OldIniFile(ThisAddon.DataFolder & "\TimeZones.txt")
+        ini = New Fenmelix.ACTExpo.Files.OldIniFile(ThisAddon.DataFolder & "\TimeZones.txt")
       End If
 
       'Set the TextBox
