@@ -169,6 +169,34 @@ Public Class ColorCodedListViewsTests
     End Sub
 
     <Fact>
+    Public Sub EveryGridOfTheDetailTabsAndListViewsIsTakenUp()
+        Dim views As New List(Of Control)
+        ' 079's bar on the company and group views asks its licence check: "Continue trial".
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       For Each trial In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "FormTrialSubscription" AndAlso x.Visible).ToList()
+                                           Dialogs.Find(Of Button)(trial, "btnTry").PerformClick()
+                                       Next
+                                   End Sub
+            timer.Start()
+            For Each t In {"Company", "Group", "Opportunity"}
+                F.App.ShowDetailView(t) : views.Add(F.App.DetailViews(t))
+                F.App.ShowListView(t) : views.Add(F.App.ListViews(t))
+            Next
+        End Using
+        F.App.ShowTaskList() : views.Add(F.App.TaskView)
+        For Each v In views
+            Dim grids = Descendants(v).OfType(Of Act.Shared.Windows.Forms.ActFlexGrid)().ToList()
+            Assert.NotEmpty(grids)
+            Assert.All(grids, Sub(g) Assert.IsType(Of GridGroup)(g.Tag))
+        Next
+    End Sub
+
+    Private Shared Function Descendants(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
+    <Fact>
     Public Sub PreferencesKeepTheDataFolder()
         Dim key = "HKEY_CURRENT_USER\Software\Fenmelix\ColorCoded List Views\Application"
         Dim other = ColorCodedHost.DataFolder & "-2"
