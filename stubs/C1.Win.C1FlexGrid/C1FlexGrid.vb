@@ -30,6 +30,12 @@ Namespace C1.Win.C1FlexGrid
                                                      If Not Styles.Highlight.ForeColor.IsEmpty Then DefaultCellStyle.SelectionForeColor = Styles.Highlight.ForeColor
                                                  End Sub
             AddHandler Styles.EmptyArea.Changed, Sub() If Not Styles.EmptyArea.BackColor.IsEmpty Then BackgroundColor = Styles.EmptyArea.BackColor
+            AddHandler Styles.Cleared, Sub()
+                                           For Each p In _cellStyles.Keys.ToList()
+                                               If p.Y < Rows.Count AndAlso p.X < Columns.Count Then SetCellStyle(p.Y, p.X, Nothing)
+                                           Next
+                                           _cellStyles.Clear()
+                                       End Sub
         End Sub
 
         ''' <summary>The header row and the data rows.</summary>

@@ -29,9 +29,13 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
+        ''' <summary>Raised when the custom styles are removed, so the grid paints their cells plain again.</summary>
+        Friend Event Cleared As EventHandler
+
         ''' <summary>Removes the custom styles; the built-in ones stay.</summary>
         Public Sub Clear()
             _custom.Clear()
+            RaiseEvent Cleared(Me, EventArgs.Empty)
         End Sub
     End Class
 End Namespace

@@ -84,6 +84,27 @@ Public Class ColorCodedListViewsTests
     End Sub
 
     <Fact>
+    Public Sub HeaderRightClickAddsARuleOnItsColumnAndTheToolStripButtonEditsIt()
+        Dim grid = ContactGrid()
+        Dim col = grid.Cols("TBL_CONTACT.COMPANYNAME").Index
+        Dim header = grid.GetCellDisplayRectangle(col, -1, False)
+        Dim mouseDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dialogs.Run("frmRule", Sub(r)
+                                   Assert.Equal("Company", Dialogs.Find(Of ComboBox)(r, "cboField").SelectedItem)
+                                   Dialogs.Find(Of TextBox)(r, "txtName").Text = "Company"
+                                   Dialogs.Find(Of ComboBox)(r, "cboValue").Text = "Demo"
+                                   Dialogs.Find(Of Button)(r, "btnOK").PerformClick()
+                               End Sub, Sub() mouseDown.Invoke(grid, {New MouseEventArgs(MouseButtons.Right, 1, header.X + 5, header.Y + 5, 0)}))
+        Assert.Equal({"Chris Huffman", "Allison Mikola"}, Styled(grid, "TBL_CONTACT.COMPANYNAME", "Company"))
+        Dim toolStrip = CType(F.App.ListViews("Contact").Controls.Find("toolStrip", True).Single(), ToolStrip)
+        Dialogs.Run("frmRule", Sub(r)
+                                   Dialogs.Find(Of ComboBox)(r, "cboValue").Text = "Circle"
+                                   Dialogs.Find(Of Button)(r, "btnOK").PerformClick()
+                               End Sub, Sub() toolStrip.Items.OfType(Of ToolStripButton)().Last(Function(b) b.Text = "...").PerformClick())
+        Assert.Equal({"Brian Dunn"}, Styled(grid, "TBL_CONTACT.COMPANYNAME", "Company"))
+    End Sub
+
+    <Fact>
     Public Sub RuleSetGroupsRulesAndTheHigherRuleWins()
         Dim grid = ContactGrid()
         Main(Sub(m)
