@@ -26,16 +26,17 @@ Module Viewers
     End Function
 
     ''' <summary>Runs the action with the trial of the software code begun 22 days ago (21 allowed),
-    ''' then puts the trial dates back.</summary>
-    Public Sub WithTrialOver(ByVal code As String, ByVal action As Action)
+    ''' then puts the trial dates back (the pack library's trials take its own encryption).</summary>
+    Public Sub WithTrialOver(ByVal code As String, ByVal action As Action, Optional ByVal encrypt As Func(Of String, String) = Nothing)
+        Dim crypt As Func(Of String, String) = If(encrypt, New Func(Of String, String)(AddressOf Crypto.EncryptString))
         Const FirstRunKey As String = "Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"
         Const LastRunKey As String = "Software\Classes\Software\Microsoft\Windows\CurrentVersion\"
         Dim first = Registry.CurrentUser.CreateSubKey(FirstRunKey), last = Registry.CurrentUser.CreateSubKey(LastRunKey)
-        Dim firstName = Crypto.EncryptString("FirstRun" & code), lastName = Crypto.EncryptString("LastRun" & code)
+        Dim firstName = crypt("FirstRun" & code), lastName = crypt("LastRun" & code)
         Dim firstRun = first.GetValue(firstName), lastRun = last.GetValue(lastName)
         Try
-            first.SetValue(firstName, Crypto.EncryptString(Now.AddDays(-22).ToString()))
-            last.SetValue(lastName, Crypto.EncryptString(Now.AddMinutes(-1).ToString()))
+            first.SetValue(firstName, crypt(Now.AddDays(-22).ToString()))
+            last.SetValue(lastName, crypt(Now.AddMinutes(-1).ToString()))
             action()
         Finally
             If firstRun Is Nothing Then first.DeleteValue(firstName, False) Else first.SetValue(firstName, firstRun)
