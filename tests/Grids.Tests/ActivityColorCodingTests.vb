@@ -118,18 +118,20 @@ Public Class ActivityColorCodingTests
     End Sub
 
     <Fact>
-    Public Sub ManualChangesAllowedKeepTheUsersOwnPickAndColouringOffChangesNone()
+    Public Sub ManualChangesAllowedKeepTheActivitysAndTheUsersColourAndColouringOffChangesNone()
         Dim colors As New Dictionary(Of String, Color) From {{"Call", Color.Navy}, {"Meeting", Color.Maroon}, {"To-do", Color.Olive}}
         Scheme("rbActivityType", colors, True)
+        FirstActivity().BannerColor = Color.Yellow
         Dim command As Action = Sub() F.App.RunCommand("act-ui://com.act/application/menu/schedule/activity")
         Schedule(command, Sub(w, note)
                               Dim cp = Dialogs.Find(Of Act.Shared.Windows.Forms.WindowsColorPicker)(w, "cp")
+                              Assert.Equal(Color.Yellow.ToArgb(), cp.Color.ToArgb())
                               Dim button = Dialogs.Find(Of Button)(cp, "btnColor")
                               Assert.True(button.Enabled)
                               ' The user's press on the colour button, then the colour picked: it stays.
                               GetType(Button).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-                              cp.Color = Color.Yellow
-                              Assert.Equal(Color.Yellow, cp.Color)
+                              cp.Color = Color.Fuchsia
+                              Assert.Equal(Color.Fuchsia, cp.Color)
                               Dialogs.Find(Of Button)(w, "btnOK").PerformClick()
                           End Sub)
         ' Colouring off: the window says so and the colour stays the activity's own.
@@ -137,7 +139,7 @@ Public Class ActivityColorCodingTests
         Schedule(command, Sub(w, note)
                               Assert.Equal("Advanced Coloring is OFF", note)
                               PickType(w, colors.Keys.First(Function(t) t <> Dialogs.Find(Of ComboBox)(w, "cboType").Text))
-                              Assert.Equal(Color.Yellow.ToArgb(), Dialogs.Find(Of Act.Shared.Windows.Forms.WindowsColorPicker)(w, "cp").Color.ToArgb())
+                              Assert.Equal(Color.Fuchsia.ToArgb(), Dialogs.Find(Of Act.Shared.Windows.Forms.WindowsColorPicker)(w, "cp").Color.ToArgb())
                           End Sub)
     End Sub
 

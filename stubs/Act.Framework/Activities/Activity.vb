@@ -3,21 +3,20 @@
 ' time in minutes, -1 for none).
 Namespace Act.Framework.Activities
     Public Class Activity
-        Inherits ActivityTemplate
-
         Friend ReadOnly Row As DataRow
+        Friend Framework As ActFramework
 
         Friend Sub New(ByVal row As DataRow)
             Me.Row = row
         End Sub
 
         ''' <summary>Stores the changes; the stand-in keeps them in memory.</summary>
-        Public Overrides Sub Update()
+        Public Sub Update()
             Row.AcceptChanges()
         End Sub
 
         ''' <summary>The colour of its banner in the calendar (BANNERCOLOR, an ARGB number; empty when not set).</summary>
-        Public Shadows Property BannerColor As System.Drawing.Color
+        Public Property BannerColor As System.Drawing.Color
             Get
                 Return If(Row.Table.Columns.Contains("BANNERCOLOR") AndAlso Row("BANNERCOLOR") IsNot DBNull.Value, System.Drawing.Color.FromArgb(CInt(Row("BANNERCOLOR"))), System.Drawing.Color.Empty)
             End Get
@@ -28,7 +27,7 @@ Namespace Act.Framework.Activities
         End Property
 
         ''' <summary>Its priority (the Priority field), Nothing when not set.</summary>
-        Public Shadows ReadOnly Property Priority As ActivityPriority
+        Public ReadOnly Property Priority As ActivityPriority
             Get
                 Return If(Row.Table.Columns.Contains("Priority"), Framework?.Activities.GetActivityPriority(Row("Priority").ToString()), Nothing)
             End Get
@@ -56,7 +55,7 @@ Namespace Act.Framework.Activities
         End Property
 
         ''' <summary>The name of the user it is scheduled for (its organizer, ORGANIZERID).</summary>
-        Public Overrides ReadOnly Property ScheduledFor As String
+        Public ReadOnly Property ScheduledFor As String
             Get
                 Dim id = If(Row.Table.Columns.Contains("ORGANIZERID"), Row("ORGANIZERID").ToString(), "")
                 Return If(Framework?.Store.Users.FirstOrDefault(Function(u) u.ID.ToString() = id)?.DisplayName, "")
