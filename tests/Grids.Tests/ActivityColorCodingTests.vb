@@ -164,6 +164,20 @@ Public Class ActivityColorCodingTests
     End Sub
 
     <Fact>
+    Public Sub ExistingActivitiesTakeTheColourOfTheUserTheyAreScheduledFor()
+        Scheme("rbUsers", New Dictionary(Of String, Color) From {{"Chris Huffman", Color.Teal}, {"Allison Mikola", Color.Gold}}, False)
+        Dim activities = F.App.ActFramework.Activities.GetActivities(Today.AddYears(-1), Today.AddYears(1)).Cast(Of Act.Framework.Activities.Activity)().ToList()
+        Dim before = activities.ToDictionary(Function(a) a.ActivityId, Function(a) a.BannerColor.ToArgb())
+        Main(Sub(m) Dialogs.Run("frmExisting", Sub(x) Dialogs.Run("MessageBoxForm", Sub(b) b.Close(), Sub() Dialogs.Find(Of Button)(x, "btnOK").PerformClick()),
+                                Sub() Dialogs.ClickMenu(m, "mnuExistingActivities")))
+        ' Chris's activities in his colour; those scheduled for no one as they were.
+        Assert.Contains(activities, Function(a) a.ScheduledFor = "")
+        For Each a In activities
+            Assert.Equal(If(a.ScheduledFor = "Chris Huffman", Color.Teal.ToArgb(), before(a.ActivityId)), a.BannerColor.ToArgb())
+        Next
+    End Sub
+
+    <Fact>
     Public Sub MainWindowSetsTheSchemeAndItsColorsAndRecoloursTheExistingActivities()
         Main(Sub(m)
                  Dialogs.Find(Of CheckBox)(m, "chkOn").Checked = True
