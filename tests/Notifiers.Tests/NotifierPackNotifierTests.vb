@@ -152,7 +152,7 @@ Public Class NotifierPackNotifierTests
                                                End Sub))
         Try
             Assert.Equal({"FormFields"}, seen)
-            Assert.Equal("TBL_CONTACT.BIRTH_DATE", CType(d.Control, Notifier).FieldDescriptor.Name)
+            Assert.Equal("TBL_CONTACT.BIRTH_DATE", CType(CType(d.Control, Notifier).FieldDescriptor, Act.Framework.ComponentModel.DBFieldDescriptor).Name)
         Finally
             d.Surface.Dispose()
         End Try
