@@ -204,3 +204,36 @@ Public Class ActivityColorCodingTests
         Assert.All(meetings(False), Sub(a) Assert.True(a.BannerColor.IsEmpty))
     End Sub
 End Class
+
+''' <summary>The launcher with the add-on for administrators only, logged on again as a user who is
+''' no administrator.</summary>
+Public Class AdministratorsOnlyHost
+    Inherits ColorCodingHost
+
+    Shared Sub New()
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Fenmelix\Advanced Activity ColorCoding\Application", "RestrictedToAdministrators", "True")
+    End Sub
+
+    Public Sub New()
+        App.LogOff()
+        App.LogOn(IO.Path.Combine(Folder, "ActDemo.pad"), "Allison Mikola", "secret")
+    End Sub
+End Class
+
+<Collection("Host")>
+Public Class AdministratorsOnlyTests
+    Implements IClassFixture(Of AdministratorsOnlyHost)
+
+    Private ReadOnly F As HostFixture
+
+    Public Sub New(ByVal fixture As AdministratorsOnlyHost)
+        F = fixture
+    End Sub
+
+    <Fact>
+    Public Sub OtherUsersAreRefusedTheMainWindow()
+        Dim plugin = F.Plugin("Fenmelix.AdvActivityColorCoding.Plugin")
+        Dialogs.Run("MessageBoxForm", Sub(b) Assert.Equal("Sorry. You need to be an administrator of the database!", CStr(b.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(b))),
+                    Sub() Dialogs.InTrial(Sub() CallByName(plugin, "ShowInterface", CallType.Method, ""), "FormTrial"))
+    End Sub
+End Class
