@@ -1,5 +1,7 @@
-' 059 AdvActivityColorCoding: the main window switches the colouring on, picks the scheme and edits
-' its colours, recolours the activities already there; the preferences are kept.
+' 059 AdvActivityColorCoding: the host's schedule-activity window takes the colour of the scheme (by
+' type, priority or scheduled-for user) and follows changes of type; the main window switches the
+' colouring on or off, picks the scheme and edits its colours, recolours the activities already
+' there; the preferences are kept.
 
 ''' <summary>The launcher with the add-on's data folder set before logon (the default one, in the
 ''' machine's shared application data, is not writable here), its colour file not there yet.</summary>
