@@ -48,6 +48,11 @@ Public Class FenmelixAddon
         _SubProductName = SubProductName
     End Sub
 
+    ''' <summary>An add-on of a pack that names no host version: one for any version.</summary>
+    Sub New(ByVal Name As String, ByVal Code As Integer, ByVal SubProductName As String)
+        Me.New(Name, Code, SubProductName, ActVersion.CurrentVersion, Nothing, "")
+    End Sub
+
     Sub New(ByVal Name As String, ByVal Code As Integer, ByVal ACTVersion As ActVersion, ByVal SageProductID As String, ByVal AddonStoreURL As String)
         Me.New(Name, Code, "", ACTVersion, SageProductID, AddonStoreURL)
     End Sub

@@ -16,6 +16,7 @@ Public Class Launcher
     Public ReadOnly Property Failures As New List(Of String)
 
     Public Shared Function Start(ByVal folder As String, ByVal database As String, ByVal user As String, ByVal password As String) As Launcher
+        ShareByPath(folder)
         Dim host As New Launcher(New ActApplication())
         Dim types = LoadPartTypes(folder, host.Failures)
         For Each t In types.Where(Function(x) GetType(IPlugin).IsAssignableFrom(x) AndAlso x.IsClass AndAlso Not x.IsAbstract)
@@ -29,6 +30,17 @@ Public Class Launcher
         host.App.ShowDetailView("Contact")
         Return host
     End Function
+
+    ''' <summary>The host keeps its add-ons in the Plugins folder beside its program (for the parts, the
+    ''' folder they are loaded from); add-ons load the monitoring library from there by path
+    ''' (Plugins\Fenmelix.ActMonitoring.DLL), so it is placed there.</summary>
+    Private Shared Sub ShareByPath(ByVal folder As String)
+        Dim source = IO.Path.Combine(folder, "Fenmelix.ActMonitoring.dll")
+        Dim target = IO.Path.Combine(folder, "Plugins", "Fenmelix.ActMonitoring.dll")
+        If Not IO.File.Exists(source) OrElse (IO.File.Exists(target) AndAlso IO.File.GetLastWriteTimeUtc(target) >= IO.File.GetLastWriteTimeUtc(source)) Then Return
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
+        IO.File.Copy(source, target, True)
+    End Sub
 
     Private Sub New(ByVal app As ActApplication)
         Me.App = app

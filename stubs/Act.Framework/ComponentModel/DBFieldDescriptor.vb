@@ -22,7 +22,7 @@ Namespace Act.Framework.ComponentModel
         End Sub
 
         ''' <summary>The real name, TABLE.COLUMN; an activity's field is named by the activity's property (StartTime).</summary>
-        Public ReadOnly Property Name As String
+        Public Overrides ReadOnly Property Name As String
             Get
                 If TableName = "TBL_ACTIVITY" Then Return ColumnName
                 Return TableName & "." & ColumnName

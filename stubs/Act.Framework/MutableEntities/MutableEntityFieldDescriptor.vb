@@ -3,6 +3,8 @@
 Namespace Act.Framework.MutableEntities
     Public MustInherit Class MutableEntityFieldDescriptor
         Public MustOverride ReadOnly Property DisplayName As String
+        ''' <summary>The field's real name.</summary>
+        Public MustOverride ReadOnly Property Name As String
         ''' <summary>The field's value in a record.</summary>
         Public MustOverride Function GetValue(ByVal entity As Object) As Object
         ''' <summary>Changes the field's value in a record (stored on the record's Update).</summary>
