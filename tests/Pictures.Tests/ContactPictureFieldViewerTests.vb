@@ -82,6 +82,20 @@ Public Class ContactPictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub RefreshShowsAPictureChangedInTheRecord()
+        Contacts(0).Fields("Photo") = New Bitmap(5, 1)
+        Menu(Launched, "mnuRefresh").PerformClick()
+        Assert.Equal(New Size(5, 1), CType(Launched.img.a, Image).Size)
+    End Sub
+
+    <Fact>
+    Public Sub AManualThatCantBeOpenedIsSaid()
+        Dim said As String = Nothing
+        Run("MessageBoxForm", Sub(f) said = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)), Sub() Menu(Launched, "mnuManual").PerformClick())
+        Assert.StartsWith("Unable to locate the User's manual", said)
+    End Sub
+
+    <Fact>
     Public Sub OnceTheTrialIsOverPicturesAreWithheld()
         WithTrialOver("PVP", Sub()
                                  Dim placed As Object = PlaceLike(Launched, Fixture.App.DetailViews("Contact"), "ContactFieldDescriptor", "Field0", "Field1")
