@@ -32,6 +32,8 @@ Public Class CurrentLocalTimeIndicatorTests
         IO.Directory.CreateDirectory(Folder)
         IO.File.WriteAllText(IO.Path.Combine(Folder, "TimeZones.txt"), "[United States]" & vbLf & "Arizona=America/Phoenix" & vbLf & "Default=America/New_York" & vbLf & "[United Kingdom]" & vbLf & "Default=Asia/Tokyo" & vbLf)
         CObj(Indicator).DataFolder = Folder
+        ' The add-on's registration is made at the first connection, with that launcher: started anew here.
+        CObj(Indicator.GetType().Assembly.GetType("Fenmelix.CurrentLocalTimeIndicator.modAddon").GetField("ThisAddon").GetValue(Nothing)).Registration = Nothing
         Connect()
     End Sub
 
