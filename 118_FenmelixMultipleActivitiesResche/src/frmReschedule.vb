@@ -73,7 +73,7 @@ Public Class frmReschedule
     End Sub
 
     Private Sub OnlyChangeDate(newDate As Date, ByRef countSkipped As Integer)
-        For Each act In _lst
+        For Each act As Activity In _lst
             ' Recurring activities are counted and left unchanged.
             If act.IsRecurringEvent OrElse act.RecurCount > 0 Then
                 countSkipped += 1
@@ -96,7 +96,7 @@ Public Class frmReschedule
     End Sub
 
     Private Sub ChangeDateAndTime(newDate As Date, ByRef countSkipped As Integer)
-        For Each act In _lst
+        For Each act As Activity In _lst
             If act.IsRecurringEvent OrElse act.RecurCount > 0 Then
                 countSkipped += 1
             Else

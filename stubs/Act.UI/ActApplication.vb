@@ -153,6 +153,7 @@ Namespace Act.UI
 
         ''' <summary>Shows the task list view and raises ViewLoaded and CurrentViewChanged.</summary>
         Public Sub ShowTaskList()
+            TaskView.ShowActivities(ActFramework.Activities.GetActivities(Date.MinValue, Date.MaxValue.AddDays(-1)).Where(Function(a) Not a.IsCleared))
             ShowView(TaskView)
         End Sub
 

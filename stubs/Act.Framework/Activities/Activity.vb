@@ -96,5 +96,45 @@ Namespace Act.Framework.Activities
                 Row("LEADMINUTES") = value.ToString()
             End Set
         End Property
+
+        ''' <summary>When it starts and ends (StartTime, EndTime); Update keeps what is set.</summary>
+        Public Property StartTime As Date
+            Get
+                Return OccurTime
+            End Get
+            Set(ByVal value As Date)
+                Row("StartTime") = value.ToString("s")
+            End Set
+        End Property
+
+        Public Property EndTime As Date
+            Get
+                Return If(Row.Table.Columns.Contains("EndTime") AndAlso Row("EndTime") IsNot DBNull.Value, CDate(Row("EndTime")), OccurTime)
+            End Get
+            Set(ByVal value As Date)
+                If Not Row.Table.Columns.Contains("EndTime") Then Row.Table.Columns.Add("EndTime", GetType(String))
+                Row("EndTime") = value.ToString("s")
+            End Set
+        End Property
+
+        ''' <summary>Its duration in ticks (end less start).</summary>
+        Public ReadOnly Property DurationValue As Long
+            Get
+                Return (EndTime - StartTime).Ticks
+            End Get
+        End Property
+
+        ''' <summary>An occurrence of a recurring series (RECURRING is true), and how many the series holds (RECURCOUNT, 0 when not set).</summary>
+        Public ReadOnly Property IsRecurringEvent As Boolean
+            Get
+                Return Row.Table.Columns.Contains("RECURRING") AndAlso String.Equals(Row("RECURRING").ToString(), "true", StringComparison.OrdinalIgnoreCase)
+            End Get
+        End Property
+
+        Public ReadOnly Property RecurCount As Integer
+            Get
+                Return If(Row.Table.Columns.Contains("RECURCOUNT") AndAlso Row("RECURCOUNT") IsNot DBNull.Value, CInt(Row("RECURCOUNT")), 0)
+            End Get
+        End Property
     End Class
 End Namespace

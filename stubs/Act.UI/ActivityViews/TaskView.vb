@@ -16,5 +16,26 @@ Namespace Act.UI.ActivityViews
             dockSite.Controls.Add(toolbar)
             Controls.Add(dockSite)
         End Sub
+
+        Private ReadOnly Property Grid As Act.Shared.Windows.Forms.ActFlexGrid
+            Get
+                Return CType(Controls(0).Controls("grid"), Act.Shared.Windows.Forms.ActFlexGrid)
+            End Get
+        End Property
+
+        ''' <summary>Shows the activities in the grid, a row each (start, type, regarding).</summary>
+        Friend Sub ShowActivities(ByVal list As IEnumerable(Of Act.Framework.Activities.Activity))
+            If Grid.Columns.Count = 0 Then
+                For Each c In {"StartTime:Date", "Regarding:Regarding"}
+                    Grid.Columns.Add(c.Split(":"c)(0), c.Split(":"c)(1))
+                Next
+            End If
+            Grid.DataSource = list.ToList()
+        End Sub
+
+        ''' <summary>The activities of the selected rows, in the grid's order.</summary>
+        Public Function GetSelectedActivities() As Act.Framework.Activities.Activity()
+            Return Grid.SelectedRows.Cast(Of C1.Win.C1FlexGrid.Row)().OrderBy(Function(r) r.Index).Select(Function(r) CType(r.DataSource, Act.Framework.Activities.Activity)).ToArray()
+        End Function
     End Class
 End Namespace
