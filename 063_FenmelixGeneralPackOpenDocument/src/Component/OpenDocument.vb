@@ -138,8 +138,8 @@ Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Ha
                                     Exit Sub
                                 End Try
                                 If DirInfo.Exists Then
-                                    If Strings.Right(Me.DefaultFolder, 1) <> Fenmelix.AlleVo.Windows.Windows.GetFolderSeparator(Me.DefaultFolder) Then
-                                        Me.DefaultFolder = Me.DefaultFolder & Fenmelix.AlleVo.Windows.Windows.GetFolderSeparator(Me.DefaultFolder)
+                                    If Strings.Right(Me.DefaultFolder, 1) <> Fenmelix.ACTExpo.Windows.Windows.GetFolderSeparator(Me.DefaultFolder) Then
+                                        Me.DefaultFolder = Me.DefaultFolder & Fenmelix.ACTExpo.Windows.Windows.GetFolderSeparator(Me.DefaultFolder)
                                     End If
                                     Try
 
@@ -379,10 +379,10 @@ Public Class ControlDesigner
 
     Private Sub SelectField()
         Dim frmFields As Fenmelix.AlleVo.FormFields
-        Dim ltype As Fenmelix.AlleVo.ACTFunctions.TableType
+        Dim ltype As Fenmelix.ACTExpo.ACTFunctions.TableType
 
         ltype = Fenmelix.AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
-        If ltype = CType(0, Fenmelix.AlleVo.ACTFunctions.TableType) Then
+        If ltype = CType(0, Fenmelix.ACTExpo.ACTFunctions.TableType) Then
             Dim Form As Fenmelix.AlleVo.FormChooseLayoutType
             Form = New Fenmelix.AlleVo.FormChooseLayoutType()
             Form.ShowDialog()
