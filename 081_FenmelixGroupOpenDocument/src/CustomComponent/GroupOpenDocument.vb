@@ -81,6 +81,10 @@ Public Class GroupOpenDocument
 
     End Sub
 
+    Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements IGroupFieldBoundControl.GetFieldTypeFilter
+        Return Nothing
+    End Function
+
     <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), Browsable(True), Description("(Optional) Folder where program or file to launch is located.")> Public Property DefaultFolder() As String
         Get
             Return (m_Path)
