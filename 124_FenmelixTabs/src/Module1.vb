@@ -18,6 +18,8 @@ Module Module1
     Public ExpReg As New FenmelixRegistrationInfo(2, 12, 3, "9,1,7,3,4,?,8,?,6,2,?,5", "GENRALPACKGENERAL")
 
     Public WithEvents TabPage1 As TabPage
+    ' Set when the Tabs control is no longer selected in the layout designer: the tab editor (frmNav) closes.
+    Public bShutNavWindowDown As Boolean
     ''' <summary>
     ''' Returns the position, in GetValueNames order, of the first value under DBs whose data equals
     ''' Path, or -1. Callers open the subkey "DB" plus this position.

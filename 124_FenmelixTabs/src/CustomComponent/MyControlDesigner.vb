@@ -3,10 +3,33 @@ Namespace CustomComponent
         Inherits Act.Shared.ComponentModel.LayoutControlDesigner
 
 
+        ' True while the tab editor (frmNav) is open; frmNav clears it when it closes.
+        Public Shared bAlreadyOpen As Boolean
+
         Sub New()
             MyBase.New()
 
         End Sub 'New
+
+        Public Overrides Sub Initialize(ByVal component As System.ComponentModel.IComponent)
+            MyBase.Initialize(component)
+            Dim selection = CType(GetService(GetType(System.ComponentModel.Design.ISelectionService)), System.ComponentModel.Design.ISelectionService)
+            If selection IsNot Nothing Then AddHandler selection.SelectionChanged, AddressOf Selection_Changed
+        End Sub
+
+        ' Selecting the control in the layout designer opens the tab editor just above it; selecting
+        ' another component closes it.
+        Private Sub Selection_Changed(ByVal sender As Object, ByVal e As EventArgs)
+            If CType(sender, System.ComponentModel.Design.ISelectionService).GetComponentSelected(Me.Control) Then
+                If bAlreadyOpen Then Return
+                bAlreadyOpen = True
+                Dim corner As Point = Me.Control.PointToScreen(Point.Empty)
+                Dim nav As New frmNav(CType(Me.Control, TabControl), corner.X, corner.Y)
+                nav.Show()
+            ElseIf bAlreadyOpen Then
+                bShutNavWindowDown = True
+            End If
+        End Sub
 
         Protected Overrides Sub OnCreateHandle()
             MyBase.OnCreateHandle()
