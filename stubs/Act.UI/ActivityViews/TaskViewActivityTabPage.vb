@@ -9,7 +9,7 @@ Namespace Act.UI.ActivityViews
 
         Public Sub New()
             Dock = DockStyle.Fill
-            Controls.Add(New Act.Shared.Windows.Forms.ActFlexGrid With {.Name = "grid", .Dock = DockStyle.Fill, .ReadOnly = True})
+            Controls.Add(New Act.Shared.Windows.Forms.ActFlexGrid With {.Name = "grid", .Dock = DockStyle.Fill, .ReadOnly = True, .SelectionMode = DataGridViewSelectionMode.FullRowSelect})
             Dim filterPanel As New Panel With {.Name = "filterPanel", .Dock = DockStyle.Top, .Height = 56}
             Dim bar As New DevComponents.DotNetBar.Bar With {.Name = "bar1"}
             For Each kind In {"dateComboBox", "typesMultiSelect", "prioritiesMultiSelect"}
