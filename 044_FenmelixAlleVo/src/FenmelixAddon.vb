@@ -16,6 +16,7 @@ Public Class FenmelixAddon
         Act20XX = 0
         Ver2005 = 7
         Act2005SP3 = 7
+        Version700 = 7
         CurrentVersion = 0
         v14 = 14
         v142 = 142

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports System.Drawing.Design
 Imports Act.Shared.ComponentModel
 Imports System.ComponentModel.Design
-Imports Fenmelix.AlleVo.ACTFunctions
+Imports Fenmelix.ACTExpo.ACTFunctions
 
 ''' <summary>
 ''' Modal editor for the scheme. The caller's value is kept unless the dialog returns OK.

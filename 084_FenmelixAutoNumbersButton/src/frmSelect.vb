@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Imports Fenmelix.AlleVo.ACTFunctions
+Imports Fenmelix.ACTExpo.ACTFunctions
 Imports System.IO
 Imports System.Reflection
 

@@ -1,5 +1,5 @@
 Imports System.Reflection
-Imports Fenmelix.AlleVo.ACTFunctions
+Imports Fenmelix.ACTExpo.ACTFunctions
 
 ''' <summary>
 ''' Lists the schemes from the plugin and hands back the chosen item's display name.

@@ -11,7 +11,7 @@ Namespace Component
      Act.Shared.ComponentModel.CustomControlAttribute(True), _
      System.ComponentModel.ToolboxItemFilter("Standard"), _
      Act.Shared.ComponentModel.LayoutToolboxItemFriendlyNameAttribute(), _
-     System.ComponentModel.Designer(GetType(System.Windows.Forms.Design.ControlDesigner))> _
+     System.ComponentModel.Designer(GetType(ControlDesigner))> _
     Public Class AutoNumberButton
         Inherits AutoNumberButtonCtl
 

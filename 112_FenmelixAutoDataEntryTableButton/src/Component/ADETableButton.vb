@@ -25,7 +25,7 @@ Public Class ADETableButton
     Dim ListManager As System.Windows.Forms.CurrencyManager
 
     Dim _Field As ACT.Framework.ComponentModel.DBFieldDescriptor
-    Private _LayoutType As AlleVo.ACTFunctions.TableType
+    Private _LayoutType As ACTExpo.ACTFunctions.TableType
 
     ''' <summary>
     ''' Types are found by name in the add-on assembly. CreateInstance returns Nothing for an
@@ -171,11 +171,11 @@ Public Class ADETableButton
         End Get
     End Property
 
-    Public Property LayoutType() As AlleVo.ACTFunctions.TableType
+    Public Property LayoutType() As ACTExpo.ACTFunctions.TableType
         Get
             ' Invalid means the type has not been found yet. Assigning Invalid forces detection
             ' again, and a failed detection leaves it Invalid.
-            If Me._LayoutType = AlleVo.ACTFunctions.TableType.Invalid Then
+            If Me._LayoutType = ACTExpo.ACTFunctions.TableType.Invalid Then
                 Try
                     ' At design time the type is taken from the components on the layout, and at
                     ' run time from the current view.
@@ -183,14 +183,14 @@ Public Class ADETableButton
                         ' used at design time.
                         Me._LayoutType = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Site.Container.Components)
                     Else
-                        Me._LayoutType = AlleVo.ACTFunctions.GetTableTypeFromView(Me.ACTAPPL)
+                        Me._LayoutType = ACTExpo.ACTFunctions.GetTableTypeFromView(Me.ACTAPPL)
                     End If
                 Catch ex As Exception
                 End Try
             End If
             Return Me._LayoutType
         End Get
-        Set(ByVal Value As AlleVo.ACTFunctions.TableType)
+        Set(ByVal Value As ACTExpo.ACTFunctions.TableType)
             Me._LayoutType = Value
         End Set
     End Property
