@@ -33,6 +33,14 @@ Public Class Template
         End Set
     End Property
 
+    ''' <summary>The template as the plug-in reads it from a list's items (020): the File.</summary>
+    <Browsable(False)> _
+    Public ReadOnly Property Template() As String
+        Get
+            Return File
+        End Get
+    End Property
+
 End Class
 
 Public Class clsCollectionEditor
