@@ -22,7 +22,7 @@ Partial Class frmSelectSecondColumn
     'No lo modifique con el editor de código.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.CboACTFields1 = New Fenmelix.AlleVo.Controls.CboACTFields()
+        Me.CboACTFields1 = New Fenmelix.ACTExpo.Controls.CboACTFields()
         Me.btnOK = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
@@ -58,7 +58,7 @@ Partial Class frmSelectSecondColumn
         Me.CboACTFields1.Size = New System.Drawing.Size(260, 21)
         Me.CboACTFields1.Sorted = True
         Me.CboACTFields1.TabIndex = 0
-        Me.CboACTFields1.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.MainTable
+        Me.CboACTFields1.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.MainTable
         '
         'btnOK
         '
@@ -106,7 +106,7 @@ Partial Class frmSelectSecondColumn
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents CboACTFields1 As Fenmelix.AlleVo.Controls.CboACTFields
+    Friend WithEvents CboACTFields1 As Fenmelix.ACTExpo.Controls.CboACTFields
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox

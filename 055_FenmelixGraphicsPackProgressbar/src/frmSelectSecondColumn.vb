@@ -1,9 +1,9 @@
 Public Class frmSelectSecondColumn
     Friend ReturnedField As Act.Framework.ComponentModel.DBFieldDescriptor
     Private _bar As Component.Progressbar
-    Private _curTable As Fenmelix.AlleVo.ACTFunctions.TableType
+    Private _curTable As Fenmelix.ACTExpo.ACTFunctions.TableType
 
-    Sub New(ByVal bar As Component.Progressbar, ByVal curTable As Fenmelix.AlleVo.ACTFunctions.TableType)
+    Sub New(ByVal bar As Component.Progressbar, ByVal curTable As Fenmelix.ACTExpo.ACTFunctions.TableType)
         MyBase.New()
         InitializeComponent()
         _bar = bar

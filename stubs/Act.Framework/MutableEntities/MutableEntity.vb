@@ -2,6 +2,7 @@
 ' of the stand-in database) whose fields are read and written by name.
 Namespace Act.Framework.MutableEntities
     Public MustInherit Class MutableEntity
+        Implements IMutableEntity
         Friend ReadOnly Row As DataRow
         Friend ReadOnly Framework As ActFramework
 
