@@ -2,7 +2,8 @@
 ' Its alarm list (cboAlarm) is bound to the host's lead times with the activity's own selected; OK
 ' stores the chosen lead time, an item or a text such as "1 day 2 hours", in the activity. Its type
 ' (cboType) and priority (cboPriority) lists hold the host's types and priorities, the activity's
-' own selected (else the first); its colour box (cp) shows the activity's colour, which OK stores.
+' own selected (else the first); its colour box (cp) shows the activity's colour, which OK stores, as it
+' stores its location (txtLocation) and details (txtDetails).
 Namespace Act.UI
     Public Class SchedDialogOwnerEdit
         Inherits Form
@@ -12,6 +13,8 @@ Namespace Act.UI
         Private ReadOnly cboType As New ComboBox With {.Name = "cboType", .Location = New Point(96, 73), .Width = 200, .DropDownStyle = ComboBoxStyle.DropDownList}
         Private ReadOnly cboPriority As New ComboBox With {.Name = "cboPriority", .Location = New Point(96, 102), .Width = 200, .DropDownStyle = ComboBoxStyle.DropDownList}
         Private ReadOnly cp As New Act.Shared.Windows.Forms.WindowsColorPicker With {.Name = "cp", .Location = New Point(96, 131)}
+        Private ReadOnly txtLocation As New TextBox With {.Name = "txtLocation", .Location = New Point(96, 160), .Width = 270}
+        Private ReadOnly txtDetails As New TextBox With {.Name = "txtDetails", .Location = New Point(96, 189), .Size = New Size(270, 60), .Multiline = True}
         Private ReadOnly pnlBottom As New Panel With {.Name = "pnlBottom", .Dock = DockStyle.Bottom, .Height = 88}
         Private ReadOnly cbIsPrivate As New CheckBox With {.Name = "cbIsPrivate", .Text = "Private", .Location = New Point(12, 56), .AutoSize = True}
         Private ReadOnly btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(216, 8), .DialogResult = DialogResult.OK}
@@ -20,12 +23,12 @@ Namespace Act.UI
         Public Sub New(ByVal activity As Act.Framework.Activities.Activity)
             Me.activity = activity
             Text = "Schedule Activity"
-            ClientSize = New Size(384, 255)
+            ClientSize = New Size(384, 345)
             FormBorderStyle = FormBorderStyle.FixedDialog
             Controls.Add(New Label With {.Text = "Regarding: " & activity.Regarding, .Location = New Point(12, 14), .AutoSize = True})
             Controls.Add(New Label With {.Text = "Alarm:", .Location = New Point(12, 47), .AutoSize = True})
             Controls.Add(cboAlarm)
-            For Each row In {New KeyValuePair(Of String, Control)("Type:", cboType), New KeyValuePair(Of String, Control)("Priority:", cboPriority), New KeyValuePair(Of String, Control)("Color:", cp)}
+            For Each row In {New KeyValuePair(Of String, Control)("Type:", cboType), New KeyValuePair(Of String, Control)("Priority:", cboPriority), New KeyValuePair(Of String, Control)("Color:", cp), New KeyValuePair(Of String, Control)("Location:", txtLocation), New KeyValuePair(Of String, Control)("Details:", txtDetails)}
                 Controls.Add(New Label With {.Text = row.Key, .Location = New Point(12, row.Value.Top + 3), .AutoSize = True})
                 Controls.Add(row.Value)
             Next
@@ -37,6 +40,7 @@ Namespace Act.UI
             cboPriority.SelectedItem = cboPriority.Items.Cast(Of Act.Framework.Activities.ActivityPriority)().FirstOrDefault(Function(p) activity.Priority IsNot Nothing AndAlso p.Id = activity.Priority.Id)
             If cboPriority.SelectedIndex < 0 AndAlso cboPriority.Items.Count > 0 Then cboPriority.SelectedIndex = 0
             cp.Color = activity.BannerColor
+            txtLocation.Text = activity.Location : txtDetails.Text = activity.Details
             pnlBottom.Controls.AddRange(New Control() {cbIsPrivate, btnOK, btnCancel})
             Controls.Add(pnlBottom)
             AcceptButton = btnOK : CancelButton = btnCancel
@@ -69,6 +73,7 @@ Namespace Act.UI
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
             If DialogResult = DialogResult.OK Then activity.LeadMinutes = LeadMinutesOf(If(cboAlarm.SelectedIndex >= 0, cboAlarm.SelectedItem, cboAlarm.Text))
             If DialogResult = DialogResult.OK AndAlso Not cp.Color.IsEmpty Then activity.BannerColor = cp.Color
+            If DialogResult = DialogResult.OK Then activity.Location = txtLocation.Text : activity.Details = txtDetails.Text
             MyBase.OnFormClosing(e)
         End Sub
     End Class

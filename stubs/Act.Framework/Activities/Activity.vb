@@ -136,5 +136,33 @@ Namespace Act.Framework.Activities
                 Return If(Row.Table.Columns.Contains("RECURCOUNT") AndAlso Row("RECURCOUNT") IsNot DBNull.Value, CInt(Row("RECURCOUNT")), 0)
             End Get
         End Property
+
+        ''' <summary>Where it takes place and its details (Location, Details).</summary>
+        Public Property Location As String
+            Get
+                Return If(Row.Table.Columns.Contains("Location"), Row("Location").ToString(), "")
+            End Get
+            Set(ByVal value As String)
+                If Not Row.Table.Columns.Contains("Location") Then Row.Table.Columns.Add("Location", GetType(String))
+                Row("Location") = value
+            End Set
+        End Property
+
+        Public Property Details As String
+            Get
+                Return If(Row.Table.Columns.Contains("Details"), Row("Details").ToString(), "")
+            End Get
+            Set(ByVal value As String)
+                If Not Row.Table.Columns.Contains("Details") Then Row.Table.Columns.Add("Details", GetType(String))
+                Row("Details") = value
+            End Set
+        End Property
+
+        ''' <summary>The contact it is scheduled with (CONTACTID), none when it has none.</summary>
+        Public Function GetContacts() As Contacts.Contact()
+            Dim id = If(Row.Table.Columns.Contains("CONTACTID"), Row("CONTACTID").ToString(), "")
+            Dim found = If(id = "" OrElse Framework Is Nothing, Nothing, Framework.Store.Table("TBL_CONTACT").Rows.Find(New Guid(id)))
+            Return If(found Is Nothing, {}, {New Contacts.Contact(Framework, found)})
+        End Function
     End Class
 End Namespace

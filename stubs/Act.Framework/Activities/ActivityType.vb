@@ -12,6 +12,15 @@ Namespace Act.Framework.Activities
         ''' <summary>Whether the type can be scheduled (every type of the stand-in).</summary>
         Public ReadOnly Property IsActive As Boolean = True
 
+        ''' <summary>The type's unique ID; the stand-in makes it from the name, so it stays between logons.</summary>
+        Public ReadOnly Property ActivityTypeGuid As Guid
+            Get
+                Using md5 = System.Security.Cryptography.MD5.Create()
+                    Return New Guid(md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(Name)))
+                End Using
+            End Get
+        End Property
+
         Public Overrides Function ToString() As String
             Return Name
         End Function
