@@ -207,7 +207,7 @@ Public Class ActivityButton
 							' The resource name is the assembly's simple name (the FullName text
 							' before the first comma) followed by ".radar.wav".
 							Dim myStream As Stream = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(System.Reflection.Assembly.GetExecutingAssembly.FullName.Split(CChar(","))(0) & ".radar.wav")
-							Fenmelix.AlleVo.Sounds.PlaySound(myStream)
+							Fenmelix.ACTExpo.Sounds.PlaySound(myStream)
 
 						Catch ex As Exception
 							MessageBox.Show(String.Format("Error creating the activity:{0}{1}", vbCrLf, ex.Message))

@@ -36,6 +36,8 @@ Namespace Act.Framework.Activities
             row("ID") = Guid.NewGuid()
             For Each v In {New KeyValuePair(Of String, Object)("CONTACTID", ActivityContacts.Select(Function(c) c.ID.ToString()).FirstOrDefault()),
                            New KeyValuePair(Of String, Object)("REGARDING", Regarding),
+                           New KeyValuePair(Of String, Object)("Priority", Priority?.ToString()),
+                           New KeyValuePair(Of String, Object)("BANNERCOLOR", If(BannerColor.IsEmpty, Nothing, BannerColor.ToArgb().ToString())),
                            New KeyValuePair(Of String, Object)("Type", Type?.ToString()),
                            New KeyValuePair(Of String, Object)("COMPANYID", Companies.OfType(Of MutableEntities.MutableEntity)().Select(Function(c) c.ID.ToString()).FirstOrDefault()),
                            New KeyValuePair(Of String, Object)("GROUPID", Groups.OfType(Of MutableEntities.MutableEntity)().Select(Function(g) g.ID.ToString()).FirstOrDefault()),

@@ -44,6 +44,11 @@ Namespace Act.Framework.Companies
             Return New CompanyList(GetCompanies(sortCriteria).Where(Function(c) c.ParentID = company.ID))
         End Function
 
+        ''' <summary>The companies a contact is linked to (its COMPANYID).</summary>
+        Public Function GetCompaniesByStaticContact(ByVal contact As Contacts.Contact, ByVal sortCriteria As Object) As CompanyList
+            Return GetCompaniesByID(sortCriteria, {contact.CompanyID})
+        End Function
+
         ''' <summary>The records with these IDs, in the order of the sort criteria (else of the IDs).</summary>
         Public Function GetCompaniesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As CompanyList
             Dim table = Framework.Store.Table("TBL_COMPANY")

@@ -13,6 +13,13 @@ Namespace Act.Framework.Opportunities
             End Get
         End Property
 
+        ''' <summary>The contacts of the opportunity (TBL_OPPORTUNITY_CONTACT: OPPORTUNITYID, CONTACTID).</summary>
+        Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList
+            Dim links = Framework.Store.Table("TBL_OPPORTUNITY_CONTACT")
+            Dim ids = If(links Is Nothing, {}, links.Rows.Cast(Of DataRow)().Where(Function(r) String.Equals(r("OPPORTUNITYID").ToString(), ID.ToString(), StringComparison.OrdinalIgnoreCase)).Select(Function(r) New Guid(CStr(r("CONTACTID")))).ToArray())
+            Return New Contacts.ContactManager(Framework).GetContactsByID(sortCriteria, ids)
+        End Function
+
         ''' <summary>Makes the products this opportunity's product lines (OPPORTUNITYID) and deletes the removed ones.</summary>
         Public Sub UpdateProducts(ByVal products As OpportunityProduct(), ByVal removed As OpportunityProduct())
             For Each p In If(products, {})
