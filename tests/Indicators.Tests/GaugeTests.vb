@@ -14,6 +14,8 @@ Public Class GaugeTests
         ContactAgeAsksForItsDateField(fixture)
         fixture.App.Show()
         fixture.App.ShowDetailView("Contact")
+        ' The pack's registration is kept once per process: made anew here for this test's launcher.
+        CObj(Gauge.GetType().Assembly.GetType("Fenmelix.GraphicsPack.Gauge.modAddon").GetField("ThisAddon").GetValue(Nothing)).Registration = Nothing
     End Sub
 
     Private ReadOnly Property Gauge As Object
@@ -43,7 +45,8 @@ Public Class GaugeTests
     <Fact>
     Public Sub NeedleFollowsTheFieldWhenAnotherAddOnChangesIt()
         Dim state = Fixture.App.ApplicationState
-        state.CurrentContact = state.CurrentContactList(0)
+        ' The third contact has no birth date, so 106's age field leaves its Age alone.
+        state.CurrentContact = state.CurrentContactList(2)
         Dim asked = Answer(Sub() Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(Age, "57", False, False),
                            [When]("FormTrial", Sub(f) CType(f.Controls.Find("btnTry", True)(0), Button).PerformClick()))
         Assert.All(asked, Sub(n) Assert.Equal("FormTrial", n))
