@@ -77,6 +77,19 @@ Public Class CurrentLocalTimeIndicatorTests
     End Sub
 
     <Fact>
+    Public Sub ChangeOfAReferenceFieldThroughTheFieldMonitorShowsTheNewZonesTime()
+        Connect(0)
+        Dim state = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.BUSINESS_STATE", True)
+        Dim chris = Fixture.App.ApplicationState.CurrentContactList(0)
+        Try
+            Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(state, "Texas", False, False)
+            Assert.Equal(TimeIn("America/New_York"), Indicator.Text)
+        Finally
+            state.SetValue(chris, "Arizona")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OnceTheTrialIsOverItAsksToRegisterAndAClickShowsAbout()
         Try
             TrialUsed(22)
