@@ -118,7 +118,7 @@ Public Class frmImportPB
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         btnCancel.Text = "Close"
         Cursor = Cursors.Default
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -129,7 +129,7 @@ Public Class frmImportPB
         If btnCancel.Text = "Cancel" Then
             BackgroundWorker1.CancelAsync()
         ElseIf btnCancel.Text = "Close" Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = DialogResult.OK
         End If
     End Sub
 End Class

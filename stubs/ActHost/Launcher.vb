@@ -32,14 +32,16 @@ Public Class Launcher
     End Function
 
     ''' <summary>The host keeps its add-ons in the Plugins folder beside its program (for the parts, the
-    ''' folder they are loaded from); add-ons load the monitoring library from there by path
-    ''' (Plugins\Fenmelix.ActMonitoring.DLL), so it is placed there.</summary>
+    ''' folder they are loaded from); add-ons load the monitoring library and the plug-ins their
+    ''' buttons drive from there by path (Plugins\Fenmelix.ActMonitoring.DLL), so they are placed there.</summary>
     Private Shared Sub ShareByPath(ByVal folder As String)
-        Dim source = IO.Path.Combine(folder, "Fenmelix.ActMonitoring.dll")
-        Dim target = IO.Path.Combine(folder, "Plugins", "Fenmelix.ActMonitoring.dll")
-        If Not IO.File.Exists(source) OrElse (IO.File.Exists(target) AndAlso IO.File.GetLastWriteTimeUtc(target) >= IO.File.GetLastWriteTimeUtc(source)) Then Return
-        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
-        IO.File.Copy(source, target, True)
+        For Each name In {"Fenmelix.ActMonitoring.dll", "Fenmelix.AutoDataEntryTable.dll", "Fenmelix.AutoNumbers.dll"}
+            Dim source = IO.Path.Combine(folder, name)
+            Dim target = IO.Path.Combine(folder, "Plugins", name)
+            If Not IO.File.Exists(source) OrElse (IO.File.Exists(target) AndAlso IO.File.GetLastWriteTimeUtc(target) >= IO.File.GetLastWriteTimeUtc(source)) Then Continue For
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
+            IO.File.Copy(source, target, True)
+        Next
     End Sub
 
     Private Sub New(ByVal app As ActApplication)

@@ -145,7 +145,7 @@ Public Class ADETableButton
             If Me._Addon Is Nothing Then
                 Try
                     If Not Me.Plugin Is Nothing Then
-                        Dim CLS As Object = Plugin.CreateInstance("Fenmelix.AutoNumbers.Plugin")
+                        Dim CLS As Object = Plugin.CreateInstance(PLUGIN_INSTANCE)
                         Me._Addon = CLS.ThisAddon
                     End If
                 Catch ex As Exception
