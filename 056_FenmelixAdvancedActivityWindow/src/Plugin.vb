@@ -53,7 +53,7 @@ Friend Class Plugin
 
     ''' <summary>The template with the fields of the contact in brackets replaced by its values, then its variables and functions.</summary>
     Friend Shared Function Evaluate(ByVal contact As Act.Framework.Contacts.Contact, ByVal syntax As String, ByVal type As ActivityType) As String
-        For Each fd In ACTExpo.Syntax.SyntaxManager.Extract_DisplayNamesInBetweenBrackets(ACTAPPL, syntax, ACTFunctions.TableType.Contact)
+        For Each fd In If(ACTExpo.Syntax.SyntaxManager.Extract_DisplayNamesInBetweenBrackets(ACTAPPL, syntax, ACTFunctions.TableType.Contact), New List(Of Act.Framework.ComponentModel.DBFieldDescriptor))
             syntax = syntax.Replace("[" & fd.DisplayName & "]", CStr(If(fd.GetValue(contact), "")))
         Next
         Return TreatFunctions(contact, syntax, type)

@@ -99,13 +99,13 @@ Public Class frmInterface
     Private Sub btnSyntax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSyntaxDetails.Click
         ' The Details template is stored on one line with "|" in place of line feeds; the editor
         ' gets real line breaks and they are turned back into "|" on OK.
-        Dim newfrm As New frmEditor(Fenmelix.ACTExpo.ACTFunctions.TableType.Activity, txtSyntaxDetails.Text.Replace("|", vbLf))
+        Dim newfrm As New frmEditor(Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, txtSyntaxDetails.Text.Replace("|", vbLf))
         If newfrm.ShowDialog = Windows.Forms.DialogResult.OK Then txtSyntaxDetails.Text = newfrm.rtbSyntax.Text.Replace(vbLf, "|")
     End Sub
 
     Private Sub btnSyntaxLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSyntaxLocation.Click
         ' The Location template is passed unchanged, with no "|" conversion.
-        Dim newfrm As New frmEditor(Fenmelix.ACTExpo.ACTFunctions.TableType.Activity, txtSyntaxLocation.Text)
+        Dim newfrm As New frmEditor(Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, txtSyntaxLocation.Text)
         If newfrm.ShowDialog = Windows.Forms.DialogResult.OK Then txtSyntaxLocation.Text = newfrm.rtbSyntax.Text
     End Sub
 
