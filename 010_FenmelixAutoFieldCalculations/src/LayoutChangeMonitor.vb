@@ -29,10 +29,10 @@ Public Class LayoutChangeMonitor
     ''' Assigning these WithEvents fields hooks their SelectedIndexChanged handlers, so each needs
     ''' assigning only once.
     ''' </summary>
-    Private WithEvents cboContactLayoutChange As Windows.Forms.ComboBox
-    Private WithEvents cboCompanyLayoutChange As Windows.Forms.ComboBox
-    Private WithEvents cboGroupLayoutChange As Windows.Forms.ComboBox
-    Private WithEvents cboOppLayoutChange As Windows.Forms.ComboBox
+    Private WithEvents cboContactLayoutChange As ComboBox
+    Private WithEvents cboCompanyLayoutChange As ComboBox
+    Private WithEvents cboGroupLayoutChange As ComboBox
+    Private WithEvents cboOppLayoutChange As ComboBox
 
     ''' <summary>
     ''' Each view type is searched only while its combo is still unset, so later loads of the same
@@ -50,7 +50,7 @@ Public Class LayoutChangeMonitor
                             ' The first ComboBoxEx on the view's toolbar is taken as the layout
                             ' selector; a toolbar with none leaves the field unset, and the next
                             ' load of that view searches again.
-                            For Each c As Windows.Forms.Control In b.Controls
+                            For Each c As Control In b.Controls
                                 If TypeOf (c) Is DevComponents.Editors.ComboBoxEx Then
                                     cboContactLayoutChange = c
                                     Exit For
@@ -64,7 +64,7 @@ Public Class LayoutChangeMonitor
                     If ACTTopWindow() Is Nothing = False Then
                         Dim b As Bar = ACTTopWindow.ViewSpecificToolbar(viewTabName)
                         If b Is Nothing = False Then
-                            For Each c As Windows.Forms.Control In b.Controls
+                            For Each c As Control In b.Controls
                                 If TypeOf (c) Is DevComponents.Editors.ComboBoxEx Then
                                     cboCompanyLayoutChange = c
                                     Exit For
@@ -78,7 +78,7 @@ Public Class LayoutChangeMonitor
                     If ACTTopWindow() Is Nothing = False Then
                         Dim b As Bar = ACTTopWindow.ViewSpecificToolbar(viewTabName)
                         If b Is Nothing = False Then
-                            For Each c As Windows.Forms.Control In b.Controls
+                            For Each c As Control In b.Controls
                                 If TypeOf (c) Is DevComponents.Editors.ComboBoxEx Then
                                     cboGroupLayoutChange = c
                                     Exit For
@@ -92,7 +92,7 @@ Public Class LayoutChangeMonitor
                     If ACTTopWindow() Is Nothing = False Then
                         Dim b As Bar = ACTTopWindow.ViewSpecificToolbar(viewTabName)
                         If b Is Nothing = False Then
-                            For Each c As Windows.Forms.Control In b.Controls
+                            For Each c As Control In b.Controls
                                 If TypeOf (c) Is DevComponents.Editors.ComboBoxEx Then
                                     cboOppLayoutChange = c
                                     Exit For

@@ -9,7 +9,7 @@ Class Plugin
 
 #Region "Public Variables"
     Public Shared WithEvents ACTAPPL As ActApplication
-    Public Shared ThisAddon As New ACTExpo.FenmelixAddon("Skype Plugin for ACT!", 269, 144, "", "", 14)
+    Public Shared ThisAddon As New ACTExpo.FenmelixAddon("Skype Plugin for ACT!", 269, ACTExpo.FenmelixAddon.ActVersion.ACT2011_to_v22, "", "", 14)
     Public Shared AddonCommandInterface As ACTExpo.Command  '' leave this variable uninitialized.
     Private Shared HasShownTrial As Boolean
     Private WithEvents LayoutMonitor As ActMonitoring.LayoutDesignerMonitor

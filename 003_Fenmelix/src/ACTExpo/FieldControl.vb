@@ -23,5 +23,16 @@ Namespace ACTExpo
                 Return _Control
             End Get
         End Property
+
+        ''' <summary>The descriptor of the field the control is bound to (its FieldDescriptor), else Nothing.</summary>
+        Public ReadOnly Property DBFieldDescriptor() As Act.Framework.ComponentModel.DBFieldDescriptor
+            Get
+                Try
+                    Return CObj(_Control).FieldDescriptor
+                Catch ex As Exception
+                    Return Nothing
+                End Try
+            End Get
+        End Property
     End Class
 End Namespace

@@ -24,6 +24,11 @@ Namespace ACTExpo
          Just_Me = CurrentUser
          File = CurrentUser
          All_Users = LocalMachine
+         AllUsers = LocalMachine
+         CurrentMachine = LocalMachine
+         Current_User = CurrentUser
+         TEAM = CurrentUser
+         [Global] = CurrentUser
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

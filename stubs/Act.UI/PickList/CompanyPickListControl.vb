@@ -9,7 +9,7 @@ Namespace Act.UI.PickList
 
         Public ReadOnly Property CompanyFieldDescriptor As Act.Framework.Companies.CompanyFieldDescriptor
             Get
-                Return CType(FieldDescriptor, Act.Framework.Companies.CompanyFieldDescriptor)
+                Return CType(CurrentBinder.Field, Act.Framework.Companies.CompanyFieldDescriptor)
             End Get
         End Property
     End Class

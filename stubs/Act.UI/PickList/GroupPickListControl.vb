@@ -9,7 +9,7 @@ Namespace Act.UI.PickList
 
         Public ReadOnly Property GroupFieldDescriptor As Act.Framework.Groups.GroupFieldDescriptor
             Get
-                Return CType(FieldDescriptor, Act.Framework.Groups.GroupFieldDescriptor)
+                Return CType(CurrentBinder.Field, Act.Framework.Groups.GroupFieldDescriptor)
             End Get
         End Property
     End Class

@@ -5,17 +5,26 @@ Namespace Act.UI.PickList
         Inherits UserControl
         Implements Act.Framework.ComponentModel.IUpdateableComponent
 
-        Public ReadOnly Property Textbox As New TextBox With {.Dock = DockStyle.Fill}
+        Public ReadOnly Property Textbox As TextBox
         Public ReadOnly Property CurrentBinder As Act.Framework.ComponentModel.FieldControlBinding
 
+        ''' <summary>A phone field's box holds the phone editor itself; any other a text box with its drop-down.</summary>
         Protected Sub New(ByVal field As Act.Framework.ComponentModel.DBFieldDescriptor)
+            If field.FieldType = "Phone" Then
+                _Textbox = New Act.Framework.ComponentModel.PhoneNumberEditor With {.Dock = DockStyle.Fill}
+                Controls.Add(Textbox)
+            Else
+                _Textbox = New TextBox With {.Dock = DockStyle.Fill}
+                Controls.Add(New Act.Shared.Windows.Forms.GenericComboBox(Textbox) With {.Dock = DockStyle.Fill})
+            End If
             Height = Textbox.PreferredHeight
-            Controls.Add(New Act.Shared.Windows.Forms.GenericComboBox(Textbox) With {.Dock = DockStyle.Fill})
             _CurrentBinder = New Act.Framework.ComponentModel.FieldControlBinding(Me, field, Sub(v) Textbox.Text = If(TypeOf v Is Date, CDate(v).ToShortDateString(), CStr(If(v, ""))), Function() Textbox.Text)
         End Sub
 
+        ''' <summary>The field's descriptor; a phone field's reads its value as a PhoneNumber.</summary>
         Public ReadOnly Property FieldDescriptor As Act.Framework.ComponentModel.DBFieldDescriptor
             Get
+                If CurrentBinder.Field.FieldType = "Phone" Then Return New Act.Framework.Phones.PhoneNumberFieldDescriptor(CurrentBinder.Field)
                 Return CurrentBinder.Field
             End Get
         End Property

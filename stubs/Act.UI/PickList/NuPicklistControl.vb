@@ -9,7 +9,7 @@ Namespace Act.UI.PickList
 
         Public ReadOnly Property ContactFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
             Get
-                Return CType(FieldDescriptor, Act.Framework.Contacts.ContactFieldDescriptor)
+                Return CType(CurrentBinder.Field, Act.Framework.Contacts.ContactFieldDescriptor)
             End Get
         End Property
     End Class
