@@ -23,12 +23,12 @@ Public Class frmTroubleshooting
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         UpdateThoughMonitor = rbMonitor.Checked
         ' Closes the dialog when shown modally.
-        DialogResult = Windows.Forms.DialogResult.OK
+        DialogResult = DialogResult.OK
 
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        DialogResult = Windows.Forms.DialogResult.Cancel
+        DialogResult = DialogResult.Cancel
 
     End Sub
 End Class

@@ -92,7 +92,7 @@ Module modAutonumberFunctions
 
         Select Case Variable
             Case "Time" : Return Format(Now, "Short time")
-            Case "Day" : Return Format(Day(Now), "00")
+            Case "Day" : Return Format(DateAndTime.Day(Now), "00")
             Case "Month" : Return Format(Month(Now), "00")
             Case "Monthname" : Return MonthName(Month(Now), False)
             Case "Year" : Return CStr(Year(Now))

@@ -41,7 +41,11 @@ Namespace Act.Framework.Database
         Logical = YesNo
         [Double] = [Decimal]
         [Integer] = Number
+        Numeric = Number
         ''' <summary>The picture type under the name later versions give it.</summary>
         Image = Picture
+        ''' <summary>The phone and annual-event types under the names some versions give them.</summary>
+        Phone = PhoneNumber
+        AnnualEvent = AnnualDate
     End Enum
 End Namespace
