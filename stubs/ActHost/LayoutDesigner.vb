@@ -26,7 +26,7 @@ Public Class LayoutDesigner
         Surface.BeginLoad(GetType(Form))
         Host = CType(Surface.GetService(GetType(IDesignerHost)), IDesignerHost)
         For Each field In If(layout?.PanelDetail.Controls.OfType(Of Act.UI.PickList.LayoutPickListControl)(), {})
-            Dim box = CType(Activator.CreateInstance(field.GetType(), field.FieldDescriptor), Control)
+            Dim box = CType(Activator.CreateInstance(field.GetType(), field.CurrentBinder.Field), Control)
             Host.Container.Add(box)
             CType(Host.RootComponent, Form).Controls.Add(box)
         Next

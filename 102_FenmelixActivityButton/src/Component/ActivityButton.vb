@@ -110,7 +110,7 @@ Public Class ActivityButton
 					If Not Year(TheDate) = 1 Then
 						aActivity.StartTime = TheDate.Date
 					Else
-						aActivity.StartTime = Now
+						aActivity.StartTime = Now.Date
 					End If
 
 					If Time <> String.Empty Then
