@@ -28,7 +28,7 @@ Partial Friend Class Plugin
     Shared actyName As String = "Call"
     Shared actyResult As String = Nothing
 
-    Public Shared ThisAddon As New ACTExpo.FenmelixAddon("Universal Dialer Plugin for ACT!", 268, ACTExpo.FenmelixAddon.ActVersion.v17, "", "", 14)
+    Public Shared ThisAddon As New ACTExpo.FenmelixAddon("Universal Dialer Plugin for ACT!", 268, ACTExpo.FenmelixAddon.ActVersion.ACT2015, "", "", 14)
 
     Friend Shared AppSettingsLocation As ACTExpo.ApplicationSettings.Location
     Friend Shared WithEvents WinMonitor As ActWinMonitoring.OpenWindowsMonitor
@@ -489,7 +489,7 @@ Partial Friend Class Plugin
     Private Shared Sub But_Mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             Dim cm As New System.Windows.Forms.ContextMenu
-            Dim but As Windows.Forms.Button = TryCast(sender, Button)
+            Dim but As Button = TryCast(sender, Button)
 
             If Not but Is Nothing Then
                 ' MenuItem.Parent is this ContextMenu, so DialMenu_Click gets the button back
@@ -709,7 +709,7 @@ Partial Friend Class Plugin
     End Sub
 
     Private Shared Sub WinMonitor_WindowOpen(ByVal sender As Object, ByVal e As ActWinMonitoring.EventOpenWindowsArgs)
-        If e.TypeOfForm = ActWinMonitoring.EventOpenWindowsArgs.FormType.EditHistory Then
+        If e.TypeOfForm = ActWinMonitoring.EventOpenWindowsArgs.FormType.NuRecordHistoryDialog Then
             RemoveHandler WinMonitor.WindowOpen, AddressOf WinMonitor_WindowOpen
 
             schForm = CType(e.Form, NuRecordHistoryDialog)

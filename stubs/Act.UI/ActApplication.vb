@@ -151,6 +151,13 @@ Namespace Act.UI
             ShowView(view)
         End Sub
 
+        ''' <summary>The views read their records again: each detail view shows its record's values as stored.</summary>
+        Public Sub RefreshLoadedViews()
+            For Each view In DetailViews.Values.Where(Function(v) v.ListComponent.MutableEntityList IsNot Nothing)
+                CType(view.BindingContext(view.ListComponent.MutableEntityList), CurrencyManager).Refresh()
+            Next
+        End Sub
+
         ''' <summary>Shows the task list view and raises ViewLoaded and CurrentViewChanged.</summary>
         Public Sub ShowTaskList()
             TaskView.ShowActivities(ActFramework.Activities.GetActivities(Date.MinValue, Date.MaxValue.AddDays(-1)).Where(Function(a) Not a.IsCleared))
@@ -192,9 +199,10 @@ Namespace Act.UI
             End Using
         End Sub
 
-        ''' <summary>Opens the record-history dialog for a new history.</summary>
+        ''' <summary>Opens the record-history dialog for a new history of the current contact, now.</summary>
         Public Sub RecordHistory()
-            Using dialog As New History.NuRecordHistoryDialog()
+            Dim contacts = If(ApplicationState.CurrentContact Is Nothing, Nothing, ActFramework.Contacts.GetContactAsContactList(ApplicationState.CurrentContact))
+            Using dialog As New History.NuRecordHistoryDialog(contacts, Me, ActFramework.CurrentUser.ID, Nothing, Now, TimeSpan.Zero, False)
                 dialog.ShowDialog(Me)
             End Using
         End Sub

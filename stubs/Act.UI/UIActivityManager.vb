@@ -24,6 +24,20 @@ Namespace Act.UI
             End Using
         End Sub
 
+        ''' <summary>Opens the clear dialog of the activity (Clear Activity...).</summary>
+        Public Sub ClearActivity(ByVal activity As Act.Framework.Activities.Activity)
+            Using dialog As New ActivityViews.ClearActivityDialog(activity)
+                dialog.ShowDialog(App)
+            End Using
+        End Sub
+
+        ''' <summary>Opens the dialog that clears the activities (Clear Multiple Activities...).</summary>
+        Public Sub ClearActivities(ByVal activities As Act.Framework.Activities.Activity())
+            Using dialog As New ActivityViews.ClearMultipleActivitiesDialog(activities)
+                dialog.ShowDialog(App)
+            End Using
+        End Sub
+
         ''' <summary>Asks for the regarding and the time of a new activity of the type with the current
         ''' contact; OK schedules it.</summary>
         Public Sub ScheduleNewActivity(ByVal type As Act.Framework.Activities.ActivityType)

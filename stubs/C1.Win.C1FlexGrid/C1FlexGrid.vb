@@ -16,6 +16,8 @@ Namespace C1.Win.C1FlexGrid
         Public Event SelChange As EventHandler
         ''' <summary>Raised before the grid handles a mouse press; Cancel keeps it from handling it.</summary>
         Public Event BeforeMouseDown(ByVal sender As Object, ByVal e As BeforeMouseDownEventArgs)
+        ''' <summary>Raised before a cell's edit starts; Cancel keeps it from starting.</summary>
+        Public Event StartEdit(ByVal sender As Object, ByVal e As RowColEventArgs)
         ''' <summary>Asks the value of a cell of a column that no property of the records fills.</summary>
         Public Event GetUnboundValue(ByVal sender As Object, ByVal e As UnboundValueEventArgs)
 
@@ -248,6 +250,13 @@ Namespace C1.Win.C1FlexGrid
             Dim before As New BeforeMouseDownEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta)
             RaiseEvent BeforeMouseDown(Me, before)
             If Not before.Cancel Then MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
+            Dim args As New RowColEventArgs(e.RowIndex + Rows.Fixed, e.ColumnIndex)
+            RaiseEvent StartEdit(Me, args)
+            e.Cancel = args.Cancel
+            If Not e.Cancel Then MyBase.OnCellBeginEdit(e)
         End Sub
 
         Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)

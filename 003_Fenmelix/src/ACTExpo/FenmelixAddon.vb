@@ -51,12 +51,13 @@ Public Class FenmelixAddon
         ACTv19_v22 = 194
         ACTv24_v25 = 195
         Act12 = ACT2010
-        ' The names other parts give these versions: ACT 2007 (v9), v14.3, v15.3 and v19.5 (the 3-digit codes), 2013.
+        ' The names other parts give these versions: ACT 2007 (v9), v14.3, v15.3 and v19.5 (the 3-digit codes, 195 also as v195), 2013.
         Act2007 = 9
         ACT143 = ACT2011_to_v21
         ACT17 = ACT2015
         Version15_3 = ACT2013_to_v22
         Act19_5 = ACTv24_v25
+        v195 = ACTv24_v25
         V2013 = ACT2013
         ' An add-on for every version of the host.
         AllActVersions = 1

@@ -23,6 +23,7 @@ Namespace ACTExpo
          Server = CurrentUser
          Just_Me = CurrentUser
          File = CurrentUser
+         ActOptions = CurrentUser
          All_Users = LocalMachine
          AllUsers = LocalMachine
          CurrentMachine = LocalMachine

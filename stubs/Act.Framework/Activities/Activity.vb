@@ -160,9 +160,46 @@ Namespace Act.Framework.Activities
 
         ''' <summary>The contact it is scheduled with (CONTACTID), none when it has none.</summary>
         Public Function GetContacts() As Contacts.Contact()
-            Dim id = If(Row.Table.Columns.Contains("CONTACTID"), Row("CONTACTID").ToString(), "")
-            Dim found = If(id = "" OrElse Framework Is Nothing, Nothing, Framework.Store.Table("TBL_CONTACT").Rows.Find(New Guid(id)))
-            Return If(found Is Nothing, {}, {New Contacts.Contact(Framework, found)})
+            Return Linked("CONTACTID", "TBL_CONTACT").Select(Function(r) New Contacts.Contact(Framework, r)).ToArray()
         End Function
+
+        ''' <summary>Its type; Nothing when it has none.</summary>
+        Public ReadOnly Property Type As ActivityType
+            Get
+                Return Framework?.Activities.GetActivityType(ActivityTypeId)
+            End Get
+        End Property
+
+        ''' <summary>The contacts it is scheduled with, by their keys.</summary>
+        Public ReadOnly Property ActivityContacts As List(Of ActivityContact)
+            Get
+                Return GetContacts().Select(Function(c) New ActivityContact(c.ID)).ToList()
+            End Get
+        End Property
+
+        ''' <summary>The company, group and opportunity it is linked to (COMPANYID, GROUPID, OPPORTUNITYID).</summary>
+        Public Function GetCompanies() As Companies.CompanyList
+            Return New Companies.CompanyList(Linked("COMPANYID", "TBL_COMPANY").Select(Function(r) New Companies.Company(Framework, r)))
+        End Function
+
+        Public Function GetGroups() As Groups.GroupList
+            Return New Groups.GroupList(Linked("GROUPID", "TBL_GROUP").Select(Function(r) New Groups.Group(Framework, r)))
+        End Function
+
+        Public Function GetOpportunities() As Opportunities.OpportunityList
+            Return New Opportunities.OpportunityList(Linked("OPPORTUNITYID", "TBL_OPPORTUNITY").Select(Function(r) New Opportunities.Opportunity(Framework, r)))
+        End Function
+
+        Private Function Linked(ByVal column As String, ByVal table As String) As DataRow()
+            Dim id = If(Row.Table.Columns.Contains(column), Row(column).ToString(), "")
+            Dim found = If(id = "" OrElse Framework Is Nothing, Nothing, Framework.Store.Table(table).Rows.Find(New Guid(id)))
+            Return If(found Is Nothing, {}, {found})
+        End Function
+
+        ''' <summary>Marks it done (CLEARED), as the host's clear dialogs do.</summary>
+        Public Sub Clear()
+            If Not Row.Table.Columns.Contains("CLEARED") Then Row.Table.Columns.Add("CLEARED", GetType(String))
+            Row("CLEARED") = "true"
+        End Sub
     End Class
 End Namespace

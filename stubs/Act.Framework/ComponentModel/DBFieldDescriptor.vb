@@ -102,6 +102,44 @@ Namespace Act.Framework.ComponentModel
             Return DisplayName
         End Function
 
+        ''' <summary>The host's field descriptors are property descriptors; the stand-in's convert to one
+        ''' of the field's name that reads, writes and reports read-only as the field does.</summary>
+        Public Shared Narrowing Operator CType(ByVal field As DBFieldDescriptor) As System.ComponentModel.PropertyDescriptor
+            Return New FieldPropertyDescriptor(field)
+        End Operator
+
+        Private Class FieldPropertyDescriptor
+            Inherits System.ComponentModel.PropertyDescriptor
+            Private ReadOnly Field As DBFieldDescriptor
+
+            Public Sub New(ByVal field As DBFieldDescriptor)
+                MyBase.New(field.Name, Nothing)
+                Me.Field = field
+            End Sub
+
+            Public Overrides ReadOnly Property ComponentType As Type = GetType(MutableEntities.MutableEntity)
+            Public Overrides ReadOnly Property PropertyType As Type = GetType(Object)
+            Public Overrides ReadOnly Property IsReadOnly As Boolean
+                Get
+                    Return Field.IsReadOnly
+                End Get
+            End Property
+            Public Overrides Function CanResetValue(ByVal component As Object) As Boolean
+                Return False
+            End Function
+            Public Overrides Function GetValue(ByVal component As Object) As Object
+                Return Field.GetValue(component)
+            End Function
+            Public Overrides Sub ResetValue(ByVal component As Object)
+            End Sub
+            Public Overrides Sub SetValue(ByVal component As Object, ByVal value As Object)
+                Field.SetValue(component, value)
+            End Sub
+            Public Overrides Function ShouldSerializeValue(ByVal component As Object) As Boolean
+                Return False
+            End Function
+        End Class
+
         ''' <summary>Whether users can't change the field: the record manager and the record's dates.</summary>
         Public ReadOnly Property IsReadOnly As Boolean
             Get

@@ -6,9 +6,34 @@ Namespace Act.Framework.Histories
         ''' <summary>The activity type it is a result of ("Call").</summary>
         Public ReadOnly Property ActivityTypeName As String
 
-        Public Sub New(ByVal name As String, Optional ByVal activityTypeName As String = Nothing)
+        ''' <summary>The result that clearing an activity of its type records unless another is chosen.</summary>
+        Public ReadOnly Property IsDefault As Boolean
+
+        Public Sub New(ByVal name As String, Optional ByVal activityTypeName As String = Nothing, Optional ByVal isDefault As Boolean = False)
             Me.Name = name
             Me.ActivityTypeName = activityTypeName
+            Me.IsDefault = isDefault
+        End Sub
+
+        ''' <summary>The kind of history it records: 1 for a call, 6 for a meeting, 7 for a to-do (0 for a note).</summary>
+        Public ReadOnly Property HistoryTypeId As Integer
+            Get
+                Return If(ActivityTypeName = "Call", 1, If(ActivityTypeName = "Meeting", 6, If(ActivityTypeName = "To-do", 7, 0)))
+            End Get
+        End Property
+
+        ''' <summary>Its unique ID; the stand-in makes it from the name, so it stays between logons.</summary>
+        Public ReadOnly Property HistoryTypeGuid As Guid
+            Get
+                Using md5 = System.Security.Cryptography.MD5.Create()
+                    Return New Guid(md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(Name)))
+                End Using
+            End Get
+        End Property
+
+        ''' <summary>A history type of the host's own ("Library Document").</summary>
+        Public Sub New(ByVal type As SystemHistoryType)
+            Me.New(Text.RegularExpressions.Regex.Replace(type.ToString(), "(?<=[a-z])(?=[A-Z])", " "))
         End Sub
 
         Public Overrides Function ToString() As String

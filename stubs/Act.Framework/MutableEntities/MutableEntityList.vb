@@ -2,6 +2,7 @@
 ' GroupList and OpportunityList, records of the stand-in database in a fixed order.
 Namespace Act.Framework.MutableEntities
     Public MustInherit Class MutableEntityList(Of T As MutableEntity)
+        Inherits Act.Shared.Collections.DataList
         Implements IEnumerable(Of T), System.ComponentModel.IListSource, System.Collections.IList
 
         Protected ReadOnly Items As List(Of T)
@@ -57,6 +58,10 @@ Namespace Act.Framework.MutableEntities
                 Return False
             End Get
         End Property
+
+        Protected Overrides Function GetItemEnumerator() As IEnumerator
+            Return Items.GetEnumerator()
+        End Function
 
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Items.GetEnumerator()

@@ -15,6 +15,9 @@ Namespace Act.UI.ActivityViews
             Dim dockSite As New DevComponents.DotNetBar.DockSite With {.Name = "barTopDockSite", .Dock = DockStyle.Top, .Height = 28}
             dockSite.Controls.Add(toolbar)
             Controls.Add(dockSite)
+            ' The grid's right-click menu clears the activity of the current row, or the selected ones.
+            Grid.ContextMenu = New ContextMenu({New MenuItem("Clear Activity...", Sub() If Grid.CurrentRow IsNot Nothing Then ActApplication.Instance.UIActivityManager.ClearActivity(CType(CType(Grid.CurrentRow, C1.Win.C1FlexGrid.Row).DataSource, Act.Framework.Activities.Activity))),
+                                                New MenuItem("Clear Multiple Activities...", Sub() ActApplication.Instance.UIActivityManager.ClearActivities(GetSelectedActivities()))})
         End Sub
 
         Private ReadOnly Property Grid As Act.Shared.Windows.Forms.ActFlexGrid

@@ -1,7 +1,8 @@
 ' Stand-in for the host's Act.UI.History.NuRecordHistoryDialog: the dialog that records a history
 ' (Contacts > Record History...). Its table "tableLayoutPanel1" holds the activity type, the result
 ' that the chosen type offers, the duration and the regarding box (its text box "textBox"); "editHistory" is the history it
-' edits, none for a new one. Opened for contacts, OK records the history for them.
+' edits, none for a new one. Opened for contacts, OK records the history for them at the date
+' (datePicker) and time (tscStartTime) given.
 Imports Act.Framework.Histories
 
 Namespace Act.UI.History
@@ -9,7 +10,12 @@ Namespace Act.UI.History
         Inherits Form
 
         Private ReadOnly editHistory As Act.Framework.Histories.History
-        Private ReadOnly Contacts As Act.Framework.Contacts.ContactList
+        Private ReadOnly contacts As Act.Framework.Contacts.ContactList
+        Private ReadOnly companies As Act.Framework.Companies.CompanyList
+        Private ReadOnly groups As Act.Framework.Groups.GroupList
+        Private ReadOnly opportunities As Act.Framework.Opportunities.OpportunityList
+        Private ReadOnly datePicker As New Act.UI.Widgets.ActUIUltraCalendarCombo With {.Name = "datePicker", .Width = 120}
+        Private ReadOnly tscStartTime As New ComboBox With {.Name = "tscStartTime", .Width = 100}
         Private ReadOnly App As ActApplication
         Private ReadOnly StartTime As Date
         Private ReadOnly tableLayoutPanel1 As New TableLayoutPanel With {.Name = "tableLayoutPanel1", .Dock = DockStyle.Fill, .ColumnCount = 4, .RowCount = 5}
@@ -23,12 +29,12 @@ Namespace Act.UI.History
         Public Sub New(Optional ByVal editing As Act.Framework.Histories.History = Nothing)
             editHistory = editing
             Text = "Record History"
-            ClientSize = New Size(460, 240)
+            ClientSize = New Size(460, 300)
             FormBorderStyle = FormBorderStyle.FixedDialog
             StartPosition = FormStartPosition.CenterParent
-            For Each row In {"Activity type:", "Result:", "Duration:", "Regarding:"}
+            For Each row In {"Activity type:", "Result:", "Duration:", "Regarding:", "Date:", "Time:"}
                 tableLayoutPanel1.Controls.Add(New Label With {.Text = row, .AutoSize = True}, 0, tableLayoutPanel1.Controls.Count \ 2)
-                tableLayoutPanel1.Controls.Add(If(row.StartsWith("A"), activityTypeComboBox, If(row.StartsWith("Res"), typeComboBox, If(row.StartsWith("D"), CType(durationCombo, Control), regardingTextBox))), 1, tableLayoutPanel1.Controls.Count \ 2)
+                tableLayoutPanel1.Controls.Add(If(row.StartsWith("A"), activityTypeComboBox, If(row.StartsWith("Res"), typeComboBox, If(row.StartsWith("Du"), CType(durationCombo, Control), If(row.StartsWith("Re"), regardingTextBox, If(row.StartsWith("Da"), CType(datePicker, Control), tscStartTime))))), 1, tableLayoutPanel1.Controls.Count \ 2)
             Next
             Dim buttons As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 36, .FlowDirection = FlowDirection.RightToLeft}
             Dim cancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel}
@@ -49,7 +55,8 @@ Namespace Act.UI.History
         ''' <summary>A new history for the contacts by the user, from the start time and the duration given.</summary>
         Public Sub New(ByVal contacts As Act.Framework.Contacts.ContactList, ByVal app As ActApplication, ByVal userId As Guid, ByVal files As Act.Framework.SupplementalFiles.SupplementalFileManager, ByVal start As Date, ByVal duration As TimeSpan, ByVal timeless As Boolean)
             Me.New()
-            Me.Contacts = contacts : Me.App = app : StartTime = start
+            Me.contacts = contacts : Me.App = app : StartTime = start
+            datePicker.Value = start.Date : tscStartTime.Text = start.ToString("h:mm tt", Globalization.CultureInfo.InvariantCulture)
             durationCombo.Text = String.Format("{0} minutes", CInt(duration.TotalMinutes))
         End Sub
 
@@ -71,8 +78,8 @@ Namespace Act.UI.History
             Dim h = App.ActFramework.Histories.CreateHistory()
             h.ContactList = Contacts
             h.HistoryType = CType(typeComboBox.SelectedItem, HistoryType)
-            h.StartTime = StartTime
-            h.EndTime = StartTime.AddMinutes(minutes)
+            h.StartTime = datePicker.Value.Date.Add(Date.Parse(tscStartTime.Text, Globalization.CultureInfo.InvariantCulture).TimeOfDay)
+            h.EndTime = h.StartTime.AddMinutes(minutes)
             h.ManageUserID = App.ActFramework.CurrentUser.ID
             h.CreateUserID = h.ManageUserID
             h.Regarding = regardingText.Text
