@@ -276,7 +276,7 @@ Friend Class Plugin
                 ' both lead to the login form.
                 If userToken = String.Empty OrElse userSecret = String.Empty Then
                     Dim frm As New frmLogin2()
-                    If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                         _currentClient = GetClientFromSavedTokens()
                     End If
                 End If
@@ -583,7 +583,7 @@ Friend Class Plugin
             Try
                 ACTAPPL.ActFramework.Histories.DeleteHistory(historyToRemove)
             Catch ex As Exception
-                Windows.Forms.MessageBox.Show(String.Format("Unable to delete the selected document.{0}Cause:{1}", vbCrLf & vbCrLf, ex.Message))
+                System.Windows.Forms.MessageBox.Show(String.Format("Unable to delete the selected document.{0}Cause:{1}", vbCrLf & vbCrLf, ex.Message))
             End Try
         End If
     End Sub

@@ -60,13 +60,13 @@ Public Class frmLogin
             MessageBox.Show("Login was successful. You can now close the authorization page in your browser window.", Plugin.thisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             ' When shown with ShowDialog, setting DialogResult closes the dialog.
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
@@ -92,10 +92,10 @@ Public Class frmLogin
 
             MessageBox.Show("Login was successful. You can now close the authorization page in your browser window.", Plugin.thisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
             MessageBox.Show("We were unable to obtain the authorization from Dropbox. Please try again later.", Plugin.thisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
 
     End Sub

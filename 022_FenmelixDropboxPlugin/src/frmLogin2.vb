@@ -67,7 +67,7 @@ Public Class frmLogin2
 
             MessageBox.Show("Login was successful.", Plugin.thisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 

@@ -40,7 +40,7 @@ Public Class ActFileAttachment
     ''' Returns Nothing when the object was built from a History, when the column is missing, or
     ''' when reading fails; callers get no exception.
     ''' </summary>
-    Private Function GetValue(field As Field) As String
+    Public Function GetValue(field As Field) As String
 
         If _dataRowView IsNot Nothing Then
             Try

@@ -14,12 +14,12 @@ Partial Module Plugin
     Private username As String
     Private prefix As String
     Private callbackType As String = "callback"
-    Public thisAddon As AddonModule
+    Public thisAddon As FenmelixAddon
     Public Const paramName_TrackingCode As String = "TrackingCode"
     Public Const paramName_TimeinSecond As String = "TimeinSecond"
     Public Const paramName_TrackingCode_value As String = "YOUR_TRACKING_CODE"
     Public Const paramName_TimeinSecond_value As String = "120"
-    Public iniSettings As AppSettings
+    Public iniSettings As Files.OldIniFile
     Const AppName = "OneDrivePlugin"
     Private _currentContact As CurrentContact
     Private _lstRemoteFolders As List(Of Model.File)

@@ -93,11 +93,11 @@ Public Class frmMain
         iniSettings.SetKeyValue("OneDrive", "DefaultUploadFolder", folderID)
         DefaultUploadFolderID = folderID
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = DialogResult.Cancel
 
     End Sub
 
@@ -140,7 +140,7 @@ Public Class frmMain
         Dim currentLocation As String = thisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.DATAPATH)
         Dim frm As frmPreferences = New frmPreferences(currentLocation)
 
-        If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog() = DialogResult.OK Then
 
             'save the new datapath to the appsetting file
 

@@ -20,18 +20,32 @@ Namespace Act.Framework.Histories
         Public Property ManageUserID As Guid
         Public Property CreateUserID As Guid
         Public Property Regarding As String
+        Public Property ID As Guid = Guid.NewGuid()
+        Public Property IsPrivate As Boolean
+        Public Property ActivityClearedId As Guid
+        ''' <summary>The document attached (stored as ATTACHMENT, its file, and ATTACHMENT_NAME).</summary>
+        Public Property Attachment As SupplementalFiles.Attachment
+
+        ''' <summary>A stored history, read from its row of TBL_HISTORY.</summary>
+        Friend Sub New(ByVal framework As ActFramework, ByVal row As DataRow)
+            Me.Framework = framework
+            ID = CType(row("ID"), Guid)
+            Regarding = If(row.Table.Columns.Contains("REGARDING"), TryCast(row("REGARDING"), String), Nothing)
+            If row.Table.Columns.Contains("ATTACHMENT") AndAlso Not IsDBNull(row("ATTACHMENT")) Then Attachment = New SupplementalFiles.Attachment(CStr(row("ATTACHMENT")), CStr(row("ATTACHMENT_NAME")))
+        End Sub
 
         ''' <summary>Stores the history: a new row of TBL_HISTORY.</summary>
         Public Sub Update()
             Dim table = Framework.Store.Table("TBL_HISTORY")
             Dim row = table.NewRow()
-            row("ID") = Guid.NewGuid()
+            row("ID") = ID
             Dim values As New Dictionary(Of String, Object) From {
                 {"CONTACTID", ContactList?.FirstOrDefault()?.ID}, {"COMPANYID", CompanyList?.FirstOrDefault()?.ID},
                 {"GROUPID", GroupList?.FirstOrDefault()?.ID}, {"OPPORTUNITYID", OpportunityList?.FirstOrDefault()?.ID},
                 {"HISTORY_DATE", StartTime.Date}, {"HISTORY_TIME", StartTime.ToString("HH:mm")},
                 {"TYPE", HistoryType?.ActivityTypeName}, {"RESULT", HistoryType?.Name}, {"REGARDING", Regarding},
                 {"DURATION", CInt((EndTime - StartTime).TotalMinutes)},
+                {"ATTACHMENT", Attachment?.FileName}, {"ATTACHMENT_NAME", Attachment?.DisplayName},
                 {"RECORD_MANAGER", Framework.Store.Users.FirstOrDefault(Function(u) u.ID = ManageUserID)?.DisplayName}}
             For Each v In values.Where(Function(x) x.Value IsNot Nothing)
                 If Not table.Columns.Contains(v.Key) Then table.Columns.Add(v.Key, GetType(String))

@@ -35,6 +35,27 @@ Namespace Act.Framework.Histories
             Return New History(Framework)
         End Function
 
+        ''' <summary>The histories of a record (TBL_HISTORY rows whose CONTACTID, COMPANYID, GROUPID or
+        ''' OPPORTUNITYID is its ID).</summary>
+        Public Function GetHistories(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal filter As Object, ByVal includePrivate As Boolean) As HistoryList
+            Dim list As New HistoryList()
+            For Each row As DataRow In Framework.Store.Table("TBL_HISTORY").Rows
+                If {"CONTACTID", "COMPANYID", "GROUPID", "OPPORTUNITYID"}.Any(Function(c) row.Table.Columns.Contains(c) AndAlso Not IsDBNull(row(c)) AndAlso row(c).ToString() = record.ID.ToString()) Then list.Add(New History(Framework, row))
+            Next
+            Return list
+        End Function
+
+        ''' <summary>The histories of a company or group; the stand-in keeps no sub-records' histories apart.</summary>
+        Public Function GetHistories(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal aggregation As ComponentModel.AggregationType, ByVal filter As Object, ByVal includePrivate As Boolean) As HistoryList
+            Return GetHistories(sortCriteria, record, filter, includePrivate)
+        End Function
+
+        ''' <summary>Deletes a stored history (its row of TBL_HISTORY).</summary>
+        Public Sub DeleteHistory(ByVal history As History)
+            Dim table = Framework.Store.Table("TBL_HISTORY")
+            table.Rows.Cast(Of DataRow)().Where(Function(r) CType(r("ID"), Guid) = history.ID).ToList().ForEach(Sub(r) table.Rows.Remove(r))
+        End Sub
+
         Public Function GetFieldDescriptors() As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_HISTORY", Nothing).ToArray()
         End Function

@@ -1,0 +1,8 @@
+' Stand-in for the host's Act.Framework.SupplementalFiles.AttachmentMate: what an attachment belongs to.
+Namespace Act.Framework.SupplementalFiles
+    Public Enum AttachmentMate
+        History
+        Activity
+        Note
+    End Enum
+End Namespace
