@@ -26,7 +26,7 @@ Public Class Plugin
 
     Public Sub OnLoad(ByVal ACTAPP As ActApplication) Implements IPlugin.OnLoad
         ACTAPPL = ACTAPP
-        ThisAddon.Registration = New ACTExpo.Registration.AddonRegistration(ACTAPPL, ThisAddon, New Byte(15) {}, New Byte(7) {}, False)
+        ThisAddon.Registration = New AlleVo.Registration.AddonRegistration(ACTAPPL, ThisAddon, New Byte(15) {}, New Byte(7) {}, False)
         AddHandler ACTAPP.AfterLogon, AddressOf AfterLogon
     End Sub
 

@@ -83,7 +83,7 @@ Public Class frmWizard
     End Sub
 
     Private Sub TargetsChanged(ByVal sender As Object, ByVal e As ItemCheckEventArgs) Handles lstTargets.ItemCheck
-        BeginInvoke(New MethodInvoker(AddressOf ShowRows))
+        If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ShowRows))
     End Sub
 
     Private Function SelectedRow() As clsDataSet

@@ -1,0 +1,183 @@
+' 009 AutoDataEntryTable: schemes that fill target fields from a table of rows when a reference
+' field changes (exact, "*" wildcards, the user's pick), managed per table in the scheme manager and
+' editor (rows typed in or imported, advanced options), saved per database; trial.
+Imports Fenmelix.ACTExpo
+Imports ADE = Fenmelix.AutoDataEntryTable
+Imports Answers = System.Collections.Generic.Dictionary(Of String, System.Action(Of System.Windows.Forms.Form))
+
+<Collection("AutoData")>
+Public Class AutoDataEntryTableTests
+    Implements IDisposable
+
+    Public Const Code As Integer = 477
+    Private Const Urn As String = "act-ui://com.act/application/menu/tools/Automatic Data Entry - Table"
+    Private ReadOnly F As AutoDataHost
+    Private ReadOnly Title, Document As String
+
+    Public Sub New(ByVal fixture As AutoDataHost)
+        F = fixture
+        F.App.ShowDetailView("Contact")
+        AutoDataHost.TrialUsed(Code, Nothing)
+        IO.File.Delete(ADE.Plugin.DataPathToBeUsed)
+        ADE.Plugin.curSchemes = New ADE.clsSchemes
+        Title = F.Value("JOBTITLE") : Document = F.Value("CUST_DOCUMENT")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ADE.Plugin.curSchemes = New ADE.clsSchemes
+        F.Type("JOBTITLE", Title) : F.Type("CUST_DOCUMENT", Document)
+        AutoDataHost.TrialUsed(Code, Nothing)
+    End Sub
+
+    ''' <summary>A contact scheme from Title to Document with rows of "reference=value".</summary>
+    Public Shared Function TitleScheme(ByVal ParamArray rows As String()) As ADE.clsScheme
+        Dim sets = rows.Select(Function(r) New ADE.clsDataSet With {.ReferenceValue = r.Split("="c)(0), .AssociatedValues = r.Split("="c)(1)}).ToArray()
+        Dim s As New ADE.clsScheme(ACTFunctions.TableType.Contact, "TBL_CONTACT.JOBTITLE", "TBL_CONTACT.CUST_DOCUMENT", sets, True)
+        ADE.Plugin.curSchemes.ContactSchemes = {s}
+        Return s
+    End Function
+
+    ''' <summary>The schemes a settings file holds.</summary>
+    Private Shared Function Saved(ByVal file As String) As ADE.clsSchemes
+        Using r As New IO.StreamReader(file)
+            Return CType(New Xml.Serialization.XmlSerializer(GetType(ADE.clsSchemes)).Deserialize(r), ADE.clsSchemes)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub TheCommandAddsASchemeWithItsRowsAndSavesItForTheDatabase()
+        Dim shown = AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+            {"frmMain", Sub(m)
+                            AutoDataHost.Find(Of Button)(m, "btnAdd").PerformClick()
+                            Assert.Equal({"Title"}, AutoDataHost.Find(Of CheckedListBox)(m, "lstEntrySets").Items.Cast(Of ADE.clsScheme)().Select(Function(s) s.ReferenceFieldDisplayName))
+                            AutoDataHost.Find(Of Button)(m, "btnOK").PerformClick()
+                        End Sub},
+            {"frmWizard", Sub(w)
+                              Dim reference = AutoDataHost.Find(Of ComboBox)(w, "cboReference")
+                              reference.SelectedItem = reference.Items.Cast(Of Object)().First(Function(i) i.DisplayName = "Title")
+                              Dim targets = AutoDataHost.Find(Of CheckedListBox)(w, "lstTargets")
+                              targets.SetItemChecked(targets.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.DisplayName = "Document"), True)
+                              AutoDataHost.Pump(50)
+                              AutoDataHost.Find(Of Button)(w, "btnAddRow").PerformClick()
+                              Assert.Equal({"CEO", "ceo.doc"}, AutoDataHost.Find(Of ListView)(w, "lvwData").Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(i) i.Text))
+                              AutoDataHost.Find(Of Button)(w, "btnOK").PerformClick()
+                          End Sub},
+            {"frmInput", Sub(i)
+                             AutoDataHost.Find(Of TextBox)(i, "txtRef").Text = "CEO"
+                             AutoDataHost.Find(Of GroupBox)(i, "GroupBox2").Controls.OfType(Of TextBox)().Single().Text = "ceo.doc"
+                             AutoDataHost.Find(Of Button)(i, "btnOK").PerformClick()
+                         End Sub}})
+        Assert.Equal({"FormTrial", "frmMain", "frmWizard", "frmInput"}, shown)
+        Assert.EndsWith("\Fenmelix\Automatic Data Entry - Table\ActDemo.ini", ADE.Plugin.DataPathToBeUsed)
+        Dim stored = Saved(ADE.Plugin.DataPathToBeUsed).ContactSchemes.Single()
+        Assert.Equal({"TBL_CONTACT.JOBTITLE", "TBL_CONTACT.CUST_DOCUMENT", "CEO", "ceo.doc", "True"},
+                     {stored.ReferenceFieldName, stored.ConcatenatedTargetFieldNames, stored.DataSets.Single().ReferenceValue, stored.DataSets.Single().AssociatedValues, stored.isActive.ToString()})
+    End Sub
+
+    <Fact>
+    Public Sub AReferenceFieldChangeFillsTheTargetsFromTheMatchingRowWithWildcards()
+        TitleScheme("CEO=ceo.doc", "Sales*=sales.doc", "*manager=manager.doc")
+        Dim filled = Function(value As String)
+                         F.Type("CUST_DOCUMENT", "")
+                         F.Type("JOBTITLE", value)
+                         Return F.Value("CUST_DOCUMENT")
+                     End Function
+        Assert.Equal({"ceo.doc", "sales.doc", "manager.doc", ""}, {filled("ceo"), filled("sales rep"), filled("Office Manager"), filled("Intern")})
+    End Sub
+
+    <Fact>
+    Public Sub SeveralMatchingRowsAreOfferedAndOnlyThePickedOneIsWritten()
+        TitleScheme("A*=first", "*B=second")
+        F.Type("CUST_DOCUMENT", "")
+        Dim pick = Function(index As Integer) New Answers From {{"frmMultipleChoice", Sub(c)
+                                                                                              AutoDataHost.Find(Of ListBox)(c, "lstChoices").SelectedIndex = index
+                                                                                              AutoDataHost.Find(Of Button)(c, "btn" & If(index < 0, "Cancel", "OK")).PerformClick()
+                                                                                          End Sub}}
+        Assert.Equal({"frmMultipleChoice"}, AutoDataHost.Answer(Sub() F.Type("JOBTITLE", "AB"), pick(-1)))
+        Assert.Equal("", F.Value("CUST_DOCUMENT"))
+        AutoDataHost.Answer(Sub() F.Type("JOBTITLE", "ab"), pick(1))
+        Assert.Equal("second", F.Value("CUST_DOCUMENT"))
+    End Sub
+
+    <Fact>
+    Public Sub OnlyTheFirstActiveSchemeOfTheFieldRunsAndNoneOnceTheTrialIsOver()
+        Dim first = TitleScheme("CEO=first")
+        Dim second = TitleScheme("CEO=second")
+        first.isActive = False
+        ADE.Plugin.curSchemes.ContactSchemes = {first, second, TitleScheme("CEO=third")}
+        F.Type("CUST_DOCUMENT", "")
+        F.Type("JOBTITLE", "CEO")
+        Assert.Equal("second", F.Value("CUST_DOCUMENT"))
+        AutoDataHost.TrialUsed(Code, 22)
+        F.Type("CUST_DOCUMENT", "") : F.Type("JOBTITLE", "x") : F.Type("JOBTITLE", "CEO")
+        Assert.Equal("", F.Value("CUST_DOCUMENT"))
+        Assert.Equal({"FormTrial"}, AutoDataHost.Answer(Sub() F.App.RunCommand(Urn)))
+    End Sub
+
+    <Fact>
+    Public Sub RowsImportedFromATextFileKeepQuotedCommasAndAnEmptyReferenceTakesNoValues()
+        Dim s = TitleScheme("CEO=ceo.doc")
+        Dim file = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"""VP"",""vp, board.doc""", "Owner,owner.doc", ",lost.doc"})
+        Dim rows As String() = Nothing
+        AutoDataHost.Answer(Sub()
+                                Using w As New ADE.frmWizard(s, Nothing)
+                                    w.ShowDialog()
+                                End Using
+                            End Sub, New Answers From {
+            {"frmWizard", Sub(w)
+                              AutoDataHost.Find(Of Button)(w, "btnImport").PerformClick()
+                              rows = AutoDataHost.Find(Of ListView)(w, "lvwData").Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("=", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text))).ToArray()
+                          End Sub},
+            {"DialogForm", Sub(d) AutoDataHost.ChooseFile(d, file)}})
+        IO.File.Delete(file)
+        Assert.Equal({"CEO=ceo.doc", "VP=vp, board.doc", "Owner=owner.doc", ""}, rows)
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedOptionsAreKeptOnlyOnOKAndSavingAfterTheWriteStoresTheRecord()
+        Dim s = TitleScheme("CEO=ceo.doc")
+        Dim options = Function(button As String) AutoDataHost.Answer(Sub()
+                                                                          Using o As New ADE.frmWizard(s, Nothing)
+                                                                              o.ShowDialog()
+                                                                          End Using
+                                                                      End Sub, New Answers From {
+            {"frmWizard", Sub(w) AutoDataHost.Find(Of Button)(w, "btnAdvanced").PerformClick()},
+            {"frmAdvancedOptions", Sub(a)
+                                       AutoDataHost.Find(Of CheckBox)(a, "chkSaveAfter").Checked = True
+                                       AutoDataHost.Find(Of CheckBox)(a, "chkCurrentRecordOff").Checked = True
+                                       AutoDataHost.Find(Of Button)(a, button).PerformClick()
+                                   End Sub}})
+        options("btnCancel")
+        Assert.False(s.SaveRecordAfterUpdate OrElse s.CurrentRecordOff)
+        options("btnOK")
+        Assert.True(s.SaveRecordAfterUpdate AndAlso s.CurrentRecordOff)
+        F.Type("JOBTITLE", "CEO")
+        Assert.Equal("ceo.doc", F.Value("CUST_DOCUMENT"))
+    End Sub
+
+    <Fact>
+    Public Sub SchemesAreReadFromTheMasterDatabaseNamedInTheSyncOptions()
+        Dim master = ADE.Plugin.DataPathToBeUsed.Replace("\ActDemo.ini", "\Master.ini")
+        TitleScheme("CEO=master.doc")
+        Using w As New IO.StreamWriter(master)
+            Call New Xml.Serialization.XmlSerializer(GetType(ADE.clsSchemes)).Serialize(w, ADE.Plugin.curSchemes)
+        End Using
+        Try
+            AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+                {"frmMain", Sub(m) CType(m, Form).Menu.MenuItems.Cast(Of MenuItem)().SelectMany(Function(x) x.MenuItems.Cast(Of MenuItem)()).Single(Function(x) x.Text.Contains("Sync")).PerformClick()},
+                {"frmSyncOptions", Sub(o)
+                                       AutoDataHost.Find(Of TextBox)(o, "txtMasterDB").Text = "Master.pad"
+                                       AutoDataHost.Find(Of Button)(o, "btnOK").PerformClick()
+                                   End Sub}})
+            Assert.Equal(master, ADE.Plugin.DataPathToBeUsed)
+            Assert.Equal("master.doc", ADE.Plugin.curSchemes.ContactSchemes.Single().DataSets.Single().AssociatedValues)
+        Finally
+            Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(ADE.Plugin.ThisAddon.RegistryKey & "\Application")
+                key.DeleteValue("ActDemo", False)
+            End Using
+            IO.File.Delete(master)
+            ADE.Plugin.LoadSchemes()
+        End Try
+    End Sub
+End Class
