@@ -64,3 +64,17 @@ Public Module Parts
         Return t
     End Function
 End Module
+
+Public Module Trials
+    ''' <summary>A started timer that continues the trial whenever an add-on's trial window asks.</summary>
+    Public Function ContinueTrials() As Timer
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.StartsWith("FormTrial") AndAlso x.Visible).ToList()
+                                   CType(f.Controls.Find("btnTry", True).Single(), Button).PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+End Module

@@ -1,5 +1,5 @@
 ' Stand-in for the host's Act.UI.ActivityViews.ClearActivityDialog: clears one activity. Its Clear
-' button (btnClear) marks the activity done; with "Clear and record history" (rbClear) chosen it also
+' button (btnClear) marks the activity done and closes it once the click is handled; with "Clear and record history" (rbClear) chosen it also
 ' records a history of the result chosen (cboHistTypes) for the activity's contacts, companies, groups
 ' and opportunities, at the date (ultraDate) and time (tscStartTime) given.
 Namespace Act.UI.ActivityViews
@@ -12,7 +12,7 @@ Namespace Act.UI.ActivityViews
         Private ReadOnly cboHistTypes As New ComboBox With {.Name = "cboHistTypes", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(96, 44), .Width = 200}
         Public ultraDate As New Act.UI.Widgets.ActUIUltraCalendarCombo With {.Name = "ultraDate", .Location = New Point(96, 73), .Width = 120}
         Public tscStartTime As New Widgets.TimeSelector.TimeSlotCombo With {.Name = "tscStartTime", .Location = New Point(224, 73), .Width = 100}
-        Private ReadOnly btnClear As New Button With {.Name = "btnClear", .Text = "Clear", .Location = New Point(216, 110)}
+        Private ReadOnly btnClear As New CloseAfterClickButton With {.Name = "btnClear", .Text = "Clear", .Location = New Point(216, 110)}
 
         Public Sub New(ByVal activity As Act.Framework.Activities.Activity)
             Me.activity = activity
@@ -44,7 +44,17 @@ Namespace Act.UI.ActivityViews
                 h.Regarding = activity.Regarding
                 h.Update()
             End If
-            DialogResult = DialogResult.OK
         End Sub
+
+        ''' <summary>A button that closes its dialog with OK once every handler of its click has run
+        ''' (add-ons hook the host's buttons and may ask the user first).</summary>
+        Friend Class CloseAfterClickButton
+            Inherits Button
+
+            Protected Overrides Sub OnClick(ByVal e As EventArgs)
+                MyBase.OnClick(e)
+                FindForm().DialogResult = DialogResult.OK
+            End Sub
+        End Class
     End Class
 End Namespace

@@ -8,7 +8,7 @@ Namespace Act.UI.ActivityViews
         Private ReadOnly activities As Act.Framework.Activities.Activity()
         Private ReadOnly completedRadioButton As New RadioButton With {.Name = "completedRadioButton", .Text = "Completed", .Checked = True, .Location = New Point(12, 12), .AutoSize = True}
         Private ReadOnly notCompletedRadioButton As New RadioButton With {.Name = "notCompletedRadioButton", .Text = "Clear without history", .Location = New Point(140, 12), .AutoSize = True}
-        Private ReadOnly okButton As New Button With {.Name = "okButton", .Text = "OK", .Location = New Point(216, 48)}
+        Private ReadOnly okButton As New ClearActivityDialog.CloseAfterClickButton With {.Name = "okButton", .Text = "OK", .Location = New Point(216, 48)}
 
         Public Sub New(ByVal activities As Act.Framework.Activities.Activity())
             Me.activities = activities
@@ -34,7 +34,6 @@ Namespace Act.UI.ActivityViews
                 h.Regarding = a.Regarding
                 h.Update()
             Next
-            DialogResult = DialogResult.OK
         End Sub
     End Class
 End Namespace
