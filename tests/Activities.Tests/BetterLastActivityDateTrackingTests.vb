@@ -170,4 +170,44 @@ Public Class BetterLastActivityDateTrackingTests
         Assert.Equal({"TBL_CONTACT.BIRTH_DATE", "Never", "False"}, {saved.ContactDateFieldName, saved.Overwrite.ToString(), saved.IsActive.ToString()})
         Assert.Null(CurrentSettings.GetScheme(F.App.ActFramework.Histories.GetHistoryType("To-do Done")))
     End Sub
+    <Fact>
+    Public Sub ASchemeThatLocksItsDateFieldsDisablesThemOnTheLayoutFromTheNextLogon()
+        CurrentSettings.Save(New Scheme With {.HistoryType = F.App.ActFramework.Histories.GetHistoryType("To-do Not Done"), .ContactDateFieldName = "TBL_CONTACT.BIRTH_DATE", .DisableDateFields = True, .IsActive = True})
+        ' The logon's step that reads the schemes' locked fields.
+        Dim plugin = F.Plugin("Fenmelix.BetterLastActivityDateTracking.Plugin")
+        plugin.GetType().GetMethod("InitializeFieldsToDisable", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(plugin, Nothing)
+        F.App.ShowTaskList()
+        F.App.ShowDetailView("Contact")
+        Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(all(x)))
+        Dim boxes = all(F.App.DetailViews("Contact")).OfType(Of Act.UI.PickList.NuPicklistControl)().ToList()
+        Assert.False(boxes.Single(Function(b) b.ContactFieldDescriptor.Name = "TBL_CONTACT.BIRTH_DATE").Enabled)
+        Assert.True(boxes.Single(Function(b) b.ContactFieldDescriptor.Name = "TBL_CONTACT.JOBTITLE").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub PreferencesMoveTheDataFolderAndTheSchemesAreReadFromIt()
+        SchemeFor("Call Completed")
+        Dim other = IO.Path.Combine(IO.Path.GetTempPath(), "blat-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(other)
+        Dim before = CStr(CObj(SharedField("Fenmelix.BetterLastActivityDateTracking.Plugin", "ThisAddon")).ApplicationSettings.GetSettingFromAllLocations(SharedField("Fenmelix.BetterLastActivityDateTracking.AppSettings", "DATAPATH")))
+        Try
+            Using ContinueTrials()
+                Dialogs.Run("frmMain", Sub(m)
+                                           Dialogs.Run("frmPreferences", Sub(p)
+                                                                             Find(Of TextBox)(p, "txtDataFolder").Text = other
+                                                                             Find(Of Button)(p, "btnOK").PerformClick()
+                                                                         End Sub, Sub() Find(Of Button)(m, "btnPreferences").PerformClick())
+                                           Assert.Empty(Find(Of CheckedListBox)(m, "lstSchemes").Items)
+                                       End Sub, Sub() F.App.RunCommand(Urn))
+            End Using
+            Assert.StartsWith(other, CurrentSettings.FilePath)
+        Finally
+            CObj(SharedField("Fenmelix.BetterLastActivityDateTracking.Plugin", "ThisAddon")).ApplicationSettings.SetSetting(SharedField("Fenmelix.BetterLastActivityDateTracking.AppSettings", "DATAPATH"), before, Fenmelix.ACTExpo.ApplicationSettings.Location.User)
+            ReloadSettings()
+        End Try
+    End Sub
+
+    Private Shared Sub ReloadSettings()
+        AppDomain.CurrentDomain.GetAssemblies().Select(Function(a) a.GetType("Fenmelix.BetterLastActivityDateTracking.Plugin")).First(Function(x) x IsNot Nothing).GetMethod("LoadSettings", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+    End Sub
 End Class
