@@ -33,10 +33,11 @@ Public Class Launcher
 
     ''' <summary>The host keeps its add-ons in the Plugins folder beside its program (for the parts, the
     ''' folder they are loaded from); add-ons load the monitoring library and the plug-ins their
-    ''' buttons drive from there by path (Plugins\Fenmelix.ActMonitoring.DLL), so they are placed there.</summary>
+    ''' buttons drive from there by path (Plugins\Fenmelix.ActMonitoring.DLL), so they are placed there, under
+    ''' the names the add-ons give them (file names keep their case here).</summary>
     Private Shared Sub ShareByPath(ByVal folder As String)
-        For Each name In {"Fenmelix.ActMonitoring.dll", "Fenmelix.AutoDataEntryTable.dll", "Fenmelix.AutoNumbers.dll"}
-            Dim source = IO.Path.Combine(folder, name)
+        For Each name In {"Fenmelix.ActMonitoring.dll", "Fenmelix.AutoDataEntryTable.DLL", "Fenmelix.AutoNumbers.DLL"}
+            Dim source = IO.Path.Combine(folder, IO.Path.GetFileNameWithoutExtension(name) & ".dll")
             Dim target = IO.Path.Combine(folder, "Plugins", name)
             If Not IO.File.Exists(source) OrElse (IO.File.Exists(target) AndAlso IO.File.GetLastWriteTimeUtc(target) >= IO.File.GetLastWriteTimeUtc(source)) Then Continue For
             IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
