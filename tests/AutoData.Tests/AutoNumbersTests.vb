@@ -1,0 +1,183 @@
+' 094 AutoNumbers: autonumbers of a table (syntax of date parts, text functions, record fields and the
+' next number) kept for the database, added and deleted from the main window's list, numbering the
+' current record or every record of the current lookup, writes through the monitor or classic; trial.
+Imports Fenmelix.ACTExpo
+Imports AN = Fenmelix.AutoNumbers
+Imports Answers = System.Collections.Generic.Dictionary(Of String, System.Action(Of System.Windows.Forms.Form))
+
+<Collection("AutoData")>
+Public Class AutoNumbersTests
+    Implements IDisposable
+
+    Public Const Code As Integer = 154
+    Private Const Urn As String = "act-ui://com.act/application/menu/tools/AutoNumbers"
+    Private ReadOnly F As AutoDataHost
+
+    Public Sub New(ByVal fixture As AutoDataHost)
+        F = fixture
+        F.App.ShowDetailView("Contact")
+        F.App.ApplicationState.SetCurrentContactList(F.App.ActFramework.Contacts.GetContacts(Nothing), Nothing)
+        F.App.ApplicationState.CurrentContact = F.App.ApplicationState.CurrentContactList(0)
+        AutoDataHost.TrialUsed(Code, Nothing)
+        IO.File.Delete(IniFile)
+        ClearIDs()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ClearIDs()
+        AutoDataHost.TrialUsed(Code, Nothing)
+    End Sub
+
+    Public Shared ReadOnly Property IniFile As String
+        Get
+            Return AN.Plugin.ThisAddon.DataFolder.Replace("\", "/") & "/ActDemo.ini"
+        End Get
+    End Property
+
+    Private Sub ClearIDs()
+        For Each c In F.App.ActFramework.Contacts.GetContacts(Nothing).Cast(Of Object)()
+            F.Field("CUST_RECORD_ID").SetValue(c, Nothing)
+        Next
+        F.Type("CUST_RECORD_ID", "")
+    End Sub
+
+    ''' <summary>Adds a contact autonumber of Record ID through its editor.</summary>
+    Public Shared Sub Add(ByVal name As String, ByVal syntax As String, ByVal digits As Integer, Optional ByVal overwrite As Boolean = False)
+        AutoDataHost.Answer(Sub()
+                                Using e As New AN.frmAutoNumbersEdit(Nothing, ACTFunctions.TableType.Contact)
+                                    e.ShowDialog()
+                                End Using
+                            End Sub, New Answers From {{"frmAutoNumbersEdit", Sub(e) Fill(e, name, syntax, digits, overwrite)}})
+    End Sub
+
+    Private Shared Sub Fill(ByVal e As Form, ByVal name As String, ByVal syntax As String, ByVal digits As Integer, ByVal overwrite As Boolean)
+        AutoDataHost.Find(Of TextBox)(e, "txtName").Text = name
+        Dim field = AutoDataHost.Find(Of ComboBox)(e, "cboField")
+        field.SelectedItem = field.Items.Cast(Of Object)().First(Function(i) i.DisplayName = "Record ID")
+        AutoDataHost.Find(Of TextBox)(e, "txtSyntax").Text = syntax
+        AutoDataHost.Find(Of NumericUpDown)(e, "numDigits").Value = digits
+        AutoDataHost.Find(Of CheckBox)(e, "chkOverwrite").Checked = overwrite
+        AutoDataHost.Find(Of Button)(e, "btnOK").PerformClick()
+    End Sub
+
+    ''' <summary>Opens the main window through the add-on's command and acts in it.</summary>
+    Private Function MainWindow(ByVal act As Action(Of Form), Optional ByVal more As Answers = Nothing) As List(Of String)
+        more = If(more, New Answers)
+        more("frmMain") = act
+        Return AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), more)
+    End Function
+
+    <Fact>
+    Public Sub TheCommandAddsAnAutonumberThatNumbersTheCurrentRecord()
+        Dim shown = MainWindow(Sub(m)
+                                   AutoDataHost.Find(Of Button)(m, "btnList").PerformClick()
+                                   Assert.Equal({"Customer"}, AutoDataHost.Find(Of ListBox)(m, "lstAutonumbers").Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name))
+                                   AutoDataHost.Find(Of Button)(m, "btnRecord").PerformClick()
+                               End Sub, New Answers From {
+            {"frmAutoNumbersList", Sub(l)
+                                       AutoDataHost.Find(Of Button)(l, "btnAdd").PerformClick()
+                                       AutoDataHost.Find(Of Button)(l, "btnClose").PerformClick()
+                                   End Sub},
+            {"frmAutoNumbersEdit", Sub(e) Fill(e, "Customer", "C-[NextNumber]", 3, False)}})
+        Assert.Equal({"FormTrial", "frmMain", "frmAutoNumbersList", "frmAutoNumbersEdit", "MessageBoxForm|You need to close ACT! for the changes to take effect."}, shown)
+        Assert.Equal("C-001", F.Value("CUST_RECORD_ID"))
+        Assert.Contains("NextNumber=2", IO.File.ReadAllText(IniFile))
+    End Sub
+
+    <Fact>
+    Public Sub AFilledFieldIsKeptUnlessTheAutonumberOverwrites()
+        Add("Keep", "K[NextNumber]", 0)
+        Add("Over", "O[NextNumber]", 0, True)
+        F.Type("CUST_RECORD_ID", "mine")
+        Dim button As New AN.clsButton
+        Assert.Empty(AutoDataHost.Answer(Sub() button.Clicked("Keep", ACTFunctions.TableType.Contact)))
+        Assert.Equal("mine", F.Value("CUST_RECORD_ID"))
+        button.Clicked("Over", ACTFunctions.TableType.Contact)
+        button.Clicked("Over", ACTFunctions.TableType.Contact)
+        Assert.Equal("O2", F.Value("CUST_RECORD_ID"))
+        ' The autonumber that wrote nothing kept its counter.
+        Dim text = IO.File.ReadAllText(IniFile).ToLower()
+        Dim keep = text.Substring(text.IndexOf("[contact:keep]") + 1)
+        Assert.Contains("nextnumber=1", keep.Substring(0, keep.IndexOf("[contact:")))
+    End Sub
+
+    <Fact>
+    Public Sub EveryRecordOfTheCurrentLookupIsNumberedInTurnSkippingFilledOnes()
+        Add("Lookup", "L[NextNumber]", 2)
+        Dim contacts = F.App.ApplicationState.CurrentContactList.Cast(Of Object)().ToList()
+        F.Field("CUST_RECORD_ID").SetValue(contacts(1), "taken")
+        MainWindow(Sub(m) AutoDataHost.Find(Of Button)(m, "btnLookup").PerformClick(), New Answers From {
+            {"frmProgressBar", Sub(p)
+                                   Dim close = AutoDataHost.Find(Of Button)(p, "btnClose")
+                                   Dim until = Now.AddSeconds(10)
+                                   Do Until close.Text = "Close" OrElse Now > until
+                                       AutoDataHost.Pump(50)
+                                   Loop
+                                   close.PerformClick()
+                               End Sub}})
+        Dim expected = New List(Of String) From {"L01", "taken"}
+        expected.AddRange(Enumerable.Range(2, contacts.Count - 2).Select(Function(i) "L" & i.ToString("00")))
+        Assert.Equal(expected, contacts.Select(Function(c) CStr(F.Field("CUST_RECORD_ID").GetValue(c))))
+        Assert.Equal("L01", F.Value("CUST_RECORD_ID"))
+    End Sub
+
+    <Fact>
+    Public Sub TheSyntaxTakesDatePartsTextFunctionsRecordFieldsAndThePaddedNumber()
+        Dim value = Function(syntax As String, number As Integer, digits As Integer) New AN.Autonumber With {.Syntax = syntax, .NextNumber = number, .Digits = digits}(F.App.ApplicationState.CurrentContact, F.App)
+        Assert.Equal(Now.Year & "/" & Now.Month.ToString("00") & "-0007", value("[Year]/[Month]-[NextNumber]", 7, 4))
+        Assert.Equal("234", value("Mid([NextNumber];2;3)", 12345, 0))
+        Assert.Equal("ABCyz", value("Left(AB CD;3)Right(wxyz;2)", 1, 0))
+        Assert.Equal("ABC(1)", value("Ucase(abc)^1~", 1, 0))
+        Assert.Equal("JS", value("Initials(john smith)", 1, 0))
+        Assert.Equal("X", value("[Nope]X", 1, 0))
+        Assert.Equal(F.Value("LASTNAME") & "-5", value("[TBL_CONTACT.LASTNAME]-[NextNumber]", 5, 0))
+        Assert.Equal(F.App.ApplicationState.CurrentContact.ID.ToString(), value("InternalRecordID()", 1, 0))
+    End Sub
+
+    <Fact>
+    Public Sub TroubleshootingSwitchesToClassicWritesWhichStillNumberTheRecord()
+        Add("Classic", "[NextNumber]", 0)
+        Dim isMonitor = Function() CBool(AN.Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(New ApplicationSettings.BooleanSetting("UpdateThroughMonitor", True)))
+        Try
+            MainWindow(Sub(m)
+                           AutoDataHost.Find(Of Button)(m, "btnTroubleshooting").PerformClick()
+                           AutoDataHost.Find(Of Button)(m, "btnRecord").PerformClick()
+                       End Sub, New Answers From {
+                {"frmTroubleshooting", Sub(t)
+                                           AutoDataHost.Find(Of RadioButton)(t, "rbClassic").Checked = True
+                                           AutoDataHost.Find(Of Button)(t, "btnOK").PerformClick()
+                                       End Sub}})
+            Assert.False(isMonitor())
+            Assert.Equal("1", F.Value("CUST_RECORD_ID"))
+        Finally
+            AN.Plugin.ThisAddon.ApplicationSettings.SetSetting(New ApplicationSettings.BooleanSetting("UpdateThroughMonitor", True), True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnAutonumberDeletedFromTheListIsGoneAfterItsConfirmation()
+        Add("First", "[NextNumber]", 0)
+        Add("Second", "[NextNumber]", 0)
+        Dim listed As String() = Nothing
+        Dim shown = MainWindow(Sub(m) AutoDataHost.Find(Of Button)(m, "btnList").PerformClick(), New Answers From {
+            {"frmAutoNumbersList", Sub(l)
+                                       Dim list = AutoDataHost.Find(Of ListBox)(l, "lstAutoNumbers")
+                                       list.SelectedIndex = 0
+                                       AutoDataHost.Find(Of Button)(l, "btnDelete").PerformClick()
+                                       listed = list.Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name).ToArray()
+                                   End Sub},
+            {"MessageBoxForm", Sub(b) b.DialogResult = DialogResult.Yes}})
+        Assert.Contains("MessageBoxForm|Are you sure you want to delete 'First'?", shown)
+        Assert.Equal({"Second"}, listed)
+        Assert.DoesNotContain("[Contact:First]", IO.File.ReadAllText(IniFile))
+    End Sub
+
+    <Fact>
+    Public Sub OnceTheTrialIsOverNeitherTheWindowNorTheButtonRuns()
+        Add("Late", "[NextNumber]", 0)
+        AutoDataHost.TrialUsed(Code, 22)
+        Assert.Equal({"FormTrial"}, AutoDataHost.Answer(Sub() F.App.RunCommand(Urn)))
+        Call New AN.clsButton().Clicked("Late", ACTFunctions.TableType.Contact)
+        Assert.Equal("", F.Value("CUST_RECORD_ID"))
+    End Sub
+End Class
