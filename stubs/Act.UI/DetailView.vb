@@ -10,6 +10,9 @@ Namespace Act.UI
         ''' <summary>The panel "panelTabs" below the layout, holding "Tabs".</summary>
         Public ReadOnly Property PanelTabs As New Panel With {.Name = "panelTabs", .Dock = DockStyle.Bottom, .Height = 160}
 
+        ''' <summary>The Documents tab: the record's attached documents.</summary>
+        Friend ReadOnly Documents As DocumentsTab
+
         ''' <summary>The record type the layout shows: "Contact", "Company", "Group" or "Opportunity".</summary>
         Public MustOverride ReadOnly Property RecordType As String
 
@@ -56,6 +59,7 @@ Namespace Act.UI
                     Tabs.TabPages("groupsTab").Controls.Add(ctrl)
                 Next
             End If
+            Documents = New DocumentsTab(Me)
             ' A tab of the layout's own (a user tab) and the layout's context menu.
             Tabs.TabPages.Add(New System.Windows.Forms.TabPage("User Fields") With {.Name = "userFieldsTab"})
             PanelDetail.ContextMenu = New ContextMenu((From t In {"Cu&t", "&Copy", "&Paste", "-", "&Schedule Activity...", "&Record History...", "-", "&Properties..."} Select New MenuItem(t)).ToArray())

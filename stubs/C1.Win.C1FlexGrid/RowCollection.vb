@@ -32,6 +32,13 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
+        ''' <summary>The selected data rows, in their order.</summary>
+        Public ReadOnly Property Selected As IList
+            Get
+                Return _grid.SelectedRows.Cast(Of Row)().OrderBy(Function(r) r.Index).ToList()
+            End Get
+        End Property
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Enumerable.Range(0, Count).Select(Function(i) Item(i)).GetEnumerator()
         End Function

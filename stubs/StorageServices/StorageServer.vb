@@ -50,7 +50,7 @@ Namespace StorageServices
                     Dim reply = If(context.Request.Url.AbsolutePath.StartsWith("/dropbox/"), Dropbox(context), OneDrive(context))
                     If reply Is Nothing Then
                         context.Response.StatusCode = 404
-                    Else
+                    ElseIf reply.Type <> JTokenType.Bytes Then
                         Dim bytes = Text.Encoding.UTF8.GetBytes(reply.ToString())
                         context.Response.ContentType = "application/json"
                         context.Response.OutputStream.Write(bytes, 0, bytes.Length)
@@ -95,7 +95,7 @@ Namespace StorageServices
                     If Not IO.File.Exists(local) Then Return Nothing
                     Dim bytes = IO.File.ReadAllBytes(local)
                     context.Response.OutputStream.Write(bytes, 0, bytes.Length)
-                    Return ""
+                    Return New JValue(bytes)
                 Case "fileops"
                     If IO.Directory.Exists(local) Then
                         IO.Directory.Delete(local, True)
@@ -126,8 +126,9 @@ Namespace StorageServices
 
         ' OneDrive (Live Connect, version 5.0): /onedrive/v5.0/<id> (an item), /onedrive/v5.0/<id>/files
         ' (GET lists a folder, POST uploads into it), DELETE /onedrive/v5.0/<id>, and the token service
-        ' /onedrive/oauth20_token.srf. /me/skydrive is the root folder; an item's id is its kind and its
-        ' path below the root ("folder.Docs", "file.Docs!a.txt").
+        ' /onedrive/oauth20_token.srf. /me/skydrive is the root folder; an item's id is its kind, the
+        ' account ("me") and its path below the root ("folder.me.Docs", "file.me.Docs!a.txt"); its link
+        ' names the account and the path (cid, resid).
         Private Function OneDrive(ByVal context As HttpListenerContext) As JToken
             Dim request = context.Request
             Dim route = request.Url.AbsolutePath.Substring("/onedrive/".Length).Trim("/"c)
@@ -136,8 +137,8 @@ Namespace StorageServices
             Dim files = parts.Last() = "files"
             If files Then parts.RemoveAt(parts.Count - 1)
             Dim id = String.Join("/", parts)
-            Dim relative = If(id.ToLowerInvariant() = "me/skydrive", "", id.Substring(id.IndexOf("."c) + 1).Replace("!"c, "/"c))
-            If id.StartsWith("folder.") AndAlso relative = "root" Then relative = ""
+            Dim relative = If(id.ToLowerInvariant() = "me/skydrive" OrElse Not id.Contains(".me."), "", id.Substring(id.IndexOf(".me.") + 4).Replace("!"c, "/"c))
+            If relative = "root" Then relative = ""
             Dim local = IO.Path.Combine(Folder, "onedrive", relative.Replace("/"c, IO.Path.DirectorySeparatorChar))
             If request.HttpMethod = "DELETE" Then
                 If IO.Directory.Exists(local) Then IO.Directory.Delete(local, True) Else If IO.File.Exists(local) Then IO.File.Delete(local) Else Return Nothing
@@ -160,12 +161,13 @@ Namespace StorageServices
             Dim local = IO.Path.Combine(Folder, "onedrive", relative.Replace("/"c, IO.Path.DirectorySeparatorChar))
             Dim isDir = IO.Directory.Exists(local)
             If Not isDir AndAlso Not IO.File.Exists(local) Then Return Nothing
-            Dim id = If(isDir, "folder.", "file.") & If(relative = "", "root", relative.Replace("/"c, "!"c))
-            Dim parent = If(relative = "", Nothing, If(relative.Contains("/"), "folder." & relative.Substring(0, relative.LastIndexOf("/"c)).Replace("/"c, "!"c), "folder.root"))
+            Dim resid = If(relative = "", "root", relative.Replace("/"c, "!"c))
+            Dim id = If(isDir, "folder.me.", "file.me.") & resid
+            Dim parent = If(relative = "", Nothing, If(relative.Contains("/"), "folder.me." & relative.Substring(0, relative.LastIndexOf("/"c)).Replace("/"c, "!"c), "folder.me.root"))
             Dim time = IO.File.GetLastWriteTimeUtc(local).ToString("yyyy-MM-ddTHH:mm:ssZ")
             Return New JObject From {{"id", id}, {"name", If(relative = "", "OneDrive", IO.Path.GetFileName(local))},
                 {"type", If(isDir, "folder", "file")}, {"size", If(isDir, 0L, New IO.FileInfo(local).Length)},
-                {"parent_id", parent}, {"link", Url & "/onedrive/v5.0/" & id & "/content"},
+                {"parent_id", parent}, {"link", Url & "/onedrive/redir?cid=me&resid=" & Uri.EscapeDataString(resid)},
                 {"shared_with", New JObject From {{"access", If(relative = "Public" OrElse relative.StartsWith("Public/"), "Public", "Just me")}}},
                 {"created_time", IO.File.GetCreationTimeUtc(local).ToString("yyyy-MM-ddTHH:mm:ssZ")}, {"updated_time", time}}
         End Function
