@@ -72,9 +72,9 @@ Public Class FenmelixAddon
 
     ''' <summary>
     ''' True when the host is the version the add-on names or a later one; a point release counts
-    ''' by its major version.
+    ''' by its major version. 003's registration asks this of a pack add-on as well.
     ''' </summary>
-    Default Shadows ReadOnly Property IsCorrectVersionOfAct(ByVal ACTAPPL As ActApplication) As Boolean
+    Default Overrides ReadOnly Property IsCorrectVersionOfAct(ByVal ACTAPPL As ActApplication) As Boolean
         Get
             Return ACTFunctions.GetCurrentVersionOfACT(ACTAPPL) >= MyBase.VersionofAct
         End Get

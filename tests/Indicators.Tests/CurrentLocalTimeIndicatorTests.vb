@@ -138,9 +138,8 @@ Public Class CurrentLocalTimeIndicatorTests
     Public Sub ClickOpensTheSettingsListingTheLinksSortedDeleteRemovesOne()
         Connect(0)
         Dim rows As String() = Nothing, after As String() = Nothing
-        ' The menu's Settings ask the access of an add-on for v19, which this host (v22) refuses with a message;
-        ' a click on the time opens them.
-        Assert.Equal({"MessageBoxForm"}, Answer(Sub() Menu("mnuSettings").PerformClick()))
+        ' The menu's Settings ask the add-on's access (in trial, the trial window first); a click on the time opens them.
+        Assert.Equal({"FormTrial", "frmSettings"}, Answer(Sub() Menu("mnuSettings").PerformClick(), [When]("FormTrial", Sub(f) CType(f.Controls.Find("btnTry", True)(0), Button).PerformClick()), [When]("frmSettings", Sub(f) f.Close())))
         Assert.Equal({"frmSettings"}, Answer(Sub() GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Indicator, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)}), [When]("frmSettings", Sub(f)
                                                                                                                  Dim list = CType(f.Controls.Find("lvTimeZones", True)(0), ListView)
                                                                                                                  rows = list.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "/" & i.SubItems(1).Text).ToArray()

@@ -288,7 +288,7 @@ Public Class FenmelixAddon
         End Get
     End Property
 
-    Default ReadOnly Property IsCorrectVersionOfAct(ByVal ACTAPPL As ActApplication) As Boolean
+    Default Overridable ReadOnly Property IsCorrectVersionOfAct(ByVal ACTAPPL As ActApplication) As Boolean
         Get
             ' The running product always reports one version. The configured value may be a range,
             ' so each case lists every range that covers that version.
