@@ -17,6 +17,7 @@ Public Class FenmelixAddon
         Ver2005 = 7
         Act2005SP3 = 7
         Version700 = 7
+        VERSION_137 = 137
         CurrentVersion = 0
         v14 = 14
         v142 = 142
