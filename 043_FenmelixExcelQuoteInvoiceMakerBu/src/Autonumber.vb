@@ -40,9 +40,9 @@ Public Class Autonumber
     Private _Name As String
     Private _Syntax As String
     Private _NextNumber As String
-    Private _AutonumberFile As AlleVo.Files.OldIniFile
+    Private _AutonumberFile As ACTExpo.Files.OldIniFile
 
-    Public Sub New(ByVal Name As String, ByVal AutonumberFile As AlleVo.Files.OldIniFile)
+    Public Sub New(ByVal Name As String, ByVal AutonumberFile As ACTExpo.Files.OldIniFile)
         _Name = Name
         _AutonumberFile = AutonumberFile
     End Sub
@@ -103,14 +103,14 @@ Public Class AutonumberManager
     ''' <summary>
     ''' Table is not used: every section of the single Autonumbers.ini is returned.
     ''' </summary>
-    Public Shared Function GetAutonumbers(ByVal Table As AlleVo.ACTFunctions.TableType) As List(Of Autonumber)
+    Public Shared Function GetAutonumbers(ByVal Table As ACTExpo.ACTFunctions.TableType) As List(Of Autonumber)
         Dim liAutonumbers As New List(Of Autonumber)
-        Dim ComponentAutonumbersFile As AlleVo.Files.OldIniFile
+        Dim ComponentAutonumbersFile As ACTExpo.Files.OldIniFile
         Dim Sections As ArrayList
         Dim i As Integer
         Dim CurrentAutonumber As Autonumber
 
-        ComponentAutonumbersFile = New AlleVo.Files.OldIniFile(modAddon.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(modAddon.TEMPLATE_FOLDER) & "\Autonumbers.ini")
+        ComponentAutonumbersFile = New ACTExpo.Files.OldIniFile(modAddon.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(modAddon.TEMPLATE_FOLDER) & "\Autonumbers.ini")
 
         Sections = ComponentAutonumbersFile.GetSectionNames
         For i = 0 To Sections.Count - 1
@@ -126,7 +126,7 @@ Public Class AutonumberManager
     ''' Reads the file again on every call and compares names exactly.
     ''' </summary>
     Public Shared Function NameExists(ByVal Name As String) As Boolean
-        Dim ComponentAutonumbersFile As New AlleVo.Files.OldIniFile(modAddon.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(modAddon.TEMPLATE_FOLDER) & "\Autonumbers.ini")
+        Dim ComponentAutonumbersFile As New ACTExpo.Files.OldIniFile(modAddon.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(modAddon.TEMPLATE_FOLDER) & "\Autonumbers.ini")
         Dim Sections As ArrayList = ComponentAutonumbersFile.GetSectionNames
         Dim i As Integer
         Dim CurrentAutonumber As Autonumber

@@ -6,10 +6,10 @@ Public Class frmSelect
     Public ReturnedValue As Object
     Private Plugin As System.Reflection.Assembly
     Private PluginComponent As Object
-    Private _Table As AlleVo.ACTFunctions.TableType
+    Private _Table As ACTExpo.ACTFunctions.TableType
     Private _SelectedScheme As String
 
-    Public Sub New(ByVal Table As AlleVo.ACTFunctions.TableType, ByVal SelectedScheme As String)
+    Public Sub New(ByVal Table As ACTExpo.ACTFunctions.TableType, ByVal SelectedScheme As String)
         ' Cet appel est requis par le Concepteur Windows Form.
         InitializeComponent()
 

@@ -18,6 +18,7 @@ Public Class FenmelixAddon
         Act2005SP3 = 7
         Version700 = 7
         VERSION_137 = 137
+        Act12 = 12
         CurrentVersion = 0
         v14 = 14
         v142 = 142

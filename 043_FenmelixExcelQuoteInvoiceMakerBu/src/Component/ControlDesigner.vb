@@ -61,13 +61,13 @@ Public Class ControlDesigner
     Private Sub SelectTemplate(ByVal sender As Object, ByVal e As EventArgs)
         Dim c As ExcelQuoteInvoiceMakerButton = Me.Control
         Dim ofd As New OpenFileDialog
-        Dim Table As AlleVo.ACTFunctions.TableType = AlleVo.ACTFunctions.GetTableTypeFromView(c.ACTAPPL)
+        Dim Table As ACTExpo.ACTFunctions.TableType = ACTExpo.ACTFunctions.GetTableTypeFromView(c.ACTAPPL)
 
         ' Set nature of files
         Select Case Table
-            Case AlleVo.ACTFunctions.TableType.Companies, AlleVo.ACTFunctions.TableType.Groups, AlleVo.ACTFunctions.TableType.Opportunities
+            Case ACTExpo.ACTFunctions.TableType.Companies, ACTExpo.ACTFunctions.TableType.Groups, ACTExpo.ACTFunctions.TableType.Opportunities
                 ofd.Filter = "Excel " & Table.ToString & " Templates for ACT! (*" & ExcelQuoteInvoiceMakerButton.EXTENSIONS(Table) & ")|*" & ExcelQuoteInvoiceMakerButton.EXTENSIONS(Table)
-            Case AlleVo.ACTFunctions.TableType.Contacts
+            Case ACTExpo.ACTFunctions.TableType.Contacts
                 ofd.Filter = "Excel Contact Templates for ACT!|*.XCT;*.XYT;*.XGT"
         End Select
 

@@ -14,7 +14,7 @@ Namespace Component
 <Tabable(True)> _
 <System.ComponentModel.ToolboxItemFilter("Standard")> _
 <CustomControl(True)> _
-<DesignerAttribute(GetType(ControlDesigner))> _
+<System.ComponentModel.DesignerAttribute(GetType(ControlDesigner))> _
 Public Class ExcelQuoteInvoiceMakerButton
     Inherits EQIMButtonCtl
 
