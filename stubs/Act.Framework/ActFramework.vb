@@ -37,6 +37,13 @@ Namespace Act.Framework
             End Get
         End Property
 
+        ''' <summary>The open database, named by its data file.</summary>
+        Public ReadOnly Property CurrentDatabase As String
+            Get
+                Return IO.Path.GetFileNameWithoutExtension(Store.FilePath)
+            End Get
+        End Property
+
         Public ReadOnly Property IsLoggedOn As Boolean
             Get
                 Return CurrentUser IsNot Nothing

@@ -4,5 +4,6 @@ Namespace Act.Framework.ComponentModel
     Public Enum AggregationType
         Inclusive
         Exclusive
+        OneToOne
     End Enum
 End Namespace

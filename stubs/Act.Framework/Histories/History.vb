@@ -25,10 +25,12 @@ Namespace Act.Framework.Histories
         Public Property ActivityClearedId As Guid
         ''' <summary>The document attached (stored as ATTACHMENT, its file, and ATTACHMENT_NAME).</summary>
         Public Property Attachment As SupplementalFiles.Attachment
+        ''' <summary>Its row of TBL_HISTORY once stored.</summary>
+        Friend Row As DataRow
 
         ''' <summary>A stored history, read from its row of TBL_HISTORY.</summary>
         Friend Sub New(ByVal framework As ActFramework, ByVal row As DataRow)
-            Me.Framework = framework
+            Me.Framework = framework : Me.Row = row
             ID = CType(row("ID"), Guid)
             Regarding = If(row.Table.Columns.Contains("REGARDING"), TryCast(row("REGARDING"), String), Nothing)
             If row.Table.Columns.Contains("ATTACHMENT") AndAlso Not IsDBNull(row("ATTACHMENT")) Then Attachment = New SupplementalFiles.Attachment(CStr(row("ATTACHMENT")), CStr(row("ATTACHMENT_NAME")))

@@ -36,13 +36,25 @@ Namespace Act.Framework.Histories
         End Function
 
         ''' <summary>The histories of a record (TBL_HISTORY rows whose CONTACTID, COMPANYID, GROUPID or
-        ''' OPPORTUNITYID is its ID).</summary>
+        ''' OPPORTUNITYID is its ID) that meet every criterion of the filter, in the sort's order.</summary>
         Public Function GetHistories(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal filter As Object, ByVal includePrivate As Boolean) As HistoryList
             Dim list As New HistoryList()
-            For Each row As DataRow In Framework.Store.Table("TBL_HISTORY").Rows
-                If {"CONTACTID", "COMPANYID", "GROUPID", "OPPORTUNITYID"}.Any(Function(c) row.Table.Columns.Contains(c) AndAlso Not IsDBNull(row(c)) AndAlso row(c).ToString() = record.ID.ToString()) Then list.Add(New History(Framework, row))
+            Dim rows = Framework.Store.Table("TBL_HISTORY").Rows.Cast(Of DataRow)().Where(Function(row) {"CONTACTID", "COMPANYID", "GROUPID", "OPPORTUNITYID"}.Any(Function(c) row.Table.Columns.Contains(c) AndAlso Not IsDBNull(row(c)) AndAlso row(c).ToString() = record.ID.ToString()))
+            For Each row In StandInStore.Sorted(rows.ToList(), sortCriteria)
+                Dim h As New History(Framework, row)
+                If Meets(filter, h) Then list.Add(h)
             Next
             Return list
+        End Function
+
+        Public Function GetHistories(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal filter As IFilterCriteria()) As HistoryList
+            Return GetHistories(sortCriteria, record, filter, True)
+        End Function
+
+        ''' <summary>Whether a record meets every criterion of a filter (an array of IFilterCriteria, empty
+        ''' slots and Nothing meeting all).</summary>
+        Friend Shared Function Meets(ByVal filter As Object, ByVal record As Object) As Boolean
+            Return Not TypeOf filter Is IEnumerable(Of IFilterCriteria) OrElse CType(filter, IEnumerable(Of IFilterCriteria)).All(Function(f) f Is Nothing OrElse f.Matches(record))
         End Function
 
         ''' <summary>The histories of a company or group; the stand-in keeps no sub-records' histories apart.</summary>

@@ -11,5 +11,52 @@ Namespace Act.Framework.Notes
         Public Function GetFieldDescriptors() As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_NOTE", Nothing).ToArray()
         End Function
+
+        ''' <summary>The link column of a record's kind (CONTACTID ...).</summary>
+        Private Shared Function LinkColumn(ByVal record As Object) As String
+            If TypeOf record Is Companies.Company Then Return "COMPANYID"
+            If TypeOf record Is Groups.Group Then Return "GROUPID"
+            If TypeOf record Is Opportunities.Opportunity Then Return "OPPORTUNITYID"
+            Return "CONTACTID"
+        End Function
+
+        ''' <summary>The notes linked to a record that meet every criterion of the filter, in the sort's order.</summary>
+        Public Function GetNotes(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal filter As Object, ByVal includePrivate As Boolean) As NoteList
+            Dim list As New NoteList()
+            Dim column = LinkColumn(record)
+            For Each row In StandInStore.Sorted(Framework.Store.Table("TBL_NOTE").Rows.Cast(Of DataRow)().ToList(), sortCriteria)
+                Dim n As New Note(Framework, row)
+                If n.Links(column).Contains(record.ID.ToString(), StringComparer.OrdinalIgnoreCase) AndAlso Histories.HistoryManager.Meets(filter, n) Then list.Add(n)
+            Next
+            Return list
+        End Function
+
+        ''' <summary>The notes of a company or group; the stand-in keeps no sub-records' notes apart.</summary>
+        Public Function GetNotes(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal aggregation As ComponentModel.AggregationType, ByVal filter As Object, Optional ByVal includePrivate As Boolean = True) As NoteList
+            Return GetNotes(sortCriteria, record, filter, includePrivate)
+        End Function
+
+        ''' <summary>Deletes a note (its row of TBL_NOTE) for every record.</summary>
+        Public Sub DeleteNote(ByVal note As Note)
+            note.Row.Table.Rows.Remove(note.Row)
+        End Sub
+
+        Public Sub DeleteNoteForContact(ByVal contact As Contacts.Contact, ByVal note As Note)
+            Unlink(contact, note)
+        End Sub
+
+        Public Sub DeleteNoteForCompany(ByVal company As Companies.Company, ByVal note As Note)
+            Unlink(company, note)
+        End Sub
+
+        Public Sub DeleteNoteForGroup(ByVal group As Groups.Group, ByVal note As Note)
+            Unlink(group, note)
+        End Sub
+
+        ''' <summary>Takes a record out of a note's links; the note stays for the others.</summary>
+        Private Shared Sub Unlink(ByVal record As MutableEntities.MutableEntity, ByVal note As Note)
+            Dim column = LinkColumn(record)
+            note.SetLinks(column, note.Links(column).Where(Function(s) Not String.Equals(s, record.ID.ToString(), StringComparison.OrdinalIgnoreCase)))
+        End Sub
     End Class
 End Namespace

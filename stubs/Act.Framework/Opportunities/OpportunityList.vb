@@ -6,5 +6,10 @@ Namespace Act.Framework.Opportunities
         Friend Sub New(ByVal items As IEnumerable(Of Opportunity))
             MyBase.New(items)
         End Sub
+
+        ''' <summary>Takes a record out of the list.</summary>
+        Public Sub Remove(ByVal record As Opportunity)
+            Items.RemoveAll(Function(o) o.ID = record.ID)
+        End Sub
     End Class
 End Namespace
