@@ -277,7 +277,7 @@ Friend Class AssignmentManager
                                     MessageBoxButtons.YesNo, _
                                     MessageBoxIcon.Question, _
                                     MessageBoxDefaultButton.Button2 _
-                                    )) = Windows.Forms.DialogResult.No Then
+                                    )) = System.Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
             End If
@@ -610,7 +610,7 @@ Friend Class clsButton
             If CalcDisplayName.IndexOf("[") = 0 Then
                 iass.FileName &= ".trg"
                 'This is a trigger
-                Dim fEdit As New frmWizardSeries(Table, New AFCFile(iass.FileName))
+                Dim fEdit As New frmWizardTrigger(Table, New AFCFile(iass.FileName))
                 fEdit.ShowDialog()
             Else
                 'This is a calculation
@@ -623,7 +623,7 @@ Friend Class clsButton
         End Try
     End Sub
 
-    Public Shared Sub PopulateListFromButtonControl(ByVal cbo As Windows.Forms.ComboBox, ByVal TableType As ACTFunctions.TableType)
+    Public Shared Sub PopulateListFromButtonControl(ByVal cbo As System.Windows.Forms.ComboBox, ByVal TableType As ACTFunctions.TableType)
         plugin.PopulateList(cbo, Nothing, TableType)
     End Sub
 

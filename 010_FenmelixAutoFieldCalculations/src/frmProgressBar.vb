@@ -147,9 +147,9 @@ Friend Class frmProgressBar
         ' This compares against the exact button text. Any text set through UpdateCancelButton
         ' other than "Cancel" makes the result OK. OperationCancelled is set in both cases.
         If btnClose.Text = "Cancel" Then
-            DialogResult = Windows.Forms.DialogResult.Cancel
+            DialogResult = System.Windows.Forms.DialogResult.Cancel
         Else
-            DialogResult = Windows.Forms.DialogResult.OK
+            DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 #End Region

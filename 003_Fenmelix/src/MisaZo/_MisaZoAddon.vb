@@ -30,6 +30,7 @@ Namespace ACTExpo
          Current_User = CurrentUser
          TEAM = CurrentUser
          [Global] = CurrentUser
+         UserSetting = CurrentUser
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

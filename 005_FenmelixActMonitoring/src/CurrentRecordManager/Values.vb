@@ -21,7 +21,7 @@ Namespace CurrentRecordManager
         ''' as a side output so setters can reuse the same record for the write. Each log message
         ''' first switches tracing on, so it is written even when tracing was off.
         ''' </summary>
-        Public Function GetFieldValue(ByVal Field As DBFieldDescriptor, ByVal Log As TraceLog, ByRef curRecord As Object) As String
+        Public Function GetFieldValue(ByVal Field As DBFieldDescriptor, ByVal Log As TraceLog, Optional ByRef curRecord As Object = Nothing) As String
 
             If Not Field Is Nothing Then
                 curRecord = GetCurrentRecord(ActApplication.Instance)

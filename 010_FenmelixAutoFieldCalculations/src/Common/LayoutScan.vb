@@ -8,7 +8,7 @@ Friend Class LayoutScan
   ''' <summary>
   ''' Other views are ignored, so VerifySub is not invoked for them.
   ''' </summary>
-  Public Shared Sub Scan(ByVal VerifySub As VerifyControlSub)
+  Public Shared Sub Scan(ByVal VerifySub As ACTExpo.VerifyControlSub)
     Dim TabView As Control = Plugin.ACTAPPL.CurrentView
     If CurrentView.GetCurrentView() = CurrentView.ViewType.ContactDetail OrElse CurrentView.GetCurrentView() = CurrentView.ViewType.CompanyDetail _
     OrElse CurrentView.GetCurrentView() = CurrentView.ViewType.GroupDetail Then
@@ -19,7 +19,7 @@ Friend Class LayoutScan
   ''' <summary>
   ''' Depth-first walk: each control is verified before its children, reaching every nested level.
   ''' </summary>
-  Private Shared Sub ScanContainer(ByVal Ctrl As Control, ByVal VerifySub As VerifyControlSub)
+  Private Shared Sub ScanContainer(ByVal Ctrl As Control, ByVal VerifySub As ACTExpo.VerifyControlSub)
     VerifySub.Invoke(Ctrl)
 
     Dim Control As Control

@@ -26,6 +26,9 @@ Namespace Act.Framework.Database
         Unknown = -1
         ''' <summary>The time-only type under the name some versions give it.</summary>
         Time = TimeOnly
+        ''' <summary>The yes/no and month-and-year types under the names some versions give them.</summary>
+        [Boolean] = YesNo
+        MonthYear = DateOnly
         ''' <summary>The types under the names earlier versions give them: text fields by length, numbers
         ''' with or without a sign, dates.</summary>
         VeryShortAlphaNumeric = Character

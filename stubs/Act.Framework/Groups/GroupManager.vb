@@ -66,5 +66,20 @@ Namespace Act.Framework.Groups
         Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
             Return Framework.Store.FieldsOf("TBL_GROUP", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
         End Function
+
+        ''' <summary>The users a record's access can be given to.</summary>
+        Public Function GetAccessors() As MutableEntities.Accessor()
+            Return MutableEntities.Accessor.All(Framework)
+        End Function
+
+        ''' <summary>Limits the record to these users.</summary>
+        Public Sub SetAccessors(ByVal record As MutableEntities.MutableEntity, ByVal accessors As MutableEntities.Accessor())
+            MutableEntities.Accessor.SetAccessors(record, accessors)
+        End Sub
+
+        ''' <summary>Opens the record to all users.</summary>
+        Public Sub SetAccessorAllUsers(ByVal record As MutableEntities.MutableEntity)
+            MutableEntities.Accessor.SetAccessors(record, {})
+        End Sub
     End Class
 End Namespace

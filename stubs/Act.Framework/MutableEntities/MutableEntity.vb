@@ -47,5 +47,30 @@ Namespace Act.Framework.MutableEntities
             If Not Row.Table.Columns.Contains(column) OrElse Row(column) Is DBNull.Value Then Return ""
             Return CStr(Row(column))
         End Function
+
+        ''' <summary>Who sees the record (ACCESSTYPE); the users of a limited record are in ACCESSORS.</summary>
+        Public Property AccessType As AccessType
+            Get
+                Return If(Text("ACCESSTYPE") = "", AccessType.Public, CType(CInt(Text("ACCESSTYPE")), AccessType))
+            End Get
+            Set(ByVal value As AccessType)
+                SetColumn("ACCESSTYPE", CInt(value).ToString())
+            End Set
+        End Property
+
+        ''' <summary>The names of the users a limited record is shared with, "|" between them.</summary>
+        Friend Property AccessorNames As String
+            Get
+                Return Text("ACCESSORS")
+            End Get
+            Set(ByVal value As String)
+                SetColumn("ACCESSORS", value)
+            End Set
+        End Property
+
+        Private Sub SetColumn(ByVal column As String, ByVal value As String)
+            If Not Row.Table.Columns.Contains(column) Then Row.Table.Columns.Add(column, GetType(String))
+            Row(column) = value
+        End Sub
     End Class
 End Namespace

@@ -32,5 +32,27 @@ Namespace Act.Framework.Opportunities
                 p.Row.Table.AcceptChanges()
             Next
         End Sub
+
+        ''' <summary>Its status (TBL_OPPORTUNITY.STATUSNUM).</summary>
+        Public Property Status As OpportunityStatus
+            Get
+                Return If(Text("STATUSNUM") = "", OpportunityStatus.Open, CType(CInt(Text("STATUSNUM")), OpportunityStatus))
+            End Get
+            Set(ByVal value As OpportunityStatus)
+                If Not Row.Table.Columns.Contains("STATUSNUM") Then Row.Table.Columns.Add("STATUSNUM", GetType(String))
+                Row("STATUSNUM") = CInt(value).ToString()
+            End Set
+        End Property
+
+        ''' <summary>Its probability in percent (PROBABILITY).</summary>
+        Public Property Probability As Integer
+            Get
+                Return If(Text("PROBABILITY") = "", 0, CInt(Text("PROBABILITY")))
+            End Get
+            Set(ByVal value As Integer)
+                If Not Row.Table.Columns.Contains("PROBABILITY") Then Row.Table.Columns.Add("PROBABILITY", GetType(String))
+                Row("PROBABILITY") = value.ToString()
+            End Set
+        End Property
     End Class
 End Namespace

@@ -12,5 +12,8 @@ Namespace Act.Framework.Opportunities
         Public Overrides Function ToString() As String
             Return Name
         End Function
+
+        ''' <summary>The probability (percent) an opportunity at this stage takes.</summary>
+        Public Property Probability As Integer
     End Class
 End Namespace

@@ -23,5 +23,10 @@ Namespace Act.Framework.Users
                 Return Framework.Store.Users.ToArray()
             End Get
         End Property
+
+        ''' <summary>The user with that logon name; Nothing when there is none.</summary>
+        Public Function GetUser(ByVal logOnName As String) As User
+            Return Framework.Store.Users.FirstOrDefault(Function(u) String.Equals(u.UserLogOn, logOnName, StringComparison.OrdinalIgnoreCase))
+        End Function
     End Class
 End Namespace
