@@ -266,6 +266,10 @@ Namespace Act.UI
                     MenuToolbarManager.Items.Add(MakeBarItem(s, c.Caption))
                 Next
             Next
+            ' The host's own item of the record-history command, by its short name.
+            Dim historyItem As New DevComponents.DotNetBar.ButtonItem("act-ui://recordhistory", "Record History...")
+            AddHandler historyItem.Click, Sub() RecordHistory()
+            MenuToolbarManager.Items.Add(historyItem)
             ToolBar.Items.Clear()
             Dim bar = If(TypeOf CurrentView Is DetailView, CType(CurrentView, DetailView).RecordType & " Detail Toolbar", If(TypeOf CurrentView Is RecordListView, CType(CurrentView, RecordListView).RecordType & " List Toolbar", Nothing))
             If bar Is Nothing OrElse Explorer.CommandBarCollection(bar) Is Nothing Then Return

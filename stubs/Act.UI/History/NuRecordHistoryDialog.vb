@@ -40,6 +40,9 @@ Namespace Act.UI.History
             Dim cancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel}
             Dim ok As New Button With {.Name = "okButton", .Text = "OK", .DialogResult = DialogResult.OK}
             buttons.Controls.AddRange(New Control() {cancel, ok})
+            For i = 1 To tableLayoutPanel1.ColumnCount
+                tableLayoutPanel1.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
+            Next
             Controls.Add(tableLayoutPanel1)
             Controls.Add(buttons)
             AcceptButton = ok : CancelButton = cancel
