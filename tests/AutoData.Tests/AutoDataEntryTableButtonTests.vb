@@ -98,5 +98,6 @@ Public Class AutoDataEntryTableButtonTests
                           End Sub}})
         Assert.Equal({"Title", "Company"}, listed)
         Assert.Equal("Company", CObj(designer.Control).Scheme)
+        designer.Surface.Dispose()
     End Sub
 End Class
