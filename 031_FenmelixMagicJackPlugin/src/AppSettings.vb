@@ -1,0 +1,13 @@
+Imports Fenmelix.ACTExpo
+
+''' <summary>
+''' The add-on's settings: the gap and delays of the dial buttons, the history after a call, and the
+''' magicJack program.
+''' </summary>
+Module AppSettings
+    Friend BUTTON_GAP As New ApplicationSettings.StringSetting("ButtonGap", "5")
+    Friend LAYOUTSCAN_DELAY As New ApplicationSettings.StringSetting("LayoutScanDelay", "2000")
+    Friend HISTORYWINDOW_DELAY As New ApplicationSettings.StringSetting("HistoryWindowDelay", "1000")
+    Friend CREATE_HISTORY As New ApplicationSettings.BooleanSetting("CreateHistory", False)
+    Friend EXECUTABLE_LOCATION As New ApplicationSettings.StringSetting("ExecutableLocation", "")
+End Module
