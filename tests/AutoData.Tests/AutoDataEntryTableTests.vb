@@ -180,4 +180,53 @@ Public Class AutoDataEntryTableTests
             ADE.Plugin.LoadSchemes()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheManagerSavesItsListsChecksAndDeletionsOnOK()
+        Dim company As New ADE.clsScheme(ACTFunctions.TableType.Contact, "TBL_CONTACT.COMPANYNAME", "TBL_CONTACT.CUST_DOCUMENT", Nothing, True)
+        ADE.Plugin.curSchemes.ContactSchemes = {TitleScheme("CEO=ceo.doc"), company}
+        Dim shown = AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+            {"frmMain", Sub(m)
+                            Dim list = AutoDataHost.Find(Of CheckedListBox)(m, "lstEntrySets")
+                            Dim names = list.Items.Cast(Of ADE.clsScheme)().Select(Function(s) s.ReferenceFieldDisplayName).ToList()
+                            list.SetItemChecked(names.IndexOf("Title"), False)
+                            list.SelectedIndex = names.IndexOf("Company")
+                            AutoDataHost.Find(Of Button)(m, "btnDelete").PerformClick()
+                            AutoDataHost.Find(Of Button)(m, "btnOK").PerformClick()
+                        End Sub},
+            {"MessageBoxForm", Sub(b) b.DialogResult = DialogResult.Yes}})
+        Assert.Equal({"FormTrial", "frmMain", "MessageBoxForm|Are you sure you want to delete the selected item?"}, shown)
+        Dim stored = Saved(ADE.Plugin.DataPathToBeUsed).ContactSchemes.Single()
+        Assert.Equal("TBL_CONTACT.JOBTITLE", stored.ReferenceFieldName)
+        Assert.False(stored.isActive)
+    End Sub
+
+    <Fact>
+    Public Sub PreferencesMoveTheDataFolderAndTheSchemesAreReadFromThere()
+        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "ade-" & Guid.NewGuid().ToString("N"))).FullName
+        TitleScheme("CEO=moved.doc")
+        Using w As New IO.StreamWriter(IO.Path.Combine(folder, "ActDemo.ini"))
+            Call New Xml.Serialization.XmlSerializer(GetType(ADE.clsSchemes)).Serialize(w, ADE.Plugin.curSchemes)
+        End Using
+        ADE.Plugin.curSchemes = New ADE.clsSchemes
+        Try
+            AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+                {"frmMain", Sub(m) CType(m, Form).Menu.MenuItems.Cast(Of MenuItem)().SelectMany(Function(x) x.MenuItems.Cast(Of MenuItem)()).Single(Function(x) x.Text = "Preferences...").PerformClick()},
+                {"frmPreferences", Sub(p)
+                                       AutoDataHost.Find(Of TextBox)(p, "txtLocation").Text = folder
+                                       AutoDataHost.Find(Of Button)(p, "btnOK").PerformClick()
+                                   End Sub}})
+            Assert.Equal(folder & "\ActDemo.ini", ADE.Plugin.DataPathToBeUsed)
+            Assert.Equal("moved.doc", ADE.Plugin.curSchemes.ContactSchemes.Single().DataSets.Single().AssociatedValues)
+        Finally
+            ' The window stores the folder where the setting was read (for every user of the machine).
+            For Each hive In {Microsoft.Win32.Registry.LocalMachine, Microsoft.Win32.Registry.CurrentUser}
+                Using key = hive.OpenSubKey(ADE.Plugin.ThisAddon.RegistryKey & "\Application", True)
+                    key?.DeleteValue("DataPath", False)
+                End Using
+            Next
+            ADE.Plugin.LoadSchemes()
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
 End Class
