@@ -69,6 +69,59 @@ Public Class ApplicationSettings
         RKey.DeleteValue(Pref.Name, False)
     End Sub
 
+#Region "Settings by location"
+    ''' <summary>Where a setting is kept: for all users of the machine (HKLM) or for the current user (HKCU).</summary>
+    Public Enum Location
+        CurrentMachine
+        CurrentUser
+    End Enum
+
+    Private Shared Function Root(ByVal loc As Location) As RegistryKey
+        Return If(loc = Location.CurrentMachine, Registry.LocalMachine, Registry.CurrentUser)
+    End Function
+
+    ''' <summary>The value kept at that location, else the default.</summary>
+    Public Function GetSetting(ByVal Pref As RegistrySetting, ByVal loc As Location) As String
+        Dim RKey As RegistryKey = Root(loc).OpenSubKey(_RegistryKey)
+        If RKey Is Nothing Then Return CStr(Pref.DefaultValue)
+        Return CStr(RKey.GetValue(Pref.Name, Pref.DefaultValue))
+    End Function
+
+    ''' <summary>The current user's value, else the machine's, else the default.</summary>
+    Public Function GetSettingFromAllLocations(ByVal Pref As RegistrySetting, ByVal loc As Location) As String
+        For Each l In {Location.CurrentUser, Location.CurrentMachine}
+            Dim RKey As RegistryKey = Root(l).OpenSubKey(_RegistryKey)
+            If RKey IsNot Nothing AndAlso RKey.GetValue(Pref.Name) IsNot Nothing Then Return CStr(RKey.GetValue(Pref.Name))
+        Next
+        Return CStr(Pref.DefaultValue)
+    End Function
+
+    ''' <summary>False where the location can't be written.</summary>
+    Public Function SetSetting(ByVal Pref As RegistrySetting, ByVal Value As Object, ByVal loc As Location) As Boolean
+        Try
+            Dim RKey As RegistryKey = Root(loc).CreateSubKey(_RegistryKey)
+            RKey.SetValue(Pref.Name, If(TypeOf Pref Is BooleanSetting, If(CBool(Value), "1", "0"), CStr(Value)))
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>False where the location can't be written.</summary>
+    Public Function DeleteSetting(ByVal Pref As RegistrySetting, ByVal loc As Location) As Boolean
+        Try
+            Root(loc).CreateSubKey(_RegistryKey).DeleteValue(Pref.Name, False)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    Public Shared Sub ShowUnableToAccessErrorMessage(ByVal loc As Location, ByVal Addon As Common.ThisAddon, Optional ByVal SpecialMessage As String = "")
+        MessageBox.Show(String.Concat("Unable to save to the ", If(loc = Location.CurrentMachine, "Local Machine", "Current User"), "'s registry. See your network administrator.", vbCrLf, vbCrLf, "Access required to: ", Addon.RegistryKey, vbCrLf, vbCrLf, SpecialMessage), Addon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+    End Sub
+#End Region
+
     Private Function GetRegSetting(ByVal Pref As RegistrySetting) As String
         Dim RKey As RegistryKey
         RKey = Registry.CurrentUser.CreateSubKey(_RegistryKey)

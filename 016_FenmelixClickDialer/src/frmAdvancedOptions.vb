@@ -90,14 +90,14 @@ Public Class frmAdvancedOptions
         ' The new location is committed only after every write above has finished without an early
         ' exit.
         Plugin.AppSettingsLocation = newAppSettingsLocation
-        DialogResult = Windows.Forms.DialogResult.OK
+        DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Apply may have rescanned with an unsaved gap, so Cancel rescans with the stored gap to
         ' undo it.
         If bApplied Then Plugin.ScanLayout(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.BUTTON_GAP, ApplicationSettings.Location.CurrentMachine))
-        DialogResult = Windows.Forms.DialogResult.Cancel
+        DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub txtGap_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtGap.KeyPress
