@@ -180,4 +180,20 @@ Public Class AutoNumbersTests
         Call New AN.clsButton().Clicked("Late", ACTFunctions.TableType.Contact)
         Assert.Equal("", F.Value("CUST_RECORD_ID"))
     End Sub
+
+    <Fact>
+    Public Sub AnAutonumberRenamedInTheListReplacesItsOldEntry()
+        Add("Old", "[NextNumber]", 0)
+        Dim listed As String() = Nothing
+        MainWindow(Sub(m) AutoDataHost.Find(Of Button)(m, "btnList").PerformClick(), New Answers From {
+            {"frmAutoNumbersList", Sub(l)
+                                       AutoDataHost.Find(Of Button)(l, "btnEdit").PerformClick()
+                                       listed = AutoDataHost.Find(Of ListBox)(l, "lstAutoNumbers").Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name & "=" & a.Syntax).ToArray()
+                                   End Sub},
+            {"frmAutoNumbersEdit", Sub(e)
+                                       Assert.Equal("Old", AutoDataHost.Find(Of TextBox)(e, "txtName").Text)
+                                       Fill(e, "New", "N[NextNumber]", 0, False)
+                                   End Sub}})
+        Assert.Equal({"New=N[NextNumber]"}, listed)
+    End Sub
 End Class
