@@ -32,8 +32,12 @@ Namespace Act.Framework.Notes
         End Function
 
         ''' <summary>The notes of a company or group; the stand-in keeps no sub-records' notes apart.</summary>
-        Public Function GetNotes(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal aggregation As ComponentModel.AggregationType, ByVal filter As Object, Optional ByVal includePrivate As Boolean = True) As NoteList
+        Public Function GetNotes(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal aggregation As ComponentModel.AggregationType, ByVal filter As Object, ByVal includePrivate As Boolean) As NoteList
             Return GetNotes(sortCriteria, record, filter, includePrivate)
+        End Function
+
+        Public Function GetNotes(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal aggregation As ComponentModel.AggregationType, ByVal filter As IFilterCriteria()) As NoteList
+            Return GetNotes(sortCriteria, record, filter, True)
         End Function
 
         ''' <summary>Deletes a note (its row of TBL_NOTE) for every record.</summary>

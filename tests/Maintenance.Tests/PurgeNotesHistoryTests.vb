@@ -1,0 +1,130 @@
+' 109 PurgeNotesHistory: its command purges the histories or notes of the current record or lookup
+' that meet the criteria its Plugin holds (dates, users, types, Regarding), logs the run, and its
+' report counts them per history type.
+Imports Fenmelix.PurgeNotesHistory
+
+<Collection("Maintenance")>
+Public Class PurgeNotesHistoryTests
+    Private ReadOnly F As MaintenanceHost
+    Private Const Urn As String = "act-ui://com.act/application/menu/tools/Purge Notes-History"
+
+    Public Sub New(ByVal fixture As MaintenanceHost)
+        F = fixture
+    End Sub
+
+    ''' <summary>The criteria as the options window leaves them: every date, user and type unless given.</summary>
+    Private Shared Sub Criteria(ByVal kind As Plugin.RecordType, ByVal target As Plugin.Lookup, ByVal regarding As String, ByVal startsWith As Boolean,
+                                Optional ByVal types As String() = Nothing, Optional ByVal dates As Date() = Nothing, Optional ByVal users As String() = Nothing)
+        Plugin.iType = kind : Plugin.iLookup = target
+        Plugin.sRegardingSearched = regarding : Plugin.bStartRegarding = startsWith
+        Plugin.sSelectedTypes = If(types, New String(0) {})
+        Plugin.bAllDates = dates Is Nothing : If dates IsNot Nothing Then Plugin.dDates = dates
+        Plugin.bAllUsers = users Is Nothing : If users IsNot Nothing Then Plugin.sSelectedUsers = users
+    End Sub
+
+    ''' <summary>Runs the add-on's command and closes its progress window once the run says OK;
+    ''' returns the log it wrote.</summary>
+    Private Function Purge() As String
+        MaintenanceHost.Answer(Sub() Assert.True(F.App.RunCommand(Urn)),
+                               Sub(f) If TypeOf f Is FormPB AndAlso MaintenanceHost.Find(Of Button)(f, "btnCancel").Text = "OK" Then MaintenanceHost.Find(Of Button)(f, "btnCancel").PerformClick())
+        Return IO.File.ReadAllText(Plugin.LogFile)
+    End Function
+
+    <Fact>
+    Public Sub PurgesTheCurrentContactsHistoriesStartingWithTheText()
+        Dim c = F.Contact(1)
+        F.AddHistory(c, "Call Completed", "Call back about renewal", #11/2/2026#)
+        F.AddHistory(c, "Call Completed", "Renewal call", #11/3/2026#)
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentRecord, "CALL", True)
+        Dim log = Purge()
+        Assert.DoesNotContain("Call back about renewal", F.Regardings(c))
+        Assert.Contains("Renewal call", F.Regardings(c))
+        Assert.Contains("Regarding: Start with 'CALL'", log)
+        Assert.Contains("Target: Current record", log)
+        Assert.Contains("1 history records deleted.", log)
+    End Sub
+
+    <Fact>
+    Public Sub PurgesOnlyHistoriesWithinTheDatesOfTheChosenTypesAndUsers()
+        Dim c = F.Contact(2)
+        F.AddHistory(c, "Meeting Held", "Quarterly review one", #10/10/2026#)
+        F.AddHistory(c, "Meeting Held", "Quarterly review two", #9/10/2026#)
+        F.AddHistory(c, "Call Completed", "Quarterly review three", #10/12/2026#)
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentRecord, "review", False, {"Meeting Held"}, {#10/1/2026#, #10/31/2026#}, {"Chris Huffman"})
+        Dim log = Purge()
+        Assert.Equal({"Quarterly review three", "Quarterly review two"}, F.Regardings(c).Where(Function(r) r.StartsWith("Quarterly")).OrderBy(Function(r) r))
+        Assert.Contains("Types: Meeting Held", log)
+        Assert.Contains("Regarding: Contains 'review'", log)
+        ' Another user's histories stay.
+        F.AddHistory(c, "Meeting Held", "Quarterly review four", #10/10/2026#)
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentRecord, "review", False, users:={"Allison Mikola"})
+        Purge()
+        Assert.Contains("Quarterly review four", F.Regardings(c))
+    End Sub
+
+    <Fact>
+    Public Sub BlankPurgesOnlyHistoriesWithoutText()
+        Dim c = F.Contact(2)
+        F.AddHistory(c, "To-do Done", "", #11/5/2026#)
+        F.AddHistory(c, "To-do Done", "Kept to-do", #11/5/2026#)
+        Dim before = F.Regardings(c).Length
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentRecord, "<blank>", False)
+        Purge()
+        Assert.Equal(before - 1, F.Regardings(c).Length)
+        Assert.Contains("Kept to-do", F.Regardings(c))
+        Assert.DoesNotContain("", F.Regardings(c).Select(Function(r) If(r, "")))
+    End Sub
+
+    <Fact>
+    Public Sub PurgesTheHistoriesOfEveryContactOfTheCurrentLookup()
+        Dim one = F.Contact(1), two = F.Contact(2)
+        F.AddHistory(one, "Call Attempted", "Lookup purge", #11/6/2026#)
+        F.AddHistory(two, "Call Attempted", "Lookup purge", #11/6/2026#)
+        F.App.ApplicationState.CurrentContactList = F.App.ActFramework.Contacts.GetContactsByID(Nothing, {one.ID, two.ID})
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentLookup, "Lookup purge", True)
+        Dim log = Purge()
+        Assert.DoesNotContain("Lookup purge", F.Regardings(one))
+        Assert.DoesNotContain("Lookup purge", F.Regardings(two))
+        Assert.Contains("Current lookup processed: 2 Contact records processed.", log)
+    End Sub
+
+    <Fact>
+    Public Sub ANoteSharedWithAnotherContactIsOnlyUnlinked()
+        Dim c = F.Contact(3)
+        Dim notes = Function(x As Act.Framework.Contacts.Contact) F.App.ActFramework.Notes.GetNotes(Nothing, x, Nothing, True).Select(Function(n) n.NoteText).ToArray()
+        Criteria(Plugin.RecordType.Notes, Plugin.Lookup.CurrentRecord, "Sent", True)
+        Dim log = Purge()
+        Assert.Empty(notes(c))
+        Dim other = F.App.ActFramework.Contacts.GetContactsByID(Nothing, {New Guid("c0000000-0000-4000-8000-000000000002")})(0)
+        Assert.Contains("Sent the joint proposal.", notes(other))
+        Assert.Contains("Record Type: Notes", log)
+    End Sub
+
+    <Fact>
+    Public Sub TheReportCountsTheMatchingHistoriesPerType()
+        Dim c = F.Contact(1)
+        F.AddHistory(c, "Call Left Message", "Report me", #11/7/2026#)
+        F.AddHistory(c, "Call Left Message", "Report me too", #11/7/2026#)
+        F.AddHistory(c, "Meeting Not Held", "Report me as well", #11/7/2026#)
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentRecord, "Report", True, {"Call Left Message", "To-do Not Done", "Meeting Not Held"})
+        Dim rows As String() = Nothing, total As String = Nothing, asked = False
+        Using pb As New FormPB With {.Type = FormPB.Operation.Report}
+            MaintenanceHost.Answer(Sub() pb.ShowDialog(),
+                                   Sub(f)
+                                       If Not TypeOf f Is frmReport OrElse asked Then Return
+                                       asked = True
+                                       ' The report is the worker thread's window: it is activated (filling its list; Xvfb has no
+                                       ' window manager to do it), read and closed on that thread.
+                                       f.BeginInvoke(Sub()
+                                                         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                                                         rows = MaintenanceHost.Find(Of ListView)(f, "lvwReport").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
+                                                         total = MaintenanceHost.Find(Of Label)(f, "lblTotal").Text
+                                                         MaintenanceHost.Find(Of Button)(f, "btnOK").PerformClick()
+                                                     End Sub)
+                                   End Sub)
+        End Using
+        Assert.Equal({"Call Left Message=2", "Meeting Not Held=1"}, rows.OrderBy(Function(r) r))
+        Assert.Equal("3 records found.", total)
+        Assert.Contains("Report me", F.Regardings(c))
+    End Sub
+End Class
