@@ -284,7 +284,7 @@ Friend Class Plugin
             Dim installerPath As String = TableManager.GetPotentialLocation()
 
             If installerPath <> String.Empty Then
-                Dim answer As System.Windows.Forms.DialogResult = MessageBox.Show("You need to either add the Stage Tracking tables to this database or update them before you can use this add-on. Do you want to do this now?", ThisAddon.Name, Windows.Forms.MessageBoxButtons.YesNo, MessageBoxIcon.Error)
+                Dim answer As System.Windows.Forms.DialogResult = MessageBox.Show("You need to either add the Stage Tracking tables to this database or update them before you can use this add-on. Do you want to do this now?", ThisAddon.Name, System.Windows.Forms.MessageBoxButtons.YesNo, MessageBoxIcon.Error)
                 If answer = System.Windows.Forms.DialogResult.Yes Then
                     ' The database path, and for administrators the logon name, are left in the
                     ' registry before the installer starts.
@@ -300,7 +300,7 @@ Friend Class Plugin
 
                 End If
             Else
-                MessageBox.Show("You need to either add the Stage Tracking tables to this database or update them before you can use this add-on. For this, run the installer for the add-on again.", ThisAddon.Name, Windows.Forms.MessageBoxButtons.YesNo, MessageBoxIcon.Error)
+                MessageBox.Show("You need to either add the Stage Tracking tables to this database or update them before you can use this add-on. For this, run the installer for the add-on again.", ThisAddon.Name, System.Windows.Forms.MessageBoxButtons.YesNo, MessageBoxIcon.Error)
             End If
         Else
             Dim int As New frmInterface
@@ -853,7 +853,7 @@ Friend Class Plugin
         If changedRecord IsNot Nothing Then
             Dim form As New frmEditRecordDate(changedRecord, CType(customTableGridView.Tag, List(Of OSTHistory)))
             Dim result = form.ShowDialog
-            If result = Windows.Forms.DialogResult.OK Then
+            If result = System.Windows.Forms.DialogResult.OK Then
                 RefreshTabContent()
             End If
         End If

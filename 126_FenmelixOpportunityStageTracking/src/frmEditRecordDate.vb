@@ -25,7 +25,7 @@ Public Class frmEditRecordDate
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 
     End Sub
 
@@ -35,7 +35,7 @@ Public Class frmEditRecordDate
         ' Keeping the same calendar day changes nothing and returns Cancel, so the caller can skip
         ' saving.
         If MonthCalendar1.SelectionRange.Start.Date = _history.StartDate.Date Then
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Else
 
             For Each item As OSTHistory In _allHistories
@@ -50,7 +50,7 @@ Public Class frmEditRecordDate
             ' Runs only after the new date is written, so the recalculation sees it.
             Plugin.RecalculateDays(_allHistories)
 
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
 
     End Sub

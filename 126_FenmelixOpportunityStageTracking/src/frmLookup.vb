@@ -107,9 +107,9 @@ Public Class frmLookup
         Dim lstSelectedStageIds As List(Of String) = GetSelectedStageIds()
         If rbAnyStage.Checked Then
             ' Any stage means no filter criteria, so every history row is fetched.
-            customList = ThisAddon.OSTHistoryManager.Manager.GetCustomEntities(Nothing, Nothing)
+            customList = Plugin.OSTHistoryManager.Manager.GetCustomEntities(Nothing, Nothing)
         Else
-            Dim field As DBFieldDescriptor = ThisAddon.OSTHistoryManager.GetFieldDescriptor(OSTHistoryManager.StageIDField)
+            Dim field As DBFieldDescriptor = Plugin.OSTHistoryManager.GetFieldDescriptor(OSTHistoryManager.StageIDField)
             If field IsNot Nothing Then
                 Dim criteria(0) As IFilterCriteria
                 criteria(0) = New InFilterCriteria(field, lstSelectedStageIds.ToArray())
@@ -117,7 +117,7 @@ Public Class frmLookup
                 Try
                     ' A failed query leaves customList as Nothing, and the check below then
                     ' reports that as no results.
-                    customList = ThisAddon.OSTHistoryManager.Manager.GetCustomEntities(Nothing, criteria)
+                    customList = Plugin.OSTHistoryManager.Manager.GetCustomEntities(Nothing, criteria)
                 Catch ex As Exception
 
                 End Try
@@ -186,7 +186,7 @@ Public Class frmLookup
     End Sub
     Private Sub PopulateLimits_2AlertStatuses(dicStageId_DayLimit As Dictionary(Of String, String), filteredStageIds As List(Of String), above As Boolean)
         For Each strStageId As String In filteredStageIds
-            Dim strLimit As String = GetLimit_2AlertStatuses(ThisAddon.AlertManager.GetStageAlerts(New Guid(strStageId)), above)
+            Dim strLimit As String = GetLimit_2AlertStatuses(Plugin.AlertManager.GetStageAlerts(New Guid(strStageId)), above)
             If strLimit = String.Empty = False Then
                 dicStageId_DayLimit.Add(strStageId, strLimit)
             End If
@@ -218,7 +218,7 @@ Public Class frmLookup
     End Function
     Private Sub PopulateLimits_1AlertStatus(dicStageId_DayLimit As Dictionary(Of String, String), filteredStageIds As List(Of String), alertStatus As StageAlertManager.OppAlertStatusEnum)
         For Each strStageId As String In filteredStageIds
-            Dim strLimit As String = GetLimit_1AlertStatus(ThisAddon.AlertManager.GetStageAlerts(New Guid(strStageId)), alertStatus)
+            Dim strLimit As String = GetLimit_1AlertStatus(Plugin.AlertManager.GetStageAlerts(New Guid(strStageId)), alertStatus)
             If strLimit = String.Empty = False Then
                 dicStageId_DayLimit.Add(strStageId, strLimit)
             End If
@@ -302,7 +302,7 @@ Public Class frmLookup
     Private Function GetStageWithAlertsIds(stageIdsList As List(Of String)) As List(Of String)
         Dim lstResult As New List(Of String)
         For Each strStageId As String In stageIdsList
-            Dim objAlert As StageAlerts = ThisAddon.AlertManager.GetStageAlerts(New Guid(strStageId))
+            Dim objAlert As StageAlerts = Plugin.AlertManager.GetStageAlerts(New Guid(strStageId))
             If objAlert IsNot Nothing Then
                 lstResult.Add(strStageId.ToLower)
             End If

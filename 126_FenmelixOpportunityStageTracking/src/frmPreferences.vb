@@ -34,7 +34,7 @@ Public Class frmPreferences
 
             ' Show the dialog and get result.
             Dim result As DialogResult = .ShowDialog()
-            If result = Windows.Forms.DialogResult.OK Then
+            If result = System.Windows.Forms.DialogResult.OK Then
                 txtDataFolder.Text = .SelectedPath
 
                 ' The new folder is saved at once, before OK, so Cancel does not undo it.
@@ -70,11 +70,11 @@ Public Class frmPreferences
 
         iniFile.SetKeyValue("General", "AlwaysColorize", Math.Abs(CInt(chkColorize.Checked)))
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
 End Class

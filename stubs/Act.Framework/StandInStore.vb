@@ -97,6 +97,14 @@ Namespace Act.Framework
             Return Tables.Tables(name)
         End Function
 
+        ''' <summary>The IDs in one column of a link table (TBL_GROUP_CONTACT ...) on the rows whose other
+        ''' column holds the ID; none when the table is missing.</summary>
+        Friend Function Linked(ByVal table As String, ByVal byColumn As String, ByVal id As Guid, ByVal column As String) As Guid()
+            Dim t = Me.Table(table)
+            If t Is Nothing OrElse Not t.Columns.Contains(byColumn) OrElse Not t.Columns.Contains(column) Then Return {}
+            Return t.Rows.Cast(Of DataRow)().Where(Function(r) String.Equals(r(byColumn).ToString(), id.ToString(), StringComparison.OrdinalIgnoreCase)).Select(Function(r) New Guid(r(column).ToString())).ToArray()
+        End Function
+
         ''' <summary>The fields of a table whose data type is one of the types (all fields when none are given).</summary>
         Friend Function FieldsOf(ByVal table As String, ByVal types As Database.FieldDataType()) As IEnumerable(Of ComponentModel.DBFieldDescriptor)
             Return Fields.Where(Function(f) f.TableName = table AndAlso (types Is Nothing OrElse types.Length = 0 OrElse types.Contains(f.DataType)))

@@ -151,6 +151,12 @@ Namespace Act.UI
             ShowView(view)
         End Sub
 
+        ''' <summary>The view of that name (its interface, "Act.UI.OpportunityView.OpportunityDetailView" ...) reads
+        ''' its record again.</summary>
+        Public Sub RefreshView(ByVal viewName As String)
+            RefreshLoadedViews()
+        End Sub
+
         ''' <summary>The views read their records again: each detail view shows its record's values as stored.</summary>
         Public Sub RefreshLoadedViews()
             For Each view In DetailViews.Values.Where(Function(v) v.ListComponent.MutableEntityList IsNot Nothing)

@@ -95,6 +95,13 @@ Namespace Act.UI
             End Get
         End Property
 
+        ''' <summary>The current opportunity list, which tells when a new opportunity is added to it.</summary>
+        Public ReadOnly Property CurrentOpportunities As Act.Framework.Opportunities.OpportunityList
+            Get
+                Return CurrentOpportunityList
+            End Get
+        End Property
+
         Public ReadOnly Property CurrentOpportunityQuery As Act.Framework.Opportunities.OpportunityList
             Get
                 Return CurrentOpportunityList

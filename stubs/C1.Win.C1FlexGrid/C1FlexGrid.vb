@@ -16,6 +16,9 @@ Namespace C1.Win.C1FlexGrid
         Public Event SelChange As EventHandler
         ''' <summary>Raised before the grid handles a mouse press; Cancel keeps it from handling it.</summary>
         Public Event BeforeMouseDown(ByVal sender As Object, ByVal e As BeforeMouseDownEventArgs)
+        ''' <summary>Raised after the rows have been sorted by a column, and after a column's width has changed.</summary>
+        Public Event AfterSort(ByVal sender As Object, ByVal e As SortColEventArgs)
+        Public Event AfterResizeColumn(ByVal sender As Object, ByVal e As RowColEventArgs)
         ''' <summary>Raised before a cell's edit starts; Cancel keeps it from starting.</summary>
         Public Event StartEdit(ByVal sender As Object, ByVal e As RowColEventArgs)
         ''' <summary>Asks the value of a cell of a column that no property of the records fills.</summary>
@@ -132,6 +135,12 @@ Namespace C1.Win.C1FlexGrid
             SortDirection = flags
             If flags <> SortFlags.None Then Columns(col).HeaderCell.SortGlyphDirection = If(flags = SortFlags.Descending, Windows.Forms.SortOrder.Descending, Windows.Forms.SortOrder.Ascending)
             RefreshData()
+            RaiseEvent AfterSort(Me, New SortColEventArgs(col, flags))
+        End Sub
+
+        Protected Overrides Sub OnColumnWidthChanged(ByVal e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnWidthChanged(e)
+            RaiseEvent AfterResizeColumn(Me, New RowColEventArgs(-1, e.Column.Index))
         End Sub
 
         Private Shared Function CompareValues(ByVal a As Object, ByVal b As Object) As Integer

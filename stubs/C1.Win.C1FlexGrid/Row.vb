@@ -13,6 +13,14 @@ Namespace C1.Win.C1FlexGrid
             End Get
         End Property
 
+        ''' <summary>The value of the row's cell in a column (the column's caption in the header row).</summary>
+        Default Public ReadOnly Property Item(ByVal col As Integer) As Object
+            Get
+                If HeaderOf IsNot Nothing Then Return HeaderOf.Columns(col).HeaderText
+                Return Cells(col).Value
+            End Get
+        End Property
+
         ''' <summary>The record the row shows (Nothing for the header row or an unbound grid).</summary>
         Public ReadOnly Property DataSource As Object
             Get

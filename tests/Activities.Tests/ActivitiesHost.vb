@@ -2,7 +2,26 @@
 ' that shows a modal window, acted on from a timer of the UI thread as a user would.
 <CollectionDefinition("Activities")>
 Public Class ActivitiesCollection
-    Implements ICollectionFixture(Of HostFixture)
+    Implements ICollectionFixture(Of ActivitiesHost)
+End Class
+
+''' <summary>The launcher, with 126's refusal of the host's version (shown at the first view of each
+''' logon, as 126 is made for hosts up to v20) answered with OK; the refusals it has shown are kept.</summary>
+Public Class ActivitiesHost
+    Inherits HostFixture
+
+    Public Shared ReadOnly Refusals As New List(Of String)
+    Private Shared ReadOnly Answer As New Timer With {.Interval = 50}
+
+    Shared Sub New()
+        AddHandler Answer.Tick, Sub()
+                                    For Each b In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible AndAlso MessageText(x).StartsWith("This add-on is designed")).ToList()
+                                        Refusals.Add(MessageText(b))
+                                        b.DialogResult = DialogResult.OK
+                                    Next
+                                End Sub
+        Answer.Start()
+    End Sub
 End Class
 
 Public Module Dialogs

@@ -9,7 +9,7 @@ Public Class AdvancedActivityWindowTests
     Private Const SettingsUrn As String = "act-ui://com.act/application/menu/tools/Advanced Activity Window"
     Private ReadOnly F As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal fixture As ActivitiesHost)
         F = fixture
     End Sub
 

@@ -9,7 +9,7 @@ Public Class BetterLastActivityDateTrackingTests
     Private Const Urn As String = "act-ui://com.act/application/menu/tools/Better Last Activity Date Tracking"
     Private ReadOnly F As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal fixture As ActivitiesHost)
         F = fixture
         ' The data folder that holds the database's schemes, as installed.
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(CurrentSettings.FilePath.Replace("\", "/")))

@@ -8,7 +8,7 @@ Public Class MultipleActivitiesRescheduleTests
     Private Const Urn As String = "act-ui://com.act/application/menu/tools/Multiple Activities Reschedule"
     Private ReadOnly F As HostFixture
 
-    Public Sub New(ByVal fixture As HostFixture)
+    Public Sub New(ByVal fixture As ActivitiesHost)
         F = fixture
     End Sub
 

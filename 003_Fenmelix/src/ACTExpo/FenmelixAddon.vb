@@ -55,6 +55,7 @@ Public Class FenmelixAddon
         Act2007 = 9
         ACT143 = ACT2011_to_v21
         ACT17 = ACT2015
+        v17 = ACT2015
         Version15_3 = ACT2013_to_v22
         Act19_5 = ACTv24_v25
         v195 = ACTv24_v25
@@ -123,6 +124,25 @@ Public Class FenmelixAddon
         _assemblyInfo = New ExecutingAssemblyInformation(c)
 
         _ACTVersion = ACTVersion
+        _Code = Code
+        _SageProductID = SageProductID
+        _AddonStoreURL = AddonStoreURL
+        _TrialDays = 21
+    End Sub
+
+    ''' <summary>
+    ''' The same with the host version given as its number (151 for ACT2013_to_v20).
+    ''' </summary>
+    Sub New(ByVal Name As String, ByVal Code As Integer, ByVal ACTVersion As Integer, ByVal SageProductID As String, ByVal AddonStoreURL As String)
+        _name = Name
+        Dim c As Reflection.Assembly = Nothing
+        Try
+            c = Reflection.Assembly.GetCallingAssembly
+        Catch ex As Exception
+        End Try
+        _assemblyInfo = New ExecutingAssemblyInformation(c)
+
+        _ACTVersion = CType(ACTVersion, ActVersion)
         _Code = Code
         _SageProductID = SageProductID
         _AddonStoreURL = AddonStoreURL

@@ -24,6 +24,8 @@ Namespace ACTExpo
          Just_Me = CurrentUser
          File = CurrentUser
          ActOptions = CurrentUser
+         [Private] = CurrentUser
+         C1WinACT = CurrentUser
          All_Users = LocalMachine
          AllUsers = LocalMachine
          CurrentMachine = LocalMachine
@@ -31,6 +33,7 @@ Namespace ACTExpo
          TEAM = CurrentUser
          [Global] = CurrentUser
          UserSetting = CurrentUser
+         [Shared] = CurrentUser
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

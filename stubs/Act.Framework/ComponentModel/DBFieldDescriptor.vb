@@ -62,6 +62,7 @@ Namespace Act.Framework.ComponentModel
                     Case "Date", "DateTime" : Return GetType(DateTime)
                     Case "YesNo" : Return GetType(Boolean)
                     Case "Number", "Currency", "Decimal" : Return GetType(Decimal)
+                    Case "Integer" : Return GetType(Integer)
                     Case "Picture" : Return GetType(System.Drawing.Image)
                     Case Else : Return GetType(String)
                 End Select

@@ -28,6 +28,11 @@ Namespace Act.Framework.CustomEntities
             Return New CustomEntityDescriptor(CStr(row("NAME")), CStr(row("DISPLAYNAME")), "CUST_" & CStr(row("NAME")))
         End Function
 
+        ''' <summary>The custom table of that name; Nothing when there is none.</summary>
+        Public Function GetCustomEntityDescriptor(ByVal name As String) As CustomEntityDescriptor
+            Return GetCustomSubEntities().FirstOrDefault(Function(d) String.Equals(d.Name, name, StringComparison.OrdinalIgnoreCase))
+        End Function
+
         Public Function GetCustomSubEntities() As CustomEntityDescriptor()
             Return List.Rows.Cast(Of DataRow)().Select(AddressOf Descriptor).ToArray()
         End Function

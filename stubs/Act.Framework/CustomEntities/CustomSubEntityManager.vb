@@ -18,7 +18,7 @@ Namespace Act.Framework.CustomEntities
         End Property
 
         Private Function NewEntity(ByVal row As DataRow) As T
-            Return CType(Activator.CreateInstance(GetType(T), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic, Nothing, {New CustomSubEntityInitializationState(Framework, row)}, Nothing), T)
+            Return CType(Activator.CreateInstance(GetType(T), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic, Nothing, {New CustomSubEntity.CustomSubEntityInitializationState(Framework, row)}, Nothing), T)
         End Function
 
         Public Function GetFieldDescriptors() As ComponentModel.DBFieldDescriptor()
@@ -35,9 +35,15 @@ Namespace Act.Framework.CustomEntities
             Return GetCustomEntityFieldDescriptors().FirstOrDefault(Function(f) String.Equals(If(isRealName, f.Name, f.DisplayName), name, StringComparison.OrdinalIgnoreCase))
         End Function
 
-        ''' <summary>The table's records, in the order of the sort criteria.</summary>
+        ''' <summary>The table's records that meet every filter criterion, in the order of the sort criteria.</summary>
         Public Function GetCustomEntities(Optional ByVal sortCriteria As Object = Nothing, Optional ByVal criteria As Object = Nothing) As CustomEntityList(Of T)
-            Return New CustomEntityList(Of T)(From r In StandInStore.Sorted(Table.Rows.Cast(Of DataRow)(), sortCriteria) Select NewEntity(r))
+            Dim filters = If(TryCast(criteria, IEnumerable), {}).OfType(Of IFilterCriteria)().ToList()
+            Return New CustomEntityList(Of T)(From r In StandInStore.Sorted(Table.Rows.Cast(Of DataRow)(), sortCriteria) Select e = NewEntity(r) Where filters.All(Function(f) f.Matches(e)))
+        End Function
+
+        ''' <summary>The table's records linked to the record, in the order of the sort criteria.</summary>
+        Public Function GetCustomSubEntities(ByVal record As MutableEntities.MutableEntity, ByVal sortCriteria As Object) As CustomEntityList(Of T)
+            Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria).Where(Function(e) e.IsFor(record)))
         End Function
 
         ''' <summary>A new record; Update adds it to the table.</summary>

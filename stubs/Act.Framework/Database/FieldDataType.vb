@@ -50,5 +50,8 @@ Namespace Act.Framework.Database
         ''' <summary>The phone and annual-event types under the names some versions give them.</summary>
         Phone = PhoneNumber
         AnnualEvent = AnnualDate
+        ''' <summary>The names some versions give a one-line number field and a check box.</summary>
+        SingleLine1000 = Number
+        CheckBox = YesNo
     End Enum
 End Namespace

@@ -17,6 +17,11 @@ Namespace Act.Framework.Lookups
             Return New CriteriaColumn(field)
         End Function
 
+        ''' <summary>A lookup of exactly these opportunities.</summary>
+        Public Function LookupOpportunities(ByVal opportunities As Opportunities.OpportunityList) As Opportunities.IOpportunitySource
+            Return New OpportunityLookup(opportunities)
+        End Function
+
         ''' <summary>A lookup of exactly these contacts.</summary>
         Public Function LookupContacts(ByVal contacts As Contacts.ContactList) As Contacts.IContactSource
             Return New ContactLookup(contacts)

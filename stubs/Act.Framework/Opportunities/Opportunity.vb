@@ -33,6 +33,34 @@ Namespace Act.Framework.Opportunities
             Next
         End Sub
 
+        ''' <summary>Its stage (STAGE, by name within its PROCESS); setting it sets both.</summary>
+        Public Property Stage As Stage
+            Get
+                Dim process = New StageManager(Framework).Processes.FirstOrDefault(Function(p) p.Name = Text("PROCESS"))
+                Return process?.Stages.FirstOrDefault(Function(s) s.Name = Text("STAGE"))
+            End Get
+            Set(ByVal value As Stage)
+                Row("STAGE") = value?.Name
+                If value?.Process IsNot Nothing Then Row("PROCESS") = value.Process.Name
+            End Set
+        End Property
+
+        ''' <summary>Not stored yet.</summary>
+        Public ReadOnly Property IsNew As Boolean
+            Get
+                Return Row.RowState = DataRowState.Detached
+            End Get
+        End Property
+
+        ''' <summary>Raised when the opportunity has been stored.</summary>
+        Public Event Updated As EventHandler
+
+        Public Overrides Sub Update()
+            If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
+            MyBase.Update()
+            RaiseEvent Updated(Me, EventArgs.Empty)
+        End Sub
+
         ''' <summary>Its status (TBL_OPPORTUNITY.STATUSNUM).</summary>
         Public Property Status As OpportunityStatus
             Get

@@ -11,5 +11,12 @@ Namespace Act.Framework.Opportunities
         Public Sub Remove(ByVal record As Opportunity)
             Items.RemoveAll(Function(o) o.ID = record.ID)
         End Sub
+
+        ''' <summary>The fields the list's records have (every opportunity field).</summary>
+        Public ReadOnly Property FieldDescriptors As ComponentModel.DBFieldDescriptor()
+            Get
+                Return If(Count = 0, {}, Item(0).Framework.Store.FieldsOf("TBL_OPPORTUNITY", Nothing).ToArray())
+            End Get
+        End Property
     End Class
 End Namespace

@@ -2,6 +2,7 @@
 ' database (TBL_OPPORTUNITY).
 Namespace Act.Framework.Opportunities
     Public Class OpportunityManager
+        Inherits MutableEntities.MutableEntityManager
         Private ReadOnly Framework As ActFramework
 
         Friend Sub New(ByVal framework As ActFramework)
@@ -16,6 +17,27 @@ Namespace Act.Framework.Opportunities
         ''' <summary>Every record; the sort order is the data file's.</summary>
         Public Function GetOpportunities(ByVal sortCriteria As Object) As OpportunityList
             Return New OpportunityList(From r In Framework.Store.Table("TBL_OPPORTUNITY").Rows.Cast(Of DataRow)() Select New Opportunity(Framework, r))
+        End Function
+
+        ''' <summary>The records with these IDs, in the order of the sort criteria (else of the IDs).</summary>
+        Public Function GetOpportunitiesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As OpportunityList
+            Dim table = Framework.Store.Table("TBL_OPPORTUNITY")
+            Dim rows = From id In If(ids, {}).Distinct() Let r = table.Rows.Find(id) Where r IsNot Nothing Select r
+            Return New OpportunityList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Opportunity(Framework, r))
+        End Function
+
+        ''' <summary>The opportunities of a contact (TBL_OPPORTUNITY_CONTACT), a company
+        ''' (TBL_OPPORTUNITY_COMPANY) or a group (TBL_OPPORTUNITY_GROUP), sorted.</summary>
+        Public Function GetOpportunitiesByContact(ByVal contactId As Guid, ByVal sortCriteria As Object) As OpportunityList
+            Return GetOpportunitiesByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_CONTACT", "CONTACTID", contactId, "OPPORTUNITYID"))
+        End Function
+
+        Public Function GetOpportunitiesByCompany(ByVal companyId As Guid, ByVal sortCriteria As Object) As OpportunityList
+            Return GetOpportunitiesByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_COMPANY", "COMPANYID", companyId, "OPPORTUNITYID"))
+        End Function
+
+        Public Function GetOpportunitiesByGroup(ByVal groupId As Guid, ByVal sortCriteria As Object) As OpportunityList
+            Return GetOpportunitiesByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_GROUP", "GROUPID", groupId, "OPPORTUNITYID"))
         End Function
 
         ''' <summary>The fields of the opportunity records whose type is one of the types (every field when none are given).</summary>
@@ -39,7 +61,7 @@ Namespace Act.Framework.Opportunities
         End Function
 
         ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
-        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+        Public Overrides Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_OPPORTUNITY", Nothing, fd)
         End Function
@@ -47,6 +69,20 @@ Namespace Act.Framework.Opportunities
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
         Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
             Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
+        End Function
+
+        ''' <summary>The same with a filter (the stand-in's lists are not filtered).</summary>
+        Public Function GetOpportunitiesByContact(ByVal contactId As Guid, ByVal sortCriteria As Object, ByVal filter As Object) As OpportunityList
+            Return GetOpportunitiesByContact(contactId, sortCriteria)
+        End Function
+
+        Public Function GetOpportunitiesByCompany(ByVal companyId As Guid, ByVal sortCriteria As Object, ByVal filter As Object) As OpportunityList
+            Return GetOpportunitiesByCompany(companyId, sortCriteria)
+        End Function
+
+        ''' <summary>The opportunities of any of the contacts, each once.</summary>
+        Public Function GetOpportunitiesByContacts(ByVal contacts As Contacts.ContactList, ByVal sortCriteria As Object, ByVal filter As Object) As OpportunityList
+            Return GetOpportunitiesByID(sortCriteria, contacts.SelectMany(Function(c) Framework.Store.Linked("TBL_OPPORTUNITY_CONTACT", "CONTACTID", c.ID, "OPPORTUNITYID")).ToArray())
         End Function
 
         ''' <summary>The users a record's access can be given to.</summary>

@@ -4,7 +4,7 @@ Namespace Act.Framework.Opportunities
     Public Class OpportunityProduct
         Inherits CustomEntities.CustomSubEntity
 
-        Friend Sub New(ByVal state As CustomEntities.CustomSubEntityInitializationState)
+        Friend Sub New(ByVal state As CustomEntities.CustomSubEntity.CustomSubEntityInitializationState)
             MyBase.New(state)
         End Sub
 

@@ -9,6 +9,8 @@ Namespace Act.Framework.Opportunities
         Public ReadOnly Property Name As String
         ''' <summary>The process's ID (the system process's Id stays under its own type).</summary>
         Public Shadows ReadOnly Property ID As Guid
+        ''' <summary>Its stages, in order.</summary>
+        Public Property Stages As Stage() = {}
 
         Friend Sub New(ByVal name As String, Optional ByVal id As Guid = Nothing)
             Me.Name = name : Me.ID = id

@@ -1,10 +1,14 @@
 ' Stand-in for the host's Act.Shared.Collections.DataList: the common base of the host's record lists
-' (ContactList, CompanyList, GroupList, OpportunityList), enumerable as plain objects.
+' (ContactList, CompanyList, GroupList, OpportunityList), enumerable as plain objects, telling when a
+' new record is added.
 Namespace Act.Shared.Collections
     Public MustInherit Class DataList
         Implements IEnumerable
 
         Protected MustOverride Function GetItemEnumerator() As IEnumerator
+
+        ''' <summary>Raised when a new record has been added to the list.</summary>
+        Public Event AddNewComplete(ByVal sender As Object, ByVal e As DataListChangeEventArgs)
 
         Private Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetItemEnumerator()

@@ -1,0 +1,8 @@
+' Stand-in for the host's Act.Framework.MutableEntities.MutableEntityManager: the common base of the
+' record managers (the opportunity manager here), whose fields are found by name.
+Namespace Act.Framework.MutableEntities
+    Public MustInherit Class MutableEntityManager
+        ''' <summary>The field with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public MustOverride Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+    End Class
+End Namespace

@@ -1,0 +1,62 @@
+' 126 OpportunityStageTracking: a stage picked on the opportunity layout is logged in the stage
+' history table (EXPO_OSTHIST) with its process, number and start; the add-on is made for hosts up to
+' v20, so on this host (v22) its version check refuses its window and its view hooks (stage tab,
+' colour coding, Lookup Stages, beacons), with its own message.
+Imports Act.Framework.CustomEntities
+
+<Collection("Activities")>
+Public Class OpportunityStageTrackingTests
+    Private ReadOnly F As HostFixture
+    Private ReadOnly Said As New List(Of String)
+
+    Public Sub New(ByVal fixture As ActivitiesHost)
+        F = fixture
+    End Sub
+
+    Private Function History() As List(Of Fenmelix.OpportunityStageTracking.OSTHistory)
+        Dim fm = F.App.ActFramework
+        Dim table = fm.CustomEntities.GetCustomEntityDescriptor("EXPO_OSTHIST")
+        Return fm.CustomEntities.GetSubEntityManager(Of Fenmelix.OpportunityStageTracking.OSTHistory)(table).GetCustomEntities().Cast(Of Fenmelix.OpportunityStageTracking.OSTHistory)().ToList()
+    End Function
+
+    ''' <summary>Picks the choice in the opportunity layout's process or stage box, answering the messages that follow.</summary>
+    Private Sub Pick(ByVal kind As String, ByVal choice As String)
+        F.App.ShowDetailView("Opportunity")
+        Dim box = F.App.DetailViews("Opportunity").Controls.Find("dropDownButton", True).Single(Function(b) CStr(b.Parent.Parent.Parent.Tag) = kind)
+        Using AnswerMessages(Said)
+            GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+            Dim list = CType(box.Parent.Parent.Parent, Act.UI.OpportunityView.OpportunityListControl).Choices
+            list.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = choice).PerformClick()
+            Dim until = Now.AddSeconds(1)
+            While Now < until
+                Application.DoEvents()
+            End While
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AStagePickedOnTheLayoutIsLoggedWithItsNumberProcessAndStart()
+        Dim opp = F.App.ActFramework.Opportunities.GetOpportunities(Nothing).Single(Function(o) o.Name = "Demo Corp renewal")
+        F.App.ApplicationState.CurrentOpportunity = opp
+        Dim before = History().Count
+        Pick("Stage", "Prospect")
+        Assert.Equal("Prospect", opp.Stage.Name)
+        Dim logged = History().Skip(before).Single()
+        Assert.Equal({"1. Prospect", "Standard Sales", opp.Stage.ID.ToString()}, {logged.StageName, logged.ProcessName, logged.StageID})
+        Assert.InRange(logged.StartDate, Now.AddMinutes(-1), Now)
+        Assert.Null(logged.Days)
+        Assert.Equal(opp.ID, logged.GetOpportunities(Nothing).Single().ID)
+    End Sub
+
+    <Fact>
+    Public Sub ItsVersionCheckRefusesItsWindowAndItsViewHooksOnThisHost()
+        Dim refused = ActivitiesHost.Refusals.Count
+        Assert.True(refused > 0)
+        Assert.StartsWith("This add-on is designed to work with Act! 2013 to v20.", ActivitiesHost.Refusals(0))
+        F.App.RunCommand("act-ui://com.act/application/menu/tools/Opportunity Stage Tracking")
+        Assert.Equal(refused + 1, ActivitiesHost.Refusals.Count)
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(x) x.GetType().Name = "frmInterface")
+        F.App.ShowDetailView("Opportunity")
+        Assert.Empty(F.App.DetailViews("Opportunity").Controls.Find("ExpoOST", True))
+    End Sub
+End Class
