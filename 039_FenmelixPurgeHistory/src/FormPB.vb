@@ -155,4 +155,13 @@ Public Class FormPB
 			btnCancel.Text = txt
 		End If
 	End Sub
+
+	''' <summary>Closes the window as its Cancel button does, on the window's thread (the report's OK).</summary>
+	Public Sub ClickBtnCancel()
+		If btnCancel.InvokeRequired Then
+			btnCancel.Invoke(New MethodInvoker(AddressOf ClickBtnCancel))
+		Else
+			btnCancel_Click(Nothing, Nothing)
+		End If
+	End Sub
 End Class

@@ -336,7 +336,7 @@ Public Class ThreadReport
         ' This is reached both when the scan finishes and after a cancel. ShowDialog runs on
         ' the worker thread and holds it until the report is closed; the thread then ends.
         frm.UpdatebtnCancel("Close")
-        Dim frmr As New frmReport
+        Dim frmr As New frmReport(frm)
         frmr.iCounts = iCounts
         frmr.sHTypes = Plugin.sSelectedTypes
         ' frmr receives the counts array and the selected type names, which are paired by
@@ -734,7 +734,7 @@ Public Class ThreadReport
         End Select
 
         frm.UpdatebtnCancel("Close")
-        Dim frmr As New frmReport
+        Dim frmr As New frmReport(frm)
         frmr.iCounts = iCounts
         frmr.sHTypes = Plugin.sSelectedTypes
         frmr.ShowDialog()
@@ -1101,7 +1101,7 @@ Public Class ThreadReport
         End Select
 
         frm.UpdatebtnCancel("Close")
-        Dim frmr As New frmReport
+        Dim frmr As New frmReport(frm)
         frmr.iCounts = iCounts
         frmr.sHTypes = Plugin.sSelectedTypes
         frmr.ShowDialog()

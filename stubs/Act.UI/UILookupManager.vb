@@ -14,5 +14,18 @@ Namespace Act.UI
                 dialog.ShowDialog(App)
             End Using
         End Sub
+
+        ''' <summary>Looks up every contact, company or group: the current list holds them all.</summary>
+        Public Sub LookupAllContacts()
+            App.ApplicationState.CurrentContactList = App.ActFramework.Contacts.GetContacts(Nothing)
+        End Sub
+
+        Public Sub LookupAllCompanies()
+            App.ApplicationState.CurrentCompanyList = App.ActFramework.Companies.GetCompanies(Nothing)
+        End Sub
+
+        Public Sub LookupAllGroups()
+            App.ApplicationState.CurrentGroupList = App.ActFramework.Groups.GetGroups(Nothing)
+        End Sub
     End Class
 End Namespace

@@ -5,5 +5,6 @@ Namespace Act.Framework.ComponentModel
         Inclusive
         Exclusive
         OneToOne
+        Includes
     End Enum
 End Namespace

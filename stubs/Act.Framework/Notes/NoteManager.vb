@@ -36,6 +36,10 @@ Namespace Act.Framework.Notes
             Return GetNotes(sortCriteria, record, filter, includePrivate)
         End Function
 
+        Public Function GetNotes(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal filter As IFilterCriteria()) As NoteList
+            Return GetNotes(sortCriteria, record, filter, True)
+        End Function
+
         Public Function GetNotes(ByVal sortCriteria As Object, ByVal record As MutableEntities.MutableEntity, ByVal aggregation As ComponentModel.AggregationType, ByVal filter As IFilterCriteria()) As NoteList
             Return GetNotes(sortCriteria, record, filter, True)
         End Function
