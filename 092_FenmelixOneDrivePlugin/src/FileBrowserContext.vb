@@ -79,7 +79,8 @@ End Class
 Public Class UploadFilesBP
     ''' <summary>Uploads the file into the folder of that id and returns the remote item.</summary>
     Public Function UploadFromDisk(fullname As String, remotePath As String) As Model.File
-        Dim request As New RestSharp.RestRequest(String.Format("{0}/files?name={1}", remotePath, Uri.EscapeDataString(IO.Path.GetFileName(fullname))), RestSharp.Method.POST)
+        Dim request As New RestSharp.RestRequest(remotePath & "/files", RestSharp.Method.POST)
+        request.AddHeader("filename", """" & IO.Path.GetFileName(fullname) & """")
         request.AddFile("file", fullname)
         Dim response = New RestSharp.RestClient(Plugin.MeURL) With {.Authenticator = New Client.AccessTokenAuthenticator(CurrentClient.GetCurrentAccessToken())}.Execute(Of Model.File)(request)
         If response.ResponseStatus <> RestSharp.ResponseStatus.Completed OrElse CInt(response.StatusCode) >= 400 Then Throw New Exceptions.OneDriveException(response)

@@ -120,7 +120,11 @@ Public Class DropboxPluginTests
         Assert.True(MenuItem(menu, "DropboxProperties").Enabled)
         Assert.False(MenuItem(menu, "DropboxConversion").Enabled)
         Dim name As String = Nothing, size As String = Nothing, folder As String = Nothing
-        StorageHost.Answer(Sub() Call New Fenmelix.DropboxPlugin.frmRemoteFileProperties(CType(MenuItem(menu, "DropboxProperties").Tag, Fenmelix.DropboxPlugin.URLFile)).ShowDialog(), New Dictionary(Of String, Action(Of Form)) From {
+        StorageHost.Answer(Sub()
+                               Using props As New Fenmelix.DropboxPlugin.frmRemoteFileProperties(CType(MenuItem(menu, "DropboxProperties").Tag, Fenmelix.DropboxPlugin.URLFile))
+                                   props.ShowDialog()
+                               End Using
+                           End Sub, New Dictionary(Of String, Action(Of Form)) From {
             {"frmRemoteFileProperties", Sub(f)
                                             StorageHost.Pump(400)
                                             name = StorageHost.Find(Of TextBox)(f, "txtName").Text
@@ -189,7 +193,9 @@ Public Class DropboxPluginTests
         Dim result As DialogResult
         Dim opened As List(Of String)
         Try
-            opened = StorageHost.Answer(Sub() result = New Fenmelix.DropboxPlugin.frmMain().ShowDialog())
+            Using main As New Fenmelix.DropboxPlugin.frmMain()
+                opened = StorageHost.Answer(Sub() result = main.ShowDialog())
+            End Using
         Finally
             Registry.SetValue(StorageServices.StorageServer.SettingsKey, "DropboxServerURL", url)
             CObj(StorageHost.Member(PluginType, "iniSettings")).SetKeyValue("Dropbox", "DefaultUploadFolder", "")

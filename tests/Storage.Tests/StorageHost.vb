@@ -141,6 +141,9 @@ Public Class StorageHost
     End Function
 
     Public Sub Close() Implements IDisposable.Dispose
+        ' The windows the add-ons leave undisposed are finalized while the display is still there.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         Server.Dispose()
         MyBase.Dispose()
     End Sub
