@@ -6,13 +6,19 @@ Partial Module Plugin
     Public ACTAPPL As Act.UI.ActApplication
     Public clientID As String = "YOUR_CLIENT_ID"
     Public clientSecret As String = "YOUR_CLIENT_SECRET"
-    Public callBackUrl As String = ServerURL & "/oauth20_desktop.srf"
     Private _currentClient As Client.Client
 
     ''' <summary>The OneDrive service: the setting HKCU\Software\Fenmelix\OneDriveServerURL.</summary>
     Public ReadOnly Property ServerURL As String
         Get
             Return CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "OneDriveServerURL", ""))
+        End Get
+    End Property
+
+    ''' <summary>Where the sign-in page sends the browser back with its code.</summary>
+    Public ReadOnly Property callBackUrl As String
+        Get
+            Return ServerURL & "/oauth20_desktop.srf"
         End Get
     End Property
 

@@ -132,6 +132,12 @@ Namespace StorageServices
         Private Function OneDrive(ByVal context As HttpListenerContext) As JToken
             Dim request = context.Request
             Dim route = request.Url.AbsolutePath.Substring("/onedrive/".Length).Trim("/"c)
+            ' The sign-in page signs anyone in: it sends the browser on to the add-on's address with a code.
+            If route.EndsWith("oauth20_authorize.srf") Then
+                context.Response.Redirect(request.QueryString("redirect_uri") & "?code=" & Guid.NewGuid().ToString("N"))
+                Return New JValue(New Byte() {})
+            End If
+            If route.EndsWith("oauth20_desktop.srf") Then Return New JObject()
             If route.EndsWith("oauth20_token.srf") Then Return New JObject From {{"access_token", Guid.NewGuid().ToString("N")}, {"refresh_token", Guid.NewGuid().ToString("N")}, {"expires_in", 3600}, {"token_type", "bearer"}}
             Dim parts = route.Substring("v5.0/".Length).Split("/"c).Select(AddressOf Uri.UnescapeDataString).ToList()
             Dim files = parts.Last() = "files"

@@ -194,6 +194,20 @@ Public Class OneDrivePluginTests
     End Sub
 
     <Fact>
+    Public Sub SignInPagesCodeIsExchangedForTokens()
+        Dim client As New Fenmelix.OneDrivePlugin.Client.Client("id", "secret", CStr(StorageHost.Member(PluginType, "callBackUrl")), Nothing, Nothing)
+        Dim page = client.GetAuthorizationRequestUrl(New List(Of Fenmelix.OneDrivePlugin.Client.Scope) From {Fenmelix.OneDrivePlugin.Client.Scope.Signin})
+        Dim request = CType(Net.WebRequest.Create(page), Net.HttpWebRequest)
+        Dim landed As String
+        Using response = request.GetResponse()
+            landed = response.ResponseUri.ToString()
+        End Using
+        Dim token = client.GetAccessToken(Text.RegularExpressions.Regex.Match(landed, "code=([^&]+)").Groups(1).Value)
+        Assert.NotEmpty(token.Access_Token)
+        Assert.Equal(token.Access_Token, client.GetCurrentAccessToken())
+    End Sub
+
+    <Fact>
     Public Sub ShortcutNamesItsRemoteItemAndIsTheServicesByItsIcon()
         Dim made As New Fenmelix.OneDrivePlugin.URLFile(StorageHost.LocalFile("r.doc", ""), "http://example.invalid/redir?cid=A1&resid=A1!5")
         Assert.Equal("file.A1.A1!5", made.RemoteID)
