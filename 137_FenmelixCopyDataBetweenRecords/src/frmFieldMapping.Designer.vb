@@ -26,9 +26,9 @@ Partial Class frmFieldMapping
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
-        Me.cboACTFieldSourceVirtual = New Fenmelix.AlleVo.Controls.CboACTFields
-        Me.cboFloating = New Fenmelix.AlleVo.Controls.CboACTFields
-        Me.ListView1 = New Fenmelix.AlleVo.ListViewWithScrollEvent
+        Me.cboACTFieldSourceVirtual = New Fenmelix.ACTExpo.Controls.CboACTFields
+        Me.cboFloating = New Fenmelix.ACTExpo.Controls.CboACTFields
+        Me.ListView1 = New Fenmelix.ACTExpo.ListViewWithScrollEvent
         Me.hColSource = New System.Windows.Forms.ColumnHeader
         Me.hColTarget = New System.Windows.Forms.ColumnHeader
         Me.SuspendLayout()
@@ -93,7 +93,7 @@ Partial Class frmFieldMapping
         Me.cboACTFieldSourceVirtual.Size = New System.Drawing.Size(121, 21)
         Me.cboACTFieldSourceVirtual.Sorted = true
         Me.cboACTFieldSourceVirtual.TabIndex = 4
-        Me.cboACTFieldSourceVirtual.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.Contact
+        Me.cboACTFieldSourceVirtual.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Contact
         Me.cboACTFieldSourceVirtual.Visible = false
         '
         'cboFloating
@@ -128,7 +128,7 @@ Partial Class frmFieldMapping
         Me.cboFloating.Size = New System.Drawing.Size(121, 21)
         Me.cboFloating.Sorted = true
         Me.cboFloating.TabIndex = 1
-        Me.cboFloating.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.Contact
+        Me.cboFloating.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Contact
         Me.cboFloating.Visible = false
         '
         'ListView1
@@ -179,13 +179,13 @@ Partial Class frmFieldMapping
         Me.ResumeLayout(false)
 
 End Sub
-    Friend WithEvents ListView1 As Fenmelix.AlleVo.ListViewWithScrollEvent
+    Friend WithEvents ListView1 As Fenmelix.ACTExpo.ListViewWithScrollEvent
     Friend WithEvents hColSource As System.Windows.Forms.ColumnHeader
     Friend WithEvents hColTarget As System.Windows.Forms.ColumnHeader
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents cboFloating As Fenmelix.AlleVo.Controls.CboACTFields
+    Friend WithEvents cboFloating As Fenmelix.ACTExpo.Controls.CboACTFields
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents cboACTFieldSourceVirtual As Fenmelix.AlleVo.Controls.CboACTFields
+    Friend WithEvents cboACTFieldSourceVirtual As Fenmelix.ACTExpo.Controls.CboACTFields
 
 End Class

@@ -126,7 +126,7 @@ Public Class frmFieldMapping
                                               ThisAddon.Name, System.Windows.Forms.MessageBoxButtons.YesNo, _
                                               System.Windows.Forms.MessageBoxIcon.Warning, _
                                               System.Windows.Forms.MessageBoxDefaultButton.Button2 _
-                                              ) = Windows.Forms.DialogResult.No Then
+                                              ) = System.Windows.Forms.DialogResult.No Then
         Exit Sub
       End If
     End If
@@ -140,10 +140,10 @@ Public Class frmFieldMapping
 
   Private Sub cboFloating_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboFloating.KeyPress
     Select Case e.KeyChar
-      Case Chr(Keys.Escape)
+      Case Chr(System.Windows.Forms.Keys.Escape)
         Me.cboFloating.Text = lvItem.SubItems(cColumnWithCombo).Text
         cboFloating.Visible = False
-      Case Chr(Keys.Enter)
+      Case Chr(System.Windows.Forms.Keys.Enter)
         cboFloating.Visible = False
     End Select
   End Sub

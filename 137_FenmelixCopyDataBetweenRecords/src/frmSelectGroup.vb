@@ -46,7 +46,7 @@ Public Class frmSelectGroup
             ReturnedDetailedSourceType = Component.CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Opportunities_OfGroup
         End If
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
         ' Set only after the user changes the choice, which has already cleared Pairs. Mapping is
         ' reopened while this dialog is still shown.
@@ -56,7 +56,7 @@ Public Class frmSelectGroup
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     ''' <summary>

@@ -11,7 +11,25 @@ End Class
 Public Class RecordsHost
     Inherits HostFixture
 
+    ''' <summary>The windows that came up modal while the launcher started (answered at once).</summary>
+    Public Shared ReadOnly StartWindows As New List(Of String)
+    Private Shared Closer As Timer
+
+    Shared Sub New()
+        Closer = New Timer With {.Interval = 100}
+        AddHandler Closer.Tick, Sub()
+                                    For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                                        StartWindows.Add(f.GetType().Name & "|" & f.Text)
+                                        ' A pack add-on's trial window: Try (the trial goes on).
+                                        Dim tryButton = f.Controls.Find("btnTry", True).OfType(Of Button)().FirstOrDefault()
+                                        If tryButton IsNot Nothing Then tryButton.PerformClick() Else f.Close()
+                                    Next
+                                End Sub
+        Closer.Start()
+    End Sub
+
     Public Sub New()
+        Closer.Stop()
         App.Show()
         Pump(200)
     End Sub
@@ -34,7 +52,15 @@ Public Class RecordsHost
                                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
                                            If handled.Add(f) Then
                                                seen.Add(f.GetType().Name & "|" & f.Text)
-                                               f.BeginInvoke(Sub() respond(f))
+                                               ' A window the answer doesn't fit is closed, so no test waits on it.
+                                               f.BeginInvoke(Sub()
+                                                                 Try
+                                                                     respond(f)
+                                                                 Catch ex As Exception
+                                                                     Console.Error.WriteLine(f.GetType().Name & "|" & f.Text & ": " & ex.Message)
+                                                                     f.Close()
+                                                                 End Try
+                                                             End Sub)
                                            End If
                                        Next
                                    End Sub
@@ -49,7 +75,7 @@ Public Class RecordsHost
     End Function
 
     Public Shared Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+        c.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
     ''' <summary>Stands a General Pack product's trial as first run that many days ago (clsLock's keys).</summary>

@@ -136,11 +136,11 @@ Namespace Component
         Private Sub SelectField()
             Dim cbo As Component.CopyDataBetweenRecords = Control
 
-            Dim LayoutType As AlleVo.ACTFunctions.TableType
+            Dim LayoutType As ACTFunctions.TableType
             Dim frm As AlleVo.FormFields
             LayoutType = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Component.Site.Container.Components)
 
-            If LayoutType = AlleVo.ACTFunctions.TableType.Unknown Then
+            If LayoutType = ACTFunctions.TableType.Unknown Then
                 Dim frmLayoutType As New AlleVo.FormChooseLayoutType
                 frmLayoutType.ShowDialog()
                 LayoutType = frmLayoutType.Returned
@@ -151,25 +151,25 @@ Namespace Component
                 ' The target record type follows the layout type. The default source is contacts
                 ' related to the current record. The second column shows the relationship on
                 ' contact layouts and the company name on the others.
-                Case AlleVo.ACTFunctions.TableType.Contacts
+                Case ACTFunctions.TableType.Contacts
                     cbo.TargetRecordType = TypeOfRecord.Contact
                     cbo.SourceDetailedRecordType = TypeOfDetailedSourceRecord.Contacts_FromAssociated
                     cbo.SecondColumnFieldName = "_Relationship_"
                     cbo.SecondColumnText = "Relationship"
 
-                Case AlleVo.ACTFunctions.TableType.Companies
+                Case ACTFunctions.TableType.Companies
                     cbo.TargetRecordType = TypeOfRecord.Company
                     cbo.SourceDetailedRecordType = TypeOfDetailedSourceRecord.Contacts_OfCompany
                     cbo.SecondColumnFieldName = "TBL_CONTACT.COMPANYNAME"
                     cbo.SecondColumnText = "Company"
 
-                Case AlleVo.ACTFunctions.TableType.Groups
+                Case ACTFunctions.TableType.Groups
                     cbo.TargetRecordType = TypeOfRecord.Group
                     cbo.SourceDetailedRecordType = TypeOfDetailedSourceRecord.Contacts_OfGroup
                     cbo.SecondColumnFieldName = "TBL_CONTACT.COMPANYNAME"
                     cbo.SecondColumnText = "Company"
 
-                Case AlleVo.ACTFunctions.TableType.Opportunities
+                Case ACTFunctions.TableType.Opportunities
                     cbo.TargetRecordType = TypeOfRecord.Opportunity
                     cbo.SourceDetailedRecordType = TypeOfDetailedSourceRecord.Contacts_OfOpp
                     cbo.SecondColumnFieldName = "TBL_CONTACT.COMPANYNAME"
@@ -210,11 +210,11 @@ Namespace Component
         ''' </summary>
         Private Sub SourceType(ByVal sender As Object, ByVal e As System.EventArgs)
             Dim cbo As Component.CopyDataBetweenRecords = Control
-            Dim LayoutType As AlleVo.ACTFunctions.TableType
+            Dim LayoutType As ACTFunctions.TableType
 
             LayoutType = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Component.Site.Container.Components)
 
-            If LayoutType = AlleVo.ACTFunctions.TableType.Unknown Then
+            If LayoutType = ACTFunctions.TableType.Unknown Then
                 Dim frmLayoutType As New AlleVo.FormChooseLayoutType
                 frmLayoutType.ShowDialog()
                 LayoutType = frmLayoutType.Returned
@@ -222,7 +222,7 @@ Namespace Component
 
             Select Case LayoutType
 
-                Case AlleVo.ACTFunctions.TableType.Contacts
+                Case ACTFunctions.TableType.Contacts
                     Dim frm As New frmSelectContact(cbo, Me)
                     Dim dlgResult As DialogResult = frm.ShowDialog()
 
@@ -241,7 +241,7 @@ Namespace Component
                     End If
 
 
-                Case AlleVo.ACTFunctions.TableType.Opportunities
+                Case ACTFunctions.TableType.Opportunities
                     Dim frm As New frmSelectOpp(cbo, Me)
                     Dim dlgResult As DialogResult = frm.ShowDialog()
 
@@ -254,7 +254,7 @@ Namespace Component
                         End If
                     End If
 
-                Case AlleVo.ACTFunctions.TableType.Groups
+                Case ACTFunctions.TableType.Groups
                     Dim frm As New frmSelectGroup(cbo, Me)
                     Dim dlgResult As DialogResult = frm.ShowDialog()
 
@@ -267,7 +267,7 @@ Namespace Component
                         End If
                     End If
 
-                Case AlleVo.ACTFunctions.TableType.Companies
+                Case ACTFunctions.TableType.Companies
                     Dim frm As New frmSelectCompany(cbo, Me)
                     Dim dlgResult As DialogResult = frm.ShowDialog()
 

@@ -15,7 +15,7 @@ Imports Act.UI
 
 
 Namespace Component
-    <System.ComponentModel.Designer(GetType(System.Windows.Forms.Design.ControlDesigner))> _
+    <System.ComponentModel.Designer(GetType(ControlDesigner))> _
     <Act.Shared.ComponentModel.LayoutToolboxItemFriendlyNameAttribute()> _
     <System.ComponentModel.ToolboxItemFilter("Standard")> _
     <Act.Shared.ComponentModel.Tabable(True)> _
@@ -1181,6 +1181,11 @@ Namespace Component
             End Set
 
         End Property
+        ' The host asks the kinds of field the control may be bound to: any.
+        Public Function GetFieldTypeFilter() As Act.Framework.Database.FieldDataType() Implements Act.Framework.ComponentModel.IMutableEntityFieldBoundControl.GetFieldTypeFilter
+            Return Nothing
+        End Function
+
         Private Sub CopyDataBetweenRecords_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
             If Me.Columns.Count > 0 Then
 
@@ -1730,7 +1735,7 @@ Namespace Component
                 End If
             End If
 
-            AlleVo.PhoneManager.SetPhone(ACTRecord, f.Name, v, CInt(slot), False)
+            Fenmelix.ACTExpo.PhoneManager.SetPhone(ACTRecord, f.Name, v, CInt(slot), False)
 
 
         End Sub

@@ -49,6 +49,11 @@ Namespace Act.Framework.Companies
             Return GetCompaniesByID(sortCriteria, {contact.CompanyID})
         End Function
 
+        ''' <summary>The companies an opportunity is linked to (TBL_OPPORTUNITY_COMPANY), sorted.</summary>
+        Public Function GetCompaniesByStaticOpportunity(ByVal opportunity As Opportunities.Opportunity, ByVal sortCriteria As Object) As CompanyList
+            Return GetCompaniesByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_COMPANY", "OPPORTUNITYID", opportunity.ID, "COMPANYID"))
+        End Function
+
         ''' <summary>The records with these IDs, in the order of the sort criteria (else of the IDs).</summary>
         Public Function GetCompaniesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As CompanyList
             Dim table = Framework.Store.Table("TBL_COMPANY")

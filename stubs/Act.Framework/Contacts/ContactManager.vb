@@ -20,6 +20,24 @@ Namespace Act.Framework.Contacts
             Return New ContactList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Contact(Framework, r))
         End Function
 
+        ''' <summary>The contacts linked to these companies (their COMPANYID), sorted.</summary>
+        Public Function GetContactsFromCompanies(ByVal companyIds As Guid(), ByVal sortCriteria As Object) As ContactList
+            Dim ids = If(companyIds, {}).Select(Function(g) g.ToString()).ToList()
+            Dim rows = Framework.Store.Table("TBL_CONTACT").Rows.Cast(Of DataRow)().Where(Function(r) r.Table.Columns.Contains("COMPANYID") AndAlso ids.Contains(r("COMPANYID").ToString(), StringComparer.OrdinalIgnoreCase))
+            Return New ContactList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Contact(Framework, r))
+        End Function
+
+        ''' <summary>The static members of these groups, each once, sorted.</summary>
+        Public Function GetContactsFromGroups(ByVal groupIds As Guid(), ByVal sortCriteria As Object) As ContactList
+            Dim groups = New Groups.GroupManager(Framework).GetGroupsByID(Nothing, groupIds)
+            Return GetContactsByID(sortCriteria, groups.SelectMany(Function(g) g.GetContacts(Nothing)).Select(Function(c) c.ID).ToArray())
+        End Function
+
+        ''' <summary>The contacts of an opportunity (TBL_OPPORTUNITY_CONTACT), sorted.</summary>
+        Public Function GetContactsFromOpportunity(ByVal opportunityId As Guid, ByVal sortCriteria As Object) As ContactList
+            Return GetContactsByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_CONTACT", "OPPORTUNITYID", opportunityId, "CONTACTID"))
+        End Function
+
         ''' <summary>The company fields copied to the linked contacts' fields.</summary>
         Public Function GetLinkedCompanyContactFieldsMap() As CompanyContactMapItem()
             Dim table = Framework.Store.Table("TBL_COMPANY_CONTACT_MAP")

@@ -40,6 +40,21 @@ Namespace Act.Framework.Groups
             Return New GroupList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Group(Framework, r))
         End Function
 
+        ''' <summary>The groups a contact is a static member of (TBL_GROUP_CONTACT), sorted.</summary>
+        Public Function GetGroupsByStaticContact(ByVal contact As Contacts.Contact, ByVal sortCriteria As Object) As GroupList
+            Return GetGroupsByID(sortCriteria, Framework.Store.Linked("TBL_GROUP_CONTACT", "CONTACTID", contact.ID, "GROUPID"))
+        End Function
+
+        ''' <summary>The groups whose query takes the contact in: the stand-in holds no query-based groups.</summary>
+        Public Function GetContactDynamicGroupMembership(ByVal contact As Contacts.Contact, ByVal sortCriteria As Object) As GroupList
+            Return New GroupList(New Group() {})
+        End Function
+
+        ''' <summary>The groups an opportunity is linked to (TBL_OPPORTUNITY_GROUP), sorted.</summary>
+        Public Function GetGroupsByStaticOpportunity(ByVal opportunity As Opportunities.Opportunity, ByVal sortCriteria As Object) As GroupList
+            Return GetGroupsByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_GROUP", "OPPORTUNITYID", opportunity.ID, "GROUPID"))
+        End Function
+
         ''' <summary>A field of the group records by real name (TBL_GROUP.NAME) or display name.</summary>
         Public Function GetGroupFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As GroupFieldDescriptor
             Dim fd = Framework.Store.Field(name)

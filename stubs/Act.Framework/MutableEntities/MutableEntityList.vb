@@ -40,6 +40,14 @@ Namespace Act.Framework.MutableEntities
             Return item IsNot Nothing AndAlso Items.Any(Function(x) x.ID = item.ID)
         End Function
 
+        ''' <summary>Puts the records in the order of the sort criteria.</summary>
+        Public Sub Sort(ByVal sortCriteria As Object)
+            Dim rows = StandInStore.Sorted(Items.Select(Function(x) x.Row).ToList(), sortCriteria).ToList()
+            Dim byRow = Items.ToDictionary(Function(x) x.Row)
+            Items.Clear()
+            Items.AddRange(rows.Select(Function(r) byRow(r)))
+        End Sub
+
         Public Function ToArray() As T()
             Return Items.ToArray()
         End Function

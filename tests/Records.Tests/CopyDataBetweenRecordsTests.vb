@@ -1,0 +1,208 @@
+' 137 CopyDataBetweenRecords: a list of the records related to the current one, copying the mapped
+' fields of the one picked into the current record (on the contact layout: the contact's company,
+' whose name goes to the contact's Company and whose ID to its Company ID).
+Imports Act.Framework.Contacts
+Imports ActHost
+Imports Fenmelix.CopyDataBetweenRecords.Component
+Imports Records.Tests.RecordsHost
+
+<Collection("Records")>
+Public Class CopyDataBetweenRecordsTests
+    Private Const DemoCorp As String = "d0000000-0000-4000-8000-000000000001"
+    Private ReadOnly Fixture As RecordsHost
+
+    Public Sub New(ByVal fixture As RecordsHost)
+        Me.Fixture = fixture
+        fixture.App.ShowDetailView("Contact")
+    End Sub
+
+    Private ReadOnly Property List As CopyDataBetweenRecords
+        Get
+            Return CType(Fixture.LayoutControl(GetType(CopyDataBetweenRecords).FullName), CopyDataBetweenRecords)
+        End Get
+    End Property
+
+    Private Function Contact(ByVal index As Integer) As Contact
+        Return Fixture.App.ApplicationState.CurrentContactList(index)
+    End Function
+
+    Private Function Value(ByVal index As Integer, ByVal field As String) As String
+        Return CStr(Fixture.App.ActFramework.Contacts.GetFieldDescriptor(field, True).GetValue(Contact(index)))
+    End Function
+
+    Private Sub SetValue(ByVal index As Integer, ByVal field As String, ByVal v As String)
+        Fixture.App.ActFramework.Contacts.GetFieldDescriptor(field, True).SetValue(Contact(index), v)
+        Contact(index).Update()
+    End Sub
+
+    ''' <summary>Shows the contact and waits for the list's background load (and its copy).</summary>
+    Private Sub Show(ByVal index As Integer)
+        Fixture.App.ApplicationState.CurrentContact = Contact(index)
+        Pump(700)
+    End Sub
+
+    Private Shared Function Rows(ByVal l As ListView) As String()
+        Return l.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "|" & i.SubItems(1).Text).ToArray()
+    End Function
+
+    Private Shared Sub Press(ByVal l As ListView, ByVal which As MouseButtons, Optional ByVal item As Integer = 0)
+        ' The layout sizes the list, which widens its columns (each half the width).
+        l.Width += 1
+        Dim at = l.Items(item).Bounds
+        Raise(l, "OnMouseDown", New MouseEventArgs(which, 1, at.X + 5, at.Y + at.Height \ 2, 0))
+    End Sub
+
+    <Fact>
+    Public Sub ListsTheCurrentContactsCompanyWithItsIndustry()
+        Show(0)
+        Assert.Equal({"Demo Corp|Software"}, Rows(List))
+        Show(2)
+        Assert.Equal({"Circle Services|Services"}, Rows(List))
+    End Sub
+
+    <Fact>
+    Public Sub AClickCopiesTheMappedFieldsAndStoresTheID_AfterAskingWhenSetTo()
+        Show(0)
+        SetValue(0, "TBL_CONTACT.COMPANYNAME", "Old name")
+        Try
+            List.PromptBeforeChanges = True
+            Dim seen = Answer(Sub() Press(List, MouseButtons.Left), Sub(m) m.DialogResult = DialogResult.No)
+            Assert.Single(seen)
+            Assert.Equal("Old name", Value(0, "TBL_CONTACT.COMPANYNAME"))
+            List.PromptBeforeChanges = False
+            Press(List, MouseButtons.Left)
+            Assert.Equal("Demo Corp", Value(0, "TBL_CONTACT.COMPANYNAME"))
+            Assert.Equal(DemoCorp, Value(0, "TBL_CONTACT.COMPANYID"))
+        Finally
+            List.PromptBeforeChanges = False
+            SetValue(0, "TBL_CONTACT.COMPANYNAME", "Demo Corp")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ShowingARecordCopiesFromTheStoredOneUnlessSwitchedOff()
+        Try
+            For Each off In {True, False}
+                List.DoNotAutomaticallyUpdateTargetFields = off
+                Show(1)
+                SetValue(0, "TBL_CONTACT.COMPANYNAME", "Old name")
+                Show(0)
+                Assert.Equal(If(off, "Old name", "Demo Corp"), Value(0, "TBL_CONTACT.COMPANYNAME"))
+                Assert.Equal(Not off, List.Items(0).Selected)
+            Next
+        Finally
+            List.DoNotAutomaticallyUpdateTargetFields = False
+            SetValue(0, "TBL_CONTACT.COMPANYNAME", "Demo Corp")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RightClickClearsTheTargetFieldsAndUpdatesTheList()
+        Show(0)
+        Try
+            Dim field = GetType(CopyDataBetweenRecords).GetField("_ContextMenu1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            ' The menu runs its own loop while shown: another thread closes it.
+            Using closer As New Threading.Timer(Sub()
+                                                    Dim shown = CType(field.GetValue(List), ContextMenu)
+                                                    If shown Is Nothing Then Return
+                                                    Dim tracker = GetType(Menu).GetProperty("Tracker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shown)
+                                                    tracker.GetType().GetMethod("Deactivate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(tracker, Nothing)
+                                                End Sub, Nothing, 300, 300)
+                Press(List, MouseButtons.Right)
+            End Using
+            Dim menu = CType(field.GetValue(List), ContextMenu)
+            Assert.Equal({"Clear Target Fields", "Update", "-", "Online help", "About..."}, menu.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray())
+            menu.MenuItems(0).PerformClick()
+            Assert.Equal("", Value(0, "TBL_CONTACT.COMPANYNAME"))
+            Assert.Equal("", Value(0, "TBL_CONTACT.COMPANYID"))
+            ' Update reloads: the contact now has no company.
+            menu.MenuItems(1).PerformClick()
+            Pump(700)
+            Assert.Empty(List.Items)
+        Finally
+            SetValue(0, "TBL_CONTACT.COMPANYID", DemoCorp)
+            SetValue(0, "TBL_CONTACT.COMPANYNAME", "Demo Corp")
+            Show(1) : Show(0)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheContactsGroupsSortByAClickedColumn()
+        Dim groups As New CopyDataBetweenRecords With {.SourceRecordType = CopyDataBetweenRecords.TypeOfRecord.Group,
+            .SourceDetailedRecordType = CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Groups,
+            .TargetRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact, .SecondColumnFieldName = "TBL_GROUP.DESCRIPTION",
+            .DoNotAutomaticallyUpdateTargetFields = True, .Size = New Size(300, 120)}
+        groups.FieldDescriptor = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_RECORD_ID", True)
+        Dim view = Fixture.App.DetailViews("Contact")
+        view.PlaceLayoutControl(groups)
+        Try
+            Show(0)
+            Assert.Equal({"Customers", "Key Accounts", "Newsletter"}, groups.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+            Assert.Equal("Monthly newsletter", groups.Items(2).SubItems(1).Text)
+            For Each expected In New String()() {New String() {"Customers", "Key Accounts", "Newsletter"}, New String() {"Newsletter", "Key Accounts", "Customers"}}
+                Raise(groups, "OnColumnClick", New ColumnClickEventArgs(0))
+                Assert.Equal(expected, groups.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+            Next
+        Finally
+            view.PanelDetail.Controls.Remove(groups)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CopiedValuesTakeTheTargetFieldsType()
+        Dim number = Fixture.App.ActFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.AGE", True)
+        Assert.Equal(42, CopyDataBetweenRecords.FormatDataForFieldWriting(number, "41.6"))
+        Assert.Null(CopyDataBetweenRecords.FormatDataForFieldWriting(number, "n/a"))
+        Dim yesNo = Fixture.App.ActFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.CUSTOMER", True)
+        Assert.Equal(True, CopyDataBetweenRecords.FormatDataForFieldWriting(yesNo, "True"))
+        Assert.Null(CopyDataBetweenRecords.FormatDataForFieldWriting(yesNo, "maybe"))
+        Dim text = Fixture.App.ActFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.JOBTITLE", True)
+        Assert.Equal("x", CopyDataBetweenRecords.FormatDataForFieldWriting(text, "x"))
+    End Sub
+
+    <Fact>
+    Public Sub PlacedInTheDesignerItAsksTheFieldAndItsVerbsSetSourceSecondColumnAndMapping()
+        Dim designer As LayoutDesigner = Nothing
+        Dim seen = Answer(Sub() designer = New LayoutDesigner(GetType(CopyDataBetweenRecords), Fixture.App.DetailViews("Company")),
+                          Sub(f)
+                              Dim l = Find(Of ListBox)(f, "ListBox1")
+                              l.SelectedItem = l.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Industry")
+                              Find(Of Button)(f, "btnOK").PerformClick()
+                          End Sub)
+        Assert.Equal({"FormFields"}, seen.Select(Function(s) s.Split("|"c)(0)).ToArray())
+        Dim c = CType(designer.Control, CopyDataBetweenRecords)
+        Assert.Equal(CopyDataBetweenRecords.TypeOfRecord.Company, c.TargetRecordType)
+        Assert.Equal(CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Contacts_OfCompany, c.SourceDetailedRecordType)
+        Assert.Equal("Industry", c.FieldDescriptor.DisplayName)
+        Assert.Equal({"Select Source Type...", "Map Fields...", "Select Second Column Field..."}, designer.Verbs.Cast(Of System.ComponentModel.Design.DesignerVerb)().Select(Function(v) v.Text).ToArray())
+
+        ' Source: the company's opportunities (the choice clears the mapping and goes on to it).
+        c.Pairs = "TBL_OPPORTUNITY.NAME=TBL_COMPANY.INDUSTRY"
+        seen = Answer(Sub() designer.RunVerb("Select Source Type..."),
+                      Sub(f)
+                          If f.Name = "frmSelectCompany" Then
+                              Find(Of RadioButton)(f, "rbOpps").Checked = True
+                              Find(Of Button)(f, "btnOK").PerformClick()
+                          Else
+                              f.DialogResult = DialogResult.Cancel
+                          End If
+                      End Sub)
+        Assert.Equal({"frmSelectCompany", "frmFieldMapping"}, seen.Select(Function(s) s.Split("|"c)(0)).Take(2).ToArray())
+        Assert.Equal(CopyDataBetweenRecords.TypeOfRecord.Opportunity, c.SourceRecordType)
+        Assert.Equal(CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Opportunities_OfCompany, c.SourceDetailedRecordType)
+        Assert.Equal("", c.Pairs)
+        Assert.Equal("TBL_OPPORTUNITY.ESTIMATEDCLOSEDATE", c.SecondColumnFieldName)
+
+        ' Second column: a field of the source (opportunity) records.
+        seen = Answer(Sub() designer.RunVerb("Select Second Column Field..."),
+                      Sub(f)
+                          Dim combo = Find(Of ComboBox)(f, "CboACTFields1")
+                          combo.SelectedItem = combo.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Stage")
+                          Find(Of Button)(f, "btnOK").PerformClick()
+                      End Sub)
+        Assert.Equal({"frmSelectSecondColumn"}, seen.Select(Function(s) s.Split("|"c)(0)).ToArray())
+        Assert.Equal("TBL_OPPORTUNITY.STAGE", c.SecondColumnFieldName)
+        Assert.Equal("Stage", c.SecondColumnText)
+        designer.Surface.Dispose()
+    End Sub
+End Class
