@@ -85,6 +85,34 @@ Public Class DropboxPluginTests
     End Sub
 
     <Fact>
+    Public Sub PreferencesMoveTheDataFolderAndReloadTheUploadFolder()
+        Dim addon As Object = StorageHost.Member(PluginType, "thisAddon")
+        Dim setting = StorageHost.Member("Fenmelix.DropboxPlugin.AppSettings", "DATAPATH")
+        Dim folder = IO.Path.GetDirectoryName(StorageHost.LocalFile("x", ""))
+        IO.File.WriteAllText(IO.Path.Combine(folder, IO.Path.GetFileName(CStr(CObj(StorageHost.Member(PluginType, "iniSettings")).Filename))), "[Dropbox]" & vbCrLf & "DefaultUploadFolder=/Moved" & vbCrLf)
+        IO.Directory.CreateDirectory(Remote("/Moved"))
+        Dim shown As String = Nothing
+        Try
+            StorageHost.Answer(Sub() Host.App.RunCommand("act-ui://com.act/application/menu/tools/DB Plugin for Act!"), New Dictionary(Of String, Action(Of Form)) From {
+                {"frmMain", Sub(f)
+                                StorageHost.Pump(300)
+                                StorageHost.MenuItem(f, "mnuPreferences").PerformClick()
+                                shown = StorageHost.Find(Of TextBox)(f, "txtDefaultRemoteFolderPath").Text
+                                f.Close()
+                            End Sub},
+                {"frmPreferences", Sub(f)
+                                       f.Controls.OfType(Of TextBox)().Single().Text = folder
+                                       f.Controls.OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
+                                   End Sub}})
+            Assert.Equal(folder, CStr(addon.ApplicationSettings.GetSettingFromAllLocations(setting)))
+        Finally
+            addon.ApplicationSettings.SetSetting(setting, addon.DataFolder, Nothing)
+            GetType(Fenmelix.DropboxPlugin.URLFile).Assembly.GetType(PluginType).GetMethod("Initialize_DefaultUploadFolder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        End Try
+        Assert.Equal("/Moved", shown)
+    End Sub
+
+    <Fact>
     Public Sub UploadStoresTheFileOnDropboxAndAttachesItsShortcut()
         StorageHost.SetMember(PluginType, "DefaultUploadFolderPath", "/Quotes")
         Assert.True(UploadShortcut("quote.txt", "Q-1"))

@@ -76,6 +76,12 @@ Public Class StorageHost
         Return CType(f.Controls.Find(name, True).First(), T)
     End Function
 
+    ''' <summary>A menu item of the window's menu bar by name, at any depth.</summary>
+    Public Shared Function MenuItem(ByVal f As Form, ByVal name As String) As ToolStripMenuItem
+        Dim all As Func(Of ToolStripItemCollection, IEnumerable(Of ToolStripMenuItem)) = Function(items) items.OfType(Of ToolStripMenuItem)().SelectMany(Function(i) {i}.Concat(all(i.DropDownItems)))
+        Return all(f.Controls.OfType(Of MenuStrip)().Single().Items).Single(Function(i) i.Name = name)
+    End Function
+
     ''' <summary>Runs the message loop for a while (the windows' one-shot timers).</summary>
     Public Shared Sub Pump(ByVal milliseconds As Integer)
         Dim until = Date.Now.AddMilliseconds(milliseconds)
