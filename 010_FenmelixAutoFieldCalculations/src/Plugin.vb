@@ -87,14 +87,15 @@ Public Class Plugin
         End Using
     End Sub
 
-    ''' <summary>Fills a list with the calculations and series of a table (display names, series in
-    ''' brackets) valid for this database, selecting the given one.</summary>
+    ''' <summary>Fills a list with the calculation and series files of a table (shown by display name,
+    ''' series in brackets) valid for this database, selecting the given one.</summary>
     Friend Shared Sub PopulateList(ByVal cbo As ComboBox, ByVal DefaultCalc As CalculationFile, ByVal Table As ACTFunctions.TableType)
         cbo.Items.Clear()
+        cbo.DisplayMember = "DisplayName"
         For Each sFile In IO.Directory.GetFiles(DataPath)
             Dim cf As New CalculationFile(New AFCFile(sFile))
             If cf.TypeOfFile <> TypeOfFile.Neither AndAlso cf.Table = Table AndAlso cf.Scope <> CalculationFile.ScopeType.ForAnotherDB Then
-                cbo.Items.Add(cf.File.DisplayName)
+                cbo.Items.Add(cf.File)
                 If DefaultCalc IsNot Nothing AndAlso DefaultCalc.File.Fullname = cf.File.Fullname Then cbo.SelectedIndex = cbo.Items.Count - 1
             End If
         Next

@@ -87,6 +87,7 @@ Friend Class AssignmentManager
     Public Sub New(ByVal dbName As String)
         ' fm is module-level, so each new manager replaces the monitor that the change handler
         ' is attached to.
+        If fm IsNot Nothing Then RemoveHandler fm.ChangeEvent, AddressOf tm_ChangeEvent
         fm = New FieldMonitor("AutoFieldCalc")
         Log.Write("Connection FieldMonitor created")
         AddHandler fm.ChangeEvent, AddressOf tm_ChangeEvent

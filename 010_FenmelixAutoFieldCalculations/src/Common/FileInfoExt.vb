@@ -15,9 +15,9 @@ Friend Class FileInfoExt
 
   Public ReadOnly Property NameWithoutExtension() As String
     Get
-      ' Strips the directory, the extension and backslashes, e.g. "C:\Data\report.txt" gives
+      ' Strips the directory, the extension and (back)slashes, e.g. "C:\Data\report.txt" gives
       ' "report".
-      Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "")
+      Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "").Replace("/", "")
     End Get
   End Property
 
