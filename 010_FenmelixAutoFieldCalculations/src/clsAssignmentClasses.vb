@@ -22,6 +22,13 @@ Module modManagementOfFieldChanges
         End If
     End Sub
 
+    Friend Sub tm_ExitEvent(ByVal ac As ActFieldControl)
+        Log.Write("ExitEvent PickedUp: " + ac.Name)
+        ' The exit assignment for this database takes precedence over one for all databases.
+        Dim ass As clsAssignment = AssignmentMgr.GetExitAssignment(ac.Name)
+        If ass IsNot Nothing Then LaunchIt(ass)
+    End Sub
+
     Public Sub GenerateReport()
         Dim oWriter As StreamWriter
         Dim iCounter As Integer
@@ -87,10 +94,11 @@ Friend Class AssignmentManager
     Public Sub New(ByVal dbName As String)
         ' fm is module-level, so each new manager replaces the monitor that the change handler
         ' is attached to.
-        If fm IsNot Nothing Then RemoveHandler fm.ChangeEvent, AddressOf tm_ChangeEvent
+        If fm IsNot Nothing Then RemoveHandler fm.ChangeEvent, AddressOf tm_ChangeEvent : RemoveHandler fm.ExitEvent, AddressOf tm_ExitEvent
         fm = New FieldMonitor("AutoFieldCalc")
         Log.Write("Connection FieldMonitor created")
         AddHandler fm.ChangeEvent, AddressOf tm_ChangeEvent
+        AddHandler fm.ExitEvent, AddressOf tm_ExitEvent
         _DBName = dbName
         ' One file per database, named by its core name. For example, a database named Sales
         ' uses DataPath\Assignments_Sales.asg.

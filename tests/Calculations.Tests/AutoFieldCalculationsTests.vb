@@ -39,6 +39,23 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub LeavingAFieldRunsTheCalculationAssignedToItsExit()
+        H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", """left "" & [TBL_CONTACT.JOBTITLE]"), type:=1)
+        TypeTitle("Clerk")
+        Assert.Equal("left Clerk", F.Value("CUST_DOCUMENT"))
+    End Sub
+
+    <Fact>
+    Public Sub TheAssignmentReportListsEachAssignmentOfThisAndAllDatabases()
+        H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", """x"""))
+        H.Run(Sub() H.Invoke("modManagementOfFieldChanges", "GenerateReport"))
+        Dim report = IO.File.ReadAllLines(IO.Path.Combine(AFC.Plugin.DataPath, "FieldAssignments.txt"))
+        Assert.Contains("ASSIGNMENTS FOR DATABASE ActDemo", report)
+        Assert.Contains("When value of contact field 'Title' changes, the 'Doc' calculation is run.", report)
+        Assert.Equal("No assignment", report.Last())
+    End Sub
+
+    <Fact>
     Public Sub TheOverwriteRuleKeepsAppendsOrReplacesAFilledTarget()
         F.Type("CUST_DOCUMENT", "old")
         H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", "[TBL_CONTACT.JOBTITLE]", overwrite:=0))
