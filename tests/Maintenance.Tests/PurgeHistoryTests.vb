@@ -1,0 +1,133 @@
+' 039 PurgeHistory: its command (past the trial window) purges the histories or notes of the current
+' contact that meet the criteria its Plugin holds, logs the run, and its report counts them; its
+' date-range picker; nothing runs once the trial is over.
+Imports Microsoft.Win32
+Imports Fenmelix.PurgeHistory
+
+<Collection("Maintenance")>
+Public Class PurgeHistoryTests
+    Private ReadOnly F As MaintenanceHost
+
+    Public Sub New(ByVal fixture As MaintenanceHost)
+        F = fixture
+        Plugin.ThisAddon.IsCurrentlyRegistered = False
+        Trial(0)
+    End Sub
+
+    ''' <summary>The trial as begun that many days ago (the add-on's lock keys, encrypted as it reads them).</summary>
+    Private Shared Sub Trial(ByVal days As Integer)
+        Dim crypto = GetType(Plugin).Assembly.GetType("Fenmelix.PurgeHistory.Common.Crypto")
+        Dim enc = Function(s As String) CStr(crypto.GetMethod("EncryptString").Invoke(Nothing, {s}))
+        Using first = Registry.CurrentUser.CreateSubKey("Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"),
+              last = Registry.CurrentUser.CreateSubKey("Software\Classes\Software\Microsoft\Windows\CurrentVersion\")
+            first.SetValue(enc("FirstRun" & Plugin.ThisAddon.SoftwareLetterCode), enc(Now.AddDays(-days).ToString()))
+            last.SetValue(enc("LastRun" & Plugin.ThisAddon.SoftwareLetterCode), enc(Now.ToString()))
+        End Using
+    End Sub
+
+    Private Shared Sub Criteria(ByVal kind As Plugin.RecordType, ByVal regarding As String, ByVal startsWith As Boolean, Optional ByVal types As String() = Nothing)
+        Plugin.iType = kind : Plugin.iLookup = Plugin.Lookup.CurrentRecord
+        Plugin.sRegardingSearched = regarding : Plugin.bStartRegarding = startsWith
+        Plugin.sSelectedTypes = If(types, New String(0) {})
+        Plugin.bAllDates = True : Plugin.bAllUsers = True
+    End Sub
+
+    ''' <summary>Runs the command: the trial window answered by its button, the progress window closed
+    ''' once the run says OK. Returns the windows seen.</summary>
+    Private Function Purge(ByVal trialButton As String) As List(Of String)
+        Dim seen As New List(Of String)
+        MaintenanceHost.Answer(Sub() Assert.True(F.App.RunCommand(Plugin.Urn)),
+                               Sub(f)
+                                   If Not seen.Contains(f.Name) Then seen.Add(f.Name)
+                                   If f.Name = "FormTrial" Then
+                                       seen.Add("Try enabled: " & MaintenanceHost.Find(Of Button)(f, "btnTry").Enabled)
+                                       MaintenanceHost.Find(Of Button)(f, trialButton).PerformClick()
+                                   ElseIf f.GetType().Name = "MessageBoxForm" Then
+                                       f.Close()
+                                   ElseIf TypeOf f Is FormPB AndAlso MaintenanceHost.Find(Of Button)(f, "btnCancel").Text = "OK" Then
+                                       MaintenanceHost.Find(Of Button)(f, "btnCancel").PerformClick()
+                                   End If
+                               End Sub)
+        Return seen
+    End Function
+
+    <Fact>
+    Public Sub PurgesTheCurrentContactsHistoriesInTheTrial()
+        Dim c = F.Contact(1)
+        F.AddHistory(c, "Call Completed", "Purge me please", #11/8/2026#)
+        F.AddHistory(c, "Call Completed", "Keep me, purge me", #11/8/2026#)
+        Criteria(Plugin.RecordType.History, "purge me", True)
+        Assert.Contains("FormPB", Purge("btnTry"))
+        Assert.DoesNotContain("Purge me please", F.Regardings(c))
+        Assert.Contains("Keep me, purge me", F.Regardings(c))
+        Dim log = IO.File.ReadAllText(Plugin.LogFile)
+        Assert.Contains("Contact records", log)
+        Assert.Contains("Regarding: Start with 'purge me'", log)
+    End Sub
+
+    <Fact>
+    Public Sub PurgesTheCurrentContactsNotesStartingWithTheText()
+        Dim c = F.Contact(2)
+        Dim notes = Function() F.App.ActFramework.Notes.GetNotes(Nothing, c, Nothing, True).Select(Function(n) n.NoteText).ToArray()
+        Dim others = notes().Where(Function(n) Not n.StartsWith("Asked")).ToArray()
+        Criteria(Plugin.RecordType.Notes, "asked", True)
+        Purge("btnTry")
+        Assert.Equal(others, notes())
+        Assert.Contains("Record Type: Notes", IO.File.ReadAllText(Plugin.LogFile))
+    End Sub
+
+    <Fact>
+    Public Sub NothingIsPurgedOnceTheTrialIsOver()
+        Dim c = F.Contact(1)
+        F.AddHistory(c, "Call Completed", "Expired trial", #11/9/2026#)
+        Trial(30)
+        Criteria(Plugin.RecordType.History, "Expired trial", True)
+        Dim seen = Purge("btnCancel")
+        Assert.Contains("Try enabled: False", seen)
+        Assert.DoesNotContain("FormPB", seen)
+        Assert.Contains("Expired trial", F.Regardings(c))
+    End Sub
+
+    <Fact>
+    Public Sub TheReportCountsTheMatchingHistoriesPerType()
+        Dim c = F.Contact(1)
+        F.AddHistory(c, "To-do Not Done", "Count this", #11/10/2026#)
+        F.AddHistory(c, "To-do Not Done", "Count this too", #11/10/2026#)
+        Criteria(Plugin.RecordType.History, "Count this", True, {"To-do Not Done", "Call Received"})
+        Dim rows As String() = Nothing, total As String = Nothing, asked = False
+        Using pb As New FormPB With {.Type = FormPB.Operation.Report}
+            MaintenanceHost.Answer(Sub() pb.ShowDialog(),
+                                   Sub(f)
+                                       If Not TypeOf f Is frmReport OrElse asked Then Return
+                                       asked = True
+                                       ' The worker thread's window, activated (Xvfb has no window manager), read and closed there.
+                                       f.BeginInvoke(Sub()
+                                                         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                                                         rows = MaintenanceHost.Find(Of ListView)(f, "lvwReport").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
+                                                         total = MaintenanceHost.Find(Of Label)(f, "lblTotal").Text
+                                                         MaintenanceHost.Find(Of Button)(f, "btnOK").PerformClick()
+                                                     End Sub)
+                                   End Sub)
+        End Using
+        Assert.Equal({"To-do Not Done=2"}, rows)
+        Assert.Equal("2 records found.", total)
+        Assert.Contains("Count this", F.Regardings(c))
+    End Sub
+
+    <Fact>
+    Public Sub TheDateRangePickerReturnsTheTypedDates()
+        Using cal As New frmCalendar With {.datFromDate = #1/1/2026#, .datToDate = #1/31/2026#}
+            MaintenanceHost.Answer(Sub() cal.ShowDialog(),
+                                   Sub(f)
+                                       If f IsNot cal OrElse f.Tag IsNot Nothing Then Return
+                                       f.Tag = "seen"
+                                       Assert.Equal(#1/1/2026#.ToShortDateString(), MaintenanceHost.Find(Of TextBox)(f, "txtFrom").Text)
+                                       MaintenanceHost.Find(Of TextBox)(f, "txtTo").Text = #2/15/2026#.ToShortDateString()
+                                       f.BeginInvoke(Sub() MaintenanceHost.Find(Of Button)(f, "btnOK").PerformClick())
+                                   End Sub)
+            Assert.Equal(DialogResult.OK, cal.DialogResult)
+            Assert.Equal(#1/1/2026#, cal.datFromDate)
+            Assert.Equal(#2/15/2026#, cal.datToDate)
+        End Using
+    End Sub
+End Class
