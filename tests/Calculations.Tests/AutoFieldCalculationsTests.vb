@@ -46,6 +46,29 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub APromptAsksForTheValueAndAMessageWritesNothing()
+        H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", "PromptBox(""Document of "" & [TBL_CONTACT.JOBTITLE] & ""?"")"))
+        Dim asked As String = Nothing
+        H.Run(Sub() F.Type("JOBTITLE", "Agent"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmPrompt", Sub(p)
+                              asked = H.Find(Of Label)(p, "Label1").Text
+                              H.Find(Of TextBox)(p, "txtReturnedValue").Text = "agent.doc"
+                              H.Find(Of Button)(p, "btnOK").PerformClick()
+                          End Sub}})
+        Assert.Equal("Document of Agent?", asked)
+        Assert.Equal("agent.doc", F.Value("CUST_DOCUMENT"))
+        H.WriteCalc("Doc", "CUST_DOCUMENT", "MessageBox(""Hello "" & [TBL_CONTACT.JOBTITLE])")
+        Dim said As String = Nothing
+        H.Run(Sub() F.Type("JOBTITLE", "Agent 2"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmMessage", Sub(m)
+                               said = H.Find(Of Label)(m, "Label1").Text
+                               m.Close()
+                           End Sub}})
+        Assert.Equal("Hello Agent 2", said)
+        Assert.Equal("agent.doc", F.Value("CUST_DOCUMENT"))
+    End Sub
+
+    <Fact>
     Public Sub TheAssignmentReportListsEachAssignmentOfThisAndAllDatabases()
         H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", """x"""))
         H.Run(Sub() H.Invoke("modManagementOfFieldChanges", "GenerateReport"))

@@ -27,9 +27,10 @@ Public Class CalculationsHost
         Return path
     End Function
 
-    ''' <summary>Runs an action, continuing the trial, closing the message boxes it opens (their text is
-    ''' returned) and activating its other windows (the run's progress window then closes itself).</summary>
-    Public Shared Function Run(ByVal action As Action) As List(Of String)
+    ''' <summary>Runs an action, continuing the trial, answering windows by the action given for their
+    ''' type name, closing the message boxes it opens (their text is returned) and activating its other
+    ''' windows (the run's progress window then closes itself).</summary>
+    Public Shared Function Run(ByVal action As Action, Optional ByVal answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
@@ -37,7 +38,9 @@ Public Class CalculationsHost
                                            f.Tag = "seen"
                                            Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)
                                            Dim shown = f
-                                           If f.GetType().Name = "FormTrial" Then
+                                           If answers IsNot Nothing AndAlso answers.ContainsKey(f.GetType().Name) Then
+                                               f.BeginInvoke(New MethodInvoker(Sub() answers(shown.GetType().Name)(shown)))
+                                           ElseIf f.GetType().Name = "FormTrial" Then
                                                f.BeginInvoke(New MethodInvoker(Sub() Find(Of Button)(shown, "btnTry").PerformClick()))
                                            ElseIf text Is Nothing Then
                                                ' No window manager here: the window is activated as one would.
