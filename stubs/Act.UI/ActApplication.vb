@@ -205,6 +205,13 @@ Namespace Act.UI
             End Using
         End Sub
 
+        ''' <summary>Opens the insert-note window for the current contact.</summary>
+        Public Sub InsertNote()
+            Using dialog As New Global.Act.UI.Notes.NuInsertNoteDialog(Me, ApplicationState.CurrentContact)
+                dialog.ShowDialog(Me)
+            End Using
+        End Sub
+
         ''' <summary>Opens the record-history dialog for a new history of the current contact, now.</summary>
         Public Sub RecordHistory()
             Dim contacts = If(ApplicationState.CurrentContact Is Nothing, Nothing, ActFramework.Contacts.GetContactAsContactList(ApplicationState.CurrentContact))
@@ -272,10 +279,13 @@ Namespace Act.UI
                     MenuToolbarManager.Items.Add(MakeBarItem(s, c.Caption))
                 Next
             Next
-            ' The host's own item of the record-history command, by its short name.
+            ' The host's own items of the record-history and insert-note commands, by their short names.
             Dim historyItem As New DevComponents.DotNetBar.ButtonItem("act-ui://recordhistory", "Record History...")
             AddHandler historyItem.Click, Sub() RecordHistory()
             MenuToolbarManager.Items.Add(historyItem)
+            Dim noteItem As New DevComponents.DotNetBar.ButtonItem("act-ui://insertnote", "Insert Note...")
+            AddHandler noteItem.Click, Sub() InsertNote()
+            MenuToolbarManager.Items.Add(noteItem)
             ToolBar.Items.Clear()
             Dim bar = If(TypeOf CurrentView Is DetailView, CType(CurrentView, DetailView).RecordType & " Detail Toolbar", If(TypeOf CurrentView Is RecordListView, CType(CurrentView, RecordListView).RecordType & " List Toolbar", Nothing))
             If bar Is Nothing OrElse Explorer.CommandBarCollection(bar) Is Nothing Then Return

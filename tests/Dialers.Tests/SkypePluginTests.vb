@@ -89,13 +89,23 @@ Public Class SkypePluginTests
     End Sub
 
     <Fact>
-    Public Sub RecordHistoryOpensAfterTheCall()
+    Public Sub RecordHistoryOrANoteOpensAfterTheCall()
         SetSetting("CreateHistory", "1")
         SetSetting("HistoryWindowDelay", "100")
         DialersHost.Expect("skype:+14805550101")
         Dim seen = Click(Host.DialButtons().Single(), New KeyValuePair(Of String, Action(Of Form))("NuRecordHistoryDialog", Sub(f) f.Close()))
         Assert.Equal({"skype:+14805550101"}, DialersHost.Calls())
         Assert.Equal({"FormTrialSubscription", "NuRecordHistoryDialog"}, seen)
+        SetSetting("CreateHistory", "0")
+        SetSetting("CreateNote", "1")
+        seen = Click(Host.DialButtons().Single(), New KeyValuePair(Of String, Action(Of Form))("NuInsertNoteDialog", Sub(f)
+                                                                                                                   Dialogs.Find(Of TextBox)(f, "textBox").Text = "Called about the renewal"
+                                                                                                                   Dialogs.Find(Of Button)(f, "okButton").PerformClick()
+                                                                                                               End Sub))
+        Assert.Equal({"FormTrialSubscription", "NuInsertNoteDialog"}, seen)
+        Assert.Equal({"skype:+14805550101"}, DialersHost.Calls())
+        Dim notes = Host.App.ActFramework.Notes.GetNotes(Nothing, Host.App.ApplicationState.CurrentContact, Nothing, True)
+        Assert.Contains("Called about the renewal", notes.Cast(Of Act.Framework.Notes.Note)().Select(Function(n) n.NoteText))
     End Sub
 
     <Fact>

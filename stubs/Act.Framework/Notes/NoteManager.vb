@@ -44,6 +44,22 @@ Namespace Act.Framework.Notes
             Return GetNotes(sortCriteria, record, filter, True)
         End Function
 
+        ''' <summary>A new note of a record with its text, dated now by the current user (what the host's
+        ''' insert-note window records on OK).</summary>
+        Public Function InsertNote(ByVal record As MutableEntities.MutableEntity, ByVal text As String) As Note
+            Dim table = Framework.Store.Table("TBL_NOTE")
+            Dim row = table.NewRow()
+            Dim values As New Dictionary(Of String, Object) From {{"ID", Guid.NewGuid()}, {"NOTE_DATE", Now.Date}, {"NOTE_TIME", Now.ToString("HH:mm")}, {"REGARDING", text}, {"RECORD_MANAGER", Framework.CurrentUser.DisplayName}}
+            For Each v In values
+                If Not table.Columns.Contains(v.Key) Then table.Columns.Add(v.Key, v.Value.GetType())
+                row(v.Key) = If(table.Columns(v.Key).DataType Is GetType(String), v.Value.ToString(), v.Value)
+            Next
+            table.Rows.Add(row)
+            Dim n As New Note(Framework, row)
+            n.SetLinks(LinkColumn(record), {record.ID.ToString()})
+            Return n
+        End Function
+
         ''' <summary>Deletes a note (its row of TBL_NOTE) for every record.</summary>
         Public Sub DeleteNote(ByVal note As Note)
             note.Row.Table.Rows.Remove(note.Row)
