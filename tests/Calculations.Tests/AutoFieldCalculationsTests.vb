@@ -69,6 +69,27 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub SumDivisionAddsAFieldOverTheCompanysDivisions()
+        Dim companies = F.App.ActFramework.Companies
+        Dim revenue = companies.GetCompanyFieldDescriptor("TBL_COMPANY.REVENUE")
+        Dim circle = companies.GetCompanies(Nothing).Cast(Of Act.Framework.Companies.Company)().First(Function(c) c.Name = "Circle Services")
+        Dim westside = companies.GetSubCompanies(circle, Nothing).Cast(Of Act.Framework.Companies.Company)().Single()
+        revenue.SetValue(westside, 1500) : westside.Update()
+        Dim path = IO.Path.Combine(AFC.Plugin.DataPath, "COMP_Divisions.cal")
+        Dim x As New Fenmelix.ACTExpo.Files.xmlFile(path, True)
+        x.SetKeyValue("Calculation", "TargetField", "TBL_COMPANY.CUST_PICTURES", False)
+        x.SetKeyValue("Calculation", "Overwrite", "1", False)
+        x.SetKeyValue("Calculation", "Calc", "SumDivision([TBL_COMPANY.REVENUE]) * 2", False)
+        x.Close(True)
+        F.App.ShowDetailView("Company")
+        F.App.ApplicationState.CurrentCompany = circle
+        H.Run(Sub() H.Invoke("clsButton", "Clicked", "Divisions", Fenmelix.ACTExpo.ACTFunctions.TableType.Company))
+        Dim written = Fenmelix.ActMonitoring.CurrentRecordManager.Values.GetFieldValue(companies.GetCompanyFieldDescriptor("TBL_COMPANY.CUST_PICTURES"), Nothing)
+        F.App.ShowDetailView("Contact")
+        Assert.Equal("3000", written)
+    End Sub
+
+    <Fact>
     Public Sub TheAssignmentReportListsEachAssignmentOfThisAndAllDatabases()
         H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", """x"""))
         H.Run(Sub() H.Invoke("modManagementOfFieldChanges", "GenerateReport"))
