@@ -90,6 +90,19 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub AResultIsWrittenAsTheTargetFieldsTypeADateForADateField()
+        Dim birth = F.Value("BIRTH_DATE")
+        Try
+            H.Assign("JOBTITLE", H.WriteCalc("Born", "BIRTH_DATE", "DateAdd(""d"";1;""2024-02-29"")"))
+            TypeTitle("Dated")
+            Assert.Equal(New Date(2024, 3, 1), CDate(F.App.ApplicationState.CurrentContact.Fields("TBL_CONTACT.BIRTH_DATE", True)))
+        Finally
+            H.Unassign("JOBTITLE")
+            F.Type("BIRTH_DATE", birth)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheAssignmentReportListsEachAssignmentOfThisAndAllDatabases()
         H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", """x"""))
         H.Run(Sub() H.Invoke("modManagementOfFieldChanges", "GenerateReport"))
