@@ -86,6 +86,33 @@ Public Class CalculationButtonTests
     End Sub
 
     <Fact>
+    Public Sub TheFormulaEditorListsTheFunctionsAndChecksTheParentheses()
+        Dim file = H.WriteCalc("Doc", "CUST_DOCUMENT", "[TBL_CONTACT.JOBTITLE]")
+        CObj(Button).Calculation = "Doc"
+        Dim functions As Integer, target As String = Nothing
+        Dim shown = H.Answer(Sub() Button.GetType().GetMethod("MnuEditCalculation_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, {Nothing, EventArgs.Empty}), New Answers From {
+            {"frmWizardCalc", Sub(w)
+                                  Dim nextButton = H.Find(Of Button)(w, "btnNext")
+                                  nextButton.PerformClick() : nextButton.PerformClick()
+                                  H.Find(Of Button)(w, "btnEditor").PerformClick()
+                                  nextButton.PerformClick()
+                              End Sub},
+            {"frmSyntaxEditor", Sub(e)
+                                    functions = H.Find(Of ComboBox)(e, "cboFunctions").Items.Count
+                                    target = H.Find(Of Label)(e, "lbTarget").Text
+                                    Dim syntax = H.Find(Of RichTextBox)(e, "rtbSyntax")
+                                    syntax.Text = "Lcase(([Title])"
+                                    H.Find(Of Button)(e, "btnOK").PerformClick()
+                                    syntax.Text = "Lcase(Trim([Title]))"
+                                    H.Find(Of Button)(e, "btnOK").PerformClick()
+                                End Sub}})
+        Assert.Equal({"frmWizardCalc", "frmSyntaxEditor", "MessageBoxForm|The number of opening parentheses does not match the number of closing parentheses."}, shown)
+        Assert.Equal(84, functions)
+        Assert.Equal("[Document]", target)
+        Assert.Equal("Lcase(Trim([TBL_CONTACT.JOBTITLE]))", New xmlFile(file, False).GetKeyValue("Calculation", "Calc", ""))
+    End Sub
+
+    <Fact>
     Public Sub TheDesignerVerbListsTheLayoutTablesCalculationsAndStoresThePickedOne()
         H.WriteCalc("Doc", "CUST_DOCUMENT", """x""")
         Dim series As New xmlFile(IO.Path.Combine(AFC.Plugin.DataPath, "CONT_Twice.trg"), True)
