@@ -98,6 +98,9 @@ Public Class PurgeHistoryTests
         Using pb As New FormPB With {.Type = FormPB.Operation.Report}
             MaintenanceHost.Answer(Sub() pb.ShowDialog(),
                                    Sub(f)
+                                       ' Once the report is closed, the progress window is closed (Mono's windows of two threads
+                                       ' can't close at once).
+                                       If f Is pb AndAlso total IsNot Nothing AndAlso Not Application.OpenForms.OfType(Of frmReport)().Any() Then pb.Close()
                                        If Not TypeOf f Is frmReport OrElse asked Then Return
                                        asked = True
                                        ' The worker thread's window, activated (Xvfb has no window manager), read and closed there.
@@ -105,7 +108,7 @@ Public Class PurgeHistoryTests
                                                          GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
                                                          rows = MaintenanceHost.Find(Of ListView)(f, "lvwReport").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
                                                          total = MaintenanceHost.Find(Of Label)(f, "lblTotal").Text
-                                                         MaintenanceHost.Find(Of Button)(f, "btnOK").PerformClick()
+                                                         f.Close()
                                                      End Sub)
                                    End Sub)
         End Using
