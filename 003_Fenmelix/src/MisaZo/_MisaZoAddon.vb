@@ -33,6 +33,9 @@ Namespace ACTExpo
          TEAM = CurrentUser
          [Global] = CurrentUser
          UserSetting = CurrentUser
+         ' The Favorites add-on's names: its options (LocalComputer) are those its windows read (User, Classic).
+         LocalComputer = CurrentUser
+         Classic = CurrentUser
          [Shared] = CurrentUser
       End Enum
 

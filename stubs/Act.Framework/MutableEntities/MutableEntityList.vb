@@ -40,8 +40,19 @@ Namespace Act.Framework.MutableEntities
             Return item IsNot Nothing AndAlso Items.Any(Function(x) x.ID = item.ID)
         End Function
 
+        ''' <summary>The records' IDs, in the list's order.</summary>
+        Public ReadOnly Property Keys As Guid()
+            Get
+                Return Items.Select(Function(x) x.ID).ToArray()
+            End Get
+        End Property
+
+        ''' <summary>The order the list was last sorted in (Sort); Nothing when it keeps the data file's.</summary>
+        Public ReadOnly Property SortCriteria As Act.Shared.Collections.SortCriteria()
+
         ''' <summary>Puts the records in the order of the sort criteria.</summary>
         Public Sub Sort(ByVal sortCriteria As Object)
+            _SortCriteria = If(TypeOf sortCriteria Is Act.Shared.Collections.SortCriteria, {CType(sortCriteria, Act.Shared.Collections.SortCriteria)}, TryCast(sortCriteria, Act.Shared.Collections.SortCriteria()))
             Dim rows = StandInStore.Sorted(Items.Select(Function(x) x.Row).ToList(), sortCriteria).ToList()
             Dim byRow = Items.ToDictionary(Function(x) x.Row)
             Items.Clear()

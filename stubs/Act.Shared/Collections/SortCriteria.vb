@@ -5,6 +5,19 @@ Namespace Act.Shared.Collections
         Public ReadOnly Property Field As Object
         Public ReadOnly Property SortDirection As System.ComponentModel.ListSortDirection
 
+        ''' <summary>The field and the direction under the names other versions give them.</summary>
+        Public ReadOnly Property [Property] As Object
+            Get
+                Return Field
+            End Get
+        End Property
+
+        Public ReadOnly Property Order As System.ComponentModel.ListSortDirection
+            Get
+                Return SortDirection
+            End Get
+        End Property
+
         Public Sub New(ByVal field As Object, ByVal direction As System.ComponentModel.ListSortDirection)
             Me.Field = field : SortDirection = direction
         End Sub

@@ -1,0 +1,152 @@
+' 090 Favorites: the Favorites menu adds the current record or lookup to the favorites of its kind,
+' organizes them in folders and sets the options.
+Imports Fenmelix.ACTExpo
+Imports Fenmelix.Favorites
+Imports Records.Tests.RecordsHost
+
+<Collection("Records")>
+Public Class FavoritesTests
+    Private Const Menu As String = "act-ui://com.act/application/menu/favorites/"
+    Private ReadOnly Fixture As RecordsHost
+
+    Public Sub New(ByVal fixture As RecordsHost)
+        Me.Fixture = fixture
+        fixture.App.ShowDetailView("Contact")
+        fixture.App.ApplicationState.CurrentContact = fixture.App.ApplicationState.CurrentContactList(1)
+    End Sub
+
+    Private Shared Function Saved() As Bookmark()
+        Return Bookmarks.GetBookmarks(ACTFunctions.TableType.Contacts).ToArray()
+    End Function
+
+    Private Shared Sub Clear()
+        Bookmarks.SaveBookmarks(New BookmarkList, ACTFunctions.TableType.Contacts)
+    End Sub
+
+    ''' <summary>Runs a Favorites command, answering its window; returns the window's type.</summary>
+    Private Function Run(ByVal command As String, ByVal respond As Action(Of Form)) As String
+        Dim seen As List(Of String) = Nothing
+        seen = Answer(Sub() Assert.True(Fixture.App.RunCommand(Menu & command)), respond)
+        Return seen.Single().Split("|"c)(0)
+    End Function
+
+    <Fact>
+    Public Sub AddsTheContactShownToItsFavoritesAtTheTopOrInAFolder()
+        Clear()
+        Dim folder As New Bookmark("Clients", Bookmark.BookmarkType.Folder, ACTFunctions.TableType.Contacts)
+        Dim list As New BookmarkList From {folder}
+        list.Save(ACTFunctions.TableType.Contacts)
+        Dim offered As String() = Nothing
+        Assert.Equal("frmAddRecordToFavorites", Run("addrecord", Sub(f)
+                                                                     Dim folders = Find(Of ComboBox)(f, "cboFolders")
+                                                                     offered = folders.Items.Cast(Of Object)().Select(Function(x) If(TypeOf x Is Bookmark, CType(x, Bookmark).Text, x.ToString())).ToArray()
+                                                                     folders.SelectedIndex = 1
+                                                                     Find(Of Button)(f, "btnOK").PerformClick()
+                                                                 End Sub))
+        Assert.Equal({"Contact Favorites", "Clients"}, offered)
+        Dim inFolder = Saved().Single().Children.Single()
+        Assert.Equal(Bookmark.BookmarkType.Record, inFolder.Type)
+        Assert.Equal(Fixture.App.ApplicationState.CurrentContact.ID, inFolder.ID)
+        Assert.Equal("Allison Mikola", inFolder.Text)
+        Run("addrecord", Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
+        Assert.Equal({"Clients", "Allison Mikola"}, Saved().Select(Function(b) b.Text).ToArray())
+        Clear()
+    End Sub
+
+    <Fact>
+    Public Sub OptionsNameContactsLastNameFirstWithTheCompanyAndKeepWhatIsShown()
+        Assert.Equal("frmOptions", Run("options", Sub(f)
+                                                      Find(Of RadioButton)(f, "rbLastNameFirst").Checked = True
+                                                      Find(Of CheckBox)(f, "chkAppendCompanyName").Checked = True
+                                                      Find(Of CheckBox)(f, "chkShowGroupFavorites").Checked = False
+                                                      Find(Of Button)(f, "btnOK").PerformClick()
+                                                  End Sub))
+        Try
+            Dim named As String = Nothing
+            Run("addrecord", Sub(f)
+                                 named = Find(Of TextBox)(f, "txtText").Text
+                                 f.Close()
+                             End Sub)
+            Assert.Equal("Mikola, Allison (Demo Corp)", named)
+            Run("options", Sub(f)
+                               Assert.False(Find(Of CheckBox)(f, "chkShowGroupFavorites").Checked)
+                               Assert.True(Find(Of RadioButton)(f, "rbLastNameFirst").Checked)
+                               f.Close()
+                           End Sub)
+        Finally
+            Run("options", Sub(f)
+                               Find(Of RadioButton)(f, "rbFullName").Checked = True
+                               Find(Of CheckBox)(f, "chkAppendCompanyName").Checked = False
+                               Find(Of CheckBox)(f, "chkShowGroupFavorites").Checked = True
+                               Find(Of Button)(f, "btnOK").PerformClick()
+                           End Sub)
+        End Try
+    End Sub
+
+    Private Sub CountLookups(ByVal count As Boolean)
+        Run("options", Sub(f)
+                           Find(Of CheckBox)(f, "chkAppendCountContact").Checked = count
+                           Find(Of Button)(f, "btnOK").PerformClick()
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AddsTheCurrentLookupWithItsRecordsAndCountedWhenSetTo()
+        Clear()
+        Try
+            CountLookups(True)
+            Dim selectable As Boolean = True
+            Assert.Equal("frmAddLookupToFavorites", Run("addlookup", Sub(f)
+                                                                         selectable = Find(Of RadioButton)(f, "rbSelectedRecords").Enabled
+                                                                         Find(Of RadioButton)(f, "rbStaticLookup").Checked = True
+                                                                         Find(Of TextBox)(f, "txtText").Text = "Everyone"
+                                                                         Find(Of Button)(f, "btnOK").PerformClick()
+                                                                     End Sub))
+            ' A detail view has no selected rows.
+            Assert.False(selectable)
+            Dim b = Saved().Single()
+            Dim count = Fixture.App.ApplicationState.CurrentContactList.Count
+            Assert.Equal(Bookmark.BookmarkType.Lookup, b.Type)
+            Assert.Equal($"Everyone ({count})", b.Text)
+            Dim lookupFile = XDocument.Load(Fenmelix.Favorites.Lookups.FileOf(b))
+            Assert.Equal(Fixture.App.ApplicationState.CurrentContactList.Keys.Select(Function(g) g.ToString()), lookupFile.Descendants("IDList").Elements().Select(Function(x) x.Value))
+        Finally
+            CountLookups(False)
+            Clear()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OrganizeRenamesTheFavoritesAndTheirRootAndAddsFolders()
+        Clear()
+        Dim list As New BookmarkList From {New Bookmark("Old name", Bookmark.BookmarkType.Record, ACTFunctions.TableType.Contacts)}
+        list.Save(ACTFunctions.TableType.Contacts)
+        Try
+            Assert.Equal("frmArrange", Run("organize", Sub(f)
+                                                           Dim tree = Find(Of TreeView)(f, "tvw")
+                                                           Dim name = Find(Of TextBox)(f, "txtBookmarkName")
+                                                           Assert.Equal("Contact Favorites", tree.Nodes(0).Text)
+                                                           name.Tag = tree.Nodes(0).Nodes(0)
+                                                           name.Text = "New name"
+                                                           Raise(name, "OnValidated", EventArgs.Empty)
+                                                           tree.SelectedNode = tree.Nodes(0).Nodes(0)
+                                                           Find(Of Button)(f, "btnAddFolder").PerformClick()
+                                                           name.Tag = tree.Nodes(0)
+                                                           name.Text = "People I like"
+                                                           Raise(name, "OnValidated", EventArgs.Empty)
+                                                           Find(Of Button)(f, "btnOK").PerformClick()
+                                                       End Sub))
+            Assert.Equal({"New Folder|Folder", "New name|Record"}, Saved().Select(Function(b) b.Text & "|" & b.Type.ToString()).ToArray())
+            Assert.Equal("People I like", Fenmelix.Favorites.Plugin.CurrentDatabaseFavoriteMenu(ACTFunctions.TableType.Contacts).Text)
+        Finally
+            Run("organize", Sub(f)
+                                Dim name = Find(Of TextBox)(f, "txtBookmarkName")
+                                name.Tag = Find(Of TreeView)(f, "tvw").Nodes(0)
+                                name.Text = "Contact Favorites"
+                                Raise(name, "OnValidated", EventArgs.Empty)
+                                Find(Of Button)(f, "btnOK").PerformClick()
+                            End Sub)
+            Clear()
+        End Try
+    End Sub
+End Class
