@@ -92,7 +92,7 @@ Public Class FormAboutReg
         Handles btnOK.Click
         Dim regcode As New TypedRegCode(txtCode.Text)
         Select Case regcode.GetTypedNumberStatus
-            Case TypedRegCode.TypedNumberStatus.CodeIsInvalid
+            Case TypedRegCode.TypedNumberStatus.InvalidTransactionCode
                 MessageBox.Show(
                    "The code is invalid. Please check the code you " & _
                      "received. In case of problem, please contact " & _
@@ -102,13 +102,13 @@ Public Class FormAboutReg
                 ' Any result other than None closes the modal dialog, so an invalid code ends it
                 ' with Abort rather than OK.
                 Me.DialogResult = System.Windows.Forms.DialogResult.Abort
-            Case TypedRegCode.TypedNumberStatus.IsUserName
+            Case TypedRegCode.TypedNumberStatus.TransactionCode
                 txtCode.Text = ""
                 regcode.GoToRegPage()
                 ' Clicking a button assigns btnOK's DialogResult to the form before this handler
                 ' runs, so resetting it to None keeps the dialog open after the order page opens.
                 Me.DialogResult = System.Windows.Forms.DialogResult.None
-            Case TypedRegCode.TypedNumberStatus.IsRegCode
+            Case TypedRegCode.TypedNumberStatus.LooksSerial
                 ' A serial-number registration leaves "REGISTERED" in the box, so that text is not
                 ' stored as a code, but the dialog still closes with OK.
                 If Not bRegisteredBySerialNumber Then _reg.RegCode = txtCode.Text
@@ -124,7 +124,7 @@ Public Class FormAboutReg
         Clipboard.SetDataObject(txtUsername.Text)
     End Sub
     Private Sub txtCode_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCode.TextChanged
-        If bLoading = False Then btnOK.DialogResult = Windows.Forms.DialogResult.Retry
+        If bLoading = False Then btnOK.DialogResult = System.Windows.Forms.DialogResult.Retry
 
     End Sub
     Private Sub txtCode_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCode.Click

@@ -58,9 +58,9 @@ Class Plugin
             AddonCommandInterface = New Command(ThisAddon.Name, "Lock.ico", AddressOf ShowInterface)
             ' The settings command appears only in the three detail views. The view-change handler
             ' refreshes the menu item for the current view.
-            AddonCommandInterface.VisibleInView(CurrentView.ViewType.ContactDetail) = True
-            AddonCommandInterface.VisibleInView(CurrentView.ViewType.CompanyDetail) = True
-            AddonCommandInterface.VisibleInView(CurrentView.ViewType.GroupDetail) = True
+            AddonCommandInterface.ShouldShowMenu(CurrentView.ViewType.ContactDetail) = True
+            AddonCommandInterface.ShouldShowMenu(CurrentView.ViewType.CompanyDetail) = True
+            AddonCommandInterface.ShouldShowMenu(CurrentView.ViewType.GroupDetail) = True
             ' The layout starts locked, so only the unlock icon is added at logon.
             AddonCommandUnlockMode.AddToolbarIcon(CurrentView.ViewType.ContactDetail)
             AddonCommandUnlockMode.AddToolbarIcon(CurrentView.ViewType.CompanyDetail)
@@ -153,7 +153,7 @@ Class Plugin
     Public Sub ShowInterface(ByVal text As String)
         If Not ThisAddon.IsCurrentlyRegistered Then
             Dim FormTrial As New FormTrial
-            If FormTrial.ShowDialog <> Windows.Forms.DialogResult.Yes Then Exit Sub
+            If FormTrial.ShowDialog <> System.Windows.Forms.DialogResult.Yes Then Exit Sub
         End If
         Dim f As New frmInterface
         'Si ha modificado la interface
@@ -191,7 +191,7 @@ Class Plugin
 
     End Sub
 
-    Public Sub Disable(ByVal ctrl As Windows.Forms.Control)
+    Public Sub Disable(ByVal ctrl As System.Windows.Forms.Control)
         ' Set on every visited control, so after a scan bEnabled reflects the last mode applied.
         ' Layout_DoubleClick and test read it.
         bEnabled = False
@@ -284,7 +284,7 @@ Class Plugin
     Public Sub Unlock(ByVal text As String)
         If Not ThisAddon.IsCurrentlyRegistered Then
             Dim FormTrial As New FormTrial
-            If FormTrial.ShowDialog <> Windows.Forms.DialogResult.Yes Then Exit Sub
+            If FormTrial.ShowDialog <> System.Windows.Forms.DialogResult.Yes Then Exit Sub
         End If
 
         LayoutScan.Scan(AddressOf Enable)
@@ -293,7 +293,7 @@ Class Plugin
         AddonCommandUnlockMode.RemoveToolbarIcon(actView)
 
     End Sub
-    Public Sub Enable(ByVal ctrl As Windows.Forms.Control)
+    Public Sub Enable(ByVal ctrl As System.Windows.Forms.Control)
         bEnabled = True
         Try
             ' This list is longer than the one in Disable. The record manager selectors and
@@ -346,7 +346,7 @@ Class Plugin
         End Try
     End Sub
 
-    Private Sub AddGoButtonToField(ByVal ctrl As Windows.Forms.Control)
+    Private Sub AddGoButtonToField(ByVal ctrl As System.Windows.Forms.Control)
         ctrl.Controls(0).Enabled = False
         ctrl.Controls(0).BackColor = LockBackColor
         ctrl.Controls(1).Enabled = True
@@ -362,7 +362,7 @@ Class Plugin
             AddHandler ctrl.Controls(1).Click, AddressOf Go
         End If
     End Sub
-    Private Sub RemoveGoButtonToField(ByVal ctrl As Windows.Forms.Control)
+    Private Sub RemoveGoButtonToField(ByVal ctrl As System.Windows.Forms.Control)
         ctrl.Controls(0).Enabled = True
         ctrl.Controls(0).BackColor = EditBackColor
         If ctrl.Controls(1).Visible Then

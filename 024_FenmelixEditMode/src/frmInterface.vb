@@ -32,17 +32,17 @@ Public Class frmInterface
         Dim cu As New Common.Update(Plugin.ThisAddon.UpdateCode, "10.0", Plugin.ThisAddon.Version)
 
         Select Case cu.GetUpdateStatus
-            Case Common.Update.UpdateStatus.WEBSITE_ERROR
+            Case Common.Update.UpdateStatus.NotFoundError
                 MessageBox.Show("Unable to connect to the server. Please check again later.", "Check for update", _
                                MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Case Common.Update.UpdateStatus.NO_INTERNET
+            Case Common.Update.UpdateStatus.NotConnectedError
                 MessageBox.Show("Unable to connect to the server. Please check that you are connected to the Internet.", "Check for update", _
                                MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Case Common.Update.UpdateStatus.UP_TO_DATE
+            Case Common.Update.UpdateStatus.UpToDate
                 MessageBox.Show("You already have the latest version of " + Plugin.ThisAddon.Name + ".", "Check for update", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-            Case Common.Update.UpdateStatus.UPDATE_AVAIL
+            Case Common.Update.UpdateStatus.Obsolete
                 If MessageBox.Show("There is a newer version of " + Plugin.ThisAddon.Name + _
                                 " available from www.fenmelix.com. Do you wish to download it now?" + vbCr + _
                                 "(NOTE: You can download and install later).", _

@@ -56,6 +56,7 @@ Namespace Act.UI
         Public ReadOnly Property UIOpportunityManager As New UIOpportunityManager(Me)
         Public ReadOnly Property UIActivityManager As New UIActivityManager(Me)
         Public ReadOnly Property UICorrespondenceManager As New UICorrespondenceManager(Me)
+        Public ReadOnly Property UIEmailManager As New UIEmailManager()
         Public ReadOnly Property UILookupManager As New UILookupManager(Me)
 
         ''' <summary>The commands of the menus as bar items, each under its menu's name (Category); a click

@@ -72,6 +72,9 @@ Public Class ThisAddon
         End Get
     End Property
 
+    ''' <summary>Whether the trial window let the add-on run (set when it registers).</summary>
+    Property IsCurrentlyAuthorized As Boolean
+
     Property IsCurrentlyRegistered() As Boolean
         Get
             IsCurrentlyRegistered = _IsCurrentlyRegistered
