@@ -31,7 +31,7 @@ Public Class frmPreferences
             If IO.Directory.Exists(txtDataFolder.Text) Then
                 .SelectedPath = txtDataFolder.Text
             End If
-            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 txtDataFolder.Text = .SelectedPath
             End If
         End With
@@ -83,7 +83,7 @@ Public Class frmPreferences
             If IO.Directory.Exists(txtExportFolder.Text) Then
                 .SelectedPath = txtExportFolder.Text
             End If
-            If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 txtExportFolder.Text = .SelectedPath
             End If
         End With

@@ -75,6 +75,9 @@ Namespace ACTExpo
                     result = "Product"
                 Case ACTFunctions.TableType.Other
                     result = "Other"
+                Case ACTFunctions.TableType.None
+                    ' A column of no table (an empty column) has no table name.
+                    result = ""
                 Case Else
                     result = CustomTables.GetCustomTableByInternalName(FieldDescriptor.TableName, Act.UI.ActApplication.Instance).DisplayName
             End Select

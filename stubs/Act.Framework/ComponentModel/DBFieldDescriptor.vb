@@ -21,6 +21,22 @@ Namespace Act.Framework.ComponentModel
             Size = other.Size
         End Sub
 
+        ''' <summary>The record type whose field it is, by its table.</summary>
+        Public ReadOnly Property ComponentType As Type
+            Get
+                Select Case TableName
+                    Case "TBL_CONTACT" : Return GetType(Contacts.Contact)
+                    Case "TBL_COMPANY" : Return GetType(Companies.Company)
+                    Case "TBL_GROUP" : Return GetType(Groups.Group)
+                    Case "TBL_OPPORTUNITY" : Return GetType(Opportunities.Opportunity)
+                    Case "TBL_HISTORY" : Return GetType(Histories.History)
+                    Case "TBL_NOTE" : Return GetType(Notes.Note)
+                    Case "TBL_ACTIVITY" : Return GetType(Activities.Activity)
+                End Select
+                Return GetType(MutableEntities.MutableEntity)
+            End Get
+        End Property
+
         ''' <summary>The real name, TABLE.COLUMN; an activity's field is named by the activity's property (StartTime).</summary>
         Public Overrides ReadOnly Property Name As String
             Get
@@ -83,6 +99,7 @@ Namespace Act.Framework.ComponentModel
         ''' <summary>The record's row: a scheduled activity's or any other record's.</summary>
         Private Shared Function RowOf(ByVal entity As Object) As DataRow
             If TypeOf entity Is Activities.Activity Then Return CType(entity, Activities.Activity).Row
+            If TypeOf entity Is Notes.Note Then Return CType(entity, Notes.Note).Row
             Return CType(entity, MutableEntities.MutableEntity).Row
         End Function
 

@@ -47,6 +47,12 @@ Namespace Act.Framework.Database
         Numeric = Number
         ''' <summary>The picture type under the name later versions give it.</summary>
         Image = Picture
+        ''' <summary>The number kinds under the names later versions give them.</summary>
+        Catalog = Number
+        BigInteger = Number
+        Percentage = [Decimal]
+        Rate = [Decimal]
+        Duration = Number
         ''' <summary>The phone and annual-event types under the names some versions give them.</summary>
         Phone = PhoneNumber
         AnnualEvent = AnnualDate

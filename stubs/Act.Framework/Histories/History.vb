@@ -20,6 +20,13 @@ Namespace Act.Framework.Histories
         Public Property ManageUserID As Guid
         Public Property CreateUserID As Guid
         Public Property Regarding As String
+        Public Property Details As String
+        ''' <summary>From its start to its end.</summary>
+        Public ReadOnly Property Duration As TimeSpan
+            Get
+                Return EndTime - StartTime
+            End Get
+        End Property
         Public Property ID As Guid = Guid.NewGuid()
         Public Property IsPrivate As Boolean
         Public Property ActivityClearedId As Guid

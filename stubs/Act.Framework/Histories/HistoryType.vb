@@ -22,6 +22,12 @@ Namespace Act.Framework.Histories
             End Get
         End Property
 
+        ''' <summary>The number of the activity type it is a result of (its HistoryTypeId).</summary>
+        Public ReadOnly Property ActivityTypeID As Integer
+            Get
+                Return HistoryTypeId
+            End Get
+        End Property
         ''' <summary>Its unique ID; the stand-in makes it from the name, so it stays between logons.</summary>
         Public ReadOnly Property HistoryTypeGuid As Guid
             Get

@@ -33,6 +33,36 @@ Namespace Act.Framework.Notes
             Row(column) = String.Join(";", ids)
         End Sub
 
+        ''' <summary>Its date and time (NOTE_DATE, NOTE_TIME).</summary>
+        Public ReadOnly Property DisplayDate As Date
+            Get
+                Dim d = If(IsDBNull(Row("NOTE_DATE")), Date.MinValue, CDate(Row("NOTE_DATE")))
+                Return If(Row.Table.Columns.Contains("NOTE_TIME") AndAlso Not IsDBNull(Row("NOTE_TIME")), d.Date + TimeSpan.Parse(CStr(Row("NOTE_TIME"))), d)
+            End Get
+        End Property
+
+        ''' <summary>When it was written (CREATE_DATE), else its date.</summary>
+        Public ReadOnly Property CreateDate As Date
+            Get
+                Return If(Row.Table.Columns.Contains("CREATE_DATE") AndAlso Not IsDBNull(Row("CREATE_DATE")), CDate(Row("CREATE_DATE")), DisplayDate)
+            End Get
+        End Property
+
+        ''' <summary>The user named its record manager (RECORD_MANAGER).</summary>
+        Public ReadOnly Property ManageUserID As Guid
+            Get
+                Dim manager = If(Row.Table.Columns.Contains("RECORD_MANAGER") AndAlso Not IsDBNull(Row("RECORD_MANAGER")), CStr(Row("RECORD_MANAGER")), "")
+                Return If(Framework.Store.Users.FirstOrDefault(Function(u) u.DisplayName = manager)?.ID, Guid.Empty)
+            End Get
+        End Property
+
+        ''' <summary>The user who wrote it: its record manager in the stand-in's data.</summary>
+        Public ReadOnly Property CreateUserID As Guid
+            Get
+                Return ManageUserID
+            End Get
+        End Property
+
         Public ReadOnly Property ContactCount As Integer
             Get
                 Return Links("CONTACTID").Count
