@@ -53,12 +53,12 @@ Public Class frmFieldList
             MessageBox.Show("You need to select at least one field.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
             ReturnedValues = sltFields.SelectedItems
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
 End Class

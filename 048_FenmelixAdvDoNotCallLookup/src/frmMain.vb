@@ -145,7 +145,7 @@ Public Class frmMain
             If rbLookup.Checked Then
                 Dim myWizard As New frmWizard(Me.curTable, Me)
 
-                If myWizard.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                If myWizard.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     ' An accepted wizard ends the session; a cancelled one returns to this form.
                     Me.Close()
                 Else
@@ -314,10 +314,10 @@ Public Class frmMain
 
     Private Sub mnuConvert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCOnvert.Click
         With New frmConvert
-            If (.ShowDialog = Windows.Forms.DialogResult.OK) Then
+            If (.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
                 If MessageBox.Show("The file has been converting successfully (" & .ReturnedCount & " phone numbers have been found.)" & vbCrLf & vbCrLf & _
                 "Do you want to add this list to your default DNC lists so that it is automatically scanned by the add-on when evaluating records?", _
-                Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+                Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
                     ' The converted file is handed to Preferences so it can be added as a default
                     ' list.
                     With New frmPreferences(curTable, .ReturnedFile)
@@ -359,7 +359,7 @@ Public Class frmMain
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Setting DialogResult closes the form when it is shown modally.
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub mnuOrderNow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOrderNow.Click

@@ -109,7 +109,7 @@ Public Class frmPreferences : Inherits System.Windows.Forms.Form
       If Directory.Exists(txtDefaultFolder.Text) Then
         .SelectedPath = txtDefaultFolder.Text
       End If
-      If .ShowDialog = Windows.Forms.DialogResult.OK Then
+      If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
         txtDefaultFolder.Text = .SelectedPath
       End If
     End With
@@ -227,7 +227,7 @@ Public Class frmPreferences : Inherits System.Windows.Forms.Form
       .CheckFileExists = True
       .Multiselect = True
       .Filter = "DNC list (*.DNC)|*.DNC"
-      If .ShowDialog = Windows.Forms.DialogResult.OK Then
+      If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
         For i = 0 To .FileNames.GetUpperBound(0)
           Dim SelectedFile As New FileInfoExt(.FileNames(i))
           'Verify file is not already inthe list.

@@ -27,5 +27,18 @@ Namespace Act.UI
         Public Sub LookupAllGroups()
             App.ApplicationState.CurrentGroupList = App.ActFramework.Groups.GetGroups(Nothing)
         End Sub
+
+        ''' <summary>Looks up the given records: the current list holds them. The stand-in has one detail view per record type, so the flag changes nothing.</summary>
+        Public Sub LookupContacts(ByVal list As Act.Framework.Contacts.ContactList)
+            App.ApplicationState.CurrentContactList = list
+        End Sub
+
+        Public Sub LookupCompanies(ByVal list As Act.Framework.Companies.CompanyList, Optional ByVal showList As Boolean = True)
+            App.ApplicationState.CurrentCompanyList = list
+        End Sub
+
+        Public Sub LookupGroups(ByVal list As Act.Framework.Groups.GroupList)
+            App.ApplicationState.CurrentGroupList = list
+        End Sub
     End Class
 End Namespace
