@@ -1,7 +1,11 @@
 /* Stand-in for the few Windows user32 calls the parts make (GetForegroundWindow, GetWindowText,
  * GetWindowRect, LockWindowUpdate), for Mono's WinForms on X11, where a window handle is an X window.
  * Without a window manager (Xvfb) X keeps no foreground window, so the top-most mapped top-level
- * window stands for it. Built by stubs/user32/build into bin/; each part's dll.config maps user32 here. */
+ * window stands for it. It also stands in for kernel32's ini-file calls the parts declare
+ * (GetPrivateProfileString[A], GetPrivateProfileIntA, GetPrivateProfileSectionNamesA,
+ * WritePrivateProfileStringA, WritePrivateProfileSectionA), reading and writing the ini file itself.
+ * Built by user32.targets into each output folder; each part's dll.config (user32.dll.config) maps
+ * user32, and those kernel32 calls by name, here. */
 #include <X11/Xlib.h>
 #include <X11/Xutil.h>
 #include <string.h>
@@ -99,3 +103,266 @@ int GetWindowRect(void *hwnd, RECT *rect)
 
 /* Mono's WinForms paints on its own; locking a window against redraw has nothing to hold back. */
 int LockWindowUpdate(void *hwnd) { return 1; }
+
+/* kernel32's private-profile (ini file) calls, as Windows reads and writes them: [sections] of
+ * key=value lines, names matched without regard to case, '\' taken as the path separator. */
+#include <stdio.h>
+#include <stdlib.h>
+#include <strings.h>
+#include <ctype.h>
+
+typedef struct { char **lines; int count; } ini_file;
+
+static char *ini_path(const char *file)
+{
+    char *path = strdup(file), *c;
+    for (c = path; *c; c++) if (*c == '\\') *c = '/';
+    return path;
+}
+
+static void ini_load(const char *file, ini_file *ini)
+{
+    char *path = ini_path(file), *line = NULL;
+    size_t size = 0;
+    ssize_t length;
+    FILE *f = fopen(path, "r");
+    ini->lines = NULL; ini->count = 0;
+    free(path);
+    if (!f) return;
+    while ((length = getline(&line, &size, f)) >= 0) {
+        while (length > 0 && (line[length - 1] == '\n' || line[length - 1] == '\r')) line[--length] = 0;
+        ini->lines = realloc(ini->lines, (ini->count + 1) * sizeof(char *));
+        ini->lines[ini->count++] = strdup(line);
+    }
+    free(line);
+    fclose(f);
+}
+
+static int ini_save(const char *file, ini_file *ini)
+{
+    char *path = ini_path(file);
+    FILE *f = fopen(path, "w");
+    int i;
+    free(path);
+    if (!f) return 0;
+    for (i = 0; i < ini->count; i++) fprintf(f, "%s\r\n", ini->lines[i]);
+    return fclose(f) == 0;
+}
+
+static void ini_free(ini_file *ini)
+{
+    int i;
+    for (i = 0; i < ini->count; i++) free(ini->lines[i]);
+    free(ini->lines);
+}
+
+/* The trimmed part of text from start to end, into out. */
+static const char *trimmed(const char *start, const char *end, char *out, int size)
+{
+    int n;
+    while (start < end && isspace((unsigned char)*start)) start++;
+    while (end > start && isspace((unsigned char)end[-1])) end--;
+    n = end - start < size - 1 ? end - start : size - 1;
+    memcpy(out, start, n); out[n] = 0;
+    return out;
+}
+
+/* A line's section name, or NULL where it is no section header. */
+static const char *section_name(const char *line, char *name, int size)
+{
+    const char *close;
+    while (isspace((unsigned char)*line)) line++;
+    if (*line != '[' || !(close = strchr(line, ']'))) return NULL;
+    return trimmed(line + 1, close, name, size);
+}
+
+/* A line's key name (and where its value starts), or NULL where it holds none. */
+static const char *key_name(const char *line, char *name, int size, const char **value)
+{
+    const char *equals = strchr(line, '=');
+    char section[4];
+    if (!equals || section_name(line, section, sizeof section) || *line == ';') return NULL;
+    if (value) *value = equals + 1;
+    return trimmed(line, equals, name, size);
+}
+
+static int find_section(ini_file *ini, const char *section)
+{
+    char name[1024];
+    int i;
+    for (i = 0; i < ini->count; i++)
+        if (section_name(ini->lines[i], name, sizeof name) && !strcasecmp(name, section)) return i;
+    return -1;
+}
+
+static int section_end(ini_file *ini, int header)
+{
+    char name[4];
+    int i;
+    for (i = header + 1; i < ini->count && !section_name(ini->lines[i], name, sizeof name); i++);
+    return i;
+}
+
+static int find_key(ini_file *ini, int header, const char *key)
+{
+    char name[1024];
+    int i, end = section_end(ini, header);
+    for (i = header + 1; i < end; i++)
+        if (key_name(ini->lines[i], name, sizeof name, NULL) && !strcasecmp(name, key)) return i;
+    return -1;
+}
+
+/* Names one after another, each ended by a null and the list by another; where they don't fit, the
+ * last is cut short and the length is size - 2, as Windows returns it. */
+static int add_name(char *buffer, int size, int *used, const char *name)
+{
+    int n = strlen(name);
+    if (size < 2) return 0;
+    if (*used + n + 2 > size) n = size - 2 - *used;
+    if (n < 0) return 0;
+    memcpy(buffer + *used, name, n);
+    *used += n; buffer[(*used)++] = 0; buffer[*used] = 0;
+    return *used + 1 < size || n == (int)strlen(name);
+}
+
+static int list_names(ini_file *ini, const char *section, char *buffer, int size)
+{
+    char name[1024];
+    int i, used = 0, header = section ? find_section(ini, section) : -1, fits = 1;
+    if (size > 0) buffer[0] = 0;
+    if (size > 1) buffer[1] = 0;
+    if (!section) {
+        for (i = 0; i < ini->count && fits; i++)
+            if (section_name(ini->lines[i], name, sizeof name)) fits = add_name(buffer, size, &used, name);
+    } else if (header >= 0) {
+        int end = section_end(ini, header);
+        for (i = header + 1; i < end && fits; i++)
+            if (key_name(ini->lines[i], name, sizeof name, NULL)) fits = add_name(buffer, size, &used, name);
+    }
+    return fits ? used : size - 2;
+}
+
+int GetPrivateProfileStringA(const char *section, const char *key, const char *fallback,
+                             char *buffer, int size, const char *file)
+{
+    ini_file ini;
+    char value[32768];
+    const char *start = NULL;
+    int line, n;
+    if (!buffer || size <= 0) return 0;
+    ini_load(file, &ini);
+    if (!section || !key) {
+        n = list_names(&ini, section, buffer, size);
+    } else {
+        line = find_section(&ini, section);
+        if (line >= 0 && (line = find_key(&ini, line, key)) >= 0) {
+            key_name(ini.lines[line], value, sizeof value, &start);
+            trimmed(start, start + strlen(start), value, sizeof value);
+            n = strlen(value);
+            if (n >= 2 && (value[0] == '"' || value[0] == '\'') && value[n - 1] == value[0]) {
+                memmove(value, value + 1, n - 2); value[n - 2] = 0;
+            }
+        } else {
+            trimmed(fallback ? fallback : "", (fallback ? fallback : "") + strlen(fallback ? fallback : ""), value, sizeof value);
+        }
+        n = strlen(value) < (size_t)size ? (int)strlen(value) : size - 1;
+        memcpy(buffer, value, n); buffer[n] = 0;
+    }
+    ini_free(&ini);
+    return n;
+}
+
+int GetPrivateProfileString(const char *section, const char *key, const char *fallback,
+                            char *buffer, int size, const char *file)
+{
+    return GetPrivateProfileStringA(section, key, fallback, buffer, size, file);
+}
+
+int GetPrivateProfileIntA(const char *section, const char *key, int fallback, const char *file)
+{
+    char value[64];
+    if (!GetPrivateProfileStringA(section, key, "", value, sizeof value, file)) return fallback;
+    return isdigit((unsigned char)value[0]) || value[0] == '-' ? atoi(value) : 0;
+}
+
+int GetPrivateProfileSectionNamesA(char *buffer, int size, const char *file)
+{
+    return buffer && size > 0 ? GetPrivateProfileStringA(NULL, NULL, NULL, buffer, size, file) : 0;
+}
+
+static void remove_lines(ini_file *ini, int from, int to)
+{
+    int i;
+    for (i = from; i < to; i++) free(ini->lines[i]);
+    memmove(ini->lines + from, ini->lines + to, (ini->count - to) * sizeof(char *));
+    ini->count -= to - from;
+}
+
+static void insert_line(ini_file *ini, int at, char *line)
+{
+    ini->lines = realloc(ini->lines, (ini->count + 1) * sizeof(char *));
+    memmove(ini->lines + at + 1, ini->lines + at, (ini->count - at) * sizeof(char *));
+    ini->lines[at] = line;
+    ini->count++;
+}
+
+static char *joined(const char *a, const char *between, const char *b)
+{
+    char *line = malloc(strlen(a) + strlen(between) + strlen(b) + 1);
+    sprintf(line, "%s%s%s", a, between, b);
+    return line;
+}
+
+/* Adds the section at the end where it is missing; returns its header line. */
+static int add_section(ini_file *ini, const char *section)
+{
+    int header = find_section(ini, section);
+    if (header >= 0) return header;
+    insert_line(ini, ini->count, joined("[", section, "]"));
+    return ini->count - 1;
+}
+
+/* No key removes the section, no value the key; else the key is set, added with its section where
+ * missing. */
+int WritePrivateProfileStringA(const char *section, const char *key, const char *value, const char *file)
+{
+    ini_file ini;
+    int header, line, ok;
+    if (!section || !file) return 0;
+    ini_load(file, &ini);
+    header = find_section(&ini, section);
+    if (!key) {
+        if (header >= 0) remove_lines(&ini, header, section_end(&ini, header));
+    } else if (!value) {
+        if (header >= 0 && (line = find_key(&ini, header, key)) >= 0) remove_lines(&ini, line, line + 1);
+    } else {
+        header = add_section(&ini, section);
+        line = find_key(&ini, header, key);
+        if (line >= 0) { free(ini.lines[line]); ini.lines[line] = joined(key, "=", value); }
+        else insert_line(&ini, section_end(&ini, header), joined(key, "=", value));
+    }
+    ok = ini_save(file, &ini);
+    ini_free(&ini);
+    return ok;
+}
+
+/* The section's lines become the given key=value strings (each ended by a null, the list by
+ * another); no strings remove the section. */
+int WritePrivateProfileSectionA(const char *section, const char *strings, const char *file)
+{
+    ini_file ini;
+    int header, at, ok;
+    if (!section || !file) return 0;
+    ini_load(file, &ini);
+    header = find_section(&ini, section);
+    if (!strings) {
+        if (header >= 0) remove_lines(&ini, header, section_end(&ini, header));
+    } else {
+        header = add_section(&ini, section);
+        remove_lines(&ini, header + 1, section_end(&ini, header));
+        for (at = header + 1; *strings; strings += strlen(strings) + 1) insert_line(&ini, at++, strdup(strings));
+    }
+    ok = ini_save(file, &ini);
+    ini_free(&ini);
+    return ok;
+}

@@ -16,10 +16,16 @@ Namespace Act.UI.PickList
             Else
                 _Textbox = New TextBox With {.Dock = DockStyle.Fill}
                 Controls.Add(New Act.Shared.Windows.Forms.GenericComboBox(Textbox) With {.Dock = DockStyle.Fill})
+                ' An e-mail or web address field's box holds, right of its edit box, its go button (Controls(1)), hidden until shown.
+                If IsAddress(field) Then Controls.Add(New Button With {.Name = "ButtonDetailGoWebPage", .Dock = DockStyle.Right, .Width = 40, .Visible = False})
             End If
             Height = Textbox.PreferredHeight
             _CurrentBinder = New Act.Framework.ComponentModel.FieldControlBinding(Me, field, Sub(v) Textbox.Text = If(TypeOf v Is Date, CDate(v).ToShortDateString(), CStr(If(v, ""))), Function() Textbox.Text)
         End Sub
+
+        Protected Shared Function IsAddress(ByVal field As Act.Framework.ComponentModel.DBFieldDescriptor) As Boolean
+            Return String.Equals(field.FieldType, "Email", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(field.FieldType, "Url", StringComparison.OrdinalIgnoreCase)
+        End Function
 
         ''' <summary>The field's descriptor; a phone field's reads its value as a PhoneNumber.</summary>
         Public ReadOnly Property FieldDescriptor As Act.Framework.ComponentModel.DBFieldDescriptor

@@ -1,0 +1,92 @@
+' 024 EditMode: the detail layout locked after logon (its settings read from its ini file), the
+' double-click toggle behind the trial window, re-locking on a record change, the Go buttons of
+' e-mail and web fields while locked, and the settings window writing the ini file.
+<Collection("EditMode")>
+Public Class EditModeTests
+    Private ReadOnly F As EditModeHost
+
+    Public Sub New(ByVal fixture As EditModeHost)
+        F = fixture
+        ' Any repaint of the layout re-locks it a second later: that is let run out first.
+        EditModeHost.Pump(1200)
+        If F.Box("JOBTITLE").Textbox.Enabled Then F.DoubleClickLayout()
+    End Sub
+
+    Private Function Locked(ByVal column As String) As Boolean
+        Dim box = F.Box(column)
+        Return Not box.Controls(0).Enabled AndAlso box.BackColor.ToArgb() = Color.AliceBlue.ToArgb()
+    End Function
+
+    <Fact>
+    Public Sub LocksTheDetailLayoutAfterLogon()
+        Assert.True(Locked("JOBTITLE"))
+        Assert.True(Locked("EMAIL"))
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickUnlocksAndLocksAgain()
+        F.DoubleClickLayout()
+        Assert.True(F.Box("JOBTITLE").Controls(0).Enabled)
+        Assert.Equal(Color.White.ToArgb(), F.Box("JOBTITLE").BackColor.ToArgb())
+        F.DoubleClickLayout()
+        Assert.True(Locked("JOBTITLE"))
+    End Sub
+
+    <Fact>
+    Public Sub ARecordChangeLocksTheLayoutAgain()
+        F.DoubleClickLayout()
+        Assert.True(F.Box("JOBTITLE").Controls(0).Enabled)
+        Dim other = F.App.ActFramework.Contacts.GetContactsByID(Nothing, {New Guid("c0000000-0000-4000-8000-000000000002")})(0)
+        F.App.ApplicationState.CurrentContact = other
+        Assert.True(Locked("JOBTITLE"))
+    End Sub
+
+    <Fact>
+    Public Sub EmailAndWebFieldsGetGoButtonsWhileLocked()
+        Dim email = F.Box("EMAIL"), web = F.Box("WEBSITE"), title = F.Box("JOBTITLE")
+        Assert.True(email.Controls(1).Visible AndAlso web.Controls(1).Visible)
+        Assert.Equal("Go", email.Controls(1).Text)
+        Assert.Equal(email.Text, email.Controls(1).Tag)
+        Assert.Equal(1, title.Controls.Count)
+        Dim drafts = F.App.UIEmailManager.Drafts.Count
+        CType(email.Controls(1), Button).PerformClick()
+        Assert.Equal(F.App.ApplicationState.CurrentContact.FullName & "|", F.App.UIEmailManager.Drafts.Last())
+        Assert.Equal(drafts + 1, F.App.UIEmailManager.Drafts.Count)
+        F.DoubleClickLayout()
+        Assert.True(email.Controls(0).Enabled)
+        Assert.False(email.Controls(1).Visible)
+    End Sub
+
+    ''' <summary>Runs the settings window, toggling the double-click box before OK.</summary>
+    Private Sub ToggleDoubleClickSetting()
+        EditModeHost.Answer(Sub() F.EditMode.ShowInterface(""),
+                            Sub(w)
+                                If w.Name = "FormTrial" Then
+                                    CType(w.Controls.Find("btnTry", True)(0), Button).PerformClick()
+                                ElseIf w.Name = "frmInterface" Then
+                                    Dim box = CType(w.Controls.Find("chkDoubleClick", True)(0), CheckBox)
+                                    box.Checked = Not box.Checked
+                                    CType(w.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                End If
+                            End Sub)
+        EditModeHost.Pump(300)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAreWrittenToTheIniFileAndDoubleClickCanBeTurnedOff()
+        ToggleDoubleClickSetting()
+        Try
+            Dim ini = IO.File.ReadAllText(F.IniFile)
+            Assert.Contains("DoubleClick=0", ini)
+            Assert.Contains("Lock=" & Color.AliceBlue.ToArgb(), ini)
+            Assert.Contains("Edit=-1", ini)
+            F.DoubleClickLayout()
+            Assert.True(Locked("JOBTITLE"))
+        Finally
+            ToggleDoubleClickSetting()
+        End Try
+        Assert.Contains("DoubleClick=1", IO.File.ReadAllText(F.IniFile))
+        F.DoubleClickLayout()
+        Assert.True(F.Box("JOBTITLE").Controls(0).Enabled)
+    End Sub
+End Class
