@@ -23,13 +23,23 @@ Public Class EditModeTests
         Assert.True(Locked("EMAIL"))
     End Sub
 
+    ''' <summary>The captions of the contact detail toolbar's icons.</summary>
+    Private Function Icons() As String()
+        Return F.App.Explorer.CommandBarCollection("Contact Detail Toolbar").ControlCollection.Select(Function(c) c.Caption).ToArray()
+    End Function
+
     <Fact>
-    Public Sub DoubleClickUnlocksAndLocksAgain()
+    Public Sub DoubleClickUnlocksAndLocksAgainWithTheOtherModesIcon()
+        Assert.Contains("Switch to unlock mode", Icons())
         F.DoubleClickLayout()
         Assert.True(F.Box("JOBTITLE").Controls(0).Enabled)
         Assert.Equal(Color.White.ToArgb(), F.Box("JOBTITLE").BackColor.ToArgb())
+        Assert.Contains("Switch to lock mode", Icons())
+        Assert.DoesNotContain("Switch to unlock mode", Icons())
         F.DoubleClickLayout()
         Assert.True(Locked("JOBTITLE"))
+        Assert.Contains("Switch to unlock mode", Icons())
+        Assert.DoesNotContain("Switch to lock mode", Icons())
     End Sub
 
     <Fact>
@@ -88,5 +98,33 @@ Public Class EditModeTests
         Assert.Contains("DoubleClick=1", IO.File.ReadAllText(F.IniFile))
         F.DoubleClickLayout()
         Assert.True(F.Box("JOBTITLE").Controls(0).Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AboutRefusesATypedSerialNumber()
+        Dim opened = False, refused = False
+        EditModeHost.Answer(Sub() F.EditMode.ShowInterface(""),
+                            Sub(w)
+                                If w.Name = "FormTrial" Then
+                                    CType(w.Controls.Find("btnTry", True)(0), Button).PerformClick()
+                                ElseIf w.Name = "frmInterface" AndAlso Not opened Then
+                                    opened = True
+                                    ' Mono's Find does not search drop-down items; the click is posted, as Mono's
+                                    ' timer does not tick again while its handler runs.
+                                    Dim items = w.MainMenuStrip.Items.OfType(Of ToolStripMenuItem)()
+                                    Dim about = items.Concat(items.SelectMany(Function(i) i.DropDownItems.OfType(Of ToolStripMenuItem)())).Single(Function(i) i.Name = "mnuAbout")
+                                    w.BeginInvoke(New Action(AddressOf about.PerformClick))
+                                ElseIf w.Name = "frmInterface" AndAlso refused Then
+                                    w.Close()
+                                ElseIf w.Name = "FormAboutReg" Then
+                                    w.Controls.Find("txtCode", True)(0).Text = "1234567890"
+                                    CType(w.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                                ElseIf w.GetType().Name = "MessageBoxForm" Then
+                                    refused = True
+                                    w.Close()
+                                End If
+                            End Sub)
+        Assert.True(refused)
+        Assert.False(CBool(F.EditMode.GetType().GetField("ThisAddon").GetValue(Nothing).RegistrationInfo.Registered))
     End Sub
 End Class
