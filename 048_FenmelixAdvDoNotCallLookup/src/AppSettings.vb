@@ -18,7 +18,7 @@ Module AppSettings
     Private Function PerTable(ByVal Name As String, ByVal DefaultValue As String) As ApplicationSettings.StringSetting()
         Dim s(ACTFunctions.TableType.Opportunities) As ApplicationSettings.StringSetting
         For t As Integer = 0 To s.Length - 1
-            s(t) = New ApplicationSettings.StringSetting(Name & CType(t, ACTFunctions.TableType).ToString(), DefaultValue)
+            s(t) = New ApplicationSettings.StringSetting(Name & t, DefaultValue)
         Next
         Return s
     End Function

@@ -33,6 +33,11 @@ Friend Class Plugin
         Log.TracingOn = ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.TRACING_ON)
         Dim asm = Reflection.Assembly.GetExecutingAssembly()
         AddonCommandInterface = New ACTExpo.Command(ACTAPPL, ThisAddon, New Icon(asm.GetManifestResourceStream("Fenmelix.AdvDoNotCallLookup.Icon.ico")), AddressOf ShowInterface)
+        ' The menu item in the views of the record types it checks; Integrate picks the toolbars.
+        For Each view In {ACTFunctions.ViewType.ContactDetails, ACTFunctions.ViewType.ContactList, ACTFunctions.ViewType.CompanyDetails,
+                          ACTFunctions.ViewType.CompanyList, ACTFunctions.ViewType.GroupDetails, ACTFunctions.ViewType.GroupList}
+            AddonCommandInterface.ShouldShowMenuItem(view) = True
+        Next
         AddHandler ACTAPPL.ViewLoaded, AddressOf ACTAPP_ViewLoaded
     End Sub
 
