@@ -159,4 +159,30 @@ Public Class AdvDoNotCallLookupTests
             Assert.Equal({Today.ToShortDateString(), "4805550100", "4805550199"}, IO.File.ReadAllLines(IO.Path.Combine(Folder, "lists", "raw.txt")))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub WizardLooksUpTheContactsListedOrNot()
+        ' The wizard strips only spaces, dashes, dots and parentheses from a field's number.
+        Dim state = List("State.txt", Today.ToShortDateString(), "+14805550101", "+14805550102")
+        Addon.ApplicationSettings.SetSetting(New ApplicationSettings.StringSetting("Files1", ""), state, ApplicationSettings.Location.CurrentUser)
+        Using fixture As New HostFixture()
+            Dim found As New List(Of String)
+            For Each choice In {"rbLookupIn", "rbLookupOut"}
+                Main(fixture, Sub(f)
+                                  Dialogs.Find(Of RadioButton)(f, "rbLookup").Checked = True
+                                  Dialogs.Run("frmWizard", Sub(w)
+                                                               Dialogs.Find(Of RadioButton)(w, choice).Checked = True
+                                                               Dialogs.Find(Of RadioButton)(w, "rbApply0").Checked = True
+                                                               Dialogs.Find(Of Button)(w, "btnNext").PerformClick()
+                                                               Dialogs.Run("frmProgressBar", Sub(p) Dialogs.Find(Of Button)(p, "btnClose").PerformClick(),
+                                                                           Sub() Dialogs.Find(Of Button)(w, "btnNext").PerformClick(), Function(p) Dialogs.Find(Of Button)(p, "btnClose").Text = "Close")
+                                                           End Sub, Sub() Dialogs.Find(Of Button)(f, "btnOK").PerformClick())
+                              End Sub)
+                found.Add(String.Join(",", fixture.App.ApplicationState.CurrentContactList.Cast(Of Act.Framework.Contacts.Contact)().Select(Function(c) c.FullName).OrderBy(Function(n) n)))
+            Next
+            Assert.Equal("Allison Mikola,Chris Huffman", found(0))
+            Assert.DoesNotContain("Chris Huffman", found(1))
+            Assert.Contains("Brian Dunn", found(1))
+        End Using
+    End Sub
 End Class
