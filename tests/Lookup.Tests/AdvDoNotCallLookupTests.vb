@@ -185,4 +185,17 @@ Public Class AdvDoNotCallLookupTests
             Assert.Contains("Brian Dunn", found(1))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub IntegratePutsTheCommandOnTheChosenViewsToolbar()
+        Using fixture As New HostFixture()
+            Main(fixture, Sub(f) Dialogs.Run("FormIntegrate", Sub(i)
+                                                                  Dialogs.Find(Of CheckBox)(i, "chkContactDetails").Checked = True
+                                                                  Dialogs.Find(Of Button)(i, "btnOK").PerformClick()
+                                                              End Sub, Sub() Menu(f, "mnuIntegrate")))
+            fixture.App.ShowDetailView("Contact")
+            Dim bar = CType(fixture.App.Controls.Find("Contact Detail Toolbar", True).Single(), DevComponents.DotNetBar.Bar)
+            Assert.Contains("Fenmelix0", Enumerable.Range(0, bar.Items.Count).Select(Function(k) CStr(bar.Items(k).Tag)))
+        End Using
+    End Sub
 End Class
