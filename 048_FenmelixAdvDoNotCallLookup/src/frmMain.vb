@@ -249,7 +249,7 @@ Public Class frmMain
                 Res = Reader.ReadLine
 
                 ' check if first line is not a "Date" - meaning the list is not sorted (ignore it then)
-                If Res.IndexOf(Plugin.UNSORTED) = -1 Then found = True
+                found = Res.IndexOf(Plugin.UNSORTED) = -1
 
                 Do
                     ' only check if first line is ok

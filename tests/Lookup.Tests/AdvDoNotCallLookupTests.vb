@@ -84,9 +84,9 @@ Public Class AdvDoNotCallLookupTests
 
     <Fact>
     Public Sub TypedNumberIsListedOnlyWhereItsDigitsAreAndAnUnsortedListIsReadWhole()
-        ' The sorted list stops at the first greater number; the unsorted one is read to its end.
-        Defaults(List("Raw.txt", "Raw" & "-Unsorted", "9995550000", "2125550177"),
-                 List("Sorted.txt", Today.ToShortDateString(), "2125550100", "3125550100", "2125550150"))
+        ' The sorted list stops at the first greater number; the unsorted one, read after it, to its end.
+        Defaults(List("Sorted.txt", Today.ToShortDateString(), "2125550100", "3125550100", "2125550150"),
+                 List("Raw.txt", "Raw" & "-Unsorted", "9995550000", "2125550177"))
         Using fixture As New HostFixture()
             Dim listed As String = Nothing, notSorted As String = Nothing, skipped As String = Nothing
             Main(fixture, Sub(f)
