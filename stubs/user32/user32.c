@@ -66,11 +66,13 @@ void *GetForegroundWindow(void)
 
 static int window_text(Window w, char *text, int size)
 {
-    XErrorHandler previous = begin();
+    XErrorHandler previous;
     char *name = NULL;
     Window root, parent;
-    if (!display || size <= 0) return 0;
+    if (size <= 0) return 0;
     text[0] = 0;
+    previous = begin();
+    if (!display) return 0;
     if (!XFetchName(display, w, &name) || !name) {
         parent = parent_of(w, &root);
         if (parent && parent != root && parent_of(parent, &root) == root) XFetchName(display, parent, &name);
