@@ -43,10 +43,10 @@ Public Class FenmelixAddon
 
     ''' <summary>
     ''' An add-on of a pack: the pack's name and code, and the part's own name. 003's add-on gets the
-    ''' major version (its online manual is by major version), and any version where this one names any.
+    ''' major version (its online manual is by major version).
     ''' </summary>
     Sub New(ByVal Name As String, ByVal Code As Integer, ByVal SubProductName As String, ByVal ACTVersion As ActVersion, ByVal SageProductID As String, ByVal AddonStoreURL As String)
-        MyBase.New(Name, Code, CType(If(ACTVersion = ActVersion.CurrentVersion, ACTExpo.FenmelixAddon.ActVersion.AllActVersions, If(ACTVersion >= 100, CInt(ACTVersion) \ 10, CInt(ACTVersion))), ACTExpo.FenmelixAddon.ActVersion), SageProductID, AddonStoreURL)
+        MyBase.New(Name, Code, CType(If(ACTVersion >= 100, CInt(ACTVersion) \ 10, CInt(ACTVersion)), ACTExpo.FenmelixAddon.ActVersion), SageProductID, AddonStoreURL)
         _Version = ACTVersion
         _SubProductName = SubProductName
     End Sub
