@@ -11,6 +11,7 @@ Public Class Template
     Public Property CompanyPlaceholders As New List(Of Placeholder)
     Public Property GroupPlaceholders As New List(Of Placeholder)
     Public Property OpportunityPlaceholders As New List(Of Placeholder)
+    Public Property ProductPlaceholders As New List(Of Placeholder)
     Public Property MyRecordPlaceholders As New List(Of Placeholder)
     Public Property VariablePlaceholders As New List(Of Placeholder)
     Public Property Settings As TemplateSettings
@@ -127,6 +128,9 @@ Public Class Template
 
                         placeholders = ExtractSpecificFieldsFromCell(cell, "O")
                         If placeholders.Count > 0 Then Me.OpportunityPlaceholders.AddRange(placeholders)
+
+                        placeholders = ExtractSpecificFieldsFromCell(cell, "P")
+                        If placeholders.Count > 0 Then Me.ProductPlaceholders.AddRange(placeholders)
 
                         placeholders = ExtractSpecificFieldsFromCell(cell, "V")
                         If placeholders.Count > 0 Then Me.VariablePlaceholders.AddRange(placeholders)

@@ -970,7 +970,7 @@ Public Class Merge
                     Case "time"
                         newFileName = newFileName.Replace(String.Format("[{0}]", parts(0)), Format(Now, "Short time"))
                     Case "day"
-                        newFileName = newFileName.Replace(String.Format("[{0}]", parts(0)), Format(Day(Now), "00"))
+                        newFileName = newFileName.Replace(String.Format("[{0}]", parts(0)), Format(DateAndTime.Day(Now), "00"))
                     Case "month"
                         newFileName = newFileName.Replace(String.Format("[{0}]", parts(0)), Format(Month(Now), "00"))
                     Case "monthname"

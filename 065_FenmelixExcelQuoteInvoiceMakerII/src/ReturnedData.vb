@@ -16,7 +16,7 @@ Public Class ReturnedData
 
     Public Enum TypeOfReturn
 
-        History
+        HistoryOnly
         ValuesOnly
         HistoryAndValues
 

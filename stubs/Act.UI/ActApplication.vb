@@ -27,6 +27,8 @@ Namespace Act.UI
         Public Event AfterLogoff As EventHandler
         ''' <summary>Raised when the main window closes, before the logoff.</summary>
         Public Event UIClosing As EventHandler
+        ''' <summary>Raised when another panel (view) becomes the active one, with the panel's name.</summary>
+        Public Event OnActivePanelChange(ByVal newPanel As String)
 
         Public ReadOnly Property UILayoutDesignerManager As New LayoutDesigner.UILayoutDesignerManager(Me)
 
@@ -100,6 +102,7 @@ Namespace Act.UI
             For Each c In menus
                 MenuBar.Items.Add(New DevComponents.DotNetBar.ButtonItem(c.Urn, "&" & c.Caption))
             Next
+            AddHandler MenuBar.LayoutRecalculated, Sub() ShowCommandBars()
             DetailViews.Add("Contact", New ContactViews.ContactDetailView())
             DetailViews.Add("Company", New Companies.Views.CompanyDetailView())
             DetailViews.Add("Group", New Groups.Views.GroupDetailView())
@@ -187,6 +190,7 @@ Namespace Act.UI
             Dim detail = TryCast(view, DetailView)
             If detail IsNot Nothing Then ApplicationState.OnLayoutLoaded(New LayoutDesigner.LayoutFileInfo(CType([Enum].Parse(GetType(LayoutDesigner.LayoutType), detail.RecordType), LayoutDesigner.LayoutType), detail.LayoutName))
             RaiseEvent CurrentViewChanged(Me, EventArgs.Empty)
+            RaiseEvent OnActivePanelChange(view.Name)
         End Sub
 
         Public Sub RegisterCommand(ByVal urn As String, ByVal handler As CommandHandler, Optional ByVal type As RegisterType = RegisterType.None)
@@ -272,6 +276,10 @@ Namespace Act.UI
             For Each c In Explorer.CommandBarCollection("Connected Menus").ControlCollection
                 Menu.Items.Add(MakeItem(Of ToolStripMenuItem)(c))
             Next
+            ' The menus add-ons put on the menu bar itself, in their place on it.
+            For i = 0 To MenuBar.Items.Count - 1
+                If Not Menu.Items.ContainsKey(MenuBar.Items(i).Name) Then Menu.Items.Insert(Math.Min(i, Menu.Items.Count), MenuOf(MenuBar.Items(i)))
+            Next
             While MenuToolbarManager.Items.Count > 0
                 MenuToolbarManager.Items.RemoveAt(0)
             End While
@@ -294,6 +302,20 @@ Namespace Act.UI
                 ToolBar.Items.Add(MakeItem(Of ToolStripButton)(c))
             Next
         End Sub
+
+        ''' <summary>A menu item showing a bar item and its sub-items (a line before those that begin a
+        ''' group); its click and mouse buttons go to the bar item.</summary>
+        Private Function MenuOf(ByVal item As DevComponents.DotNetBar.BaseItem) As ToolStripMenuItem
+            Dim menuItem As New ToolStripMenuItem(item.Text) With {.Name = item.Name}
+            AddHandler menuItem.Click, Sub() item.RaiseClick()
+            AddHandler menuItem.MouseDown, Sub(s, e) item.RaiseMouseDown(menuItem.Owner, e)
+            Dim button = TryCast(item, DevComponents.DotNetBar.ButtonItem)
+            For j = 0 To If(button Is Nothing, 0, button.SubItems.Count) - 1
+                If button.SubItems(j).BeginGroup Then menuItem.DropDownItems.Add(New ToolStripSeparator())
+                menuItem.DropDownItems.Add(MenuOf(button.SubItems(j)))
+            Next
+            Return menuItem
+        End Function
 
         Private Function MakeBarItem(ByVal c As Core.CommandBarControl, ByVal category As String) As DevComponents.DotNetBar.ButtonItem
             Dim item As New DevComponents.DotNetBar.ButtonItem(c.Urn, c.Caption) With {.Category = category}

@@ -2,6 +2,7 @@
 ' named as in A1:B2.
 Namespace GemBox.Spreadsheet
     Public Class CellRange
+        Implements IEnumerable
         Private ReadOnly Sheet As ExcelWorksheet
         Public ReadOnly Property FirstRowIndex As Integer
         Public ReadOnly Property FirstColumnIndex As Integer
@@ -111,6 +112,11 @@ Namespace GemBox.Spreadsheet
                 Next
             End Set
         End Property
+
+        ''' <summary>The range's cells, row after row.</summary>
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Enumerable.Range(0, Width * Height).Select(Function(i) Item(i)).GetEnumerator()
+        End Function
 
         Public Shared Sub PositionToRowColumn(ByVal position As String, ByRef row As Integer, ByRef column As Integer)
             Dim name = position.Replace("$", "").ToUpperInvariant()

@@ -8,8 +8,8 @@ Namespace GemBox.Spreadsheet
 
         Friend Sub New(ByVal sheet As ExcelWorksheet, ByVal row As Integer, ByVal column As Integer)
             Me.Sheet = sheet
-            Me.Row = New ExcelRow(row)
-            Me.Column = New ExcelColumn(column)
+            Me.Row = New ExcelRow(row) With {.Sheet = sheet}
+            Me.Column = New ExcelColumn(column) With {.Sheet = sheet}
         End Sub
 
         Private ReadOnly Property Cell As IXLCell
@@ -49,6 +49,13 @@ Namespace GemBox.Spreadsheet
                 If Not Cell.IsMerged() Then Return Nothing
                 Dim m = Cell.MergedRange()
                 Return New CellRange(Sheet, m.FirstRow().RowNumber() - 1, m.FirstColumn().ColumnNumber() - 1, m.LastRow().RowNumber() - 1, m.LastColumn().ColumnNumber() - 1)
+            End Get
+        End Property
+
+        ''' <summary>The cell's name, as A1.</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return ToString()
             End Get
         End Property
 

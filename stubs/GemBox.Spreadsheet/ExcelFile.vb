@@ -11,6 +11,11 @@ Namespace GemBox.Spreadsheet
         Friend ReadOnly Book As XLWorkbook
         Public ReadOnly Property Worksheets As ExcelWorksheetCollection
 
+        ''' <summary>A new workbook without sheets.</summary>
+        Public Sub New()
+            Me.New(New XLWorkbook())
+        End Sub
+
         Private Sub New(ByVal book As XLWorkbook)
             Me.Book = book
             Worksheets = New ExcelWorksheetCollection(Me)
@@ -23,9 +28,15 @@ Namespace GemBox.Spreadsheet
         Public Sub Save(ByVal path As String)
             Book.SaveAs(path)
         End Sub
+
+        ''' <summary>Saves the workbook as PDF (the sheets' cells as text, by PDFsharp).</summary>
+        Public Sub Save(ByVal path As String, ByVal options As PdfSaveOptions)
+            PdfWriter.Save(Book, path, options)
+        End Sub
     End Class
 
     Public Class ExcelWorksheetCollection
+        Implements IEnumerable
         Private ReadOnly File As ExcelFile
         Private ReadOnly Sheets As New Dictionary(Of IXLWorksheet, ExcelWorksheet)
 
@@ -50,6 +61,16 @@ Namespace GemBox.Spreadsheet
         Public Function InsertEmpty(ByVal index As Integer, ByVal name As String) As ExcelWorksheet
             File.Book.Worksheets.Add(name, index + 1)
             Return Item(index)
+        End Function
+
+        ''' <summary>A new empty sheet after the others.</summary>
+        Public Function Add(ByVal name As String) As ExcelWorksheet
+            File.Book.Worksheets.Add(name)
+            Return Item(Count - 1)
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Enumerable.Range(0, Count).Select(Function(i) Item(i)).GetEnumerator()
         End Function
 
         Public Sub Remove(ByVal index As Integer)

@@ -19,6 +19,19 @@ Namespace GemBox.Spreadsheet
         Public ReadOnly Property Cells As CellRange
         Public ReadOnly Property Rows As ExcelRowCollection
 
+        ''' <summary>The names of ranges of this sheet (its own and the workbook's).</summary>
+        Public ReadOnly Property NamedRanges As NamedRangeCollection
+            Get
+                Return New NamedRangeCollection(Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property Pictures As ExcelPictureCollection
+            Get
+                Return New ExcelPictureCollection(Me)
+            End Get
+        End Property
+
         Public ReadOnly Property ConditionalFormatting As ConditionalFormatting.ConditionalFormatRuleCollection
             Get
                 Return New ConditionalFormatting.ConditionalFormatRuleCollection(Sheet)
@@ -54,7 +67,7 @@ Namespace GemBox.Spreadsheet
 
         Default Public ReadOnly Property Item(ByVal index As Integer) As ExcelRow
             Get
-                Return New ExcelRow(index)
+                Return New ExcelRow(index) With {.Sheet = Sheet}
             End Get
         End Property
 
@@ -75,6 +88,21 @@ Namespace GemBox.Spreadsheet
 
     Public Class ExcelRow
         Public ReadOnly Property Index As Integer
+        Friend Sheet As ExcelWorksheet
+
+        ''' <summary>The row's height in twentieths of a point; 0 hides the row.</summary>
+        Public Property Height As Integer
+            Get
+                Return CInt(Sheet.Sheet.Row(Index + 1).Height * 20)
+            End Get
+            Set(ByVal value As Integer)
+                If value = 0 Then Sheet.Sheet.Row(Index + 1).Hide() Else Sheet.Sheet.Row(Index + 1).Height = value / 20
+            End Set
+        End Property
+
+        Public Function GetHeight(ByVal unit As LengthUnit) As Double
+            Return LengthUnitConverter.FromPoints(Sheet.Sheet.Row(Index + 1).Height, unit)
+        End Function
         Friend Sub New(ByVal index As Integer)
             Me.Index = index
         End Sub
@@ -82,6 +110,12 @@ Namespace GemBox.Spreadsheet
 
     Public Class ExcelColumn
         Public ReadOnly Property Index As Integer
+        Friend Sheet As ExcelWorksheet
+
+        ''' <summary>The column's width (Excel's character width of 7 pixels and 5 of margin).</summary>
+        Public Function GetWidth(ByVal unit As LengthUnit) As Double
+            Return LengthUnitConverter.FromPoints((Sheet.Sheet.Column(Index + 1).Width * 7 + 5) * 72 / 96, unit)
+        End Function
         Friend Sub New(ByVal index As Integer)
             Me.Index = index
         End Sub

@@ -3,5 +3,12 @@
 Namespace Act.Framework.Histories
     Public Enum SystemHistoryType
         LibraryDocument
+        Attachment
+        File
+        FileAttachmentEmailMessages
+        FileAttachmentLibrary
+        ' A file attached to the History tab (LeadGenerated) or to the Documents tab (DocumentAttached).
+        LeadGenerated
+        DocumentAttached
     End Enum
 End Namespace

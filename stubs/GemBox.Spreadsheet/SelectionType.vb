@@ -1,0 +1,7 @@
+' Stands in for GemBox.Spreadsheet's SelectionType: which sheets a PDF holds.
+Namespace GemBox.Spreadsheet
+    Public Enum SelectionType
+        ActiveSheet
+        EntireFile
+    End Enum
+End Namespace
