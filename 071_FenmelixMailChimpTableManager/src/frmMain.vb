@@ -139,6 +139,7 @@ Public Class frmMain
                     ' instead.
                     If ActFM.ActDatabase.IsSubscriber Then
                         MessageBox.Show("This database is a remote database. Its structure can't be modified. You'll have to run this program on the master database, then the changes will be propagated through synchronization.", prog.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        ActFM.LogOff()
                         Exit Sub
                     End If
                 End If

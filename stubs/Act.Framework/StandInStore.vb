@@ -10,6 +10,8 @@ Namespace Act.Framework
         Friend Property DatabaseName As String
         Friend Property SerialNumber As String
         Friend Property SchemaVersion As String
+        ''' <summary>Whether the database is a remote copy that synchronizes with a main one (the data file's Subscriber="true").</summary>
+        Friend Property IsSubscriber As Boolean
         ''' <summary>The database server's connection string: the data file's Server (a name on this
         ''' machine), its database named as the file's.</summary>
         Friend Property ConnectionString As String
@@ -46,6 +48,7 @@ Namespace Act.Framework
             DatabaseName = CStr(root.@Name)
             SerialNumber = CStr(root.@Serial)
             SchemaVersion = CStr(root.@SchemaVersion)
+            IsSubscriber = root.@Subscriber = "true"
             ConnectionString = String.Format("Provider=SQLOLEDB;Data Source={0};Initial Catalog={1};Integrated Security=SSPI;Connect Timeout=3", root.@Server, DatabaseName)
             For Each f In root.<Fields>.<Field>
                 Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList) With {.Size = CInt(If(f.@Size, "0"))})

@@ -6,5 +6,7 @@ Namespace Act.Framework.CustomEntities
         Company
         Group
         Opportunity
+        ''' <summary>Records of the database as a whole, belonging to no record.</summary>
+        Database
     End Enum
 End Namespace

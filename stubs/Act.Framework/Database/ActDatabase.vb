@@ -15,6 +15,13 @@ Namespace Act.Framework.Database
             End Get
         End Property
 
+        ''' <summary>Whether the database is a remote copy that synchronizes with a main one.</summary>
+        Public ReadOnly Property IsSubscriber As Boolean
+            Get
+                Return Framework.Store.IsSubscriber
+            End Get
+        End Property
+
         Public ReadOnly Property DatabasePath As String
             Get
                 Return Framework.Store.FilePath

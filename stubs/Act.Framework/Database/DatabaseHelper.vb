@@ -13,6 +13,13 @@ Namespace Act.Framework.Database
             LockReason = reason
         End Sub
 
+        ''' <summary>Whether LockDatabase would lock it now (it isn't locked already).</summary>
+        Public ReadOnly Property CanILockImmediately As Boolean
+            Get
+                Return Not LockReason.HasValue
+            End Get
+        End Property
+
         Public Sub UnlockDatabase()
             LockReason = Nothing
         End Sub
