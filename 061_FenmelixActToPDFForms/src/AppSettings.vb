@@ -55,6 +55,15 @@ Module AppSettings
                                                                                                                                                        New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("ProductsColumn3", "0"), _
                                                                                                                                                        New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("ProductsColumn4", "0")}
 
+    ' The custom-record window: its size, its four column widths and the fields shown in them.
+    Friend CUSTOMRECORD_WINDOW_WITH As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("CustomRecordWindowWidth", "750")
+    Friend CUSTOMRECORD_WINDOW_HEIGHT As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("CustomRecordWindowHeight", "313")
+    Friend CUSTOMRECORD_COLUMN() As Fenmelix.ACTExpo.ApplicationSettings.StringSetting = (From i In Enumerable.Range(0, 4) Select New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("CustomRecordColumn" & i, "0")).ToArray()
+    Friend CUSTOMRECORD_COLUMN1 As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("CustomRecordField1", "")
+    Friend CUSTOMRECORD_COLUMN2 As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("CustomRecordField2", "")
+    Friend CUSTOMRECORD_COLUMN3 As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("CustomRecordField3", "")
+    Friend CUSTOMRECORD_COLUMN4 As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("CustomRecordField4", "")
+
     Friend ACTION_OPEN As New Fenmelix.ACTExpo.ApplicationSettings.BooleanSetting("rbOpen", True)
     Friend ACTION_ATTACH As New Fenmelix.ACTExpo.ApplicationSettings.BooleanSetting("chkAttach", False)
     ''' <summary>

@@ -19,6 +19,7 @@ Public Class ExpoPDF
     Public Property GroupMergeFields As New List(Of MergeField)
     Public Property OpportunityMergeFields As New List(Of MergeField)
     Public Property ProductMergeFields As New List(Of MergeField)
+    Public Property CustomMergeFields As New List(Of MergeField)
     Public Property VariablePlaceholders As New List(Of MergeField)
 
     Public Property MyContactMergeFields As New List(Of MergeField)

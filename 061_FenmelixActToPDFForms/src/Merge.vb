@@ -468,7 +468,7 @@ Public Class Merge
     ''' Try to find the contact associated to the group entered.
     ''' If there is more than one contact associated, then show a frmRecords to select the right record.
     ''' </summary>
-    Private Function GetContactFromGroup(group As Group) As Contact
+    Private Function GetContactFromGroup(group As Groups.Group) As Contact
         Dim returnedContact As Contact = Nothing
 
         Dim contact_fieldid = ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.FULLNAME", Framework.MutableEntities.FieldNameType.Unknown)
@@ -565,8 +565,8 @@ Public Class Merge
     ''' Try to find the group associated to the contact entered.
     ''' If there is more than one group associated, then show a frmRecords to select the right record.
     ''' </summary>
-    Private Function GetGroupFromContact(contact As Contact) As Group
-        Dim returnedGroup As Group = Nothing
+    Private Function GetGroupFromContact(contact As Contact) As Groups.Group
+        Dim returnedGroup As Groups.Group = Nothing
 
         Dim group_fieldid = ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor("TBL_GROUP.NAME", Framework.MutableEntities.FieldNameType.Unknown)
         Dim sortGroupList As SortCriteria() = {New SortCriteria(group_fieldid, ListSortDirection.Ascending)}
@@ -592,8 +592,8 @@ Public Class Merge
     ''' Try to find the group associated to the opportunity entered.
     ''' If there is more than one group associated, then show a frmRecords to select the right record.
     ''' </summary>
-    Private Function GetGroupFromOpportunity(ByVal opp As Framework.Opportunities.Opportunity) As Group
-        Dim returnedGroup As Group = Nothing
+    Private Function GetGroupFromOpportunity(ByVal opp As Framework.Opportunities.Opportunity) As Groups.Group
+        Dim returnedGroup As Groups.Group = Nothing
 
         Dim group_fieldid = ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor("TBL_GROUP.NAME", Framework.MutableEntities.FieldNameType.Unknown)
         Dim sortGroupList As SortCriteria() = {New SortCriteria(group_fieldid, ListSortDirection.Ascending)}
@@ -654,7 +654,7 @@ Public Class Merge
         Return True
     End Function
 
-    Private Function GetOpportunitiesFromGroup(group As Group, ByRef Opportunities As List(Of Opportunity), ByRef Products As List(Of OpportunityProduct)) As Boolean
+    Private Function GetOpportunitiesFromGroup(group As Groups.Group, ByRef Opportunities As List(Of Opportunity), ByRef Products As List(Of OpportunityProduct)) As Boolean
         Dim frm As New frmSales(ACTFunctions.TableType.Group, Me)
 
         If frm.ShowDialog() = DialogResult.Yes Then
@@ -924,7 +924,7 @@ Public Class Merge
                 Dim str2 As String = str(0)
 
                 Select Case str2.ToLower
-                    Case "formname"
+                    Case "formname", "templatename"
                         'We replace the [..] with the pdf name
                         filename = filename.Replace(String.Format("[{0}]", str2), Me.pdf.Name)
                     Case "autonumber"
@@ -936,7 +936,7 @@ Public Class Merge
                     Case "day"
                         ' Day, month, hour, minute and second are padded to two digits, so 5
                         ' becomes "05".
-                        filename = filename.Replace(String.Format("[{0}]", str2), Format(Day(Now), "00"))
+                        filename = filename.Replace(String.Format("[{0}]", str2), Format(DateAndTime.Day(Now), "00"))
                     Case "month"
                         filename = filename.Replace(String.Format("[{0}]", str2), Format(Month(Now), "00"))
                     Case "monthname"
@@ -1298,7 +1298,7 @@ Public Class Merge
     Public Property pdf As ExpoPDF
     Public Property Contact As Contact
     Public Property Company As Company
-    Public Property Group As Group
+    Public Property Group As Groups.Group
     ''' <summary>
     ''' Both lists start empty, so the Count checks in GetSourceRecordData work when no
     ''' opportunities or products were fetched.

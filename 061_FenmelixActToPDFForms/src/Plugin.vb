@@ -24,6 +24,7 @@ Class Plugin
   Friend Shared ALL_USERS As String = "All_Users"
   Friend Shared Productfields As SortedDictionary(Of String, ProductField)
   Friend Shared OppToBeUsedForNamingConvention As Opportunity
+  Friend Shared CustomRecordToBeUsedForNamingConvention As CustomSubEntity
   Friend Shared AppSettingsLocation As ApplicationSettings.Location
 
   Public Sub OnLoad(ByVal actApp As Act.UI.ActApplication) Implements Act.UI.IPlugin.OnLoad

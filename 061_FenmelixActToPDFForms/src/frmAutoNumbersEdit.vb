@@ -56,7 +56,7 @@ Friend Class frmAutoNumbersEdit
         ' Removing every "[#]" leaves the length unchanged only when no placeholder is present,
         ' e.g. "INV-[#]" goes from 7 to 4 characters.
         If txtSyntax.Text.Replace("[#]", "").Length = txtSyntax.Text.Length Then
-            If MessageBox.Show("You have not used the [#] placeholder for the auto-incremented number. Are you sure you want to continue?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
+            If MessageBox.Show("You have not used the [#] placeholder for the auto-incremented number. Are you sure you want to continue?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
                 txtSyntax.Focus()
                 Return
             End If
@@ -100,7 +100,7 @@ Friend Class frmAutoNumbersEdit
         End If
         ' Setting DialogResult closes the modal dialog; each validation Return above keeps it
         ' open.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub CheckPermissions()
@@ -144,7 +144,7 @@ Friend Class frmAutoNumbersEdit
     End Function
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub txtNumber_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNextNumber.KeyPress
@@ -157,7 +157,7 @@ Friend Class frmAutoNumbersEdit
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         ' Browsing starts at the folder already entered.
         dlgFolder.SelectedPath = txtDefaultDocumentLocation.Text
-        If dlgFolder.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If dlgFolder.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtDefaultDocumentLocation.Text = dlgFolder.SelectedPath
         End If
     End Sub

@@ -76,7 +76,7 @@ Public Class frmCustomRecords
     Private Sub InitFieldsToBeDisplayed()
 
         For i As Integer = 0 To 3
-            Me.fieldsToBeDisplayed.Add(_ct.FieldDescriptors(i))
+            Me.fieldsToBeDisplayed.Add(_ct.FieldDescriptors()(i))
         Next
 
     End Sub
@@ -84,9 +84,9 @@ Public Class frmCustomRecords
 
         ' Only the settings file is read. An empty or unknown field name is skipped, so later
         ' fields move left into the free column.
-        Dim fieldName As String = ThisAddon.ApplicationSettings.GetSetting(setting, , ACTExpo.ApplicationSettings.Location.SettingsFile)
+        Dim fieldName As String = ThisAddon.ApplicationSettings.GetSetting(setting, ACTExpo.ApplicationSettings.Location.SettingsFile)
         If fieldName <> String.Empty Then
-            Dim field As CustomEntityFieldDescriptor = _ct.GetFieldDescriptor(fieldName)
+            Dim field As CustomEntityFieldDescriptor = _ct.GetFieldDescriptor(fieldName, True)
             If field IsNot Nothing Then
                 Me.fieldsToBeDisplayed.Add(field)
             End If

@@ -226,7 +226,7 @@ Public Class frmMain
                 Dim fatalError As String = Nothing
                 If Not op.AttachDocumentToCurrentRecord(op.outputFilename, fatalError) Then
                     If MessageBox.Show("Unable to attach the filled form" & vbCrLf & vbCrLf & "Cause:" & fatalError & vbCrLf & "Do you want to open it?", _
-                            Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Error) = Windows.Forms.DialogResult.Yes Then
+                            Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Error) = System.Windows.Forms.DialogResult.Yes Then
                         Try
                             System.Diagnostics.Process.Start(op.outputFilename)
                         Catch ex As Exception
@@ -270,7 +270,7 @@ Public Class frmMain
         Plugin.ThisAddon.ApplicationSettings.SetSetting(APPSETTINGS.LAST_AUTONUMBER, Me.cboAutoNumber.Text)
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
@@ -301,7 +301,7 @@ Public Class frmMain
 
     Private Sub mnuPreferences_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreferences.Click
         Dim fp As New frmPreferences
-        If fp.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If fp.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             PopulateFrequents()
         End If
     End Sub
@@ -355,7 +355,7 @@ Public Class frmMain
 
     Private Sub mnuNamingConvention_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNamingConvention.Click
         Dim namingConventionForm As New frmNamingConvention(Me.currentExpoPDF)
-        If namingConventionForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If namingConventionForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             'refresh object
             Me.currentExpoPDF = New ExpoPDF(cboTemplate.Text)
         End If
@@ -363,7 +363,7 @@ Public Class frmMain
 
     Private Sub mnuAutoAttach_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAutoAttach.Click
         Dim attNew As New frmAttachmentSettings(Me.currentExpoPDF)
-        If attNew.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If attNew.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             'refresh object
             Me.currentExpoPDF = New ExpoPDF(cboTemplate.Text)
         End If
@@ -379,7 +379,7 @@ Public Class frmMain
 
     Private Sub mnuAutoNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAutoNumber.Click
         Dim fan As New frmDefaultAutoNumber(Me.currentExpoPDF)
-        If fan.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If fan.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             'refresh object
             Me.currentExpoPDF = New ExpoPDF(cboTemplate.Text)
 

@@ -41,7 +41,7 @@ Public Class frmNamingConvention
 
     Private Sub btnEditor_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEditor.Click
 
-        Dim sfrmSQL As New frmNamingConventionSyntaxEditor(txtNamingConvention.Text)
+        Dim sfrmSQL As New frmSyntaxEditor(txtNamingConvention.Text)
         sfrmSQL.rtbSyntax.Text = txtNamingConvention.Text
         Dim result As DialogResult = sfrmSQL.ShowDialog()
         ' The edited text is copied back only on OK; cancelling the editor keeps the current text.

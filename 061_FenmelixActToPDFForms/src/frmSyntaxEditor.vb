@@ -202,7 +202,7 @@ Friend Class frmSyntaxEditor
             End If
 
             ' Sluit het formulier af en geef OK terug als returnvalue
-            DialogResult = Windows.Forms.DialogResult.OK
+            DialogResult = System.Windows.Forms.DialogResult.OK
         Else
             ' DialogResult is not set here, so the dialog stays open for correction.
             MessageBox.Show("The number of opening parentheses does not match the number of closing parentheses!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -211,7 +211,7 @@ Friend Class frmSyntaxEditor
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Sluit het formulier af en geef Cancel terug als returnvalue
-        DialogResult = Windows.Forms.DialogResult.Cancel
+        DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
 

@@ -37,6 +37,9 @@ Namespace ACTExpo
          LocalComputer = CurrentUser
          Classic = CurrentUser
          [Shared] = CurrentUser
+         ' The PDF Forms add-on's names: its windows' sizes and columns (SettingsFile), and a location not yet found (Unknown).
+         SettingsFile = CurrentUser
+         Unknown = CurrentUser
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

@@ -19,7 +19,7 @@ Namespace Act.Framework.Companies
         End Function
 
         ''' <summary>The field of the company records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
-        Public Function GetCompanyFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As CompanyFieldDescriptor
+        Public Function GetCompanyFieldDescriptor(ByVal name As String, Optional ByVal isName As Object = False) As CompanyFieldDescriptor
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, New CompanyFieldDescriptor(fd))
         End Function

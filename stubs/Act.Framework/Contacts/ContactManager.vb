@@ -27,6 +27,14 @@ Namespace Act.Framework.Contacts
             Return New ContactList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Contact(Framework, r))
         End Function
 
+        Public Function GetContactsFromCompanies(ByVal companies As Companies.CompanyList, ByVal sortCriteria As Object) As ContactList
+            Return GetContactsFromCompanies(companies.Select(Function(c) c.ID).ToArray(), sortCriteria)
+        End Function
+
+        Public Function GetContactsFromGroups(ByVal groups As Groups.GroupList, ByVal sortCriteria As Object) As ContactList
+            Return GetContactsFromGroups(groups.Select(Function(g) g.ID).ToArray(), sortCriteria)
+        End Function
+
         ''' <summary>The static members of these groups, each once, sorted.</summary>
         Public Function GetContactsFromGroups(ByVal groupIds As Guid(), ByVal sortCriteria As Object) As ContactList
             Dim groups = New Groups.GroupManager(Framework).GetGroupsByID(Nothing, groupIds)
@@ -50,7 +58,7 @@ Namespace Act.Framework.Contacts
         End Function
 
         ''' <summary>The field of the contact records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
-        Public Function GetContactFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ContactFieldDescriptor
+        Public Function GetContactFieldDescriptor(ByVal name As String, Optional ByVal isName As Object = False) As ContactFieldDescriptor
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_CONTACT", Nothing, New ContactFieldDescriptor(fd))
         End Function

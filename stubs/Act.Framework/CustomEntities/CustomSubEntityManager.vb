@@ -42,7 +42,7 @@ Namespace Act.Framework.CustomEntities
         End Function
 
         ''' <summary>The table's records linked to the record, in the order of the sort criteria.</summary>
-        Public Function GetCustomSubEntities(ByVal record As MutableEntities.MutableEntity, ByVal sortCriteria As Object) As CustomEntityList(Of T)
+        Public Function GetCustomSubEntities(ByVal record As MutableEntities.MutableEntity, Optional ByVal sortCriteria As Object = Nothing) As CustomEntityList(Of T)
             Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria).Where(Function(e) e.IsFor(record)))
         End Function
 

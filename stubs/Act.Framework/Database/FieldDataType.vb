@@ -47,6 +47,7 @@ Namespace Act.Framework.Database
         Numeric = Number
         ''' <summary>The picture type under the name later versions give it.</summary>
         Image = Picture
+        ImageData = Picture
         ''' <summary>The number kinds under the names later versions give them.</summary>
         Catalog = Number
         BigInteger = Number

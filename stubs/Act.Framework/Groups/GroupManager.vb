@@ -56,7 +56,7 @@ Namespace Act.Framework.Groups
         End Function
 
         ''' <summary>A field of the group records by real name (TBL_GROUP.NAME) or display name.</summary>
-        Public Function GetGroupFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As GroupFieldDescriptor
+        Public Function GetGroupFieldDescriptor(ByVal name As String, Optional ByVal isName As Object = False) As GroupFieldDescriptor
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_GROUP", Nothing, New GroupFieldDescriptor(fd))
         End Function

@@ -20,6 +20,11 @@ Namespace Act.Framework.Opportunities
             Return New Contacts.ContactManager(Framework).GetContactsByID(sortCriteria, ids)
         End Function
 
+        ''' <summary>Its product lines (TBL_OPPORTUNITY_PRODUCT rows of its OPPORTUNITYID), sorted.</summary>
+        Public Function GetProducts(ByVal sortCriteria As Object) As CustomEntities.CustomEntityList(Of OpportunityProduct)
+            Return Framework.Products.OpportunityProductManager.GetCustomSubEntities(Me, sortCriteria)
+        End Function
+
         ''' <summary>Makes the products this opportunity's product lines (OPPORTUNITYID) and deletes the removed ones.</summary>
         Public Sub UpdateProducts(ByVal products As OpportunityProduct(), ByVal removed As OpportunityProduct())
             For Each p In If(products, {})

@@ -72,6 +72,13 @@ Namespace Act.Framework.Opportunities
             End Set
         End Property
 
+        ''' <summary>Quantity times price, less the discount (a percentage).</summary>
+        Public ReadOnly Property Total As Decimal
+            Get
+                Return Quantity * Price * (1D - Discount / 100D)
+            End Get
+        End Property
+
         Public Property Discount As Decimal
             Get
                 Return CDec(If(Value("DISCOUNT"), 0D))

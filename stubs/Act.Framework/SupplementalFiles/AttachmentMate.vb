@@ -4,5 +4,6 @@ Namespace Act.Framework.SupplementalFiles
         History
         Activity
         Note
+        Standard
     End Enum
 End Namespace

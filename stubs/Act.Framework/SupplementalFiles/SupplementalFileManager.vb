@@ -23,6 +23,11 @@ Namespace Act.Framework.SupplementalFiles
             Return New Attachment(target, displayName)
         End Function
 
+        ''' <summary>An attachment that points at the file where it is (nothing is copied).</summary>
+        Public Function CreateShortcutAttachment(ByVal mate As AttachmentMate, ByVal file As String, ByVal displayName As String, ByVal isShortcut As Boolean) As Attachment
+            Return New Attachment(file, displayName)
+        End Function
+
         Public ReadOnly Property Workgroup As Workgroup
             Get
                 Return New Workgroup(IO.Path.Combine(IO.Path.GetDirectoryName(Framework.Store.FilePath), Framework.Store.DatabaseName & "-database files"))
