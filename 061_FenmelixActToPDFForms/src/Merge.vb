@@ -186,7 +186,7 @@ Public Class Merge
             ' Fields that have no entry in the data dictionary keep whatever the template
             ' holds.
             If dictionaryMergeField_Data.ContainsKey(field) Then
-                Dim value As Object = dictionaryMergeField_Data(field)
+                Dim value As Object = dictionaryMergeField_Data.Item(field)
                 If field.FieldType = MergeField.FieldTypeEnum.TextBox AndAlso value IsNot Nothing Then
                     ' For a date value the Act field type chooses the text. Date and datetime
                     ' give the short date, with any time part dropped. Time gives the short

@@ -8,6 +8,10 @@ Namespace Syncfusion.Pdf.Parsing
         Friend ReadOnly Document As PdfDocument
         Private _form As PdfLoadedForm
 
+        Shared Sub New()
+            If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing AndAlso PdfSharp.Fonts.GlobalFontSettings.FallbackFontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FallbackFontResolver = New FallbackFonts()
+        End Sub
+
         Public Sub New(ByVal file As String)
             Document = PdfReader.Open(file, PdfDocumentOpenMode.Modify)
         End Sub
