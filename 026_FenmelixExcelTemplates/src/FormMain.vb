@@ -47,7 +47,7 @@ Public Class FormMain
 
         Dim sTemp As String
 
-        If Version = VersionType.QIM Then
+        If Plugin.Version = VersionType.QIM Then
             Me.Text = "Excel Templates w/ Quote/Invoice Maker"
         Else
             btnMore.Visible = False
@@ -89,7 +89,7 @@ Public Class FormMain
         ' changes the autonumber list. mnuPreferences_Click reloads it for that reason.
         iniAutoNumber = New IniReader(sDefaultTemplateLocation & "\Autonumbers.ini")
 
-        If Version = VersionType.ET Then
+        If Plugin.Version = VersionType.ET Then
             gbAutoNumber.Visible = False
             mnuAutoNumbers.Visible = False
             Me.Height = cCollapsedHeight
@@ -643,7 +643,7 @@ Public Class FormMain
         Dim UpdateInfo As clsUpdate
         Dim eUpdateStatus As clsUpdate.UpdateStatus
 
-        Select Case Version
+        Select Case Plugin.Version
             Case VersionType.ET
                 ' The product code and label depend on Version. Only Obsolete offers a download;
                 ' every other status just shows a message and returns.
@@ -683,7 +683,7 @@ Public Class FormMain
         ' version is opened; otherwise the Fenmelix order page.
         fFileInfo = New FileInfo(cAppPath & "\actsolutions.txt")
         If fFileInfo.Exists Then
-            If Version = VersionType.ET Then
+            If Plugin.Version = VersionType.ET Then
                 Process.Start("http://act.com/products/solutions/company/index.cfm?TYPE=comp&SID=65")
 
             Else

@@ -65,7 +65,7 @@ Module WriteToField
 
                 End If
 
-            Case FieldDataType.Char, FieldDataType.WideChar, FieldDataType.Memo, FieldDataType.WideMemo, FieldDataType.Url, FieldDataType.WideUrl, FieldDataType.Email
+            Case FieldDataType.Character, FieldDataType.Memo, FieldDataType.URL, FieldDataType.EmailAddress
                 Try
                     SetFieldValue(Record, Field, NewValue, NewValue, OldValue)
                     WriteDataToField = NewValue
@@ -115,7 +115,7 @@ Module WriteToField
                     End Try
                 End If
 
-            Case FieldDataType.CurrencyNumber
+            Case FieldDataType.Currency
                 ' The new Value is a Currency Number
                 If IsNumeric(NewValue) Then
 
@@ -175,7 +175,7 @@ Module WriteToField
                     End Try
                 End If
 
-            Case FieldDataType.ZipCode
+            Case FieldDataType.Unknown ' A zip code: the host has no field type of its own for it.
                 ' Brackets, hyphens and dots are removed before the numeric test, so "12345-6789"
                 ' is stored as "123456789".
                 Dim sTmp As String = NewValue.Replace("(", "").Replace(")", "").Replace("-", "").Replace(".", "")
@@ -229,7 +229,7 @@ Module WriteToField
                     End Try
                 End If
 
-            Case FieldDataType.TimeSpan
+            Case FieldDataType.TimeOnly
                 If IsDate(NewValue) Then
                     Dim dTmp As Date = CDate(NewValue)
                     Try
@@ -249,7 +249,7 @@ Module WriteToField
                     End Try
                 End If
 
-            Case FieldDataType.Logic
+            Case FieldDataType.YesNo
                 Dim bTmp As Boolean
                 Try
                     ' CBool accepts "True", "False" or numeric text, where zero is False. Anything

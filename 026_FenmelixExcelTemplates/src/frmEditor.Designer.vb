@@ -22,12 +22,12 @@ Partial Class frmEditor
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmEditor))
         Me.ToolBar1 = New System.Windows.Forms.ToolBar()
         Me.cboFunctions = New System.Windows.Forms.ComboBox()
-        Me.CboACTContactFields = New Fenmelix.Act.Controls.CboACTFields()
+        Me.CboACTContactFields = New Global.CboACTFields()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.cboVariables = New System.Windows.Forms.ComboBox()
-        Me.CboACTOppFields = New Fenmelix.Act.Controls.CboACTFields()
+        Me.CboACTOppFields = New Global.CboACTFields()
         Me.rtbSyntax = New RTextSyntaxAA()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.SuspendLayout()
@@ -77,7 +77,7 @@ Partial Class frmEditor
         Me.CboACTContactFields.Size = New System.Drawing.Size(169, 21)
         Me.CboACTContactFields.Sorted = True
         Me.CboACTContactFields.TabIndex = 1
-        Me.CboACTContactFields.TypeOfField = Act.Controls.CboACTFields.ACTFieldType.Contacts
+        Me.CboACTContactFields.TypeOfField = Global.CboACTFields.ACTFieldType.Contact
         '
         'Label1
         '
@@ -147,7 +147,7 @@ Partial Class frmEditor
         Me.CboACTOppFields.Size = New System.Drawing.Size(157, 21)
         Me.CboACTOppFields.Sorted = True
         Me.CboACTOppFields.TabIndex = 13
-        Me.CboACTOppFields.TypeOfField = Act.Controls.CboACTFields.ACTFieldType.Contacts
+        Me.CboACTOppFields.TypeOfField = Global.CboACTFields.ACTFieldType.Contact
         '
         'rtbSyntax
         '
@@ -203,9 +203,9 @@ Partial Class frmEditor
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents cboFunctions As System.Windows.Forms.ComboBox
     Friend WithEvents cboVariables As System.Windows.Forms.ComboBox
-    Friend WithEvents CboACTContactFields As Fenmelix.Act.Controls.CboACTFields
+    Friend WithEvents CboACTContactFields As Global.CboACTFields
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents CboACTOppFields As Fenmelix.Act.Controls.CboACTFields
+    Friend WithEvents CboACTOppFields As Global.CboACTFields
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents rtbSyntax As RTextSyntaxAA

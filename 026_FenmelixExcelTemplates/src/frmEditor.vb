@@ -52,13 +52,13 @@ Public Class frmEditor
         sContactColumns(2) = "Private Opportunity"
         sContactColumns(3) = "Associated With"
 
-        CboACTContactFields.TypeOfField = Act.Controls.CboACTFields.ACTFieldType.Contacts
+        CboACTContactFields.TypeOfField = CboACTFields.ACTFieldType.Contact
         CboACTContactFields.Populate(Plugin.ACTAPP, sCompanyColumns)
 
         ' Opportunity placeholders can only be inserted in the QIM version; elsewhere the combo is
         ' disabled.
         If Plugin.Version = Plugin.VersionType.QIM Then
-            CboACTOppFields.TypeOfField = Act.Controls.CboACTFields.ACTFieldType.Opportunity
+            CboACTOppFields.TypeOfField = CboACTFields.ACTFieldType.Opportunity
             CboACTOppFields.Populate(Plugin.ACTAPP, sContactColumns)
         Else
             CboACTOppFields.Enabled = False

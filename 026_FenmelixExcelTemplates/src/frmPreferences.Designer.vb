@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Public Class frmPreferences
+Partial Public Class frmPreferences
 	Inherits System.Windows.Forms.Form
 	
 	'Form overrides dispose to clean up the component list.

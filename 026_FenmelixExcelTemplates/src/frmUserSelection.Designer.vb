@@ -18,7 +18,7 @@ Partial Class frmUserSelection
     Friend WithEvents rbSelected As System.Windows.Forms.RadioButton
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents LbACTUsers1 As Fenmelix.Act.Controls.lbACTUsers
+    Friend WithEvents LbACTUsers1 As Global.lbACTUsers
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -31,7 +31,7 @@ Partial Class frmUserSelection
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmUserSelection))
         Me.Label1 = New System.Windows.Forms.Label
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
-        Me.LbACTUsers1 = New Fenmelix.Act.Controls.lbACTUsers
+        Me.LbACTUsers1 = New Global.lbACTUsers
         Me.rbSelected = New System.Windows.Forms.RadioButton
         Me.rbAll = New System.Windows.Forms.RadioButton
         Me.btnOK = New System.Windows.Forms.Button

@@ -932,13 +932,13 @@ Module modExcel
 
     Private Function GetNameIncremented(ByVal BaseName As String) As String
 
-        Key = Registry.CurrentUser.CreateSubKey("Application")
+        Key = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Preferences")
 
         Dim sNewFileName As String
         Dim iCounter As Integer
 
-        ' The folder comes from the "Application" key under the current user, with My Documents as
-        ' the fallback.
+        ' The folder is the default document folder of the preferences, with My Documents as the
+        ' fallback.
         Dim sDocumentLocation As String = Key.GetValue("DefaultDocumentLocation", System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
 
         fFileInfo = New System.IO.FileInfo(sDocumentLocation & "\" & BaseName & ".XLS")

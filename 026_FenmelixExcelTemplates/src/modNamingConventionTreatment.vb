@@ -140,7 +140,7 @@ Module modNamingConventionTreatment
             Case "Day"
                 ' "00" pads to two digits, so day 5 becomes "05". Month, Hour, Minute and Second
                 ' follow the same rule.
-                returnString = Format(Day(Now), "00")
+                returnString = Format(DateAndTime.Day(Now), "00")
             Case "Month"
                 returnString = Format(Month(Now), "00")
             Case "Monthname"

@@ -10,6 +10,11 @@ Namespace Act.Framework
             Me.Field = field : Me.Values = values
         End Sub
 
+        ''' <summary>The same with numbers (a status' numbers).</summary>
+        Public Sub New(ByVal field As ComponentModel.DBFieldDescriptor, ByVal values As Integer())
+            Me.New(field, values.Cast(Of Object)().ToArray())
+        End Sub
+
         Public Function Matches(ByVal record As Object) As Boolean Implements IFilterCriteria.Matches
             Dim v = If(Field.GetValue(record), "").ToString()
             Return Values.Any(Function(x) String.Equals(If(x, "").ToString(), v, StringComparison.OrdinalIgnoreCase))

@@ -71,5 +71,11 @@ Namespace Act.Framework.Histories
         Public Function GetFieldDescriptors() As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_HISTORY", Nothing).ToArray()
         End Function
+
+        ''' <summary>A new history of a contact (stored by its Update), with a document attached or none.</summary>
+        Public Function CreateHistory(ByVal contact As Contacts.Contact, ByVal activityId As Guid, ByVal type As HistoryType, ByVal isPrivate As Boolean, ByVal startTime As Date, ByVal endTime As Date, ByVal regarding As String, ByVal details As String, Optional ByVal attachment As SupplementalFiles.Attachment = Nothing) As History
+            Return New History(Framework) With {.ContactList = New Contacts.ContactList({contact}), .ActivityClearedId = activityId, .HistoryType = type, .IsPrivate = isPrivate,
+                .StartTime = startTime, .EndTime = endTime, .Regarding = regarding, .Details = details, .Attachment = attachment, .ManageUserID = Framework.CurrentUser.ID}
+        End Function
     End Class
 End Namespace

@@ -87,5 +87,139 @@ Namespace Act.Framework.Opportunities
                 Row("PROBABILITY") = value.ToString()
             End Set
         End Property
+
+        Private Function DateOf(ByVal column As String) As Date
+            Dim d As Date
+            Return If(Date.TryParse(Text(column), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d), d, Nothing)
+        End Function
+
+        ''' <summary>Its product lines (TBL_OPPORTUNITY_PRODUCT rows of its OPPORTUNITYID).</summary>
+        Public ReadOnly Property Products As OpportunityProductCollection
+            Get
+                Return New OpportunityProductCollection(Framework.Products.OpportunityProductManager.GetCustomSubEntities(Me))
+            End Get
+        End Property
+
+        ''' <summary>The names of its products, separated by commas.</summary>
+        Public ReadOnly Property ProductNames As String
+            Get
+                Return String.Join(", ", Products.Select(Function(p) p.Name))
+            End Get
+        End Property
+
+        ''' <summary>The sum of its product lines' totals.</summary>
+        Public ReadOnly Property ProductTotal As Decimal
+            Get
+                Return Products.Sum(Function(p) p.Total)
+            End Get
+        End Property
+
+        ''' <summary>The product total less the lines' cost.</summary>
+        Public ReadOnly Property GrossMargin As Decimal
+            Get
+                Return ProductTotal - Products.Sum(Function(p) p.Cost * p.Quantity)
+            End Get
+        End Property
+
+        ''' <summary>The product total weighted by the probability.</summary>
+        Public ReadOnly Property WeightedTotal As Decimal
+            Get
+                Return ProductTotal * Probability / 100D
+            End Get
+        End Property
+
+        ''' <summary>Days from its opening (OPENDATE) to its close (ACTUALCLOSEDATE), or to today while it has none.</summary>
+        Public ReadOnly Property DaysOpen As Integer
+            Get
+                If OpenDate = Nothing Then Return 0
+                Return CInt((If(ActualCloseDate = Nothing, Date.Today, ActualCloseDate.Date) - OpenDate.Date).TotalDays)
+            End Get
+        End Property
+
+        Public ReadOnly Property OpenDate As Date
+            Get
+                Return DateOf("OPENDATE")
+            End Get
+        End Property
+
+        Public ReadOnly Property ActualCloseDate As Date
+            Get
+                Return DateOf("ACTUALCLOSEDATE")
+            End Get
+        End Property
+
+        Public ReadOnly Property EstimatedCloseDate As Date
+            Get
+                Return DateOf("ESTIMATED_CLOSE_DATE")
+            End Get
+        End Property
+
+        Public ReadOnly Property CreateDate As Date
+            Get
+                Return DateOf("CREATEDATE")
+            End Get
+        End Property
+
+        Public ReadOnly Property EditDate As Date
+            Get
+                Return DateOf("EDITDATE")
+            End Get
+        End Property
+
+        ''' <summary>Text columns of the record: its sales process (PROCESS), manager (MANAGER), creator (CREATOR),
+        ''' competitor, source, close reason (CLOSEREASON), associates, details (RTF) and privacy (ISPRIVATE).</summary>
+        Public ReadOnly Property ProcessName As String
+            Get
+                Return Text("PROCESS")
+            End Get
+        End Property
+
+        Public ReadOnly Property ManagerName As String
+            Get
+                Return Text("MANAGER")
+            End Get
+        End Property
+
+        Public ReadOnly Property CreatorName As String
+            Get
+                Return Text("CREATOR")
+            End Get
+        End Property
+
+        Public ReadOnly Property Competitor As String
+            Get
+                Return Text("COMPETITOR")
+            End Get
+        End Property
+
+        Public ReadOnly Property Source As String
+            Get
+                Return Text("SOURCE")
+            End Get
+        End Property
+
+        Public ReadOnly Property Reason As String
+            Get
+                Return Text("CLOSEREASON")
+            End Get
+        End Property
+
+        Public ReadOnly Property Associates As String
+            Get
+                Return Text("ASSOCIATES")
+            End Get
+        End Property
+
+        Public ReadOnly Property Details As String
+            Get
+                Return Text("DETAILS")
+            End Get
+        End Property
+
+        Public ReadOnly Property IsPrivate As Boolean
+            Get
+                Return Text("ISPRIVATE").ToLower() = "true"
+            End Get
+        End Property
     End Class
 End Namespace

@@ -99,5 +99,21 @@ Namespace Act.Framework.Opportunities
         Public Sub SetAccessorAllUsers(ByVal record As MutableEntities.MutableEntity)
             MutableEntities.Accessor.SetAccessors(record, {})
         End Sub
+
+        ''' <summary>The labels of the opportunity user fields USER1 to USER8: the display name the data file
+        ''' gives the field, else "User1" to "User8".</summary>
+        Public Function GetUserFieldLabels() As String()
+            Return Enumerable.Range(1, 8).Select(Function(i) If(GetFieldDescriptor("TBL_OPPORTUNITY.USER" & i)?.DisplayName, "User" & i)).ToArray()
+        End Function
+
+        ''' <summary>The opportunities of a contact, sorted (the stand-in keeps no private ones apart).</summary>
+        Public Function GetContactOpportunities(ByVal sortCriteria As Object, ByVal contact As Contacts.Contact, ByVal includePrivate As Boolean) As OpportunityList
+            Return GetOpportunitiesByContact(contact.ID, sortCriteria)
+        End Function
+
+        ''' <summary>The same that meet every criterion of the filter.</summary>
+        Public Function GetContactOpportunities(ByVal sortCriteria As Object, ByVal contact As Contacts.Contact, ByVal filter As IFilterCriteria(), ByVal includePrivate As Boolean) As OpportunityList
+            Return New OpportunityList(GetOpportunitiesByContact(contact.ID, sortCriteria).Where(Function(o) Histories.HistoryManager.Meets(filter, o)))
+        End Function
     End Class
 End Namespace

@@ -87,5 +87,25 @@ Namespace Act.Framework.Opportunities
                 Value("DISCOUNT") = v
             End Set
         End Property
+
+        ''' <summary>The price less the discount (a percentage).</summary>
+        Public ReadOnly Property DiscountPrice As Decimal
+            Get
+                Return Price * (1D - Discount / 100D)
+            End Get
+        End Property
+
+        ''' <summary>When the line was created and last edited (CREATEDATE, EDITDATE).</summary>
+        Public ReadOnly Property CreateDate As Date
+            Get
+                Return If(Value("CREATEDATE") Is Nothing, Nothing, CDate(Value("CREATEDATE")))
+            End Get
+        End Property
+
+        Public ReadOnly Property EditDate As Date
+            Get
+                Return If(Value("EDITDATE") Is Nothing, Nothing, CDate(Value("EDITDATE")))
+            End Get
+        End Property
     End Class
 End Namespace

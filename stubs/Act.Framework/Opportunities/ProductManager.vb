@@ -31,5 +31,10 @@ Namespace Act.Framework.Opportunities
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_PRODUCT", Nothing, fd)
         End Function
+
+        ''' <summary>The fields of the opportunities' product lines (TBL_OPPORTUNITY_PRODUCT).</summary>
+        Public Function GetOpportunityProductFieldDescriptors() As ComponentModel.DBFieldDescriptor()
+            Return Framework.Store.FieldsOf("TBL_OPPORTUNITY_PRODUCT", Nothing).ToArray()
+        End Function
     End Class
 End Namespace

@@ -5,5 +5,6 @@ Namespace Act.Framework.SupplementalFiles
         Activity
         Note
         Standard
+        FilePath
     End Enum
 End Namespace

@@ -1,0 +1,25 @@
+' Stands in for Excel's automation object Application (ProgId "Excel.Application"), which
+' CreateObject makes: its workbooks, its visibility and the macros run in it. A VBA macro can't be
+' run here: Run records each call (the macro, its arguments and the workbooks open) in Runs.
+Namespace Excel
+    <System.Runtime.InteropServices.ProgId("Excel.Application")>
+    <System.Runtime.InteropServices.ComVisible(True)>
+    Public Class Application
+        Public ReadOnly Property Workbooks As Workbooks
+        Public Property Visible As Boolean
+
+        ''' <summary>Every macro call of every instance: "Macro(arguments) on path;path".</summary>
+        Public Shared ReadOnly Property Runs As New List(Of String)
+
+        Public Sub New()
+            Workbooks = New Workbooks(Me)
+        End Sub
+
+        Public Function Run(ByVal Macro As String, ByVal ParamArray Args As Object()) As Object
+            SyncLock Runs
+                Runs.Add(Macro & "(" & String.Join(", ", Args.Select(Function(a) Convert.ToString(a))) & ") on " & String.Join(";", Workbooks.Books.Select(Function(b) b.FullName)))
+            End SyncLock
+            Return Nothing
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,62 @@
+' Stands in for Excel's automation object Range: cells of a sheet, their address and value, and Find
+' and FindNext, which go through the range's cells row by row from the cell after the starting one,
+' wrapping round, for a value that holds the text (in any case).
+Namespace Excel
+    Public Class Range
+        Friend ReadOnly Cells As IXLRange
+        Private ReadOnly Area As IXLRange
+
+        Friend Sub New(ByVal cells As IXLRange, Optional ByVal area As IXLRange = Nothing)
+            Me.Cells = cells
+            Me.Area = If(area, cells)
+        End Sub
+
+        ''' <summary>The absolute address: "$A$1", or "$A$1:$C$4" for more cells than one.</summary>
+        Public ReadOnly Property Address As String
+            Get
+                Dim first = Cells.FirstCell().Address.ToStringFixed()
+                Return If(Cells.RangeAddress.FirstAddress.Equals(Cells.RangeAddress.LastAddress), first, first & ":" & Cells.LastCell().Address.ToStringFixed())
+            End Get
+        End Property
+
+        ''' <summary>The first cell's value: its text, number, truth or date; Nothing when empty.</summary>
+        Public ReadOnly Property Value As Object
+            Get
+                Dim v = Cells.FirstCell().Value
+                If v.IsText Then Return v.GetText()
+                If v.IsNumber Then Return v.GetNumber()
+                If v.IsBoolean Then Return v.GetBoolean()
+                If v.IsDateTime Then Return v.GetDateTime()
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>The first cell after the range's first one whose value holds the text; Nothing when none.
+        ''' LookIn (values or formulas) is taken as Excel takes it: the values are searched.</summary>
+        Public Function Find(ByVal What As Object, Optional ByVal LookIn As Object = Nothing) As Range
+            Return NextMatch(CStr(What), Area.FirstCell())
+        End Function
+
+        ''' <summary>The next cell after the given one that holds the text of the last Find.</summary>
+        Public Function FindNext(Optional ByVal After As Range = Nothing) As Range
+            Return NextMatch(LastWhat, If(After Is Nothing, Area.FirstCell(), After.Cells.FirstCell()))
+        End Function
+
+        Private LastWhat As String
+
+        Private Function NextMatch(ByVal what As String, ByVal after As IXLCell) As Range
+            LastWhat = what
+            Dim cells = Area.Cells().ToList()
+            Dim start = cells.FindIndex(Function(c) c.Address.Equals(after.Address))
+            For i = 1 To cells.Count
+                Dim c = cells((start + i) Mod cells.Count)
+                If c.GetFormattedString().IndexOf(what, StringComparison.OrdinalIgnoreCase) >= 0 Then
+                    Dim found As New Range(c.AsRange(), Area)
+                    found.LastWhat = what
+                    Return found
+                End If
+            Next
+            Return Nothing
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,16 @@
+' Stands in for Excel's automation object Workbook: an opened file (ClosedXML's workbook) and its sheets.
+Namespace Excel
+    Public Class Workbook
+        Public ReadOnly Property Application As Application
+        Public ReadOnly Property Sheets As Sheets
+        Public ReadOnly Property FullName As String
+        Friend ReadOnly Book As XLWorkbook
+
+        Friend Sub New(ByVal app As Application, ByVal book As XLWorkbook, ByVal fullName As String)
+            Application = app
+            Me.Book = book
+            Me.FullName = fullName
+            Sheets = New Sheets(Me)
+        End Sub
+    End Class
+End Namespace

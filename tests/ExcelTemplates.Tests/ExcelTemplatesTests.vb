@@ -1,0 +1,163 @@
+' 026 ExcelTemplates: its command (after its trial window) and main window, the workbook made from a
+' template through Excel (the stand-in of its automation objects records the add-in's macro run), the
+' quote from an opportunity's products, the return from Excel, its menus and their rules.
+Imports Microsoft.Win32
+Imports H = ExcelTemplates.Tests.ExcelTemplatesHost
+
+<Collection("ExcelTemplates")>
+Public Class ExcelTemplatesTests
+    Private ReadOnly F As ExcelTemplatesHost
+
+    Public Sub New(ByVal fixture As ExcelTemplatesHost)
+        F = fixture
+        H.Preferences()
+        Excel.Application.Runs.Clear()
+    End Sub
+
+    Private Shared Function Temp(ByVal name As String) As String
+        Return IO.Path.Combine(IO.Path.GetTempPath(), name)
+    End Function
+
+    Private Shared ReadOnly AddIn As String = IO.Path.GetFullPath(IO.Path.Combine(H.AppFolder.Replace("\", "/"), "Addin_Excel_Templates.xla"))
+
+    ''' <summary>Runs a template from the main window (OK) with the document opened in Excel.</summary>
+    Private Shared Sub Generate(ByVal m As Form, ByVal template As String)
+        Dialogs.Find(Of TextBox)(m, "txtTemplate").Text = template
+        Dialogs.Find(Of RadioButton)(m, "rbOpen").Checked = True
+        Dialogs.Find(Of Button)(m, "btnOK").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub CommandMakesWorkbookFromTemplateWithContactFieldsAndRunsTheAddInOnIt()
+        IO.File.WriteAllText(IO.Path.Combine(H.Documents, "Letter.XLS"), "")
+        Dim template = H.Template("Letter", "Dear [[C:Contact]] of [[C:Company]]", "[[C:Company]]")
+        F.Main(Sub(m) Generate(m, template))
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Letter.XLS")}, Excel.Application.Runs)
+        Dim data = IO.File.ReadAllLines(Temp("data.fld"))
+        Assert.Equal({"[Contact]", "Company=Demo Corp", "Contact=Chris Huffman", "[AutoNumber]", "AutoNumber=1"}, data.Select(Function(l) l.Trim(ChrW(&HFEFF))))
+        Assert.Contains("Company=TBL_CONTACT.COMPANYNAME", IO.File.ReadAllLines(Temp("db.fld")))
+        ' The add-in saves the document under a free name of the document folder.
+        Assert.Equal("Letter1", H.ExcelSetting("NameToSave"))
+        Assert.Equal(Temp("data.fld"), H.ExcelSetting("DataFile"))
+    End Sub
+
+    <Fact>
+    Public Sub QuoteWritesTheChosenOpportunitysProductsAndNamesTheCopyByConventionAndAutoNumber()
+        IO.File.WriteAllLines(IO.Path.Combine(H.Templates, "Autonumbers.ini"), {"[Quote]", "Syntax=Q-[#]", "Next=007"})
+        H.Preferences("[AutoNumber] Left([TBL_CONTACT.COMPANYNAME];4) Initials([TBL_CONTACT.FULLNAME])")
+        Dim template = H.Template("Quote", "[[C:Company]]", "[[P:ProductName.Row]]", "[[P:Quantity.Row]]")
+        Dim listed As New List(Of String)
+        F.Main(Sub(m)
+                   Dialogs.Find(Of ComboBox)(m, "cboAutoNumber").SelectedItem = "Quote"
+                   Dialogs.Run("frmSales", Sub(s)
+                                               Dim list = Dialogs.Find(Of ListView)(s, "lvwSales")
+                                               listed.AddRange(list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text))
+                                               list.Items(0).Selected = True
+                                               Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
+                                           End Sub, Sub() Generate(m, template))
+               End Sub, qim:=True)
+        Assert.Equal({"Demo Corp renewal"}, listed)
+        Assert.EndsWith("|[AutoNumber]|AutoNumber=Q-007|[Product1]|PRODUCTNAME=Support plan|QUANTITY=1", String.Join("|", IO.File.ReadAllLines(Temp("data.fld"))))
+        Assert.Equal("Next=008", IO.File.ReadAllLines(IO.Path.Combine(H.Templates, "Autonumbers.ini")).Single(Function(l) l.StartsWith("Next")))
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Q-007 Demo CH.XLS")}, Excel.Application.Runs)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelReturnWritesTypedValuesIntoTheContactAndRecordsHistoryWithTheDocument()
+        Dim chris = F.App.ApplicationState.CurrentContact
+        Dim age = F.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.AGE")
+        Dim before = age.GetValue(chris)
+        Try
+            IO.File.WriteAllLines(IO.Path.Combine(H.AppFolder.Replace("\", "/"), "Return.fld"), {"[Age]", "Value=41.7"})
+            H.Signal("ReturningValues")
+            H.WaitFor(Function() Equals(age.GetValue(chris), 42D))
+        Finally
+            age.SetValue(chris, before)
+        End Try
+        Dim document = Temp("Returned quote.xls")
+        IO.File.WriteAllText(document, "quote")
+        H.Signal("True^True^Quote sent^" & document)
+        Dim histories = Function() F.App.ActFramework.Histories.GetHistories(Nothing, chris, Nothing, True).Cast(Of Act.Framework.Histories.History)()
+        H.WaitFor(Function() histories().Any(Function(x) x.Regarding = "Quote sent"))
+        Dim found = histories().Single(Function(x) x.Regarding = "Quote sent")
+        Assert.Equal("quote", IO.File.ReadAllText(found.Attachment.FileName))
+    End Sub
+
+    <Fact>
+    Public Sub UnattendedSignalMakesTheWorkbookWithoutMainWindowOnItsOptions()
+        Dim template = H.Template("My Letter", "[[C:Company]]")
+        Dialogs.Run("FormTrial", Sub(t) Dialogs.Find(Of Button)(t, "btnTry").PerformClick(),
+                    Sub()
+                        H.Signal("Unattended^/" & template.Replace(" ", "?") & "\/NOATTACH")
+                        H.WaitFor(Function() Excel.Application.Runs.Count > 0)
+                    End Sub)
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("My Letter.XLS")}, Excel.Application.Runs)
+        Assert.Equal({"False", "True", "True"}, {H.ExcelSetting("AutoAttach"), H.ExcelSetting("AutoTransferData"), H.ExcelSetting("AutoCloseExcel")})
+        Assert.False(Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name = "FormMain" AndAlso x.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub NewTemplateOpensACopyOfTheMasterTemplateInExcelForEditing()
+        F.Main(Sub(m) H.Menu(m, "mnuNew"))
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Document.XBT")}, Excel.Application.Runs)
+        Assert.Equal("True", H.ExcelSetting("EditTemplate"))
+    End Sub
+
+    <Fact>
+    Public Sub AutoNumbersListSavesSchemeThatTheMainWindowOffers()
+        IO.File.Delete(IO.Path.Combine(H.Templates, "Autonumbers.ini"))
+        Dim offered As New List(Of String)
+        F.Main(Sub(m)
+                   Dialogs.Run("frmAutoNumbersList", Sub(l)
+                                                         Dialogs.Find(Of TextBox)(l, "txtName").Text = "Invoice"
+                                                         Dialogs.Find(Of TextBox)(l, "txtSyntax").Text = "INV-[#]"
+                                                         Dialogs.Find(Of TextBox)(l, "txtNext").Text = "0100"
+                                                         Dialogs.Find(Of Button)(l, "btnSave").PerformClick()
+                                                     End Sub, Sub() H.Menu(m, "mnuAutoNumbers"))
+                   offered.AddRange(Dialogs.Find(Of ComboBox)(m, "cboAutoNumber").Items.Cast(Of String)())
+                   offered.Add(Dialogs.Find(Of TextBox)(m, "txtReplacementNumber").Text)
+               End Sub, qim:=True)
+        Assert.Equal({"Invoice", "0100"}, offered)
+    End Sub
+
+    <Fact>
+    Public Sub PreferencesKeepFoldersAndTheConventionWrittenInItsEditor()
+        Dim elsewhere = IO.Directory.CreateDirectory(IO.Path.Combine(H.Work, "Other documents")).FullName
+        F.Main(Sub(m) Dialogs.Run("frmPreferences", Sub(p)
+                                                        Dialogs.Find(Of TextBox)(p, "txtDefaultDocumentLocation").Text = elsewhere
+                                                        Dialogs.Run("frmEditor", Sub(e)
+                                                                                     Dialogs.Find(Of RichTextBox)(e, "rtbSyntax").Text = "[Year]-Left([TemplateName];3)"
+                                                                                     Dialogs.Run("MessageBoxForm", Sub(b) b.Controls.OfType(Of Button)().Single(Function(x) x.Text.Replace("&", "") = "Yes").PerformClick(), Sub() e.Close())
+                                                                                 End Sub, Sub() Dialogs.Find(Of Button)(p, "btnEditor").PerformClick())
+                                                        Dialogs.Find(Of Button)(p, "btnOK").PerformClick()
+                                                    End Sub, Sub() H.Menu(m, "mnuPreferences")))
+        Using k = Registry.CurrentUser.OpenSubKey(H.AppKey & "\Preferences")
+            Assert.Equal({elsewhere, "[Year]-Left([TemplateName];3)"}, {k.GetValue("DefaultDocumentLocation"), k.GetValue("NamingConvention")})
+        End Using
+        Assert.Equal(elsewhere, H.ExcelSetting("DefaultDocumentLocation"))
+    End Sub
+
+    <Fact>
+    Public Sub CheckForUpdateAsksTheUpdatePageOnThisMachine()
+        Dim said As String = Nothing
+        Using server = ExpoServices.ExpoServer.Start()
+            server.Published("929") = {"9.0.0", "http://localhost/download"}
+            F.Main(Sub(m) Dialogs.Run("MessageBoxForm", Sub(b) said = H.Message(b), Sub() H.Menu(m, "mnuUpdate")))
+        End Using
+        Assert.StartsWith("There is a newer version of Excel Templates available", said)
+    End Sub
+
+    <Fact>
+    Public Sub AboutRefusesATypedRegistrationCode()
+        Dim said As String = Nothing
+        F.Main(Sub(m) Dialogs.Run("MessageBoxForm", Sub(b) said = H.Message(b),
+                                  Sub() Dialogs.Run("FormAboutReg", Sub(a)
+                                                                       Dialogs.Find(Of TextBox)(a, "txtCode").Text = "1234567890123"
+                                                                       Dialogs.Find(Of Button)(a, "btnOK").PerformClick()
+                                                                   End Sub, Sub() H.Menu(m, "mnuAbout"))))
+        Assert.Equal("Sorry. This is not a valid registration code!", said)
+        Using k = Registry.CurrentUser.CreateSubKey(H.AppKey & "\Registration")
+            Assert.Empty(k.GetValueNames())
+        End Using
+    End Sub
+End Class
