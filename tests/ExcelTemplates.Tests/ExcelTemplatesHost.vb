@@ -106,6 +106,20 @@ Public Class ExcelTemplatesHost
         End Using
     End Sub
 
+    ''' <summary>The add-on's trial (code EXC) as if it began that many days ago; Nothing starts it anew.</summary>
+    Public Shared Sub TrialUsed(ByVal days As Integer?)
+        Using first = Registry.CurrentUser.CreateSubKey("Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"),
+              last = Registry.CurrentUser.CreateSubKey("Software\Classes\Software\Microsoft\Windows\CurrentVersion\")
+            If days Is Nothing Then
+                first.DeleteValue(Fenmelix.ContactLinks.Crypto.EncryptString("FirstRunEXC"), False)
+                last.DeleteValue(Fenmelix.ContactLinks.Crypto.EncryptString("LastRunEXC"), False)
+            Else
+                first.SetValue(Fenmelix.ContactLinks.Crypto.EncryptString("FirstRunEXC"), Fenmelix.ContactLinks.Crypto.EncryptString(Now.AddDays(-days.Value).ToString()))
+                last.SetValue(Fenmelix.ContactLinks.Crypto.EncryptString("LastRunEXC"), Fenmelix.ContactLinks.Crypto.EncryptString(Now.ToString()))
+            End If
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Host.Dispose()
     End Sub

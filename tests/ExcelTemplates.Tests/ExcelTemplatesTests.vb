@@ -32,6 +32,7 @@ Public Class ExcelTemplatesTests
         IO.File.WriteAllText(IO.Path.Combine(H.Documents, "Letter.XLS"), "")
         Dim template = H.Template("Letter", "Dear [[C:Contact]] of [[C:Company]]", "[[C:Company]]")
         F.Main(Sub(m) Generate(m, template))
+        Assert.NotNull(F.App.Explorer.CommandBarCollection("Contact Detail Toolbar").ControlCollection(Dialogs.CommandUrn(F.App, "Excel Templates")))
         Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Letter.XLS")}, Excel.Application.Runs)
         Dim data = IO.File.ReadAllLines(Temp("data.fld"))
         Assert.Equal({"[Contact]", "Company=Demo Corp", "Contact=Chris Huffman", "[AutoNumber]", "AutoNumber=1"}, data.Select(Function(l) l.Trim(ChrW(&HFEFF))))
@@ -159,5 +160,85 @@ Public Class ExcelTemplatesTests
         Using k = Registry.CurrentUser.CreateSubKey(H.AppKey & "\Registration")
             Assert.Empty(k.GetValueNames())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditTemplateOpensTheChosenTemplateItselfForEditing()
+        Dim template = H.Template("Invoice", "[[C:Company]]")
+        F.Main(Sub(m) Dialogs.ChooseFile(template, Sub() H.Menu(m, "mnuEdit")))
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & template}, Excel.Application.Runs)
+        Assert.Equal({"True", template}, {H.ExcelSetting("EditTemplate"), H.ExcelSetting("TemplateName")})
+    End Sub
+
+    <Fact>
+    Public Sub MainWindowStopsWhenNothingIsToBeDoneOrTheTemplateIsMissing()
+        Dim said As New List(Of String)
+        F.Main(Sub(m)
+                   Dialogs.Find(Of RadioButton)(m, "rbDoNotOpen").Checked = True
+                   Dialogs.Find(Of CheckBox)(m, "chkAttach").Checked = False
+                   Dialogs.Find(Of CheckBox)(m, "chkBi").Checked = False
+                   Dialogs.Run("MessageBoxForm", Sub(b) said.Add(H.Message(b)), Sub() Dialogs.Find(Of Button)(m, "btnOK").PerformClick())
+                   Dialogs.Find(Of RadioButton)(m, "rbOpen").Checked = True
+                   Dialogs.Find(Of TextBox)(m, "txtTemplate").Text = IO.Path.Combine(H.Templates, "None.XBT")
+                   Dialogs.Run("MessageBoxForm", Sub(b) said.Add(H.Message(b)), Sub() Dialogs.Find(Of Button)(m, "btnOK").PerformClick())
+               End Sub)
+        Assert.Equal({"Since you chose not to open the document in Excel, you need to check at least one of the checkboxes.", "Cannot locate the specified template!"}, said)
+        Assert.Empty(Excel.Application.Runs)
+    End Sub
+
+    <Fact>
+    Public Sub ReturnedValueTheFieldRefusesIsReportedAndTheOthersAreStillWritten()
+        Dim chris = F.App.ApplicationState.CurrentContact
+        Dim age = F.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.AGE")
+        Dim before = age.GetValue(chris)
+        Dim said As String = Nothing
+        Try
+            IO.File.WriteAllLines(IO.Path.Combine(H.AppFolder.Replace("\", "/"), "Return.fld"), {"[Customer]", "Value=maybe", "[Age]", "Value=7"})
+            Dialogs.Run("MessageBoxForm", Sub(b) said = H.Message(b), Sub()
+                                                                         H.Signal("ReturningValues")
+                                                                         H.WaitFor(Function() Equals(age.GetValue(chris), 7D))
+                                                                     End Sub)
+        Finally
+            age.SetValue(chris, before)
+        End Try
+        Assert.StartsWith("Unable to write the value 'maybe' to field ", said)
+    End Sub
+
+    <Fact>
+    Public Sub LibraryPreferenceRecordsTheLetterAndTheDocumentApart()
+        Using k = Registry.CurrentUser.CreateSubKey(H.AppKey & "\Preferences")
+            k.SetValue("AttachToTab", "1")
+        End Using
+        Dim chris = F.App.ApplicationState.CurrentContact
+        Dim document = Temp("Library quote.xls")
+        IO.File.WriteAllText(document, "library")
+        Try
+            H.Signal("True^True^Library letter^" & document)
+            Dim histories = Function() F.App.ActFramework.Histories.GetHistories(Nothing, chris, Nothing, True).Cast(Of Act.Framework.Histories.History)()
+            H.WaitFor(Function() histories().Any(Function(x) x.Attachment IsNot Nothing AndAlso IO.File.Exists(x.Attachment.FileName) AndAlso IO.File.ReadAllText(x.Attachment.FileName) = "library"))
+            Dim letter = histories().Single(Function(x) x.Regarding = "Library letter")
+            Assert.Null(letter.Attachment)
+        Finally
+            Using k = Registry.CurrentUser.CreateSubKey(H.AppKey & "\Preferences")
+                k.DeleteValue("AttachToTab")
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TrialOverLeavesOnlyRegisterAndCancelAndOpensNoMainWindow()
+        H.TrialUsed(30)
+        Dim shown As New List(Of Object)
+        Try
+            Dialogs.Run("FormTrial", Sub(t)
+                                         shown.Add(Dialogs.Find(Of Button)(t, "btnTry").Enabled)
+                                         shown.Add(Dialogs.Find(Of Label)(t, "lblRemaining").Text)
+                                         Dialogs.Find(Of Button)(t, "btnCancel").PerformClick()
+                                     End Sub, Sub() F.App.RunCommand(Dialogs.CommandUrn(F.App, "Excel Templates")))
+        Finally
+            H.TrialUsed(Nothing)
+        End Try
+        Assert.Equal({CObj(False), "0 day remaining"}, shown)
+        Assert.False(Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name = "FormMain"))
     End Sub
 End Class
