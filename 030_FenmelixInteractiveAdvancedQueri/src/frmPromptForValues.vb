@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports Fenmelix.ACTExpo
 Imports Act.UI.PickList
+Imports Windows = System.Windows
 
 
 Public Class frmPromptForValues

@@ -43,6 +43,15 @@ Namespace DevComponents.DotNetBar
             PerformLayout()
         End Sub
 
+        ''' <summary>Raised when the bar is laid out anew after its items changed (RecalcLayout), for a
+        ''' window that shows its items.</summary>
+        Public Event LayoutRecalculated As EventHandler
+
+        Public Sub RecalcLayout()
+            PerformLayout()
+            RaiseEvent LayoutRecalculated(Me, EventArgs.Empty)
+        End Sub
+
         ''' <summary>Lays the bar out anew; the size asked for is not kept.</summary>
         Public Sub SetSize(ByVal size As Size)
             PerformLayout()

@@ -10,6 +10,11 @@ Namespace DevComponents.DotNetBar
         Public Property Category As String
 
         Public Event Click As EventHandler
+        Public Event MouseDown As MouseEventHandler
+        ''' <summary>Whether a line sets the item apart from the one before.</summary>
+        Public Property BeginGroup As Boolean
+        ''' <summary>The control that shows the item (set by whoever shows it).</summary>
+        Public Property ContainerControl As Object
 
         Public Sub New(ByVal toolStripItem As ToolStripItem, ByVal name As String, ByVal text As String)
             Me.ToolStripItem = toolStripItem
@@ -62,6 +67,12 @@ Namespace DevComponents.DotNetBar
                 ToolStripItem.Enabled = value
             End Set
         End Property
+
+        ''' <summary>A mouse button pressed on the item where the control shows it.</summary>
+        Public Sub RaiseMouseDown(ByVal container As Object, ByVal e As MouseEventArgs)
+            ContainerControl = container
+            RaiseEvent MouseDown(Me, e)
+        End Sub
 
         ''' <summary>Clicks the item: raises Click here and ItemClick on its bar.</summary>
         Public Sub RaiseClick()

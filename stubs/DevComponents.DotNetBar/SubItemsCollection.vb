@@ -44,6 +44,16 @@ Namespace DevComponents.DotNetBar
             Remove(List(index))
         End Sub
 
+        ''' <summary>Inserts the item at the position (past the end or negative: at the end).</summary>
+        Public Sub Insert(ByVal position As Integer, ByVal item As BaseItem)
+            Add(item, If(position < 0, List.Count, position))
+        End Sub
+
+        ''' <summary>Removes the item of this name, if there is one.</summary>
+        Public Sub Remove(ByVal name As String)
+            If Item(name) IsNot Nothing Then Remove(Item(name))
+        End Sub
+
         Public Sub Remove(ByVal item As BaseItem)
             If List.Remove(item) AndAlso Owner IsNot Nothing Then Owner.ShownItems.Remove(item.ToolStripItem)
         End Sub

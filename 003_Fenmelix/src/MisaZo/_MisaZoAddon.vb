@@ -37,6 +37,8 @@ Namespace ACTExpo
          LocalComputer = CurrentUser
          Classic = CurrentUser
          [Shared] = CurrentUser
+         ' The Interactive Advanced Queries add-on's name for the machine's settings.
+         LOCAL_MACHINE = LocalMachine
          ' The PDF Forms add-on's names: its windows' sizes and columns (SettingsFile), and a location not yet found (Unknown).
          SettingsFile = CurrentUser
          Unknown = CurrentUser

@@ -3,5 +3,7 @@ Namespace Act.Framework.Lookups
     Public Enum LogicalOperator
         [And]
         [Or]
+        ' After the last condition (taken as And where it joins one).
+        [End]
     End Enum
 End Namespace

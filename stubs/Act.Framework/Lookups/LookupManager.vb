@@ -17,6 +17,11 @@ Namespace Act.Framework.Lookups
             Return New CriteriaColumn(field)
         End Function
 
+        ''' <summary>The column of a lookup condition on the table's column (TBL_CONTACT, CITY).</summary>
+        Public Function GetCriteriaColumn(ByVal table As String, ByVal column As String, ByVal flag As Boolean) As CriteriaColumn
+            Return New CriteriaColumn(Framework.Store.Field(table & "." & column))
+        End Function
+
         ''' <summary>A lookup of exactly these opportunities.</summary>
         Public Function LookupOpportunities(ByVal opportunities As Opportunities.OpportunityList) As Opportunities.IOpportunitySource
             Return New OpportunityLookup(opportunities)
@@ -100,7 +105,7 @@ Namespace Act.Framework.Lookups
         Private Function Meets(ByVal record As MutableEntities.MutableEntity, ByVal criteria As Criteria()) As Boolean
             Dim tokens As New List(Of Object)
             For i = 0 To criteria.Length - 1
-                If i > 0 Then tokens.Add(If(criteria(i).LogicalOperator, LogicalOperator.And))
+                If i > 0 Then tokens.Add(If(criteria(i).LogicalOperator = LogicalOperator.End, LogicalOperator.And, If(criteria(i).LogicalOperator, LogicalOperator.And)))
                 tokens.AddRange(Enumerable.Repeat(Of Object)("(", criteria(i).OpenParentheses))
                 tokens.Add(Test(criteria(i), record))
                 tokens.AddRange(Enumerable.Repeat(Of Object)(")", criteria(i).CloseParentheses))
@@ -135,26 +140,28 @@ Namespace Act.Framework.Lookups
         End Function
 
         ''' <summary>One condition on the record's field: text compares without case, numbers and dates
-        ''' by value.</summary>
+        ''' by value, Yes or No as a yes/no field's True or False.</summary>
         Private Shared Function Test(ByVal c As Criteria, ByVal record As MutableEntities.MutableEntity) As Boolean
             Dim v = If(c.Column.Field.GetValue(record), "").ToString()
-            Dim x = If(c.Value, "").ToString()
+            Dim x = If(TypeOf c.Value Is ValueEnum, (CType(c.Value, ValueEnum) = ValueEnum.Yes).ToString(), If(c.Value, "").ToString())
             Dim n1, n2 As Double, d1, d2 As Date
             Dim order = If(Double.TryParse(v, n1) AndAlso Double.TryParse(x, n2), n1.CompareTo(n2),
                         If(Date.TryParse(v, d1) AndAlso Date.TryParse(x, d2), d1.CompareTo(d2), String.Compare(v, x, StringComparison.OrdinalIgnoreCase)))
             Select Case c.Operator
                 Case OperatorEnum.contains : Return v.IndexOf(x, StringComparison.OrdinalIgnoreCase) >= 0
-                Case OperatorEnum.doesNotContains : Return v.IndexOf(x, StringComparison.OrdinalIgnoreCase) < 0
-                Case OperatorEnum.startsWith : Return v.StartsWith(x, StringComparison.OrdinalIgnoreCase)
+                Case OperatorEnum.doesNotContains, OperatorEnum.DoesNotContain : Return v.IndexOf(x, StringComparison.OrdinalIgnoreCase) < 0
+                Case OperatorEnum.startsWith, OperatorEnum.BeginsWith : Return v.StartsWith(x, StringComparison.OrdinalIgnoreCase)
                 Case OperatorEnum.endsWith : Return v.EndsWith(x, StringComparison.OrdinalIgnoreCase)
-                Case OperatorEnum.equalsTo, OperatorEnum.EqualTo : Return order = 0
-                Case OperatorEnum.notEqualsTo : Return order <> 0
-                Case OperatorEnum.greaterThan : Return order > 0
-                Case OperatorEnum.greaterThanOrEqualTo : Return order >= 0
-                Case OperatorEnum.lessThan : Return order < 0
-                Case OperatorEnum.lessThanOrEqualTo : Return order <= 0
-                Case OperatorEnum.srHasPattern : Return v <> ""
-                Case OperatorEnum.srHasNoPattern : Return v = ""
+                Case OperatorEnum.equalsTo, OperatorEnum.EqualTo, OperatorEnum.IsEqualTo : Return order = 0
+                Case OperatorEnum.notEqualsTo, OperatorEnum.IsNotEqualTo : Return order <> 0
+                Case OperatorEnum.greaterThan, OperatorEnum.IsGreaterThan : Return order > 0
+                Case OperatorEnum.greaterThanOrEqualTo, OperatorEnum.IsGreaterOrEqualTo : Return order >= 0
+                Case OperatorEnum.lessThan, OperatorEnum.IsLessThan : Return order < 0
+                Case OperatorEnum.lessThanOrEqualTo, OperatorEnum.IsLessOrEqualTo : Return order <= 0
+                Case OperatorEnum.srHasPattern, OperatorEnum.IsFilled : Return v <> ""
+                Case OperatorEnum.srHasNoPattern, OperatorEnum.IsEmpty, OperatorEnum.IsNotPopulated : Return v = ""
+                Case OperatorEnum.IsTrue : Return Boolean.TryParse(v, Nothing) AndAlso CBool(v)
+                Case OperatorEnum.IsFalse : Return Not (Boolean.TryParse(v, Nothing) AndAlso CBool(v))
                 Case Else : Return False
             End Select
         End Function

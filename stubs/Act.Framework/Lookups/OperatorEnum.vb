@@ -27,6 +27,32 @@ Namespace Act.Framework.Lookups
         alphaNotBetween = 21
         EqualTo = 22
         ContainedInList = 23
+        ' The names a saved query's conditions give the comparisons (their own values).
+        IsEqualTo = 200
+        IsNotEqualTo = 201
+        IsGreaterThan = 202
+        IsLessThan = 203
+        IsGreaterOrEqualTo = 204
+        IsLessOrEqualTo = 205
+        BeginsWith = 206
+        DoesNotContain = 207
+        IsFilled = 208
+        IsEmpty = 209
+        IsNotPopulated = 210
+        IsTrue = 211
+        IsFalse = 212
+        IsSubsetOf = 213
+        IsImmediatesSubsetOf = 214
+        IsNotSubsetOf = 215
+        IsSetTo = 216
+        IsIDOf = 217
+        IsNotIDOf = 218
+        IsFurtherXDaysBefore = 219
+        IsLessThanStaticDateTime = 220
+        Month = 221
+        Year = 222
+        LastYears = 223
+        LastWeeks = 224
         ' Has a value / has none.
         srHasPattern = 100
         srHasNoPattern = 101

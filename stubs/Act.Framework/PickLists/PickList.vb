@@ -10,6 +10,13 @@ Namespace Act.Framework.PickLists
             Me.Items.AddRange(items)
         End Sub
 
+        ''' <summary>The entries in the order of their values.</summary>
+        Public ReadOnly Property SortItems As PickListItem()
+            Get
+                Return Items.OrderBy(Function(v) v, StringComparer.CurrentCultureIgnoreCase).Select(Function(v) New PickListItem(v)).ToArray()
+            End Get
+        End Property
+
         Public Overrides Function ToString() As String
             Return Name
         End Function

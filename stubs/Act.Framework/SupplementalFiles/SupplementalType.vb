@@ -7,6 +7,7 @@ Namespace Act.Framework.SupplementalFiles
         Layout
         Report
         Query
+        Queries
         Document
     End Enum
 End Namespace

@@ -7,6 +7,10 @@ Namespace Act.UI.PickList
             MyBase.New(field)
         End Sub
 
+        ''' <summary>A box whose field is given after (FieldDescriptor).</summary>
+        Public Sub New()
+        End Sub
+
         ''' <summary>Whether the box holds an e-mail address (its button starts an e-mail).</summary>
         Public ReadOnly Property CanEditEmail As Boolean
             Get
