@@ -8,6 +8,7 @@ Friend Class Plugin
 	Friend Shared AddonCommandInterface As Command
 
 	Friend Shared ThisAddon As New FenmelixAddon("ACT! Calendar To Excel", 888, FenmelixAddon.ActVersion.ActVersion2005 Or FenmelixAddon.ActVersion.MultiUser, Nothing, "http://www.vendor.example/products/2005/act_calendar_excel.asp")
+	Friend Shared cAppName As String = ThisAddon.Name
 
 	Friend Shared DataFile As Files.OldIniFile
 	Friend Shared ErrorLog As Files.TraceLog

@@ -62,6 +62,9 @@ Public Class FenmelixAddon
         Act19_5 = ACTv24_v25
         v195 = ACTv24_v25
         V2013 = ACT2013
+        ' The Calendar To Excel add-on's names: ACT 2005, and the multi-user edition's mark, which adds no version.
+        ActVersion2005 = ACT2005
+        MultiUser = 0
         ' An add-on for every version of the host.
         AllActVersions = 1
     End Enum

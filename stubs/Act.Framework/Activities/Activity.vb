@@ -117,6 +117,63 @@ Namespace Act.Framework.Activities
             End Set
         End Property
 
+        ''' <summary>When this occurrence ends (its end time).</summary>
+        Public ReadOnly Property OccurEndTime As Date
+            Get
+                Return EndTime
+            End Get
+        End Property
+
+        ''' <summary>An activity with no time of day (TIMELESS is true).</summary>
+        Public ReadOnly Property IsTimeless As Boolean
+            Get
+                Return Row.Table.Columns.Contains("TIMELESS") AndAlso String.Equals(Row("TIMELESS").ToString(), "true", StringComparison.OrdinalIgnoreCase)
+            End Get
+        End Property
+
+        ''' <summary>The names of its type and priority ("" when it has none).</summary>
+        Public ReadOnly Property TypeName As String
+            Get
+                Return If(Type?.Name, "")
+            End Get
+        End Property
+
+        Public ReadOnly Property PriorityName As String
+            Get
+                Return If(Priority?.Name, "")
+            End Get
+        End Property
+
+        ''' <summary>The resources it books (RESOURCES, names separated by ";").</summary>
+        Public ReadOnly Property Resources As String()
+            Get
+                Return If(Row.Table.Columns.Contains("RESOURCES"), Row("RESOURCES").ToString(), "").Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
+            End Get
+        End Property
+
+        ''' <summary>The user whose calendar holds it (its organizer), and the user who scheduled it
+        ''' (CREATEUSERID; its organizer when not set).</summary>
+        Public ReadOnly Property AccessorName As String
+            Get
+                Return ScheduledFor
+            End Get
+        End Property
+
+        Public ReadOnly Property ScheduledBy As String
+            Get
+                Dim id = If(Row.Table.Columns.Contains("CREATEUSERID"), Row("CREATEUSERID").ToString(), "")
+                If id = "" Then Return ScheduledFor
+                Return If(Framework?.Store.Users.FirstOrDefault(Function(u) u.ID.ToString() = id)?.DisplayName, "")
+            End Get
+        End Property
+
+        ''' <summary>How many contacts it is scheduled with.</summary>
+        Public ReadOnly Property ContactCount As Integer
+            Get
+                Return GetContacts().Length
+            End Get
+        End Property
+
         ''' <summary>Its duration in ticks (end less start).</summary>
         Public ReadOnly Property DurationValue As Long
             Get
@@ -173,7 +230,7 @@ Namespace Act.Framework.Activities
         ''' <summary>The contacts it is scheduled with, by their keys.</summary>
         Public ReadOnly Property ActivityContacts As List(Of ActivityContact)
             Get
-                Return GetContacts().Select(Function(c) New ActivityContact(c.ID)).ToList()
+                Return GetContacts().Select(Function(c) New ActivityContact(c.ID, c.Company)).ToList()
             End Get
         End Property
 

@@ -3,9 +3,15 @@
 Namespace Act.Framework.Activities
     Public Class ActivityContact
         Public ReadOnly Property Key As Guid
+        ''' <summary>The name of the contact's company.</summary>
+        Public ReadOnly Property CompanyName As String
 
         Friend Sub New(ByVal key As Guid)
             Me.Key = key
+        End Sub
+
+        Friend Sub New(ByVal key As Guid, ByVal companyName As String)
+            Me.Key = key : Me.CompanyName = companyName
         End Sub
     End Class
 End Namespace

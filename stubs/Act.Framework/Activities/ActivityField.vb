@@ -6,6 +6,9 @@ Namespace Act.Framework.Activities
         adfOccurTime = 1
         adfTypeId = 2
         ActivityStatus = 3
+        ' Its priority's number (-1: none) and the name of the user it is scheduled for.
+        adfPriorityId = 4
+        adfScheduledFor = 5
         OccurTime = adfOccurTime
         ActivityTypeID = adfTypeId
     End Enum

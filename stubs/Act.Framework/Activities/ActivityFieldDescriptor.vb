@@ -13,6 +13,8 @@ Namespace Act.Framework.Activities
                 Case ActivityField.adfOccurTime : Return activity.OccurTime
                 Case ActivityField.adfTypeId : Return activity.ActivityTypeId
                 Case ActivityField.ActivityStatus : Return activity.Status
+                Case ActivityField.adfPriorityId : Return If(activity.Priority?.Id, -1)
+                Case ActivityField.adfScheduledFor : Return activity.ScheduledFor
                 Case Else : Return activity.ActivityId
             End Select
         End Function

@@ -56,6 +56,11 @@ Namespace Act.Framework.Activities
             Return New ActivityList(From r In table.Rows.Cast(Of DataRow)() Select a = New Activity(r) With {.Framework = Framework} Where a.OccurTime >= start AndAlso a.OccurTime < [end].Date.AddDays(1))
         End Function
 
+        ''' <summary>Every scheduled activity that meets every filter, in the sort's order (the data file's without one).</summary>
+        Public Function GetActivities(ByVal filters As IActivityFilterCriteria(), ByVal sort As ActivitySortCriteria) As ActivityList
+            Return Query(sort, filters, Nothing, Guid.Empty, Date.MinValue, Date.MaxValue, FirstInstanceRestriction.firFirstOccurrences)
+        End Function
+
         Public Function GetActivitiesForContact(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal contact As Contacts.Contact, ByVal restriction As FirstInstanceRestriction) As ActivityList
             Return Query(sort, filters, "CONTACTID", contact.ID, Date.MinValue, Date.MaxValue, restriction)
         End Function
@@ -74,14 +79,14 @@ Namespace Act.Framework.Activities
             Return Query(sort, filters, "OPPORTUNITYID", opportunity.ID, start, [end], restriction)
         End Function
 
-        ''' <summary>The activities linked to a record that fall in the dates and meet every filter,
+        ''' <summary>The activities linked to a record (any, for no column) that fall in the dates and meet every filter,
         ''' without the cleared ones for UndoneOnly, in the sort's order.</summary>
         Private Function Query(ByVal sort As ActivitySortCriteria, ByVal filters As IActivityFilterCriteria(), ByVal column As String, ByVal id As Guid, ByVal start As Date, ByVal [end] As Date, ByVal restriction As FirstInstanceRestriction) As ActivityList
             Dim table = Framework.Store.Table("TBL_ACTIVITY")
             If table Is Nothing Then Return New ActivityList({})
             Dim until = If([end] = Date.MaxValue, [end], [end].Date.AddDays(1))
             Dim found = From r In table.Rows.Cast(Of DataRow)() Select a = New Activity(r) With {.Framework = Framework}
-                        Where a.IsFor(column, id) AndAlso a.OccurTime >= start AndAlso (a.OccurTime < until OrElse until = Date.MaxValue) _
+                        Where (column Is Nothing OrElse a.IsFor(column, id)) AndAlso a.OccurTime >= start AndAlso (a.OccurTime < until OrElse until = Date.MaxValue) _
                             AndAlso Not (restriction = FirstInstanceRestriction.UndoneOnly AndAlso a.IsCleared) _
                             AndAlso (filters Is Nothing OrElse filters.All(Function(f) f Is Nothing OrElse f.Matches(a)))
             If sort IsNot Nothing Then
