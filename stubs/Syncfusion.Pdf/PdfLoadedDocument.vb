@@ -18,7 +18,7 @@ Namespace Syncfusion.Pdf.Parsing
 
         Public ReadOnly Property Form As PdfLoadedForm
             Get
-                If _form Is Nothing AndAlso Document.AcroForm IsNot Nothing Then _form = New PdfLoadedForm(Document.AcroForm)
+                If _form Is Nothing AndAlso Document.Internals.Catalog.Elements.ContainsKey("/AcroForm") Then _form = New PdfLoadedForm(Document.AcroForm)
                 Return _form
             End Get
         End Property

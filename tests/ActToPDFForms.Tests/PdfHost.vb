@@ -49,12 +49,14 @@ Public Class PdfHost
         Return Addon.ApplicationSettings.GetSettingFromAllLocations(s)
     End Function
 
-    ''' <summary>A fillable form in the form folder: a text box Name and Company, a check box Member,
-    ''' a combo box Country (Belgium, France), a multi-select list Colors (Red, Green, Blue) and a
-    ''' text box Number; its path.</summary>
-    Public Shared Function Form(ByVal name As String) As String
+    ''' <summary>A fillable form in the form folder: text boxes Name and Company, a check box Member,
+    ''' a combo box Country (Canada, United States), a multi-select list Title (President, Buyer,
+    ''' Sales Manager) and a text box Number (not fillable: a page alone); its path.</summary>
+    Public Shared Function Form(ByVal name As String, Optional ByVal fillable As Boolean = True) As String
         Dim doc As New PdfDocument()
         Dim page = doc.AddPage()
+        Dim path = System.IO.Path.Combine(Forms, name & ".pdf")
+        If Not fillable Then doc.Save(path) : Return path
         Dim fields As New PdfArray(doc)
         Dim annots As New PdfArray(doc)
         Dim add = Sub(kind As String, fieldName As String, flags As Integer, options As String())
@@ -86,18 +88,22 @@ Public Class PdfHost
         add("/Tx", "Name", 0, Nothing)
         add("/Tx", "Company", 0, Nothing)
         add("/Btn", "Member", 0, Nothing)
-        add("/Ch", "Country", 1 << 17, {"Belgium", "France"})
-        add("/Ch", "Colors", 1 << 21, {"Red", "Green", "Blue"})
+        add("/Ch", "Country", 1 << 17, {"Canada", "United States"})
+        add("/Ch", "Title", 1 << 21, {"President", "Buyer", "Sales Manager"})
         add("/Tx", "Number", 0, Nothing)
         page.Elements("/Annots") = annots
         Dim acro As New PdfDictionary(doc)
         acro.Elements("/Fields") = fields
         doc.Internals.AddObject(acro)
         doc.Internals.Catalog.Elements("/AcroForm") = acro.Reference
-        Dim path = System.IO.Path.Combine(Forms, name & ".pdf")
         doc.Save(path)
         Return path
     End Function
+
+    ''' <summary>The AutoNumber schemes of the form folder (Autonumbers.ini), written anew.</summary>
+    Public Shared Sub Autonumbers(ByVal ini As String)
+        System.IO.File.WriteAllText(System.IO.Path.Combine(Forms, "Autonumbers.ini"), ini)
+    End Sub
 
     ''' <summary>The fields of a PDF file and their values (/V) as PDFsharp reads them.</summary>
     Public Shared Function Values(ByVal path As String) As Dictionary(Of String, String)
@@ -111,8 +117,9 @@ Public Class PdfHost
     End Function
 
     ''' <summary>A form's field mapping, saved in its settings file as the field map window saves it:
-    ''' each PDF field to a contact field ("C:TABLE.COLUMN") or a variable ("V:AutoNumber").</summary>
-    Public Shared Sub Map(ByVal path As String, ByVal mapping As Dictionary(Of String, String), Optional ByVal namingConvention As String = Nothing)
+    ''' each PDF field to a contact, company or opportunity field ("C:", "Y:", "O:" and TABLE.COLUMN), a
+    ''' product field (row 1, "P:" and its display name) or a variable ("V:AutoNumber").</summary>
+    Public Shared Sub Map(ByVal path As String, ByVal mapping As Dictionary(Of String, String), Optional ByVal namingConvention As String = Nothing, Optional ByVal attachment As ExpoPDFSettings.AttachmentEnum = ExpoPDFSettings.AttachmentEnum.HistoryAsFile)
         Dim pdf As New ExpoPDF(path)
         Dim list As New MergeFieldList()
         For Each pair In mapping
@@ -123,11 +130,13 @@ Public Class PdfHost
                 Case "C"c : field.SetActField(Act.UI.ActApplication.Instance.ActFramework.Contacts.GetContactFieldDescriptor(target), MergeField.MapTypeEnum.ContactField)
                 Case "Y"c : field.SetActField(Act.UI.ActApplication.Instance.ActFramework.Companies.GetCompanyFieldDescriptor(target), MergeField.MapTypeEnum.CompanyField)
                 Case "O"c : field.SetActField(Act.UI.ActApplication.Instance.ActFramework.Opportunities.GetFieldDescriptor(target), MergeField.MapTypeEnum.OpportunityField, "1")
+                Case "P"c : field.SetActField(Fenmelix.ACTExpo.ProductFieldsManager.AllFieldsByDisplayName(Act.UI.ActApplication.Instance)(target), MergeField.MapTypeEnum.ProductField, "1")
             End Select
             list.Add(field)
         Next
         pdf.Settings.SavedSettings.MergeFieldList = list
         If namingConvention IsNot Nothing Then pdf.Settings.SavedSettings.NamingConvention = namingConvention
+        pdf.Settings.SavedSettings.Attachment = attachment
         pdf.Settings.SaveToFile()
     End Sub
 End Class
