@@ -241,4 +241,50 @@ Public Class ExcelTemplatesTests
         Assert.Equal({CObj(False), "0 day remaining"}, shown)
         Assert.False(Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name = "FormMain"))
     End Sub
+
+    <Fact>
+    Public Sub QuoteOfSeveralProductsTakesThoseChosenInTheProductList()
+        Dim opp = F.App.ActFramework.Opportunities.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)().Single(Function(o) o.Name = "Demo Corp renewal")
+        Dim line = F.App.ActFramework.Products.OpportunityProductManager.CreateCustomEntity()
+        line.Name = "Training day" : line.Quantity = 2 : line.Price = 900
+        opp.UpdateProducts({line}, Nothing)
+        Dim listed As New List(Of String)
+        Try
+            Dim template = H.Template("Order", "[[P:ProductName.Row]]")
+            F.Main(Sub(m) Dialogs.Run("frmProducts", Sub(p)
+                                                         For Each i As ListViewItem In Dialogs.Find(Of ListView)(p, "lvwProducts").Items
+                                                             listed.Add(i.SubItems(1).Text)
+                                                             i.Selected = i.SubItems(1).Text = "Training day"
+                                                         Next
+                                                         Dialogs.Find(Of Button)(p, "btnOK").PerformClick()
+                                                     End Sub,
+                                      Sub() Dialogs.Run("MessageBoxForm", Sub(b) b.Controls.OfType(Of Button)().Single(Function(x) x.Text.Replace("&", "") = "Yes").PerformClick(),
+                                                        Sub() Dialogs.Run("frmSales", Sub(s) Dialogs.Find(Of Button)(s, "btnOK").PerformClick(), Sub() Generate(m, template)))), qim:=True)
+        Finally
+            opp.UpdateProducts(Nothing, {line})
+        End Try
+        Assert.Equal({"Support plan", "Training day"}, listed)
+        Assert.EndsWith("|[Product1]|PRODUCTNAME=Training day", String.Join("|", IO.File.ReadAllLines(Temp("data.fld"))))
+    End Sub
+
+    <Fact>
+    Public Sub AttachRunHandsTheDocumentToTheAddInAndWaitsHidden()
+        Dim template = H.Template("Receipt", "[[C:Company]]")
+        Dim hidden As Boolean
+        F.Main(Sub(m)
+                   Dialogs.Find(Of TextBox)(m, "txtTemplate").Text = template
+                   Dialogs.Find(Of RadioButton)(m, "rbDoNotOpen").Checked = True
+                   Dialogs.Find(Of CheckBox)(m, "chkAttach").Checked = True
+                   Dialogs.Find(Of CheckBox)(m, "chkBi").Checked = False
+                   Dialogs.Find(Of Button)(m, "btnOK").PerformClick()
+                   hidden = Not m.Visible
+                   m.Close()
+               End Sub)
+        Assert.True(hidden)
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Receipt.XLS")}, Excel.Application.Runs)
+        Assert.Equal({"True", "False"}, {H.ExcelSetting("AutoAttach"), H.ExcelSetting("AutoTransferData")})
+        Using k = Registry.CurrentUser.OpenSubKey(H.AppKey & "\Application")
+            Assert.Equal({"0", "1", "0"}, {k.GetValue("rbOpen"), k.GetValue("chkAttach"), k.GetValue("chkBi")})
+        End Using
+    End Sub
 End Class
