@@ -71,6 +71,27 @@ Public Class InteractiveAdvancedQueriesTests
     End Sub
 
     <Fact>
+    Public Sub BookmarkRunsNothingOnceTheTrialIsOver()
+        Using first = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Identities\{E125C281-A491-4334-86C6-1F129166342O}\Software\Microsoft\Windows\CurrentVersion"),
+              last = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Classes\Software\Microsoft\Windows\CurrentVersion\")
+            first.SetValue(Crypto.EncryptString("FirstRun0"), Crypto.EncryptString(Now.AddDays(-30).ToString()))
+            last.SetValue(Crypto.EncryptString("LastRun0"), Crypto.EncryptString(Now.ToString()))
+            Dim tryEnabled = True
+            Try
+                Dialogs.Run("FormTrial", Sub(t)
+                                             tryEnabled = Find(Of Button)(t, "btnTry").Enabled
+                                             Find(Of Button)(t, "btnCancel").PerformClick()
+                                         End Sub, Sub() MenuItem("Managers").RaiseClick())
+            Finally
+                first.DeleteValue(Crypto.EncryptString("FirstRun0"), False)
+                last.DeleteValue(Crypto.EncryptString("LastRun0"), False)
+            End Try
+            Assert.False(tryEnabled)
+            Assert.Equal(3, Contacts().Length)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CompanyBookmarkRunsInTheCompanyListAlreadyShown()
         Fixture.App.ShowListView("Company")
         MenuItem("Services").RaiseClick()
