@@ -287,4 +287,40 @@ Public Class ExcelTemplatesTests
             Assert.Equal({"0", "1", "0"}, {k.GetValue("rbOpen"), k.GetValue("chkAttach"), k.GetValue("chkBi")})
         End Using
     End Sub
+
+    <Fact>
+    Public Sub QuoteListsOnlyTheOpportunitiesClosingInTheChosenDateRange()
+        Dim counts As New List(Of Integer)
+        Dim template = H.Template("Estimate", "[[P:ProductName.Row]]")
+        F.Main(Sub(m) Dialogs.Run("frmSales", Sub(s)
+                                                  Dim list = Dialogs.Find(Of ListView)(s, "lvwSales")
+                                                  counts.Add(list.Items.Count)
+                                                  Dialogs.Run("frmCalendar", Sub(c)
+                                                                                 Dialogs.Find(Of TextBox)(c, "txtFrom").Text = New Date(2027, 2, 1).ToShortDateString()
+                                                                                 Dialogs.Find(Of TextBox)(c, "txtTo").Text = New Date(2027, 12, 31).ToShortDateString()
+                                                                                 Dialogs.Find(Of Button)(c, "btnOK").PerformClick()
+                                                                             End Sub, Sub() Dialogs.Find(Of ComboBox)(s, "cboDates").SelectedIndex = 15)
+                                                  counts.Add(list.Items.Count)
+                                                  Dialogs.Find(Of Button)(s, "btnCancel").PerformClick()
+                                              End Sub, Sub() Generate(m, template)), qim:=True)
+        Assert.Equal({1, 0}, counts)
+        Assert.Empty(Excel.Application.Runs)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelTemplatesEditionSaysProductFieldsAreNotFilledAndGoesOn()
+        Dim said As String = Nothing
+        Dim template = H.Template("Prices", "[[C:Company]]", "[[P:Price.Row]]")
+        F.Main(Sub(m) Dialogs.Run("MessageBoxForm", Sub(b) said = H.Message(b), Sub() Generate(m, template)))
+        Assert.StartsWith("This template contains references to product fields but you are using Excel Templates without the Quote/Invoice Maker features.", said)
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Prices.XLS")}, Excel.Application.Runs)
+        Assert.DoesNotContain("[Product1]", IO.File.ReadAllLines(Temp("data.fld")))
+    End Sub
+
+    <Fact>
+    Public Sub UsersManualMissingIsSaid()
+        Dim said As String = Nothing
+        F.Main(Sub(m) Dialogs.Run("MessageBoxForm", Sub(b) said = H.Message(b), Sub() H.Menu(m, "mnuOnlineHelp")))
+        Assert.Equal("Either you don't have Acrobat Reader installed on your machine or thee User's manual is missing.", said)
+    End Sub
 End Class
