@@ -44,6 +44,13 @@ Public Class frmQuery
         If fileName <> String.Empty Then LoadFile(fileName)
     End Sub
 
+    ''' <summary>The database's Queries folder, where the query files are kept.</summary>
+    Private Shared ReadOnly Property QueriesFolder As String
+        Get
+            Return Plugin.ACTAPPL.ActFramework.SupplementalFileManager.Workgroup.GetTypePath(Act.Framework.SupplementalFiles.SupplementalType.Queries, True)
+        End Get
+    End Property
+
     Private ReadOnly Property TableType As ACTFunctions.TableType
         Get
             Return Types(cboType.SelectedIndex)
@@ -94,14 +101,14 @@ Public Class frmQuery
     End Function
 
     Private Sub btnOpen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOpen.Click
-        Using d As New OpenFileDialog With {.Filter = "All Queries(*.*RI;*.*RY)|*.*RI;*.*RY", .InitialDirectory = Plugin.DataFolder}
+        Using d As New OpenFileDialog With {.Filter = "All Queries(*.*RI;*.*RY)|*.*RI;*.*RY", .InitialDirectory = QueriesFolder}
             If d.ShowDialog() = DialogResult.OK Then LoadFile(d.FileName)
         End Using
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         Dim ext = "QCGO".Substring(cboType.SelectedIndex, 1) & If(Plugin.iniFile.GetKeyValue("Settings", "UseRegularExtensions", "False") = "True", "RY", "RI")
-        Using d As New SaveFileDialog With {.Filter = String.Format("Query (*.{0})|*.{0}", ext), .DefaultExt = ext, .InitialDirectory = Plugin.DataFolder, .FileName = If(_fileName Is Nothing, "", IO.Path.GetFileName(_fileName))}
+        Using d As New SaveFileDialog With {.Filter = String.Format("Query (*.{0})|*.{0}", ext), .DefaultExt = ext, .InitialDirectory = QueriesFolder, .FileName = If(_fileName Is Nothing, "", IO.Path.GetFileName(_fileName))}
             If d.ShowDialog() <> DialogResult.OK Then Exit Sub
             Dim file = IO.Path.ChangeExtension(d.FileName, ext)
             Dim query As New ExpoQuery With {.Lookups = New List(Of LookUp) From {New LookUp With {.Criteria = Criterias().Select(Function(c) New CriteriaItem(c)).ToList()}}}
