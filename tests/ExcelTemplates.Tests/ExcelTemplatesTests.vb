@@ -323,4 +323,21 @@ Public Class ExcelTemplatesTests
         F.Main(Sub(m) Dialogs.Run("MessageBoxForm", Sub(b) said = H.Message(b), Sub() H.Menu(m, "mnuOnlineHelp")))
         Assert.Equal("Either you don't have Acrobat Reader installed on your machine or thee User's manual is missing.", said)
     End Sub
+
+    <Fact>
+    Public Sub CharactersAFileNameCantHoldAreReplacedAsThePreferencesSay()
+        H.Preferences("[TemplateName]: [TBL_CONTACT.COMPANYNAME]?")
+        Using k = Registry.CurrentUser.CreateSubKey(H.AppKey & "\Preferences")
+            k.SetValue("Replace", "_")
+        End Using
+        Dim template = H.Template("Memo", "[[C:Company]]")
+        Try
+            F.Main(Sub(m) Generate(m, template))
+        Finally
+            Using k = Registry.CurrentUser.CreateSubKey(H.AppKey & "\Preferences")
+                k.DeleteValue("Replace")
+            End Using
+        End Try
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Memo_ Demo Corp_.XLS")}, Excel.Application.Runs)
+    End Sub
 End Class
