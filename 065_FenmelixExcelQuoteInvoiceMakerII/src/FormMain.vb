@@ -11,18 +11,18 @@ Imports Fenmelix.ACTExpo
 Public Class FormMain
     Inherits Form
 
-    Friend WithEvents lstTemplates As New ListBox With {.Location = New Point(12, 12), .Size = New Size(300, 160), .Sorted = True}
-    Friend WithEvents txtTemplate As New TextBox With {.Location = New Point(12, 180), .Width = 270}
-    Friend WithEvents btnBrowse As New Button With {.Text = "...", .Location = New Point(286, 178), .Width = 26}
-    Friend WithEvents cboAutoNumber As New ComboBox With {.Location = New Point(120, 208), .Width = 160, .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents btnAutoNumber As New Button With {.Text = "...", .Location = New Point(286, 206), .Width = 26}
-    Friend txtAutoNumberValue As New TextBox With {.Location = New Point(120, 236), .Width = 192}
-    Friend cboFileFormat As New ComboBox With {.Location = New Point(120, 264), .Width = 192, .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend chkOpenDocument As New CheckBox With {.Text = "Open the document once created", .Location = New Point(12, 292), .Width = 300, .Checked = True}
-    Friend WithEvents btnSettings As New Button With {.Text = "Settings...", .Location = New Point(12, 324), .Width = 80}
-    Friend WithEvents btnEdit As New Button With {.Text = "Edit...", .Location = New Point(96, 324), .Width = 60}
-    Friend WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(172, 324), .Width = 66}
-    Friend WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(246, 324), .Width = 66, .DialogResult = DialogResult.Cancel}
+    Friend WithEvents lstTemplates As New ListBox With {.Name = "lstTemplates", .Location = New Point(12, 12), .Size = New Size(300, 160), .Sorted = True}
+    Friend WithEvents txtTemplate As New TextBox With {.Name = "txtTemplate", .Location = New Point(12, 180), .Width = 270}
+    Friend WithEvents btnBrowse As New Button With {.Name = "btnBrowse", .Text = "...", .Location = New Point(286, 178), .Width = 26}
+    Friend WithEvents cboAutoNumber As New ComboBox With {.Name = "cboAutoNumber", .Location = New Point(120, 208), .Width = 160, .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents btnAutoNumber As New Button With {.Name = "btnAutoNumber", .Text = "...", .Location = New Point(286, 206), .Width = 26}
+    Friend txtAutoNumberValue As New TextBox With {.Name = "txtAutoNumberValue", .Location = New Point(120, 236), .Width = 192}
+    Friend cboFileFormat As New ComboBox With {.Name = "cboFileFormat", .Location = New Point(120, 264), .Width = 192, .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend chkOpenDocument As New CheckBox With {.Name = "chkOpenDocument", .Text = "Open the document once created", .Location = New Point(12, 292), .Width = 300, .Checked = True}
+    Friend WithEvents btnSettings As New Button With {.Name = "btnSettings", .Text = "Settings...", .Location = New Point(12, 324), .Width = 80}
+    Friend WithEvents btnEdit As New Button With {.Name = "btnEdit", .Text = "Edit...", .Location = New Point(96, 324), .Width = 60}
+    Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(172, 324), .Width = 66}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(246, 324), .Width = 66, .DialogResult = DialogResult.Cancel}
 
     Public Sub New()
         Text = ThisAddon.Name

@@ -29,9 +29,10 @@ Namespace GemBox.Spreadsheet
             Book.SaveAs(path)
         End Sub
 
-        ''' <summary>Saves the workbook as PDF (the sheets' cells as text, by PDFsharp).</summary>
+        ''' <summary>Saving as PDF: the library's rendering of a workbook is not rebuilt here (a PDF package in the
+        ''' launcher's folder breaks its loading of the parts), so this says so.</summary>
         Public Sub Save(ByVal path As String, ByVal options As PdfSaveOptions)
-            PdfWriter.Save(Book, path, options)
+            Throw New NotSupportedException("The spreadsheet stand-in does not render PDF.")
         End Sub
     End Class
 

@@ -1,0 +1,156 @@
+' 065 Excel Quote-Invoice Maker II: its command on the contact, company and group views and its
+' button on a detail view's Opportunities tab (made for host v17, the add-on refuses this host's v22
+' with its own message: its main window is tested behind that check), where the chosen template is
+' merged with the current record into a document saved by the template's naming convention and
+' opened in Excel or attached to the record; what Excel's add-in returns (field values, a history);
+' the template settings, autonumbers and the field list for the add-in.
+Imports Microsoft.Win32
+Imports Fenmelix.ExcelQuoteInvoiceMakerII
+
+<Collection("QuoteInvoice")>
+Public Class QuoteInvoiceTests
+    Private ReadOnly Fixture As HostFixture
+    Private Const ChrisID As String = "c0000000-0000-4000-8000-000000000001"
+
+    Public Sub New(ByVal launched As QuoteHost)
+        Fixture = launched.Host
+        Fixture.App.ShowDetailView("Contact")
+        For Each f In IO.Directory.GetFiles(QuoteHost.Documents)
+            IO.File.Delete(f)
+        Next
+        IO.File.Delete(IO.Path.Combine(QuoteHost.Templates, "TemplateSettings.ini"))
+        IO.File.WriteAllText(IO.Path.Combine(QuoteHost.Templates, "Autonumbers.ini"), "[Quotes]" & vbLf & "Syntax=Q-[#]" & vbLf & "Next=0099" & vbLf)
+        CObj(QuoteHost.Member("Plugin", "SelectedOppsManuallySelectedInGrid")).Clear()
+    End Sub
+
+    Private ReadOnly Property Chris As Act.Framework.Contacts.Contact
+        Get
+            Return Fixture.App.ActFramework.Contacts.GetContactsByID(Nothing, {New Guid(ChrisID)})(0)
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub TheCommandRefusesThisHostAndTheMainWindowMergesTheTemplateIntoADocumentAttachedToTheContact()
+        Assert.Contains("designed to work with", QuoteHost.Messages(Sub() QuoteHost.Call("Plugin", "ShowInterface", "")).Single())
+        QuoteHost.Template("Quote.xlsx", New Dictionary(Of String, String) From {{"A1", "Quote for [[C:Contact]]"}, {"A2", "[[C:Title]]"}, {"A3", "No [[V:AutoNumber]]"}, {"A4", "[[Y:Nothing Such]]x"}})
+        Assert.Equal({"The file has been successfully attached to the History tab."}, QuoteHost.Merge("Quote.xlsx", "Quotes", False, False))
+        Dim doc = IO.Path.Combine(QuoteHost.Documents, "Quote.xlsx")
+        Assert.Equal({"Quote for Chris Huffman", "President", "No Q-0099", "x"}, QuoteHost.Cells(doc))
+        Dim h = Fixture.App.ActFramework.Histories.GetHistories(Nothing, Chris, Nothing, True).Single(Function(x) x.Attachment IsNot Nothing AndAlso x.Regarding = "Quote.xlsx")
+        ' The autonumber used moves on, keeping its width.
+        Assert.Equal("0100", AutonumberManager.GetAutonumbers().Single().NextNumber)
+    End Sub
+
+    <Fact>
+    Public Sub OpportunitiesChosenInAnOpportunityGridAreMergedWithoutAskingWithTheirProductRows()
+        ' Behind the check: the opportunity picked in the grid is the merge's, with its product rows.
+        Dim opp = Fixture.App.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, {New Guid("f0000000-0000-4000-8000-000000000001")})(0)
+        CObj(QuoteHost.Member("Plugin", "SelectedOppsManuallySelectedInGrid")).Add(opp)
+        QuoteHost.Template("Opp.xlsx", New Dictionary(Of String, String) From {{"A1", "[[O:Opportunity Name.Row1]]"}, {"A2", "[[P:Name.Row1]]"}, {"B2", "[[P:Price.Row1]]"}, {"A3", "[[P:Name.Row2]]"}, {"B3", "[[P:Price.Row2]]"}})
+        ' (The chooser, taking them on its load, closes at once.)
+        Assert.Equal("The file has been successfully attached to the History tab.", QuoteHost.Merge("Opp.xlsx", Nothing, False, False).Last())
+        ' The empty second product row is hidden (blank lines deleted by default).
+        Dim doc = IO.Path.Combine(QuoteHost.Documents, "Opp.xlsx")
+        Assert.Equal({"Demo Corp renewal|", "Support plan|12000"}, QuoteHost.Cells(doc))
+        Using book As New ClosedXML.Excel.XLWorkbook(doc)
+            Assert.True(book.Worksheet(1).Row(3).IsHidden)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningTheDocumentRunsExcelOnItWithTheAddInAndTheMergeSettingsAndListensForItsReturn()
+        Dim log = IO.Path.Combine(QuoteHost.Documents, "excel.log")
+        Dim excel = IO.Path.Combine(IO.Path.GetTempPath(), "excel-" & Guid.NewGuid().ToString("N") & ".sh")
+        IO.File.WriteAllText(excel, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & log & "'" & vbLf)
+        Process.Start("chmod", "+x " & excel).WaitForExit()
+        QuoteHost.Setting("EXCEL_EXECUTABLE_PATH", excel)
+        QuoteHost.Template("Open.xlsx", New Dictionary(Of String, String) From {{"A1", "[[C:Contact]]"}})
+        Assert.Empty(QuoteHost.Merge("Open.xlsx", Nothing, False, True))
+        Dim doc = IO.Path.Combine(QuoteHost.Documents, "Open.xlsx")
+        For i = 1 To 50
+            If IO.File.Exists(log) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(doc, IO.File.ReadAllText(log).Trim())
+        Assert.Equal(IO.Path.Combine(QuoteHost.Templates, "Open.xlsx"), QuoteHost.Setting("ADDIN_TEMPLATE"))
+        Assert.Equal("Merge", QuoteHost.Setting("ADDIN_OPENMODE"))
+        Assert.Equal(ChrisID, QuoteHost.Setting("ADDIN_MERGEDCONTACT"))
+        Using key = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\Excel\Addins\Addin_ExcelQuoteInvoiceMaker.XLA")
+            Assert.Equal(3, key.GetValue("LoadBehavior"))
+        End Using
+        QuoteHost.Call("modConnectionExcel", "StopListening")
+    End Sub
+
+    <Fact>
+    Public Sub ExcelsReturnWritesTheFieldValuesAndRecordsALetterSentHistory()
+        Dim data = IO.Path.Combine(QuoteHost.Documents, "return.ini")
+        IO.File.WriteAllText(data, "[Records]" & vbLf & "Contact=" & ChrisID & vbLf & "[ContactValues]" & vbLf & "Title=Chairman" & vbLf)
+        Using key = Registry.CurrentUser.CreateSubKey("Software\VB and VBA Program Settings\Excel Quote-Invoice Maker\Settings\Temp")
+            key.SetValue("Return", String.Join("^", "2", "1", ChrisID, "False", "True", "Quote Q-7 sent", "", data))
+        End Using
+        ' The listener's tick: the value read, removed, and treated.
+        Dim value As String
+        Using key = Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\Excel Quote-Invoice Maker\Settings\Temp")
+            value = CStr(key.GetValue("Return"))
+        End Using
+        Dim texts = QuoteHost.Messages(Sub() QuoteHost.Call("modConnectionExcel", "TreatDataReturnedFromExcel", value))
+        Assert.Equal({"Contact 'Chris Huffman' has been updated sucessfully! " & vbCrLf}, texts)
+        Assert.Equal("Chairman", Chris.Fields("TBL_CONTACT.JOBTITLE", True))
+        Assert.Contains(Fixture.App.ActFramework.Histories.GetHistories(Nothing, Chris, Nothing, True), Function(h) h.Regarding = "Quote Q-7 sent")
+        Assert.False(IO.File.Exists(data))
+    End Sub
+
+    <Fact>
+    Public Sub TemplateSettingsAreKeptPerTemplateOverTheDefaultSectionAndNameTheDocument()
+        QuoteHost.Template("Named.xlsx", New Dictionary(Of String, String) From {{"A1", "[[C:Contact]]"}})
+        IO.File.WriteAllText(IO.Path.Combine(QuoteHost.Templates, "TemplateSettings.ini"), "[Default]" & vbLf & "NamingConvention=Default-[TemplateName]" & vbLf)
+        Dim fi As New IO.FileInfo(IO.Path.Combine(QuoteHost.Templates, "Named.xlsx"))
+        Assert.Equal("Default-[TemplateName]", New TemplateSettings(fi).NamingConvention)
+        Using f As New frmTemplateSettings(fi)
+            f.Show()
+            Find(Of TextBox)(f, "txtNamingConvention").Text = "Left([Contact.Contact];5)-Initials([Contact.Contact])/x"
+            Find(Of TextBox)(f, "txtReplacementCharacter").Text = "_"
+            Find(Of RadioButton)(f, "rbDocumentFile").Checked = True
+            Find(Of Button)(f, "btnOK").PerformClick()
+        End Using
+        Dim s As New TemplateSettings(fi)
+        Assert.Equal(TemplateSettings.TypeOfAttachment.DocumentAsFile, s.AttachmentType)
+        ' The functions of the name are worked out, the illegal character replaced, a taken name numbered.
+        For i = 1 To 2
+            Assert.Equal({"The file has been successfully attached to the Documents tab."}, QuoteHost.Merge("Named.xlsx", "Quotes", False, False))
+        Next
+        Assert.Equal({"Chris-CH_x.xlsx", "Chris-CH_x1.xlsx"}.Select(Function(n) IO.Path.Combine(QuoteHost.Documents, n)), IO.Directory.GetFiles(QuoteHost.Documents).OrderBy(Function(n) n.Length))
+    End Sub
+
+    <Fact>
+    Public Sub TheAutonumberEditorAddsANumberAndRefusesATakenName()
+        Using f = CType(Activator.CreateInstance(GetType(FormMain).Assembly.GetType("Fenmelix.ExcelQuoteInvoiceMakerII.frmAutoNumbersEdit"), New Object() {Nothing}), Form)
+            f.Show()
+            Find(Of TextBox)(f, "txtName").Text = "Quotes"
+            Assert.Equal({"This name is already taken!"}, QuoteHost.Messages(Sub() Find(Of Button)(f, "btnOK").PerformClick()))
+            Find(Of TextBox)(f, "txtName").Text = "Invoices"
+            Find(Of TextBox)(f, "txtSyntax").Text = "INV-[#]"
+            Find(Of TextBox)(f, "txtNextNumber").Text = "7"
+            Find(Of Button)(f, "btnOK").PerformClick()
+        End Using
+        Dim added = AutonumberManager.GetAutonumbers().Single(Function(a) a.Name = "Invoices")
+        Assert.Equal({"INV-[#]", "7"}, {added.Syntax, added.NextNumber})
+    End Sub
+
+    <Fact>
+    Public Sub TheFieldNamesAreExportedForTheAddInBySectionInOrder()
+        QuoteHost.Call("Module1", "ExportFieldNamesToFile")
+        Dim lines = IO.File.ReadAllLines(QuoteHost.Setting("TEMP_FOLDER_LOCATION") & "db_QIM.fld")
+        Assert.Equal({"[ContactFields]", "[CompanyFields]", "[GroupFields]", "[OppFields]", "[ProductFields]"}, lines.Where(Function(l) l.StartsWith("[")))
+        Assert.Contains("Contact=TBL_CONTACT.FULLNAME", lines)
+    End Sub
+
+    <Fact>
+    Public Sub PlaceholdersAreReadByPrefixFieldAndRow()
+        Dim p As New Placeholder("[[P:Price.Row2]]")
+        Assert.Equal({"P", "Price", "2", "Product"}, {p.Prefix, p.FieldDisplayName, CStr(p.RowNumber), p.Type.ToString()})
+        p = New Placeholder("[[C:Name.With.Dots]]")
+        Assert.Equal({"Name.With.Dots", "0", "Contact"}, {p.FieldDisplayName, CStr(p.RowNumber), p.Type.ToString()})
+        Assert.Equal(Placeholder.TypeOfPlaceholder.Unknown, New Placeholder("[[Plain]]").Type)
+    End Sub
+End Class
