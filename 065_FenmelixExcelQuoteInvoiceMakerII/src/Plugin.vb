@@ -19,7 +19,7 @@ Friend Class Plugin
 
     Public Shared WithEvents ACTAPPL As ActApplication
     Public Shared ThisAddon As New ACTExpo.FenmelixAddon("Excel Quote-Invoice Maker II", 931, _
-    ACTExpo.FenmelixAddon.ActVersion.CRM17, "SDKAINVMKR2", _
+    ACTExpo.FenmelixAddon.ActVersion.v17, "SDKAINVMKR2", _
     "http://www.addonvendor.example/products/2005/excel-quote-invoice-maker.asp")
     Friend Shared AddonCommandInterface As Command
     Friend Shared curAutoNumber As Autonumber

@@ -56,7 +56,6 @@ Public Class FenmelixAddon
         ACT143 = ACT2011_to_v21
         ACT17 = ACT2015
         v17 = ACT2015
-        CRM17 = ACT2015
         Version17 = ACT2015
         Version15_3 = ACT2013_to_v22
         Act19_5 = ACTv24_v25
