@@ -51,10 +51,10 @@ Friend Class Plugin
     Friend Shared VBA_REGSETTINGS_PATH As String = "Software\VB and VBA Program Settings\Excel Quote-Invoice Maker\Settings"
     Friend Shared TEMPLATESETTINGS_FILE As String = "TemplateSettings.ini"
     ''' <summary>
-    ''' One flag per view type value, indexed by ACTFunctions.ViewType, with eight slots from 0 to
-    ''' 7.
+    ''' One flag per view type value, indexed by ACTFunctions.ViewType, with a slot for each value
+    ''' from 0 to Opportunities.
     ''' </summary>
-    Private Shared OppTabIconAlreadyAdded() As Boolean = New Boolean(7) {False, False, False, False, False, False, False, False}
+    Private Shared OppTabIconAlreadyAdded() As Boolean = New Boolean(ACTFunctions.ViewType.Opportunities) {}
 
     Public Sub OnLoad(ByVal actApp As Act.UI.ActApplication) Implements IPlugin.OnLoad
         Try
@@ -239,8 +239,8 @@ Friend Class Plugin
             ' This handler runs on every panel change, so the per-view flag ensures the
             ' opportunity-tab button and menu item are added only once per view type.
             If OppTabIconAlreadyAdded(vt) = False Then
-                If vt = ACTFunctions.ViewType.Companies OrElse vt = ACTFunctions.ViewType.Contacts OrElse _
-                vt = ACTFunctions.ViewType.Groups Then
+                If vt = ACTFunctions.ViewType.Company OrElse vt = ACTFunctions.ViewType.Contact OrElse _
+                vt = ACTFunctions.ViewType.Group Then
                     ' Controls are found by name and type inside the view. If they are missing,
                     ' nothing is added for this view yet.
                     Dim opportunityTabCtrl As Control = SearchLayout.ControlByName("opportunityTab", ACTAPPL.CurrentView)

@@ -42,7 +42,13 @@ Public Class QuoteInvoiceTests
     End Sub
 
     <Fact>
-    Public Sub OpportunitiesChosenInAnOpportunityGridAreMergedWithoutAskingWithTheirProductRows()
+    Public Sub TheOpportunitiesTabGetsTheButtonWhoseClickRefusesThisHostAndOpportunitiesChosenInAGridAreMergedWithoutAsking()
+        Dim tab = Fixture.App.DetailViews("Contact").Tabs.TabPages("opportunityTab")
+        Dim button = tab.Controls.OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Create Quote or Invoice")
+        Assert.Contains("designed to work with", QuoteHost.Messages(Sub() button.PerformClick()).Single())
+        ' The opportunity list view (the last view type the add-on counts) takes nothing.
+        Fixture.App.ShowListView("Opportunity")
+        Fixture.App.ShowDetailView("Contact")
         ' Behind the check: the opportunity picked in the grid is the merge's, with its product rows.
         Dim opp = Fixture.App.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, {New Guid("f0000000-0000-4000-8000-000000000001")})(0)
         CObj(QuoteHost.Member("Plugin", "SelectedOppsManuallySelectedInGrid")).Add(opp)
