@@ -31,7 +31,10 @@ Public Class QuoteInvoiceTests
 
     <Fact>
     Public Sub TheCommandRefusesThisHostAndTheMainWindowMergesTheTemplateIntoADocumentAttachedToTheContact()
-        Assert.Contains("designed to work with", QuoteHost.Messages(Sub() QuoteHost.Call("Plugin", "ShowInterface", "")).Single())
+        ' The command, in the contact list view's menu (003's Contacts view), refused.
+        Fixture.App.ShowListView("Contact")
+        Assert.StartsWith("This add-on is designed to work with v17.", QuoteHost.Messages(Sub() Assert.True(Fixture.App.RunCommand("act-ui://com.act/application/menu/tools/Excel Quote-Invoice Maker II"))).Single())
+        Fixture.App.ShowDetailView("Contact")
         QuoteHost.Template("Quote.xlsx", New Dictionary(Of String, String) From {{"A1", "Quote for [[C:Contact]]"}, {"A2", "[[C:Title]]"}, {"A3", "No [[V:AutoNumber]]"}, {"A4", "[[Y:Nothing Such]]x"}})
         Assert.Equal({"The file has been successfully attached to the History tab."}, QuoteHost.Merge("Quote.xlsx", "Quotes", False, False))
         Dim doc = IO.Path.Combine(QuoteHost.Documents, "Quote.xlsx")
