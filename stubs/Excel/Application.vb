@@ -7,12 +7,21 @@ Namespace Excel
     Public Class Application
         Public ReadOnly Property Workbooks As Workbooks
         Public Property Visible As Boolean
+        ''' <summary>Excel's prompts and alerts (the stand-in shows none).</summary>
+        Public Property DisplayAlerts As Boolean = True
 
         ''' <summary>Every macro call of every instance: "Macro(arguments) on path;path".</summary>
         Public Shared ReadOnly Property Runs As New List(Of String)
 
         Public Sub New()
             Workbooks = New Workbooks(Me)
+        End Sub
+
+        ''' <summary>Closes its workbooks without saving them.</summary>
+        Public Sub Quit()
+            For Each book In Workbooks.Books.ToList()
+                book.Close(False)
+            Next
         End Sub
 
         Public Function Run(ByVal Macro As String, ByVal ParamArray Args As Object()) As Object

@@ -12,5 +12,16 @@ Namespace Excel
             Me.FullName = fullName
             Sheets = New Sheets(Me)
         End Sub
+
+        ''' <summary>Writes the workbook back to its file.</summary>
+        Public Sub Save()
+            Book.SaveAs(FullName)
+        End Sub
+
+        ''' <summary>Closes the workbook, saving it first when asked.</summary>
+        Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
+            If SaveChanges IsNot Nothing AndAlso CBool(SaveChanges) Then Save()
+            Application.Workbooks.Books.Remove(Me)
+        End Sub
     End Class
 End Namespace

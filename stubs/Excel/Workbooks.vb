@@ -12,9 +12,13 @@ Namespace Excel
         ''' file throws, as Excel does. Editable and AddToMru are taken as Excel takes them and change nothing here.</summary>
         Public Function Open(ByVal Filename As String, Optional ByVal Editable As Object = Nothing, Optional ByVal AddToMru As Object = Nothing) As Workbook
             Dim book As XLWorkbook
+            ' Read into memory, so that the workbook can be saved back (ClosedXML copies from what it read).
+            Dim data As New IO.MemoryStream()
             Using stream As New IO.FileStream(Filename, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
-                book = New XLWorkbook(stream)
+                stream.CopyTo(data)
             End Using
+            data.Position = 0
+            book = New XLWorkbook(data)
             Dim opened As New Workbook(App, book, IO.Path.GetFullPath(Filename))
             Books.Add(opened)
             Return opened

@@ -29,10 +29,9 @@ Namespace GemBox.Spreadsheet
             Book.SaveAs(path)
         End Sub
 
-        ''' <summary>Saving as PDF: the library's rendering of a workbook is not rebuilt here (a PDF package in the
-        ''' launcher's folder breaks its loading of the parts), so this says so.</summary>
+        ''' <summary>Saves the workbook as PDF (its sheets' cells as text, by PdfSharpCore).</summary>
         Public Sub Save(ByVal path As String, ByVal options As PdfSaveOptions)
-            Throw New NotSupportedException("The spreadsheet stand-in does not render PDF.")
+            PdfWriter.Save(Book, path, options)
         End Sub
     End Class
 

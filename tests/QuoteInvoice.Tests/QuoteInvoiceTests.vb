@@ -67,6 +67,18 @@ Public Class QuoteInvoiceTests
     End Sub
 
     <Fact>
+    Public Sub APdfIsWrittenFromTheWorkbookResavedByExcelAndAttached()
+        QuoteHost.Template("Pdf.xlsx", New Dictionary(Of String, String) From {{"A1", "Quote for [[C:Contact]]"}})
+        Assert.Equal({"The file has been successfully attached to the History tab."}, QuoteHost.Merge("Pdf.xlsx", Nothing, True, False))
+        Dim pdf = IO.Directory.GetFiles(QuoteHost.Documents).Single()
+        Assert.Equal("Pdf.PDF", IO.Path.GetFileName(pdf))
+        Using doc = PdfSharpCore.Pdf.IO.PdfReader.Open(pdf, PdfSharpCore.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal(1, doc.PageCount)
+        End Using
+        Assert.Contains(Fixture.App.ActFramework.Histories.GetHistories(Nothing, Chris, Nothing, True), Function(h) h.Attachment IsNot Nothing AndAlso h.Regarding = "Pdf.PDF")
+    End Sub
+
+    <Fact>
     Public Sub OpeningTheDocumentRunsExcelOnItWithTheAddInAndTheMergeSettingsAndListensForItsReturn()
         Dim log = IO.Path.Combine(QuoteHost.Documents, "excel.log")
         Dim excel = IO.Path.Combine(IO.Path.GetTempPath(), "excel-" & Guid.NewGuid().ToString("N") & ".sh")
