@@ -144,6 +144,23 @@ Public Class QuoteInvoiceTests
     End Sub
 
     <Fact>
+    Public Sub OnACompanyWithSeveralContactsTheContactIsChosenFromItsList()
+        Dim corp = Fixture.App.ActFramework.Companies.GetCompaniesByID(Nothing, {New Guid("d0000000-0000-4000-8000-000000000001")})(0)
+        Fixture.App.ApplicationState.CurrentCompany = corp
+        Fixture.App.ShowDetailView("Company")
+        QuoteHost.Template("Company.xlsx", New Dictionary(Of String, String) From {{"A1", "[[C:Contact]] of [[Y:Company]]"}})
+        Dim listed As New List(Of String)
+        QuoteHost.Merge("Company.xlsx", Nothing, False, False, New Dictionary(Of String, Action(Of Form)) From {{"frmRecords", Sub(f)
+                                                                                                                          Dim list = Find(Of ListBox)(f, "lstRecords")
+                                                                                                                          listed.AddRange(list.Items.Cast(Of Object)().Select(Function(o) list.GetItemText(o)))
+                                                                                                                          list.SelectedIndex = 1
+                                                                                                                          Find(Of Button)(f, "btnOK").PerformClick()
+                                                                                                                      End Sub}})
+        Assert.Equal({"Allison Mikola [Demo Corp]", "Chris Huffman [Demo Corp]"}, listed)
+        Assert.Equal({"Chris Huffman of Demo Corp"}, QuoteHost.Cells(IO.Path.Combine(QuoteHost.Documents, "Company.xlsx")))
+    End Sub
+
+    <Fact>
     Public Sub TheAutonumberEditorAddsANumberAndRefusesATakenName()
         Using f = CType(Activator.CreateInstance(GetType(FormMain).Assembly.GetType("Fenmelix.ExcelQuoteInvoiceMakerII.frmAutoNumbersEdit"), New Object() {Nothing}), Form)
             f.Show()
