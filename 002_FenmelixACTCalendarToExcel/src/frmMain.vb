@@ -17,7 +17,7 @@ Public Class frmMain
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         curSettings = New clsSettings
         curSettings.Load(LAST_SETTINGSFILE)
-        DataFile = New Fenmelix.ACTExpo.Files.OldIniFile(ThisAddon, "Calendar.dat")
+        DataFile = New Fenmelix.ACTExpo.Files.OldIniFile(ThisAddon.DataFolder & "\Calendar.dat")
 
         If IO.Directory.Exists(TemplateLocation) Then
             For Each f In IO.Directory.GetFiles(TemplateLocation, "*.xl*")

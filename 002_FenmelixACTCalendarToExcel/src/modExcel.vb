@@ -410,7 +410,7 @@ Module modExcel
                                     If sett.DoNotPrintEmpty = True Then
                                         sTemp = "Hide days w/o activities"
                                     End If
-                                    If sett.DoNotPrintWeekEnds = False Then
+                                    If sett.DoNotPrintWeekEnds = True Then
                                         If sTemp = String.Empty Then
                                             sTemp = "Hide Week-Ends"
                                         Else

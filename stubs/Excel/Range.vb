@@ -1,28 +1,29 @@
 ' Stands in for Excel's automation object Range: cells of a sheet, their address and value, and Find
 ' and FindNext, which go through the range's cells row by row from the cell after the starting one,
-' wrapping round, for a value that holds the text (in any case).
+' wrapping round, for a value that holds the text (in any case); its cells by row and column, their
+' shown text, and its rows and columns counted.
 Namespace Excel
     Public Class Range
-        Friend ReadOnly Cells As IXLRange
+        Friend ReadOnly Block As IXLRange
         Private ReadOnly Area As IXLRange
 
         Friend Sub New(ByVal cells As IXLRange, Optional ByVal area As IXLRange = Nothing)
-            Me.Cells = cells
+            Me.Block = cells
             Me.Area = If(area, cells)
         End Sub
 
         ''' <summary>The absolute address: "$A$1", or "$A$1:$C$4" for more cells than one.</summary>
         Public ReadOnly Property Address As String
             Get
-                Dim first = Cells.FirstCell().Address.ToStringFixed()
-                Return If(Cells.RangeAddress.FirstAddress.Equals(Cells.RangeAddress.LastAddress), first, first & ":" & Cells.LastCell().Address.ToStringFixed())
+                Dim first = Block.FirstCell().Address.ToStringFixed()
+                Return If(Block.RangeAddress.FirstAddress.Equals(Block.RangeAddress.LastAddress), first, first & ":" & Block.LastCell().Address.ToStringFixed())
             End Get
         End Property
 
         ''' <summary>The first cell's value: its text, number, truth or date; Nothing when empty.</summary>
         Public ReadOnly Property Value As Object
             Get
-                Dim v = Cells.FirstCell().Value
+                Dim v = Block.FirstCell().Value
                 If v.IsText Then Return v.GetText()
                 If v.IsNumber Then Return v.GetNumber()
                 If v.IsBoolean Then Return v.GetBoolean()
@@ -39,10 +40,49 @@ Namespace Excel
 
         ''' <summary>The next cell after the given one that holds the text of the last Find.</summary>
         Public Function FindNext(Optional ByVal After As Range = Nothing) As Range
-            Return NextMatch(LastWhat, If(After Is Nothing, Area.FirstCell(), After.Cells.FirstCell()))
+            Return NextMatch(LastWhat, If(After Is Nothing, Area.FirstCell(), After.Block.FirstCell()))
         End Function
 
         Private LastWhat As String
+
+        ''' <summary>The cell at a row and a column of the range, counted from 1.</summary>
+        Public ReadOnly Property Cells(ByVal Row As Integer, ByVal Column As Integer) As Range
+            Get
+                Return New Range(Block.Cell(Row, Column).AsRange())
+            End Get
+        End Property
+
+        ''' <summary>The first cell's text as it is shown.</summary>
+        Public ReadOnly Property Text As String
+            Get
+                Return Block.FirstCell().GetFormattedString()
+            End Get
+        End Property
+
+        ''' <summary>What Count counts: the cells, or the rows or the columns the range was taken as.</summary>
+        Private CountOf As String = "Cells"
+
+        Public ReadOnly Property Rows As Range
+            Get
+                Return New Range(Block, Area) With {.CountOf = "Rows"}
+            End Get
+        End Property
+
+        Public ReadOnly Property Columns As Range
+            Get
+                Return New Range(Block, Area) With {.CountOf = "Columns"}
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Select Case CountOf
+                    Case "Rows" : Return Block.RowCount()
+                    Case "Columns" : Return Block.ColumnCount()
+                    Case Else : Return Block.Cells().Count()
+                End Select
+            End Get
+        End Property
 
         Private Function NextMatch(ByVal what As String, ByVal after As IXLCell) As Range
             LastWhat = what

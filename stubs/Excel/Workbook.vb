@@ -1,4 +1,4 @@
-' Stands in for Excel's automation object Workbook: an opened file (ClosedXML's workbook) and its sheets.
+' Stands in for Excel's automation object Workbook: an opened file (ClosedXML's workbook), its sheets and its names.
 Namespace Excel
     Public Class Workbook
         Public ReadOnly Property Application As Application
@@ -23,5 +23,12 @@ Namespace Excel
             If SaveChanges IsNot Nothing AndAlso CBool(SaveChanges) Then Save()
             Application.Workbooks.Books.Remove(Me)
         End Sub
+
+        ''' <summary>Its defined names (those of the workbook and of its sheets).</summary>
+        Public ReadOnly Property Names As Names
+            Get
+                Return New Names(Me)
+            End Get
+        End Property
     End Class
 End Namespace
