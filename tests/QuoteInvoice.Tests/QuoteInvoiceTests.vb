@@ -161,6 +161,23 @@ Public Class QuoteInvoiceTests
     End Sub
 
     <Fact>
+    Public Sub TheSyntaxEditorInsertsAFieldIntoTheNamingConvention()
+        QuoteHost.Template("Syntax.xlsx", New Dictionary(Of String, String) From {{"A1", "x"}})
+        Using f As New frmTemplateSettings(New IO.FileInfo(IO.Path.Combine(QuoteHost.Templates, "Syntax.xlsx")))
+            f.Show()
+            Find(Of TextBox)(f, "txtNamingConvention").Text = "[TemplateName]-"
+            Assert.Equal({"frmSyntaxEditor"}, Answering(Sub() Find(Of Button)(f, "btnEditor").PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"frmSyntaxEditor", Sub(e)
+                                                                                                                                                                  Dim rtb = Find(Of RichTextBox)(e, "rtbSyntax")
+                                                                                                                                                                  rtb.SelectionStart = rtb.TextLength
+                                                                                                                                                                  Dim fields = Find(Of ComboBox)(e, "cboContactACTFields")
+                                                                                                                                                                  fields.SelectedIndex = fields.Items.Cast(Of Object)().ToList().FindIndex(Function(o) CStr(CObj(o).DisplayName) = "Contact")
+                                                                                                                                                                  Find(Of Button)(e, "btnOK").PerformClick()
+                                                                                                                                                              End Sub}}))
+            Assert.Equal("[TemplateName]-[Contact.Contact]", Find(Of TextBox)(f, "txtNamingConvention").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheAutonumberEditorAddsANumberAndRefusesATakenName()
         Using f = CType(Activator.CreateInstance(GetType(FormMain).Assembly.GetType("Fenmelix.ExcelQuoteInvoiceMakerII.frmAutoNumbersEdit"), New Object() {Nothing}), Form)
             f.Show()
