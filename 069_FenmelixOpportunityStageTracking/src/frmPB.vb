@@ -10,8 +10,7 @@ Public Class frmPB
     ''' </summary>
     Private Sub frmPB_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.btnOK.Enabled = False
-        ' Turned off so that DoWork can update the progress bar, cursors and log directly from the
-        ' worker thread.
+        ' DoWork hands its changes of the progress bar, cursors and log to the window's thread.
         Control.CheckForIllegalCrossThreadCalls = False
         actionList = GetAllActions()
         For Each x In actionList
@@ -31,10 +30,12 @@ Public Class frmPB
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) _
     Handles BackgroundWorker1.DoWork
-        Me.Cursor = Cursors.WaitCursor
-        ToolStripProgressBar1.Value = 1
-        txtActions.Cursor = Cursors.WaitCursor
-        txtLog.Cursor = Cursors.WaitCursor
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Me.Cursor = Cursors.WaitCursor
+                                        ToolStripProgressBar1.Value = 1
+                                        txtActions.Cursor = Cursors.WaitCursor
+                                        txtLog.Cursor = Cursors.WaitCursor
+                                    End Sub))
         For Each x In actionList
             If Not x.CustomTableAction Is Nothing Then
                 ' Create actions send their progress messages into the log box.
@@ -53,7 +54,7 @@ Public Class frmPB
                 AlertSent(String.Format("{0} completed.", x.CustomTableAction.Description))
                 AlertSent("====================================")
             End If
-            ToolStripProgressBar1.Value += 1
+            Me.Invoke(New MethodInvoker(Sub() ToolStripProgressBar1.Value += 1))
         Next
 
     End Sub
@@ -91,6 +92,7 @@ Public Class frmPB
     End Sub
 
     Private Sub AlertSent(description As String)
+        If Me.InvokeRequired Then Me.Invoke(New MethodInvoker(Sub() AlertSent(description))) : Return
         ' The newest message is shown at the top.
         txtLog.Text = description & vbCrLf & txtLog.Text
     End Sub

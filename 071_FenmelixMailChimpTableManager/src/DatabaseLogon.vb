@@ -123,10 +123,9 @@ Public Class DatabaseLogon
     End Function
 
     Friend Shared Function IsLogonSet() As Boolean
-        ' Registry value names are case-insensitive, so "DbPath" reads the value written as
-        ' "DBPath". A missing value comes back as Nothing, which VB compares equal to
-        ' String.Empty, giving False.
-        Dim path As String = key.GetValue("DbPath")
+        ' A missing value comes back as Nothing, which VB compares equal to String.Empty, giving
+        ' False.
+        Dim path As String = key.GetValue("DBPath")
         Dim username As String = key.GetValue("Username")
         If path = String.Empty Then Return False
         If username = String.Empty Then Return False

@@ -29,7 +29,7 @@ Public Class frmMain
 
 
         ' txtDBPath is read-only, so its text only comes from here or from the browse dialog.
-        Me.txtDBPath.Text = key.GetValue("DbPath")
+        Me.txtDBPath.Text = key.GetValue("DBPath")
         Me.txtUsername.Text = key.GetValue("Username")
         ' Focus goes to the first field that is still empty.
         If Me.txtDBPath.Text <> String.Empty Then
