@@ -100,6 +100,16 @@ Public Class CalendarToExcelTests
         Return Enumerable.Range(0, s.Keys.Where(Function(k) IsNumeric(k)).Count()).Select(Function(i) s(CStr(i)).Single(Function(l) l.StartsWith(field & "=")).Substring(field.Length + 1)).ToList()
     End Function
 
+    ''' <summary>Schedules an activity with Chris Huffman on the tests' own dates; cleared when asked.</summary>
+    Private Sub Schedule(ByVal regarding As String, ByVal start As Date, ByVal [end] As Date, Optional ByVal type As String = "Meeting", Optional ByVal cleared As Boolean = False)
+        Dim fw = Fixture.App.ActFramework
+        Dim t = fw.Activities.CreateActivity()
+        t.StartTime = start : t.EndTime = [end] : t.Regarding = regarding : t.Type = fw.Activities.GetActivityType(type)
+        t.ActivityContacts.Add(fw.Contacts.GetContactsByID(Nothing, {New Guid("c0000000-0000-4000-8000-000000000001")})(0))
+        t.Update()
+        If cleared Then fw.Activities.GetActivities(start, [end]).Single(Function(a) a.Regarding = regarding).Clear()
+    End Sub
+
     <Fact>
     Public Sub TheCommandRefusesThisHostVersionWithItsOwnMessage()
         Dim texts As New List(Of String)
@@ -136,6 +146,59 @@ Public Class CalendarToExcelTests
         Using key = Registry.CurrentUser.OpenSubKey(Settings)
             Assert.Equal("True", key.GetValue("EditTemplate"))
         End Using
+        Assert.False(IO.File.Exists(DataFile))
+    End Sub
+
+    <Fact>
+    Public Sub AMultiDayActivityIsWrittenOnePieceADayEvenWhenItBeganBeforeTheRange()
+        Schedule("Trade fair", New Date(2028, 1, 20, 15, 0, 0), New Date(2028, 1, 22, 10, 0, 0))
+        Run("btnExport", New Date(2028, 1, 20), New Date(2028, 1, 22), {})
+        Assert.Contains("Days=1,1,1", Sections()("General"))
+        Assert.Equal({"Trade fair", "Trade fair", "Trade fair"}, Pieces("A:Regarding"))
+        Assert.Equal({"1", "2", "3"}, Pieces("A:DayNumber"))
+        ' The first day's piece ends at 23:59, a whole day counts as one day.
+        Assert.Equal({"8 hours 59 minutes", "1 day", "10 hours"}, Pieces("A:Duration"))
+        Run("btnExport", New Date(2028, 1, 21), New Date(2028, 1, 22), {})
+        Assert.Equal({"2", "3"}, Pieces("A:DayNumber"))
+        Assert.Equal({"D:(2028,1,21", "D:(2028,1,22"}, Pieces("A:Date"))
+    End Sub
+
+    <Fact>
+    Public Sub OnlyTheChosenTypesAreWrittenAndTheChoicesAreShownAgain()
+        Schedule("Board meeting", New Date(2028, 2, 7, 9, 0, 0), New Date(2028, 2, 7, 10, 0, 0))
+        Schedule("Board call", New Date(2028, 2, 7, 11, 0, 0), New Date(2028, 2, 7, 11, 15, 0), "Call")
+        Run("btnExport", New Date(2028, 2, 7), New Date(2028, 2, 7), {"Meeting"}, hideWeekEnds:=True)
+        Assert.Equal({"Board meeting"}, Pieces("A:Regarding"))
+        Dim general = Sections()("General")
+        Assert.Contains("G:Types=Meeting", general)
+        Assert.Contains("G:Priorities=All", general)
+        Assert.Contains("G:DisplayOptions=Hide Week-Ends", general)
+        Assert.Contains("WeekEnds=True", general)
+        Assert.Contains("G:Summary=0 Call, 1 Meeting, 0 To-do, 0 Custom Activity", general)
+        Using f As New Fenmelix.ACTCalendarToExcel.frmMain(Fenmelix.ACTExpo.ACTFunctions.ViewType.CDTC_CONTACT_VIEW)
+            f.Show()
+            Assert.Equal({"Meeting"}, Find(Of CheckedListBox)(f, "clbTypes").CheckedItems.Cast(Of String)())
+            Assert.True(Find(Of CheckBox)(f, "chkDoNotPrintWeekEnds").Checked)
+            Assert.Equal(New Date(2028, 2, 7), Find(Of DateTimePicker)(f, "dtpEnd").Value.Date)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClearedActivitiesAreLeftOutUnlessShown()
+        Schedule("Done call", New Date(2028, 3, 6, 9, 0, 0), New Date(2028, 3, 6, 9, 30, 0), "Call", cleared:=True)
+        Schedule("Open call", New Date(2028, 3, 6, 10, 0, 0), New Date(2028, 3, 6, 10, 30, 0), "Call")
+        Run("btnExport", New Date(2028, 3, 6), New Date(2028, 3, 6), {})
+        Assert.Equal({"Open call"}, Pieces("A:Regarding"))
+        Run("btnExport", New Date(2028, 3, 6), New Date(2028, 3, 6), {}, showCleared:=True)
+        Assert.Equal({"Done call", "Open call"}, Pieces("A:Regarding"))
+        Assert.Equal({"True", "False"}, Pieces("A:IsCleared"))
+    End Sub
+
+    <Fact>
+    Public Sub ARangeWithoutActivitiesIsSaidAndTheAddInIsNotRun()
+        Assert.Equal({"There are no activities to display. Please check your filter settings."}, Run("btnExport", New Date(2028, 4, 3), New Date(2028, 4, 4), {}))
+        Assert.Empty(Excel.Application.Runs)
         Assert.False(IO.File.Exists(DataFile))
     End Sub
 End Class
