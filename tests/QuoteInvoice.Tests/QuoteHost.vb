@@ -16,10 +16,14 @@ Public Class QuoteHost
     Private Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static
 
     Public Sub New()
+        ' A template folder of this run's own (the add-on's default one is shared by all users), set
+        ' before the logon that reads its template settings.
+        Setting("TEMPLATE_FOLDER", IO.Directory.CreateDirectory(IO.Path.Combine(Documents, "templates")).FullName)
         Answering(Sub() Host = New HostFixture())
         Host.App.Show()
         Setting("DOCUMENT_FOLDER", Documents)
-        IO.Directory.CreateDirectory(Templates)
+        ' The temporary copies of the templates, named by the second, in a folder of this run's own.
+        Setting("TEMP_FOLDER_LOCATION", IO.Directory.CreateDirectory(IO.Path.Combine(Documents, "temp")).FullName & IO.Path.DirectorySeparatorChar)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
