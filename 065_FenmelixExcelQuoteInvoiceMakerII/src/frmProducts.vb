@@ -8,11 +8,11 @@ Friend Class frmProducts
     Inherits Form
 
     Friend ReturnedProducts As New List(Of OpportunityProduct)
-    Friend lstProducts As New CheckedListBox With {.Location = New Point(12, 12), .Size = New Size(320, 200), .CheckOnClick = True, .DisplayMember = "Name"}
-    Private WithEvents btnUp As New Button With {.Text = "Up", .Location = New Point(12, 222), .Width = 50}
-    Private WithEvents btnDown As New Button With {.Text = "Down", .Location = New Point(66, 222), .Width = 50}
-    Private WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(176, 222), .Width = 75}
-    Private WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(257, 222), .Width = 75, .DialogResult = DialogResult.Cancel}
+    Friend lstProducts As New CheckedListBox With {.Name = "lstProducts", .Location = New Point(12, 12), .Size = New Size(320, 200), .CheckOnClick = True, .DisplayMember = "Name"}
+    Private WithEvents btnUp As New Button With {.Name = "btnUp", .Text = "Up", .Location = New Point(12, 222), .Width = 50}
+    Private WithEvents btnDown As New Button With {.Name = "btnDown", .Text = "Down", .Location = New Point(66, 222), .Width = 50}
+    Private WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(176, 222), .Width = 75}
+    Private WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(257, 222), .Width = 75, .DialogResult = DialogResult.Cancel}
 
     Public Sub New(ByVal products As List(Of OpportunityProduct), ByVal sortedByTemplate As Boolean)
         Text = "Select the products"

@@ -14,9 +14,9 @@ Friend Class frmSales
     Friend ReturnedProductList As New List(Of OpportunityProduct)
     Private ReadOnly _t As ACTFunctions.TableType
     Private ReadOnly _merge As Merge
-    Friend lstOpps As New CheckedListBox With {.Location = New Point(12, 12), .Size = New Size(320, 200), .CheckOnClick = True, .DisplayMember = "Name"}
-    Private WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(176, 222), .Width = 75}
-    Private WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(257, 222), .Width = 75, .DialogResult = DialogResult.Cancel}
+    Friend lstOpps As New CheckedListBox With {.Name = "lstOpps", .Location = New Point(12, 12), .Size = New Size(320, 200), .CheckOnClick = True, .DisplayMember = "Name"}
+    Private WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(176, 222), .Width = 75}
+    Private WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(257, 222), .Width = 75, .DialogResult = DialogResult.Cancel}
 
     Sub New(ByVal t As ACTFunctions.TableType, ByVal merge As Merge)
         _t = t

@@ -71,11 +71,17 @@ Public Class QuoteHost
         End Using
     End Function
 
-    ''' <summary>Runs an action answering its windows; the texts of the message boxes, other windows by their type name.</summary>
+    ''' <summary>Runs an action answering its windows (a message box by the answer given, after its text is noted);
+    ''' the texts of the message boxes, other windows by their type name.</summary>
     Public Shared Function Messages(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
         Dim texts As New Queue(Of String)
         answers = If(answers, New Dictionary(Of String, Action(Of Form)))
-        answers("MessageBoxForm") = Sub(f) texts.Enqueue(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+        Dim answer As Action(Of Form) = Nothing
+        answers.TryGetValue("MessageBoxForm", answer)
+        answers("MessageBoxForm") = Sub(f)
+                                        texts.Enqueue(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                        answer?.Invoke(f)
+                                    End Sub
         Return Answering(command, answers).Select(Function(n) If(n = "MessageBoxForm", texts.Dequeue(), n)).ToList()
     End Function
 

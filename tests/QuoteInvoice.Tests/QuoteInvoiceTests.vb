@@ -144,6 +144,37 @@ Public Class QuoteInvoiceTests
     End Sub
 
     <Fact>
+    Public Sub InTheOpportunityViewItsSeveralProductsArePickedOneByOneWhenAsked()
+        Dim opp = Fixture.App.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, {New Guid("f0000000-0000-4000-8000-000000000001")})(0)
+        Dim added = Fixture.App.ActFramework.Products.OpportunityProductManager.CreateCustomEntity()
+        added.Name = "Training"
+        added.Price = 900
+        opp.UpdateProducts({added}, Nothing)
+        Try
+            Fixture.App.ApplicationState.CurrentOpportunity = opp
+            Fixture.App.ShowDetailView("Opportunity")
+            QuoteHost.Template("Products.xlsx", New Dictionary(Of String, String) From {{"A1", "[[O:Opportunity Name.Row1]]"}, {"A2", "[[P:Name.Row1]]"}, {"A3", "[[P:Name.Row2]]"}})
+            Dim listed As New List(Of String)
+            Dim texts = QuoteHost.Merge("Products.xlsx", Nothing, False, False, New Dictionary(Of String, Action(Of Form)) From {
+                {"MessageBoxForm", Sub(m) m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")?.PerformClick()},
+                {"frmProducts", Sub(f)
+                                    Dim list = Find(Of CheckedListBox)(f, "lstProducts")
+                                    listed.AddRange(list.Items.Cast(Of Object)().Select(Function(o) list.GetItemText(o)))
+                                    list.SetItemChecked(0, False)
+                                    Find(Of Button)(f, "btnOK").PerformClick()
+                                End Sub}})
+            Assert.Equal("frmProducts", texts(1))
+            Assert.Equal(2, listed.Count)
+            ' The product left checked fills the first product row; the second row, empty, is hidden.
+            Dim doc = IO.Path.Combine(QuoteHost.Documents, "Products.xlsx")
+            Assert.Equal({"Demo Corp renewal", listed(1)}, QuoteHost.Cells(doc).Take(2))
+        Finally
+            opp.UpdateProducts(Nothing, {added})
+            Fixture.App.ShowDetailView("Contact")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OnACompanyWithSeveralContactsTheContactIsChosenFromItsList()
         Dim corp = Fixture.App.ActFramework.Companies.GetCompaniesByID(Nothing, {New Guid("d0000000-0000-4000-8000-000000000001")})(0)
         Fixture.App.ApplicationState.CurrentCompany = corp
