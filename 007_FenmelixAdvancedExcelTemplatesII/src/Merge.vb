@@ -712,7 +712,7 @@ Public Class Merge
                             _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Now, "Short time"))
                         Case "day"
                             ' Two digits are used, so day 7 becomes "07".
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Day(Now), "00"))
+                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(DateAndTime.Day(Now), "00"))
                         Case "month"
                             _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Month(Now), "00"))
                         Case "monthname"

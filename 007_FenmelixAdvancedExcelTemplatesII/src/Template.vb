@@ -34,7 +34,7 @@ Public Class Template
                 Throw New Exception("Unable to open the template." + vbNewLine + "Cause: " + ex.Message)
             End Try
         End If
-        Settings = New TemplateSettings(New FileInfo(Filename))
+        Settings = New TemplateSettings(New FileInfo(Me.Filename))
 
         ExportFieldNamesToFile()
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.ADDIN_FIELDLISTFILE, Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.TEMP_FOLDER_LOCATION) + Plugin.DBFIELDS_TEMP_FILENAME)

@@ -100,7 +100,7 @@ Public Class frmTemplateSettings
         Dim oForm As New frmSyntaxEditor(txtNamingConvention.Text)
         oForm.rtbSyntax.Text = txtNamingConvention.Text
         ' On Cancel the naming convention is left unchanged.
-        If oForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If oForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtNamingConvention.Text = oForm.rtbSyntax.Text
         End If
     End Sub

@@ -20,6 +20,12 @@ Public Class DictionaryPlaceholderValue
         MyBase.Add(placeholder, o)
     End Sub
 
+    ''' <summary>Empties both the placeholders and their values by syntax.</summary>
+    Public Shadows Sub Clear()
+        _dic.Clear()
+        MyBase.Clear()
+    End Sub
+
     Public Shadows Function ContainsKey(placeholder As Placeholder) As Boolean
         Return _dic.ContainsKey(placeholder.Syntax)
     End Function

@@ -4,7 +4,7 @@ Imports Fenmelix.ACTExpo
 Imports System.IO
 Imports System.Text.RegularExpressions
 
-Module Module1
+Public Module Module1
 
     Public DefaultDocumentLocation As String
     Public functionsNamingConvention As New Generic.List(Of String) From {"Mid", "Ucase", "Lcase", "Trim", "Ltrim", "Rtrim", "Space", "Left", "Right", "Initials"}

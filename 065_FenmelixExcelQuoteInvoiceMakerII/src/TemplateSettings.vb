@@ -161,6 +161,16 @@ Public Class TemplateSettings
         End Get
     End Property
 
+    ''' <summary>The field that a merge writes the autonumber it used into (its name; empty for none).</summary>
+    Public Property AutoNumberTransferField As String
+        Set(value As String)
+            Plugin.TemplateSettingsFile.SetKeyValue(TemplateName, "AutoNumberTransferField", value)
+        End Set
+        Get
+            Return Plugin.TemplateSettingsFile.GetKeyValue(_sectionNameForReading, "AutoNumberTransferField", "")
+        End Get
+    End Property
+
     Public Property DefaultProductSort As String
         Set(value As String)
 

@@ -16,6 +16,16 @@ Namespace GemBox.Spreadsheet
             End Set
         End Property
 
+        ''' <summary>Whether the drawing moves (and sizes) with the cells under it.</summary>
+        Public Property Mode As PositioningMode
+            Get
+                Return CType(Picture.Placement, PositioningMode)
+            End Get
+            Set(ByVal value As PositioningMode)
+                Picture.Placement = CType(value, Drawings.XLPicturePlacement)
+            End Set
+        End Property
+
         Public Property Height As Double
             Get
                 Return Picture.Height

@@ -19,6 +19,12 @@ Namespace GemBox.Spreadsheet
         Public ReadOnly Property Cells As CellRange
         Public ReadOnly Property Rows As ExcelRowCollection
 
+        Public ReadOnly Property Columns As ExcelColumnCollection
+            Get
+                Return New ExcelColumnCollection(Me)
+            End Get
+        End Property
+
         ''' <summary>The names of ranges of this sheet (its own and the workbook's).</summary>
         Public ReadOnly Property NamedRanges As NamedRangeCollection
             Get

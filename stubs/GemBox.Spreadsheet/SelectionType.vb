@@ -3,5 +3,6 @@ Namespace GemBox.Spreadsheet
     Public Enum SelectionType
         ActiveSheet
         EntireFile
+        EntireWorkbook = EntireFile
     End Enum
 End Namespace

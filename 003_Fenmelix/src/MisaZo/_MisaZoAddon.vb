@@ -33,6 +33,7 @@ Namespace ACTExpo
          TEAM = CurrentUser
          [Global] = CurrentUser
          UserSetting = CurrentUser
+         ThisUserOnThisMachine = CurrentUser
          ' The Favorites add-on's names: its options (LocalComputer) are those its windows read (User, Classic).
          LocalComputer = CurrentUser
          Classic = CurrentUser

@@ -2,6 +2,7 @@
 Namespace Act.Framework.SupplementalFiles
     Public Enum AttachmentMate
         History
+        Histories = History
         Activity
         Note
         Standard
