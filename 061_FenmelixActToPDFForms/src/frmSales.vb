@@ -78,7 +78,7 @@ Friend Class frmSales
         End Select
     End Function
 
-    ' The record's opportunities of the checked statuses whose record manager is one of the chosen users.
+    ' The record's opportunities of the checked statuses whose record manager (where the records have one) is one of the chosen users.
     Private Sub RefreshList()
         lvwSales.Items.Clear()
         Dim statuses As New List(Of OpportunityStatus)
@@ -91,7 +91,7 @@ Friend Class frmSales
         For Each opp As Opportunity In RecordOpportunities()
             Dim managerName As String = If(manager Is Nothing, "", CStr(If(manager.GetValue(opp), "")))
             If Not statuses.Contains(opp.Status) Then Continue For
-            If sUsersList <> Plugin.ALL_USERS AndAlso InStr("," & sUsersList & ",", "," & managerName & ",") = 0 Then Continue For
+            If manager IsNot Nothing AndAlso sUsersList <> Plugin.ALL_USERS AndAlso InStr("," & sUsersList & ",", "," & managerName & ",") = 0 Then Continue For
             Dim item As New ListViewItem(opp.Name) With {.Tag = opp}
             item.SubItems.Add(opp.Status.ToString())
             For Each name As String In {"TBL_OPPORTUNITY.STAGE", "TBL_OPPORTUNITY.ESTIMATED_CLOSE_DATE", "TBL_OPPORTUNITY.TOTAL"}

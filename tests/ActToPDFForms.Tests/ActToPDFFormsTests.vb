@@ -35,7 +35,12 @@ Public Class ActToPDFFormsTests
     Public Shared Function Windows(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
         Dim texts As New Queue(Of String)
         Dim all As New Dictionary(Of String, Action(Of Form))(If(answers, New Dictionary(Of String, Action(Of Form))))
-        all("MessageBoxForm") = Sub(m) texts.Enqueue(Text(m))
+        Dim given As Action(Of Form) = Nothing
+        all.TryGetValue("MessageBoxForm", given)
+        all("MessageBoxForm") = Sub(m)
+                                    texts.Enqueue(Text(m))
+                                    given?.Invoke(m)
+                                End Sub
         Return Answering(command, all).Select(Function(n) If(n = "MessageBoxForm", texts.Dequeue(), n)).ToList()
     End Function
 
