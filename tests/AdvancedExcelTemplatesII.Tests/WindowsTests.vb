@@ -21,7 +21,10 @@ Public Class WindowsTests
         Assert.Empty(TemplatesHost.Main(Sub(f) TemplatesHost.Find(Of Button)(f, "btnNew").PerformClick()))
         Dim blank = TemplatesHost.Waited(log)
         Assert.Matches("AETTemplate\d+\.xlsx$", blank)
-        Assert.Equal({"Sheet1"}, New ClosedXML.Excel.XLWorkbook(blank).Worksheets.Select(Function(w) w.Name))
+        Using book As New ClosedXML.Excel.XLWorkbook(blank)
+            Assert.Equal({"Sheet1"}, book.Worksheets.Select(Function(w) w.Name))
+        End Using
+        IO.File.Delete(blank)
         IO.File.Delete(log)
         Assert.Empty(TemplatesHost.Main(Sub(f)
                                             TemplatesHost.Find(Of ListBox)(f, "lstTemplates").SelectedItem = "Letter.xlsx"
