@@ -180,6 +180,35 @@ Public Class ActToPDFFormsTests
     End Sub
 
     <Fact>
+    Public Sub AnOpportunitysProductsArePickedOneByOneIntoTheRowsInTheListsOrder()
+        Dim state = Fixture.App.ApplicationState
+        Show(Fixture.App, "Opportunity")
+        Dim opportunity = state.CurrentOpportunityList.Cast(Of Act.Framework.Opportunities.Opportunity)().Single(Function(o) o.Name = "Key account expansion")
+        state.CurrentOpportunity = opportunity
+        Dim lines = Fixture.App.ActFramework.Products.OpportunityProductManager
+        For Each name In {"Training day", "Setup", "Licence"}
+            Dim line = lines.CreateCustomEntity()
+            line.Name = name
+            opportunity.UpdateProducts({line}, Nothing)
+        Next
+        Dim template = PdfHost.Form("Lines")
+        PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "P:Name"}, {"Company", "P2:Name"}, {"Number", "O:TBL_OPPORTUNITY.NAME"}})
+        Dim listed As New List(Of String)
+        Assert.Equal({"The current opportunity contains multiple products. Do you want to select them individually?", "frmProducts", Attached}, Run(template, False, Nothing, New Dictionary(Of String, Action(Of Form)) From {
+            {"MessageBoxForm", Sub(m) If Text(m).StartsWith("The current") Then m.Controls.OfType(Of Button)().Single(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()},
+            {"frmProducts", Sub(f)
+                                Dim list = Find(Of ListView)(f, "lvwProducts")
+                                listed.AddRange(list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text))
+                                list.Items(0).Selected = True
+                                list.Items(2).Selected = True
+                                Find(Of Button)(f, "btnOK").PerformClick()
+                            End Sub}}))
+        Assert.Equal(3, listed.Count)
+        Dim values = PdfHost.Values(IO.Path.Combine(PdfHost.Documents, "Lines.pdf"))
+        Assert.Equal({listed(0), listed(2), "Key account expansion"}, {values("Name"), values("Company"), values("Number")})
+    End Sub
+
+    <Fact>
     Public Sub AnotherPartsButtonMergesTheFormItNamesAndSaysAFormMissing()
         Dim template = PdfHost.Form("Button")
         PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "C:TBL_CONTACT.FULLNAME"}})

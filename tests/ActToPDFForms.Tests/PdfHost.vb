@@ -118,19 +118,20 @@ Public Class PdfHost
 
     ''' <summary>A form's field mapping, saved in its settings file as the field map window saves it:
     ''' each PDF field to a contact, company or opportunity field ("C:", "Y:", "O:" and TABLE.COLUMN), a
-    ''' product field (row 1, "P:" and its display name) or a variable ("V:AutoNumber").</summary>
+    ''' product field ("P:" and its display name for row 1, "P2:" for row 2) or a variable ("V:AutoNumber").</summary>
     Public Shared Sub Map(ByVal path As String, ByVal mapping As Dictionary(Of String, String), Optional ByVal namingConvention As String = Nothing, Optional ByVal attachment As ExpoPDFSettings.AttachmentEnum = ExpoPDFSettings.AttachmentEnum.HistoryAsFile)
         Dim pdf As New ExpoPDF(path)
         Dim list As New MergeFieldList()
         For Each pair In mapping
             Dim field As New MergeField With {.Name = pair.Key}
-            Dim target = pair.Value.Substring(2)
+            Dim target = pair.Value.Substring(pair.Value.IndexOf(":"c) + 1)
+            Dim row = If(Char.IsDigit(pair.Value(1)), pair.Value(1).ToString(), "1")
             Select Case pair.Value(0)
                 Case "V"c : field.SetFunction(target)
                 Case "C"c : field.SetActField(Act.UI.ActApplication.Instance.ActFramework.Contacts.GetContactFieldDescriptor(target), MergeField.MapTypeEnum.ContactField)
                 Case "Y"c : field.SetActField(Act.UI.ActApplication.Instance.ActFramework.Companies.GetCompanyFieldDescriptor(target), MergeField.MapTypeEnum.CompanyField)
                 Case "O"c : field.SetActField(Act.UI.ActApplication.Instance.ActFramework.Opportunities.GetFieldDescriptor(target), MergeField.MapTypeEnum.OpportunityField, "1")
-                Case "P"c : field.SetActField(Fenmelix.ACTExpo.ProductFieldsManager.AllFieldsByDisplayName(Act.UI.ActApplication.Instance)(target), MergeField.MapTypeEnum.ProductField, "1")
+                Case "P"c : field.SetActField(Fenmelix.ACTExpo.ProductFieldsManager.AllFieldsByDisplayName(Act.UI.ActApplication.Instance)(target), MergeField.MapTypeEnum.ProductField, row)
             End Select
             list.Add(field)
         Next

@@ -63,6 +63,18 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheFieldMapWritesACopyOfTheFormWithEachTextFieldShowingItsName()
+        Dim template = PdfHost.Form("Names")
+        Using map As New frmFieldMap(New ExpoPDF(template))
+            map.Show()
+            Assert.StartsWith("Please be aware that you will only see the field names of the text fields.", ActToPDFFormsTests.Windows(Sub() Find(Of Button)(map, "btnShowFieldNames").PerformClick(), New Dictionary(Of String, Action(Of Form)) From {
+                                                                                                      {"MessageBoxForm", Sub(m) m.Controls.OfType(Of Button)().Single(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()}}).Single())
+        End Using
+        Dim values = PdfHost.Values(IO.Path.Combine(PdfHost.Forms, "Names_fieldnames.pdf"))
+        Assert.Equal({"Name", "Company", "Number", Nothing}, {values("Name"), values("Company"), values("Number"), values("Country")})
+    End Sub
+
+    <Fact>
     Public Sub TheNamingConventionsEditorInsertsAVariableAndTheFormIsNamedByIt()
         Dim template = PdfHost.Form("Named")
         PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "C:TBL_CONTACT.FULLNAME"}})
