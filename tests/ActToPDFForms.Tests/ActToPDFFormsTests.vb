@@ -211,10 +211,14 @@ Public Class ActToPDFFormsTests
     <Fact>
     Public Sub AnotherPartsButtonMergesTheFormItNamesAndSaysAFormMissing()
         Dim template = PdfHost.Form("Button")
-        PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "C:TBL_CONTACT.FULLNAME"}})
+        PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "C:TBL_CONTACT.FULLNAME"}, {"Number", "V:AutoNumber"}})
+        PdfHost.Autonumbers("[Invoices]" & vbLf & "Syntax=INV-[#]" & vbLf & "Next=9" & vbLf)
         PdfHost.Setting("FREQUENT_DOCUMENTS", "")
         Assert.Equal({Attached}, Windows(Sub() clsButton.Clicked(template, "", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, False)))
-        Assert.Equal("Chris Huffman", PdfHost.Values(IO.Path.Combine(PdfHost.Documents, "Button.pdf"))("Name"))
+        Assert.Equal({"Chris Huffman", Nothing}, {"Name", "Number"}.Select(Function(n) PdfHost.Values(IO.Path.Combine(PdfHost.Documents, "Button.pdf"))(n)))
+        ' The AutoNumber the button names numbers the form.
+        Assert.Equal({Attached}, Windows(Sub() clsButton.Clicked(template, "Invoices", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, False)))
+        Assert.Equal("INV-9", PdfHost.Values(IO.Path.Combine(PdfHost.Documents, "Button1.pdf"))("Number"))
         Assert.Equal({"No form is currently assigned to this button."}, Windows(Sub() clsButton.Clicked("", "", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, False)))
         Assert.StartsWith("Cannot find the '" & template & "x' form.", Windows(Sub() clsButton.Clicked(template & "x", "", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, False)).Single())
     End Sub
