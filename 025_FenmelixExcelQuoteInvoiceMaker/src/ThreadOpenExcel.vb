@@ -72,7 +72,7 @@ Public Class ThreadOpenExcel
                 Next
 
                 'Make Sure Add-In is opened
-                oParams(ExcelParam.FilePath) = Plugin.ThisAddon.DataFolder & "\" & Plugin.ADDIN_XLA
+                oParams(ExcelParam.FileName) = Plugin.ThisAddon.DataFolder & "\" & Plugin.ADDIN_XLA
                 oParams(ExcelParam.AddToMru) = False
                 Try
                     ' If the reflective call fails, the late-bound call in the Catch below
@@ -99,7 +99,7 @@ Public Class ThreadOpenExcel
                 For i As Integer = 0 To oParams.GetUpperBound(0)
                     oParams(i) = Type.Missing
                 Next
-                oParams(ExcelParam.FilePath) = _File
+                oParams(ExcelParam.FileName) = _File
                 oParams(ExcelParam.Editable) = _OpenForEdition
                 oParams(ExcelParam.AddToMru) = False
 

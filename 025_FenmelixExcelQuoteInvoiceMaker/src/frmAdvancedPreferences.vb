@@ -1,6 +1,7 @@
 Imports System.IO
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTExpo.Files
+Imports Windows = System.Windows
 
 Public Class frmAdvancedPreferences
 

@@ -2,6 +2,7 @@ Option Strict On
 
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTExpo.Files
+Imports Windows = System.Windows
 
 Friend Class frmAutoNumbersEdit
 

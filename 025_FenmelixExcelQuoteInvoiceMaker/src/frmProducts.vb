@@ -1,6 +1,7 @@
 Imports Act.Framework.Opportunities
 Imports Act.Shared
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 
 Friend Class frmProducts
 	Inherits System.Windows.Forms.Form

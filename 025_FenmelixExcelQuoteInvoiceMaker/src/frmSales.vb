@@ -6,6 +6,7 @@ Imports Act.Framework.Opportunities
 Imports ACT.Standard
 Imports Fenmelix.ACTExpo
 Imports System.ComponentModel
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Lists the opportunities of the current contact, company or group, filtered by estimated close
@@ -556,7 +557,7 @@ Friend Class frmSales
                 Dates(1) = Format$(DateAdd(DateInterval.Day, 2, Now), "Short Date")
             Case 6 'Last Week
                 Dim dTmp As DateTime
-                dTmp = DateAdd(DateInterval.Day, -7, Format(Now, "Short Date"))
+                dTmp = DateAdd(DateInterval.Day, -7, CDate(Format(Now, "Short Date")))
                 ' Weekday counts from 1 on the system's first day of the week, so subtracting
                 ' Weekday - 1 days lands on the week start. Example: a Weekday of 4 steps back 3
                 ' days.
@@ -597,7 +598,7 @@ Friend Class frmSales
                 Dates(1) = DateAdd(DateInterval.Month, 3, Dates(0))
             Case 12 'Next Week
                 Dim dTmp As DateTime
-                dTmp = DateAdd(DateInterval.Day, 7, Format(Now, "Short Date"))
+                dTmp = DateAdd(DateInterval.Day, 7, CDate(Format(Now, "Short Date")))
                 Dates(0) = DateAdd(DateInterval.Day, -(Weekday(dTmp, FirstDayOfWeek.System) - 1), dTmp)
                 Dates(1) = DateAdd(DateInterval.Day, 7, Dates(0))
             Case 13 'Next Month

@@ -1,4 +1,5 @@
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 
 Class ListViewItemComparer
     Implements IComparer

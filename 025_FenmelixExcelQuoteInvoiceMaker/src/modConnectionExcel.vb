@@ -80,6 +80,36 @@ Module modConnectionExcel
         End Try
     End Sub
 
+    ''' <summary>
+    ''' What Excel's add-in returned for the record the merge was made for (the expected ID and
+    ''' table): "attach^history^regarding^document" ("True" or "False" for the first two) records the
+    ''' history and attaches the document as the attachment preference says; "ReturningValues" writes
+    ''' the values of Return.fld into the record.
+    ''' </summary>
+    Private Sub TreatIt(ByVal info As String)
+        Log.Write("Connection detected: " & info)
+        Dim record As Object = GetRecordByID(New Guid(_expectedID), _expectedTableType)
+        AttachType = GetAttachType()
+        Dim parts = info.Split("^"c)
+        If parts.Length >= 4 Then
+            Dim toHistoryTab = AttachType = Attach.HistoryTabFileAttachment OrElse AttachType = Attach.HistoryTabShortcutAttachment
+            If parts(1) = "True" Then
+                If parts(0) <> "True" Then
+                    CreateHistoryWithoutAttachment(_expectedTableType, record, parts(2))
+                ElseIf toHistoryTab Then
+                    CreateHistoryWithAttachment(_expectedTableType, record, parts(2), parts(3))
+                Else
+                    CreateHistoryWithoutAttachment(_expectedTableType, record, parts(2))
+                    CreateAttach(_expectedTableType, record, parts(3))
+                End If
+            ElseIf parts(0) = "True" Then
+                CreateAttach(_expectedTableType, record, parts(3))
+            End If
+        ElseIf info = "ReturningValues" Then
+            UpdateACT(_expectedTableType, record)
+        End If
+    End Sub
+
 #End Region
 
 #Region "Create Histories"

@@ -114,7 +114,7 @@ Partial Module modExcel
                         SalesRecord = lContacts(0)
 
                         If lContacts.Count > 1 Then
-                            Dim Form As New frmRecords(lContacts)
+                            Dim Form As New frmRecords(lContacts, ACTFunctions.TableType.Contact, ACTFunctions.TableType.Opportunity)
                             If Form.ShowDialog() = DialogResult.OK Then
                                 SalesRecord = Form.ReturnedRecord
                             Else
@@ -135,7 +135,7 @@ Partial Module modExcel
                     If lCompanies.Count > 0 Then
                         SalesRecord = lCompanies(0)
                         If lCompanies.Count > 1 Then
-                            Dim Form As New frmRecords(lCompanies)
+                            Dim Form As New frmRecords(lCompanies, ACTFunctions.TableType.Company, ACTFunctions.TableType.Opportunity)
                             If Form.ShowDialog() = DialogResult.OK Then
                                 SalesRecord = Form.ReturnedRecord
                             Else
@@ -154,7 +154,7 @@ Partial Module modExcel
                     If lGroups.Count > 0 Then
                         SalesRecord = lGroups(0)
                         If lGroups.Count > 1 Then
-                            Dim Form As New frmRecords(lGroups)
+                            Dim Form As New frmRecords(lGroups, ACTFunctions.TableType.Group, ACTFunctions.TableType.Opportunity)
                             If Form.ShowDialog() = DialogResult.OK Then
                                 SalesRecord = Form.ReturnedRecord
                             Else

@@ -11,5 +11,11 @@ Namespace ACTExpo
             End Using
         End Function
 
+        ''' <summary>A date as Excel keeps it: its serial number (days since 30 December 1899, the time
+        ''' as the fraction), written with a point.</summary>
+        Public Shared Function ConvertDateAndTimeToExcelFormat(ByVal d As Date) As String
+            Return d.ToOADate().ToString(Globalization.CultureInfo.InvariantCulture)
+        End Function
+
     End Class
 End Namespace

@@ -43,6 +43,8 @@ Namespace ACTExpo
          ' The PDF Forms add-on's names: its windows' sizes and columns (SettingsFile), and a location not yet found (Unknown).
          SettingsFile = CurrentUser
          Unknown = CurrentUser
+         ' The Excel Quote-Invoice Maker add-on's name: the user's settings (the server's are not rebuilt).
+         UserAndServer = CurrentUser
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

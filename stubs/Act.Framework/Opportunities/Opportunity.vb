@@ -25,6 +25,20 @@ Namespace Act.Framework.Opportunities
             Return Framework.Products.OpportunityProductManager.GetCustomSubEntities(Me, sortCriteria)
         End Function
 
+        ''' <summary>Its product lines in the data file's order.</summary>
+        Public Function GetProducts() As CustomEntities.CustomEntityList(Of OpportunityProduct)
+            Return GetProducts(Nothing)
+        End Function
+
+        ''' <summary>The companies (TBL_OPPORTUNITY_COMPANY) and groups (TBL_OPPORTUNITY_GROUP) of the opportunity, sorted.</summary>
+        Public Function GetCompanies(ByVal sortCriteria As Object) As Companies.CompanyList
+            Return New Companies.CompanyManager(Framework).GetCompaniesByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_COMPANY", "OPPORTUNITYID", ID, "COMPANYID"))
+        End Function
+
+        Public Function GetGroups(ByVal sortCriteria As Object) As Groups.GroupList
+            Return New Groups.GroupManager(Framework).GetGroupsByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_GROUP", "OPPORTUNITYID", ID, "GROUPID"))
+        End Function
+
         ''' <summary>Makes the products this opportunity's product lines (OPPORTUNITYID) and deletes the removed ones.</summary>
         Public Sub UpdateProducts(ByVal products As OpportunityProduct(), ByVal removed As OpportunityProduct())
             For Each p In If(products, {})

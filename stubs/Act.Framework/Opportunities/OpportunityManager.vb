@@ -80,6 +80,32 @@ Namespace Act.Framework.Opportunities
             Return GetOpportunitiesByCompany(companyId, sortCriteria)
         End Function
 
+        ''' <summary>The opportunities of a contact, company or group in the data file's order, and of a group with a filter (not applied).</summary>
+        Public Function GetOpportunitiesByContact(ByVal contactId As Guid) As OpportunityList
+            Return GetOpportunitiesByContact(contactId, Nothing)
+        End Function
+
+        Public Function GetOpportunitiesByCompany(ByVal companyId As Guid) As OpportunityList
+            Return GetOpportunitiesByCompany(companyId, Nothing)
+        End Function
+
+        Public Function GetOpportunitiesByGroup(ByVal groupId As Guid) As OpportunityList
+            Return GetOpportunitiesByGroup(groupId, Nothing)
+        End Function
+
+        Public Function GetOpportunitiesByGroup(ByVal groupId As Guid, ByVal sortCriteria As Object, ByVal filter As Object) As OpportunityList
+            Return GetOpportunitiesByGroup(groupId, sortCriteria)
+        End Function
+
+        ''' <summary>The opportunities of the contacts of a company or a group, each once (the filter is not applied).</summary>
+        Public Function GetOpportunitiesByCompanyContacts(ByVal company As Companies.Company, ByVal sortCriteria As Object, Optional ByVal filter As Object = Nothing) As OpportunityList
+            Return GetOpportunitiesByContacts(company.GetContacts(Nothing), sortCriteria, filter)
+        End Function
+
+        Public Function GetOpportunitiesByGroupContacts(ByVal group As Groups.Group, ByVal sortCriteria As Object, Optional ByVal filter As Object = Nothing) As OpportunityList
+            Return GetOpportunitiesByContacts(group.GetContacts(Nothing), sortCriteria, filter)
+        End Function
+
         ''' <summary>The opportunities of any of the contacts, each once.</summary>
         Public Function GetOpportunitiesByContacts(ByVal contacts As Contacts.ContactList, ByVal sortCriteria As Object, ByVal filter As Object) As OpportunityList
             Return GetOpportunitiesByID(sortCriteria, contacts.SelectMany(Function(c) Framework.Store.Linked("TBL_OPPORTUNITY_CONTACT", "CONTACTID", c.ID, "OPPORTUNITYID")).ToArray())

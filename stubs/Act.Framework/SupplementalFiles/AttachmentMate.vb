@@ -7,5 +7,6 @@ Namespace Act.Framework.SupplementalFiles
         Note
         Standard
         FilePath
+        Other
     End Enum
 End Namespace

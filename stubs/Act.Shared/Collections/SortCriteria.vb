@@ -21,5 +21,10 @@ Namespace Act.Shared.Collections
         Public Sub New(ByVal field As Object, ByVal direction As System.ComponentModel.ListSortDirection)
             Me.Field = field : SortDirection = direction
         End Sub
+
+        ''' <summary>The field in ascending order.</summary>
+        Public Sub New(ByVal field As Object)
+            Me.New(field, System.ComponentModel.ListSortDirection.Ascending)
+        End Sub
     End Class
 End Namespace
