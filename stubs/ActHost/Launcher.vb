@@ -36,7 +36,7 @@ Public Class Launcher
     ''' buttons drive from there by path (Plugins\Fenmelix.ActMonitoring.DLL), so they are placed there, under
     ''' the names the add-ons give them (file names keep their case here).</summary>
     Private Shared Sub ShareByPath(ByVal folder As String)
-        For Each name In {"Fenmelix.ActMonitoring.dll", "Fenmelix.AutoDataEntryTable.DLL", "Fenmelix.AutoNumbers.DLL", "Fenmelix.AutoFieldCalculations.DLL", "Fenmelix.ExcelQuoteInvoiceMaker.DLL"}
+        For Each name In {"Fenmelix.ActMonitoring.dll", "Fenmelix.AutoDataEntryTable.DLL", "Fenmelix.AutoNumbers.DLL", "Fenmelix.AutoFieldCalculations.DLL", "Fenmelix.AdvancedExcelTemplates.DLL", "Fenmelix.ExcelQuoteInvoiceMaker.DLL"}
             Dim source = IO.Path.Combine(folder, IO.Path.GetFileNameWithoutExtension(name) & ".dll")
             Dim target = IO.Path.Combine(folder, "Plugins", name)
             If Not IO.File.Exists(source) OrElse (IO.File.Exists(target) AndAlso IO.File.GetLastWriteTimeUtc(target) >= IO.File.GetLastWriteTimeUtc(source)) Then Continue For

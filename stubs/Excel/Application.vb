@@ -10,6 +10,13 @@ Namespace Excel
         ''' <summary>Excel's prompts and alerts (the stand-in shows none).</summary>
         Public Property DisplayAlerts As Boolean = True
 
+        ''' <summary>The application itself (what its objects' Application gives).</summary>
+        Public ReadOnly Property Application As Application
+            Get
+                Return Me
+            End Get
+        End Property
+
         ''' <summary>Every macro call of every instance: "Macro(arguments) on path;path".</summary>
         Public Shared ReadOnly Property Runs As New List(Of String)
 

@@ -1,9 +1,10 @@
 ' Stands in for Excel's automation object Range: cells of a sheet, their address and value, and Find
 ' and FindNext, which go through the range's cells row by row from the cell after the starting one,
 ' wrapping round, for a value that holds the text (in any case); its cells by row and column, their
-' shown text, and its rows and columns counted.
+' shown text, and its rows and columns counted; its cells one by one.
 Namespace Excel
     Public Class Range
+        Implements IEnumerable
         Friend ReadOnly Block As IXLRange
         Private ReadOnly Area As IXLRange
 
@@ -51,6 +52,18 @@ Namespace Excel
                 Return New Range(Block.Cell(Row, Column).AsRange())
             End Get
         End Property
+
+        ''' <summary>Its cells (the range itself, counted by cells).</summary>
+        Public ReadOnly Property Cells As Range
+            Get
+                Return New Range(Block, Area)
+            End Get
+        End Property
+
+        ''' <summary>Its cells one by one, row by row (For Each).</summary>
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Block.Cells().Select(Function(c) New Range(c.AsRange())).GetEnumerator()
+        End Function
 
         ''' <summary>The first cell's text as it is shown.</summary>
         Public ReadOnly Property Text As String

@@ -4,6 +4,20 @@ Namespace Excel
         Public ReadOnly Property Application As Application
         Public ReadOnly Property Sheets As Sheets
         Public ReadOnly Property FullName As String
+
+        ''' <summary>The file's name without its folder.</summary>
+        Public ReadOnly Property Name As String
+            Get
+                Return IO.Path.GetFileName(FullName)
+            End Get
+        End Property
+
+        ''' <summary>Its worksheets (all its sheets are worksheets here).</summary>
+        Public ReadOnly Property Worksheets As Sheets
+            Get
+                Return Sheets
+            End Get
+        End Property
         Friend ReadOnly Book As XLWorkbook
 
         Friend Sub New(ByVal app As Application, ByVal book As XLWorkbook, ByVal fullName As String)

@@ -1,4 +1,4 @@
-' Stands in for Excel's automation object Worksheet: its visibility, used range and calculation.
+' Stands in for Excel's automation object Worksheet: its name, visibility, used range, cells by address and calculation.
 Namespace Excel
     Public Class Worksheet
         Friend ReadOnly Sheet As IXLWorksheet
@@ -23,6 +23,19 @@ Namespace Excel
             Get
                 Dim used = Sheet.RangeUsed()
                 Return If(used Is Nothing, Nothing, New Range(used))
+            End Get
+        End Property
+
+        Public ReadOnly Property Name As String
+            Get
+                Return Sheet.Name
+            End Get
+        End Property
+
+        ''' <summary>The cells of an address ("A1", "A1:C4").</summary>
+        Public ReadOnly Property Range(ByVal Address As Object) As Range
+            Get
+                Return New Range(Sheet.Range(CStr(Address)))
             End Get
         End Property
 

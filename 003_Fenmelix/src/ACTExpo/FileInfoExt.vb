@@ -33,9 +33,9 @@ Public Class FileInfoExt
     Public ReadOnly Property CoreFileName As String
         Get
 
-            ' Example: "C:\Data\Sales.pad" loses "C:\Data", ".pad" and "\", giving "Sales".
+            ' Example: "C:\Data\Sales.pad" loses "C:\Data", ".pad" and "\" (or the system's separator, "/"), giving "Sales".
             ' Replace removes every occurrence, not just the first.
-            Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "")
+            Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "").Replace(IO.Path.DirectorySeparatorChar, "")
         End Get
     End Property
 

@@ -2,6 +2,7 @@
 ' database (TBL_CONTACT).
 Namespace Act.Framework.Contacts
     Public Class ContactManager
+        Inherits MutableEntities.MutableEntityManager
         Private ReadOnly Framework As ActFramework
 
         Friend Sub New(ByVal framework As ActFramework)
@@ -60,6 +61,8 @@ Namespace Act.Framework.Contacts
         ''' <summary>The field of the contact records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
         Public Function GetContactFieldDescriptor(ByVal name As String, Optional ByVal isName As Object = False) As ContactFieldDescriptor
             Dim fd = Framework.Store.Field(name)
+            ' A display name after the record type ("Contact.Title"), as GetFieldDescriptor takes it.
+            If fd Is Nothing AndAlso name.StartsWith("Contact.") Then fd = GetFieldDescriptor(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_CONTACT", Nothing, New ContactFieldDescriptor(fd))
         End Function
 
@@ -75,13 +78,13 @@ Namespace Act.Framework.Contacts
 
         ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name, also after
         ''' the record type ("Contact.Title"); Nothing when none.</summary>
-        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+        Public Overrides Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim shown = If(name.StartsWith("Contact."), name.Substring(8), name)
             Return Framework.Store.FieldsOf("TBL_CONTACT", Nothing).FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, shown, StringComparison.OrdinalIgnoreCase))
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
-        Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+        Public Overrides Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
             Return Framework.Store.FieldsOf("TBL_CONTACT", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
         End Function
 

@@ -2,6 +2,7 @@
 ' database (TBL_GROUP).
 Namespace Act.Framework.Groups
     Public Class GroupManager
+        Inherits MutableEntities.MutableEntityManager
         Private ReadOnly Framework As ActFramework
 
         Friend Sub New(ByVal framework As ActFramework)
@@ -72,13 +73,13 @@ Namespace Act.Framework.Groups
         End Function
 
         ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
-        Public Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
+        Public Overrides Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim fd = Framework.Store.Field(name)
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_GROUP", Nothing, fd)
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
-        Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+        Public Overrides Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
             Return Framework.Store.FieldsOf("TBL_GROUP", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
         End Function
 

@@ -10,5 +10,7 @@ Namespace Act.Framework.Histories
         ' A file attached to the History tab (LeadGenerated) or to the Documents tab (DocumentAttached).
         LeadGenerated
         DocumentAttached
+        ' A file attached on its own, without a history of its own (the Documents tab's).
+        AttachmentOnly
     End Enum
 End Namespace

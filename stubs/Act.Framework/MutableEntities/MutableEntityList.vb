@@ -59,6 +59,11 @@ Namespace Act.Framework.MutableEntities
             Items.AddRange(rows.Select(Function(r) byRow(r)))
         End Sub
 
+        ''' <summary>Has the list's records read again from the database: the stand-in's records read their
+        ''' row of the in-memory database at each access, so they are always current.</summary>
+        Public Sub RefreshData()
+        End Sub
+
         Public Function ToArray() As T()
             Return Items.ToArray()
         End Function

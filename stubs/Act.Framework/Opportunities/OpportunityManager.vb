@@ -67,7 +67,7 @@ Namespace Act.Framework.Opportunities
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>
-        Public Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+        Public Overrides Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
             Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
         End Function
 
