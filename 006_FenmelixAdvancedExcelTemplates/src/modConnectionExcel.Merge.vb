@@ -43,7 +43,7 @@ Partial Module modConnectionExcel
 
     ''' <summary>
     ''' Writes the data file (a [RecordN] section per record: each [[C:Field]] and [[My:Field]] of the
-    ''' template as "C:Field=value", "My:Field=value", and its AutoNumber), tells the add-in what to do
+    ''' template as "C:Field=value", "My:Field=value", an opportunity's product rows, and its AutoNumber), tells the add-in what to do
     ''' under the VBA settings key and opens the scanned copy in Excel, which the add-in merges and saves
     ''' in the document folder under the name of the naming convention.
     ''' </summary>
@@ -62,6 +62,7 @@ Partial Module modConnectionExcel
                 For Each name In Placeholders(th.sCellsWithMyRecordField, "[[My:")
                     w.WriteLine("My:" & name & "=" & FieldText(GetFieldDescriptor(ACTAPPL, TableType.Contact, name), myRecord))
                 Next
+                If TypeOf record Is Act.Framework.Opportunities.Opportunity Then WriteProductRows(w, th, record)
                 number = NextAutoNumber(th)
                 w.WriteLine("AutoNumber=" & number)
             Next
@@ -83,6 +84,22 @@ Partial Module modConnectionExcel
         Dim show = Not th.CurrentLookup AndAlso CType(th.frmMain, FormMain).rbOpen.Checked
         Dim excel As New ThreadOpenExcel(th.ScannedFile, show, False, RecordList.Count)
         excel.Launch()
+    End Sub
+
+    ''' <summary>The [[P:Field.Row]] placeholders of an opportunity's template, a row per product:
+    ''' "P:Field.Row1=value", "P:Field.Row2=value"...</summary>
+    Private Sub WriteProductRows(ByVal w As StreamWriter, ByVal th As ThreadScanTemplate, ByVal opportunity As Act.Framework.Opportunities.Opportunity)
+        Dim fields = ProductFieldsManager.AllFieldsByDisplayName(ACTAPPL)
+        Dim row = 0
+        For Each product In opportunity.GetProducts(Nothing)
+            row += 1
+            For Each name In Placeholders(th.sCellsWithProductField, "[[P:")
+                Dim shown = If(name.EndsWith(".Row", StringComparison.OrdinalIgnoreCase), name.Substring(0, name.Length - 4), name)
+                Dim field = fields.FirstOrDefault(Function(f) String.Equals(f.Key, shown, StringComparison.OrdinalIgnoreCase)).Value
+                Dim value = If(field Is Nothing OrElse field(ACTAPPL) Is Nothing, Nothing, field(ACTAPPL).GetValue(product))
+                w.WriteLine("P:" & name & row & "=" & Convert.ToString(value))
+            Next
+        Next
     End Sub
 
     ''' <summary>The autonumber of a merge: the scheme's syntax with its next number, which then moves on

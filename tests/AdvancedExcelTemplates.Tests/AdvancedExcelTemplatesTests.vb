@@ -94,6 +94,14 @@ Public Class AdvancedExcelTemplatesTests
     End Sub
 
     <Fact>
+    Public Sub AnOpportunitysTemplateTakesARowOfProductFieldsPerProduct()
+        F.Host.App.ShowDetailView("Opportunity")
+        H.Merge(H.Template("Quote.EOT", {"[[C:Opportunity Name]]", "[[P:Name.Row]] [[P:Price.Row]]", "[[P:Nothing Such.Row]]"}))
+        H.Runs(1)
+        Assert.Equal({"[Record1]", "C:Opportunity Name=Demo Corp renewal", "P:Name.Row1=Support plan", "P:Price.Row1=12000", "P:Nothing Such.Row1=", "AutoNumber="}, DataFile())
+    End Sub
+
+    <Fact>
     Public Sub ATypedNumberIsUsedWithoutMovingTheSchemeOnAndTheNamingConventionNamesTheDocument()
         IO.File.WriteAllLines(IO.Path.Combine(H.Templates, "NamingConvention.txt"), {"[NamingConvention]", "Contact=[AutoNumber] Left([Contact.Company];4) Ucase([TemplateName]) Initials([Contact.Contact]) [Year]"})
         Dim template = H.Template("Invoice.ECT", {"[[C:Contact]]"})
