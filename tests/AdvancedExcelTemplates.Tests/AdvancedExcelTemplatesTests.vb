@@ -135,6 +135,19 @@ Public Class AdvancedExcelTemplatesTests
     End Sub
 
     <Fact>
+    Public Sub CancellingTheListMergeEndsItAfterTheRecordBeingMerged()
+        Dim shown As String = Nothing
+        H.Merge(H.Template("Stopped.ECT", {"[[C:Contact]]"}), Sub(m) Find(Of CheckBox)(m, "chkLookup").Checked = True, New Dictionary(Of String, Action(Of Form)) From {{"frmProgressBar", Sub(p)
+                                                                                                                                                                           H.Runs(1)
+                                                                                                                                                                           Find(Of System.Windows.Forms.Button)(p, "btnClose").PerformClick()
+                                                                                                                                                                           shown = p.Controls("lblMessage").Text & "|" & p.Controls("btnClose").Text
+                                                                                                                                                                       End Sub}})
+        Assert.Equal("1 record updated|Close", shown)
+        Threading.Thread.Sleep(200)
+        Assert.Single(H.Runs(1))
+    End Sub
+
+    <Fact>
     Public Sub ExcelsReturnRecordsAHistoryWithTheDocumentOrBesideItAndWritesTheValuesHandedBack()
         H.Merge(H.Template("Returned.ECT", {"[[C:Contact]]"}))
         H.Runs(1)
