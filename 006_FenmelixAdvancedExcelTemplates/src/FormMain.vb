@@ -48,7 +48,7 @@ Public Class FormMain
                           New Label With {.Text = "Use number:", .Location = New Point(12, 227), .Width = 100}})
         Dim folder As New DirectoryInfo(TemplateFolder)
         If folder.Exists AndAlso Table <> TableType.None Then
-            For Each f In folder.GetFiles("*" & Plugin.EXTENSIONS(Table))
+            For Each f In folder.GetFiles()
                 If f.Extension.ToUpper() = Plugin.EXTENSIONS(Table) Then lstTemplates.Items.Add(f.Name)
             Next
         End If

@@ -43,9 +43,10 @@ Partial Module modConnectionExcel
 
     ''' <summary>
     ''' Writes the data file (a [RecordN] section per record: each [[C:Field]] and [[My:Field]] of the
-    ''' template as "C:Field=value", "My:Field=value", an opportunity's product rows, and its AutoNumber), tells the add-in what to do
-    ''' under the VBA settings key and opens the scanned copy in Excel, which the add-in merges and saves
-    ''' in the document folder under the name of the naming convention.
+    ''' template as "C:Field=value", "My:Field=value", an opportunity's product rows, and its
+    ''' AutoNumber), tells the add-in what to do under the VBA settings key and opens the scanned copy
+    ''' in Excel, which the add-in merges and saves in the document folder under the name of the
+    ''' naming convention.
     ''' </summary>
     Public Sub TreatRecords(ByVal RecordList As Object, ByVal th As ThreadScanTemplate, ByVal Table As TableType)
         Dim settings = ThisAddon.ApplicationSettings
