@@ -4,7 +4,6 @@ Imports Act.UI
 Imports Act.Framework.Opportunities
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTExpo.Files
-Imports Fenmelix.ACTExpo.Registration
 
 ''' <summary>
 ''' The add-on's start: after logon the Tools command "Excel Quote-Invoice Maker" (and its toolbar
@@ -51,7 +50,7 @@ Public Class Plugin
         Try
             ACTAPPL = actApp
             AddHandler actApp.AfterLogon, AddressOf ACTAPP_AfterLogon
-            ThisAddon.Registration = New AddonRegistration(ACTAPPL, ThisAddon, New Byte(15) {}, New Byte(7) {}, False)
+            ThisAddon.InitializeRegistration()
         Catch ex As Exception
             GlobalError.ShowError(ThisAddon, ex)
         End Try

@@ -8,6 +8,11 @@ Namespace Excel
             Defined = workbook.Book.DefinedNames.Concat(workbook.Book.Worksheets.SelectMany(Function(s) s.DefinedNames)).ToList()
         End Sub
 
+        ''' <summary>A sheet's own names.</summary>
+        Friend Sub New(ByVal sheet As IXLWorksheet)
+            Defined = sheet.DefinedNames.ToList()
+        End Sub
+
         Public ReadOnly Property Count As Integer
             Get
                 Return Defined.Count

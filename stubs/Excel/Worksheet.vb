@@ -39,6 +39,13 @@ Namespace Excel
             End Get
         End Property
 
+        ''' <summary>Its own defined names (those of the sheet's scope).</summary>
+        Public ReadOnly Property Names As Names
+            Get
+                Return New Names(Sheet)
+            End Get
+        End Property
+
         Public Sub Calculate()
             Sheet.RecalculateAllFormulas()
         End Sub
