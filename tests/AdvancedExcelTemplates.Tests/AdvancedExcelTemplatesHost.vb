@@ -32,6 +32,7 @@ Public Class AdvancedExcelTemplatesHost
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Answering(Sub() Host.Dispose())
+        IO.Directory.Delete(Work, True)
     End Sub
 
     Public Shared Function Member(ByVal type As String, ByVal name As String) As Object
