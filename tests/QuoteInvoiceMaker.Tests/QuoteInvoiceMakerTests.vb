@@ -146,6 +146,18 @@ Public Class QuoteInvoiceMakerTests
     End Sub
 
     <Fact>
+    Public Sub TheOpportunitiesTabGetsTheCommandWhichAsksForAnOpportunityFirst()
+        ' (065, loaded beside it for its record chooser, puts its own button after it.)
+        Dim tab = Fixture.App.DetailViews("Contact").Tabs.TabPages("opportunityTab")
+        Dim button = tab.Controls.OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)().First(Function(b) b.Text = "Create Quote or Invoice")
+        Dim texts As New List(Of String)
+        Dim answers As New Dictionary(Of String, Action(Of Form))(Trial)
+        answers("MessageBoxForm") = Sub(f) texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+        Assert.Equal({"FormTrial", "MessageBoxForm"}, Answering(Sub() button.PerformClick(), answers))
+        Assert.Equal({"Please select an opportunity first!"}, texts)
+    End Sub
+
+    <Fact>
     Public Sub AMergeWritesTheContactsDataWithTheAutonumberAndRunsTheAddInOnTheNamedCopy()
         QuoteMakerHost.Template("Quote.XCT", "Quote for [[C:Contact]] ([[C:Title]])", "By [[My:Contact]]")
         Assert.Empty(Merge("Quote.XCT", "Quotes"))
@@ -301,8 +313,9 @@ Public Class QuoteInvoiceMakerTests
         Finally
             QuoteMakerHost.Setting("CLOSETIMER_DELAY", before)
             QuoteMakerHost.Setting("TEMP_FOLDER_LOCATION", QuoteMakerHost.Temp)
-            IO.File.Delete(IO.Path.Combine(QuoteMakerHost.Templates, "IconSettings.ini"))
+            IO.File.WriteAllText(IO.Path.Combine(QuoteMakerHost.Templates, "IconSettings.ini"), "[Command]" & vbLf & "Text=Create Quote or Invoice" & vbLf)
             QuoteMakerHost.Call("Plugin", "InitializeIconsAndRightClickMenus")
+            IO.File.Delete(IO.Path.Combine(QuoteMakerHost.Templates, "IconSettings.ini"))
         End Try
     End Sub
 
