@@ -199,6 +199,20 @@ Public Class QuoteInvoiceMakerTests
     End Sub
 
     <Fact>
+    Public Sub OpportunitiesSelectedInAGridAreWrittenWithoutTheSalesList()
+        QuoteMakerHost.Template("Quote.XCT", "[[P:Opportunity Name.ROW1]]")
+        Dim grid = CType(QuoteMakerHost.Member("Plugin", "SelectedOppsManuallySelectedInGrid"), List(Of Act.Framework.Opportunities.Opportunity))
+        grid.AddRange(Fixture.App.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, {New Guid("f0000000-0000-4000-8000-000000000002"), New Guid("f0000000-0000-4000-8000-000000000001")}))
+        Try
+            Merge("Quote.XCT", Nothing)
+        Finally
+            grid.Clear()
+        End Try
+        Assert.Contains("[Product1]" & Environment.NewLine & "Opportunity Name=Key account expansion", Data)
+        Assert.Contains("[Product2]" & Environment.NewLine & "Opportunity Name=Demo Corp renewal", Data)
+    End Sub
+
+    <Fact>
     Public Sub TheNamingConventionNamesTheDocumentFromTheRecordsFieldsAndTheAutonumber()
         IO.File.WriteAllText(IO.Path.Combine(QuoteMakerHost.Templates, "NamingConvention.txt"), "[NamingConvention]" & vbLf & "Contact=Ucase([Contact.Contact]) [AutoNumber]" & vbLf)
         QuoteMakerHost.Template("Quote.XCT", "[[C:Contact]]")
