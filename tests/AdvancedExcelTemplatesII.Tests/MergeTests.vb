@@ -35,7 +35,7 @@ Public Class MergeTests
 
     <Fact>
     Public Sub TheCommandRefusesThisHostAndTheMainWindowMergesTheCurrentContactIntoADocumentAttachedToIt()
-        Dim refused = TemplatesHost.Answer(Sub() Assert.True(Fixture.App.RunCommand("act-ui://com.act/application/menu/tools/Advanced Excel Templates II")))
+        Dim refused = ModalWindows.Answer(Sub() Assert.True(Fixture.App.RunCommand("act-ui://com.act/application/menu/tools/Advanced Excel Templates II")))
         Assert.StartsWith("MessageBoxForm|This add-on is designed to work with v17.", refused.Single())
         Assert.Equal({Attached}, TemplatesHost.Main(TemplatesHost.Merging("Letter.xlsx", 0, False, False)))
         Dim doc = IO.Path.Combine(TemplatesHost.Documents, "Letter.xlsx")

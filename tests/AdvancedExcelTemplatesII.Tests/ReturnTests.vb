@@ -27,7 +27,7 @@ Public Class ReturnTests
         ' (Written through the listener's own key: Mono's registry shows a key the values it had when opened.)
         Dim returned = CType(TemplatesHost.Member("modConnectionExcel", "ExcelReturnKey"), RegistryKey)
         returned.SetValue("Return", String.Join("^", "1", "1", ChrisID, "False", "False", "", "", data))
-        Dim texts = TemplatesHost.Answer(Sub()
+        Dim texts = ModalWindows.Answer(Sub()
                                              TemplatesHost.Call("modConnectionExcel", "Listen")
                                              Dim until = Now.AddSeconds(3)
                                              Do While Now < until AndAlso IO.File.Exists(data)
@@ -47,12 +47,12 @@ Public Class ReturnTests
         IO.File.WriteAllText(doc, "x")
         TemplatesHost.Setting("ADDIN_TEMPLATE", IO.Path.Combine(TemplatesHost.Templates, "Letter.xlsx"))
         Dim value = String.Join("^", "0", "1", ChrisID, "True", "True", "Quote sent", doc, "")
-        Assert.Equal({"MessageBoxForm|The file has been successfully attached to the History tab."}, TemplatesHost.Answer(Sub() TemplatesHost.Call("modConnectionExcel", "TreatDataReturnedFromExcel", value, False)))
+        Assert.Equal({"MessageBoxForm|The file has been successfully attached to the History tab."}, ModalWindows.Answer(Sub() TemplatesHost.Call("modConnectionExcel", "TreatDataReturnedFromExcel", value, False)))
         Dim h = Fixture.App.ActFramework.Histories.GetHistories(Nothing, Chris, Nothing, True).Single(Function(x) x.Regarding = "Quote sent")
         Assert.NotNull(h.Attachment)
         ' A template whose documents go to the Documents tab: neither history nor attachment.
         Dim settings As New TemplateSettings("Letter.xlsx") With {.AttachmentType = TemplateSettings.TypeOfAttachment.DocumentAsFile}
-        Assert.Empty(TemplatesHost.Answer(Sub() TemplatesHost.Call("modConnectionExcel", "TreatDataReturnedFromExcel", value.Replace("Quote sent", "Quote resent"), False)))
+        Assert.Empty(ModalWindows.Answer(Sub() TemplatesHost.Call("modConnectionExcel", "TreatDataReturnedFromExcel", value.Replace("Quote sent", "Quote resent"), False)))
         Assert.DoesNotContain(Fixture.App.ActFramework.Histories.GetHistories(Nothing, Chris, Nothing, True), Function(x) x.Regarding = "Quote resent")
     End Sub
 End Class

@@ -85,43 +85,11 @@ Public Class TemplatesHost
         End Using
     End Function
 
-    ''' <summary>Runs a command and answers each modal window it opens, as a user would: by the action
-    ''' given for its type name (run from the window's own message loop, so it may open others), else by
-    ''' closing it. Returns the windows' type names in the order they opened, a message box as
-    ''' "MessageBoxForm|its text"; "FormTrial" (the licence check) is answered "Continue trial".</summary>
-    Public Shared Function Answer(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
-        Dim opened As New List(Of String)
-        Dim failure As Exception = Nothing
-        Using timer As New Timer With {.Interval = 50}
-            AddHandler timer.Tick, Sub()
-                                       For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible AndAlso x.Tag IsNot "seen").ToList()
-                                           f.Tag = "seen"
-                                           Dim name = f.GetType().Name
-                                           Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)
-                                           opened.Add(If(text Is Nothing, name, name & "|" & CStr(text)))
-                                           f.BeginInvoke(New MethodInvoker(Sub()
-                                                                               Try
-                                                                                   If name = "FormTrial" Then Find(Of Button)(f, "btnTry").PerformClick()
-                                                                                   If answers IsNot Nothing AndAlso answers.ContainsKey(name) Then answers(name)(f)
-                                                                               Catch ex As Exception
-                                                                                   failure = ex
-                                                                               End Try
-                                                                               If f.Visible Then f.Close()
-                                                                           End Sub))
-                                       Next
-                                   End Sub
-            timer.Start()
-            command()
-        End Using
-        If failure IsNot Nothing Then Throw New Exception("In " & String.Join(", ", opened), failure)
-        Return opened
-    End Function
-
     ''' <summary>The main window, opened as the command does behind its checks, answered; the windows opened.</summary>
     Public Shared Function Main(ByVal window As Action(Of Form), Optional ByVal more As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
         more = If(more, New Dictionary(Of String, Action(Of Form)))
         more("FormMain") = window
-        Return Answer(Sub()
+        Return ModalWindows.Answer(Sub()
                           Using f As New FormMain
                               f.ShowDialog()
                           End Using
@@ -145,20 +113,16 @@ Public Class TemplatesHost
         Return IO.File.ReadAllText(path).Trim()
     End Function
 
-    Public Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
-        Return CType(f.Controls.Find(name, True).Single(), T)
-    End Function
-
     ''' <summary>The main window answered: the template picked, how to merge, the format, open or not; OK.</summary>
     Public Shared Function Merging(ByVal template As String, ByVal how As Integer, ByVal pdf As Boolean, ByVal open As Boolean, Optional ByVal autonumber As String = Nothing) As Action(Of Form)
         Return Sub(f)
-                   Find(Of ListBox)(f, "lstTemplates").SelectedItem = template
-                   Dim numbers = Find(Of ComboBox)(f, "cboAutoNumber")
+                   ModalWindows.Find(Of ListBox)(f, "lstTemplates").SelectedItem = template
+                   Dim numbers = ModalWindows.Find(Of ComboBox)(f, "cboAutoNumber")
                    If autonumber IsNot Nothing Then numbers.SelectedItem = numbers.Items.OfType(Of Fenmelix.ExcelQuoteInvoiceMakerII.Autonumber)().Single(Function(a) a.Name = autonumber)
-                   Find(Of ComboBox)(f, "cboMergeType").SelectedIndex = how
-                   Find(Of ComboBox)(f, "cboFileFormat").SelectedIndex = If(pdf, 1, 0)
-                   Find(Of CheckBox)(f, "chkOpenDocument").Checked = open
-                   Find(Of Button)(f, "btnOK").PerformClick()
+                   ModalWindows.Find(Of ComboBox)(f, "cboMergeType").SelectedIndex = how
+                   ModalWindows.Find(Of ComboBox)(f, "cboFileFormat").SelectedIndex = If(pdf, 1, 0)
+                   ModalWindows.Find(Of CheckBox)(f, "chkOpenDocument").Checked = open
+                   ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()
                End Sub
     End Function
 End Class

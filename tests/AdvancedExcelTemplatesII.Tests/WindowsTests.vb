@@ -18,7 +18,7 @@ Public Class WindowsTests
     Public Sub NewOpensABlankTemplateAndEditOpensTheChosenOneInTheExcelProgram()
         Dim log = TemplatesHost.ExcelLog
         IO.File.Delete(log)
-        Assert.Empty(TemplatesHost.Main(Sub(f) TemplatesHost.Find(Of Button)(f, "btnNew").PerformClick()))
+        Assert.Empty(TemplatesHost.Main(Sub(f) ModalWindows.Find(Of Button)(f, "btnNew").PerformClick()))
         Dim blank = TemplatesHost.Waited(log)
         Assert.Matches("AETTemplate\d+\.xlsx$", blank)
         Using book As New ClosedXML.Excel.XLWorkbook(blank)
@@ -27,8 +27,8 @@ Public Class WindowsTests
         IO.File.Delete(blank)
         IO.File.Delete(log)
         Assert.Empty(TemplatesHost.Main(Sub(f)
-                                            TemplatesHost.Find(Of ListBox)(f, "lstTemplates").SelectedItem = "Letter.xlsx"
-                                            TemplatesHost.Find(Of Button)(f, "btnEdit").PerformClick()
+                                            ModalWindows.Find(Of ListBox)(f, "lstTemplates").SelectedItem = "Letter.xlsx"
+                                            ModalWindows.Find(Of Button)(f, "btnEdit").PerformClick()
                                         End Sub))
         Assert.Equal(Letter, TemplatesHost.Waited(log))
     End Sub
@@ -59,21 +59,21 @@ Public Class WindowsTests
         Using f As New Fenmelix.AdvancedExcelTemplatesII.frmTemplateSettings(New IO.FileInfo(Letter))
             f.Show()
             ' Ticking the save box without a field is refused.
-            TemplatesHost.Find(Of CheckBox)(f, "chkSaveAutoNumber").Checked = True
-            Assert.Equal({"MessageBoxForm|Please select a field for the AutoNumber or uncheck the Save the AutoNumber checkbox!"}, TemplatesHost.Answer(Sub() TemplatesHost.Find(Of Button)(f, "btnOK").PerformClick()))
-            Dim fields = TemplatesHost.Find(Of ComboBox)(f, "cboAutonumberTransferField")
+            ModalWindows.Find(Of CheckBox)(f, "chkSaveAutoNumber").Checked = True
+            Assert.Equal({"MessageBoxForm|Please select a field for the AutoNumber or uncheck the Save the AutoNumber checkbox!"}, ModalWindows.Answer(Sub() ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()))
+            Dim fields = ModalWindows.Find(Of ComboBox)(f, "cboAutonumberTransferField")
             fields.SelectedItem = fields.Items.OfType(Of Act.Framework.ComponentModel.DBFieldDescriptor)().Single(Function(d) d.DisplayName = "Document")
-            Dim numbers = TemplatesHost.Find(Of ComboBox)(f, "cboAutoNumber")
+            Dim numbers = ModalWindows.Find(Of ComboBox)(f, "cboAutoNumber")
             numbers.SelectedItem = numbers.Items.OfType(Of Autonumber)().Single()
-            TemplatesHost.Find(Of ComboBox)(f, "cboFileFormat").Text = "PDF"
-            TemplatesHost.Find(Of RadioButton)(f, "rbDocumentShortcut").Checked = True
-            TemplatesHost.Find(Of TextBox)(f, "txtReplacementCharacter").Text = "-"
+            ModalWindows.Find(Of ComboBox)(f, "cboFileFormat").Text = "PDF"
+            ModalWindows.Find(Of RadioButton)(f, "rbDocumentShortcut").Checked = True
+            ModalWindows.Find(Of TextBox)(f, "txtReplacementCharacter").Text = "-"
             ' The editor's text comes back to the window.
-            TemplatesHost.Answer(Sub() TemplatesHost.Find(Of Button)(f, "btnEditor").PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"frmSyntaxEditor", Sub(e)
-                                                                                                                                                                      TemplatesHost.Find(Of RichTextBox)(e, "rtbSyntax").Text = "[TemplateName]-[Year]"
-                                                                                                                                                                      TemplatesHost.Find(Of Button)(e, "btnOK").PerformClick()
+            ModalWindows.Answer(Sub() ModalWindows.Find(Of Button)(f, "btnEditor").PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"frmSyntaxEditor", Sub(e)
+                                                                                                                                                                      ModalWindows.Find(Of RichTextBox)(e, "rtbSyntax").Text = "[TemplateName]-[Year]"
+                                                                                                                                                                      ModalWindows.Find(Of Button)(e, "btnOK").PerformClick()
                                                                                                                                                                   End Sub}})
-            TemplatesHost.Find(Of Button)(f, "btnOK").PerformClick()
+            ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()
             Assert.Equal(DialogResult.OK, f.DialogResult)
         End Using
         Dim s As New TemplateSettings(New IO.FileInfo(Letter))
@@ -85,13 +85,13 @@ Public Class WindowsTests
     Public Sub ThePreferencesAreSavedAndTheCommandTextGoesToTheIconSettings()
         Using f As New Fenmelix.AdvancedExcelTemplatesII.frmAdvancedPreferences
             f.Show()
-            Assert.True(TemplatesHost.Find(Of RadioButton)(f, "rbShowConfirmation").Checked)
-            Assert.Equal("Create Quote or Invoice", TemplatesHost.Find(Of TextBox)(f, "txtIcon").Text)
-            TemplatesHost.Find(Of TextBox)(f, "txtTempFolder").Text = TemplatesHost.Documents
-            TemplatesHost.Find(Of CheckBox)(f, "chkDoNotDeleteReturnedData").Checked = True
-            TemplatesHost.Find(Of TextBox)(f, "txtIcon").Text = "Make a quote"
-            TemplatesHost.Find(Of CheckBox)(f, "chkIconWithoutText").Checked = True
-            TemplatesHost.Find(Of Button)(f, "btnOK").PerformClick()
+            Assert.True(ModalWindows.Find(Of RadioButton)(f, "rbShowConfirmation").Checked)
+            Assert.Equal("Create Quote or Invoice", ModalWindows.Find(Of TextBox)(f, "txtIcon").Text)
+            ModalWindows.Find(Of TextBox)(f, "txtTempFolder").Text = TemplatesHost.Documents
+            ModalWindows.Find(Of CheckBox)(f, "chkDoNotDeleteReturnedData").Checked = True
+            ModalWindows.Find(Of TextBox)(f, "txtIcon").Text = "Make a quote"
+            ModalWindows.Find(Of CheckBox)(f, "chkIconWithoutText").Checked = True
+            ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()
         End Using
         Try
             ' (The sound option plays its sound through winmm, which Mono has not.)

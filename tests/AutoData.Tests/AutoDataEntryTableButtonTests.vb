@@ -42,7 +42,7 @@ Public Class AutoDataEntryTableButtonTests
 
     Private Function Clicked(ByVal scheme As String) As List(Of String)
         CObj(Button).Scheme = scheme
-        Return AutoDataHost.Answer(Sub() CType(Button.Controls("Button1"), Button).PerformClick())
+        Return ModalWindows.Answer(Sub() CType(Button.Controls("Button1"), Button).PerformClick())
     End Function
 
     <Fact>
@@ -66,15 +66,15 @@ Public Class AutoDataEntryTableButtonTests
     Public Sub EditOpensTheSchemeInTheEditorAndSavesIt()
         InactiveScheme()
         CObj(Button).Scheme = "Title"
-        Dim shown = AutoDataHost.Answer(Sub() Button.GetType().GetMethod("MnuEditScheme_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, {Nothing, EventArgs.Empty}), New Answers From {
+        Dim shown = ModalWindows.Answer(Sub() Button.GetType().GetMethod("MnuEditScheme_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, {Nothing, EventArgs.Empty}), New Answers From {
             {"frmWizard", Sub(w)
-                              AutoDataHost.Find(Of Button)(w, "btnAddRow").PerformClick()
-                              AutoDataHost.Find(Of Button)(w, "btnOK").PerformClick()
+                              ModalWindows.Find(Of Button)(w, "btnAddRow").PerformClick()
+                              ModalWindows.Find(Of Button)(w, "btnOK").PerformClick()
                           End Sub},
             {"frmInput", Sub(i)
-                             AutoDataHost.Find(Of TextBox)(i, "txtRef").Text = "VP"
-                             AutoDataHost.Find(Of GroupBox)(i, "GroupBox2").Controls.OfType(Of TextBox)().Single().Text = "vp.doc"
-                             AutoDataHost.Find(Of Button)(i, "btnOK").PerformClick()
+                             ModalWindows.Find(Of TextBox)(i, "txtRef").Text = "VP"
+                             ModalWindows.Find(Of GroupBox)(i, "GroupBox2").Controls.OfType(Of TextBox)().Single().Text = "vp.doc"
+                             ModalWindows.Find(Of Button)(i, "btnOK").PerformClick()
                          End Sub}})
         Assert.Equal({"frmWizard", "frmInput"}, shown)
         Using r As New IO.StreamReader(ADE.Plugin.DataPathToBeUsed)
@@ -89,12 +89,12 @@ Public Class AutoDataEntryTableButtonTests
         ADE.Plugin.curSchemes.ContactSchemes = {AutoDataEntryTableTests.TitleScheme("CEO=ceo.doc"), company}
         Dim designer As New LayoutDesigner(Button.GetType(), F.App.DetailViews("Contact"))
         Dim listed As String() = Nothing
-        AutoDataHost.Answer(Sub() designer.RunVerb("Select Automatic Data Entry scheme..."), New Answers From {
+        ModalWindows.Answer(Sub() designer.RunVerb("Select Automatic Data Entry scheme..."), New Answers From {
             {"frmSelect", Sub(s)
-                              Dim cbo = AutoDataHost.Find(Of ComboBox)(s, "cbo")
+                              Dim cbo = ModalWindows.Find(Of ComboBox)(s, "cbo")
                               listed = cbo.Items.Cast(Of ADE.clsScheme)().Select(Function(x) x.ReferenceFieldDisplayName).ToArray()
                               cbo.SelectedIndex = 1
-                              AutoDataHost.Find(Of Button)(s, "btnOK").PerformClick()
+                              ModalWindows.Find(Of Button)(s, "btnOK").PerformClick()
                           End Sub}})
         Assert.Equal({"Title", "Company"}, listed)
         Assert.Equal("Company", CObj(designer.Control).Scheme)

@@ -46,26 +46,26 @@ Public Class AutoDataEntryTableTests
 
     <Fact>
     Public Sub TheCommandAddsASchemeWithItsRowsAndSavesItForTheDatabase()
-        Dim shown = AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+        Dim shown = ModalWindows.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
             {"frmMain", Sub(m)
-                            AutoDataHost.Find(Of Button)(m, "btnAdd").PerformClick()
-                            Assert.Equal({"Title"}, AutoDataHost.Find(Of CheckedListBox)(m, "lstEntrySets").Items.Cast(Of ADE.clsScheme)().Select(Function(s) s.ReferenceFieldDisplayName))
-                            AutoDataHost.Find(Of Button)(m, "btnOK").PerformClick()
+                            ModalWindows.Find(Of Button)(m, "btnAdd").PerformClick()
+                            Assert.Equal({"Title"}, ModalWindows.Find(Of CheckedListBox)(m, "lstEntrySets").Items.Cast(Of ADE.clsScheme)().Select(Function(s) s.ReferenceFieldDisplayName))
+                            ModalWindows.Find(Of Button)(m, "btnOK").PerformClick()
                         End Sub},
             {"frmWizard", Sub(w)
-                              Dim reference = AutoDataHost.Find(Of ComboBox)(w, "cboReference")
+                              Dim reference = ModalWindows.Find(Of ComboBox)(w, "cboReference")
                               reference.SelectedItem = reference.Items.Cast(Of Object)().First(Function(i) i.DisplayName = "Title")
-                              Dim targets = AutoDataHost.Find(Of CheckedListBox)(w, "lstTargets")
+                              Dim targets = ModalWindows.Find(Of CheckedListBox)(w, "lstTargets")
                               targets.SetItemChecked(targets.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.DisplayName = "Document"), True)
                               AutoDataHost.Pump(50)
-                              AutoDataHost.Find(Of Button)(w, "btnAddRow").PerformClick()
-                              Assert.Equal({"CEO", "ceo.doc"}, AutoDataHost.Find(Of ListView)(w, "lvwData").Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(i) i.Text))
-                              AutoDataHost.Find(Of Button)(w, "btnOK").PerformClick()
+                              ModalWindows.Find(Of Button)(w, "btnAddRow").PerformClick()
+                              Assert.Equal({"CEO", "ceo.doc"}, ModalWindows.Find(Of ListView)(w, "lvwData").Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(i) i.Text))
+                              ModalWindows.Find(Of Button)(w, "btnOK").PerformClick()
                           End Sub},
             {"frmInput", Sub(i)
-                             AutoDataHost.Find(Of TextBox)(i, "txtRef").Text = "CEO"
-                             AutoDataHost.Find(Of GroupBox)(i, "GroupBox2").Controls.OfType(Of TextBox)().Single().Text = "ceo.doc"
-                             AutoDataHost.Find(Of Button)(i, "btnOK").PerformClick()
+                             ModalWindows.Find(Of TextBox)(i, "txtRef").Text = "CEO"
+                             ModalWindows.Find(Of GroupBox)(i, "GroupBox2").Controls.OfType(Of TextBox)().Single().Text = "ceo.doc"
+                             ModalWindows.Find(Of Button)(i, "btnOK").PerformClick()
                          End Sub}})
         Assert.Equal({"FormTrial", "frmMain", "frmWizard", "frmInput"}, shown)
         Assert.EndsWith("\Fenmelix\Automatic Data Entry - Table\ActDemo.ini", ADE.Plugin.DataPathToBeUsed)
@@ -90,12 +90,12 @@ Public Class AutoDataEntryTableTests
         TitleScheme("A*=first", "*B=second")
         F.Type("CUST_DOCUMENT", "")
         Dim pick = Function(index As Integer) New Answers From {{"frmMultipleChoice", Sub(c)
-                                                                                              AutoDataHost.Find(Of ListBox)(c, "lstChoices").SelectedIndex = index
-                                                                                              AutoDataHost.Find(Of Button)(c, "btn" & If(index < 0, "Cancel", "OK")).PerformClick()
+                                                                                              ModalWindows.Find(Of ListBox)(c, "lstChoices").SelectedIndex = index
+                                                                                              ModalWindows.Find(Of Button)(c, "btn" & If(index < 0, "Cancel", "OK")).PerformClick()
                                                                                           End Sub}}
-        Assert.Equal({"frmMultipleChoice"}, AutoDataHost.Answer(Sub() F.Type("JOBTITLE", "AB"), pick(-1)))
+        Assert.Equal({"frmMultipleChoice"}, ModalWindows.Answer(Sub() F.Type("JOBTITLE", "AB"), pick(-1)))
         Assert.Equal("", F.Value("CUST_DOCUMENT"))
-        AutoDataHost.Answer(Sub() F.Type("JOBTITLE", "ab"), pick(1))
+        ModalWindows.Answer(Sub() F.Type("JOBTITLE", "ab"), pick(1))
         Assert.Equal("second", F.Value("CUST_DOCUMENT"))
     End Sub
 
@@ -111,7 +111,7 @@ Public Class AutoDataEntryTableTests
         AutoDataHost.TrialUsed(Code, 22)
         F.Type("CUST_DOCUMENT", "") : F.Type("JOBTITLE", "x") : F.Type("JOBTITLE", "CEO")
         Assert.Equal("", F.Value("CUST_DOCUMENT"))
-        Assert.Equal({"FormTrial"}, AutoDataHost.Answer(Sub() F.App.RunCommand(Urn)))
+        Assert.Equal({"FormTrial"}, ModalWindows.Answer(Sub() F.App.RunCommand(Urn)))
     End Sub
 
     <Fact>
@@ -120,14 +120,14 @@ Public Class AutoDataEntryTableTests
         Dim file = IO.Path.GetTempFileName()
         IO.File.WriteAllLines(file, {"""VP"",""vp, board.doc""", "Owner,owner.doc", ",lost.doc"})
         Dim rows As String() = Nothing
-        AutoDataHost.Answer(Sub()
+        ModalWindows.Answer(Sub()
                                 Using w As New ADE.frmWizard(s, Nothing)
                                     w.ShowDialog()
                                 End Using
                             End Sub, New Answers From {
             {"frmWizard", Sub(w)
-                              AutoDataHost.Find(Of Button)(w, "btnImport").PerformClick()
-                              rows = AutoDataHost.Find(Of ListView)(w, "lvwData").Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("=", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text))).ToArray()
+                              ModalWindows.Find(Of Button)(w, "btnImport").PerformClick()
+                              rows = ModalWindows.Find(Of ListView)(w, "lvwData").Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("=", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text))).ToArray()
                           End Sub},
             {"DialogForm", Sub(d) AutoDataHost.ChooseFile(d, file)}})
         IO.File.Delete(file)
@@ -137,16 +137,16 @@ Public Class AutoDataEntryTableTests
     <Fact>
     Public Sub AdvancedOptionsAreKeptOnlyOnOKAndSavingAfterTheWriteStoresTheRecord()
         Dim s = TitleScheme("CEO=ceo.doc")
-        Dim options = Function(button As String) AutoDataHost.Answer(Sub()
+        Dim options = Function(button As String) ModalWindows.Answer(Sub()
                                                                           Using o As New ADE.frmWizard(s, Nothing)
                                                                               o.ShowDialog()
                                                                           End Using
                                                                       End Sub, New Answers From {
-            {"frmWizard", Sub(w) AutoDataHost.Find(Of Button)(w, "btnAdvanced").PerformClick()},
+            {"frmWizard", Sub(w) ModalWindows.Find(Of Button)(w, "btnAdvanced").PerformClick()},
             {"frmAdvancedOptions", Sub(a)
-                                       AutoDataHost.Find(Of CheckBox)(a, "chkSaveAfter").Checked = True
-                                       AutoDataHost.Find(Of CheckBox)(a, "chkCurrentRecordOff").Checked = True
-                                       AutoDataHost.Find(Of Button)(a, button).PerformClick()
+                                       ModalWindows.Find(Of CheckBox)(a, "chkSaveAfter").Checked = True
+                                       ModalWindows.Find(Of CheckBox)(a, "chkCurrentRecordOff").Checked = True
+                                       ModalWindows.Find(Of Button)(a, button).PerformClick()
                                    End Sub}})
         options("btnCancel")
         Assert.False(s.SaveRecordAfterUpdate OrElse s.CurrentRecordOff)
@@ -164,11 +164,11 @@ Public Class AutoDataEntryTableTests
             Call New Xml.Serialization.XmlSerializer(GetType(ADE.clsSchemes)).Serialize(w, ADE.Plugin.curSchemes)
         End Using
         Try
-            AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+            ModalWindows.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
                 {"frmMain", Sub(m) CType(m, Form).Menu.MenuItems.Cast(Of MenuItem)().SelectMany(Function(x) x.MenuItems.Cast(Of MenuItem)()).Single(Function(x) x.Text.Contains("Sync")).PerformClick()},
                 {"frmSyncOptions", Sub(o)
-                                       AutoDataHost.Find(Of TextBox)(o, "txtMasterDB").Text = "Master.pad"
-                                       AutoDataHost.Find(Of Button)(o, "btnOK").PerformClick()
+                                       ModalWindows.Find(Of TextBox)(o, "txtMasterDB").Text = "Master.pad"
+                                       ModalWindows.Find(Of Button)(o, "btnOK").PerformClick()
                                    End Sub}})
             Assert.Equal(master, ADE.Plugin.DataPathToBeUsed)
             Assert.Equal("master.doc", ADE.Plugin.curSchemes.ContactSchemes.Single().DataSets.Single().AssociatedValues)
@@ -185,14 +185,14 @@ Public Class AutoDataEntryTableTests
     Public Sub TheManagerSavesItsListsChecksAndDeletionsOnOK()
         Dim company As New ADE.clsScheme(ACTFunctions.TableType.Contact, "TBL_CONTACT.COMPANYNAME", "TBL_CONTACT.CUST_DOCUMENT", Nothing, True)
         ADE.Plugin.curSchemes.ContactSchemes = {TitleScheme("CEO=ceo.doc"), company}
-        Dim shown = AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+        Dim shown = ModalWindows.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
             {"frmMain", Sub(m)
-                            Dim list = AutoDataHost.Find(Of CheckedListBox)(m, "lstEntrySets")
+                            Dim list = ModalWindows.Find(Of CheckedListBox)(m, "lstEntrySets")
                             Dim names = list.Items.Cast(Of ADE.clsScheme)().Select(Function(s) s.ReferenceFieldDisplayName).ToList()
                             list.SetItemChecked(names.IndexOf("Title"), False)
                             list.SelectedIndex = names.IndexOf("Company")
-                            AutoDataHost.Find(Of Button)(m, "btnDelete").PerformClick()
-                            AutoDataHost.Find(Of Button)(m, "btnOK").PerformClick()
+                            ModalWindows.Find(Of Button)(m, "btnDelete").PerformClick()
+                            ModalWindows.Find(Of Button)(m, "btnOK").PerformClick()
                         End Sub},
             {"MessageBoxForm", Sub(b) b.DialogResult = DialogResult.Yes}})
         Assert.Equal({"FormTrial", "frmMain", "MessageBoxForm|Are you sure you want to delete the selected item?"}, shown)
@@ -210,11 +210,11 @@ Public Class AutoDataEntryTableTests
         End Using
         ADE.Plugin.curSchemes = New ADE.clsSchemes
         Try
-            AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
+            ModalWindows.Answer(Sub() F.App.RunCommand(Urn), New Answers From {
                 {"frmMain", Sub(m) CType(m, Form).Menu.MenuItems.Cast(Of MenuItem)().SelectMany(Function(x) x.MenuItems.Cast(Of MenuItem)()).Single(Function(x) x.Text = "Preferences...").PerformClick()},
                 {"frmPreferences", Sub(p)
-                                       AutoDataHost.Find(Of TextBox)(p, "txtLocation").Text = folder
-                                       AutoDataHost.Find(Of Button)(p, "btnOK").PerformClick()
+                                       ModalWindows.Find(Of TextBox)(p, "txtLocation").Text = folder
+                                       ModalWindows.Find(Of Button)(p, "btnOK").PerformClick()
                                    End Sub}})
             Assert.Equal(folder & "\ActDemo.ini", ADE.Plugin.DataPathToBeUsed)
             Assert.Equal("moved.doc", ADE.Plugin.curSchemes.ContactSchemes.Single().DataSets.Single().AssociatedValues)

@@ -32,7 +32,7 @@ Public Class AutoNumbersButtonTests
     End Property
 
     Private Shared Function EditScheme(ByVal b As Control, Optional ByVal answers As Answers = Nothing) As List(Of String)
-        Return AutoDataHost.Answer(Sub() b.GetType().GetMethod("MnuEditScheme_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {Nothing, EventArgs.Empty}), answers)
+        Return ModalWindows.Answer(Sub() b.GetType().GetMethod("MnuEditScheme_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {Nothing, EventArgs.Empty}), answers)
     End Function
 
     <Fact>
@@ -47,7 +47,7 @@ Public Class AutoNumbersButtonTests
     Public Sub EditOpensTheAutonumberForAnAdministratorOnlyWhereSoRestricted()
         CObj(Button).Scheme = "Button"
         Dim name As String = Nothing
-        Assert.Equal({"frmAutoNumbersEdit"}, EditScheme(Button, New Answers From {{"frmAutoNumbersEdit", Sub(e) name = AutoDataHost.Find(Of TextBox)(e, "txtName").Text}}))
+        Assert.Equal({"frmAutoNumbersEdit"}, EditScheme(Button, New Answers From {{"frmAutoNumbersEdit", Sub(e) name = ModalWindows.Find(Of TextBox)(e, "txtName").Text}}))
         Assert.Equal("Button", name)
         Dim restricted As New ApplicationSettings.BooleanSetting("Restr", False)
         AN.Plugin.ThisAddon.ApplicationSettings.SetSetting(restricted, True)
@@ -73,13 +73,13 @@ Public Class AutoNumbersButtonTests
         CObj(designer.Control).Scheme = "Button"
         Dim listed As String() = Nothing
         Dim preselected As String = Nothing
-        AutoDataHost.Answer(Sub() designer.RunVerb("Select AutoNumber scheme..."), New Answers From {
+        ModalWindows.Answer(Sub() designer.RunVerb("Select AutoNumber scheme..."), New Answers From {
             {"frmSelect", Sub(s)
-                              Dim cbo = AutoDataHost.Find(Of ComboBox)(s, "cbo")
+                              Dim cbo = ModalWindows.Find(Of ComboBox)(s, "cbo")
                               listed = cbo.Items.Cast(Of AN.Autonumber)().Select(Function(x) x.Name).ToArray()
                               preselected = CObj(cbo.SelectedItem)?.Name
                               cbo.SelectedIndex = 0
-                              AutoDataHost.Find(Of Button)(s, "btnOK").PerformClick()
+                              ModalWindows.Find(Of Button)(s, "btnOK").PerformClick()
                           End Sub}})
         Assert.Equal({"Another", "Button"}, listed)
         Assert.Equal("Button", preselected)

@@ -43,7 +43,7 @@ Public Class AutoNumbersTests
 
     ''' <summary>Adds a contact autonumber of Record ID through its editor.</summary>
     Public Shared Sub Add(ByVal name As String, ByVal syntax As String, ByVal digits As Integer, Optional ByVal overwrite As Boolean = False)
-        AutoDataHost.Answer(Sub()
+        ModalWindows.Answer(Sub()
                                 Using e As New AN.frmAutoNumbersEdit(Nothing, ACTFunctions.TableType.Contact)
                                     e.ShowDialog()
                                 End Using
@@ -51,32 +51,32 @@ Public Class AutoNumbersTests
     End Sub
 
     Private Shared Sub Fill(ByVal e As Form, ByVal name As String, ByVal syntax As String, ByVal digits As Integer, ByVal overwrite As Boolean)
-        AutoDataHost.Find(Of TextBox)(e, "txtName").Text = name
-        Dim field = AutoDataHost.Find(Of ComboBox)(e, "cboField")
+        ModalWindows.Find(Of TextBox)(e, "txtName").Text = name
+        Dim field = ModalWindows.Find(Of ComboBox)(e, "cboField")
         field.SelectedItem = field.Items.Cast(Of Object)().First(Function(i) i.DisplayName = "Record ID")
-        AutoDataHost.Find(Of TextBox)(e, "txtSyntax").Text = syntax
-        AutoDataHost.Find(Of NumericUpDown)(e, "numDigits").Value = digits
-        AutoDataHost.Find(Of CheckBox)(e, "chkOverwrite").Checked = overwrite
-        AutoDataHost.Find(Of Button)(e, "btnOK").PerformClick()
+        ModalWindows.Find(Of TextBox)(e, "txtSyntax").Text = syntax
+        ModalWindows.Find(Of NumericUpDown)(e, "numDigits").Value = digits
+        ModalWindows.Find(Of CheckBox)(e, "chkOverwrite").Checked = overwrite
+        ModalWindows.Find(Of Button)(e, "btnOK").PerformClick()
     End Sub
 
     ''' <summary>Opens the main window through the add-on's command and acts in it.</summary>
     Private Function MainWindow(ByVal act As Action(Of Form), Optional ByVal more As Answers = Nothing) As List(Of String)
         more = If(more, New Answers)
         more("frmMain") = act
-        Return AutoDataHost.Answer(Sub() F.App.RunCommand(Urn), more)
+        Return ModalWindows.Answer(Sub() F.App.RunCommand(Urn), more)
     End Function
 
     <Fact>
     Public Sub TheCommandAddsAnAutonumberThatNumbersTheCurrentRecord()
         Dim shown = MainWindow(Sub(m)
-                                   AutoDataHost.Find(Of Button)(m, "btnList").PerformClick()
-                                   Assert.Equal({"Customer"}, AutoDataHost.Find(Of ListBox)(m, "lstAutonumbers").Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name))
-                                   AutoDataHost.Find(Of Button)(m, "btnRecord").PerformClick()
+                                   ModalWindows.Find(Of Button)(m, "btnList").PerformClick()
+                                   Assert.Equal({"Customer"}, ModalWindows.Find(Of ListBox)(m, "lstAutonumbers").Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name))
+                                   ModalWindows.Find(Of Button)(m, "btnRecord").PerformClick()
                                End Sub, New Answers From {
             {"frmAutoNumbersList", Sub(l)
-                                       AutoDataHost.Find(Of Button)(l, "btnAdd").PerformClick()
-                                       AutoDataHost.Find(Of Button)(l, "btnClose").PerformClick()
+                                       ModalWindows.Find(Of Button)(l, "btnAdd").PerformClick()
+                                       ModalWindows.Find(Of Button)(l, "btnClose").PerformClick()
                                    End Sub},
             {"frmAutoNumbersEdit", Sub(e) Fill(e, "Customer", "C-[NextNumber]", 3, False)}})
         Assert.Equal({"FormTrial", "frmMain", "frmAutoNumbersList", "frmAutoNumbersEdit", "MessageBoxForm|You need to close ACT! for the changes to take effect."}, shown)
@@ -90,7 +90,7 @@ Public Class AutoNumbersTests
         Add("Over", "O[NextNumber]", 0, True)
         F.Type("CUST_RECORD_ID", "mine")
         Dim button As New AN.clsButton
-        Assert.Empty(AutoDataHost.Answer(Sub() button.Clicked("Keep", ACTFunctions.TableType.Contact)))
+        Assert.Empty(ModalWindows.Answer(Sub() button.Clicked("Keep", ACTFunctions.TableType.Contact)))
         Assert.Equal("mine", F.Value("CUST_RECORD_ID"))
         button.Clicked("Over", ACTFunctions.TableType.Contact)
         button.Clicked("Over", ACTFunctions.TableType.Contact)
@@ -106,9 +106,9 @@ Public Class AutoNumbersTests
         Add("Lookup", "L[NextNumber]", 2)
         Dim contacts = F.App.ApplicationState.CurrentContactList.Cast(Of Object)().ToList()
         F.Field("CUST_RECORD_ID").SetValue(contacts(1), "taken")
-        MainWindow(Sub(m) AutoDataHost.Find(Of Button)(m, "btnLookup").PerformClick(), New Answers From {
+        MainWindow(Sub(m) ModalWindows.Find(Of Button)(m, "btnLookup").PerformClick(), New Answers From {
             {"frmProgressBar", Sub(p)
-                                   Dim close = AutoDataHost.Find(Of Button)(p, "btnClose")
+                                   Dim close = ModalWindows.Find(Of Button)(p, "btnClose")
                                    Dim until = Now.AddSeconds(10)
                                    Do Until close.Text = "Close" OrElse Now > until
                                        AutoDataHost.Pump(50)
@@ -140,12 +140,12 @@ Public Class AutoNumbersTests
         Dim isMonitor = Function() CBool(AN.Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(New ApplicationSettings.BooleanSetting("UpdateThroughMonitor", True)))
         Try
             MainWindow(Sub(m)
-                           AutoDataHost.Find(Of Button)(m, "btnTroubleshooting").PerformClick()
-                           AutoDataHost.Find(Of Button)(m, "btnRecord").PerformClick()
+                           ModalWindows.Find(Of Button)(m, "btnTroubleshooting").PerformClick()
+                           ModalWindows.Find(Of Button)(m, "btnRecord").PerformClick()
                        End Sub, New Answers From {
                 {"frmTroubleshooting", Sub(t)
-                                           AutoDataHost.Find(Of RadioButton)(t, "rbClassic").Checked = True
-                                           AutoDataHost.Find(Of Button)(t, "btnOK").PerformClick()
+                                           ModalWindows.Find(Of RadioButton)(t, "rbClassic").Checked = True
+                                           ModalWindows.Find(Of Button)(t, "btnOK").PerformClick()
                                        End Sub}})
             Assert.False(isMonitor())
             Assert.Equal("1", F.Value("CUST_RECORD_ID"))
@@ -159,11 +159,11 @@ Public Class AutoNumbersTests
         Add("First", "[NextNumber]", 0)
         Add("Second", "[NextNumber]", 0)
         Dim listed As String() = Nothing
-        Dim shown = MainWindow(Sub(m) AutoDataHost.Find(Of Button)(m, "btnList").PerformClick(), New Answers From {
+        Dim shown = MainWindow(Sub(m) ModalWindows.Find(Of Button)(m, "btnList").PerformClick(), New Answers From {
             {"frmAutoNumbersList", Sub(l)
-                                       Dim list = AutoDataHost.Find(Of ListBox)(l, "lstAutoNumbers")
+                                       Dim list = ModalWindows.Find(Of ListBox)(l, "lstAutoNumbers")
                                        list.SelectedIndex = 0
-                                       AutoDataHost.Find(Of Button)(l, "btnDelete").PerformClick()
+                                       ModalWindows.Find(Of Button)(l, "btnDelete").PerformClick()
                                        listed = list.Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name).ToArray()
                                    End Sub},
             {"MessageBoxForm", Sub(b) b.DialogResult = DialogResult.Yes}})
@@ -176,7 +176,7 @@ Public Class AutoNumbersTests
     Public Sub OnceTheTrialIsOverNeitherTheWindowNorTheButtonRuns()
         Add("Late", "[NextNumber]", 0)
         AutoDataHost.TrialUsed(Code, 22)
-        Assert.Equal({"FormTrial"}, AutoDataHost.Answer(Sub() F.App.RunCommand(Urn)))
+        Assert.Equal({"FormTrial"}, ModalWindows.Answer(Sub() F.App.RunCommand(Urn)))
         Call New AN.clsButton().Clicked("Late", ACTFunctions.TableType.Contact)
         Assert.Equal("", F.Value("CUST_RECORD_ID"))
     End Sub
@@ -185,13 +185,13 @@ Public Class AutoNumbersTests
     Public Sub AnAutonumberRenamedInTheListReplacesItsOldEntry()
         Add("Old", "[NextNumber]", 0)
         Dim listed As String() = Nothing
-        MainWindow(Sub(m) AutoDataHost.Find(Of Button)(m, "btnList").PerformClick(), New Answers From {
+        MainWindow(Sub(m) ModalWindows.Find(Of Button)(m, "btnList").PerformClick(), New Answers From {
             {"frmAutoNumbersList", Sub(l)
-                                       AutoDataHost.Find(Of Button)(l, "btnEdit").PerformClick()
-                                       listed = AutoDataHost.Find(Of ListBox)(l, "lstAutoNumbers").Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name & "=" & a.Syntax).ToArray()
+                                       ModalWindows.Find(Of Button)(l, "btnEdit").PerformClick()
+                                       listed = ModalWindows.Find(Of ListBox)(l, "lstAutoNumbers").Items.Cast(Of AN.Autonumber)().Select(Function(a) a.Name & "=" & a.Syntax).ToArray()
                                    End Sub},
             {"frmAutoNumbersEdit", Sub(e)
-                                       Assert.Equal("Old", AutoDataHost.Find(Of TextBox)(e, "txtName").Text)
+                                       Assert.Equal("Old", ModalWindows.Find(Of TextBox)(e, "txtName").Text)
                                        Fill(e, "New", "N[NextNumber]", 0, False)
                                    End Sub}})
         Assert.Equal({"New=N[NextNumber]"}, listed)

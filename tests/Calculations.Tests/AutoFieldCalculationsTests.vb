@@ -51,9 +51,9 @@ Public Class AutoFieldCalculationsTests
         Dim asked As String = Nothing
         H.Run(Sub() F.Type("JOBTITLE", "Agent"), New Dictionary(Of String, Action(Of Form)) From {
             {"frmPrompt", Sub(p)
-                              asked = H.Find(Of Label)(p, "Label1").Text
-                              H.Find(Of TextBox)(p, "txtReturnedValue").Text = "agent.doc"
-                              H.Find(Of Button)(p, "btnOK").PerformClick()
+                              asked = ModalWindows.Find(Of Label)(p, "Label1").Text
+                              ModalWindows.Find(Of TextBox)(p, "txtReturnedValue").Text = "agent.doc"
+                              ModalWindows.Find(Of Button)(p, "btnOK").PerformClick()
                           End Sub}})
         Assert.Equal("Document of Agent?", asked)
         Assert.Equal("agent.doc", F.Value("CUST_DOCUMENT"))
@@ -61,7 +61,7 @@ Public Class AutoFieldCalculationsTests
         Dim said As String = Nothing
         H.Run(Sub() F.Type("JOBTITLE", "Agent 2"), New Dictionary(Of String, Action(Of Form)) From {
             {"frmMessage", Sub(m)
-                               said = H.Find(Of Label)(m, "Label1").Text
+                               said = ModalWindows.Find(Of Label)(m, "Label1").Text
                                m.Close()
                            End Sub}})
         Assert.Equal("Hello Agent 2", said)

@@ -70,14 +70,14 @@ Public Class CalculationButtonTests
     Public Sub EditOpensTheCalculationInTheWizardAndSavesIt()
         Dim file = H.WriteCalc("Doc", "CUST_DOCUMENT", "[TBL_CONTACT.JOBTITLE]")
         CObj(Button).Calculation = "Doc"
-        Dim shown = H.Answer(Sub() Button.GetType().GetMethod("MnuEditCalculation_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, {Nothing, EventArgs.Empty}), New Answers From {
+        Dim shown = ModalWindows.Answer(Sub() Button.GetType().GetMethod("MnuEditCalculation_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, {Nothing, EventArgs.Empty}), New Answers From {
             {"frmWizardCalc", Sub(w)
-                                  Dim nextButton = H.Find(Of Button)(w, "btnNext")
+                                  Dim nextButton = ModalWindows.Find(Of Button)(w, "btnNext")
                                   nextButton.PerformClick()
-                                  Assert.Equal("Document", H.Find(Of ComboBox)(w, "CboTargetField").Text)
-                                  Assert.Equal("[Title]", H.Find(Of RichTextBox)(w, "rtbSyntax").Text)
+                                  Assert.Equal("Document", ModalWindows.Find(Of ComboBox)(w, "CboTargetField").Text)
+                                  Assert.Equal("[Title]", ModalWindows.Find(Of RichTextBox)(w, "rtbSyntax").Text)
                                   nextButton.PerformClick()
-                                  H.Find(Of RichTextBox)(w, "rtbSyntax").Text = "Lcase([Title])"
+                                  ModalWindows.Find(Of RichTextBox)(w, "rtbSyntax").Text = "Lcase([Title])"
                                   nextButton.PerformClick()
                               End Sub}})
         Assert.Equal({"frmWizardCalc"}, shown)
@@ -90,21 +90,21 @@ Public Class CalculationButtonTests
         Dim file = H.WriteCalc("Doc", "CUST_DOCUMENT", "[TBL_CONTACT.JOBTITLE]")
         CObj(Button).Calculation = "Doc"
         Dim functions As Integer, target As String = Nothing
-        Dim shown = H.Answer(Sub() Button.GetType().GetMethod("MnuEditCalculation_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, {Nothing, EventArgs.Empty}), New Answers From {
+        Dim shown = ModalWindows.Answer(Sub() Button.GetType().GetMethod("MnuEditCalculation_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, {Nothing, EventArgs.Empty}), New Answers From {
             {"frmWizardCalc", Sub(w)
-                                  Dim nextButton = H.Find(Of Button)(w, "btnNext")
+                                  Dim nextButton = ModalWindows.Find(Of Button)(w, "btnNext")
                                   nextButton.PerformClick() : nextButton.PerformClick()
-                                  H.Find(Of Button)(w, "btnEditor").PerformClick()
+                                  ModalWindows.Find(Of Button)(w, "btnEditor").PerformClick()
                                   nextButton.PerformClick()
                               End Sub},
             {"frmSyntaxEditor", Sub(e)
-                                    functions = H.Find(Of ComboBox)(e, "cboFunctions").Items.Count
-                                    target = H.Find(Of Label)(e, "lbTarget").Text
-                                    Dim syntax = H.Find(Of RichTextBox)(e, "rtbSyntax")
+                                    functions = ModalWindows.Find(Of ComboBox)(e, "cboFunctions").Items.Count
+                                    target = ModalWindows.Find(Of Label)(e, "lbTarget").Text
+                                    Dim syntax = ModalWindows.Find(Of RichTextBox)(e, "rtbSyntax")
                                     syntax.Text = "Lcase(([Title])"
-                                    H.Find(Of Button)(e, "btnOK").PerformClick()
+                                    ModalWindows.Find(Of Button)(e, "btnOK").PerformClick()
                                     syntax.Text = "Lcase(Trim([Title]))"
-                                    H.Find(Of Button)(e, "btnOK").PerformClick()
+                                    ModalWindows.Find(Of Button)(e, "btnOK").PerformClick()
                                 End Sub}})
         Assert.Equal({"frmWizardCalc", "frmSyntaxEditor", "MessageBoxForm|The number of opening parentheses does not match the number of closing parentheses."}, shown)
         Assert.Equal(84, functions)
@@ -121,12 +121,12 @@ Public Class CalculationButtonTests
         IO.File.WriteAllText(IO.Path.Combine(AFC.Plugin.DataPath, "COMP_Other.cal"), "<Settings />")
         Dim designer As New LayoutDesigner(Button.GetType(), F.App.DetailViews("Contact"))
         Dim listed As String() = Nothing
-        H.Answer(Sub() designer.RunVerb("Select calculations..."), New Answers From {
+        ModalWindows.Answer(Sub() designer.RunVerb("Select calculations..."), New Answers From {
             {"frmSelect", Sub(s)
-                              Dim cbo = H.Find(Of ComboBox)(s, "cboTriggers")
+                              Dim cbo = ModalWindows.Find(Of ComboBox)(s, "cboTriggers")
                               listed = cbo.Items.Cast(Of Object)().Select(Function(x) CStr(x.DisplayName)).OrderBy(Function(x) x).ToArray()
                               cbo.SelectedIndex = cbo.Items.Cast(Of Object)().ToList().FindIndex(Function(x) x.DisplayName = "[Twice]")
-                              H.Find(Of Button)(s, "btnOK").PerformClick()
+                              ModalWindows.Find(Of Button)(s, "btnOK").PerformClick()
                           End Sub}})
         Assert.Equal({"[Twice]", "Doc"}, listed)
         Assert.Equal("[Twice]", CObj(designer.Control).Calculation)

@@ -41,7 +41,7 @@ Public Class CalculationsHost
                                            If answers IsNot Nothing AndAlso answers.ContainsKey(f.GetType().Name) Then
                                                f.BeginInvoke(New MethodInvoker(Sub() answers(shown.GetType().Name)(shown)))
                                            ElseIf f.GetType().Name = "FormTrial" Then
-                                               f.BeginInvoke(New MethodInvoker(Sub() Find(Of Button)(shown, "btnTry").PerformClick()))
+                                               f.BeginInvoke(New MethodInvoker(Sub() ModalWindows.Find(Of Button)(shown, "btnTry").PerformClick()))
                                            ElseIf text Is Nothing Then
                                                ' No window manager here: the window is activated as one would.
                                                f.BeginInvoke(New MethodInvoker(Sub() GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(shown, {EventArgs.Empty})))
