@@ -94,10 +94,10 @@ Friend Module Data
         ' Throws FormatException if the stored ID is not a GUID.
         ClientDBLookedUpKeys(0) = New Guid(afr.RelationToParent.ClientDBParentID)
         Select Case CType(afr.RelationToParent.ParentEntityType, ACTFunctions.TableType)
-          Case ACTFunctions.TableType.Contact : Records = ActFramework.Contacts.GetContactsByID(Nothing, ClientDBLookedUpKeys)
-          Case ACTFunctions.TableType.Company : Records = ActFramework.Companies.GetCompaniesByID(Nothing, ClientDBLookedUpKeys)
-          Case ACTFunctions.TableType.Group : Records = ActFramework.Groups.GetGroupsByID(Nothing, ClientDBLookedUpKeys)
-          Case ACTFunctions.TableType.Opportunity : Records = ActFramework.Opportunities.GetOpportunitiesByID(Nothing, ClientDBLookedUpKeys)
+          Case ACTFunctions.TableType.Contact : Records = ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, ClientDBLookedUpKeys)
+          Case ACTFunctions.TableType.Company : Records = ACTAPPL.ActFramework.Companies.GetCompaniesByID(Nothing, ClientDBLookedUpKeys)
+          Case ACTFunctions.TableType.Group : Records = ACTAPPL.ActFramework.Groups.GetGroupsByID(Nothing, ClientDBLookedUpKeys)
+          Case ACTFunctions.TableType.Opportunity : Records = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, ClientDBLookedUpKeys)
         End Select
 
       ElseIf Not afr.RelationToParent Is Nothing AndAlso afr.RelationToParent.ReferenceValue <> String.Empty Then
@@ -106,21 +106,21 @@ Friend Module Data
         ' If the reference field cannot be found, mfd stays Nothing and the method returns
         ' Nothing.
         Try
-          mfd = ActFramework.GetFieldDescriptor(Form.CustomTableInfo.MainTableReferenceFieldSchema.RealName, True)
+          mfd = ACTAPPL.ActFramework.GetFieldDescriptor(Form.CustomTableInfo.MainTableReferenceFieldSchema.RealName, True)
         Catch ex As Exception
         End Try
 
         If Not mfd Is Nothing Then
-          Dim cc As CriteriaColumn = ActFramework.Lookups.GetCriteriaColumn(CType(mfd, MutableEntityFieldDescriptor))
+          Dim cc As CriteriaColumn = ACTAPPL.ActFramework.Lookups.GetCriteriaColumn(CType(mfd, MutableEntityFieldDescriptor))
           Dim updCriteria As New Criteria(LogicalOperator.And, 0, 0, cc, OperatorEnum.Equals, afr.RelationToParent.ReferenceValue)
           Dim uLs(0) As Criteria : uLs(0) = updCriteria
           ' Here the type comes from the form, not from the relation. Matching on equality can
           ' return several records.
           Select Case GetFormParentTableType(Form)
-            Case ACTFunctions.TableType.Contact : Dim l As ContactLookup = ActFramework.Lookups.LookupContactsReplace(uLs, True, True) : Records = l.GetContacts(Nothing)
-            Case ACTFunctions.TableType.Company : Dim l As CompanyLookup = ActFramework.Lookups.LookupCompaniesReplace(uLs) : Records = l.GetCompanies(Nothing)
-            Case ACTFunctions.TableType.Group : Dim l As GroupLookup = ActFramework.Lookups.LookupGroupsReplace(uLs) : Records = l.GetGroups(Nothing)
-            Case ACTFunctions.TableType.Opportunity : Dim l As OpportunityLookup = ActFramework.Lookups.LookupOpportunitiesReplace(uLs) : Records = l.GetOpportunities(Nothing)
+            Case ACTFunctions.TableType.Contact : Dim l As ContactLookup = ACTAPPL.ActFramework.Lookups.LookupContactsReplace(uLs, True, True) : Records = l.GetContacts(Nothing)
+            Case ACTFunctions.TableType.Company : Dim l As CompanyLookup = ACTAPPL.ActFramework.Lookups.LookupCompaniesReplace(uLs) : Records = l.GetCompanies(Nothing)
+            Case ACTFunctions.TableType.Group : Dim l As GroupLookup = ACTAPPL.ActFramework.Lookups.LookupGroupsReplace(uLs) : Records = l.GetGroups(Nothing)
+            Case ACTFunctions.TableType.Opportunity : Dim l As OpportunityLookup = ACTAPPL.ActFramework.Lookups.LookupOpportunitiesReplace(uLs) : Records = l.GetOpportunities(Nothing)
           End Select
         End If
       End If

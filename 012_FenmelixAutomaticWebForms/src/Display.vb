@@ -13,7 +13,7 @@ Public Class Display
     Dim ValueToDisplay As String = ""
     If Not f Is Nothing Then
       Dim Value As Object = Nothing
-      Try : Value = DirectCast(f, PropertyDescriptor).GetValue(record) : Catch ex As Exception : End Try
+      Try : Value = CType(f, PropertyDescriptor).GetValue(record) : Catch ex As Exception : End Try
       If Not Value Is Nothing Then
         Select Case CType(f.ACTFieldType, FieldDataType)
           Case FieldDataType.DateOnly, FieldDataType.DateTime
@@ -23,7 +23,7 @@ Public Class Display
           Case FieldDataType.PhoneNumber
             ' The phone descriptor supplies the country code, so country 1 with "555-123.4567"
             ' gives "[1]5551234567".
-            Dim pnfd As Act.Framework.Phones.PhoneNumberFieldDescriptor = Nothing : Try : pnfd = ActFramework.PhoneManager.GetPhoneNumberFieldDescriptor(DirectCast(f, MemberDescriptor).Name) : Catch ex As Exception : End Try
+            Dim pnfd As Act.Framework.Phones.PhoneNumberFieldDescriptor = Nothing : Try : pnfd = ACTAPPL.ActFramework.PhoneManager.GetPhoneNumberFieldDescriptor(CType(f, MemberDescriptor).Name) : Catch ex As Exception : End Try
             If Not pnfd Is Nothing Then
               Dim pn As Act.Framework.Phones.PhoneNumber = Nothing : Try : pn = CType(pnfd.GetValue(record), Act.Framework.Phones.PhoneNumber) : Catch ex As Exception : End Try
               If Not pn Is Nothing Then

@@ -343,7 +343,7 @@ Public Class Plugin
         Try
             ' If the check throws, isImportAuthorized stays False and the import is abandoned
             ' below.
-            isImportAuthorized = IsImportAuthorized(ServiceClient, AllowedImportCount)
+            isImportAuthorized = Plugin.IsImportAuthorized(ServiceClient, AllowedImportCount)
         Catch ex As Exception
             TreatConnectionIssues(ex)
         End Try
@@ -918,7 +918,7 @@ Public Class Plugin
     Friend Shared Sub TreatPotentialDuplicates(ByVal form As AutoForm, ByRef summary As ImportSummary, ByVal fileAttachmentsList As List(Of FileAttachment), ByVal tt As ACTFunctions.TableType, ByVal importSession As AutoForms.ImportSession, ByVal vfis As ValidatedImportSettings, ByVal ats As ActivityTemplateScheme)
 
         ' Treat potential duplicates (either manually or based on client instructions)
-        If MessageBox.Show($"{summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count} record{IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "s", "")} {IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "are", "is")} potentially {IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "duplicates of", "a duplicate of an")} existing record{IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "s", "")} and need{IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "", "s")} to be treated manually. Do you want to do this now?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+        If MessageBox.Show($"{summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count} record{IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "s", "")} {IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "are", "is")} potentially {IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "duplicates of", "a duplicate of an")} existing record{IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "s", "")} and need{IIf(summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Count > 1, "", "s")} to be treated manually. Do you want to do this now?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
 
             Dim i As Integer
 

@@ -9,7 +9,6 @@ Partial Public Class frmAddEditFormBasicDetails
     Private WithEvents Label18 As System.Windows.Forms.Label
     Private WithEvents Label19 As System.Windows.Forms.Label
 
-    Private Const [ACTIVITY] As String = "Activity"
 
     Private Sub frmAddForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The built-in record names go in first; any custom tables are added to the same list

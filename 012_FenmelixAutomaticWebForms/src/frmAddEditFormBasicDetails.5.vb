@@ -388,14 +388,14 @@ Partial Public Class frmAddEditFormBasicDetails
 
                 If sltFields.lstTarget.Items(i) = Plugin.ACTNOTE Then
 
-                    Dim field As New FieldDetailsAndSchema()
+                    Dim pseudoField As New FieldDetailsAndSchema()
                     ' Any "! " in the note's display text becomes a single space in RealName.
                     ' DisplayName keeps the original text.
-                    field.RealName = Plugin.ACTNOTE.Replace("! ", " ")
-                    field.DisplayName = Plugin.ACTNOTE
-                    field.FieldType = TypeOfField.Note
-                    GetGridParameters(field, i)
-                    tempFormItems.Add(field)
+                    pseudoField.RealName = Plugin.ACTNOTE.Replace("! ", " ")
+                    pseudoField.DisplayName = Plugin.ACTNOTE
+                    pseudoField.FieldType = TypeOfField.Note
+                    GetGridParameters(pseudoField, i)
+                    tempFormItems.Add(pseudoField)
 
                 ElseIf sltFields.lstTarget.Items(i) = Plugin.ATTACHMENTS Then
                     ' The attachment details object is created on first use and reused afterwards.
@@ -403,21 +403,21 @@ Partial Public Class frmAddEditFormBasicDetails
                         attachmentDetails = New FormAttachmentDetails()
                     End If
 
-                    Dim field As New FieldDetailsAndSchema()
-                    field.RealName = Plugin.ATTACHMENTS
-                    field.DisplayName = Plugin.ATTACHMENTS
-                    field.FieldType = TypeOfField.Attachment
-                    GetGridParameters(field, i)
-                    tempFormItems.Add(field)
+                    Dim pseudoField As New FieldDetailsAndSchema()
+                    pseudoField.RealName = Plugin.ATTACHMENTS
+                    pseudoField.DisplayName = Plugin.ATTACHMENTS
+                    pseudoField.FieldType = TypeOfField.Attachment
+                    GetGridParameters(pseudoField, i)
+                    tempFormItems.Add(pseudoField)
 
                 ElseIf sltFields.lstTarget.Items(i) = Plugin.FIRSTNAME_PREFIX Then
 
-                    Dim field As New FieldDetailsAndSchema()
-                    field.RealName = Plugin.FIRSTNAME_PREFIX
-                    field.DisplayName = Plugin.FIRSTNAME_PREFIX
-                    field.FieldType = TypeOfField.DropdownLimitedToList_Text
+                    Dim pseudoField As New FieldDetailsAndSchema()
+                    pseudoField.RealName = Plugin.FIRSTNAME_PREFIX
+                    pseudoField.DisplayName = Plugin.FIRSTNAME_PREFIX
+                    pseudoField.FieldType = TypeOfField.DropdownLimitedToList_Text
 
-                    GetGridParameters(field, i)
+                    GetGridParameters(pseudoField, i)
 
                     ' Prefix choices come from the "First Name Prefixes" pick list. If the list is
                     ' missing or empty, DropdownItems stays unset.
@@ -433,34 +433,34 @@ Partial Public Class frmAddEditFormBasicDetails
 
                         If lstItems.Count > 0 Then
                             ' Items are joined with "~", e.g. "Mr.", "Dr." becomes "Mr.~Dr.".
-                            field.DropdownItems = Join(lstItems.ToArray, "~")
+                            pseudoField.DropdownItems = Join(lstItems.ToArray, "~")
                         End If
 
                     End If
 
-                    tempFormItems.Add(field)
+                    tempFormItems.Add(pseudoField)
 
                 ElseIf sltFields.lstTarget.Items(i) = Plugin.ACTIVITY_DATE Then
 
-                    Dim field As New FieldDetailsAndSchema()
-                    field.RealName = Plugin.ACTIVITY_DATE
-                    field.DisplayName = Plugin.ACTIVITY_DATE
-                    field.FieldType = TypeOfField.Date
+                    Dim pseudoField As New FieldDetailsAndSchema()
+                    pseudoField.RealName = Plugin.ACTIVITY_DATE
+                    pseudoField.DisplayName = Plugin.ACTIVITY_DATE
+                    pseudoField.FieldType = TypeOfField.Date
 
-                    GetGridParameters(field, i)
+                    GetGridParameters(pseudoField, i)
 
-                    tempFormItems.Add(field)
+                    tempFormItems.Add(pseudoField)
 
                 ElseIf sltFields.lstTarget.Items(i) = Plugin.ACTIVITY_TIME Then
 
-                    Dim field As New FieldDetailsAndSchema()
-                    field.RealName = Plugin.ACTIVITY_TIME
-                    field.DisplayName = Plugin.ACTIVITY_TIME
-                    field.FieldType = TypeOfField.Time
+                    Dim pseudoField As New FieldDetailsAndSchema()
+                    pseudoField.RealName = Plugin.ACTIVITY_TIME
+                    pseudoField.DisplayName = Plugin.ACTIVITY_TIME
+                    pseudoField.FieldType = TypeOfField.Time
 
-                    GetGridParameters(field, i)
+                    GetGridParameters(pseudoField, i)
 
-                    tempFormItems.Add(field)
+                    tempFormItems.Add(pseudoField)
 
                 End If
                 ' String items never reach the DBFieldDescriptor cast. A string matching none of

@@ -218,7 +218,7 @@ Public Class frmAddFormSeries
             End If
             ' The API key and database name are set only on creation. Updates keep the values
             ' already on the series.
-            NewFormSeries.APIKey = CustomerUser.APIKey
+            NewFormSeries.APIKey = Plugin.CustomerUser.APIKey
             NewFormSeries.DatabaseName = CoreDatabaseName
             ' IDs are stored as strings, so they are compared against the series' string IDs on
             ' reload.
@@ -232,7 +232,7 @@ Public Class frmAddFormSeries
             ' A failed call goes to TreatConnectionIssues and leaves returnedFormSeries Nothing,
             ' so the error branch below runs too.
             Try
-                returnedFormSeries = ServiceClient.AddFormSeries(CustomerUser.CustomerID, CustomerUser.APIKey, NewFormSeries)
+                returnedFormSeries = ServiceClient.AddFormSeries(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, NewFormSeries)
             Catch ex As Exception
                 TreatConnectionIssues(ex)
             End Try
@@ -522,7 +522,7 @@ Public Class frmAddFormSeries
             ' Create a temporary database of credentials and populate it
             Try
                 tempCredentials = New TemporaryCredentials
-                tempCredentials.CredentialList = ServiceClient.GetFormSeriesCredentials(_currentFormSeries.ID, CustomerUser.APIKey)
+                tempCredentials.CredentialList = ServiceClient.GetFormSeriesCredentials(_currentFormSeries.ID, Plugin.CustomerUser.APIKey)
                 tempCredentials.UseCredentialFrom = _currentFormSeries.UseCredentialsFrom
             Catch ex As Exception
                 TreatConnectionIssues(ex)
@@ -546,7 +546,7 @@ Public Class frmAddFormSeries
             ' Load the temporary credentials base from the online repository
             Try
                 tempCredentials = New TemporaryCredentials
-                tempCredentials.CredentialList = ServiceClient.GetFormSeriesCredentials(_currentFormSeries.ID, CustomerUser.APIKey)
+                tempCredentials.CredentialList = ServiceClient.GetFormSeriesCredentials(_currentFormSeries.ID, Plugin.CustomerUser.APIKey)
                 tempCredentials.UseCredentialFrom = _currentFormSeries.UseCredentialsFrom
             Catch ex As Exception
                 TreatConnectionIssues(ex)

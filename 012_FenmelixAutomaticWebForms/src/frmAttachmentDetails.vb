@@ -469,7 +469,7 @@ Public Class frmAttachmentDetails
 
     Private Sub btnHTML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHTML.Click
         ' The instructions are replaced only when the HTML editor returns OK.
-        Dim frm As New frmEditLabel(txtInstructions.Text, "Instructions")
+        Dim frm As New frmHTMLEditor(txtInstructions.Text, "Instructions")
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             txtInstructions.Text = frm.ReturnedText
         End If

@@ -869,3 +869,38 @@ Public Class frmEditPagesAndGroups
         End If
     End Sub
 End Class
+
+' The handlers of a row's last field and of the Add Page button (written from the window's other
+' code: a row's choice sets where the next row starts and what it can end at).
+Partial Public Class frmEditPagesAndGroups
+
+    Private Sub cboLastField_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If bLoading Then Exit Sub
+        Dim index = lstcboLastField.IndexOf(CType(sender, ComboBox))
+        If index < 0 Then Exit Sub
+        Dim fi = TryCast(lstcboLastField(index).SelectedItem, FieldItem)
+        ToolTip1.SetToolTip(lstcboLastField(index), lstcboLastField(index).Text)
+        bLoading = True
+        For j = index + 1 To lstcboLastField.Count - 1
+            lstcboLastField(j).Items.Clear()
+            lsttxtFirstField(j).Text = ""
+            For Each c As Control In {lstcboLastField(j), lsttxtTitle(j), lsttxtIntro(j), lstcboNextPage(j), lstbtnHTML(j), lstbtnWorkflow(j)}
+                c.Enabled = False
+            Next
+        Next
+        bLoading = False
+        If fi Is Nothing OrElse fi.Position = 0 OrElse index + 1 >= lstcboLastField.Count OrElse fi.Position >= _curForm.FieldDetailsAndSchemas.Count Then Exit Sub
+        lsttxtFirstField(index + 1).Text = New FieldItem(_curForm.FieldDetailsAndSchemas(fi.Position), fi.Position + 1).DisplayName
+        Reinitialize_cboLastField(index + 1)
+        Dim hasFields = lstcboLastField(index + 1).Items.Count > 1
+        For Each c As Control In {lsttxtTitle(index + 1), lsttxtIntro(index + 1), lstcboNextPage(index + 1), lstbtnHTML(index + 1)}
+            c.Enabled = hasFields
+        Next
+    End Sub
+
+    Private Sub btnAddPage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAddPage.Click
+        AddControlSet()
+        Dim last = lstcboLastField.Count - 1
+        cboLastField_SelectedIndexChanged(lstcboLastField(last - 1), EventArgs.Empty)
+    End Sub
+End Class

@@ -4,7 +4,6 @@ Imports Act.Shared.Collections
 Imports System.Drawing.Design
 Imports System.Math
 Imports Act.Framework
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmEditStyle
     Inherits System.Windows.Forms.Form
 

@@ -101,7 +101,7 @@ Public Class frmGallery
         ThisAddon.ApplicationSettings.SetSetting(AppSettings.LAST_GALLERYPAGE, currentPageIndex, ApplicationSettings.Location.User)
         ThisAddon.ApplicationSettings.SetSetting(AppSettings.LAST_GALLERYCATEGORY, cboCategory.SelectedItem, ApplicationSettings.Location.User)
         returnedFileName = fileName
-        DialogResult = Windows.Forms.DialogResult.OK
+        DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub cboCategories_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cboCategory.SelectedIndexChanged

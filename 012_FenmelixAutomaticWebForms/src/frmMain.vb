@@ -48,27 +48,27 @@ Public Class frmMain
         CheckForIllegalCrossThreadCalls = False
 
         'Do we know the customer user? Do we have the API key?
-        If (CustomerUser Is Nothing OrElse _
+        If (Plugin.CustomerUser Is Nothing OrElse _
             ThisAddon.ApplicationSettings.GetSetting(AppSettings.CUSTOMERID) = String.Empty) OrElse _
             ThisAddon.ApplicationSettings.GetSetting(AppSettings.APIKEY) = String.Empty Then
 
             Dim frmSubscription As New frmSubscriptionInfo()
             frmSubscription.ShowDialog()
 
-            If CustomerUser Is Nothing Then
+            If Plugin.CustomerUser Is Nothing Then
                 Me.Close()
             End If
 
         End If
 
-        If CustomerUser IsNot Nothing Then
+        If Plugin.CustomerUser IsNot Nothing Then
             LoadFormsFromServer(ThisAddon.ApplicationSettings.GetSetting(AppSettings.LASTFORM))
             Me.lbLastImportDate.Text = ""
 
             ' ServiceType "T" shows Subscribe and any other value shows Extend, so exactly one of
             ' the two is visible.
-            mnuSubscribe.Visible = CustomerUser.ServiceType = "T"
-            mnuExtend.Visible = CustomerUser.ServiceType <> "T"
+            mnuSubscribe.Visible = Plugin.CustomerUser.ServiceType = "T"
+            mnuExtend.Visible = Plugin.CustomerUser.ServiceType <> "T"
 
         Else
             Me.Close()
@@ -113,7 +113,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub mnuNewForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNewForm.Click
         Dim frmNewForm As New frmAddEditFormBasicDetails(Me.existingFormNames, Me.existingForms)
-        If frmNewForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If frmNewForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             If frmNewForm.returnedForm IsNot Nothing Then
                 LoadFormsFromServer(frmNewForm.returnedForm.Name)
             End If
@@ -213,9 +213,9 @@ Public Class frmMain
                 MessageBox.Show("The credentials of this form are used by other forms so it can't be deleted.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
-            Dim result As Windows.Forms.DialogResult = MessageBox.Show(String.Format("Are you sure you want to delete the form called '{0}'?", currentForm.Name), ThisAddon.Name, _
+            Dim result As System.Windows.Forms.DialogResult = MessageBox.Show(String.Format("Are you sure you want to delete the form called '{0}'?", currentForm.Name), ThisAddon.Name, _
                            MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-            If result = Windows.Forms.DialogResult.Yes Then
+            If result = System.Windows.Forms.DialogResult.Yes Then
                 If ServiceClient.DeleteForm(currentForm) Then
                     MessageBox.Show("The form has been successfully deleted.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ' LASTFORM is written only when the window closes, so it can still name the
@@ -257,7 +257,7 @@ Public Class frmMain
         Else
 
             Try
-                CustomerUser = ServiceClient.GetUser(ThisAddon.ApplicationSettings.GetSetting(AppSettings.CUSTOMERID), ThisAddon.ApplicationSettings.GetSetting(AppSettings.APIKEY))
+                Plugin.CustomerUser = ServiceClient.GetUser(ThisAddon.ApplicationSettings.GetSetting(AppSettings.CUSTOMERID), ThisAddon.ApplicationSettings.GetSetting(AppSettings.APIKEY))
             Catch ex As Exception
                 If TypeOf ex Is EndpointNotFoundException Then
                     MessageBox.Show(String.Format("Unable to connect to server.{0}Detailed message: {1}", vbCrLf, ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -267,8 +267,8 @@ Public Class frmMain
             End Try
 
             Try
-                existingForms = ServiceClient.GetForms(CustomerUser.APIKey, CoreDatabaseName)
-                existingFormSeries = ServiceClient.GetFormSeriess(CustomerUser.APIKey, CoreDatabaseName)
+                existingForms = ServiceClient.GetForms(Plugin.CustomerUser.APIKey, CoreDatabaseName)
+                existingFormSeries = ServiceClient.GetFormSeriess(Plugin.CustomerUser.APIKey, CoreDatabaseName)
             Catch ex As Exception
                 notConnected = True
 
@@ -366,7 +366,7 @@ Public Class frmMain
 
             ' Whole days between the UTC dates, ignoring time of day. For example, today UTC the
             ' 10th and DateEnd the 15th gives 5, shown as "Subscription expires in 5 days."
-            Dim NbDays As Integer = DateDiff(DateInterval.Day, Date.UtcNow.Date, CustomerUser.DateEnd.Date)
+            Dim NbDays As Integer = DateDiff(DateInterval.Day, Date.UtcNow.Date, Plugin.CustomerUser.DateEnd.Date)
             If NbDays = 0 Then
                 ToolStripStatusLabel1.ForeColor = Color.DarkRed
                 ToolStripStatusLabel1.Text = "Subscription expires today."
@@ -382,7 +382,7 @@ Public Class frmMain
 
             ' An expired subscription gives a negative count. For example, -3 is negated and shown
             ' as "3 days ago", and -1 has its own wording.
-            Dim NbDays As Integer = DateDiff(DateInterval.Day, Date.UtcNow.Date, CustomerUser.DateEnd.Date)
+            Dim NbDays As Integer = DateDiff(DateInterval.Day, Date.UtcNow.Date, Plugin.CustomerUser.DateEnd.Date)
             If NbDays = -1 Then
                 ToolStripStatusLabel1.ForeColor = Color.DarkRed
                 ToolStripStatusLabel1.Text = "Your subscription expired yesterday!"
@@ -425,7 +425,7 @@ Public Class frmMain
     Private Sub bgwGetUnsyncedResults_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwGetUnsyncedResults.DoWork
         If ServiceClient Is Nothing Then Exit Sub
         If currentForm IsNot Nothing Then
-            lstFormResultsNotAlreadyImported = ServiceClient.GetFormResultsNotAlreadyImported(currentForm.ID, CustomerUser.APIKey)
+            lstFormResultsNotAlreadyImported = ServiceClient.GetFormResultsNotAlreadyImported(currentForm.ID, Plugin.CustomerUser.APIKey)
             currentLastSession = ServiceClient.GetLastImportSession(currentForm.ID)
         End If
 
@@ -473,7 +473,7 @@ Public Class frmMain
     Private Sub EditSettings(ByVal Form As AutoForms.AutoForm)
         If Form Is Nothing Then Exit Sub
         frmToOpen = Form
-        Dim tmr As New Windows.Forms.Timer
+        Dim tmr As New System.Windows.Forms.Timer
         tmr.Enabled = True
         tmr.Interval = 500
         AddHandler tmr.Tick, AddressOf tmr_tick
@@ -497,8 +497,8 @@ Public Class frmMain
             ' The timer is stopped and its handler removed before ShowDialog, because a modal
             ' dialog keeps pumping messages and the next tick would otherwise open a second
             ' settings window.
-            CType(Sender, Windows.Forms.Timer).Enabled = False
-            RemoveHandler CType(Sender, Windows.Forms.Timer).Tick, AddressOf tmr_tick
+            CType(Sender, System.Windows.Forms.Timer).Enabled = False
+            RemoveHandler CType(Sender, System.Windows.Forms.Timer).Tick, AddressOf tmr_tick
             Dim EditSettingsForm As New frmImportSettings(Me, frmToOpen.Name)
             EditSettingsForm.ShowDialog()
         End If
@@ -523,7 +523,7 @@ Public Class frmMain
 
     Private Sub mnuEditImportSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditImportSettings.Click
         ' Non-administrators are let in when the DISABLE_ADMINBLOCK setting converts to True.
-        If isAdministrator(ACTAPPL) OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.DISABLE_ADMINBLOCK_IMPORTSETTINGS) Then
+        If UserRoles.isAdministrator(ACTAPPL) OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.DISABLE_ADMINBLOCK_IMPORTSETTINGS) Then
             'Allow
             EditSettings()
         Else
@@ -533,7 +533,7 @@ Public Class frmMain
 #End Region
 
     Private Sub mnuResetImportData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuResetImportData.Click
-        If isAdministrator(ACTAPPL) OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.DISABLE_ADMINBLOCK_RESETIMPORTS) Then
+        If UserRoles.isAdministrator(ACTAPPL) OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.DISABLE_ADMINBLOCK_RESETIMPORTS) Then
             'Allow
             If currentForm IsNot Nothing Then
                 Dim ResetData As New frmResetImportData(Me)
@@ -559,10 +559,10 @@ Public Class frmMain
 
     Private Sub mnuSubscribe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSubscribe.Click
         Dim fr As New frmBuySubscription
-        If fr.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If fr.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim NewDateEnd As Date
             Dim ErrorMsg As String = Nothing
-            If ServiceClient.RegisterTransactionCode(CustomerUser.CustomerID, CustomerUser.APIKey, fr.ReturnedTransactionCode, fr.ReturnedPhoneNumber, NewDateEnd, ErrorMsg) Then
+            If ServiceClient.RegisterTransactionCode(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, fr.ReturnedTransactionCode, fr.ReturnedPhoneNumber, NewDateEnd, ErrorMsg) Then
                 MessageBox.Show(String.Format("Your subscription is active until {0}! Please restart ACT!", Format(NewDateEnd, "Long Date")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' Only Subscribe is hidden here. Extend stays hidden until Form1_Load runs again
                 ' and checks ServiceType.
@@ -575,10 +575,10 @@ Public Class frmMain
 
     Private Sub mnuExtend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExtend.Click
         Dim fr As New frmExtendSubscription
-        If fr.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If fr.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim NewDateEnd As Date
             Dim ErrorMsg As String = Nothing
-            If ServiceClient.RegisterTransactionCode(CustomerUser.CustomerID, CustomerUser.APIKey, fr.ReturnedTransactionCode, fr.ReturnedPhoneNumber, NewDateEnd, ErrorMsg) Then
+            If ServiceClient.RegisterTransactionCode(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, fr.ReturnedTransactionCode, fr.ReturnedPhoneNumber, NewDateEnd, ErrorMsg) Then
                 MessageBox.Show(String.Format("Your subscription is now active until {0}!", Format(NewDateEnd, "Long Date")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 MessageBox.Show(ErrorMsg, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -601,7 +601,7 @@ Public Class frmMain
 
     Private Sub mnuMemoryManagement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMemoryManagement.Click
         Dim frmMM As New frmMemoryManagementOptions
-        If frmMM.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frmMM.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' OK replaces the shared service client, so later server calls use the new one.
             ServiceClient = GetAutoFormsServiceClient()
         End If
@@ -624,7 +624,7 @@ Public Class frmMain
             MessageBox.Show("You need to create at least 2 forms before being able to create a form series!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
             Dim frm As New frmAddFormSeries(Nothing, existingForms, Me)
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 If frm.returnedFormSeries IsNot Nothing Then
                     LoadFormsFromServer(frm.returnedFormSeries.Name)
                 Else
@@ -639,7 +639,7 @@ Public Class frmMain
 
         If currentFormSeries Is Nothing Then Exit Sub
         Dim frm As New frmAddFormSeries(currentFormSeries, existingForms, Me)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             If frm.returnedFormSeries IsNot Nothing Then
                 LoadFormsFromServer(frm.returnedFormSeries.DisplayName)
             Else
@@ -659,9 +659,9 @@ Public Class frmMain
     Private Sub mnuDeleteFormSeries_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteFormSeries.Click
 
         If currentFormSeries IsNot Nothing Then
-            Dim result As Windows.Forms.DialogResult = MessageBox.Show(String.Format("Are you sure you want to delete the series called ""{0}""?", currentFormSeries.Name), ThisAddon.Name, _
+            Dim result As System.Windows.Forms.DialogResult = MessageBox.Show(String.Format("Are you sure you want to delete the series called ""{0}""?", currentFormSeries.Name), ThisAddon.Name, _
                            MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-            If result <> Windows.Forms.DialogResult.Yes Then Exit Sub
+            If result <> System.Windows.Forms.DialogResult.Yes Then Exit Sub
             If ServiceClient.DeleteFormSeries(currentFormSeries) Then
                 MessageBox.Show("The form series has been successfully deleted.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 LoadFormsFromServer(ThisAddon.ApplicationSettings.GetSetting(AppSettings.LASTFORM))
@@ -691,8 +691,8 @@ Public Class frmMain
     Private Sub mnuDuplicateForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDuplicateForm.Click
 
         Dim frm As New frmNewName(Me, True, False, Nothing)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim NewForm As AutoForms.AutoForm = ServiceClient.DuplicateForm(CustomerUser.CustomerID, CustomerUser.APIKey, DirectCast(Me.cboForms.SelectedItem, AutoForms.AutoForm), frm.txtName.Text)
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            Dim NewForm As AutoForms.AutoForm = ServiceClient.DuplicateForm(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, DirectCast(Me.cboForms.SelectedItem, AutoForms.AutoForm), frm.txtName.Text)
             If NewForm IsNot Nothing Then
                 MessageBox.Show("The form has been successfully duplicated.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 LoadFormsFromServer(NewForm.Name)
@@ -710,8 +710,8 @@ Public Class frmMain
     Private Sub mnuDuplicateFormSeries_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDuplicateFormSeries.Click
 
         Dim frm As New frmNewName(Me, False, False, Nothing)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim NewFormSeries As AutoForms.FormSeries = ServiceClient.DuplicateFormSeries(CustomerUser.CustomerID, CustomerUser.APIKey, DirectCast(Me.cboForms.SelectedItem, AutoForms.FormSeries), frm.txtName.Text)
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            Dim NewFormSeries As AutoForms.FormSeries = ServiceClient.DuplicateFormSeries(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, DirectCast(Me.cboForms.SelectedItem, AutoForms.FormSeries), frm.txtName.Text)
             If NewFormSeries IsNot Nothing Then
                 MessageBox.Show("The form series has been successfully duplicated.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 LoadFormsFromServer(NewFormSeries.Name)
@@ -726,7 +726,7 @@ Public Class frmMain
     Private Sub mnuRenameForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRenameForm.Click
 
         Dim frm As New frmNewName(Me, True, True, DirectCast(Me.cboForms.SelectedItem, AutoForms.AutoForm).Name)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim NewForm As AutoForms.AutoForm = ServiceClient.RenameForm(DirectCast(Me.cboForms.SelectedItem, AutoForms.AutoForm), frm.txtName.Text)
             If NewForm IsNot Nothing Then
                 MessageBox.Show("The form has been successfully renamed.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -741,7 +741,7 @@ Public Class frmMain
     Private Sub mnuRenameFormSeries_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRenameFormSeries.Click
 
         Dim frm As New frmNewName(Me, False, True, DirectCast(Me.cboForms.SelectedItem, AutoForms.FormSeries).Name)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim NewFormSeries As AutoForms.FormSeries = ServiceClient.RenameFormSeries(DirectCast(Me.cboForms.SelectedItem, AutoForms.FormSeries), frm.txtName.Text)
             If NewFormSeries IsNot Nothing Then
                 MessageBox.Show("The form series has been successfully renamed.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -807,7 +807,7 @@ Public Class frmMain
                 If frm.ShowDialog = DialogResult.OK Then
                     ' The cache entry is dropped so the next Basic Details edit counts this form's
                     ' uploads again.
-                    AllFormsUploadCount = ServiceClient.GetAllUploadedCount(CustomerUser.APIKey)
+                    AllFormsUploadCount = ServiceClient.GetAllUploadedCount(Plugin.CustomerUser.APIKey)
                     'Remove item from dic so it will be count again
                     If dicFormID_UploadCount.ContainsKey(currentForm.ID) Then
                         dicFormID_UploadCount.Remove(currentForm.ID)
@@ -828,7 +828,7 @@ Public Class frmMain
         ' Abort from the upload manager sets this window's DialogResult to OK, which closes it
         ' when it was shown modally.
         If frm.ShowDialog = DialogResult.Abort Then
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
             Try
                 ACTAPPL.RefreshLoadedViews()
@@ -882,7 +882,7 @@ Public Class frmMain
 
             Dim frm As New frmAddEditFormBasicDetails(currentForm, existingForms, existingFormNames, NoUpload)
             Try
-                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     If frm.returnedForm IsNot Nothing Then
                         LoadFormsFromServer(frm.returnedForm.DisplayName)
                     Else
@@ -899,8 +899,8 @@ Public Class frmMain
         Dim fr As New frmEditStyle(currentForm)
         ' On Cancel the form is fetched again from the server, so changes the style dialog made to
         ' the passed object are dropped.
-        If fr.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
-            currentForm = ServiceClient.GetForm(currentForm.ID, CustomerUser.APIKey)
+        If fr.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then
+            currentForm = ServiceClient.GetForm(currentForm.ID, Plugin.CustomerUser.APIKey)
         End If
     End Sub
 
@@ -910,12 +910,12 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuSync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSync.Click
-        If Not isAdministrator(ACTAPPL) Then
+        If Not UserRoles.isAdministrator(ACTAPPL) Then
             MessageBox.Show("Sorry. You need to be an administrator of the database!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
         Dim frm As New frmSyncOptions(ACTAPPL, ThisAddon)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' The registry value is named after the core database name and defaults to that name.
             ' The forms are reloaded only when it differs, ignoring case, and "" selects the first
             ' item.
@@ -978,7 +978,7 @@ Public Class frmMain
     Private Sub mnuTicketNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTicketNumber.Click
         If CustomerUserStatus.AccountType = CustomerStatus.TypeOfPaidAccount.Pro Then
             Dim frm As New frmTicketNumber(Me)
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 ' Reloads by DisplayName so the same item is selected again.
                 LoadFormsFromServer(DirectCast(cboForms.SelectedItem, AutoForm).DisplayName)
             End If
@@ -989,7 +989,7 @@ Public Class frmMain
 
     Private Sub mnuOptinSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptinSettings.Click
         Dim frm As New frmOptinSettings(Me)
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             LoadFormsFromServer(DirectCast(cboForms.SelectedItem, AutoForm).DisplayName)
         End If
     End Sub

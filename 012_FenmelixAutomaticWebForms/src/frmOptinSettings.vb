@@ -119,7 +119,7 @@ Public Class frmOptinSettings
             curvalue.Data = curValue2
         End If
         Try
-            response = ServiceClient.SetDoubleOptInSettings(currentForm.ID, CustomerUser.APIKey, curvalue)
+            response = ServiceClient.SetDoubleOptInSettings(currentForm.ID, Plugin.CustomerUser.APIKey, curvalue)
         Catch ex As Exception
             TreatConnectionIssues(ex)
         End Try
@@ -128,7 +128,7 @@ Public Class frmOptinSettings
         If response = True Then
             Windows.Forms.MessageBox.Show("Your opt-in settings have been successfully updated on AutomaticWebForms.com server!", ThisAddon.Name, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
             'update local object:
-            currentForm.DoubleOptinSettings = ServiceClient.GetDoubleOptInSettings(currentForm.ID, CustomerUser.APIKey)
+            currentForm.DoubleOptinSettings = ServiceClient.GetDoubleOptInSettings(currentForm.ID, Plugin.CustomerUser.APIKey)
             ' With close False, as after a form switch, the dialog stays open.
             If close = True Then
                 DialogResult = Windows.Forms.DialogResult.OK
@@ -158,7 +158,7 @@ Public Class frmOptinSettings
     End Sub
 
     Private Sub btnHTMLThankYou_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHTMLThankYou.Click
-        Dim form As New frmEditLabel(CType(btnHTMLThankYou.Tag, String), "Edit Thank You Message")
+        Dim form As New frmHTMLEditor(CType(btnHTMLThankYou.Tag, String), "Edit Thank You Message")
         If form.ShowDialog = Windows.Forms.DialogResult.OK Then
             btnHTMLThankYou.Tag = form.ReturnedText
         End If

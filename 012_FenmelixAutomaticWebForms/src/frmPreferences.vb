@@ -23,7 +23,7 @@ Public Class frmPreferences
             If IO.Directory.Exists(txtFolder.Text) Then
                 .SelectedPath = txtFolder.Text
             End If
-            If .ShowDialog = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 txtFolder.Text = .SelectedPath
             End If
         End With
@@ -33,7 +33,7 @@ Public Class frmPreferences
         ' Nothing is saved unless the folder exists; returning without a DialogResult keeps the
         ' dialog open for correction.
         If IO.Directory.Exists(txtFolder.Text) = False Then
-            MessageBox.Show("The Data folder does not exist or is not accessible!", Plugin.ThisAddon.Name, Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("The Data folder does not exist or is not accessible!", Plugin.ThisAddon.Name, System.Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
             txtFolder.Focus()
 
             Return
@@ -43,11 +43,11 @@ Public Class frmPreferences
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.STYLE_FOLDER, txtFolder.Text, _
       Fenmelix.ACTExpo.ApplicationSettings.Location.Local)
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 End Class

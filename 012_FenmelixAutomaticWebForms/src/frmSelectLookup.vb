@@ -46,10 +46,10 @@ Public Class frmSelectLookup
       ThisAddon.ApplicationSettings.SetSetting(AppSettings.DISPLAY_IN_LIST, chkDisplayInList.Checked, ApplicationSettings.Location.Database)
 
       ' The designer gives this button DialogResult Cancel, so this line is what reports OK.
-      Me.DialogResult = Windows.Forms.DialogResult.OK
+      Me.DialogResult = System.Windows.Forms.DialogResult.OK
    End Sub
 
    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-      Me.DialogResult = Windows.Forms.DialogResult.Cancel
+      Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
    End Sub
 End Class

@@ -49,7 +49,7 @@ Public Class frmValidationSettings
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 
     End Sub
 
@@ -58,7 +58,7 @@ Public Class frmValidationSettings
         ' Save runs before currentForm is reassigned, so pending edits go to the previously
         ' selected form. The first selection never gets here because bDirty is still False.
         If Me.bDirty Then
-            If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
                 Me.Save(False)
             End If
         End If
@@ -128,7 +128,7 @@ Public Class frmValidationSettings
             MessageBox.Show("Your validation settings have been successfully updated on AutomaticWebForms.com server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' When saving on a form switch, the dialog stays open; on failure it stays open too.
             If close Then
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
             End If
         Else
             MessageBox.Show("Unable to update your validation settings on AutomaticWebForms.com server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)

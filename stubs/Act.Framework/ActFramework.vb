@@ -29,6 +29,8 @@ Namespace Act.Framework
         Public ReadOnly Property Fields As New Database.FieldDescriptorManager(Me)
         Public ReadOnly Property Preferences As New Preferences.PreferenceManager(Me)
         Public ReadOnly Property CalendarDelegates As New CalendarDelegates.CalendarDelegateManager(Me)
+        Public ReadOnly Property ActivitySeries As New ActivitySeries.ActivitySeriesTemplateManager()
+        Public ReadOnly Property Associations As New Associations.AssociationsManager(Me)
 
         ''' <summary>The OLE DB connection string of the open database for the logged-on user.</summary>
         Public ReadOnly Property CurrentACTOLEDB2 As String

@@ -8,10 +8,23 @@ Namespace DevComponents.DotNetBar
             MyBase.New(New ToolStripControlHost(control), name, control.Text)
         End Sub
 
-        Public ReadOnly Property Control As Control
+        ''' <summary>An item whose control is set afterwards (held in a panel of its size).</summary>
+        Public Sub New()
+            Me.New("", New Panel() With {.Margin = Padding.Empty})
+        End Sub
+
+        Public Property Control As Control
             Get
-                Return CType(ToolStripItem, ToolStripControlHost).Control
+                Dim shown = CType(ToolStripItem, ToolStripControlHost).Control
+                Return If(TypeOf shown Is Panel AndAlso shown.Controls.Count = 1, shown.Controls(0), shown)
             End Get
+            Set(ByVal value As Control)
+                Dim holder = CType(ToolStripItem, ToolStripControlHost).Control
+                holder.Controls.Clear()
+                holder.Size = value.Size
+                AddHandler value.SizeChanged, Sub() holder.Size = value.Size
+                holder.Controls.Add(value)
+            End Set
         End Property
     End Class
 End Namespace

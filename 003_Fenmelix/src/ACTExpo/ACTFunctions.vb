@@ -65,17 +65,20 @@ Namespace ACTExpo
             Contacts = 5
             ContactsView = 5
             ContactList = 5
+            ContactDetailsFront = 5
             vtCompanyList = 6
             CompanyListView = 6
             Companies = 6
             CompaniesView = 6
             All_Companies = 6
             CompanyList = 6
+            CompanyDetailsFront = 6
             Groups = 7
             GroupListView = 7
             GroupList = 7
             GroupsView = 7
             vtGroupList = 7
+            GroupDetailsFront = 7
             OpportunityList = 8
             OpportunityListView = 8
             Opportunities = 8
@@ -84,6 +87,7 @@ Namespace ACTExpo
             ViewOpportunityGrid = 8
             vtOpportunitiesList = 8
             Sales = 8
+            OpportunityDetailsFront = 8
             Tasks = 9
             TaskListView = 9
             TaskList = 9
@@ -114,6 +118,7 @@ Namespace ACTExpo
             ActivityView = 18
             Apps = 19
             AttachmentView = 20
+            ActivityMainFileAttachment = 20
             Boomerang_Automation = 21
             BusinessProcessView = 22
             CDTC_ATTENDEE_VIEW = 23
@@ -128,10 +133,12 @@ Namespace ACTExpo
             CompaniesHistory = 32
             CompaniesTree = 33
             CompanyAttachmentsView = 34
+            CompanyMainFileAttachment = 34
             CompanyDivision = 35
             CompanyNotesView = 36
             Company_Insert = 37
             ContactAttachmentsView = 38
+            ContactMainFileAttachment = 38
             ContactGroup_Details = 39
             ContactGroup_Insert = 40
             ContactMultiGroup_Details = 41
@@ -150,6 +157,7 @@ Namespace ACTExpo
             GlobalContacts = 54
             Grid = 55
             GroupAttachmentsView = 56
+            GroupMainFileAttachment = 56
             GroupByView = 57
             GroupNotesView = 58
             GroupsCalendar = 59
@@ -175,6 +183,7 @@ Namespace ACTExpo
             Operations = 79
             OpportunitiesHistory = 80
             OpportunityAttachmentsView = 81
+            OpportunityMainFileAttachment = 81
             OpportunityLinksView = 82
             OpportunityNotesView = 83
             OpportunityPartnerView = 84

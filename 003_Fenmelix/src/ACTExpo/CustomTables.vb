@@ -64,7 +64,7 @@ Public Class CustomTable
     ''' With isReal the internal field name is compared, otherwise the display name. The comparison
     ''' ignores case, the first match wins, and Nothing is returned when no field matches.
     ''' </summary>
-    Public ReadOnly Property GetFieldDescriptor(ByVal Name As String, ByVal isReal As Boolean) As Act.Framework.ComponentModel.DBFieldDescriptor
+    Public ReadOnly Property GetFieldDescriptor(ByVal Name As String, Optional ByVal isReal As Boolean = False) As Act.Framework.ComponentModel.DBFieldDescriptor
         Get
             For Each desc As DBFieldDescriptor In FieldDescriptors
                 If isReal Then

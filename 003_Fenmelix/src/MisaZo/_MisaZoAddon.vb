@@ -45,6 +45,11 @@ Namespace ACTExpo
          Unknown = CurrentUser
          ' The Excel Quote-Invoice Maker add-on's name: the user's settings (the server's are not rebuilt).
          UserAndServer = CurrentUser
+         ' The Automatic Web Forms add-on's names: the user's settings (UserSettings, UserApp, Local) and the machine's (Machine).
+         UserSettings = CurrentUser
+         UserApp = CurrentUser
+         Local = CurrentUser
+         Machine = LocalMachine
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

@@ -27,10 +27,49 @@ Namespace Act.Framework.Activities
         End Property
 
         ''' <summary>Its priority (the Priority field), Nothing when not set.</summary>
-        Public ReadOnly Property Priority As ActivityPriority
+        Public Property Priority As ActivityPriority
             Get
                 Return If(Row.Table.Columns.Contains("Priority"), Framework?.Activities.GetActivityPriority(Row("Priority").ToString()), Nothing)
             End Get
+            Set(ByVal value As ActivityPriority)
+                SetColumn("Priority", value?.Name)
+            End Set
+        End Property
+
+        Private Sub SetColumn(ByVal column As String, ByVal value As String)
+            If Not Row.Table.Columns.Contains(column) Then Row.Table.Columns.Add(column, GetType(String))
+            Row(column) = If(value, CObj(DBNull.Value))
+        End Sub
+
+        ''' <summary>The user whose calendar holds it (ORGANIZERID).</summary>
+        Public Property Organizer As CalendarDelegates.CalendarDelegateGrantor
+            Get
+                Dim id = If(Row.Table.Columns.Contains("ORGANIZERID"), Row("ORGANIZERID").ToString(), "")
+                Dim user = Framework?.Store.Users.FirstOrDefault(Function(u) u.ID.ToString() = id)
+                Return If(user Is Nothing, Nothing, New CalendarDelegates.CalendarDelegateGrantor(user))
+            End Get
+            Set(ByVal value As CalendarDelegates.CalendarDelegateGrantor)
+                SetColumn("ORGANIZERID", value?.User.ID.ToString())
+            End Set
+        End Property
+
+        ''' <summary>The user who scheduled it (CREATEUSERID).</summary>
+        Public Sub SetCreateUserID(ByVal id As Guid)
+            SetColumn("CREATEUSERID", id.ToString())
+        End Sub
+
+        ''' <summary>Whether an alarm rings before it (a lead time, LEADMINUTES, of 0 or more).</summary>
+        Public Property IsAlarmed As Boolean
+            Get
+                Return LeadMinutes >= 0
+            End Get
+            Set(ByVal value As Boolean)
+                If Not value Then
+                    LeadMinutes = -1
+                ElseIf LeadMinutes < 0 Then
+                    LeadMinutes = 0
+                End If
+            End Set
         End Property
 
         Public ReadOnly Property ActivityId As Guid
@@ -81,10 +120,13 @@ Namespace Act.Framework.Activities
             Return Row.Table.Columns.Contains(column) AndAlso String.Equals(Row(column).ToString(), id.ToString(), StringComparison.OrdinalIgnoreCase)
         End Function
 
-        Public ReadOnly Property Regarding As String
+        Public Property Regarding As String
             Get
                 Return If(Row.Table.Columns.Contains("REGARDING"), Row("REGARDING").ToString(), "")
             End Get
+            Set(ByVal value As String)
+                SetColumn("REGARDING", value)
+            End Set
         End Property
 
         Public Property LeadMinutes As Integer
@@ -125,10 +167,13 @@ Namespace Act.Framework.Activities
         End Property
 
         ''' <summary>An activity with no time of day (TIMELESS is true).</summary>
-        Public ReadOnly Property IsTimeless As Boolean
+        Public Property IsTimeless As Boolean
             Get
                 Return Row.Table.Columns.Contains("TIMELESS") AndAlso String.Equals(Row("TIMELESS").ToString(), "true", StringComparison.OrdinalIgnoreCase)
             End Get
+            Set(ByVal value As Boolean)
+                SetColumn("TIMELESS", If(value, "true", "false"))
+            End Set
         End Property
 
         ''' <summary>The names of its type and priority ("" when it has none).</summary>
@@ -221,10 +266,13 @@ Namespace Act.Framework.Activities
         End Function
 
         ''' <summary>Its type; Nothing when it has none.</summary>
-        Public ReadOnly Property Type As ActivityType
+        Public Property Type As ActivityType
             Get
                 Return Framework?.Activities.GetActivityType(ActivityTypeId)
             End Get
+            Set(ByVal value As ActivityType)
+                SetColumn("Type", value?.Name)
+            End Set
         End Property
 
         ''' <summary>The contacts it is scheduled with, by their keys.</summary>

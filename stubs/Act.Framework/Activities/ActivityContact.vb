@@ -13,5 +13,10 @@ Namespace Act.Framework.Activities
         Friend Sub New(ByVal key As Guid, ByVal companyName As String)
             Me.Key = key : Me.CompanyName = companyName
         End Sub
+
+        ''' <summary>A contact read as the contact an activity is scheduled with.</summary>
+        Public Shared Widening Operator CType(ByVal contact As Contacts.Contact) As ActivityContact
+            Return New ActivityContact(contact.ID, contact.Company)
+        End Operator
     End Class
 End Namespace

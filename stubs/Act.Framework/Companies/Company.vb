@@ -40,6 +40,22 @@ Namespace Act.Framework.Companies
             End Get
         End Property
 
+        ''' <summary>Links the contacts to the company (their COMPANYID and company name).</summary>
+        Public Sub AppendStaticContacts(ByVal contacts As Contacts.ContactList)
+            For Each c In contacts
+                c.SetColumn("COMPANYID", ID.ToString())
+                c.SetColumn("COMPANYNAME", Name)
+            Next
+        End Sub
+
+        ''' <summary>The company's contacts become exactly these.</summary>
+        Public Sub SetStaticContacts(ByVal contacts As Contacts.ContactList)
+            For Each c In GetContacts(Nothing).Where(Function(x) Not contacts.Any(Function(y) y.ID = x.ID))
+                c.SetColumn("COMPANYID", "")
+            Next
+            AppendStaticContacts(contacts)
+        End Sub
+
         Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList
             Return New Contacts.ContactList(From r In Framework.Store.Table("TBL_CONTACT").Rows.Cast(Of DataRow)() Where String.Equals(r("COMPANYID").ToString(), ID.ToString(), StringComparison.OrdinalIgnoreCase) Select New Contacts.Contact(Framework, r))
         End Function

@@ -9,6 +9,13 @@ Namespace Act.Framework.Companies
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new record; Update adds it to TBL_COMPANY.</summary>
+        Public Function CreateCompany() As Company
+            Dim row = Framework.Store.Table("TBL_COMPANY").NewRow()
+            row("ID") = Guid.NewGuid()
+            Return New Company(Framework, row)
+        End Function
+
         ''' <summary>The record as a list of one.</summary>
         Public Function GetCompanyAsCompanyList(ByVal record As Company) As CompanyList
             Return New CompanyList({record})
@@ -63,7 +70,7 @@ Namespace Act.Framework.Companies
         End Function
 
         ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
-        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+        Public Overrides Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_COMPANY", types).ToArray()
         End Function
 

@@ -9,6 +9,13 @@ Namespace Act.Framework.Contacts
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new record; Update adds it to TBL_CONTACT.</summary>
+        Public Function CreateContact() As Contact
+            Dim row = Framework.Store.Table("TBL_CONTACT").NewRow()
+            row("ID") = Guid.NewGuid()
+            Return New Contact(Framework, row)
+        End Function
+
         ''' <summary>Every record; the sort order is the data file's.</summary>
         Public Function GetContacts(ByVal sortCriteria As Object) As ContactList
             Return New ContactList(From r In Framework.Store.Table("TBL_CONTACT").Rows.Cast(Of DataRow)() Select New Contact(Framework, r))
@@ -72,7 +79,7 @@ Namespace Act.Framework.Contacts
         End Function
 
         ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
-        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+        Public Overrides Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_CONTACT", types).ToArray()
         End Function
 

@@ -2,6 +2,7 @@
 ' (the rows of its table in the stand-in database) and its fields.
 Namespace Act.Framework.CustomEntities
     Public Class CustomSubEntityManager(Of T As CustomSubEntity)
+        Inherits CustomEntityManager(Of T)
         Private ReadOnly Framework As ActFramework
         Private ReadOnly Entity As CustomEntityDescriptor
 
@@ -44,6 +45,10 @@ Namespace Act.Framework.CustomEntities
         ''' <summary>The table's records linked to the record, in the order of the sort criteria.</summary>
         Public Function GetCustomSubEntities(ByVal record As MutableEntities.MutableEntity, Optional ByVal sortCriteria As Object = Nothing) As CustomEntityList(Of T)
             Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria).Where(Function(e) e.IsFor(record)))
+        End Function
+
+        Public Overrides Function GetCustomEntitiesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As CustomEntityList(Of T)
+            Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria).Where(Function(e) If(ids, {}).Contains(e.ID)))
         End Function
 
         ''' <summary>A new record; Update adds it to the table.</summary>

@@ -60,5 +60,18 @@ Namespace Act.Framework.Database
         ''' <summary>The names some versions give a one-line number field and a check box.</summary>
         SingleLine1000 = Number
         CheckBox = YesNo
+        ' The names the web-forms add-on gives the host's storage types.
+        UtcDateTime = DateTime
+        UtcDate = DateOnly
+        MemoString = Memo
+        ExtendedString = Memo
+        Binary = Picture
+        SymbolicString = Character
+        RichString = Memo
+        Float = [Decimal]
+        SmallInt = Number
+        BLOB = Picture
+        Country = Character
+        CountryState = Character
     End Enum
 End Namespace

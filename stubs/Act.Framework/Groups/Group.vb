@@ -7,11 +7,24 @@ Namespace Act.Framework.Groups
             MyBase.New(framework, row)
         End Sub
 
-        Public ReadOnly Property Name As String
+        Public Property Name As String
             Get
                 Return Text("NAME")
             End Get
+            Set(ByVal value As String)
+                SetColumn("NAME", value)
+            End Set
         End Property
+
+        ''' <summary>The group's static opportunities become exactly these (TBL_OPPORTUNITY_GROUP).</summary>
+        Public Sub SetStaticOpportunities(ByVal opportunities As Opportunities.OpportunityList)
+            For Each o In Framework.Opportunities.GetOpportunitiesByGroup(ID)
+                o.UpdateGroups(Nothing, {ID})
+            Next
+            For Each o In opportunities
+                o.UpdateGroups({ID}, Nothing)
+            Next
+        End Sub
 
         ''' <summary>The parent group (PARENTID), Guid.Empty for a top-level group.</summary>
         Public ReadOnly Property ParentID As Guid

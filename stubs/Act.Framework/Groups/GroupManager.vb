@@ -9,6 +9,13 @@ Namespace Act.Framework.Groups
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new record; Update adds it to TBL_GROUP.</summary>
+        Public Function CreateGroup() As Group
+            Dim row = Framework.Store.Table("TBL_GROUP").NewRow()
+            row("ID") = Guid.NewGuid()
+            Return New Group(Framework, row)
+        End Function
+
         ''' <summary>The record as a list of one.</summary>
         Public Function GetGroupAsGroupList(ByVal record As Group) As GroupList
             Return New GroupList({record})
@@ -17,6 +24,11 @@ Namespace Act.Framework.Groups
         ''' <summary>Every record; the sort order is the data file's.</summary>
         Public Function GetGroups(ByVal sortCriteria As Object) As GroupList
             Return New GroupList(From r In StandInStore.Sorted(Framework.Store.Table("TBL_GROUP").Rows.Cast(Of DataRow)(), sortCriteria) Select New Group(Framework, r))
+        End Function
+
+        ''' <summary>The records that meet every filter criterion, sorted.</summary>
+        Public Function GetGroups(ByVal sortCriteria As Object, ByVal filters As IFilterCriteria()) As GroupList
+            Return New GroupList(GetGroups(sortCriteria).Where(Function(g) If(filters, {}).All(Function(f) f Is Nothing OrElse f.Matches(g))))
         End Function
 
         ''' <summary>The tagged groups of a list, sorted.</summary>
@@ -68,7 +80,7 @@ Namespace Act.Framework.Groups
         End Function
 
         ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
-        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+        Public Overrides Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_GROUP", types).ToArray()
         End Function
 

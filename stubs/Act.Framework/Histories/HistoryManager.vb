@@ -72,6 +72,11 @@ Namespace Act.Framework.Histories
             Return Framework.Store.FieldsOf("TBL_HISTORY", Nothing).ToArray()
         End Function
 
+        ''' <summary>The history field with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetFieldDescriptor(ByVal name As String) As ComponentModel.DBFieldDescriptor
+            Return GetFieldDescriptors().FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, name, StringComparison.OrdinalIgnoreCase))
+        End Function
+
         ''' <summary>A new history of a contact (stored by its Update), with a document attached or none.</summary>
         Public Function CreateHistory(ByVal contact As Contacts.Contact, ByVal activityId As Guid, ByVal type As HistoryType, ByVal isPrivate As Boolean, ByVal startTime As Date, ByVal endTime As Date, ByVal regarding As String, ByVal details As String, Optional ByVal attachment As SupplementalFiles.Attachment = Nothing) As History
             Return New History(Framework) With {.ContactList = New Contacts.ContactList({contact}), .ActivityClearedId = activityId, .HistoryType = type, .IsPrivate = isPrivate,

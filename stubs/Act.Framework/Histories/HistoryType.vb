@@ -40,7 +40,12 @@ Namespace Act.Framework.Histories
         ''' <summary>A history type of the host's own ("Library Document").</summary>
         Public Sub New(ByVal type As SystemHistoryType)
             Me.New(Text.RegularExpressions.Regex.Replace(type.ToString(), "(?<=[a-z])(?=[A-Z])", " "))
+            IsUserRecordable = False
         End Sub
+
+        ''' <summary>In use (the stand-in has no inactive types), and one a user records (not one of the host's own).</summary>
+        Public ReadOnly Property IsActive As Boolean = True
+        Public ReadOnly Property IsUserRecordable As Boolean = True
 
         Public Overrides Function ToString() As String
             Return Name

@@ -12,5 +12,7 @@ Namespace Act.Framework.Histories
         DocumentAttached
         ' A file attached on its own, without a history of its own (the Documents tab's).
         AttachmentOnly
+        ' A file attached by an add-on's import.
+        AttachedFile
     End Enum
 End Namespace

@@ -159,64 +159,11 @@ Namespace Act.Framework.Lookups
                 Case OperatorEnum.lessThan, OperatorEnum.IsLessThan : Return order < 0
                 Case OperatorEnum.lessThanOrEqualTo, OperatorEnum.IsLessOrEqualTo : Return order <= 0
                 Case OperatorEnum.srHasPattern, OperatorEnum.IsFilled : Return v <> ""
-                Case OperatorEnum.srHasNoPattern, OperatorEnum.IsEmpty, OperatorEnum.IsNotPopulated : Return v = ""
+                Case OperatorEnum.srHasNoPattern, OperatorEnum.IsEmpty, OperatorEnum.IsNotPopulated, OperatorEnum.IsNull : Return v = ""
                 Case OperatorEnum.IsTrue : Return Boolean.TryParse(v, Nothing) AndAlso CBool(v)
                 Case OperatorEnum.IsFalse : Return Not (Boolean.TryParse(v, Nothing) AndAlso CBool(v))
                 Case Else : Return False
             End Select
         End Function
-
-        Private Class ContactLookup
-            Implements Contacts.IContactSource
-
-            Public ReadOnly Property Contacts As Contacts.ContactList Implements Contacts.IContactSource.Contacts
-
-            Public Sub New(ByVal contacts As Contacts.ContactList)
-                Me.Contacts = contacts
-            End Sub
-
-            Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList Implements Contacts.IContactSource.GetContacts
-                Return Contacts
-            End Function
-        End Class
-
-        Private Class CompanyLookup
-            Implements Companies.ICompanySource
-            Private ReadOnly List As Companies.CompanyList
-
-            Public Sub New(ByVal list As Companies.CompanyList)
-                Me.List = list
-            End Sub
-
-            Public Function GetCompanies(ByVal sortCriteria As Object) As Companies.CompanyList Implements Companies.ICompanySource.GetCompanies
-                Return List
-            End Function
-        End Class
-
-        Private Class GroupLookup
-            Implements Groups.IGroupSource
-            Private ReadOnly List As Groups.GroupList
-
-            Public Sub New(ByVal list As Groups.GroupList)
-                Me.List = list
-            End Sub
-
-            Public Function GetGroups(ByVal sortCriteria As Object) As Groups.GroupList Implements Groups.IGroupSource.GetGroups
-                Return List
-            End Function
-        End Class
-
-        Private Class OpportunityLookup
-            Implements Opportunities.IOpportunitySource
-            Private ReadOnly List As Opportunities.OpportunityList
-
-            Public Sub New(ByVal list As Opportunities.OpportunityList)
-                Me.List = list
-            End Sub
-
-            Public Function GetOpportunities(ByVal sortCriteria As Object) As Opportunities.OpportunityList Implements Opportunities.IOpportunitySource.GetOpportunities
-                Return List
-            End Function
-        End Class
     End Class
 End Namespace

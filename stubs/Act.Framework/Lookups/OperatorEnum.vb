@@ -63,5 +63,8 @@ Namespace Act.Framework.Lookups
         LessEqual = lessThanOrEqualTo
         Equal = equalsTo
         NotEqual = notEqualsTo
+        ' The names the web-forms add-on gives: empty, and equal.
+        IsNull = 225
+        [Equals] = equalsTo
     End Enum
 End Namespace

@@ -4,5 +4,6 @@ Namespace Act.Framework.Lookups
     Public Enum ValueEnum
         Yes
         No
+        Empty
     End Enum
 End Namespace

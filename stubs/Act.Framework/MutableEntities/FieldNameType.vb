@@ -3,5 +3,6 @@
 Namespace Act.Framework.MutableEntities
     Public Enum FieldNameType
         Unknown
+        DisplayNameInEnglish
     End Enum
 End Namespace

@@ -38,10 +38,31 @@ Namespace Act.Framework.MutableEntities
             Return fd
         End Function
 
-        ''' <summary>Stores the changes; the stand-in keeps them in memory.</summary>
+        ''' <summary>Stores the changes; the stand-in keeps them in memory (a new record is added to its table).</summary>
         Public Overridable Sub Update()
+            If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
             Row.AcceptChanges()
         End Sub
+
+        ''' <summary>Not stored yet.</summary>
+        Public Overridable ReadOnly Property IsNew As Boolean
+            Get
+                Return Row.RowState = DataRowState.Detached
+            End Get
+        End Property
+
+        ''' <summary>Makes the user the record's manager (RECORD_MANAGER: the user's name).</summary>
+        Public Sub SetRecordManager(ByVal user As Users.User)
+            SetColumn("RECORD_MANAGER", user.DisplayName)
+        End Sub
+
+        ''' <summary>The ID of the record's manager; Guid.Empty when it has none.</summary>
+        Public ReadOnly Property RecordManagerID As Guid
+            Get
+                Dim manager = Text("RECORD_MANAGER")
+                Return If(Framework.Store.Users.FirstOrDefault(Function(u) u.DisplayName = manager)?.ID, Guid.Empty)
+            End Get
+        End Property
 
         Protected Function Text(ByVal column As String) As String
             If Not Row.Table.Columns.Contains(column) OrElse Row(column) Is DBNull.Value Then Return ""
@@ -68,7 +89,7 @@ Namespace Act.Framework.MutableEntities
             End Set
         End Property
 
-        Private Sub SetColumn(ByVal column As String, ByVal value As String)
+        Friend Sub SetColumn(ByVal column As String, ByVal value As String)
             If Not Row.Table.Columns.Contains(column) Then Row.Table.Columns.Add(column, GetType(String))
             Row(column) = value
         End Sub

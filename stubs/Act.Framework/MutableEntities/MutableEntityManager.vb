@@ -6,5 +6,7 @@ Namespace Act.Framework.MutableEntities
         Public MustOverride Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
         ''' <summary>The field of the record's manager (the user it belongs to).</summary>
         Public MustOverride Function GetRecordManagerFieldDescriptor() As ComponentModel.DBFieldDescriptor
+        ''' <summary>The records' fields whose type is one of the types (every field when none are given).</summary>
+        Public MustOverride Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
     End Class
 End Namespace

@@ -16,11 +16,19 @@ Namespace Act.Framework.Notes
             End Get
         End Property
 
-        Public ReadOnly Property NoteText As String
+        Public Property NoteText As String
             Get
                 Return If(Row.Table.Columns.Contains("REGARDING") AndAlso Not IsDBNull(Row("REGARDING")), CStr(Row("REGARDING")), "")
             End Get
+            Set(ByVal value As String)
+                SetColumn("REGARDING", value)
+            End Set
         End Property
+
+        Private Sub SetColumn(ByVal column As String, ByVal value As String)
+            If Not Row.Table.Columns.Contains(column) Then Row.Table.Columns.Add(column, GetType(String))
+            Row(column) = value
+        End Sub
 
         ''' <summary>The IDs the note holds in one link column.</summary>
         Friend Function Links(ByVal column As String) As List(Of String)
@@ -34,11 +42,15 @@ Namespace Act.Framework.Notes
         End Sub
 
         ''' <summary>Its date and time (NOTE_DATE, NOTE_TIME).</summary>
-        Public ReadOnly Property DisplayDate As Date
+        Public Property DisplayDate As Date
             Get
                 Dim d = If(IsDBNull(Row("NOTE_DATE")), Date.MinValue, CDate(Row("NOTE_DATE")))
                 Return If(Row.Table.Columns.Contains("NOTE_TIME") AndAlso Not IsDBNull(Row("NOTE_TIME")), d.Date + TimeSpan.Parse(CStr(Row("NOTE_TIME"))), d)
             End Get
+            Set(ByVal value As Date)
+                Row("NOTE_DATE") = value.Date
+                SetColumn("NOTE_TIME", value.ToString("HH:mm"))
+            End Set
         End Property
 
         ''' <summary>When it was written (CREATE_DATE), else its date.</summary>
@@ -49,19 +61,60 @@ Namespace Act.Framework.Notes
         End Property
 
         ''' <summary>The user named its record manager (RECORD_MANAGER).</summary>
-        Public ReadOnly Property ManageUserID As Guid
+        Public Property ManageUserID As Guid
             Get
                 Dim manager = If(Row.Table.Columns.Contains("RECORD_MANAGER") AndAlso Not IsDBNull(Row("RECORD_MANAGER")), CStr(Row("RECORD_MANAGER")), "")
                 Return If(Framework.Store.Users.FirstOrDefault(Function(u) u.DisplayName = manager)?.ID, Guid.Empty)
             End Get
+            Set(ByVal value As Guid)
+                SetColumn("RECORD_MANAGER", Framework.Store.Users.FirstOrDefault(Function(u) u.ID = value)?.DisplayName)
+            End Set
         End Property
 
-        ''' <summary>The user who wrote it: its record manager in the stand-in's data.</summary>
-        Public ReadOnly Property CreateUserID As Guid
+        ''' <summary>The user who wrote it (CREATEUSERID); its record manager where not set.</summary>
+        Public Property CreateUserID As Guid
             Get
-                Return ManageUserID
+                Dim id As Guid
+                Return If(Row.Table.Columns.Contains("CREATEUSERID") AndAlso Guid.TryParse(Row("CREATEUSERID").ToString(), id), id, ManageUserID)
             End Get
+            Set(ByVal value As Guid)
+                SetColumn("CREATEUSERID", value.ToString())
+            End Set
         End Property
+
+        ''' <summary>The contacts, companies and groups the note is linked to; setting one links the note to those only.</summary>
+        Public Property ContactList As Contacts.ContactList
+            Get
+                Return Framework.Contacts.GetContactsByID(Nothing, Links("CONTACTID").Select(Function(s) New Guid(s)).ToArray())
+            End Get
+            Set(ByVal value As Contacts.ContactList)
+                SetLinks("CONTACTID", value.Select(Function(c) c.ID.ToString()))
+            End Set
+        End Property
+
+        Public Property CompanyList As Companies.CompanyList
+            Get
+                Return Framework.Companies.GetCompaniesByID(Nothing, Links("COMPANYID").Select(Function(s) New Guid(s)).ToArray())
+            End Get
+            Set(ByVal value As Companies.CompanyList)
+                SetLinks("COMPANYID", value.Select(Function(c) c.ID.ToString()))
+            End Set
+        End Property
+
+        Public Property GroupList As Groups.GroupList
+            Get
+                Return Framework.Groups.GetGroupsByID(Nothing, Links("GROUPID").Select(Function(s) New Guid(s)).ToArray())
+            End Get
+            Set(ByVal value As Groups.GroupList)
+                SetLinks("GROUPID", value.Select(Function(g) g.ID.ToString()))
+            End Set
+        End Property
+
+        ''' <summary>Stores the note; a new one is added to TBL_NOTE.</summary>
+        Public Sub Update()
+            If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
+            Row.AcceptChanges()
+        End Sub
 
         Public ReadOnly Property ContactCount As Integer
             Get

@@ -12,6 +12,21 @@ Namespace Act.Framework.Notes
             Return Framework.Store.FieldsOf("TBL_NOTE", Nothing).ToArray()
         End Function
 
+        ''' <summary>The note field with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
+        Public Function GetFieldDescriptor(ByVal name As String) As ComponentModel.DBFieldDescriptor
+            Return GetFieldDescriptors().FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, name, StringComparison.OrdinalIgnoreCase))
+        End Function
+
+        ''' <summary>A new note dated now by the current user; Update adds it to TBL_NOTE.</summary>
+        Public Function CreateNote() As Note
+            Dim row = Framework.Store.Table("TBL_NOTE").NewRow()
+            row("ID") = Guid.NewGuid()
+            Dim n As New Note(Framework, row)
+            n.DisplayDate = Now
+            n.ManageUserID = Framework.CurrentUser.ID
+            Return n
+        End Function
+
         ''' <summary>The link column of a record's kind (CONTACTID ...).</summary>
         Private Shared Function LinkColumn(ByVal record As Object) As String
             If TypeOf record Is Companies.Company Then Return "COMPANYID"

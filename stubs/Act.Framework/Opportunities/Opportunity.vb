@@ -39,6 +39,33 @@ Namespace Act.Framework.Opportunities
             Return New Groups.GroupManager(Framework).GetGroupsByID(sortCriteria, Framework.Store.Linked("TBL_OPPORTUNITY_GROUP", "OPPORTUNITYID", ID, "GROUPID"))
         End Function
 
+        ''' <summary>Links the opportunity to the contacts, companies or groups with these IDs (rows of
+        ''' TBL_OPPORTUNITY_CONTACT, _COMPANY, _GROUP) and unlinks the removed ones.</summary>
+        Public Sub UpdateContacts(ByVal added As Guid(), ByVal removed As Guid())
+            Relink("TBL_OPPORTUNITY_CONTACT", "CONTACTID", added, removed)
+        End Sub
+
+        Public Sub UpdateCompanies(ByVal added As Guid(), ByVal removed As Guid())
+            Relink("TBL_OPPORTUNITY_COMPANY", "COMPANYID", added, removed)
+        End Sub
+
+        Public Sub UpdateGroups(ByVal added As Guid(), ByVal removed As Guid())
+            Relink("TBL_OPPORTUNITY_GROUP", "GROUPID", added, removed)
+        End Sub
+
+        Private Sub Relink(ByVal tableName As String, ByVal column As String, ByVal added As Guid(), ByVal removed As Guid())
+            Dim table = Framework.Store.Table(tableName)
+            Dim linked = Framework.Store.Linked(tableName, "OPPORTUNITYID", ID, column)
+            For Each r In table.Rows.Cast(Of DataRow)().Where(Function(x) x("OPPORTUNITYID").ToString() = ID.ToString() AndAlso If(removed, {}).Any(Function(g) g.ToString() = x(column).ToString())).ToList()
+                table.Rows.Remove(r)
+            Next
+            For Each g In If(added, {}).Distinct().Where(Function(x) Not linked.Contains(x))
+                Dim r = table.NewRow()
+                r("ID") = Guid.NewGuid() : r("OPPORTUNITYID") = ID.ToString() : r(column) = g.ToString()
+                table.Rows.Add(r)
+            Next
+        End Sub
+
         ''' <summary>Makes the products this opportunity's product lines (OPPORTUNITYID) and deletes the removed ones.</summary>
         Public Sub UpdateProducts(ByVal products As OpportunityProduct(), ByVal removed As OpportunityProduct())
             For Each p In If(products, {})
@@ -62,13 +89,6 @@ Namespace Act.Framework.Opportunities
                 Row("STAGE") = value?.Name
                 If value?.Process IsNot Nothing Then Row("PROCESS") = value.Process.Name
             End Set
-        End Property
-
-        ''' <summary>Not stored yet.</summary>
-        Public ReadOnly Property IsNew As Boolean
-            Get
-                Return Row.RowState = DataRowState.Detached
-            End Get
         End Property
 
         ''' <summary>Raised when the opportunity has been stored.</summary>

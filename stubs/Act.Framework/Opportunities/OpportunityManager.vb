@@ -9,6 +9,13 @@ Namespace Act.Framework.Opportunities
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new record; Update adds it to TBL_OPPORTUNITY.</summary>
+        Public Function CreateOpportunity() As Opportunity
+            Dim row = Framework.Store.Table("TBL_OPPORTUNITY").NewRow()
+            row("ID") = Guid.NewGuid()
+            Return New Opportunity(Framework, row)
+        End Function
+
         ''' <summary>The record as a list of one.</summary>
         Public Function GetOpportunityAsOpportunityList(ByVal record As Opportunity) As OpportunityList
             Return New OpportunityList({record})
@@ -17,6 +24,14 @@ Namespace Act.Framework.Opportunities
         ''' <summary>Every record; the sort order is the data file's.</summary>
         Public Function GetOpportunities(ByVal sortCriteria As Object) As OpportunityList
             Return New OpportunityList(From r In Framework.Store.Table("TBL_OPPORTUNITY").Rows.Cast(Of DataRow)() Select New Opportunity(Framework, r))
+        End Function
+
+        ''' <summary>The field of the opportunity records with this name ("TABLE.COLUMN") or display
+        ''' name, also after the record type ("Opportunity.Name"); Nothing when none.</summary>
+        Public Function GetOpportunityFieldDescriptor(ByVal name As String, Optional ByVal isName As Object = False) As OpportunityFieldDescriptor
+            Dim shown = If(name.StartsWith("Opportunity."), name.Substring(12), name)
+            Dim fd = Framework.Store.FieldsOf("TBL_OPPORTUNITY", Nothing).FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, shown, StringComparison.OrdinalIgnoreCase))
+            Return If(fd Is Nothing, Nothing, New OpportunityFieldDescriptor(fd))
         End Function
 
         ''' <summary>The records with these IDs, in the order of the sort criteria (else of the IDs).</summary>
@@ -46,7 +61,7 @@ Namespace Act.Framework.Opportunities
         End Function
 
         ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
-        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+        Public Overrides Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", types).ToArray()
         End Function
 

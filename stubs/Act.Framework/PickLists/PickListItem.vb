@@ -3,6 +3,8 @@
 Namespace Act.Framework.PickLists
     Public Class PickListItem
         Public ReadOnly Property Value As String
+        ''' <summary>Its description; the data file's lists hold none.</summary>
+        Public ReadOnly Property Description As String = ""
 
         Public Sub New(ByVal value As String)
             Me.Value = value

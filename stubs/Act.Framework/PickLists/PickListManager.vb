@@ -13,5 +13,10 @@ Namespace Act.Framework.PickLists
             If field Is Nothing OrElse String.IsNullOrEmpty(field.PickListName) Then Return Nothing
             Return Framework.Store.PickLists.FirstOrDefault(Function(p) String.Equals(p.Name, field.PickListName, StringComparison.OrdinalIgnoreCase))
         End Function
+
+        ''' <summary>The drop-down list of that name; Nothing when there is none.</summary>
+        Public Function GetPickListByName(ByVal name As String) As PickList
+            Return Framework.Store.PickLists.FirstOrDefault(Function(p) String.Equals(p.Name, name, StringComparison.OrdinalIgnoreCase))
+        End Function
     End Class
 End Namespace

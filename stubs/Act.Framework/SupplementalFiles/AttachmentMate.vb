@@ -8,5 +8,6 @@ Namespace Act.Framework.SupplementalFiles
         Standard
         FilePath
         Other
+        AttachmentFile = History
     End Enum
 End Namespace
