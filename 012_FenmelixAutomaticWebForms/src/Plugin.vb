@@ -147,6 +147,13 @@ Public Class Plugin
                 CurrentServer = 0
             End If
         End If
+        ' The setting WebFormsServerURL under HKCU\Software\Fenmelix names the local server (its
+        ' address in ServerAddress' local entry), else the maker's.
+        Dim localServer As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "WebFormsServerURL", Nothing))
+        If localServer <> String.Empty Then
+            ServerAddress(1) = localServer
+            CurrentServer = 1
+        End If
 
         ApplicationKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application")
         ' Looks up a registry value named after the current database. When there is none, the
@@ -1132,11 +1139,11 @@ Public Class Plugin
     Friend Shared Function IsImportAuthorized(ByVal svc As AutomaticFormServiceSoapClient, ByRef AllowedImportCount As Integer) As Boolean
         IsImportAuthorized = False
 
-        ' Relies on the declared order of TypeOfRegistration. Every value from
-        ' NotRegisteredAnymore upward takes the trial check. The ElseIf below is only reached if
-        ' RegisteredPaid and RegisteredCloseToRenew sort below NotRegisteredAnymore. Reordering
-        ' the enum changes who is allowed to import.
-        If CustomerUserStatus.RegistrationType >= CustomerStatus.TypeOfRegistration.NotRegisteredAnymore Then
+        ' Relies on the declared order of TypeOfRegistration. Every value from RegisteredTrial
+        ' upward (trial and expired accounts) takes the trial check. The ElseIf below is only
+        ' reached because RegisteredPaid and RegisteredCloseToRenew sort below RegisteredTrial.
+        ' Reordering the enum changes who is allowed to import.
+        If CustomerUserStatus.RegistrationType >= CustomerStatus.TypeOfRegistration.RegisteredTrial Then
             Dim isTrialOver As Boolean
             Try
                 ' AllowedImportCount is filled in by the server. If the call throws, isTrialOver

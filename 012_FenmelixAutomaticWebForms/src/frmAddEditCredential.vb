@@ -6,11 +6,11 @@ Public Class frmAddEditCredential
     Inherits System.Windows.Forms.Form
 
     Friend ReturnedCredential As AutoForms.Credential
-    Friend WithEvents txtUsername As New TextBox With {.Location = New Point(100, 12), .Size = New Size(200, 20)}
-    Friend WithEvents txtPassword As New TextBox With {.Location = New Point(100, 40), .Size = New Size(200, 20)}
-    Friend WithEvents chkActive As New CheckBox With {.Text = "Active", .Location = New Point(100, 66), .AutoSize = True, .Checked = True}
-    Friend WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(144, 94), .Size = New Size(75, 25)}
-    Friend WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(225, 94), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents txtUsername As New TextBox With {.Name = "txtUsername", .Location = New Point(100, 12), .Size = New Size(200, 20)}
+    Friend WithEvents txtPassword As New TextBox With {.Name = "txtPassword", .Location = New Point(100, 40), .Size = New Size(200, 20)}
+    Friend WithEvents chkActive As New CheckBox With {.Name = "chkActive", .Text = "Active", .Location = New Point(100, 66), .AutoSize = True, .Checked = True}
+    Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(144, 94), .Size = New Size(75, 25)}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(225, 94), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
     Private ReadOnly _credential As AutoForms.Credential
     Private ReadOnly _others As List(Of AutoForms.Credential)
 

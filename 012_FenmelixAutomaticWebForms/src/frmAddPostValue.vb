@@ -5,10 +5,10 @@
 Public Class frmAddPostValue
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents txtValue As New TextBox With {.Location = New Point(110, 12), .Size = New Size(220, 20)}
-    Friend WithEvents txtVariable As New TextBox With {.Location = New Point(110, 40), .Size = New Size(220, 20)}
-    Friend WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(174, 72), .Size = New Size(75, 25)}
-    Friend WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(255, 72), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents txtValue As New TextBox With {.Name = "txtValue", .Location = New Point(110, 12), .Size = New Size(220, 20)}
+    Friend WithEvents txtVariable As New TextBox With {.Name = "txtVariable", .Location = New Point(110, 40), .Size = New Size(220, 20)}
+    Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(174, 72), .Size = New Size(75, 25)}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(255, 72), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
     Private ReadOnly _item As ListViewItem
 
     Public Sub New()

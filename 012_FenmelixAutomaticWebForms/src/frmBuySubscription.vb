@@ -7,11 +7,11 @@ Public Class frmBuySubscription
 
     Friend ReturnedTransactionCode As String
     Friend ReturnedPhoneNumber As String
-    Friend WithEvents lnkPricing As New LinkLabel With {.Text = "See the plans and buy a subscription", .Location = New Point(12, 12), .AutoSize = True}
-    Friend WithEvents txtTransactionCode As New TextBox With {.Location = New Point(130, 40), .Size = New Size(220, 20)}
-    Friend WithEvents txtPhone As New TextBox With {.Location = New Point(130, 68), .Size = New Size(220, 20)}
-    Friend WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(194, 100), .Size = New Size(75, 25)}
-    Friend WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(275, 100), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents lnkPricing As New LinkLabel With {.Name = "lnkPricing", .Text = "See the plans and buy a subscription", .Location = New Point(12, 12), .AutoSize = True}
+    Friend WithEvents txtTransactionCode As New TextBox With {.Name = "txtTransactionCode", .Location = New Point(130, 40), .Size = New Size(220, 20)}
+    Friend WithEvents txtPhone As New TextBox With {.Name = "txtPhone", .Location = New Point(130, 68), .Size = New Size(220, 20)}
+    Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(194, 100), .Size = New Size(75, 25)}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(275, 100), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
 
     Public Sub New()
         Text = "Subscribe"

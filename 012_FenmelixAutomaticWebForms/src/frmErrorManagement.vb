@@ -6,9 +6,9 @@
 Public Class frmErrorManagement
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lvw As New ListView With {.Location = New Point(12, 32), .Size = New Size(460, 200), .View = View.Details, .FullRowSelect = True}
-    Friend WithEvents btnSkip As New Button With {.Text = "Never import them", .Location = New Point(236, 242), .Size = New Size(130, 25)}
-    Friend WithEvents btnClose As New Button With {.Text = "Close", .Location = New Point(372, 242), .Size = New Size(100, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents lvw As New ListView With {.Name = "lvw", .Location = New Point(12, 32), .Size = New Size(460, 200), .View = View.Details, .FullRowSelect = True}
+    Friend WithEvents btnSkip As New Button With {.Name = "btnSkip", .Text = "Never import them", .Location = New Point(236, 242), .Size = New Size(130, 25)}
+    Friend WithEvents btnClose As New Button With {.Name = "btnClose", .Text = "Close", .Location = New Point(372, 242), .Size = New Size(100, 25), .DialogResult = DialogResult.Cancel}
     Private ReadOnly _results As List(Of AutoForms.FormResult)
     Private ReadOnly _session As AutoForms.ImportSession
 

@@ -6,8 +6,8 @@
 Public Class frmIdentifyParentRecord
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents btnOK As New Button With {.Text = "Do not import", .Location = New Point(150, 86), .Size = New Size(110, 25), .DialogResult = DialogResult.OK}
-    Friend WithEvents btnCancel As New Button With {.Text = "Identify the record", .Location = New Point(266, 86), .Size = New Size(130, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "Do not import", .Location = New Point(150, 86), .Size = New Size(110, 25), .DialogResult = DialogResult.OK}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Identify the record", .Location = New Point(266, 86), .Size = New Size(130, 25), .DialogResult = DialogResult.Cancel}
 
     Public Sub New()
         Text = "Identify the Parent Record"

@@ -13,51 +13,51 @@ Imports Fenmelix.AutomaticWebForms.AutoForms
 Public Class frmImportSettings
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents cboForms As New ComboBox With {.Location = New Point(60, 10), .Size = New Size(300, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents tc As New TabControl With {.Location = New Point(12, 40), .Size = New Size(520, 300)}
-    Friend WithEvents cboDup1 As New ComboBox With {.Location = New Point(120, 15), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents cboDup2 As New ComboBox With {.Location = New Point(120, 42), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents cboDup3 As New ComboBox With {.Location = New Point(120, 69), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents rbAlwaysAsk As New RadioButton With {.Text = "Always ask what to do", .Location = New Point(12, 110), .AutoSize = True, .Checked = True}
-    Friend WithEvents rbAlwaysIgnore As New RadioButton With {.Text = "Always import as a new record", .Location = New Point(12, 135), .AutoSize = True}
-    Friend WithEvents rbUpdateOnlyIfOneMatch As New RadioButton With {.Text = "Update the record when exactly one matches, else ask", .Location = New Point(12, 160), .AutoSize = True}
-    Friend WithEvents chkAddToGroup As New CheckBox With {.Text = "Add the imported records to a group:", .Location = New Point(12, 15), .AutoSize = True}
-    Friend WithEvents rbExistingGroup As New RadioButton With {.Text = "Existing group:", .Location = New Point(30, 45), .AutoSize = True}
-    Friend WithEvents cboGroups As New ComboBox With {.Location = New Point(160, 43), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents rbNewGroup As New RadioButton With {.Text = "New group named:", .Location = New Point(30, 75), .AutoSize = True, .Checked = True}
-    Friend WithEvents txtNewGroupSyntax As New TextBox With {.Location = New Point(160, 73), .Size = New Size(250, 20)}
-    Friend WithEvents chkCreateHistory As New CheckBox With {.Text = "Record a history:", .Location = New Point(12, 15), .AutoSize = True}
-    Friend WithEvents cboHistoryResults As New ComboBox With {.Location = New Point(160, 13), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents txtHistoryRegardingSyntax As New TextBox With {.Location = New Point(160, 42), .Size = New Size(250, 20)}
-    Friend WithEvents chkCreateHistoryOptin As New CheckBox With {.Text = "Record the opt-in:", .Location = New Point(12, 80), .AutoSize = True}
-    Friend WithEvents cboHistoryResultsOptin As New ComboBox With {.Location = New Point(160, 78), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents chkDisplayLookup As New CheckBox With {.Text = "Look up the imported records after the import", .Location = New Point(12, 15), .AutoSize = True}
-    Friend WithEvents chkRecordManager As New CheckBox With {.Text = "Set the record manager of the imported records:", .Location = New Point(12, 10), .AutoSize = True}
-    Friend WithEvents rbRMCurrentUser As New RadioButton With {.Text = "The user importing", .Location = New Point(30, 38), .AutoSize = True, .Checked = True}
-    Friend WithEvents rbRMSpecificUser As New RadioButton With {.Text = "This user:", .Location = New Point(30, 63), .AutoSize = True}
-    Friend WithEvents cboRMUsers As New Fenmelix.ACTExpo.Controls.cboACTUsers With {.Location = New Point(200, 61), .Size = New Size(220, 21)}
-    Friend WithEvents rbRMFieldBased As New RadioButton With {.Text = "By the value of the field:", .Location = New Point(30, 88), .AutoSize = True}
-    Friend WithEvents cboRMFormFields As New ComboBox With {.Location = New Point(200, 86), .Size = New Size(180, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents btnRMValues As New Button With {.Text = "...", .Location = New Point(385, 85), .Size = New Size(35, 23)}
-    Friend WithEvents rbRMTurnBased As New RadioButton With {.Text = "Users in turns", .Location = New Point(30, 113), .AutoSize = True}
-    Friend WithEvents btnRMTurns As New Button With {.Text = "...", .Location = New Point(200, 110), .Size = New Size(35, 23)}
-    Friend WithEvents rbRMParentRecMgr As New RadioButton With {.Text = "The parent record's manager", .Location = New Point(30, 138), .AutoSize = True}
-    Friend WithEvents chkCreateActivity As New CheckBox With {.Text = "Schedule an activity after the import:", .Location = New Point(12, 10), .AutoSize = True}
-    Friend WithEvents cboActivityType As New ComboBox With {.Location = New Point(130, 36), .Size = New Size(150, 21), .DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "Name"}
-    Friend WithEvents cboActivityPriority As New ComboBox With {.Location = New Point(360, 36), .Size = New Size(120, 21), .DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "Name"}
-    Friend WithEvents txtActivityRegarding As New TextBox With {.Location = New Point(130, 63), .Size = New Size(350, 20)}
-    Friend WithEvents updActivityDaysAfterImport As New NumericUpDown With {.Location = New Point(130, 90), .Size = New Size(60, 20), .Maximum = 365}
-    Friend WithEvents cboActivityHour As New ComboBox With {.Location = New Point(260, 89), .Size = New Size(45, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents cboActivityMinutes As New ComboBox With {.Location = New Point(310, 89), .Size = New Size(45, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents chkTimeless As New CheckBox With {.Text = "Timeless", .Location = New Point(370, 91), .AutoSize = True}
-    Friend WithEvents updDuration As New NumericUpDown With {.Location = New Point(130, 117), .Size = New Size(60, 20), .Maximum = 1440, .Value = 30}
-    Friend WithEvents cboLeadTimes As New ComboBox With {.Location = New Point(360, 116), .Size = New Size(120, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend WithEvents rbActivityRecordManager As New RadioButton With {.Text = "For the record manager", .Location = New Point(30, 148), .AutoSize = True, .Checked = True}
-    Friend WithEvents rbActivitySpecificUser As New RadioButton With {.Text = "For this user:", .Location = New Point(30, 173), .AutoSize = True}
-    Friend WithEvents cboActivityScheduledFor As New Fenmelix.ACTExpo.Controls.cboACTUsers With {.Location = New Point(200, 171), .Size = New Size(220, 21)}
-    Friend WithEvents chkNonAdmin As New CheckBox With {.Text = "Users other than administrators may change the import settings", .Location = New Point(12, 350), .AutoSize = True}
-    Friend WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(376, 375), .Size = New Size(75, 25)}
-    Friend WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(457, 375), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents cboForms As New ComboBox With {.Name = "cboForms", .Location = New Point(60, 10), .Size = New Size(300, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents tc As New TabControl With {.Name = "tc", .Location = New Point(12, 40), .Size = New Size(520, 300)}
+    Friend WithEvents cboDup1 As New ComboBox With {.Name = "cboDup1", .Location = New Point(120, 15), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents cboDup2 As New ComboBox With {.Name = "cboDup2", .Location = New Point(120, 42), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents cboDup3 As New ComboBox With {.Name = "cboDup3", .Location = New Point(120, 69), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents rbAlwaysAsk As New RadioButton With {.Name = "rbAlwaysAsk", .Text = "Always ask what to do", .Location = New Point(12, 110), .AutoSize = True, .Checked = True}
+    Friend WithEvents rbAlwaysIgnore As New RadioButton With {.Name = "rbAlwaysIgnore", .Text = "Always import as a new record", .Location = New Point(12, 135), .AutoSize = True}
+    Friend WithEvents rbUpdateOnlyIfOneMatch As New RadioButton With {.Name = "rbUpdateOnlyIfOneMatch", .Text = "Update the record when exactly one matches, else ask", .Location = New Point(12, 160), .AutoSize = True}
+    Friend WithEvents chkAddToGroup As New CheckBox With {.Name = "chkAddToGroup", .Text = "Add the imported records to a group:", .Location = New Point(12, 15), .AutoSize = True}
+    Friend WithEvents rbExistingGroup As New RadioButton With {.Name = "rbExistingGroup", .Text = "Existing group:", .Location = New Point(30, 45), .AutoSize = True}
+    Friend WithEvents cboGroups As New ComboBox With {.Name = "cboGroups", .Location = New Point(160, 43), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents rbNewGroup As New RadioButton With {.Name = "rbNewGroup", .Text = "New group named:", .Location = New Point(30, 75), .AutoSize = True, .Checked = True}
+    Friend WithEvents txtNewGroupSyntax As New TextBox With {.Name = "txtNewGroupSyntax", .Location = New Point(160, 73), .Size = New Size(250, 20)}
+    Friend WithEvents chkCreateHistory As New CheckBox With {.Name = "chkCreateHistory", .Text = "Record a history:", .Location = New Point(12, 15), .AutoSize = True}
+    Friend WithEvents cboHistoryResults As New ComboBox With {.Name = "cboHistoryResults", .Location = New Point(160, 13), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents txtHistoryRegardingSyntax As New TextBox With {.Name = "txtHistoryRegardingSyntax", .Location = New Point(160, 42), .Size = New Size(250, 20)}
+    Friend WithEvents chkCreateHistoryOptin As New CheckBox With {.Name = "chkCreateHistoryOptin", .Text = "Record the opt-in:", .Location = New Point(12, 80), .AutoSize = True}
+    Friend WithEvents cboHistoryResultsOptin As New ComboBox With {.Name = "cboHistoryResultsOptin", .Location = New Point(160, 78), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents chkDisplayLookup As New CheckBox With {.Name = "chkDisplayLookup", .Text = "Look up the imported records after the import", .Location = New Point(12, 15), .AutoSize = True}
+    Friend WithEvents chkRecordManager As New CheckBox With {.Name = "chkRecordManager", .Text = "Set the record manager of the imported records:", .Location = New Point(12, 10), .AutoSize = True}
+    Friend WithEvents rbRMCurrentUser As New RadioButton With {.Name = "rbRMCurrentUser", .Text = "The user importing", .Location = New Point(30, 38), .AutoSize = True, .Checked = True}
+    Friend WithEvents rbRMSpecificUser As New RadioButton With {.Name = "rbRMSpecificUser", .Text = "This user:", .Location = New Point(30, 63), .AutoSize = True}
+    Friend WithEvents cboRMUsers As New Fenmelix.ACTExpo.Controls.cboACTUsers With {.Name = "cboRMUsers", .Location = New Point(200, 61), .Size = New Size(220, 21)}
+    Friend WithEvents rbRMFieldBased As New RadioButton With {.Name = "rbRMFieldBased", .Text = "By the value of the field:", .Location = New Point(30, 88), .AutoSize = True}
+    Friend WithEvents cboRMFormFields As New ComboBox With {.Name = "cboRMFormFields", .Location = New Point(200, 86), .Size = New Size(180, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents btnRMValues As New Button With {.Name = "btnRMValues", .Text = "...", .Location = New Point(385, 85), .Size = New Size(35, 23)}
+    Friend WithEvents rbRMTurnBased As New RadioButton With {.Name = "rbRMTurnBased", .Text = "Users in turns", .Location = New Point(30, 113), .AutoSize = True}
+    Friend WithEvents btnRMTurns As New Button With {.Name = "btnRMTurns", .Text = "...", .Location = New Point(200, 110), .Size = New Size(35, 23)}
+    Friend WithEvents rbRMParentRecMgr As New RadioButton With {.Name = "rbRMParentRecMgr", .Text = "The parent record's manager", .Location = New Point(30, 138), .AutoSize = True}
+    Friend WithEvents chkCreateActivity As New CheckBox With {.Name = "chkCreateActivity", .Text = "Schedule an activity after the import:", .Location = New Point(12, 10), .AutoSize = True}
+    Friend WithEvents cboActivityType As New ComboBox With {.Name = "cboActivityType", .Location = New Point(130, 36), .Size = New Size(150, 21), .DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "Name"}
+    Friend WithEvents cboActivityPriority As New ComboBox With {.Name = "cboActivityPriority", .Location = New Point(360, 36), .Size = New Size(120, 21), .DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "Name"}
+    Friend WithEvents txtActivityRegarding As New TextBox With {.Name = "txtActivityRegarding", .Location = New Point(130, 63), .Size = New Size(350, 20)}
+    Friend WithEvents updActivityDaysAfterImport As New NumericUpDown With {.Name = "updActivityDaysAfterImport", .Location = New Point(130, 90), .Size = New Size(60, 20), .Maximum = 365}
+    Friend WithEvents cboActivityHour As New ComboBox With {.Name = "cboActivityHour", .Location = New Point(260, 89), .Size = New Size(45, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents cboActivityMinutes As New ComboBox With {.Name = "cboActivityMinutes", .Location = New Point(310, 89), .Size = New Size(45, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents chkTimeless As New CheckBox With {.Name = "chkTimeless", .Text = "Timeless", .Location = New Point(370, 91), .AutoSize = True}
+    Friend WithEvents updDuration As New NumericUpDown With {.Name = "updDuration", .Location = New Point(130, 117), .Size = New Size(60, 20), .Maximum = 1440, .Value = 30}
+    Friend WithEvents cboLeadTimes As New ComboBox With {.Name = "cboLeadTimes", .Location = New Point(360, 116), .Size = New Size(120, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents rbActivityRecordManager As New RadioButton With {.Name = "rbActivityRecordManager", .Text = "For the record manager", .Location = New Point(30, 148), .AutoSize = True, .Checked = True}
+    Friend WithEvents rbActivitySpecificUser As New RadioButton With {.Name = "rbActivitySpecificUser", .Text = "For this user:", .Location = New Point(30, 173), .AutoSize = True}
+    Friend WithEvents cboActivityScheduledFor As New Fenmelix.ACTExpo.Controls.cboACTUsers With {.Name = "cboActivityScheduledFor", .Location = New Point(200, 171), .Size = New Size(220, 21)}
+    Friend WithEvents chkNonAdmin As New CheckBox With {.Name = "chkNonAdmin", .Text = "Users other than administrators may change the import settings", .Location = New Point(12, 350), .AutoSize = True}
+    Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(376, 375), .Size = New Size(75, 25)}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(457, 375), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
     Private ReadOnly gbRecordManager As New Panel With {.Location = New Point(0, 30), .Size = New Size(510, 200)}
     Private ReadOnly gbActivity As New Panel With {.Location = New Point(0, 30), .Size = New Size(510, 220)}
 

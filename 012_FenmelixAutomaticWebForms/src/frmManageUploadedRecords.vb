@@ -6,11 +6,11 @@
 Public Class frmManageUploadedRecords
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lvw As New ListView With {.Location = New Point(12, 12), .Size = New Size(460, 180), .View = View.Details, .FullRowSelect = True, .MultiSelect = False, .HideSelection = False}
-    Friend WithEvents udDays As New NumericUpDown With {.Location = New Point(200, 202), .Size = New Size(60, 20), .Maximum = 3650, .Value = 30}
-    Friend WithEvents btnDeleteForm As New Button With {.Text = "Delete the form's records", .Location = New Point(12, 232), .Size = New Size(170, 25)}
-    Friend WithEvents btnDeleteOld As New Button With {.Text = "Delete those not validated", .Location = New Point(188, 232), .Size = New Size(170, 25)}
-    Friend WithEvents btnClose As New Button With {.Text = "Close", .Location = New Point(372, 232), .Size = New Size(100, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents lvw As New ListView With {.Name = "lvw", .Location = New Point(12, 12), .Size = New Size(460, 180), .View = View.Details, .FullRowSelect = True, .MultiSelect = False, .HideSelection = False}
+    Friend WithEvents udDays As New NumericUpDown With {.Name = "udDays", .Location = New Point(200, 202), .Size = New Size(60, 20), .Maximum = 3650, .Value = 30}
+    Friend WithEvents btnDeleteForm As New Button With {.Name = "btnDeleteForm", .Text = "Delete the form's records", .Location = New Point(12, 232), .Size = New Size(170, 25)}
+    Friend WithEvents btnDeleteOld As New Button With {.Name = "btnDeleteOld", .Text = "Delete those not validated", .Location = New Point(188, 232), .Size = New Size(170, 25)}
+    Friend WithEvents btnClose As New Button With {.Name = "btnClose", .Text = "Close", .Location = New Point(372, 232), .Size = New Size(100, 25), .DialogResult = DialogResult.Cancel}
     Private ReadOnly _forms As List(Of AutoForms.AutoForm)
 
     Public Sub New(ByVal forms As List(Of AutoForms.AutoForm), ByVal selected As Object)

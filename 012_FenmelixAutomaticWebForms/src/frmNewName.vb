@@ -5,9 +5,9 @@
 Public Class frmNewName
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents txtName As New TextBox With {.Location = New Point(12, 32), .Size = New Size(300, 20), .MaxLength = 100}
-    Friend WithEvents btnOK As New Button With {.Text = "OK", .Location = New Point(156, 64), .Size = New Size(75, 25)}
-    Friend WithEvents btnCancel As New Button With {.Text = "Cancel", .Location = New Point(237, 64), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
+    Friend WithEvents txtName As New TextBox With {.Name = "txtName", .Location = New Point(12, 32), .Size = New Size(300, 20), .MaxLength = 100}
+    Friend WithEvents btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(156, 64), .Size = New Size(75, 25)}
+    Friend WithEvents btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(237, 64), .Size = New Size(75, 25), .DialogResult = DialogResult.Cancel}
     Private ReadOnly _frmMain As frmMain
     Private ReadOnly _isForm As Boolean
     Private ReadOnly _currentName As String

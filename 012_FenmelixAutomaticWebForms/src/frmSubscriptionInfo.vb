@@ -8,9 +8,9 @@ Imports Fenmelix.ACTExpo
 Public Class frmSubscriptionInfo
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents lbInfo As New Label With {.Location = New Point(12, 12), .Size = New Size(400, 170)}
-    Friend WithEvents btnLogin As New Button With {.Text = "Log in...", .Location = New Point(206, 190), .Size = New Size(100, 25)}
-    Friend WithEvents btnClose As New Button With {.Text = "Close", .Location = New Point(312, 190), .Size = New Size(100, 25), .DialogResult = DialogResult.OK}
+    Friend WithEvents lbInfo As New Label With {.Name = "lbInfo", .Location = New Point(12, 12), .Size = New Size(400, 170)}
+    Friend WithEvents btnLogin As New Button With {.Name = "btnLogin", .Text = "Log in...", .Location = New Point(206, 190), .Size = New Size(100, 25)}
+    Friend WithEvents btnClose As New Button With {.Name = "btnClose", .Text = "Close", .Location = New Point(312, 190), .Size = New Size(100, 25), .DialogResult = DialogResult.OK}
     Private Count As Integer
 
     Public Sub New()

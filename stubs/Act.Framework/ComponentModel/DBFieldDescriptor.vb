@@ -114,6 +114,13 @@ Namespace Act.Framework.ComponentModel
             Dim row = RowOf(entity)
             If Not row.Table.Columns.Contains(ColumnName) Then row.Table.Columns.Add(ColumnName, ClrType)
             row(ColumnName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, If(ClrType.IsInstanceOfType(value), value, Convert.ChangeType(value, ClrType)))
+            ' The host splits a contact's name into its first and last names (the last word).
+            If TableName = "TBL_CONTACT" AndAlso ColumnName = "FULLNAME" AndAlso TypeOf value Is String AndAlso row.Table.Columns.Contains("FIRSTNAME") AndAlso row.Table.Columns.Contains("LASTNAME") Then
+                Dim name = CStr(value).Trim()
+                Dim cut = name.LastIndexOf(" "c)
+                row("FIRSTNAME") = If(cut < 0, "", name.Substring(0, cut).Trim())
+                row("LASTNAME") = name.Substring(cut + 1)
+            End If
         End Sub
 
         Public Overrides Function ToString() As String

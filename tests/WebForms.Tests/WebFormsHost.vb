@@ -1,0 +1,204 @@
+' The web-forms tests' one launcher (012) with the web-forms service's stand-in, as ActHost.exe
+' starts them, and the helpers that reach the add-on, make accounts, forms and submissions, and
+' answer its windows.
+Imports WebFormsService
+Imports Fenmelix.AutomaticWebForms.AutoForms
+Imports Microsoft.Win32
+
+<CollectionDefinition("WebForms")>
+Public Class WebFormsCollection
+    Implements ICollectionFixture(Of WebFormsHost)
+End Class
+
+Public Class WebFormsHost
+    Inherits HostFixture
+    Implements IDisposable
+
+    Public Shared ReadOnly Server As WebFormsServer
+
+    ' The server starts before the launcher, whose logon reads the setting that points at it.
+    Shared Sub New()
+        Server = WebFormsServer.Start()
+    End Sub
+
+    Public Sub New()
+        App.Show()
+        App.ShowDetailView("Contact")
+        ' The first server check, half a second after the view loads, ends before the tests begin.
+        Dim limit = Date.Now.AddSeconds(20)
+        Do While Not (TypeOf Member("Plugin", "bg") Is ComponentModel.BackgroundWorker AndAlso Not CType(Member("Plugin", "bg"), ComponentModel.BackgroundWorker).IsBusy) AndAlso Date.Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
+    Public ReadOnly Property Service As AutomaticFormService
+        Get
+            Return Server.Service
+        End Get
+    End Property
+
+    Private Shared Function AddonType(ByVal typeName As String) As Type
+        Return GetType(AutoForm).Assembly.GetType("Fenmelix.AutomaticWebForms." & typeName)
+    End Function
+
+    ''' <summary>A shared field or property of the add-on's class, by its name in Fenmelix.AutomaticWebForms.</summary>
+    Public Shared Function Member(ByVal typeName As String, ByVal name As String) As Object
+        Dim flags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim f = AddonType(typeName).GetField(name, flags)
+        Return If(f IsNot Nothing, f.GetValue(Nothing), AddonType(typeName).GetProperty(name, flags).GetValue(Nothing))
+    End Function
+
+    ''' <summary>A (non-public) field or property of an object of the add-on.</summary>
+    Public Shared Function Field(ByVal instance As Object, ByVal name As String) As Object
+        Dim flags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim f = instance.GetType().GetField(name, flags)
+        Return If(f IsNot Nothing, f.GetValue(instance), instance.GetType().GetProperty(name, flags).GetValue(instance))
+    End Function
+
+    Public Shared Sub SetMember(ByVal typeName As String, ByVal name As String, ByVal value As Object)
+        AddonType(typeName).GetField(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, value)
+    End Sub
+
+    ''' <summary>Runs a shared method of the add-on's class.</summary>
+    Public Shared Function Run(ByVal typeName As String, ByVal method As String, ParamArray args As Object()) As Object
+        Return AddonType(typeName).GetMethod(method, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(Nothing, args)
+    End Function
+
+    Public Shared ReadOnly Property Client As AutomaticFormServiceSoapClient
+        Get
+            Return CType(Member("Plugin", "ServiceClient"), AutomaticFormServiceSoapClient)
+        End Get
+    End Property
+
+    ''' <summary>The add-on's settings key (its registry key's Application).</summary>
+    Public Shared ReadOnly Property Settings As RegistryKey
+        Get
+            Return Registry.CurrentUser.CreateSubKey(CStr(CObj(Member("Plugin", "ThisAddon")).RegistryKey) & "\Application")
+        End Get
+    End Property
+
+    ''' <summary>A new trial account registered with the service and logged in (its IDs in the add-on's
+    ''' settings), as the login window leaves it; no account when trial is False.</summary>
+    Public Function Account(Optional ByVal trial As Boolean = True) As CustomerUser
+        Dim id As String = Nothing, key As String = Nothing, existed As Boolean
+        Settings.SetValue("CustomerID", "") : Settings.SetValue("APIKey", "")
+        SetMember("Plugin", "CustomerUser", Nothing)
+        If Not trial Then Return Nothing
+        Client.RegisterTrial("Test", "User", Guid.NewGuid().ToString("N") & "@example.com", id, key, existed)
+        Settings.SetValue("CustomerID", id) : Settings.SetValue("APIKey", key)
+        Dim user = Client.GetUser(id, key)
+        SetMember("Plugin", "CustomerUser", user)
+        SetMember("Plugin", "CustomerUserStatus", Run("Plugin", "GetCustomerStatus"))
+        Return user
+    End Function
+
+    ''' <summary>A field of a form (its label the field's name).</summary>
+    Public Shared Function Field(ByVal realName As String, ByVal displayName As String, Optional ByVal type As TypeOfField = TypeOfField.Text) As FieldDetailsAndSchema
+        Return New FieldDetailsAndSchema With {.RealName = realName, .DisplayName = displayName, .Label = displayName, .FieldType = type, .FieldLength = 64}
+    End Function
+
+    ''' <summary>A new form of the account on the service, creating records of the type (contacts by default).</summary>
+    Public Function NewForm(ByVal user As CustomerUser, ByVal name As String, ByVal fields As FieldDetailsAndSchema(), Optional ByVal entityType As Integer = 1) As AutoForm
+        Dim af As New AutoForm With {.Name = name, .DatabaseName = CStr(Member("Plugin", "CoreDatabaseName")), .EntityTypeID = entityType.ToString(),
+            .FieldDetailsAndSchemas = fields.ToList(), .Data = New AutoFormData With {.Title = name, .SubmitButtonText = "Send", .ThankYouMessage = "Thank you!"}}
+        Return Client.AddForm(user.CustomerID, user.APIKey, af)
+    End Function
+
+    ''' <summary>Submits the form's page with the values of its fields in order (f0, f1, ...); returns the page answered.</summary>
+    Public Function Submit(ByVal form As AutoForm, ParamArray values As String()) As String
+        Return Post(form.ID, values.Select(Function(v, i) New KeyValuePair(Of String, String)("f" & i, v)).ToArray())
+    End Function
+
+    Public Function Post(ByVal query As String, ParamArray values As KeyValuePair(Of String, String)()) As String
+        Using web As New Net.WebClient()
+            Dim posted As New Specialized.NameValueCollection()
+            For Each v In values
+                posted.Add(v.Key, v.Value)
+            Next
+            Return Text.Encoding.UTF8.GetString(web.UploadValues(Server.Url & "/form.aspx?ID=" & query, posted))
+        End Using
+    End Function
+
+    ''' <summary>Runs the add-on's server check and waits until the notifier shows its outcome.</summary>
+    Public Function CheckServer() As Label
+        Dim notifier = CType(Member("Plugin", "NewNotifier"), Label)
+        notifier.Text = ""
+        Run("Plugin", "CheckServer")
+        Dim worker = CType(Member("Plugin", "bg"), ComponentModel.BackgroundWorker)
+        Dim until = Date.Now.AddSeconds(20)
+        Do While (worker.IsBusy OrElse notifier.Text = "") AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return notifier
+    End Function
+
+    ''' <summary>The notifier's waiting-results items (a form's item, its "n Form Results" sub-items).</summary>
+    Public Function NotifierItems() As List(Of ToolStripMenuItem)
+        Dim menu = CType(Field(Member("Plugin", "NewNotifier"), "mnuResultsDropdown"), ContextMenuStrip)
+        Return menu.Items.OfType(Of ToolStripMenuItem)().ToList()
+    End Function
+
+    ''' <summary>
+    ''' Runs a command and answers the windows it opens, the top one first, as a user would: by the
+    ''' answer given for its type name, which returns False while the window is not ready (it is
+    ''' asked again, never waited for), else by closing it; a message box is closed (OK) or, for a
+    ''' question, answered Yes. Returns the windows in the order they were answered, a message box
+    ''' as "MessageBoxForm|its text".
+    ''' </summary>
+    Public Shared Function Answer(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
+        Dim answered As New List(Of String)
+        Dim failure As Exception = Nothing
+        Dim busy = False
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick, Sub()
+                                       If busy Then Return
+                                       Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                                       If f Is Nothing OrElse f.Tag Is "answered" Then Return
+                                       busy = True
+                                       f.BeginInvoke(New MethodInvoker(Sub()
+                                                                           Try
+                                                                               Dim name = f.GetType().Name
+                                                                               Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f))
+                                                                               If answers IsNot Nothing AndAlso answers.ContainsKey(name) AndAlso Not answers(name)(f) Then Return
+                                                                               f.Tag = "answered"
+                                                                               answered.Add(If(text Is Nothing, name, name & "|" & text.TrimEnd()))
+                                                                               If text IsNot Nothing AndAlso text.TrimEnd().EndsWith("?") Then f.DialogResult = DialogResult.Yes
+                                                                               If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
+                                                                           Catch ex As Exception
+                                                                               failure = ex
+                                                                               f.Close()
+                                                                           Finally
+                                                                               busy = False
+                                                                           End Try
+                                                                       End Sub))
+                                   End Sub
+            timer.Start()
+            command()
+        End Using
+        If failure IsNot Nothing Then Throw New Exception("In " & String.Join(", ", answered), failure)
+        Return answered
+    End Function
+
+    ''' <summary>The main window is ready once it has loaded its forms.</summary>
+    Public Shared Function Loaded(ByVal f As Form) As Boolean
+        Return Not CType(Field(f, "bgwGetForms"), ComponentModel.BackgroundWorker).IsBusy
+    End Function
+
+    ''' <summary>A window that closes itself (a progress window) is answered once it has ended.</summary>
+    Public Shared Function Ended(ByVal f As Form) As Boolean
+        Return f.DialogResult <> DialogResult.None
+    End Function
+
+    Public Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Public Sub Close() Implements IDisposable.Dispose
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        MyBase.Dispose()
+        Server.Dispose()
+    End Sub
+End Class
