@@ -150,27 +150,27 @@ Public Class WebFormsHost
     Public Shared Function Answer(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
         Dim answered As New List(Of String)
         Dim failure As Exception = Nothing
-        Dim busy = False
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
-                                       If busy Then Return
                                        Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
-                                       If f Is Nothing OrElse f.Tag Is "answered" Then Return
-                                       busy = True
+                                       If f Is Nothing OrElse f.Tag IsNot Nothing Then Return
+                                       f.Tag = "answering"
                                        f.BeginInvoke(New MethodInvoker(Sub()
                                                                            Try
                                                                                Dim name = f.GetType().Name
                                                                                Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f))
-                                                                               If answers IsNot Nothing AndAlso answers.ContainsKey(name) AndAlso Not answers(name)(f) Then Return
+                                                                               If answers IsNot Nothing AndAlso answers.ContainsKey(name) AndAlso Not answers(name)(f) Then
+                                                                                   f.Tag = Nothing
+                                                                                   Return
+                                                                               End If
                                                                                f.Tag = "answered"
                                                                                answered.Add(If(text Is Nothing, name, name & "|" & text.TrimEnd()))
                                                                                If text IsNot Nothing AndAlso text.TrimEnd().EndsWith("?") Then f.DialogResult = DialogResult.Yes
                                                                                If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
                                                                            Catch ex As Exception
                                                                                failure = ex
+                                                                               f.Tag = "answered"
                                                                                f.Close()
-                                                                           Finally
-                                                                               busy = False
                                                                            End Try
                                                                        End Sub))
                                    End Sub
@@ -194,6 +194,38 @@ Public Class WebFormsHost
     Public Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True).Single(), T)
     End Function
+
+    ''' <summary>Opens the add-on's main window through its command and, once it has loaded, runs the
+    ''' steps on it (their windows answered as given); returns the windows answered.</summary>
+    Public Function Main(ByVal steps As Action(Of Form), Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
+        Dim all = If(answers, New Dictionary(Of String, Func(Of Form, Boolean)))
+        all("frmMain") = Function(f)
+                             If Not Loaded(f) Then Return False
+                             steps(f)
+                             Return True
+                         End Function
+        Return Answer(Sub() App.RunCommand("act-ui://com.act/application/menu/tools/Automatic Web Forms"), all)
+    End Function
+
+    ''' <summary>Waits (running the message loop) until the main window has reloaded its forms.</summary>
+    Public Shared Sub Reloaded(ByVal f As Form)
+        Dim limit = Date.Now.AddSeconds(20)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop While Not Loaded(f) AndAlso Date.Now < limit
+    End Sub
+
+    ''' <summary>Selects a form (or series) of the main window's list by name.</summary>
+    Public Shared Sub SelectForm(ByVal f As Form, ByVal name As String)
+        Dim list = Find(Of ComboBox)(f, "cboForms")
+        list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) CStr(CallByName(x, "Name", CallType.Get)) = name)
+    End Sub
+
+    ''' <summary>Clicks an item of the main window's menu.</summary>
+    Public Shared Sub Menu(ByVal f As Form, ByVal name As String)
+        CType(Field(f, name), MenuItem).PerformClick()
+    End Sub
 
     Public Sub Close() Implements IDisposable.Dispose
         GC.Collect()
