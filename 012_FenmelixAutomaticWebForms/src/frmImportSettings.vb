@@ -19,7 +19,7 @@ Public Class frmImportSettings
     Friend WithEvents cboDup2 As New ComboBox With {.Name = "cboDup2", .Location = New Point(120, 42), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
     Friend WithEvents cboDup3 As New ComboBox With {.Name = "cboDup3", .Location = New Point(120, 69), .Size = New Size(250, 21), .DropDownStyle = ComboBoxStyle.DropDownList}
     Friend WithEvents rbAlwaysAsk As New RadioButton With {.Name = "rbAlwaysAsk", .Text = "Always ask what to do", .Location = New Point(12, 110), .AutoSize = True, .Checked = True}
-    Friend WithEvents rbAlwaysIgnore As New RadioButton With {.Name = "rbAlwaysIgnore", .Text = "Always import as a new record", .Location = New Point(12, 135), .AutoSize = True}
+    Friend WithEvents rbAlwaysIgnore As New RadioButton With {.Name = "rbAlwaysIgnore", .Text = "Skip results matching a record", .Location = New Point(12, 135), .AutoSize = True}
     Friend WithEvents rbUpdateOnlyIfOneMatch As New RadioButton With {.Name = "rbUpdateOnlyIfOneMatch", .Text = "Update the record when exactly one matches, else ask", .Location = New Point(12, 160), .AutoSize = True}
     Friend WithEvents chkAddToGroup As New CheckBox With {.Name = "chkAddToGroup", .Text = "Add the imported records to a group:", .Location = New Point(12, 15), .AutoSize = True}
     Friend WithEvents rbExistingGroup As New RadioButton With {.Name = "rbExistingGroup", .Text = "Existing group:", .Location = New Point(30, 45), .AutoSize = True}

@@ -278,7 +278,7 @@ Namespace WebFormsService
                     SetMember(el, contract, "APIKey", a.APIKey)
                     SetMember(el, contract, "CreateDate", Now) : SetMember(el, contract, "EditDate", Now)
                     SetMember(el, contract, "DisplayName", Value(el, "Name"))
-                    If isForm Then Forms.Add(el) Else Series.Add(el)
+                    If isForm Then Forms.Add(TableInfo(el)) Else Series.Add(el)
                     Return el
                 Case "DuplicateForm", "DuplicateFormSeries"
                     Dim isForm = op = "DuplicateForm"
@@ -323,6 +323,7 @@ Namespace WebFormsService
                             SetMember(el, contract, k.Key, k.Value)
                         Next
                         SetMember(el, contract, "DisplayName", Value(el, "Name"))
+                        If isForm Then TableInfo(el)
                     End If
                     SetMember(el, contract, "EditDate", Now)
                     Return el
@@ -504,6 +505,13 @@ Namespace WebFormsService
                     Return If(op = "DeleteUploadedRecords", CObj(True), count)
             End Select
             Throw New NotSupportedException(op)
+        End Function
+
+        ''' <summary>A form's custom-table information, empty for a form of a main record type: the
+        ''' service keeps one with every form, and the add-on reads it without a check.</summary>
+        Private Shared Function TableInfo(ByVal form As XElement) As XElement
+            If form.Element(Ns + "CustomTableInfo") Is Nothing Then SetMember(form, "AutoForm", "CustomTableInfo", New XElement(Ns + "CustomTableInfo"))
+            Return form
         End Function
 
         Private Function UploadCount(ByVal formID As String, ByVal form As XElement, ByVal days As Integer) As XElement

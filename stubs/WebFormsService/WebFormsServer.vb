@@ -47,8 +47,11 @@ Namespace WebFormsService
                     Return
                 End Try
                 ' Each request on a thread of its own: one client that is slow to send or read holds no other.
+                ' Every answer closes its connection: a client's next request on a connection the
+                ' listener was closing went unanswered until the client's timeout.
                 Threading.ThreadPool.QueueUserWorkItem(Sub()
                                                            Try
+                                                               context.Response.KeepAlive = False
                                                                Answer(context)
                                                            Catch ex As Exception
                                                                context.Response.StatusCode = 500

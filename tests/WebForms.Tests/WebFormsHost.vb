@@ -82,6 +82,7 @@ Public Class WebFormsHost
     ''' settings), as the login window leaves it; no account when trial is False.</summary>
     Public Function Account(Optional ByVal trial As Boolean = True) As CustomerUser
         Dim id As String = Nothing, key As String = Nothing, existed As Boolean
+        ChecksEnded()
         Settings.SetValue("CustomerID", "") : Settings.SetValue("APIKey", "")
         SetMember("Plugin", "CustomerUser", Nothing)
         If Not trial Then Return Nothing
@@ -91,6 +92,35 @@ Public Class WebFormsHost
         SetMember("Plugin", "CustomerUser", user)
         SetMember("Plugin", "CustomerUserStatus", Run("Plugin", "GetCustomerStatus"))
         Return user
+    End Function
+
+    ''' <summary>Makes the account paid (A: regular, B: pro) on the service, as a purchase would, and
+    ''' logs it in again.</summary>
+    Public Function Paid(ByVal user As CustomerUser, Optional ByVal serviceType As String = "A") As CustomerUser
+        ChecksEnded()
+        Service.MakePaid(user.CustomerID, serviceType, Now.Date.AddYears(1))
+        Dim again = Client.GetUser(user.CustomerID, user.APIKey)
+        SetMember("Plugin", "CustomerUser", again)
+        SetMember("Plugin", "CustomerUserStatus", Run("Plugin", "GetCustomerStatus"))
+        Return again
+    End Function
+
+    ''' <summary>Saves a form's import settings on the service (its other settings as the service
+    ''' keeps them by default).</summary>
+    Public Sub ImportSettings(ByVal form As AutoForm, ByVal change As Action(Of FormImportSettingsData))
+        Dim fis = Client.GetImportSettings(form.ID)
+        change(fis.Data)
+        Client.SetImportSettings(fis)
+    End Sub
+
+    ''' <summary>Imports the form's waiting results as a user does, through the notifier's item of the
+    ''' form after a server check, answering the windows as given; returns the windows answered.</summary>
+    Public Function Import(ByVal form As AutoForm, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
+        CheckServer()
+        Dim item = NotifierItems().Single(Function(i) i.Text.StartsWith(form.Name & " ("))
+        Dim all = If(answers, New Dictionary(Of String, Func(Of Form, Boolean)))
+        If Not all.ContainsKey("frmImportResultsPB") Then all("frmImportResultsPB") = AddressOf Ended
+        Return Answer(Sub() item.DropDownItems(0).PerformClick(), all)
     End Function
 
     ''' <summary>A field of a form (its label the field's name).</summary>
@@ -120,6 +150,17 @@ Public Class WebFormsHost
         End Using
     End Function
 
+    ''' <summary>Waits until the server check the add-on started last (after its main window closed,
+    ''' after an import) has ended: it reads the account's IDs from the settings.</summary>
+    Public Shared Sub ChecksEnded()
+        Dim worker = TryCast(Member("Plugin", "bg"), ComponentModel.BackgroundWorker)
+        Dim limit = Date.Now.AddSeconds(20)
+        Do While worker IsNot Nothing AndAlso worker.IsBusy AndAlso Date.Now < limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
     ''' <summary>Runs the add-on's server check and waits until the notifier shows its outcome.</summary>
     Public Function CheckServer() As Label
         Dim notifier = CType(Member("Plugin", "NewNotifier"), Label)
@@ -144,8 +185,8 @@ Public Class WebFormsHost
     ''' Runs a command and answers the windows it opens, the top one first, as a user would: by the
     ''' answer given for its type name, which returns False while the window is not ready (it is
     ''' asked again, never waited for), else by closing it; a message box is closed (OK) or, for a
-    ''' question, answered Yes. Returns the windows in the order they were answered, a message box
-    ''' as "MessageBoxForm|its text".
+    ''' question (Yes and No), answered Yes. Returns the windows in the order they were answered, a message box
+    ''' as "MessageBoxForm|its text", an error report as "FormError|its text".
     ''' </summary>
     Public Shared Function Answer(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
         Dim answered As New List(Of String)
@@ -158,14 +199,15 @@ Public Class WebFormsHost
                                        f.BeginInvoke(New MethodInvoker(Sub()
                                                                            Try
                                                                                Dim name = f.GetType().Name
-                                                                               Dim text = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f))
+                                                                               Dim text = CStr(If(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance), f.GetType().GetField("m_sMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance))?.GetValue(f))
                                                                                If answers IsNot Nothing AndAlso answers.ContainsKey(name) AndAlso Not answers(name)(f) Then
                                                                                    f.Tag = Nothing
                                                                                    Return
                                                                                End If
                                                                                f.Tag = "answered"
                                                                                answered.Add(If(text Is Nothing, name, name & "|" & text.TrimEnd()))
-                                                                               If text IsNot Nothing AndAlso text.TrimEnd().EndsWith("?") Then f.DialogResult = DialogResult.Yes
+                                                                               Dim buttons = f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)
+                                                                               If buttons IsNot Nothing AndAlso {MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel}.Contains(CType(buttons, MessageBoxButtons)) Then f.DialogResult = DialogResult.Yes
                                                                                If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
                                                                            Catch ex As Exception
                                                                                failure = ex

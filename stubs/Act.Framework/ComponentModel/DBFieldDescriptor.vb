@@ -22,7 +22,7 @@ Namespace Act.Framework.ComponentModel
         End Sub
 
         ''' <summary>The record type whose field it is, by its table.</summary>
-        Public ReadOnly Property ComponentType As Type
+        Public Overrides ReadOnly Property ComponentType As Type
             Get
                 Select Case TableName
                     Case "TBL_CONTACT" : Return GetType(Contacts.Contact)
@@ -72,6 +72,13 @@ Namespace Act.Framework.ComponentModel
             End Get
         End Property
 
+        ''' <summary>The type of the field's values.</summary>
+        Public Overrides ReadOnly Property PropertyType As Type
+            Get
+                Return ClrType
+            End Get
+        End Property
+
         Friend ReadOnly Property ClrType As Type
             Get
                 Select Case FieldType
@@ -87,7 +94,7 @@ Namespace Act.Framework.ComponentModel
 
         ''' <summary>The field's attributes: the decimals of a currency field (two), the size of a
         ''' text field that has one.</summary>
-        Public ReadOnly Property Attributes As System.ComponentModel.AttributeCollection
+        Public Overrides ReadOnly Property Attributes As System.ComponentModel.AttributeCollection
             Get
                 Dim list As New List(Of Attribute)
                 If FieldType = "Currency" Then list.Add(New MutableEntities.DecimalPrecisionAttribute(2))
@@ -127,46 +134,8 @@ Namespace Act.Framework.ComponentModel
             Return DisplayName
         End Function
 
-        ''' <summary>The host's field descriptors are property descriptors; the stand-in's convert to one
-        ''' of the field's name that reads, writes and reports read-only as the field does.</summary>
-        Public Shared Narrowing Operator CType(ByVal field As DBFieldDescriptor) As System.ComponentModel.PropertyDescriptor
-            Return New FieldPropertyDescriptor(field)
-        End Operator
-
-        Private Class FieldPropertyDescriptor
-            Inherits System.ComponentModel.PropertyDescriptor
-            Private ReadOnly Field As DBFieldDescriptor
-
-            Public Sub New(ByVal field As DBFieldDescriptor)
-                MyBase.New(field.Name, Nothing)
-                Me.Field = field
-            End Sub
-
-            Public Overrides ReadOnly Property ComponentType As Type = GetType(MutableEntities.MutableEntity)
-            Public Overrides ReadOnly Property PropertyType As Type = GetType(Object)
-            Public Overrides ReadOnly Property IsReadOnly As Boolean
-                Get
-                    Return Field.IsReadOnly
-                End Get
-            End Property
-            Public Overrides Function CanResetValue(ByVal component As Object) As Boolean
-                Return False
-            End Function
-            Public Overrides Function GetValue(ByVal component As Object) As Object
-                Return Field.GetValue(component)
-            End Function
-            Public Overrides Sub ResetValue(ByVal component As Object)
-            End Sub
-            Public Overrides Sub SetValue(ByVal component As Object, ByVal value As Object)
-                Field.SetValue(component, value)
-            End Sub
-            Public Overrides Function ShouldSerializeValue(ByVal component As Object) As Boolean
-                Return False
-            End Function
-        End Class
-
         ''' <summary>Whether users can't change the field: the record manager and the record's dates.</summary>
-        Public ReadOnly Property IsReadOnly As Boolean
+        Public Overrides ReadOnly Property IsReadOnly As Boolean
             Get
                 Return ColumnName = "CREATEDATE" OrElse ColumnName = "EDITDATE"
             End Get

@@ -71,7 +71,9 @@ Namespace Act.Framework.Database
         Float = [Decimal]
         SmallInt = Number
         BLOB = Picture
-        Country = Character
-        CountryState = Character
+        ''' <summary>The country and state kinds the web-forms add-on offers values for; types of their
+        ''' own (after String), no field descriptor of the stand-in is of them.</summary>
+        Country = [String] + 1
+        CountryState = [String] + 2
     End Enum
 End Namespace

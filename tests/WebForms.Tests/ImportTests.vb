@@ -1,0 +1,176 @@
+' 012's import rules on the web-forms service's stand-in: the import settings window saving a
+' form's rules, duplicates (update the one match, skip, or the Duplicate Management window's
+' choices), the group and history the imported records get, the field map's conversions, and the
+' trial's quota (a paid account imports beyond it).
+Imports Fenmelix.AutomaticWebForms.AutoForms
+Imports Act.Framework.Contacts
+
+<Collection("WebForms")>
+Public Class ImportTests
+    Private ReadOnly Host As WebFormsHost
+
+    Public Sub New(ByVal host As WebFormsHost)
+        Me.Host = host
+    End Sub
+
+    Private Shared ReadOnly Property Framework As Act.Framework.ActFramework
+        Get
+            Return Act.UI.ActApplication.Instance.ActFramework
+        End Get
+    End Property
+
+    Private Shared Function Contacts(ByVal lastName As String) As List(Of Contact)
+        Return Framework.Contacts.GetContacts(Nothing).Where(Function(c) c.LastName = lastName).ToList()
+    End Function
+
+    ''' <summary>A contact already in the database.</summary>
+    Private Shared Function Existing(ByVal firstName As String, ByVal lastName As String, ByVal email As String) As Contact
+        Dim c = Framework.Contacts.CreateContact()
+        c.Fields("TBL_CONTACT.FIRSTNAME", True) = firstName
+        c.Fields("TBL_CONTACT.LASTNAME", True) = lastName
+        c.Fields("TBL_CONTACT.EMAIL", True) = email
+        c.Update()
+        Return c
+    End Function
+
+    Private Function ContactForm(ByVal user As CustomerUser, ByVal name As String) As AutoForm
+        Return Host.NewForm(user, name, {WebFormsHost.Field("TBL_CONTACT.FIRSTNAME", "First Name"), WebFormsHost.Field("TBL_CONTACT.LASTNAME", "Last Name"), WebFormsHost.Field("TBL_CONTACT.EMAIL", "E-mail", TypeOfField.Email)})
+    End Function
+
+    Private Shared Function Unique(ByVal name As String) As String
+        Return name & Guid.NewGuid().ToString("N").Substring(0, 6)
+    End Function
+
+    <Fact>
+    Public Sub ImportSettingsWindowSavesTheFormsRules()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, "Settings form")
+        Dim history = Framework.Histories.GetHistoryTypes().First()
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsHost.SelectForm(f, "Settings form")
+                                   WebFormsHost.Menu(f, "mnuEditImportSettings")
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmImportSettings", Function(f)
+                                      WebFormsHost.Find(Of ComboBox)(f, "cboDup1").SelectedItem = "Last Name"
+                                      WebFormsHost.Find(Of ComboBox)(f, "cboDup2").SelectedItem = "E-mail"
+                                      WebFormsHost.Find(Of RadioButton)(f, "rbUpdateOnlyIfOneMatch").Checked = True
+                                      WebFormsHost.Find(Of CheckBox)(f, "chkAddToGroup").Checked = True
+                                      WebFormsHost.Find(Of TextBox)(f, "txtNewGroupSyntax").Text = "Web [Name]"
+                                      WebFormsHost.Find(Of CheckBox)(f, "chkCreateHistory").Checked = True
+                                      WebFormsHost.Find(Of ComboBox)(f, "cboHistoryResults").SelectedIndex = 0
+                                      WebFormsHost.Find(Of TextBox)(f, "txtHistoryRegardingSyntax").Text = "Signed up"
+                                      WebFormsHost.Find(Of CheckBox)(f, "chkDisplayLookup").Checked = False
+                                      ' Record managers and activities are for paid accounts.
+                                      Assert.False(WebFormsHost.Find(Of CheckBox)(f, "chkRecordManager").Enabled)
+                                      WebFormsHost.Find(Of Button)(f, "btnOK").PerformClick()
+                                      Return True
+                                  End Function}})
+        Assert.Equal({"frmImportSettings", "frmMain"}, opened)
+        Dim saved = Host.Client.GetImportSettings(form.ID).Data
+        Assert.Equal("Last Name,E-mail", saved.DuplicateCheckFields)
+        Assert.Equal(DuplicateManagementAction.UpdateIfOneMatch, saved.DuplicateManagementAction)
+        Assert.True(saved.CreateNewGroup)
+        Assert.Equal("Web [Name]", saved.GroupNameSyntax)
+        Assert.Equal(history.HistoryTypeId.ToString(), saved.HistoryID)
+        Assert.Equal("Signed up", saved.RegardingSyntax)
+        Assert.False(saved.DisplayLookup)
+    End Sub
+
+    <Fact>
+    Public Sub TheOneMatchingContactIsUpdatedAndJoinsTheNewGroupWithAHistory()
+        Dim user = Host.Account()
+        Dim name = Unique("Update form ")
+        Dim form = ContactForm(user, name)
+        Dim history = Framework.Histories.GetHistoryTypes().First()
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.UpdateIfOneMatch
+                                      d.CreateNewGroup = True
+                                      d.GroupNameSyntax = "Web [Name]"
+                                      d.HistoryID = history.HistoryTypeId.ToString()
+                                      d.RegardingSyntax = "Signed up"
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim last = Unique("Match")
+        Dim original = Existing("Old", last, "old@example.com")
+        Host.Submit(form, "New", last, "new@example.com")
+        Dim opened = Host.Import(form)
+        Dim contact = Contacts(last).Single()
+        Assert.Equal(original.ID, contact.ID)
+        Assert.Equal("New", contact.FirstName)
+        Assert.Equal("new@example.com", CStr(contact.Fields("TBL_CONTACT.EMAIL", True)))
+        Dim group = Framework.Groups.GetGroups(Nothing).Cast(Of Act.Framework.Groups.Group)().Single(Function(g) g.Name = "Web " & name)
+        Assert.Contains(contact.ID, group.GetContacts(Nothing).Cast(Of Contact)().Select(Function(c) c.ID))
+        Dim histories = Framework.Histories.GetHistories(Nothing, contact, Nothing, True).Cast(Of Act.Framework.Histories.History)().ToList()
+        Assert.Contains(histories, Function(h) h.Regarding = "Signed up")
+        Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+        Assert.Equal("MessageBoxForm|1 ACT! record was updated successfully.", opened.Last())
+    End Sub
+
+    <Fact>
+    Public Sub ResultsMatchingARecordAreSkippedWhenTheRuleSaysSo()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, "Skip form")
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.AlwaysIgnore
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim last = Unique("Skip")
+        Existing("Kept", last, "kept@example.com")
+        Host.Submit(form, "Skipped", last, "skipped@example.com")
+        Host.Import(form)
+        Dim contact = Contacts(last).Single()
+        Assert.Equal("Kept", contact.FirstName)
+    End Sub
+
+    <Fact>
+    Public Sub TheDuplicateWindowImportsAnywayOrUpdatesTheMatch()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, "Prompt form")
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.AlwaysPrompt
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim anyway = Unique("Anyway"), update = Unique("Update")
+        Existing("First", anyway, "first@example.com")
+        Existing("Second", update, "second@example.com")
+        Host.Submit(form, "Again", anyway, "again@example.com")
+        Host.Submit(form, "Updated", update, "updated@example.com")
+        Dim choices As New Queue(Of String)({"btnImportAnyway", "btnUpdateWithResult"})
+        Dim opened = Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmDuplicateManagement", Function(f)
+                                           Dim choice = choices.Dequeue()
+                                           If choice = "btnUpdateWithResult" Then WebFormsHost.Find(Of ListView)(f, "lvwDuplicates").Items(0).Selected = True
+                                           WebFormsHost.Find(Of Button)(f, choice).PerformClick()
+                                           Return True
+                                       End Function}})
+        Assert.Equal({"Again", "First"}, Contacts(anyway).Select(Function(c) c.FirstName).OrderBy(Function(x) x))
+        Dim updated = Contacts(update).Single()
+        Assert.Equal("Updated", updated.FirstName)
+        Assert.Equal("updated@example.com", CStr(updated.Fields("TBL_CONTACT.EMAIL", True)))
+        Assert.Contains("MessageBoxForm|2 records are potentially duplicates of existing records and need to be treated manually. Do you want to do this now?", opened)
+        Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+
+    <Fact>
+    Public Sub ATrialBeyondItsQuotaIsRefusedAndAPaidAccountImports()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, "Quota form")
+        Dim last = Unique("Quota")
+        Host.Submit(form, "Over", last, "over@example.com")
+        Dim quota = Host.Service.TrialQuota
+        Host.Service.TrialQuota = 0
+        Try
+            Dim refused = Host.Import(form)
+            Assert.Equal({"MessageBoxForm|You have already imported in the last 30 days the maximum number of form results allowed by the free version."}, refused)
+            Assert.Empty(Contacts(last))
+            Host.Paid(user)
+            Host.Import(form)
+            Assert.Single(Contacts(last))
+        Finally
+            Host.Service.TrialQuota = quota
+        End Try
+    End Sub
+End Class
