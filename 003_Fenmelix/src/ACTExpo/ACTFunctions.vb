@@ -65,20 +65,17 @@ Namespace ACTExpo
             Contacts = 5
             ContactsView = 5
             ContactList = 5
-            ContactDetailsFront = 5
             vtCompanyList = 6
             CompanyListView = 6
             Companies = 6
             CompaniesView = 6
             All_Companies = 6
             CompanyList = 6
-            CompanyDetailsFront = 6
             Groups = 7
             GroupListView = 7
             GroupList = 7
             GroupsView = 7
             vtGroupList = 7
-            GroupDetailsFront = 7
             OpportunityList = 8
             OpportunityListView = 8
             Opportunities = 8
@@ -87,7 +84,6 @@ Namespace ACTExpo
             ViewOpportunityGrid = 8
             vtOpportunitiesList = 8
             Sales = 8
-            OpportunityDetailsFront = 8
             Tasks = 9
             TaskListView = 9
             TaskList = 9
@@ -118,7 +114,6 @@ Namespace ACTExpo
             ActivityView = 18
             Apps = 19
             AttachmentView = 20
-            ActivityMainFileAttachment = 20
             Boomerang_Automation = 21
             BusinessProcessView = 22
             CDTC_ATTENDEE_VIEW = 23
@@ -133,12 +128,10 @@ Namespace ACTExpo
             CompaniesHistory = 32
             CompaniesTree = 33
             CompanyAttachmentsView = 34
-            CompanyMainFileAttachment = 34
             CompanyDivision = 35
             CompanyNotesView = 36
             Company_Insert = 37
             ContactAttachmentsView = 38
-            ContactMainFileAttachment = 38
             ContactGroup_Details = 39
             ContactGroup_Insert = 40
             ContactMultiGroup_Details = 41
@@ -157,7 +150,6 @@ Namespace ACTExpo
             GlobalContacts = 54
             Grid = 55
             GroupAttachmentsView = 56
-            GroupMainFileAttachment = 56
             GroupByView = 57
             GroupNotesView = 58
             GroupsCalendar = 59
@@ -183,7 +175,6 @@ Namespace ACTExpo
             Operations = 79
             OpportunitiesHistory = 80
             OpportunityAttachmentsView = 81
-            OpportunityMainFileAttachment = 81
             OpportunityLinksView = 82
             OpportunityNotesView = 83
             OpportunityPartnerView = 84
@@ -225,6 +216,22 @@ Namespace ACTExpo
             vtNotes = 121
             vtOutLook = 122
         End Enum
+
+        ' The names the Automatic Web Forms add-on (012) gives views and the host version it is
+        ' built for: constants of the module it imports rather than more names in the enums, whose
+        ' ToString (the binary search of their sorted names) another name would move to another
+        ' of a value's names (other parts show those).
+        Public Const ContactDetailsFront As ViewType = ViewType.ContactList
+        Public Const CompanyDetailsFront As ViewType = ViewType.CompanyList
+        Public Const GroupDetailsFront As ViewType = ViewType.GroupList
+        Public Const OpportunityDetailsFront As ViewType = ViewType.OpportunityList
+        Public Const ActivityMainFileAttachment As ViewType = ViewType.AttachmentView
+        Public Const CompanyMainFileAttachment As ViewType = ViewType.CompanyAttachmentsView
+        Public Const ContactMainFileAttachment As ViewType = ViewType.ContactAttachmentsView
+        Public Const GroupMainFileAttachment As ViewType = ViewType.GroupAttachmentsView
+        Public Const OpportunityMainFileAttachment As ViewType = ViewType.OpportunityAttachmentsView
+        ''' <summary>The host version 012 is built for, v14.1 (ACT 2012).</summary>
+        Public Const v14_1 As FenmelixAddon.ActVersion = FenmelixAddon.ActVersion.ACT2012
 
         ''' <summary>
         ''' The host's tables. None (0) is an unknown table; the four main entities are 1 to 4, which

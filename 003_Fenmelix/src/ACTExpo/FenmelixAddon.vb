@@ -66,8 +66,6 @@ Public Class FenmelixAddon
         MultiUser = 0
         ' An add-on for every version of the host.
         AllActVersions = 1
-        ' The Automatic Web Forms add-on's name for v14.1 (ACT 2012).
-        v14_1 = ACT2012
     End Enum
 
     Private _name As String
