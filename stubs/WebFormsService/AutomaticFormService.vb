@@ -33,6 +33,7 @@ Namespace WebFormsService
             {"ValidationRecordInfo", {"RecordID", "ValidationID"}},
             {"FormUploadCount", {"AllCount", "ValidatedCount", "NotValidatedAndOlderThanDaysCount", "Days", "Form"}},
             {"FormStats", {"FormID", "ResultCount", "LastResultDate"}},
+            {"TicketNumberSettings", {"NextNumber", "Data"}},
             {"SoftUpdate", {"Software", "Level", "Version", "Description", "URL", "CreateDate"}}}
 
         Public Class Account
@@ -80,6 +81,11 @@ Namespace WebFormsService
             Public Validated As Boolean
         End Class
 
+        ''' <summary>An e-mail the service sends (to a form's submitter).</summary>
+        Public Class Mail
+            Public From, [To], Subject, Body As String
+        End Class
+
         Public ReadOnly Property Accounts As New List(Of Account)
         Public ReadOnly Property Forms As New List(Of XElement)
         Public ReadOnly Property Series As New List(Of XElement)
@@ -89,6 +95,8 @@ Namespace WebFormsService
         Public ReadOnly Property Results As New List(Of Result)
         Public ReadOnly Property Sessions As New List(Of XElement)
         Public ReadOnly Property Uploads As New List(Of Upload)
+        ''' <summary>The e-mails the service has sent.</summary>
+        Public ReadOnly Property Outbox As New List(Of Mail)
         ''' <summary>The software updates, gallery items and styles the service offers (SoftUpdate, GalleryItem, FormStyle elements).</summary>
         Public ReadOnly Property Updates As New List(Of XElement)
         Public ReadOnly Property Gallery As New List(Of XElement)

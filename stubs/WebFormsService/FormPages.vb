@@ -3,7 +3,9 @@
 ' submission, which becomes a form result waiting for import: its values in the order of the
 ' form's fields, the form's field schema, the parent's reference value (a sub-record's form) or
 ' parent result (&PR=<result>), and the record it validates. Mandatory fields and a private form's
-' credentials are checked first.
+' credentials are checked first; then the form's triggers run: a ticket number (the next one, in
+' the form's syntax) goes into its target field, and the e-mail to the submitter, its fields'
+' [names] replaced by the values sent, goes into the outbox.
 Imports System.Net
 
 Namespace WebFormsService
@@ -99,6 +101,25 @@ Namespace WebFormsService
                     schema.Add(Make("FieldSchemaData", "DisplayName", Value(f.x, {"DisplayName"}), "RealName", Value(f.x, {"RealName"}), "FieldType", If(Value(f.x, {"FieldType"}), "Text"),
                         "FieldLength", If(Value(f.x, {"FieldLength"}), "0"), "Disabled", If(Value(f.x, {"Disabled"}), "false")))
                 Next
+                ' The form's triggers on the server: the next ticket number into its target field, and
+                ' the e-mail to the submitter.
+                Dim ticket = form.Element(Ns + "TicketNumberSettings")
+                Dim target = ticket?.Element(Ns + "Data")?.Element(Ns + "TargetField")
+                If target IsNot Nothing Then
+                    Dim number = CLng(Val(If(Value(ticket, {"NextNumber"}), "1")))
+                    r.Values.Add(If(Value(ticket, {"Data", "Syntax"}), "[#]").Replace("[#]", number.ToString()))
+                    schema.Add(Make("FieldSchemaData", "DisplayName", Value(target, {"DisplayName"}), "RealName", Value(target, {"RealName"}), "FieldType", If(Value(target, {"FieldType"}), "Text"), "FieldLength", "0", "Disabled", "false"))
+                    SetMember(ticket, "TicketNumberSettings", "NextNumber", number + 1)
+                End If
+                Dim mail As XElement = Nothing
+                If Settings.TryGetValue("EmailToSubmitterSettings|" & formID, mail) AndAlso mail.Element(Ns + "Data") IsNot Nothing Then
+                    Dim named = Function(text As String) schema.Select(Function(x, i) New With {.Name = Value(x, {"DisplayName"}), .Value = r.Values(i)}).Aggregate(If(text, ""), Function(t, x) t.Replace("[" & x.Name & "]", x.Value))
+                    Dim toField = Value(mail, {"Data", "EmailField"})
+                    Dim at = schema.FindIndex(Function(x) Value(x, {"DisplayName"}) = toField)
+                    If at >= 0 AndAlso r.Values(at) <> "" Then
+                        Outbox.Add(New Mail With {.From = Value(mail, {"Data", "FromAddress"}), .To = r.Values(at), .Subject = named(Value(mail, {"Data", "Subject"})), .Body = named(Value(mail, {"Data", "Body"})).Replace("|", vbCrLf)})
+                    End If
+                End If
                 r.Schema = Make("FieldSchema", "ID", If(Value(form, {"FieldSchemaID"}), formID), "CreateDate", CDate(form.Element(Ns + "EditDate")), "Data", schema, "FormID", formID, "EntityTypeID", Value(form, {"EntityTypeID"}))
                 If posted.ContainsKey("ref") OrElse query.ContainsKey("PR") Then
                     r.Relation = Make("FormResultRelationship", "ChildResultID", r.ID, "ParentResultID", If(query.ContainsKey("PR"), query("PR"), Nothing),

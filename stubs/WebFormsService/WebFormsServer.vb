@@ -36,6 +36,10 @@ Namespace WebFormsService
             Dim t As New Threading.Thread(AddressOf Serve) With {.IsBackground = True}
             t.Start()
             Registry.SetValue(SettingsKey, Setting, url)
+            ' The add-ons' clients in this process send their requests without first waiting for
+            ' "100 Continue": between Mono's client and listener that exchange now and then went
+            ' unanswered, and the request waited for the client's timeout (two minutes).
+            ServicePointManager.FindServicePoint(New Uri(url)).Expect100Continue = False
         End Sub
 
         Private Sub Serve()
@@ -44,10 +48,11 @@ Namespace WebFormsService
                 Try
                     context = Listener.GetContext()
                 Catch ex As Exception
-                    Return
+                    ' Stopped (Dispose), or one connection failed: go on while listening.
+                    Continue While
                 End Try
                 ' Each request on a thread of its own: one client that is slow to send or read holds no other.
-                ' Every answer closes its connection: a client's next request on a connection the
+                ' Every answer closes its connection: the client's next request on a connection the
                 ' listener was closing went unanswered until the client's timeout.
                 Threading.ThreadPool.QueueUserWorkItem(Sub()
                                                            Try
@@ -90,6 +95,7 @@ Namespace WebFormsService
                 Return
             End If
             Dim bytes = Text.Encoding.UTF8.GetBytes(reply)
+            context.Response.ContentLength64 = bytes.Length
             context.Response.OutputStream.Write(bytes, 0, bytes.Length)
         End Sub
 

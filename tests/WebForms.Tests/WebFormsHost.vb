@@ -140,6 +140,13 @@ Public Class WebFormsHost
         Return Post(form.ID, values.Select(Function(v, i) New KeyValuePair(Of String, String)("f" & i, v)).ToArray())
     End Function
 
+    ''' <summary>The page of a form (form.aspx?ID=query) as a browser gets it.</summary>
+    Public Function Page(ByVal query As String) As String
+        Using web As New Net.WebClient()
+            Return Text.Encoding.UTF8.GetString(web.DownloadData(Server.Url & "/form.aspx?ID=" & query))
+        End Using
+    End Function
+
     Public Function Post(ByVal query As String, ParamArray values As KeyValuePair(Of String, String)()) As String
         Using web As New Net.WebClient()
             Dim posted As New Specialized.NameValueCollection()
@@ -163,6 +170,8 @@ Public Class WebFormsHost
 
     ''' <summary>Runs the add-on's server check and waits until the notifier shows its outcome.</summary>
     Public Function CheckServer() As Label
+        ' A check the add-on started itself (its main window closed) would add its items beside these.
+        ChecksEnded()
         Dim notifier = CType(Member("Plugin", "NewNotifier"), Label)
         notifier.Text = ""
         Run("Plugin", "CheckServer")
