@@ -18,15 +18,25 @@ Public Class ExportAPI
 
 
   ''' <summary>
+  ''' The service of the key's data center: the setting MailChimpServerURL under HKCU\Software\Fenmelix
+  ''' names another server (the data center as its path's first part), else MailChimp's host.
+  ''' </summary>
+  Private Shared Function GetBaseURL(ByVal APIKEY As String) As String
+    Dim server As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "MailChimpServerURL", ""))
+    If server = "" Then Return String.Format("https://{0}.api.mailchimp.com", GetDataCenter(APIKEY))
+    Return String.Format("{0}/{1}", server, GetDataCenter(APIKEY))
+  End Function
+
+  ''' <summary>
   ''' The host comes from GetDataCenter(APIKEY), and the key itself travels in the query string.
   ''' </summary>
   Private Shared Function GetBaseURLForListFunction(ByVal APIKEY As String)
-    Return String.Format("https://{0}.api.mailchimp.com/export/1.0/list?apikey={1}", GetDataCenter(APIKEY), APIKEY)
+    Return String.Format("{0}/export/1.0/list?apikey={1}", GetBaseURL(APIKEY), APIKEY)
 
   End Function
 
   Private Shared Function GetBaseURLForCampaignFunction(ByVal APIKEY As String)
-    Return String.Format("https://{0}.api.mailchimp.com/export/1.0/campaignSubscriberActivity?apikey={1}", GetDataCenter(APIKEY), APIKEY)
+    Return String.Format("{0}/export/1.0/campaignSubscriberActivity?apikey={1}", GetBaseURL(APIKEY), APIKEY)
 
   End Function
 
@@ -267,7 +277,8 @@ Public Class ExportAPI
         Dim tt As String
         ' JavaScriptSerializer returns a JSON array as Object(), which allows indexing by
         ' position.
-        arr = s.Deserialize(Of Object)(current)
+        ' (Mono's serializer gives an ArrayList, taken as the array.)
+        arr = CType(s.Deserialize(Of Object)(current), IEnumerable).Cast(Of Object)().ToArray()
         tt = arr(0)
         l.Add(tt)
         current = sr.ReadLine

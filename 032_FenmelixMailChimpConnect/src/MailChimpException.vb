@@ -18,6 +18,9 @@ Public Class MailChimpException
         Other
         NoConnection
         InvalidAPI
+        ' The names the plug-in (034) gives them.
+        ConnectionError = NoConnection
+        InvalidAPIKEY = InvalidAPI
     End Enum
 
     ''' <summary>

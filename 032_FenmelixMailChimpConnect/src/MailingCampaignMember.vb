@@ -74,5 +74,8 @@ Public Class MailingCampaignMember
         sent
         hard
         soft
+        ' The names the plug-in (034) gives the bounces.
+        HardBounced = hard
+        SoftBounced = soft
     End Enum
 End Class

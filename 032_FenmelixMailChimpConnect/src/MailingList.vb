@@ -429,7 +429,8 @@ Public Class MailingList
                 Dim method As New PerceptiveMCAPI.Methods.listMembers(memberinput)
                 Dim output As PerceptiveMCAPI.Types.listMembersOutput = method.Execute()
                 Dim results As Dictionary(Of String, Object) = DeserializeSingleObjectJSON(output.api_Response)
-                Dim oData As Object() = results("data")
+                ' (Mono's serializer gives a JSON array as an ArrayList, taken as the array.)
+                Dim oData As Object() = CType(results("data"), IEnumerable).Cast(Of Object)().ToArray()
                 If oData IsNot Nothing Then
                     For n = 0 To oData.GetUpperBound(0)
                         Dim row As Dictionary(Of String, Object) = oData(n)
@@ -643,7 +644,7 @@ Public Class MailingList
                 ' grouping's id and name. A grouping with 3 groups yields 3 entries.
                 For Each ig As Dictionary(Of String, Object) In lstIGs
                     Dim GroupingName As String = ig.Item("name")
-                    Dim groupItems As Object() = ig.Item("groups")
+                    Dim groupItems As Object() = CType(ig.Item("groups"), IEnumerable).Cast(Of Object)().ToArray()
                     For i = 0 To groupItems.GetUpperBound(0)
                         Dim group As Dictionary(Of String, Object) = groupItems(i)
                         Dim mg As New MailingGroup(ig.Item("id"), GroupingName, group("name"), group)

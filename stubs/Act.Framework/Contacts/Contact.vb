@@ -31,6 +31,19 @@ Namespace Act.Framework.Contacts
             End Get
         End Property
 
+        ''' <summary>The contact's e-mail address (its EMAIL).</summary>
+        Public ReadOnly Property ValidEmailAddress As String
+            Get
+                Return Text("EMAIL")
+            End Get
+        End Property
+
+        ''' <summary>Stores the contact; a new one is added to the database.</summary>
+        Public Overrides Sub Update()
+            If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
+            MyBase.Update()
+        End Sub
+
         ''' <summary>The ID of the company the contact is linked to (its COMPANYID), Guid.Empty if none.</summary>
         Public ReadOnly Property CompanyID As Guid
             Get

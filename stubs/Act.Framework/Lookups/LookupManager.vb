@@ -166,20 +166,6 @@ Namespace Act.Framework.Lookups
             End Select
         End Function
 
-        Private Class ContactLookup
-            Implements Contacts.IContactSource
-
-            Public ReadOnly Property Contacts As Contacts.ContactList Implements Contacts.IContactSource.Contacts
-
-            Public Sub New(ByVal contacts As Contacts.ContactList)
-                Me.Contacts = contacts
-            End Sub
-
-            Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList Implements Contacts.IContactSource.GetContacts
-                Return Contacts
-            End Function
-        End Class
-
         Private Class CompanyLookup
             Implements Companies.ICompanySource
             Private ReadOnly List As Companies.CompanyList

@@ -63,5 +63,9 @@ Namespace Act.Framework.Lookups
         LessEqual = lessThanOrEqualTo
         Equal = equalsTo
         NotEqual = notEqualsTo
+        ' The names the MailChimp add-on gives equality and inequality.
+        IsEqual = equalsTo
+        [Equals] = equalsTo
+        [IsNot] = notEqualsTo
     End Enum
 End Namespace
