@@ -1,4 +1,5 @@
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Callers read iReturnedLookup and bDisplayInList after an OK result.
@@ -10,9 +11,19 @@ Public Class frmSelectLookup
         Replace
         Add
         Narrow
+        ' The names the MailChimp plug-in (034) gives them: the lookup alone, within the current one, or added to it.
+        Current = Replace
+        Intersection = Narrow
+        Exclusion = Add
     End Enum
 
     Public iReturnedLookup As LookupType
+
+    Public ReadOnly Property ReturnedLookup As LookupType
+        Get
+            Return iReturnedLookup
+        End Get
+    End Property
    Public bDisplayInList As Boolean
 
 #Region " Windows Form Designer generated code "

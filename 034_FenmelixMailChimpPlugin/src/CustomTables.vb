@@ -170,6 +170,7 @@ Module CustomTables
             fd2.AllowEmpty = False
             fd2.Attributes(Database.FieldProperty.MaximumLength) = New LengthAttribute(100)
             ACTAPPL.ActFramework.Fields.Save(fd2)
+            ACTAPPL.ActFramework.Database.UnlockDatabase()
 
             Return True
 

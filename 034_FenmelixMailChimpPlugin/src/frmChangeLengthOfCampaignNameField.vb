@@ -1,4 +1,5 @@
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 Imports Act.Framework.CustomEntities
 Imports Act.Framework.Database
 

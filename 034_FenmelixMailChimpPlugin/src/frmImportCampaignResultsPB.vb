@@ -5,6 +5,7 @@ Imports Act.Framework.Histories
 Imports Act.Framework.ComponentModel
 Imports Act.Framework.CustomEntities
 Imports Act.Shared
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Progress dialog that imports a campaign's results into the contact database. The worker is

@@ -2,6 +2,7 @@ Imports Act.Framework.Contacts
 Imports Fenmelix.MailChimpConnect
 Imports Act.Framework.Lookups
 Imports Act.Framework
+Imports ComponentModel = System.ComponentModel
 
 
 ''' <summary>

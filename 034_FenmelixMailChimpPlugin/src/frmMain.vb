@@ -1,5 +1,6 @@
 Imports Act.Shared.Collections
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 Imports Fenmelix.ACTExpo.Files
 Imports Fenmelix.MailChimpConnect
 Imports System.ComponentModel
@@ -85,9 +86,9 @@ Public Class frmMain
         End If
 
         Dim objFrmPref As New frmPreferences
-        objFrmPref.txtDataFolder.Text = DataPath
+        objFrmPref.txtDataFolder.Text = Plugin.DataPath
         If objFrmPref.ShowDialog = Windows.Forms.DialogResult.OK Then
-            DataPath = objFrmPref.ReturnedLocation
+            Plugin.DataPath = objFrmPref.ReturnedLocation
             ' RunWorkerCompleted overwrites this text once the reload finishes.
             ToolStripStatusLabel1.Text = "API Key validated by MailChimp server."
             ToolStripStatusLabel1.ForeColor = Color.DarkGreen

@@ -41,9 +41,9 @@ Namespace Act.Framework.CustomEntities
             Return New CustomEntityList(Of T)(From r In StandInStore.Sorted(Table.Rows.Cast(Of DataRow)(), sortCriteria) Select e = NewEntity(r) Where filters.All(Function(f) f.Matches(e)))
         End Function
 
-        ''' <summary>The table's records linked to the record, in the order of the sort criteria.</summary>
-        Public Function GetCustomSubEntities(ByVal record As MutableEntities.MutableEntity, Optional ByVal sortCriteria As Object = Nothing) As CustomEntityList(Of T)
-            Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria).Where(Function(e) e.IsFor(record)))
+        ''' <summary>The table's records linked to the record that meet every filter criterion, in the order of the sort criteria.</summary>
+        Public Function GetCustomSubEntities(ByVal record As MutableEntities.MutableEntity, Optional ByVal sortCriteria As Object = Nothing, Optional ByVal criteria As Object = Nothing) As CustomEntityList(Of T)
+            Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria, criteria).Where(Function(e) e.IsFor(record)))
         End Function
 
         ''' <summary>A new record; Update adds it to the table.</summary>

@@ -3,7 +3,7 @@
 Namespace Act.Framework.Database
     Public Class FieldDescriptor
         Friend ReadOnly DisplayName As String
-        Friend ReadOnly [Alias] As String
+        Public ReadOnly [Alias] As String
         Friend ReadOnly Entity As CustomEntities.CustomEntityDescriptor
         Friend ReadOnly DataType As FieldDataType
 

@@ -8,6 +8,16 @@ Namespace Act.Framework.Database
             Me.Framework = framework
         End Sub
 
+        ''' <summary>The definitions of the custom table's fields (with the length of a text field).</summary>
+        Public Function GetFields(ByVal entity As CustomEntities.CustomEntityDescriptor) As FieldDescriptor()
+            Return Framework.Store.FieldsOf(entity.TableName, {}).Select(Function(f)
+                                                                           Dim type As FieldDataType
+                                                                           Dim d As New FieldDescriptor(f.DisplayName, f.ColumnName, entity, If([Enum].TryParse(f.FieldType, type), type, FieldDataType.String))
+                                                                           If f.Size > 0 Then d.Attributes(FieldProperty.Length) = New LengthAttribute(f.Size)
+                                                                           Return d
+                                                                       End Function).ToArray()
+        End Function
+
         ''' <summary>Adds the field to its table (or changes the field of that name): its column, display
         ''' name, type and length.</summary>
         Public Sub Save(ByVal field As FieldDescriptor)

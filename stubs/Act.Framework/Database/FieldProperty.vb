@@ -3,5 +3,7 @@
 Namespace Act.Framework.Database
     Public Enum FieldProperty
         Length
+        ''' <summary>The length under the name some versions give it.</summary>
+        MaximumLength = Length
     End Enum
 End Namespace

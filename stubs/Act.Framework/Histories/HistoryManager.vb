@@ -12,12 +12,18 @@ Namespace Act.Framework.Histories
         Public Shared Function GetHistoryTypes() As HistoryType()
             Return {New HistoryType("Call Attempted", "Call"), New HistoryType("Call Completed", "Call", True), New HistoryType("Call Left Message", "Call"),
                     New HistoryType("Call Received", "Call"), New HistoryType("Meeting Held", "Meeting", True), New HistoryType("Meeting Not Held", "Meeting"),
-                    New HistoryType("To-do Done", "To-do", True), New HistoryType("To-do Not Done", "To-do")}
+                    New HistoryType("To-do Done", "To-do", True), New HistoryType("To-do Not Done", "To-do"),
+                    New HistoryType("E-mail Sent", id:=16), New HistoryType("E-mail Not Sent", id:=17)}
         End Function
 
         ''' <summary>The results of an activity type (the stand-in has no inactive ones).</summary>
         Public Function GetHistoryTypes(ByVal type As Activities.ActivityType, ByVal includeInactive As Boolean) As HistoryType()
             Return GetHistoryTypes().Where(Function(t) type IsNot Nothing AndAlso t.ActivityTypeName = type.Name).ToArray()
+        End Function
+
+        ''' <summary>Every result (the stand-in has no inactive or system kinds to leave out).</summary>
+        Public Function GetHistoryTypes(ByVal includeInactive As Boolean, ByVal includeSystem As Boolean) As HistoryType()
+            Return GetHistoryTypes()
         End Function
 
         ''' <summary>Every result (the stand-in has no inactive, system or custom kinds to leave out).</summary>
