@@ -40,6 +40,7 @@ Namespace Act.Framework.Histories
             Me.Framework = framework : Me.Row = row
             ID = CType(row("ID"), Guid)
             Regarding = If(row.Table.Columns.Contains("REGARDING"), TryCast(row("REGARDING"), String), Nothing)
+            If row.Table.Columns.Contains("RESULT") AndAlso Not IsDBNull(row("RESULT")) Then HistoryType = framework.Histories.GetHistoryType(CStr(row("RESULT")))
             If row.Table.Columns.Contains("ATTACHMENT") AndAlso Not IsDBNull(row("ATTACHMENT")) Then Attachment = New SupplementalFiles.Attachment(CStr(row("ATTACHMENT")), CStr(row("ATTACHMENT_NAME")))
         End Sub
 

@@ -3,7 +3,7 @@
 ' added to or narrowing a current list. A saved lookup file (LoadLookupCriteria) is the stand-in's own
 ' plain XML: <Lookup><Criteria Field="TBL_CONTACT.JOBTITLE" Operator="contains" Value="Manager"
 ' Logical="And|Or" Open="0" Close="0" />...</Lookup> (Field by name or display name, Operator an
-' OperatorEnum name, Logical joining it to the condition before).
+' OperatorEnum name, Logical joining it to the condition after).
 Namespace Act.Framework.Lookups
     Public Class LookupManager
         Private ReadOnly Framework As ActFramework
@@ -100,12 +100,12 @@ Namespace Act.Framework.Lookups
             Return list.Concat(Meeting(all, criteria).Where(Function(r) Not list.Any(Function(c) c.ID = r.ID))).ToList()
         End Function
 
-        ''' <summary>Whether the record meets the conditions, joined by their logical operators (And
-        ''' before Or) within their parentheses.</summary>
+        ''' <summary>Whether the record meets the conditions, each joined to the next by its logical operator
+        ''' (End, after the last, as And; And before Or) within their parentheses.</summary>
         Private Function Meets(ByVal record As MutableEntities.MutableEntity, ByVal criteria As Criteria()) As Boolean
             Dim tokens As New List(Of Object)
             For i = 0 To criteria.Length - 1
-                If i > 0 Then tokens.Add(If(criteria(i).LogicalOperator = LogicalOperator.End, LogicalOperator.And, If(criteria(i).LogicalOperator, LogicalOperator.And)))
+                If i > 0 Then tokens.Add(If(criteria(i - 1).LogicalOperator = LogicalOperator.End, LogicalOperator.And, If(criteria(i - 1).LogicalOperator, LogicalOperator.And)))
                 tokens.AddRange(Enumerable.Repeat(Of Object)("(", criteria(i).OpenParentheses))
                 tokens.Add(Test(criteria(i), record))
                 tokens.AddRange(Enumerable.Repeat(Of Object)(")", criteria(i).CloseParentheses))
