@@ -221,7 +221,7 @@ Module modExcel
     Public Function GetAlreadyOpenedExcel() As String
         Dim i As Integer
         Dim strHwnd As String = Nothing
-        aProcesses = Process.GetProcesses
+        aProcesses = Process.GetProcessesByName("EXCEL")
         For i = 0 To aProcesses.GetUpperBound(0)
             If aProcesses(i) IsNot Nothing Then
                 If aProcesses(i).ProcessName.ToString = "EXCEL" Then

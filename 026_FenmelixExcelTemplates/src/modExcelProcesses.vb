@@ -14,7 +14,7 @@ Module modExcelProcesses
         Dim pProcesses() As System.Diagnostics.Process
         Dim pProcess As System.Diagnostics.Process
 
-        pProcesses = System.Diagnostics.Process.GetProcesses()
+        pProcesses = System.Diagnostics.Process.GetProcessesByName("excel")
         GetOpenExcelIDs = ""
 
         For Each pProcess In pProcesses

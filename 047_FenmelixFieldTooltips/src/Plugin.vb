@@ -93,6 +93,8 @@ Partial Public Class Plugin
             AddHandler Plugin.ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
             AddHandler Plugin.ACTAPP.ViewLoaded, AddressOf AfterViewLoad
             bInitialized = {False, False, False}
+            ' The preferences are read again below: the first scan takes this database's from them.
+            CurrentDBPrefs = Nothing
 
             Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
 

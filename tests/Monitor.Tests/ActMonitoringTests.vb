@@ -104,8 +104,15 @@ Public Class ActMonitoringTests
             For Each traceOn In {True, False}
                 Plugin.SetTracing(traceOn)
                 Fixture.LogOnAgain()
+                ' The scan runs on the monitor's timer: wait (10 s at most) until it has run.
+                Dim scanned = False
+                AddHandler New FieldMonitor("Monitor.Tests").LayoutScanCompleted, Sub(vt) scanned = scanned OrElse vt = ACTFunctions.ViewType.Contact
                 App.ShowDetailView("Contact")
-                Pump(300)
+                Dim until = Date.Now.AddSeconds(10)
+                Do Until scanned OrElse Date.Now > until
+                    Pump(20)
+                Loop
+                Assert.True(scanned)
                 Assert.Equal(traceOn, ScanLines() > 0)
             Next
         Finally
