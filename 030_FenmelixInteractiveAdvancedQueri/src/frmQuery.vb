@@ -4,7 +4,7 @@ Imports Fenmelix.ACTExpo
 
 ''' <summary>
 ''' The query window: the criteria of a query on contacts, companies, groups or opportunities, one a
-''' row (joined to the row before by And or Or, within parentheses), each with its value or asking
+''' row (joined to the row after by And or Or, within parentheses), each with its value or asking
 ''' for it when the query runs. Opens and saves query files (an ExpoQuery: .QRI, .CRI, .GRI, .ORI,
 ''' or .QRY ... with the preferences' regular extensions), runs the query, opens the preferences.
 ''' </summary>

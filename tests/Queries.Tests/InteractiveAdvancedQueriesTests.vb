@@ -138,7 +138,7 @@ Public Class InteractiveAdvancedQueriesTests
 
     <Fact>
     Public Sub ValueLeftBlankDropsItsCriterionKeepingItsParentheses()
-        ' (Title = [asked] Or Title = Buyer) Or Country = Canada: the first left blank.
+        ' (Title = [asked] And Title = Buyer) Or Country = Canada: the first left blank.
         Dim path = QueriesHost.Query("Blank.QRI", QueriesHost.Item("TBL_CONTACT", "JOBTITLE", "IsEqualTo", Nothing, open:=1),
                                      QueriesHost.Item("TBL_CONTACT", "JOBTITLE", "IsEqualTo", "Buyer", "Or", close:=1),
                                      QueriesHost.Item("TBL_CONTACT", "BUSINESS_COUNTRYNAME", "IsEqualTo", "Canada", "Or"))
@@ -249,8 +249,8 @@ Public Class InteractiveAdvancedQueriesTests
         Dim file = IO.Path.Combine(QueriesHost.Folder, "Saved")
         Dialogs.Run("frmQuery", Sub(f)
                                     Dim rows = CType(f.Controls.OfType(Of DataGridView)().Single(), DataGridView)
-                                    rows.Rows.Add("And", "0", "Title", "contains", "Manager", False, "0")
-                                    rows.Rows.Add("Or", "0", "Country", "IsEqualTo", Nothing, True, "0")
+                                    rows.Rows.Add("Or", "0", "Title", "contains", "Manager", False, "0")
+                                    rows.Rows.Add("And", "0", "Country", "IsEqualTo", Nothing, True, "0")
                                     Dialogs.ChooseFile(file, Sub() f.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save...").PerformClick())
                                     Ask(Sub() f.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Run").PerformClick(), "United Kingdom")
                                 End Sub, Sub() MenuItem("Open Interactive Advanced Queries...").RaiseClick())
