@@ -94,7 +94,7 @@ Public Class CampaignStatus
 
         ' The send checklist is fetched only for saved campaigns. Failures and Warnings stay 0
         ' when the checklist has no items.
-        If status = CampaignStatusEnum.save Then
+        If status = CampaignStatusEnum.Saved Then
             Dim checklist As SendChecklistResponse = Await Me.SupraCampaign.GetSendCheckListAsync()
             If checklist IsNot Nothing Then
                 Me.IsReady = checklist.IsReady
@@ -116,7 +116,7 @@ Public Class CampaignStatus
 
             End If
 
-        ElseIf status = CampaignStatusEnum.schedule Then
+        ElseIf status = CampaignStatusEnum.Scheduled Then
             Me.IsScheduled = True
             If Me.SendSettings.SendTime.HasValue Then
                 Dim t As Date = Me.SendSettings.SendTime.Value

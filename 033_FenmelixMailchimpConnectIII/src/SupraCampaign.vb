@@ -313,9 +313,9 @@ Public Class SupraCampaign
         ' The recipient is rebuilt with no segment options; the replacement text below puts an
         ' explicit empty segment_opts object right after the list_id pair of the request body,
         ' so the request carries an empty segment rather than none.
-        Entity.Recipients = New Recipient With {.ListId = Me.Entity.Id, .SegmentOptions = Nothing}
+        Entity.Recipients = New Recipient With {.ListId = Me.Entity.Recipients.ListId, .SegmentOptions = Nothing}
         Dim jsonhack As JsonStringHack
-        jsonhack = New JsonStringHack With {.ToBeReplaced = String.Format("list_id"":""{0}""", Entity.Id), .Replacement = String.Format("list_id"":""{0}"", ""segment_opts"":{{}}", Entity.Id)}
+        jsonhack = New JsonStringHack With {.ToBeReplaced = String.Format("list_id"":""{0}""", Entity.Recipients.ListId), .Replacement = String.Format("list_id"":""{0}"", ""segment_opts"":{{}}", Entity.Recipients.ListId)}
         Dim res As Campaign = Manager.Campaigns.Update(Entity.Id, Entity, ex, jsonhack)
         If res IsNot Nothing Then
             result = True
@@ -350,7 +350,7 @@ Public Class SupraCampaign
         }
         Entity.Recipients = New Recipient With
         {
-            .ListId = Entity.Id,
+            .ListId = Entity.Recipients.ListId,
             .SegmentOptions = segmentOptions
         }
         Dim res As Campaign = Manager.Campaigns.Update(Entity.Id, Entity, ex, Nothing)
@@ -376,7 +376,7 @@ Public Class SupraCampaign
         }
         Entity.Recipients = New Recipient With
         {
-            .ListId = Entity.Id,
+            .ListId = Entity.Recipients.ListId,
             .SegmentOptions = segmentOptions
         }
         Dim res As Campaign = Manager.Campaigns.Update(Entity.Id, Entity, ex, Nothing)
@@ -414,7 +414,7 @@ Public Class SupraCampaign
         }
         Entity.Recipients = New Recipient With
         {
-            .ListId = Entity.Id,
+            .ListId = Entity.Recipients.ListId,
             .SegmentOptions = segmentOptions
         }
         Dim res As Campaign = Manager.Campaigns.Update(Entity.Id, Entity, ex, Nothing)

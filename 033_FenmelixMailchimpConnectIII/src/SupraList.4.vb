@@ -90,7 +90,7 @@ Partial Public Class SupraList
         If operationStatus = ProgressReporting.OperationStatusEnum.NotCancelled AndAlso listCampaigns IsNot Nothing Then
             If listCampaigns.Count > 0 Then
                 Select Case filter
-                    Case SupraCampaign.FilterEnum.NoFilter
+                    Case SupraCampaign.FilterEnum.All
                         'do nothing
                     Case SupraCampaign.FilterEnum.ABOnly
                         ' Don't filter "(c.Settings.SubjectLine Is Nothing OrElse c.Settings.FromName Is Nothing OrElse c.Settings.ReplyTo Is Nothing)", take AB_Variate campaign even without value ...
@@ -158,7 +158,7 @@ Partial Public Class SupraList
                 ' On a single page, ABOnly keeps only variate campaigns, unlike GetCampaigns,
                 ' which also keeps absplit.
                 Select Case filter
-                    Case SupraCampaign.FilterEnum.NoFilter
+                    Case SupraCampaign.FilterEnum.All
                         'do nothing
                     Case SupraCampaign.FilterEnum.ABOnly
                         ' Don't filter "(c.Settings.SubjectLine Is Nothing OrElse c.Settings.FromName Is Nothing OrElse c.Settings.ReplyTo Is Nothing)", take AB_Variate campaign even without value ...
@@ -286,7 +286,7 @@ Partial Public Class SupraList
 
         ' The synchronous AddContactToAct runs on a thread-pool thread so the caller is not
         ' blocked. Only OutputObject is set on the response.
-        result.OutputObject = Await Task.Run(Of Contact)(Function() AddContactToAct(member))
+        result.OutputObject = Await Task.Run(Of Contact)(Function() AddContactToAct(member, result.Status))
 
         Return result
     End Function

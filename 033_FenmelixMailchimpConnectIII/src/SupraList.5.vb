@@ -35,7 +35,7 @@ Partial Public Class SupraList
         ' replaces anything the worker stored there.
         response.OutputObject = Await Task.Run(Function()
 
-                                                   Return Me.GetMember_Contacts(members, response, reporting)
+                                                   Return Me.GetMember_Contacts(members, response.Status, reporting)
 
                                                End Function)
 
@@ -49,7 +49,7 @@ Partial Public Class SupraList
 
         response.OutputObject = Await Task.Run(Function()
 
-                                                   Return Me.GetContactList(emailList, response, reporting)
+                                                   Return Me.GetContactList(emailList, response.Status, reporting)
 
                                                End Function)
 
@@ -63,7 +63,7 @@ Partial Public Class SupraList
 
         response.OutputObject = Await Task.Run(Function()
 
-                                                   Return Me.GetReverseContactList(emailList, response, reporting)
+                                                   Return Me.GetReverseContactList(emailList, response.Status, reporting)
 
                                                End Function)
 
@@ -82,7 +82,7 @@ Partial Public Class SupraList
 
         response.OutputObject = Await Task.Run(Function()
 
-                                                   Return Me.GetContactsNotSubscribed(contacts, response, reporting)
+                                                   Return Me.GetContactsNotSubscribed(contacts, response.Status, reporting)
 
                                                End Function)
 
@@ -110,7 +110,7 @@ Partial Public Class SupraList
 
         response.OutputObject = Await Task.Run(Function()
 
-                                                   Return Me.GetMembers(status, response, reporting)
+                                                   Return Me.GetMembers(status, response.Status, reporting)
 
                                                End Function)
 

@@ -147,7 +147,7 @@ Partial Public Class SupraList
     Public Async Function AddTagAsync(name) As Task(Of SupraTag)
 
         Dim _add As Func(Of SupraTag) = Function()
-                                            Return Manager.Tags.AddAsync(Entity.Id, name).Result
+                                            Return AddTag(name)
                                         End Function
 
         Return Await Task.Run(_add)
@@ -155,7 +155,7 @@ Partial Public Class SupraList
 
     Public Async Function GetTagsAsync() As Task(Of List(Of SupraTag))
 
-        Return Await Task.Run(AddressOf mh)
+        Return Await Task.Run(AddressOf GetTags)
     End Function
 
 #End Region ' tags

@@ -12,7 +12,7 @@ Partial Public Class SupraList
 
         Dim result = Await Task.Run(Function()
                                         ' Call the Mailchimp method to delete the tag, synchronously inside the task to avoid a deadlock
-                                        Return Me.Helper.TagOperator.Delete(tagId)
+                                        Return Me.DeleteTag(tagId)
                                     End Function)
 
 
@@ -27,7 +27,7 @@ Partial Public Class SupraList
 
         Dim segments As List(Of SupraSavedSegment) = Await Task.Run(Function()
                                                                         ' Call the Mailchimp method to get the segments, synchronously inside the task to avoid a deadlock
-                                                                        Return Me.Helper.SegmentOperator.GetSegments
+                                                                        Return Me.GetSegments
                                                                     End Function)
 
 
@@ -70,7 +70,7 @@ Partial Public Class SupraList
     Public Async Function GetSegmentFromSegmentIdAsync(ByVal segmentId As String) As Task(Of SupraSavedSegment)
         Dim segment As SupraSavedSegment = Await Task.Run(Function()
                                                               ' Call the Mailchimp method to get the segment, synchronously inside the task to avoid a deadlock
-                                                              Return Me.Helper.SegmentOperator.Get(segmentId)
+                                                              Return Me.GetSegmentFromSegmentId(segmentId)
                                                           End Function)
 
 
@@ -83,7 +83,7 @@ Partial Public Class SupraList
 #Region "Interests"
     Public Async Function GetInterestAsync(ByVal interestCategoryId As String, ByVal interestId As String) As Task(Of SupraInterest)
         Dim supraInterest As SupraInterest = Await Task.Run(Function()
-                                                                Dim interest As SupraInterest = Me.Helper.InterestOperator.Get(interestCategoryId, interestId)
+                                                                Dim interest As SupraInterest = Me.GetInterest(interestCategoryId, interestId)
                                                                 Return interest
                                                             End Function)
 
@@ -94,7 +94,7 @@ Partial Public Class SupraList
 
         Dim interestCategory As Models.InterestCategory =
        Await Task.Run(Function()
-                          Dim interestCategories = Me.Helper.InterestCategoryOperator.Get(interestCategoryId)
+                          Dim interestCategories = Me.GetInterestCategory(interestCategoryId)
                           Return interestCategories
                       End Function)
 
@@ -115,7 +115,7 @@ Partial Public Class SupraList
         ' Perform the task in another thread
         Dim emails As List(Of String) = Await Task.Run(
             Function()
-                Dim allEmails = GetEmails(reporting)
+                Dim allEmails = GetEmails(Nothing, emailResponse.Status, reporting)
                 ' Return filtered data
                 Return allEmails
             End Function)
@@ -136,7 +136,7 @@ Partial Public Class SupraList
         ' Application du filtre
         Dim emails As List(Of String) = Await Task.Run(
                Function()
-                   Dim allEmails = GetEmailsByStatus(status, reporting)
+                   Dim allEmails = GetEmails(status, response.Status, reporting)
                    Return allEmails
                End Function)
 

@@ -31,53 +31,8 @@ Partial Public Class SupraList
 
         Dim asyncResp = New AsyncResponse(Of List(Of Guid))
 
-        asyncResp.OutputObject = Await Task.Run(
-            Function()
-
-                Dim result As New List(Of Guid)
-
-                Dim acted As Boolean
-
-                ' Blocking on .Result here ties up the pool thread from Task.Run, not the caller's
-                ' thread.
-                Dim mamMembers = Me.GetMembersAsync(status).Result
-
-                Dim inActExpoMembers = actFM.GetSupraMembers
-
-                ' This exception is thrown inside Task.Run and surfaces to the caller through the
-                ' Await.
-                If inActExpoMembers Is Nothing Then Throw New ArgumentException("GetActExpoMembers devolvió valor nulo.")
-
-                mamMembers.ToList.ForEach(
-                Sub(mCimp)
-
-                    ' Members are matched to contacts by ActExpoId. A member with no matching
-                    ' contact gets the Acted flag set to False.
-                    Dim inActExpo = inActExpoMembers.FirstOrDefault(Function(x) x.Entity.Id = mCimp.Entity.ActExpoId)
-
-                    If inActExpo Is Nothing Then
-
-                        acted = False
-
-                    Else
-
-                        acted = Act.Framework.ActFramework.__AppPalette.State.Contains(inActExpo.State)
-
-                    End If
-
-                    Dim _result = mCimp.SetByFlagAsync(List.FlagsEnum.Acted, acted).Result
-
-                    ' Only members whose flag update returned Ok are reported. Failures are
-                    ' recorded on the member itself, not on this list.
-                    If _result = ContactStatusEnum.Ok Then result.Add(mCimp.Entity.Id) Else mCimp.LastExceptions.Add(New Exception(_result.ToString))
-
-                    If acted Then mCimp.Log.AddEntry($"Bandera [ACTED] cambia a [{acted.ToString.ToUpper}]")
-
-                End Sub)
-
-                Return result
-
-            End Function)
+        ' The flagging runs on a pool thread; its cancel or error status ends up on the response.
+        asyncResp.OutputObject = Await Task.Run(Function() Me.FlagActContacts(status, asyncResp.Status, actFM, reporting))
 
         Return asyncResp
 
@@ -87,37 +42,8 @@ Partial Public Class SupraList
 
         Dim value As New AsyncResponse(Of List(Of SupraCampaign))
 
-        value.OutputObject = Await Task.Run(
-        Function()
-            Dim result = New List(Of SupraCampaign)
-
-            Try
-
-                Dim options As New CampaignRequest
-                options.Status = CampaignStatusParse(filter)
-                options.SortField = ListSortFieldParse(sort)
-                options.SortDir = CampaignSortDirParse(sort)
-                options.Limit = MaxRecords
-
-                ' A single request returns at most MaxRecords campaigns. Later pages are not
-                ' fetched.
-                Dim response As IEnumerable(Of Models.Campaign) = Me.Manager.Campaigns.GetAllAsync(options, Me.Entity.Id.ToString).Result
-                ' A null response gives an empty list, never Nothing.
-                If response Is Nothing Then Return result
-
-                result.AddRange(response.Select(Function(cp) cp.ToSupraCampaign(Me.Manager)))
-
-            Catch ex As Exception
-
-                Me.LastExceptions.Add(ex)
-
-                reporting.AddLogEntry(ex.Message)
-
-            End Try
-
-            Return result
-
-        End Function)
+        ' Every page of the list's campaigns; a cancel or an error ends up on the response's status.
+        value.OutputObject = Await Task.Run(Function() Me.GetCampaigns(filter, sort, value.Status, reporting))
 
         Return value
 
@@ -127,37 +53,7 @@ Partial Public Class SupraList
 
         Dim value As New AsyncResponse(Of SupraCampaignPagedList)
 
-        value.OutputObject = Await Task.Run(
-        Function()
-            Dim result As New SupraCampaignPagedList
-
-            Try
-
-                Dim options As New CampaignRequest
-                options.Status = CampaignStatusParse(filter)
-                options.SortField = ListSortFieldParse(sort)
-                options.SortDir = CampaignSortDirParse(sort)
-                options.Limit = MaxRecords
-                ' Pages are 1-based: page 1 gives offset 0, and with MaxRecords = 50, page 3 gives
-                ' offset 100.
-                options.Offset = (MaxRecords * (pageIndex - 1))
-
-                Dim response As IEnumerable(Of Models.Campaign) = Me.Manager.Campaigns.GetAllAsync(options, Me.Entity.Id.ToString).Result
-                If response Is Nothing Then Return result
-
-                result.AddRange(response.Select(Function(cp) cp.ToSupraCampaign(Me.Manager)))
-
-            Catch ex As Exception
-
-                Me.LastExceptions.Add(ex)
-
-                reporting.AddLogEntry(ex.Message)
-
-            End Try
-
-            Return result
-
-        End Function)
+        value.OutputObject = Await Task.Run(Function() Me.GetCampaignsPage(pageIndex, filter, sort, value.Status, reporting))
 
         Return value
 
@@ -165,27 +61,8 @@ Partial Public Class SupraList
 
     Public Async Function GetCampaignByIdAsync(campaignId As Object) As Task(Of SupraCampaign)
 
-        Return Await Task.Run(
-        Function()
-
-            Dim result As SupraCampaign = Nothing
-
-            Try
-
-                ' Any error is swallowed without being recorded, so Nothing means either not found
-                ' or failed.
-                Dim response As Models.Campaign = Me.Manager.Campaigns.GetAsync(campaignId).Result
-                If response Is Nothing Then Return result
-
-                result = response.ToSupraCampaign(Me.Manager)
-
-            Catch ex As Exception
-
-            End Try
-
-            Return result
-
-        End Function)
+        ' Nothing when the campaign can't be read; the cause is in LastExceptions.
+        Return Await Task.Run(Function() Me.GetCampaignById(campaignId))
 
     End Function
 
@@ -227,7 +104,7 @@ Partial Public Class SupraList
 
         End Try
 
-        If nCampaign IsNot Nothing Then result = nCampaign.ToSupraCampaign(Me)
+        If nCampaign IsNot Nothing Then result = Helper.ToSupraCampaign(nCampaign, Me)
 
         Return result
 

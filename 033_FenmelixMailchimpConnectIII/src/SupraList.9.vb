@@ -89,14 +89,6 @@ End Class
 Partial Public Class SupraList
     Inherits SupraEntity(Of Models.List)
 
-    Public Enum FieldMapValidationEnum
-        Validated = 0
-        ErrorsFound = 1
-        MapIsEmpty = 2
-        InvalidEmailField = 3
-        NotFound = 4
-    End Enum
-
     Public Enum StatusEnum
         Unknown = 0
         Save = 1

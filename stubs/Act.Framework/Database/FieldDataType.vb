@@ -56,6 +56,8 @@ Namespace Act.Framework.Database
         Duration = Number
         ''' <summary>The phone and annual-event types under the names some versions give them.</summary>
         Phone = PhoneNumber
+        ''' <summary>A whole number under the name custom-table fields give it.</summary>
+        Number32 = Number
         AnnualEvent = AnnualDate
         ''' <summary>The names some versions give a one-line number field and a check box.</summary>
         SingleLine1000 = Number
