@@ -3,6 +3,7 @@
 ' ("<dc>.api..."), the server takes the data center as the first part of the path:
 '   /<dc>/1.3/?method=<name>            API 1.3 (Api13.vb), the parameters as a JSON body
 '   /<dc>/export/1.0/<method>?apikey=   Export API 1.0 (Export10.vb), one JSON line per row
+'   /<dc>/3.0/<path>                    Marketing API v3 (Api30.vb), the key in basic authentication
 ' Other API versions go beside these, on the same store. Start points the setting
 ' HKCU\Software\Fenmelix\MailChimpServerURL at it.
 Imports System.Net
@@ -53,6 +54,10 @@ Namespace MailChimpService
                     SyncLock Store
                         If parts.Length >= 2 AndAlso parts(1) = "1.3" Then
                             reply = Api13.Answer(Store, parts(0), context.Request)
+                        ElseIf parts.Length >= 3 AndAlso parts(1) = "3.0" Then
+                            Dim status As Integer
+                            reply = Api30.Answer(Store, parts(0), String.Join("/", parts.Skip(2)), context.Request, status)
+                            context.Response.StatusCode = status
                         ElseIf parts.Length >= 4 AndAlso parts(1) = "export" Then
                             reply = Export10.Answer(Store, parts(0), parts(3), context.Request.QueryString)
                         Else
