@@ -116,6 +116,8 @@ Namespace Mailchimp.Net.Core
             Dim r = CType(WebRequest.Create(Options.BaseUrl & path), HttpWebRequest)
             r.Method = method
             r.Headers("Authorization") = "Basic " & Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("anystring:" & Options.ApiKey))
+            r.KeepAlive = False
+            If body Is Nothing AndAlso method <> "GET" AndAlso method <> "DELETE" Then r.ContentLength = 0
             If body IsNot Nothing Then
                 r.ContentType = "application/json"
                 Dim bytes = Text.Encoding.UTF8.GetBytes(body)

@@ -5,8 +5,8 @@ Imports Newtonsoft.Json
 
 Namespace Mailchimp.Net.Core
     Public Enum SortOrderEnum
-        ASC
-        DESC
+        <Description("ASC")> ASC
+        <Description("DESC")> DESC
     End Enum
 
     Public Enum ListSortFieldEnum

@@ -151,4 +151,116 @@ Public Class MailChimpIIITests
         Show(Create("frmEmailsNotInAct", notIn, "Not in the database:"), Sub(f) shown = Find(f, "Label1").Text & "|" & Find(f, "txtEmails").Text.Replace(vbCrLf, ",").Replace(vbLf, ","))
         Assert.Equal("Not in the database:|dana@example.net,evan@example.net", shown)
     End Sub
+
+    <Fact>
+    Public Sub ListsAndTheirFieldMapAreReadSavedAndValidated()
+        Dim message As String = Nothing
+        Dim lists = SupraLists.GetLists(New MailChimpManager(MailChimpIIIHost.Key), Host.Settings, SupraLists.SortEnum.ByCreationDate, message)
+        Assert.Equal({"Customers|1", "Newsletter|3"}, lists.Select(Function(x) x.Name & "|" & x.MemberCount))
+        Dim l = lists(1)
+        Assert.Equal({"Email Address", "First Name", "Last Name", "Phone"}, l.GetFieldNames())
+        Assert.Equal(SupraList.FieldMapValidationEnum.Validated, l.ValidateFieldMap(message))
+        l.FieldMap.Remove(l.FieldMap.Keys.First(Function(k) k.Tag = "LNAME"))
+        l.SaveFieldMap(Host.Settings.DatabaseDataFile)
+        Assert.Equal({"EMAIL", "FNAME"}, Host.List("Newsletter").FieldMap.Keys.Select(Function(k) k.Tag).OrderBy(Function(t) t))
+    End Sub
+
+    ''' <summary>Runs a batch of the list's and waits for its monitor to see it finished (at most 30 s).</summary>
+    Private Function RunBatch(ByVal l As SupraList, ByVal item As BatchMonitorItem, ByVal folder As String) As BatchEventArgs
+        Dim done As BatchEventArgs = Nothing
+        Dim monitor As New BatchMonitor("Members", l.Manager, folder)
+        monitor.Items.Add(item)
+        AddHandler monitor.OperationCompleted, Sub(s, e) done = e
+        MailChimpIIIHost.WaitFor(Function() done IsNot Nothing)
+        Return done
+    End Function
+
+    <Fact>
+    Public Sub MembersAreAddedTaggedAndArchivedThroughBatches()
+        Host.Settings.DatabaseDataFile.SetKeyValue("f6e5d4c3b2", "EMAIL", "TBL_CONTACT.EMAIL")
+        Host.Settings.DatabaseDataFile.SetKeyValue("f6e5d4c3b2", "FNAME", "TBL_CONTACT.FIRSTNAME")
+        Dim customers = Host.List("Customers")
+        Dim contacts = Host.App.ActFramework.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact)().Where(Function(c) {"chris@example.com", "allison@example.com", "brian@example.org"}.Contains(c.ValidEmailAddress)).ToList()
+        Dim newOnes = MailChimpIIIHost.Wait(customers.GetContactsNotSubscribedAsync(contacts)).OutputObject
+        Assert.Equal({"allison@example.com", "brian@example.org"}, newOnes.Select(Function(c) customers.GetActContactEmail(c)).OrderBy(Function(e) e))
+        Dim tag = MailChimpIIIHost.Wait(customers.AddTagAsync("From ACT"))
+        Dim folder = IO.Path.GetTempPath()
+        Dim added = RunBatch(customers, MailChimpIIIHost.Wait(customers.Get_AddUpdateMembers_BatchMonitorItemAsync(newOnes.Select(Function(c) New SupraMember(c, customers, Nothing)).ToList(), tag)).OutputObject, folder)
+        Assert.Equal("finished|4|0", String.Join("|", added.Batch.Status, added.Batch.FinishedOperations, added.Batch.ErroredOperations))
+        Dim list = Host.Account.List("f6e5d4c3b2")
+        Assert.Equal({"allison@example.com|Allison|subscribed", "brian@example.org|Brian|subscribed", "chris@example.com|Chris|subscribed"}, list.Members.Select(Function(m) m.Email & "|" & m.Merges("FNAME") & "|" & m.Status).OrderBy(Function(m) m))
+        Assert.Equal({"allison@example.com", "brian@example.org"}, list.Segments.Single().Emails.OrderBy(Function(e) e))
+        RunBatch(customers, MailChimpIIIHost.Wait(customers.Get_ArchiveMembers_BatchMonitorItemAsync(New List(Of String) From {"brian@example.org"})).OutputObject, folder)
+        Assert.Equal("archived", list.Member("brian@example.org").Status)
+        Assert.Contains("- Name: Members(1) - Completed: 4 - With Errors: 0 - Url: ", IO.File.ReadAllText(IO.Path.Combine(folder, "BatchLogs.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub HostContactsAreCreatedMatchedAndUpdatedFromMembers()
+        Dim l = Host.List("Newsletter")
+        Host.Account.List(MailChimpIIIHost.Newsletter).Members.Add(New MailChimpService.McMember With {.Email = "frank@example.net", .Merges = New Dictionary(Of String, String) From {{"FNAME", "Frank"}}})
+        Dim frank = MailChimpIIIHost.Wait(l.GetMemberAsync("frank@example.net"))
+        Dim created = MailChimpIIIHost.Wait(l.AddContactToActAsync(frank)).OutputObject
+        Assert.Equal("Frank|frank@example.net", created.FullName & "|" & created.ValidEmailAddress)
+        Dim campaign = Draft(l, "Match News")
+        Dim matched = campaign.GetContacts("frank@example.net", Host.App.ActFramework, l.EmailField)
+        Assert.Equal({created.ID}, matched.Cast(Of Act.Framework.Contacts.Contact)().Select(Function(c) c.ID))
+        frank.Entity.MergeFields("LNAME") = "Walker"
+        Assert.True(MailChimpIIIHost.Wait(l.UpdateContactAsync(frank.Entity, matched)))
+        Assert.Equal("Frank Walker", Host.App.ActFramework.Contacts.GetContactsByID(Nothing, {created.ID}).Cast(Of Act.Framework.Contacts.Contact)().Single().FullName)
+    End Sub
+
+    <Fact>
+    Public Sub TagsSavedSegmentsAndInterestsGiveTheirMembers()
+        Dim l = Host.List("Newsletter")
+        Dim tag = MailChimpIIIHost.Wait(l.AddTagAsync("Friends"))
+        Assert.Equal(2, tag.AddMembers(New List(Of String) From {"chris@example.com", "evan@example.net"}).TotalAdded)
+        Assert.Equal({"chris@example.com", "evan@example.net"}, MailChimpIIIHost.Wait(tag.GetEmailsAsync(False, Nothing)).OutputObject.OrderBy(Function(e) e))
+        Assert.True(MailChimpIIIHost.Wait(tag.RenameAsync("Best Friends")))
+        Assert.True(tag.RemoveMember("evan@example.net"))
+        Dim tags = MailChimpIIIHost.Wait(l.GetTagsAsync())
+        Assert.Equal({"Best Friends|1"}, tags.Select(Function(t) t.Name & "|" & t.MemberCount))
+        Assert.True(MailChimpIIIHost.Wait(l.DeleteTagAsync(tag.Entity.Id)))
+        Assert.Empty(MailChimpIIIHost.Wait(l.GetTagsAsync()))
+        Host.Account.List(MailChimpIIIHost.Newsletter).Segments.Add(New MailChimpService.McSegment With {.Id = 7, .Name = "Named Chris", .Type = "saved",
+            .Options = Newtonsoft.Json.Linq.JObject.Parse("{""match"":""any"",""conditions"":[{""field"":""FNAME"",""op"":""is"",""value"":""Chris""},{""field"":""EMAIL"",""op"":""contains"",""value"":""brian""}]}")})
+        Dim saved = MailChimpIIIHost.Wait(l.GetSegmentsAsync()).Single()
+        Dim status As ProgressReporting.OperationStatusEnum
+        Assert.Equal({"chris@example.com"}, saved.GetEmails(False, status))
+        Assert.Equal({"brian@example.org", "chris@example.com"}, saved.GetEmails(True, status).OrderBy(Function(e) e))
+        Dim interests = MailChimpIIIHost.Wait(l.GetInterestsAsync())
+        Assert.Equal({"Events", "Products"}, interests.Select(Function(i) i.Name))
+        Assert.Equal({"allison@example.com", "evan@example.net"}, MailChimpIIIHost.Wait(interests(0).GetEmailsAsync(False, Nothing)).OutputObject.OrderBy(Function(e) e))
+    End Sub
+
+    <Fact>
+    Public Sub CampaignsAreListedReplicatedRenamedScheduledAndSent()
+        Dim l = Host.List("Newsletter")
+        Dim summer = Draft(l, "Summer News")
+        Assert.Equal({"Spring News [R]", "Summer News [R]"}, MailChimpIIIHost.Wait(l.GetCampaignsAsync(SupraCampaign.FilterEnum.All, SupraCampaign.SortEnum.ByName, Nothing)).OutputObject.Select(Function(c) c.DisplayName))
+        Assert.Equal({"Spring News"}, MailChimpIIIHost.Wait(l.GetCampaignsAsync(SupraCampaign.FilterEnum.SentOnly, SupraCampaign.SortEnum.BySendTime, Nothing)).OutputObject.Select(Function(c) c.Name))
+        Dim copy = MailChimpIIIHost.Wait(l.ReplicateCampaignAsync(summer, "Autumn News"))
+        Dim renamed = MailChimpIIIHost.Wait(copy.RenameAsync(copy, "Winter News"))
+        Assert.Equal("Winter News|save", renamed.Name & "|" & Host.Account.Campaign(renamed.Entity.Id).Status)
+        Assert.True(MailChimpIIIHost.Wait(summer.ScheduleAsync(New Date(2030, 1, 1, 9, 0, 0))))
+        Assert.Equal("schedule|2030-01-01 09:00", Host.Account.Campaign(summer.Entity.Id).Status & "|" & Host.Account.Campaign(summer.Entity.Id).SendTime.Value.ToString("yyyy-MM-dd HH:mm"))
+        Assert.True(MailChimpIIIHost.Wait(summer.UnscheduleAsync()))
+        Assert.True(MailChimpIIIHost.Wait(summer.AssignToInterestAsync(MailChimpIIIHost.Wait(l.GetInterestsAsync()).First(Function(i) i.Name = "Products"))))
+        Assert.True(MailChimpIIIHost.Wait(summer.SendAsync()))
+        Assert.Equal("sent|chris@example.com,evan@example.net", Host.Account.Campaign(summer.Entity.Id).Status & "|" & String.Join(",", Host.Account.Campaign(summer.Entity.Id).Recipients.OrderBy(Function(e) e)))
+    End Sub
+
+    <Fact>
+    Public Sub EmailActivityAndRecipientsOfASentCampaignAreImported()
+        Dim spring = MailChimpIIIHost.Wait(Host.List("Newsletter").GetCampaignByIdAsync("c0ffee0001"))
+        Dim all = MailChimpIIIHost.Wait(spring.GetEmailActivityAsync(Nothing)).OutputObject
+        Assert.Equal({"allison@example.com:bounce", "brian@example.org:unsub", "chris@example.com:open,open,click", "evan@example.net:bounce"},
+                     all.Select(Function(a) a.EmailAddress & ":" & String.Join(",", a.Activity.Select(Function(x) x.Action))).OrderBy(Function(a) a))
+        Dim since = MailChimpIIIHost.Wait(spring.GetEmailActivityAsync(New Date(2024, 3, 2, 0, 0, 0, DateTimeKind.Utc))).OutputObject
+        Assert.Equal({"brian@example.org:unsub", "chris@example.com:open,click"}, since.Select(Function(a) a.EmailAddress & ":" & String.Join(",", a.Activity.Select(Function(x) x.Action))).OrderBy(Function(a) a))
+        Dim sent As New List(Of SentTo), hard As New List(Of SentTo), soft As New List(Of SentTo), opened As New List(Of SentTo)
+        Assert.Equal(ProgressReporting.OperationStatusEnum.NotCancelled, spring.GetCampaignMembers(sent, hard, soft, opened))
+        Assert.Equal("brian@example.org,chris@example.com|allison@example.com|evan@example.net|chris@example.com",
+                     String.Join("|", {sent, hard, soft, opened}.Select(Function(x) String.Join(",", x.Select(Function(r) r.EmailAddress).OrderBy(Function(e) e)))))
+    End Sub
 End Class
