@@ -39,12 +39,13 @@ Public Class MailChimpIIIHost
     End Property
 
     ''' <summary>The service's data as its file has it, the valid key current, the Newsletter list's e-mail
-    ''' and names mapped.</summary>
+    ''' and names mapped, the Customers list's not.</summary>
     Public Sub Reset()
         Server.Store.Accounts = MailChimpStore.Load(IO.Path.Combine(Folder, "MailChimp.json")).Accounts
         Settings.AllApiKeys = New List(Of ApiKeyData) From {New ApiKeyData(Key)}
         Settings.CurrentApiKeyData = Settings.AllApiKeys(0)
         Settings.DatabaseDataFile.DeleteSection(Newsletter)
+        Settings.DatabaseDataFile.DeleteSection("f6e5d4c3b2")
         For Each kv In {("EMAIL", "TBL_CONTACT.EMAIL"), ("FNAME", "TBL_CONTACT.FIRSTNAME"), ("LNAME", "TBL_CONTACT.LASTNAME")}
             Settings.DatabaseDataFile.SetKeyValue(Newsletter, kv.Item1, kv.Item2)
         Next

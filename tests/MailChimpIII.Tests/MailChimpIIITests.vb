@@ -184,7 +184,8 @@ Public Class MailChimpIIITests
         Dim newOnes = MailChimpIIIHost.Wait(customers.GetContactsNotSubscribedAsync(contacts)).OutputObject
         Assert.Equal({"allison@example.com", "brian@example.org"}, newOnes.Select(Function(c) customers.GetActContactEmail(c)).OrderBy(Function(e) e))
         Dim tag = MailChimpIIIHost.Wait(customers.AddTagAsync("From ACT"))
-        Dim folder = IO.Path.GetTempPath()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(folder)
         Dim added = RunBatch(customers, MailChimpIIIHost.Wait(customers.Get_AddUpdateMembers_BatchMonitorItemAsync(newOnes.Select(Function(c) New SupraMember(c, customers, Nothing)).ToList(), tag)).OutputObject, folder)
         Assert.Equal("finished|4|0", String.Join("|", added.Batch.Status, added.Batch.FinishedOperations, added.Batch.ErroredOperations))
         Dim list = Host.Account.List("f6e5d4c3b2")
@@ -192,7 +193,8 @@ Public Class MailChimpIIITests
         Assert.Equal({"allison@example.com", "brian@example.org"}, list.Segments.Single().Emails.OrderBy(Function(e) e))
         RunBatch(customers, MailChimpIIIHost.Wait(customers.Get_ArchiveMembers_BatchMonitorItemAsync(New List(Of String) From {"brian@example.org"})).OutputObject, folder)
         Assert.Equal("archived", list.Member("brian@example.org").Status)
-        Assert.Contains("- Name: Members(1) - Completed: 4 - With Errors: 0 - Url: ", IO.File.ReadAllText(IO.Path.Combine(folder, "BatchLogs.txt")))
+        Assert.Contains("- Name: Members(1) - Completed: 4 - With Errors: 0 - Url: ", IO.File.ReadAllText(folder & "BatchLogs.txt"))
+        IO.Directory.Delete(folder, True)
     End Sub
 
     <Fact>
@@ -262,5 +264,32 @@ Public Class MailChimpIIITests
         Assert.Equal(ProgressReporting.OperationStatusEnum.NotCancelled, spring.GetCampaignMembers(sent, hard, soft, opened))
         Assert.Equal("brian@example.org,chris@example.com|allison@example.com|evan@example.net|chris@example.com",
                      String.Join("|", {sent, hard, soft, opened}.Select(Function(x) String.Join(",", x.Select(Function(r) r.EmailAddress).OrderBy(Function(e) e)))))
+    End Sub
+
+    <Fact>
+    Public Sub FieldMapValidationNamesTheUnmappedRequiredFieldTheMissingEmailAndAnEmptyMap()
+        Host.Account.List(MailChimpIIIHost.Newsletter).MergeFields.Single(Function(f) f.Tag = "PHONE").Required = True
+        Dim message As String = Nothing
+        Assert.Equal(SupraList.FieldMapValidationEnum.ErrorsFound, Host.List("Newsletter").ValidateFieldMap(message))
+        Assert.Equal("Phone is a required field. It needs to be mapped to an Act! field.", message)
+        Host.Settings.DatabaseDataFile.SetKeyValue(MailChimpIIIHost.Newsletter, "EMAIL", "")
+        Host.Settings.DatabaseDataFile.SetKeyValue(MailChimpIIIHost.Newsletter, "PHONE", "TBL_CONTACT.BUSINESS_PHONE")
+        Assert.Equal(SupraList.FieldMapValidationEnum.InvalidEmailField, Host.List("Newsletter").ValidateFieldMap(message))
+        Assert.Equal(SupraList.FieldMapValidationEnum.MapIsEmpty, Host.List("Customers").ValidateFieldMap(message))
+    End Sub
+
+    <Fact>
+    Public Sub BatchResultsCountTheOperationsThatFailed()
+        Dim l = Host.List("Newsletter")
+        Dim members = {"allison@example.com", "not an address"}.Select(Function(e) New SupraMember(New Member With {.EmailAddress = e}, l)).ToList()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(folder)
+        Try
+            Dim done = RunBatch(l, MailChimpIIIHost.Wait(l.Get_AddUpdateMembers_BatchMonitorItemAsync(members, Nothing)).OutputObject, folder)
+            Assert.Equal("finished|2|1", String.Join("|", done.Batch.Status, done.Batch.FinishedOperations, done.Batch.ErroredOperations))
+            Assert.Contains("Completed: 2 - With Errors: 1", IO.File.ReadAllText(folder & "BatchLogs.txt"))
+        Finally
+            IO.Directory.Delete(folder, True)
+        End Try
     End Sub
 End Class
