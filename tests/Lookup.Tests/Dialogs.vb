@@ -5,10 +5,13 @@ Public Module Dialogs
     Public Sub Run(ByVal formType As String, ByVal act As Action(Of Form), ByVal command As Action, Optional ByVal ready As Func(Of Form, Boolean) = Nothing)
         Dim since As Date = Date.MaxValue
         Dim failure As Exception = Nothing
-        Dim done = False
+        Dim done = False, closed = False
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
                                        Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = formType AndAlso x.Visible)
+                                       ' Under Mono a window closed while it still loads (a message box of its Load
+                                       ' answered first) stays open: it is closed again once it is answered.
+                                       If f IsNot Nothing AndAlso closed Then f.Close()
                                        If f Is Nothing OrElse done Then Return
                                        If since = Date.MaxValue Then since = Date.Now
                                        If ready IsNot Nothing AndAlso Not ready(f) AndAlso Date.Now < since.AddSeconds(5) Then Return
@@ -19,6 +22,7 @@ Public Module Dialogs
                                            failure = ex
                                        End Try
                                        If f.Visible Then f.Close()
+                                       closed = True
                                    End Sub
             timer.Start()
             command()
