@@ -3,7 +3,7 @@ Imports Fenmelix.ACTExpo
 ''' <summary>The add-on's settings (registry).</summary>
 Module AppSettings
     ''' <summary>The folder of the calculation, series and assignment files.</summary>
-    Friend DATA_FOLDER As New ApplicationSettings.StringSetting("DataPath", Plugin.ThisAddon.DataFolder)
+    Friend DATA_FOLDER As New ApplicationSettings.StringSetting("DataFile", Plugin.ThisAddon.DataFolder)
     ''' <summary>The syntax editor's font and place.</summary>
     Friend EDITOR_FONT_FAMILY As New ApplicationSettings.StringSetting("EditorFontFamily", "Courier New")
     Friend EDITOR_FONT_SIZE As New ApplicationSettings.StringSetting("EditorFontSize", "10")

@@ -13,7 +13,7 @@ Partial Public Class FormMain
         m_sView = View
 
         ' The title follows the licensed edition; any other VersionType keeps the designer text.
-        Select Case Version
+        Select Case Plugin.Version
             Case VersionType.Pro
                 Text = "Automatic Field Calculations"
             Case VersionType.Regular
@@ -22,14 +22,14 @@ Partial Public Class FormMain
     End Sub
 
     ''' <summary>
-    ''' These values are cast by number to clsCalculationFile.TableType, compared with
-    ''' clsCalculationFile.Table and used as the index into AFCFileInfoExt.Prefixes, so their order
-    ''' and values must stay aligned with all three.
+    ''' These values are cast by number to ACTExpo.ACTFunctions.TableType, compared with
+    ''' CalculationFile.Table and used as the index into Plugin.Prefixes, so their values
+    ''' must stay aligned with all three.
     ''' </summary>
     Enum FieldType As Integer
-        Contact
-        Group
-        Company
+        Contact = 1
+        Group = 3
+        Company = 2
     End Enum
     Private fFieldType As FieldType
     Private m_sView As String
@@ -125,17 +125,17 @@ Partial Public Class FormMain
         'Retrieve name of the last calc/series processed by the user
         If Not sLastTrigger Is Nothing Then
             ' The path saved on the last run is checked first, so a deleted or moved file falls
-            ' back to an unselected list instead of failing in clsCalculation.
+            ' back to an unselected list instead of failing in Calculation.
             Dim fCalc As New FileInfo(sLastTrigger)
             'Check to see if the file still exists for some reason...
             If fCalc.Exists Then
-                PopulateList(New clsCalculation(New AFCFileInfoExt(sLastTrigger)), fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+                PopulateList(New Calculation(New AFCFile(sLastTrigger)), fFieldType, Plugin.TypeOfFile.Calc)
             Else
-                PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+                PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
             End If
         Else
             'Enumerate the calcs and add them to the combo
-            PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+            PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
         End If
     End Sub
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -175,7 +175,7 @@ Partial Public Class FormMain
         Next
 
         'Get series name
-        Dim fCTList As AFCFileInfoExt = CType(cboTriggers.SelectedItem, AFCFileInfoExt)
+        Dim fCTList As AFCFile = CType(cboTriggers.SelectedItem, AFCFile)
 
         If Not fCTList Is Nothing Then
             'Log
@@ -187,21 +187,21 @@ Partial Public Class FormMain
                 Dim iniRead As New IniReader(fCTList.Fullname, False)
                 'Get name of first calculation from ini file
                 Select Case fCTList.Type
-                    Case AFCFileInfoExt.TypeOfFile.Series
+                    Case Plugin.TypeOfFile.Series
                         Dim aCalculations() As String = iniRead.GetKeys("Calculations")
                         ' A series with no Calculations section, or an empty one, stops here and
                         ' the main form stays open.
                         If Not aCalculations Is Nothing AndAlso aCalculations.Length > 0 Then
                             'ReDim arrays to right size
-                            Dim fCalculations(aCalculations.GetUpperBound(0)) As AFCFileInfoExt
-                            Dim fCalc As AFCFileInfoExt
+                            Dim fCalculations(aCalculations.GetUpperBound(0)) As AFCFile
+                            Dim fCalc As AFCFile
                             ' Entries are read by the key names Calc0, Calc1 and so on, not by the
                             ' names GetKeys returned. Three keys mean Calc0 to Calc2, so a series
                             ' whose keys are not numbered from 0 without gaps finds nothing under
                             ' the missing numbers.
                             For iRecord = 0 To fCalculations.GetUpperBound(0)
                                 'Create calc file
-                                fCalc = New AFCFileInfoExt(sDataPath & "\" & GetRealFileName(iniRead.GetKeyValue("Calculations", "Calc" & CStr(iRecord), ""), fFieldType) & cExtensionCalc)
+                                fCalc = New AFCFile(sDataPath & "\" & GetRealFileName(iniRead.GetKeyValue("Calculations", "Calc" & CStr(iRecord), ""), fFieldType) & cExtensionCalc)
                                 ' A calculation whose file no longer exists is skipped and leaves
                                 ' its slot empty. Only the calculations that are found get logged.
                                 If fCalc.Exists Then
@@ -224,7 +224,7 @@ Partial Public Class FormMain
                         End If
                         Me.Cursor = Cursors.Default
 
-                    Case AFCFileInfoExt.TypeOfFile.Calc
+                    Case Plugin.TypeOfFile.Calc
                         'Log
                         Log.Write("Calculation: " & fCTList.Fullname)
 
@@ -256,7 +256,7 @@ Partial Public Class FormMain
     ''' plus the data path and cExtensionCalc.
     ''' </summary>
     Private Function GetRealFileName(ByVal Name As String, ByVal TargetRecords As Integer) As String
-        Return AFCFileInfoExt.Prefixes(TargetRecords) & Name
+        Return Plugin.Prefixes(TargetRecords) & Name
     End Function
 #End Region
 
@@ -277,9 +277,9 @@ Partial Public Class FormMain
 
         ' The flag is set before the wizard is shown, and the wizard gets no file here. On OK the
         ' list is rebuilt with the returned series preselected.
-        frmWizardT = New frmWizardTrigger(CType(fFieldType, clsCalculationFile.TableType), New AFCFileInfoExt(Nothing))
+        frmWizardT = New frmWizardTrigger(CType(fFieldType, ACTExpo.ACTFunctions.TableType), New AFCFile(Nothing))
         If frmWizardT.ShowDialog = DialogResult.OK Then
-            PopulateList(frmWizardT.ReturnedValue, fFieldType, AFCFileInfoExt.TypeOfFile.Series)
+            PopulateList(frmWizardT.ReturnedValue, fFieldType, Plugin.TypeOfFile.Series)
         End If
     End Sub
     Private Sub mnuEditT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditT.Click
@@ -292,26 +292,26 @@ Partial Public Class FormMain
         bNewSeries = False
 
         'Check with file is currently selected
-        Dim fTriggerFile As AFCFileInfoExt
+        Dim fTriggerFile As AFCFile
 
         If Not cboTriggers.SelectedItem Is Nothing Then
-            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFileInfoExt)
+            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFile)
         End If
 
-        Dim frmWizardT As New frmWizardTrigger(CType(fFieldType, clsCalculationFile.TableType), fTriggerFile)
+        Dim frmWizardT As New frmWizardTrigger(CType(fFieldType, ACTExpo.ACTFunctions.TableType), fTriggerFile)
 
         If frmWizardT.ShowDialog = DialogResult.OK Then
             'Which file is selected?
             If Not cboTriggers.SelectedItem Is Nothing Then
                 'Calculation file
-                Dim fCTList As AFCFileInfoExt = CType(cboTriggers.SelectedItem, AFCFileInfoExt)
+                Dim fCTList As AFCFile = CType(cboTriggers.SelectedItem, AFCFile)
 
                 ' The previously selected item is passed back as the default so the same entry
                 ' stays selected after editing.
-                PopulateList(New clsCalculation(fCTList), fFieldType, AFCFileInfoExt.TypeOfFile.Series)
+                PopulateList(New Calculation(fCTList), fFieldType, Plugin.TypeOfFile.Series)
             Else
                 'Re-enumerate the calcs and add them to the combo
-                PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+                PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
             End If
         End If
     End Sub
@@ -322,20 +322,20 @@ Partial Public Class FormMain
         End If
 
         'Check with file is currently selected
-        Dim fTriggerFile As AFCFileInfoExt
+        Dim fTriggerFile As AFCFile
 
         If Not cboTriggers.SelectedItem Is Nothing Then
-            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFileInfoExt)
+            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFile)
         End If
 
         ' True selects series deletion; mnuDelete passes False for calculations. The list is
         ' rebuilt without a default, so a deleted entry cannot stay selected.
-        Dim frmD As New frmDelete(CType(fFieldType, clsCalculationFile.TableType), True, fTriggerFile)
+        Dim frmD As New frmDelete(CType(fFieldType, ACTExpo.ACTFunctions.TableType), True, fTriggerFile)
 
         frmD.ShowDialog()
 
         'Re-enumerate the calcs and add them to the combo
-        PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+        PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
     End Sub
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Close()
@@ -352,10 +352,10 @@ Partial Public Class FormMain
         'New calculation created
         bNewCalc = True
 
-        Dim frmWizardC As New frmWizardCalc(CType(fFieldType, clsCalculationFile.TableType), Nothing)
+        Dim frmWizardC As New frmWizardCalc(CType(fFieldType, ACTExpo.ACTFunctions.TableType), Nothing)
 
         If frmWizardC.ShowDialog = DialogResult.OK Then
-            PopulateList(frmWizardC.ReturnedValue, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+            PopulateList(frmWizardC.ReturnedValue, fFieldType, Plugin.TypeOfFile.Calc)
         End If
     End Sub
     Private Sub mnuEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEdit.Click
@@ -368,24 +368,24 @@ Partial Public Class FormMain
         bNewCalc = False
 
         'Check with file is currently selected
-        Dim fTriggerFile As AFCFileInfoExt
+        Dim fTriggerFile As AFCFile
 
         If Not cboTriggers.SelectedItem Is Nothing Then
-            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFileInfoExt)
+            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFile)
         End If
 
-        Dim frmWizardC As New frmWizardCalc(CType(fFieldType, clsCalculationFile.TableType), fTriggerFile)
+        Dim frmWizardC As New frmWizardCalc(CType(fFieldType, ACTExpo.ACTFunctions.TableType), fTriggerFile)
 
         If frmWizardC.ShowDialog = DialogResult.OK Then
             'Which file is selected?
             If Not cboTriggers.SelectedItem Is Nothing Then
                 'Calculation file
-                Dim fCTList As AFCFileInfoExt = CType(cboTriggers.SelectedItem, AFCFileInfoExt)
+                Dim fCTList As AFCFile = CType(cboTriggers.SelectedItem, AFCFile)
 
-                PopulateList(New clsCalculation(fCTList), fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+                PopulateList(New Calculation(fCTList), fFieldType, Plugin.TypeOfFile.Calc)
             Else
                 'Re-enumerate the calcs and add them to the combo
-                PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+                PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
             End If
         End If
     End Sub
@@ -396,18 +396,18 @@ Partial Public Class FormMain
         End If
 
         'Check with file is currently selected
-        Dim fTriggerFile As AFCFileInfoExt
+        Dim fTriggerFile As AFCFile
 
         If Not cboTriggers.SelectedItem Is Nothing Then
-            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFileInfoExt)
+            fTriggerFile = CType(cboTriggers.SelectedItem, AFCFile)
         End If
 
-        Dim frmD As New frmDelete(CType(fFieldType, clsCalculationFile.TableType), False, fTriggerFile)
+        Dim frmD As New frmDelete(CType(fFieldType, ACTExpo.ACTFunctions.TableType), False, fTriggerFile)
 
         frmD.ShowDialog()
 
         'Re-enumerate the calcs and add them to the combo
-        PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+        PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
     End Sub
 #End Region
 
@@ -429,7 +429,7 @@ Partial Public Class FormMain
             Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
             ' The data directory is stored under DataFile in the Application key.
             Key.SetValue("DataFile", sDataPath)
-            PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+            PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
         End If
     End Sub
     Private Sub mnuIntegrate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntegrate.Click
@@ -443,7 +443,7 @@ Partial Public Class FormMain
         Dim bWasRegistered As Boolean
         bWasRegistered = ExpReg.Registered
 
-        Dim frmAbout As New FormAboutReg(cAppName, cAppVersion, ExpReg, cAppCode)
+        Dim frmAbout As New ACTExpo.Forms.FormAboutReg(cAppName, ACTAPPL, ThisAddon, Log)
 
         frmAbout.ShowDialog()
 
@@ -501,7 +501,7 @@ Partial Public Class FormMain
             End If
         Else
             'Was registered. Are we trying to register another version of the same application?
-            If Version = VersionType.Regular Then
+            If Plugin.Version = VersionType.Regular Then
                 '"LITE version" application
                 If Not ExpReg.RegCode.Length = 14 Then
                     ExpRegPro.Username = ExpReg.Username
@@ -553,10 +553,10 @@ Partial Public Class FormMain
     ''' The list is sorted and shows DisplayName, while Fullname identifies the item. Existing items
     ''' and text are cleared on every call.
     ''' </summary>
-    Private Sub PopulateList(ByVal DefaultCalc As clsCalculationFile, ByVal FieldType As FieldType, ByVal Type As AFCFileInfoExt.TypeOfFile)
+    Private Sub PopulateList(ByVal DefaultCalc As CalculationFile, ByVal FieldType As FieldType, ByVal Type As Plugin.TypeOfFile)
         Dim itmIndex As Integer
         Dim sFile As String
-        Dim clsCalc As clsCalculationFile
+        Dim clsCalc As CalculationFile
         Dim dr As System.IO.DirectoryInfo
 
         'Suspend layout
@@ -587,13 +587,13 @@ Partial Public Class FormMain
                 sFile = sFileArray(i)
 
                 'Create clsCalcFile
-                clsCalc = New clsCalculationFile(New AFCFileInfoExt(sFile))
+                clsCalc = New CalculationFile(New AFCFile(sFile))
 
                 'Its table (Type) must correspond to our FieldType enumeration
-                If (clsCalc.TypeOfFile = AFCFileInfoExt.TypeOfFile.Calc OrElse clsCalc.TypeOfFile = AFCFileInfoExt.TypeOfFile.Series) AndAlso clsCalc.Table = FieldType Then
+                If (clsCalc.TypeOfFile = Plugin.TypeOfFile.Calc OrElse clsCalc.TypeOfFile = Plugin.TypeOfFile.Series) AndAlso clsCalc.Table = FieldType Then
                     'The definition file cannot be flagged as only for another database
-                    If Not clsCalc.Scope = clsCalculationFile.ScopeType.ForAnotherDB Then
-                        ' Items are the AFCFileInfoExt objects themselves. The Run handler and the
+                    If Not clsCalc.Scope = CalculationFile.ScopeType.ForAnotherDB Then
+                        ' Items are the AFCFile objects themselves. The Run handler and the
                         ' edit and delete menus cast SelectedItem back to that type.
                         itmIndex = cboTriggers.Items.Add(clsCalc.File)
                         If Not DefaultCalc Is Nothing Then
@@ -631,7 +631,7 @@ Partial Public Class FormMain
 
     Private Sub chkSpecific_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Re-enumerate the calcs and add them to the combo
-        PopulateList(Nothing, fFieldType, AFCFileInfoExt.TypeOfFile.Calc)
+        PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
 
         'Get rid of the selected item
         cboTriggers.SelectedIndex = -1

@@ -2,9 +2,10 @@ Imports Act.UI
 Imports Fenmelix.ACTExpo
 
 ''' <summary>
-''' The add-on's entry point: after logon it reads the field assignments of the database; a change
-''' of an assigned field, or a calculation button, runs its calculation or series on the current
-''' record, while the user is registered or in trial.
+''' The add-on's entry point: after logon it reads the field assignments of the database and adds
+''' its command (Tools menu, the views' toolbars) opening its main window; a change of an assigned
+''' field, or a calculation button, runs its calculation or series on the current record, while the
+''' user is registered or in trial.
 ''' </summary>
 Public Class Plugin
     Implements IPlugin
@@ -101,9 +102,112 @@ Public Class Plugin
         Next
     End Sub
 
+#Region "The older code's start-up members"
+    ''' <summary>The host's main window under the older code's name.</summary>
+    Public Shared ReadOnly Property ACTAPP() As ActApplication
+        Get
+            Return ACTAPPL
+        End Get
+    End Property
+    ''' <summary>The framework the older code logs on to other databases with (clsLogon, FormLogon).</summary>
+    Public Shared ACTFM As New Act.Framework.ActFramework
+    Public Shared ReadOnly cAppName As String = ThisAddon.Name
+    Public Shared ReadOnly cAppKey As String = ThisAddon.RegistryKey
+    Public Shared ReadOnly cAppPath As String = ThisAddon.Path
+    Public Shared ReadOnly cAppVersion As String = ThisAddon.Version
+    ''' <summary>The add-on's code on the update page (clsUpdate).</summary>
+    Public Shared ReadOnly cUpdateCode As String = CStr(ThisAddon.Code)
+    ''' <summary>The older code's registry key (FormIntegrate).</summary>
+    Public Shared Key As Microsoft.Win32.RegistryKey
+    ''' <summary>The record a run from the main window starts on (frmCalc).</summary>
+    Public Shared cCurrentContact As Act.Framework.Contacts.Contact
+    Public Shared cCurrentGroup As Act.Framework.Groups.Group
+    Public Shared cCurrentCompany As Act.Framework.Companies.Company
+
+    ''' <summary>
+    ''' The older code's registration checks: the user name and code it is given, and Registered,
+    ''' true only while the add-on's registration (ThisAddon.Registration, which keeps its trial)
+    ''' holds the current user registered, and for an edition's check (Pro: 17 characters, Lite:
+    ''' 14) only with a code of that edition's length.
+    ''' </summary>
+    Public Class RegistrationCheck
+        Private ReadOnly _Digits As Integer
+        Public Property Username As String
+        Public Property RegCode As String
+
+        Public Sub New(ByVal Digits As Integer)
+            _Digits = Digits
+        End Sub
+
+        Public ReadOnly Property Registered As Boolean
+            Get
+                Return (_Digits = 0 OrElse Len(RegCode) = _Digits) AndAlso ThisAddon.Registration.IsCurrentUserRegistered
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>The user's registration: the add-on registration's user name and code.</summary>
+    Public Shared ReadOnly Property ExpReg() As RegistrationCheck
+        Get
+            Return New RegistrationCheck(0) With {.Username = ThisAddon.Registration.Username, .RegCode = If(ThisAddon.Registration.RegCode, "")}
+        End Get
+    End Property
+    Public Shared ExpRegPro As New RegistrationCheck(17), ExpRegStd As New RegistrationCheck(14), ExpRegTemp As RegistrationCheck
+
+    Public Enum VersionType
+        Trial
+        Regular
+        Pro
+    End Enum
+
+    ''' <summary>The registered edition by the length of the code (Lite: 14 characters), else the trial.</summary>
+    Public Shared ReadOnly Property Version() As VersionType
+        Get
+            If Not ExpReg.Registered Then Return VersionType.Trial
+            Return If(ExpReg.RegCode.Length = 14, VersionType.Regular, VersionType.Pro)
+        End Get
+    End Property
+
+    ''' <summary>The data folder (DataPath); set, it is kept in the add-on's settings.</summary>
+    Public Shared Property sDataPath() As String
+        Get
+            Return DataPath
+        End Get
+        Set(ByVal value As String)
+            ThisAddon.ApplicationSettings.SetSetting(AppSettings.DATA_FOLDER, value, ACTExpo.ApplicationSettings.Location.CurrentUser)
+        End Set
+    End Property
+
+    ''' <summary>The name of the database logged on to (a calculation's scope compares it).</summary>
+    Public Shared ReadOnly Property sDBName() As String
+        Get
+            Return ACTFunctions.GetCoreDatabaseName(ACTAPPL)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Removes the field triggers version 5.0.1 set on the database's fields to run calculations (the
+    ''' host's older field triggers, clsTrigger); True when any was removed, so that the host is
+    ''' restarted. This host keeps no field triggers, so there is none to remove.
+    ''' </summary>
+    Public Shared Function RemoveAllTriggers() As Boolean
+        Return False
+    End Function
+
+    ''' <summary>The add-on's command: its main window on the current view, behind the registration check.</summary>
+    Private Shared Sub ShowInterface(ByVal urn As String)
+        If Not ThisAddon.Registration.HasUserClearedAccess Then Return
+        Using frm As New FormMain(ACTAPPL.CurrentViewName)
+            frm.ShowDialog()
+        End Using
+    End Sub
+#End Region
+
     Public Sub OnLoad(ByVal ACTAPP As ActApplication) Implements IPlugin.OnLoad
         ACTAPPL = ACTAPP
         ThisAddon.Registration = New AlleVo.Registration.AddonRegistration(ACTAPPL, ThisAddon, New Byte(15) {}, New Byte(7) {}, False)
+        AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf Common.UnhandledException
+        AddHandler Application.ThreadException, AddressOf Common.GlobalExceptionControl
         AddHandler ACTAPP.AfterLogon, AddressOf AfterLogon
     End Sub
 
@@ -114,5 +218,6 @@ Public Class Plugin
         ThisAddon.Registration.InitializationAfterLogon()
         Log = New ACTExpo.Files.TraceLog(ACTAPPL, ThisAddon, "Trace.log", False)
         AssignmentMgr = New AssignmentManager(ACTFunctions.GetCoreDatabaseName(ACTAPPL))
+        clsMenusAndToolbars.AddMenuItem("act-ui://com.act/application/menu/tools/" & cAppName.Replace(" ", ""), cAppName, AddressOf ShowInterface)
     End Sub
 End Class

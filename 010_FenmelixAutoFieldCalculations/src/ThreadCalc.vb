@@ -9,7 +9,8 @@ Imports Fenmelix.ACTExpo.ACTFunctions
 Friend Class ThreadCalc
     Public Shared Count As Integer
     Private thread As Thread
-    Public frm As frmProgressBar
+    ''' <summary>The run's window: frmProgressBar, or the main window's frmCalc.</summary>
+    Public frm As Object
     Public curViewType As ViewType
     Public RecordList As Object
     Public afcFiles() As AFCFile

@@ -3,13 +3,20 @@ Imports Fenmelix.AutoFieldCalculations.Common
 
 ''' <summary>
 ''' A file wrapper that knows the calculation and series extensions and the table prefixes in
-''' file names.
+''' file names; the newer code names it AFCFile.
 ''' </summary>
 Friend Class clsAFCFile
     Inherits Common.FileInfoExt
     Public Sub New(ByVal File As String)
         MyBase.New(File)
     End Sub
+
+    ''' <summary>The name without extension, under the name the newer code reads (AFCFile).</summary>
+    Public ReadOnly Property CoreFileName() As String
+        Get
+            Return NameWithoutExtension
+        End Get
+    End Property
 
     ''' <summary>
     ''' Returns the first prefix, in Prefixes order, that the full name starts with. Returns an

@@ -18,7 +18,7 @@ Friend Class clsCalcSyntax
     ''' Table picks the only field set searched when turning display names back into internal
     ''' names.
     ''' </summary>
-    Sub New(ByVal SyntaxWFriendly As String, ByVal Table As clsACTField.TypeOfTable)
+    Sub New(ByVal SyntaxWFriendly As String, ByVal Table As ACTExpo.ACTFunctions.TableType)
         _SyntaxWithFieldFriendlyNames = SyntaxWFriendly
         _SyntaxWithFieldIDs = ConvertToIDs(_SyntaxWithFieldFriendlyNames, Table)
     End Sub
@@ -78,7 +78,7 @@ NextField:
 
         Return Syntax
     End Function
-    Private Function ConvertToIDs(ByVal SyntaxWithFriendly As String, ByVal Table As clsACTField.TypeOfTable) As String
+    Private Function ConvertToIDs(ByVal SyntaxWithFriendly As String, ByVal Table As ACTExpo.ACTFunctions.TableType) As String
         ' Spaces become the placeholder here and are restored at the end, so any "xXyYzZ"
         ' already in the formula comes back as a space.
         Dim TrimmedSyntaxWfriendly = Trim(RemoveComments(SyntaxWithFriendly).Replace(" ", cPlaceHolder))
@@ -97,11 +97,11 @@ NextField:
         Next
         Return Syntax.Replace(cPlaceHolder, " ")
     End Function
-    Private Function GetFieldInternalName(ByVal Table As clsACTField.TypeOfTable, ByVal FieldName As String)
+    Private Function GetFieldInternalName(ByVal Table As ACTExpo.ACTFunctions.TableType, ByVal FieldName As String)
         FieldName = FieldName.Replace(cPlaceHolder, " ")
         Dim oldDelimnew As String = Chr(226) & Chr(128) & Chr(147)
         Select Case Table
-            Case clsACTField.TypeOfTable.Contact
+            Case ACTExpo.ACTFunctions.TableType.Contact
                 Try
 
                     ' The full scan in the Catch block runs only when this lookup throws; a
@@ -127,7 +127,7 @@ NextField:
                 End Try
 
 
-            Case clsACTField.TypeOfTable.Company
+            Case ACTExpo.ACTFunctions.TableType.Company
                 Try
                     Dim oCompanyDescriptor As Act.Framework.Companies.CompanyFieldDescriptor = _
                          Plugin.ACTAPPL.ActFramework.Companies.GetCompanyFieldDescriptor("Company." & FieldName, False)
@@ -145,7 +145,7 @@ NextField:
                         End If
                     Next
                 End Try
-            Case clsACTField.TypeOfTable.Group
+            Case ACTExpo.ACTFunctions.TableType.Group
                 Try
                     Dim oGroupDescriptor As Act.Framework.Groups.GroupFieldDescriptor = _
                          Plugin.ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor("Group." & FieldName, False)

@@ -221,15 +221,13 @@ Friend Class frmCalc
             Case Target.CurrentRecord
                 ' Just update the current records. No need to process Recurring calculations.
                 For i = 0 To _fCalculations.GetUpperBound(0)
-                    iniReader = New xmlIniReader(_fCalculations(i).Fullname, False)
-                    ProcessCalc(Record, _fCalculations(i), iniReader, bCurrentRecord)
+                    ProcessCalculationForOneRecord(Record, New Calculation(_fCalculations(i)), New ACTExpo.Files.xmlFile(_fCalculations(i).Fullname, False), bCurrentRecord, i = _fCalculations.GetUpperBound(0), False)
                 Next
 
             Case Target.CurrentLookup, Target.All
                 ' Modify the files in the lookup list:
                 For i = 0 To _fCalculations.GetUpperBound(0)
-                    iniReader = New xmlIniReader(_fCalculations(i).Fullname, False)
-                    Call ProcessCalc(Record, _fCalculations(i), iniReader, bCurrentRecord)
+                    Call ProcessCalculationForOneRecord(Record, New Calculation(_fCalculations(i)), New ACTExpo.Files.xmlFile(_fCalculations(i).Fullname, False), bCurrentRecord, i = _fCalculations.GetUpperBound(0), False)
                 Next
 
                 Dim cl As Act.Framework.Contacts.ContactList
@@ -239,7 +237,7 @@ Friend Class frmCalc
                 Try
                     cl = Plugin.ACTAPPL.ApplicationState.CurrentContactList
                 Catch ex As Exception
-                    Plugin.SetACTWindowNotTopMost()
+                    ACTExpo.Windows.Windows.SetACTWindowNotTopMost(Plugin.ACTAPPL.Handle)
                     MessageBox.Show("Unable to retrieve current list of contacts.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                     Exit Sub
@@ -258,17 +256,23 @@ Friend Class frmCalc
         th.frm = Me
 
         ' Assign the calcs to the thread.
-        th.View = clsCalculationFile.TableType.Contact
-        th.ListContact = List
-        th.Calculations = _fCalculations
+        th.curViewType = ACTExpo.ACTFunctions.ViewType.ContactView
+        th.RecordList = List
+        th.afcFiles = _fCalculations
         ' Casts by numeric value, so both enums must keep matching values.
         th.tTarget = CType(_iTarget, ThreadCalc.Target)
-        th.TriggerFile = _File
         ' Pass the ID of the contact ID that will stay current. When processing that thread
         ' updating this record, all updates must be performed at the end in order to avoid
         ' race conditions because ACT may be triggered in the main thread to current record.
         th.curRecordID = CurrentContactID
         th.Go()
+    End Sub
+
+    ''' <summary>
+    ''' The thread's last step once its list is done: the current record, which it leaves out, is
+    ''' the one Process_Calcs ran before the thread started, so nothing is left to run here.
+    ''' </summary>
+    Public Sub ProcessCalculations(ByVal TargetType As frmProgressBar.TargetType)
     End Sub
 
 End Class

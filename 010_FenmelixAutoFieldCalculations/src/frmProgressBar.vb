@@ -154,7 +154,7 @@ Friend Class frmProgressBar
     End Sub
 #End Region
 
-    Friend Sub ProcessCalculations(ByVal TargetType As TargetType)
+    Public Sub ProcessCalculations(ByVal TargetType As TargetType)
 
 
         Dim i As Integer

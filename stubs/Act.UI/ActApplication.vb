@@ -193,13 +193,15 @@ Namespace Act.UI
             RaiseEvent OnActivePanelChange(view.Name)
         End Sub
 
-        Public Sub RegisterCommand(ByVal urn As String, ByVal handler As CommandHandler, Optional ByVal type As RegisterType = RegisterType.None)
+        ''' <summary>Registers the command's handler; True once it is registered.</summary>
+        Public Function RegisterCommand(ByVal urn As String, ByVal handler As CommandHandler, Optional ByVal type As RegisterType = RegisterType.None) As Boolean
             If Commands.ContainsKey(urn) AndAlso type <> RegisterType.OverWrite Then
                 Commands(urn) = CType([Delegate].Combine(Commands(urn), handler), CommandHandler)
             Else
                 Commands(urn) = handler
             End If
-        End Sub
+            Return True
+        End Function
 
         ''' <summary>Opens the schedule dialog on the current contact's first activity.</summary>
         Public Sub ScheduleActivity()

@@ -12,6 +12,11 @@ Namespace Act.UI
             SelectColumn(tableName, columnName)
         End Sub
 
+        ''' <summary>Makes all the database's contacts the current list.</summary>
+        Public Sub ShowAllContacts()
+            App.ApplicationState.CurrentContactList = App.ActFramework.Contacts.GetContacts(Nothing)
+        End Sub
+
         ''' <summary>Makes the contact current and shows it in the contact detail view.</summary>
         Public Sub ShowContact(ByVal contact As Act.Framework.Contacts.Contact)
             App.ApplicationState.CurrentContact = contact

@@ -3,8 +3,9 @@ Imports System.Xml
 
 Namespace ACTExpo.Files
     ''' <summary>
-    ''' Settings file in XML with sections and keys (root element, one element per section, one per
-    ''' key holding its value). Opened for reading or writing; Close(True) saves the changes.
+    ''' Settings file in XML with sections and keys, as the add-ons' IniReader keeps it: a Settings
+    ''' root with one element per key, named by its section, holding Key and Value attributes.
+    ''' Opened for reading or writing; Close(True) saves the changes.
     ''' </summary>
     Public Class xmlFile
         Private _path As String
@@ -41,36 +42,42 @@ Namespace ACTExpo.Files
             End Get
         End Property
 
-        Private Function Section(ByVal name As String, ByVal create As Boolean) As XmlElement
-            Dim s As XmlElement = _doc.DocumentElement(name)
-            If s Is Nothing AndAlso create Then s = _doc.DocumentElement.AppendChild(_doc.CreateElement(name))
-            Return s
+        ''' <summary>The elements of a section's keys, in file order.</summary>
+        Private Function Keys(ByVal SectionName As String) As List(Of XmlElement)
+            Return _doc.DocumentElement.ChildNodes.OfType(Of XmlElement)().Where(Function(n) n.Name = SectionName).ToList()
+        End Function
+
+        Private Function KeyElement(ByVal SectionName As String, ByVal Key As String) As XmlElement
+            Return Keys(SectionName).FirstOrDefault(Function(n) n.GetAttribute("Key") = Key)
         End Function
 
         Public Function GetKeyValue(ByVal SectionName As String, ByVal Key As String, ByVal DefaultValue As String) As String
-            Dim s = Section(SectionName, False)
-            If s Is Nothing OrElse s(Key) Is Nothing Then Return DefaultValue
-            Return s(Key).InnerText
+            Dim k = KeyElement(SectionName, Key)
+            If k Is Nothing OrElse Not k.HasAttribute("Value") Then Return DefaultValue
+            Return k.GetAttribute("Value")
         End Function
 
         Public Sub SetKeyValue(ByVal SectionName As String, ByVal Key As String, ByVal Value As String, ByVal Save As Boolean)
-            Dim s = Section(SectionName, True)
-            If s(Key) Is Nothing Then s.AppendChild(_doc.CreateElement(Key))
-            s(Key).InnerText = Value
+            Dim k = KeyElement(SectionName, Key)
+            If k Is Nothing Then
+                k = _doc.CreateElement(SectionName)
+                k.SetAttribute("Key", Key)
+                _doc.DocumentElement.AppendChild(k)
+            End If
+            k.SetAttribute("Value", Value)
             If Save Then _doc.Save(_path)
         End Sub
 
         Public Sub DeleteSection(ByVal SectionName As String, ByVal Save As Boolean)
-            Dim s = Section(SectionName, False)
-            If s IsNot Nothing Then _doc.DocumentElement.RemoveChild(s)
+            For Each k In Keys(SectionName)
+                _doc.DocumentElement.RemoveChild(k)
+            Next
             If Save Then _doc.Save(_path)
         End Sub
 
         ''' <summary>The keys of a section in file order (none: an empty array).</summary>
         Public Function GetKeys(ByVal SectionName As String) As String()
-            Dim s = Section(SectionName, False)
-            If s Is Nothing Then Return New String() {}
-            Return (From n In s.ChildNodes.OfType(Of XmlElement)() Select n.Name).ToArray
+            Return Keys(SectionName).Select(Function(n) n.GetAttribute("Key")).ToArray()
         End Function
 
         Public Sub Close(ByVal Save As Boolean)
