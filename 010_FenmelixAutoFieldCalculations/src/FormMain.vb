@@ -125,11 +125,11 @@ Partial Public Class FormMain
         'Retrieve name of the last calc/series processed by the user
         If Not sLastTrigger Is Nothing Then
             ' The path saved on the last run is checked first, so a deleted or moved file falls
-            ' back to an unselected list instead of failing in Calculation.
+            ' back to an unselected list instead of failing in CalculationFile.
             Dim fCalc As New FileInfo(sLastTrigger)
             'Check to see if the file still exists for some reason...
             If fCalc.Exists Then
-                PopulateList(New Calculation(New AFCFile(sLastTrigger)), fFieldType, Plugin.TypeOfFile.Calc)
+                PopulateList(New CalculationFile(New AFCFile(sLastTrigger)), fFieldType, Plugin.TypeOfFile.Calc)
             Else
                 PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
             End If
@@ -308,7 +308,7 @@ Partial Public Class FormMain
 
                 ' The previously selected item is passed back as the default so the same entry
                 ' stays selected after editing.
-                PopulateList(New Calculation(fCTList), fFieldType, Plugin.TypeOfFile.Series)
+                PopulateList(New CalculationFile(fCTList), fFieldType, Plugin.TypeOfFile.Series)
             Else
                 'Re-enumerate the calcs and add them to the combo
                 PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)
@@ -382,7 +382,7 @@ Partial Public Class FormMain
                 'Calculation file
                 Dim fCTList As AFCFile = CType(cboTriggers.SelectedItem, AFCFile)
 
-                PopulateList(New Calculation(fCTList), fFieldType, Plugin.TypeOfFile.Calc)
+                PopulateList(New CalculationFile(fCTList), fFieldType, Plugin.TypeOfFile.Calc)
             Else
                 'Re-enumerate the calcs and add them to the combo
                 PopulateList(Nothing, fFieldType, Plugin.TypeOfFile.Calc)

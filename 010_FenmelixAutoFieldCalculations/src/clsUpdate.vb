@@ -6,7 +6,8 @@ Imports System.Text.RegularExpressions
 
 Public Class clsUpdate
 
-    Private urlbase As String = "http://www.addon-vendor.example/getaddoninfo.php?"
+    ' The update page's address: the setting UpdateServerURL under HKCU\Software\Fenmelix, else the maker's.
+    Private urlbase As String = CStr(If(Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "UpdateServerURL", Nothing), "http://www.addon-vendor.example")) & "/getaddoninfo.php?"
     Private Content As String
     Private Key As RegistryKey
 
