@@ -14,6 +14,13 @@ Public Class CalculationsHost
     Public Const Code As Integer = 402
     Private Shared ReadOnly Part As Reflection.Assembly = GetType(AFC.Plugin).Assembly
 
+    ''' <summary>The add-on's data folder (its DataFile setting) is the user's own, set before the launcher
+    ''' starts: the default one is the machine's, which other runs share.</summary>
+    Shared Sub New()
+        Dim folder = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Automatic Field Calculations")
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\Fenmelix\Automatic Field Calculations\Application", "DataFile", folder)
+    End Sub
+
     ''' <summary>Writes a contact calculation file as the wizard saves it; returns its path.</summary>
     Public Shared Function WriteCalc(ByVal name As String, ByVal target As String, ByVal formula As String, Optional ByVal overwrite As Integer = 1, Optional ByVal append As String = "-") As String
         Dim path = IO.Path.Combine(AFC.Plugin.DataPath, "CONT_" & name & ".cal")
