@@ -7,12 +7,6 @@ Imports Fenmelix.EvernoteConnect.Thrift.Protocol
 Partial Public Class NoteStore
   Partial Public Class Processor
     Implements TProcessor
-    ''' <summary>
-    ''' Every process method calls this service implementation. It must be set before any call
-    ''' arrives; if it is Nothing, the call raises an exception that none of the catch blocks
-    ''' handle, and no reply is written.
-    ''' </summary>
-    Private iface_ As NoteStore.Iface
 
     ''' <summary>
     ''' Every process method takes the same steps in this order: read the arguments, end the

@@ -7,13 +7,6 @@ Partial Public Class NoteStore
   Partial Public Class Client
     Implements Iface
 
-    ''' <summary>
-    ''' Input side of the connection. Each recv_ method consumes exactly one reply message from
-    ''' it, so calls must pair one-to-one, and in order, with the requests written earlier.
-    ''' Reading out of turn would decode one operation's reply as another's.
-    ''' </summary>
-    Protected iprot_ As TProtocol
-
 
     ''' <summary>
     ''' Reads the reply to a findNoteOffset request. The success flag decides the outcome, not the
