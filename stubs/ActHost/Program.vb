@@ -8,8 +8,9 @@ Module Program
         Dim user = If(args.Length > 1, args(1), "Chris Huffman")
         Dim password = If(args.Length > 2, args(2), "")
         ' The add-on maker's web services stand in on this machine; the settings point the add-ons at them.
-        ' So do the file-storage services (Dropbox, OneDrive) the storage add-ons use.
-        Using server = ExpoServices.ExpoServer.Start(), storage = StorageServices.StorageServer.Start()
+        ' So do the file-storage services (Dropbox, OneDrive) the storage add-ons use, and the note-taking
+        ' service the Evernote add-ons use.
+        Using server = ExpoServices.ExpoServer.Start(), storage = StorageServices.StorageServer.Start(), notes = EvernoteServices.EvernoteServer.Start()
             Dim host = Launcher.Start(folder, database, user, password)
             Console.WriteLine("Started {0} plug-ins and {1} layout controls.", host.Plugins.Count, host.LayoutControls.Count)
             Application.Run(host.App)
