@@ -222,12 +222,12 @@ Public Class ImportedNote
         If rec IsNot Nothing Then
             Me.DatabaseName = rec.d
             Select Case rec.t
-                ' Table types up to Activity are looked up directly by id.
-                Case Is <= ACTFunctions.TableType.Activity
+                ' Table types below Activity are looked up directly by id.
+                Case Is < ACTFunctions.TableType.Activity
                     Me.ActRecord = ACTFunctions.GetRecordByID(rec.r, rec.t)
-                ' For a contact link, r holds an activity id that is searched for among the
+                ' For an activity link, r holds the activity id that is searched for among the
                 ' activities of the contacts listed in l; the first match wins.
-                Case ACTFunctions.TableType.Contact
+                Case ACTFunctions.TableType.Activity
 
                     Dim ids As New List(Of System.Guid)
                     For Each itm As RecordIdentifier In rec.l

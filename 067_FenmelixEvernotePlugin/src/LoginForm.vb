@@ -39,7 +39,7 @@ Public Class LoginForm
         'We shouldn't include the oauth_token - it's not known yet. This is precisely the reason why we're attempting to retrieve it, to start with.
         'only root-level urls work here, that is https://www.evernote.com/ and not https://www.evernote.com/Something
         '#MAGIC: Explicit base url for Evernote
-        Dim uri As String = "https://www.evernote.com/oauth?oauth_callback=" & callbackUrl
+        Dim uri As String = Plugin.ServerURL & "/oauth?oauth_callback=" & callbackUrl
 
         'A OAuth signature consists of three main components - the consumer secret, OAuth token secret, and the Oauth parameters you're sending back and forth. the token secret is the piece of information that is changing hands. 
         'In this case, the request token secret. In our case here, since we don't yet have a secret, we pass in a null to indicate that.
@@ -106,7 +106,7 @@ Public Class LoginForm
         If requestToken.Key <> "" And requestToken.Secret <> "" Then
 
             'Redirect the user to the Evernote UI so the user can grant permissions to this application.
-            Dim authUri As String = "https://www.evernote.com/OAuth.action?oauth_token=" & requestToken.Key
+            Dim authUri As String = Plugin.ServerURL & "/OAuth.action?oauth_token=" & requestToken.Key
             ' After approval the browser is sent to callbackUrl, where wbLogin_Navigated reads the
             ' verifier.
             wbLogin.Url = New Uri(authUri)
@@ -199,7 +199,7 @@ Public Class LoginForm
                 params.Add("oauth_verifier", verifier)
                 params.Add("oauth_version", "1.0")
 
-                Dim uri As String = "https://www.evernote.com/oauth"
+                Dim uri As String = Plugin.ServerURL & "/oauth"
                 '#MAGIC: Here the param collection with verifer and the token and so on is used to generate the signature
                 Dim signature As String = GenerateSignature(New System.Uri(uri), "POST", requestToken, params)
                 params.Add("oauth_signature", signature)

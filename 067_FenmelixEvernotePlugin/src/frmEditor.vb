@@ -1,5 +1,6 @@
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTExpo.Controls
+Imports Windows = System.Windows
 
 Public Class frmEditor
     Private _curTable As ACTFunctions.TableType

@@ -8,6 +8,7 @@ Imports Act.Shared.Collections
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.EvernoteConnect
 Imports Fenmelix.EvernoteConnect.Evernote.EDAM.NoteStore
+Imports Windows = System.Windows
 
 Public Class frmPBImportActivities
     Private _activityNotebook As ActivityNotebook

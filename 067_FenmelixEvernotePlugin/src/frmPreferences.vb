@@ -1,5 +1,6 @@
 Imports Fenmelix.EvernoteConnect.Evernote.EDAM.Type
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 
 Public Class frmPreferences
     Dim bNotLogged As Boolean

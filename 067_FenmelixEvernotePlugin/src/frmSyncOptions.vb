@@ -4,6 +4,7 @@ Imports Act.UI
 Imports Fenmelix.ActExpo
 
 Imports Microsoft.Win32
+Imports Windows = System.Windows
 
 Public Class frmSyncOptions
     Private _Addon As FenmelixAddon

@@ -69,10 +69,21 @@ Namespace Act.Framework.Activities
             End Get
         End Property
 
-        ''' <summary>Done (cleared) already: CLEARED is true.</summary>
-        Public ReadOnly Property IsCleared As Boolean
+        ''' <summary>Done (cleared) already: CLEARED is true; set, it marks it done or not.</summary>
+        Public Property IsCleared As Boolean
             Get
                 Return Row.Table.Columns.Contains("CLEARED") AndAlso String.Equals(Row("CLEARED").ToString(), "true", StringComparison.OrdinalIgnoreCase)
+            End Get
+            Set(ByVal value As Boolean)
+                If Not Row.Table.Columns.Contains("CLEARED") Then Row.Table.Columns.Add("CLEARED", GetType(String))
+                Row("CLEARED") = If(value, "true", "false")
+            End Set
+        End Property
+
+        ''' <summary>Private to its scheduler: ISPRIVATE is true.</summary>
+        Public ReadOnly Property IsPrivate As Boolean
+            Get
+                Return Row.Table.Columns.Contains("ISPRIVATE") AndAlso String.Equals(Row("ISPRIVATE").ToString(), "true", StringComparison.OrdinalIgnoreCase)
             End Get
         End Property
 

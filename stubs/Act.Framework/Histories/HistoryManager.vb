@@ -20,6 +20,10 @@ Namespace Act.Framework.Histories
             Return GetHistoryTypes().Where(Function(t) type IsNot Nothing AndAlso t.ActivityTypeName = type.Name).ToArray()
         End Function
 
+        Public Function GetHistoryTypes(ByVal type As Activities.ActivityType) As HistoryType()
+            Return GetHistoryTypes(type, False)
+        End Function
+
         ''' <summary>Every result (the stand-in has no inactive, system or custom kinds to leave out).</summary>
         Public Function GetHistoryTypes(ByVal includeInactive As Boolean, ByVal includeSystem As Boolean, ByVal includeCustom As Boolean) As HistoryType()
             Return GetHistoryTypes()
@@ -76,6 +80,12 @@ Namespace Act.Framework.Histories
         Public Function CreateHistory(ByVal contact As Contacts.Contact, ByVal activityId As Guid, ByVal type As HistoryType, ByVal isPrivate As Boolean, ByVal startTime As Date, ByVal endTime As Date, ByVal regarding As String, ByVal details As String, Optional ByVal attachment As SupplementalFiles.Attachment = Nothing) As History
             Return New History(Framework) With {.ContactList = New Contacts.ContactList({contact}), .ActivityClearedId = activityId, .HistoryType = type, .IsPrivate = isPrivate,
                 .StartTime = startTime, .EndTime = endTime, .Regarding = regarding, .Details = details, .Attachment = attachment, .ManageUserID = Framework.CurrentUser.ID}
+        End Function
+
+        ''' <summary>A new history of contacts (stored by its Update), linked to opportunities or none.</summary>
+        Public Function CreateHistory(ByVal contacts As Contacts.ContactList, ByVal opportunities As Opportunities.OpportunityList, ByVal activityId As Guid, ByVal type As HistoryType, ByVal isPrivate As Boolean, ByVal startTime As Date, ByVal endTime As Date, ByVal regarding As String, ByVal details As String) As History
+            Return New History(Framework) With {.ContactList = contacts, .OpportunityList = opportunities, .ActivityClearedId = activityId, .HistoryType = type, .IsPrivate = isPrivate,
+                .StartTime = startTime, .EndTime = endTime, .Regarding = regarding, .Details = details, .ManageUserID = Framework.CurrentUser.ID}
         End Function
     End Class
 End Namespace

@@ -79,6 +79,26 @@ Namespace Act.Framework.Notes
             End Set
         End Property
 
+        ''' <summary>The file attached to it (ATTACHMENT, ATTACHMENT_NAME), Nothing when none.</summary>
+        Public Property Attachment As SupplementalFiles.Attachment
+            Get
+                If Not Row.Table.Columns.Contains("ATTACHMENT") OrElse IsDBNull(Row("ATTACHMENT")) Then Return Nothing
+                Return New SupplementalFiles.Attachment(CStr(Row("ATTACHMENT")), CStr(Row("ATTACHMENT_NAME")))
+            End Get
+            Set(ByVal value As SupplementalFiles.Attachment)
+                For Each column In {"ATTACHMENT", "ATTACHMENT_NAME"}
+                    If Not Row.Table.Columns.Contains(column) Then Row.Table.Columns.Add(column, GetType(String))
+                Next
+                Row("ATTACHMENT") = value.FileName
+                Row("ATTACHMENT_NAME") = value.DisplayName
+            End Set
+        End Property
+
+        ''' <summary>Stores the changes; the stand-in keeps them in memory.</summary>
+        Public Sub Update()
+            Row.AcceptChanges()
+        End Sub
+
         Public Overrides Function ToString() As String
             Return NoteText
         End Function
