@@ -2,6 +2,9 @@ Imports Act.UI
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTExpo.ACTFunctions
 
+' 131's button sends through this part's module and windows.
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("Fenmelix.SendToEvernoteButton")>
+
 ''' <summary>
 ''' Starts the add-on in the host (missing from the part, written from its module's callers): its
 ''' registration, its settings, templates and log after logon, and its commands: the main window

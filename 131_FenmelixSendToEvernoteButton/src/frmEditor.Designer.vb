@@ -1,5 +1,5 @@
-Imports Fenmelix.AlleVo.Controls
-Imports Fenmelix.AlleVo.ACTFunctions
+Imports Fenmelix.ACTExpo.Controls
+Imports Fenmelix.ACTExpo.ACTFunctions
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmEditor
@@ -15,8 +15,8 @@ Partial Class frmEditor
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents CboACTFieldsContent As Fenmelix.AlleVo.Controls.CboACTFields
-    Friend WithEvents txtContent As Fenmelix.AlleVo.Controls.RTextSyntax
+    Friend WithEvents CboACTFieldsContent As Fenmelix.ACTExpo.Controls.CboACTFields
+    Friend WithEvents txtContent As Fenmelix.ACTExpo.Controls.RTextSyntax
     Friend WithEvents Label1 As System.Windows.Forms.Label
 
     'Required by the Windows Form Designer
@@ -28,16 +28,16 @@ Partial Class frmEditor
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmEditor))
-        Me.CboACTFieldsContent = New Fenmelix.AlleVo.Controls.CboACTFields
-        Me.txtContent = New Fenmelix.AlleVo.Controls.RTextSyntax
+        Me.CboACTFieldsContent = New Fenmelix.ACTExpo.Controls.CboACTFields
+        Me.txtContent = New Fenmelix.ACTExpo.Controls.RTextSyntax
         Me.Label1 = New System.Windows.Forms.Label
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label3 = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
-        Me.CboACTFieldsTitle = New Fenmelix.AlleVo.Controls.CboACTFields
-        Me.txtTitle = New Fenmelix.AlleVo.Controls.RTextSyntax
+        Me.CboACTFieldsTitle = New Fenmelix.ACTExpo.Controls.CboACTFields
+        Me.txtTitle = New Fenmelix.ACTExpo.Controls.RTextSyntax
         Me.SuspendLayout()
         '
         'CboACTFieldsContent
@@ -70,7 +70,7 @@ Partial Class frmEditor
         Me.CboACTFieldsContent.Size = New System.Drawing.Size(190, 21)
         Me.CboACTFieldsContent.Sorted = True
         Me.CboACTFieldsContent.TabIndex = 3
-        Me.CboACTFieldsContent.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.CONTACT
+        Me.CboACTFieldsContent.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.CONTACT
         '
         'txtContent
         '
@@ -181,7 +181,7 @@ Partial Class frmEditor
         Me.CboACTFieldsTitle.Size = New System.Drawing.Size(190, 21)
         Me.CboACTFieldsTitle.Sorted = True
         Me.CboACTFieldsTitle.TabIndex = 1
-        Me.CboACTFieldsTitle.TypeOfField = Fenmelix.AlleVo.ACTFunctions.TableType.CONTACT
+        Me.CboACTFieldsTitle.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.CONTACT
         '
         'txtTitle
         '
@@ -228,6 +228,6 @@ Partial Class frmEditor
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents CboACTFieldsTitle As Fenmelix.AlleVo.Controls.CboACTFields
-    Friend WithEvents txtTitle As Fenmelix.AlleVo.Controls.RTextSyntax
+    Friend WithEvents CboACTFieldsTitle As Fenmelix.ACTExpo.Controls.CboACTFields
+    Friend WithEvents txtTitle As Fenmelix.ACTExpo.Controls.RTextSyntax
 End Class

@@ -1,8 +1,9 @@
 Imports Act.UI
 Imports Act.Framework.ComponentModel
 Imports Act.Shared
-Imports Fenmelix.AlleVo.Controls
-Imports Fenmelix.AlleVo.ACTFunctions
+Imports Fenmelix.ACTExpo.Controls
+Imports Fenmelix.ACTExpo.ACTFunctions
+Imports Windows = System.Windows
 Imports System.Windows.Forms
 
 Public Class frmEditor
