@@ -2,8 +2,9 @@ Imports Act.UI
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTExpo.ACTFunctions
 
-' 131's button sends through this part's module and windows.
+' 131's button sends through this part's module and windows; its tests read them.
 <Assembly: Runtime.CompilerServices.InternalsVisibleTo("Fenmelix.SendToEvernoteButton")>
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("Evernote.Tests")>
 
 ''' <summary>
 ''' Starts the add-on in the host (missing from the part, written from its module's callers): its

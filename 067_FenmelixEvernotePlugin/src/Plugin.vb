@@ -164,7 +164,7 @@ Friend Module Plugin
             {TableType.Company, {"[Company]", "[Company]|[Phone]"}},
             {TableType.Group, {"[Group]", "[Group]|[Description]"}},
             {TableType.Opportunity, {"[Opportunity Name]", "[Opportunity Name]|[Stage]|[Total]"}},
-            {TableType.Activity, {"[Regarding]", "[Regarding]|[Start Date] [Start Time]|[Location]|[Details]"}}}
+            {TableType.Activity, {"[Regarding]", "[Regarding]|[Start Date] [Start Time]"}}}
         Dim saved As XElement = Nothing
         Try
             If IO.File.Exists(TemplatesFile) Then saved = XElement.Load(TemplatesFile)

@@ -40,6 +40,8 @@ Namespace Act.Framework.Histories
             Me.Framework = framework : Me.Row = row
             ID = CType(row("ID"), Guid)
             Regarding = If(row.Table.Columns.Contains("REGARDING"), TryCast(row("REGARDING"), String), Nothing)
+            Details = If(row.Table.Columns.Contains("DETAILS"), TryCast(row("DETAILS"), String), Nothing)
+            If row.Table.Columns.Contains("RESULT") Then HistoryType = framework.Histories.GetHistoryType(TryCast(row("RESULT"), String))
             If row.Table.Columns.Contains("ATTACHMENT") AndAlso Not IsDBNull(row("ATTACHMENT")) Then Attachment = New SupplementalFiles.Attachment(CStr(row("ATTACHMENT")), CStr(row("ATTACHMENT_NAME")))
         End Sub
 
@@ -52,7 +54,7 @@ Namespace Act.Framework.Histories
                 {"CONTACTID", ContactList?.FirstOrDefault()?.ID}, {"COMPANYID", CompanyList?.FirstOrDefault()?.ID},
                 {"GROUPID", GroupList?.FirstOrDefault()?.ID}, {"OPPORTUNITYID", OpportunityList?.FirstOrDefault()?.ID},
                 {"HISTORY_DATE", StartTime.Date}, {"HISTORY_TIME", StartTime.ToString("HH:mm")},
-                {"TYPE", HistoryType?.ActivityTypeName}, {"RESULT", HistoryType?.Name}, {"REGARDING", Regarding},
+                {"TYPE", HistoryType?.ActivityTypeName}, {"RESULT", HistoryType?.Name}, {"REGARDING", Regarding}, {"DETAILS", Details},
                 {"DURATION", CInt((EndTime - StartTime).TotalMinutes)},
                 {"ATTACHMENT", Attachment?.FileName}, {"ATTACHMENT_NAME", Attachment?.DisplayName},
                 {"RECORD_MANAGER", Framework.Store.Users.FirstOrDefault(Function(u) u.ID = ManageUserID)?.DisplayName}}
