@@ -8,7 +8,7 @@ Public Class FileInfoExt
 
     Public ReadOnly Property CoreFileName() As String
         Get
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace("\", "")
+            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace("\", "").Replace(IO.Path.DirectorySeparatorChar, "")
         End Get
     End Property
 

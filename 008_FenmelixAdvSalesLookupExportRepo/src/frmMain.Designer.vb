@@ -10,7 +10,7 @@ Partial Class FrmMain
     Friend WithEvents dtpTo As System.Windows.Forms.DateTimePicker
     Friend WithEvents dtpFrom As System.Windows.Forms.DateTimePicker
     Friend WithEvents rbSelectedDates As System.Windows.Forms.RadioButton
-    Friend WithEvents lstUsersSales As Fenmelix.ActControls.lbACTUsers
+    Friend WithEvents lstUsersSales As ActControls.lbACTUsers
     Friend WithEvents chkCondition1 As System.Windows.Forms.CheckBox
     Friend WithEvents chkCondition2 As System.Windows.Forms.CheckBox
     Friend WithEvents cboCondition1 As System.Windows.Forms.ComboBox

@@ -280,7 +280,7 @@ Partial Public Class frmReportSettings
 		Me.CboACTFields1.Size = New System.Drawing.Size(112, 21)
 		Me.CboACTFields1.Sorted = True
 		Me.CboACTFields1.TabIndex = 4
-		Me.CboACTFields1.TypeOfField = ActControls.CboACTFields.ACTFieldType.Contact
+		Me.CboACTFields1.TypeOfField = Fenmelix.ACTExpo.ACTFunctions.TableType.Contact
 		Me.CboACTFields1.Visible = False
 		'
 		'grpTopLeft

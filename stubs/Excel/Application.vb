@@ -20,9 +20,22 @@ Namespace Excel
         ''' <summary>Every macro call of every instance: "Macro(arguments) on path;path".</summary>
         Public Shared ReadOnly Property Runs As New List(Of String)
 
+        ''' <summary>Every instance made, in order: the Excel windows a user would see.</summary>
+        Public Shared ReadOnly Property Instances As New List(Of Application)
+
         Public Sub New()
             Workbooks = New Workbooks(Me)
+            SyncLock Instances
+                Instances.Add(Me)
+            End SyncLock
         End Sub
+
+        ''' <summary>The first sheet of the workbook opened or added last.</summary>
+        Public ReadOnly Property ActiveSheet As Worksheet
+            Get
+                Return Workbooks.Books.Last().Sheets(1)
+            End Get
+        End Property
 
         ''' <summary>Closes its workbooks without saving them.</summary>
         Public Sub Quit()

@@ -21,8 +21,9 @@ Namespace Excel
             End Get
         End Property
 
-        ''' <summary>The first cell's value: its text, number, truth or date; Nothing when empty.</summary>
-        Public ReadOnly Property Value As Object
+        ''' <summary>The first cell's value: its text, number, truth or date; Nothing when empty. Setting it sets
+        ''' every cell's.</summary>
+        Public Property Value As Object
             Get
                 Dim v = Block.FirstCell().Value
                 If v.IsText Then Return v.GetText()
@@ -30,6 +31,25 @@ Namespace Excel
                 If v.IsBoolean Then Return v.GetBoolean()
                 If v.IsDateTime Then Return v.GetDateTime()
                 Return Nothing
+            End Get
+            Set(ByVal value As Object)
+                For Each c In Block.Cells()
+                    c.Value = If(value Is Nothing, Blank.Value, XLCellValue.FromObject(value, Globalization.CultureInfo.CurrentCulture))
+                Next
+            End Set
+        End Property
+
+        ''' <summary>The font of its cells.</summary>
+        Public ReadOnly Property Font As Font
+            Get
+                Return New Font(Block.Style.Font)
+            End Get
+        End Property
+
+        ''' <summary>A border of its cells (by Excel's XlBordersIndex: 7 left, 8 top, 9 bottom, 10 right).</summary>
+        Public ReadOnly Property Borders(ByVal Index As Integer) As Border
+            Get
+                Return New Border(Block.Style.Border, Index)
             End Get
         End Property
 

@@ -4,6 +4,11 @@ Namespace Excel
         Public ReadOnly Property Application As Application
         Public ReadOnly Property Sheets As Sheets
         Public ReadOnly Property FullName As String
+            Get
+                Return _FullName
+            End Get
+        End Property
+        Private _FullName As String
 
         ''' <summary>The file's name without its folder.</summary>
         Public ReadOnly Property Name As String
@@ -23,13 +28,20 @@ Namespace Excel
         Friend Sub New(ByVal app As Application, ByVal book As XLWorkbook, ByVal fullName As String)
             Application = app
             Me.Book = book
-            Me.FullName = fullName
+            _FullName = fullName
             Sheets = New Sheets(Me)
         End Sub
 
         ''' <summary>Writes the workbook back to its file.</summary>
         Public Sub Save()
             Book.SaveAs(FullName)
+        End Sub
+
+        ''' <summary>Writes the workbook to a file, which it is then (the file format is taken from the caller
+        ''' as Excel takes it; the file is an .xlsx workbook).</summary>
+        Public Sub SaveAs(ByVal Filename As String, Optional ByVal FileFormat As Object = Nothing)
+            _FullName = IO.Path.GetFullPath(Filename)
+            Save()
         End Sub
 
         ''' <summary>Closes the workbook, saving it first when asked.</summary>

@@ -10,6 +10,21 @@ Namespace Excel
 
         ''' <summary>Opens an .xlsx workbook (under any extension) through ClosedXML; a missing or unreadable
         ''' file throws, as Excel does. Editable and AddToMru are taken as Excel takes them and change nothing here.</summary>
+        ''' <summary>A new workbook, not saved: a copy of the template (an .xlsx workbook under any extension),
+        ''' named after it with its number as Excel names it ("Sales1"), or a blank one of one sheet ("Book1").</summary>
+        Public Function Add(Optional ByVal Template As Object = Nothing) As Workbook
+            Dim book As XLWorkbook
+            If Template Is Nothing Then
+                book = New XLWorkbook()
+                book.AddWorksheet("Sheet1")
+            Else
+                book = New XLWorkbook(New IO.MemoryStream(IO.File.ReadAllBytes(CStr(Template))))
+            End If
+            Dim added As New Workbook(App, book, If(Template Is Nothing, "Book", IO.Path.GetFileNameWithoutExtension(CStr(Template))) & (Books.Count + 1))
+            Books.Add(added)
+            Return added
+        End Function
+
         Public Function Open(ByVal Filename As String, Optional ByVal Editable As Object = Nothing, Optional ByVal AddToMru As Object = Nothing) As Workbook
             Dim book As XLWorkbook
             ' Read into memory, so that the workbook can be saved back (ClosedXML copies from what it read).

@@ -39,6 +39,13 @@ Namespace Excel
             End Get
         End Property
 
+        ''' <summary>The cell at a row and a column, counted from 1.</summary>
+        Public ReadOnly Property Cells(ByVal RowIndex As Integer, ByVal ColumnIndex As Integer) As Range
+            Get
+                Return New Range(Sheet.Cell(RowIndex, ColumnIndex).AsRange())
+            End Get
+        End Property
+
         ''' <summary>Its own defined names (those of the sheet's scope).</summary>
         Public ReadOnly Property Names As Names
             Get
