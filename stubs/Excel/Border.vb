@@ -3,12 +3,26 @@
 ' (Excel's colour number: red + green * 256 + blue * 65536).
 Namespace Excel
     Public Class Border
-        Private ReadOnly Style As IXLBorder
+        Private ReadOnly Block As IXLRange
         Private ReadOnly Index As Integer
         Private _Weight As Integer = 2
 
-        Friend Sub New(ByVal style As IXLBorder, ByVal index As Integer)
-            Me.Style = style : Me.Index = index
+        Friend Sub New(ByVal block As IXLRange, ByVal index As Integer)
+            Me.Block = block : Me.Index = index
+        End Sub
+
+        ''' <summary>The border of the first cell, which the values are read from.</summary>
+        Private ReadOnly Property Style As IXLBorder
+            Get
+                Return Block.FirstCell().Style.Border
+            End Get
+        End Property
+
+        ''' <summary>Sets the border of each cell.</summary>
+        Private Sub ForEachCell(ByVal setting As Action(Of IXLBorder))
+            For Each cell In Block.Cells()
+                setting(cell.Style.Border)
+            Next
         End Sub
 
         Private Property Line As XLBorderStyleValues
@@ -21,12 +35,14 @@ Namespace Excel
                 End Select
             End Get
             Set(ByVal value As XLBorderStyleValues)
-                Select Case Index
-                    Case 7 : Style.LeftBorder = value
-                    Case 8 : Style.TopBorder = value
-                    Case 10 : Style.RightBorder = value
-                    Case Else : Style.BottomBorder = value
-                End Select
+                ForEachCell(Sub(b)
+                         Select Case Index
+                             Case 7 : b.LeftBorder = value
+                             Case 8 : b.TopBorder = value
+                             Case 10 : b.RightBorder = value
+                             Case Else : b.BottomBorder = value
+                         End Select
+                     End Sub)
             End Set
         End Property
 
@@ -73,12 +89,14 @@ Namespace Excel
             End Get
             Set(ByVal value As Integer)
                 Dim c = XLColor.FromArgb(value And 255, (value >> 8) And 255, (value >> 16) And 255)
-                Select Case Index
-                    Case 7 : Style.LeftBorderColor = c
-                    Case 8 : Style.TopBorderColor = c
-                    Case 10 : Style.RightBorderColor = c
-                    Case Else : Style.BottomBorderColor = c
-                End Select
+                ForEachCell(Sub(b)
+                         Select Case Index
+                             Case 7 : b.LeftBorderColor = c
+                             Case 8 : b.TopBorderColor = c
+                             Case 10 : b.RightBorderColor = c
+                             Case Else : b.BottomBorderColor = c
+                         End Select
+                     End Sub)
             End Set
         End Property
     End Class

@@ -2,10 +2,24 @@
 ' styles and colour (Excel's colour number: red + green * 256 + blue * 65536).
 Namespace Excel
     Public Class Font
-        Private ReadOnly Style As IXLFont
+        Private ReadOnly Block As IXLRange
 
-        Friend Sub New(ByVal style As IXLFont)
-            Me.Style = style
+        Friend Sub New(ByVal block As IXLRange)
+            Me.Block = block
+        End Sub
+
+        ''' <summary>The font of the first cell, which the values are read from.</summary>
+        Private ReadOnly Property Style As IXLFont
+            Get
+                Return Block.FirstCell().Style.Font
+            End Get
+        End Property
+
+        ''' <summary>Sets the font of each cell.</summary>
+        Private Sub ForEachCell(ByVal setting As Action(Of IXLFont))
+            For Each cell In Block.Cells()
+                setting(cell.Style.Font)
+            Next
         End Sub
 
         Public Property Name As String
@@ -13,7 +27,7 @@ Namespace Excel
                 Return Style.FontName
             End Get
             Set(ByVal value As String)
-                Style.FontName = value
+                ForEachCell(Sub(f) f.FontName = value)
             End Set
         End Property
 
@@ -22,7 +36,7 @@ Namespace Excel
                 Return Style.FontSize
             End Get
             Set(ByVal value As Double)
-                Style.FontSize = value
+                ForEachCell(Sub(f) f.FontSize = value)
             End Set
         End Property
 
@@ -31,7 +45,7 @@ Namespace Excel
                 Return Style.Bold
             End Get
             Set(ByVal value As Boolean)
-                Style.Bold = value
+                ForEachCell(Sub(f) f.Bold = value)
             End Set
         End Property
 
@@ -40,7 +54,7 @@ Namespace Excel
                 Return Style.Italic
             End Get
             Set(ByVal value As Boolean)
-                Style.Italic = value
+                ForEachCell(Sub(f) f.Italic = value)
             End Set
         End Property
 
@@ -49,7 +63,7 @@ Namespace Excel
                 Return Style.Strikethrough
             End Get
             Set(ByVal value As Boolean)
-                Style.Strikethrough = value
+                ForEachCell(Sub(f) f.Strikethrough = value)
             End Set
         End Property
 
@@ -59,7 +73,7 @@ Namespace Excel
                 Return Style.Underline <> XLFontUnderlineValues.None
             End Get
             Set(ByVal value As Object)
-                Style.Underline = If(TypeOf value Is Boolean AndAlso CBool(value) OrElse Not TypeOf value Is Boolean AndAlso CInt(value) = 2, XLFontUnderlineValues.Single, XLFontUnderlineValues.None)
+                ForEachCell(Sub(f) f.Underline = If(TypeOf value Is Boolean AndAlso CBool(value) OrElse Not TypeOf value Is Boolean AndAlso CInt(value) = 2, XLFontUnderlineValues.Single, XLFontUnderlineValues.None))
             End Set
         End Property
 
@@ -69,7 +83,7 @@ Namespace Excel
                 Return c.R + c.G * 256 + c.B * 65536
             End Get
             Set(ByVal value As Integer)
-                Style.FontColor = XLColor.FromArgb(value And 255, (value >> 8) And 255, (value >> 16) And 255)
+                ForEachCell(Sub(f) f.FontColor = XLColor.FromArgb(value And 255, (value >> 8) And 255, (value >> 16) And 255))
             End Set
         End Property
     End Class

@@ -42,14 +42,14 @@ Namespace Excel
         ''' <summary>The font of its cells.</summary>
         Public ReadOnly Property Font As Font
             Get
-                Return New Font(Block.Style.Font)
+                Return New Font(Block)
             End Get
         End Property
 
         ''' <summary>A border of its cells (by Excel's XlBordersIndex: 7 left, 8 top, 9 bottom, 10 right).</summary>
         Public ReadOnly Property Borders(ByVal Index As Integer) As Border
             Get
-                Return New Border(Block.Style.Border, Index)
+                Return New Border(Block, Index)
             End Get
         End Property
 

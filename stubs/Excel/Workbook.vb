@@ -32,9 +32,11 @@ Namespace Excel
             Sheets = New Sheets(Me)
         End Sub
 
-        ''' <summary>Writes the workbook back to its file.</summary>
+        ''' <summary>Writes the workbook back to its file (as an .xlsx workbook whatever its extension).</summary>
         Public Sub Save()
-            Book.SaveAs(FullName)
+            Using file As New IO.FileStream(FullName, IO.FileMode.Create)
+                Book.SaveAs(file)
+            End Using
         End Sub
 
         ''' <summary>Writes the workbook to a file, which it is then (the file format is taken from the caller
