@@ -34,9 +34,10 @@ Namespace Excel
 
         ''' <summary>Writes the workbook back to its file (as an .xlsx workbook whatever its extension).</summary>
         Public Sub Save()
-            Using file As New IO.FileStream(FullName, IO.FileMode.Create)
-                Book.SaveAs(file)
-            End Using
+            ' Through a stream kept open: ClosedXML saves again from the stream it saved to last.
+            Dim data As New IO.MemoryStream()
+            Book.SaveAs(data)
+            IO.File.WriteAllBytes(FullName, data.ToArray())
         End Sub
 
         ''' <summary>Writes the workbook to a file, which it is then (the file format is taken from the caller
