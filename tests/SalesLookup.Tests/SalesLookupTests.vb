@@ -2,7 +2,7 @@
 ' opportunity views opening the main window; the opportunities of the filter and conditions made the
 ' host's lookup (replacing, added to or narrowing the current one); the CSV and Excel reports of the
 ' template folder's report definitions, their settings and their files; what is said when nothing is
-' found or a template is missing.
+' found or a template is missing; the About window's typed registration code.
 Imports Fenmelix.AdvSalesLookupExportReports
 Imports Act.Framework.Opportunities
 
@@ -207,6 +207,19 @@ Public Class SalesLookupTests
             Finally
                 Microsoft.Win32.Registry.CurrentUser.CreateSubKey(SalesLookupHost.AddonKey & "\Application").SetValue("TemplateFolder", SalesLookupHost.Templates)
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheAboutWindowSendsATransactionCodeToTheRegistrationPageAndRefusesAMalformedOne()
+        Dim typed = Function(code As String) New Dictionary(Of String, Action(Of Form)) From {{"FormAboutReg", Sub(a)
+                                                                                                                  C(Of TextBox)(a, "txtCode").Text = code
+                                                                                                                  C(Of Button)(a, "btnOK").PerformClick()
+                                                                                                              End Sub}}
+        Using m As New FrmMain()
+            m.Show()
+            Assert.StartsWith("MessageBoxForm|The code you entered is a transaction code.", SalesLookupHost.Menu(m, "mnuAbout", typed("0-AB-CD-EF"))(1))
+            Assert.StartsWith("MessageBoxForm|The code is invalid.", SalesLookupHost.Menu(m, "mnuAbout", typed("AB-CD"))(1))
         End Using
     End Sub
 End Class
