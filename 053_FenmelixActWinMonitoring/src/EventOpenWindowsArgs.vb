@@ -334,12 +334,13 @@ Public Class EventOpenWindowsArgs
         MDIForm = ActApplication
         FrmLookup = LookupByEntityDialog
         ActivityEditor = SchedDialogOwnerEdit
+        ' The contact relationship ("liaison") window.
+        SAGECRM_LIAISON = AssociationDialog
         ' Windows no host window above stands for.
         HistoryNew = 80
         SchedDialogForm = 81
         ActivityEdit = 82
         ActivityTemplate = 84
-        SAGECRM_LIAISON = 85
         SAGECRM_CONTACTOP = 86
         SAGECRM_OPPORTUNITY = 87
         SAGECRM_COMPLIAISON = 88

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Watches the host's open windows after logon: every 250 ms it looks at the application's open
-''' forms and raises WindowOpen once for each window that has opened since the last look, until the
-''' host's main window is closed and gone.
+''' forms and raises WindowOpen once for each window that has opened since the last look, and for the
+''' host's main window when a window has closed and no dialog is left over it (it is in front again),
+''' until the host's main window is closed and gone.
 ''' </summary>
 Public Class OpenWindowsMonitor
     Implements IDisposable
@@ -21,13 +22,15 @@ Public Class OpenWindowsMonitor
     ''' <summary>Reports the windows opened since the last look, in the order they opened.</summary>
     Public Sub CheckOpenWindows()
         Dim open = Application.OpenForms.Cast(Of Form)().ToList()
-        _Seen.RemoveAll(Function(f) Not open.Contains(f))
+        Dim closed = _Seen.RemoveAll(Function(f) Not open.Contains(f))
         For Each f In open
             If Not _Seen.Contains(f) Then
                 _Seen.Add(f)
                 RaiseEvent WindowOpen(Me, New EventOpenWindowsArgs(f))
             End If
         Next
+        Dim main = Act.UI.ActApplication.Instance
+        If closed > 0 AndAlso open.Contains(main) AndAlso Not open.Any(Function(f) f.Modal) Then RaiseEvent WindowOpen(Me, New EventOpenWindowsArgs(main))
     End Sub
 
     Private Sub _Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _Timer.Tick

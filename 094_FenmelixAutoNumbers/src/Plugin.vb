@@ -38,6 +38,32 @@ Public Class Plugin
             AddonCommandInterface.ShouldShowToolbarButton(view) = True
         Next
         AddonCommandInterface.AddToolbarButtonAndMenuItem(ACTFunctions.GetCurrentViewType(ACTAPPL))
+        RemoveHandler ACTAPPL.ViewLoaded, AddressOf WatchNewRecords
+        AddHandler ACTAPPL.ViewLoaded, AddressOf WatchNewRecords
+        WatchNewRecords(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>The current lists of the four tables tell of their new records (the lists change with the
+    ''' lookups, so on each view).</summary>
+    Private Shared Sub WatchNewRecords(ByVal sender As Object, ByVal e As ViewEventArgs)
+        Dim state = ACTAPPL.ApplicationState
+        For Each list As Act.Shared.Collections.DataList In {state.CurrentContactList, state.CurrentCompanyList, state.CurrentGroupList, state.CurrentOpportunityList}
+            If list Is Nothing Then Continue For
+            RemoveHandler list.AddNewComplete, AddressOf NewRecordAdded
+            AddHandler list.AddNewComplete, AddressOf NewRecordAdded
+        Next
+    End Sub
+
+    ''' <summary>A new record of a table whose AutoRun is set gets each of the table's autonumbers, asking first
+    ''' where PromptAuto is set (the older start module's NewContact, NewCompany and NewGroup), while the
+    ''' add-on is registered or in its trial.</summary>
+    Private Shared Sub NewRecordAdded(ByVal sender As Object, ByVal e As Act.Shared.Collections.DataListChangeEventArgs)
+        Dim record = CType(sender, IList)(e.Index)
+        Dim table = ACTFunctions.GetTableFromRecord(record, ACTAPPL)
+        If Not AutomationManager.AutoRun.ContainsKey(table) OrElse Not AutomationManager.AutoRun(table) OrElse Not ThisAddon.Registration.IsCurrentUserAuthorized Then Return
+        For Each an In AutonumberManager.GetAutonumbers(table)
+            WriteAutoNumber(an, record, AutomationManager.PromptAuto(table))
+        Next
     End Sub
 
     ''' <summary>The add-on's command: the main window of the current view's table.</summary>

@@ -29,6 +29,9 @@ Namespace Act.Framework
         Public ReadOnly Property Fields As New Database.FieldDescriptorManager(Me)
         Public ReadOnly Property Preferences As New Preferences.PreferenceManager(Me)
         Public ReadOnly Property CalendarDelegates As New CalendarDelegates.CalendarDelegateManager(Me)
+        ''' <summary>The version of the host whose session this is (the stand-in's main window sets it), which
+        ''' its database reports as its schema version; Nothing: the data file's.</summary>
+        Public Property HostVersion As Version
 
         ''' <summary>The OLE DB connection string of the open database for the logged-on user.</summary>
         Public ReadOnly Property CurrentACTOLEDB2 As String

@@ -100,6 +100,13 @@ Namespace Act.Framework
             Return Tables.Tables(name)
         End Function
 
+        ''' <summary>A row of a new record of the table with its ID, not in the table until stored.</summary>
+        Friend Function NewRecordRow(ByVal name As String) As DataRow
+            Dim row = Table(name).NewRow()
+            row("ID") = Guid.NewGuid()
+            Return row
+        End Function
+
         ''' <summary>The IDs in one column of a link table (TBL_GROUP_CONTACT ...) on the rows whose other
         ''' column holds the ID; none when the table is missing.</summary>
         Friend Function Linked(ByVal table As String, ByVal byColumn As String, ByVal id As Guid, ByVal column As String) As Guid()

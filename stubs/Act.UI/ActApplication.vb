@@ -119,10 +119,47 @@ Namespace Act.UI
             RegisterCommand("act-ui://com.act/application/menu/schedule/activity", Sub(urn) ScheduleActivity())
             menus("act-ui://com.act/application/menu/contacts").AddSubItem(New Core.CommandBarButton("Record History...", "Record History...", Nothing, "act-ui://com.act/application/menu/contacts/recordhistory", Nothing))
             RegisterCommand("act-ui://com.act/application/menu/contacts/recordhistory", Sub(urn) RecordHistory())
+            ' The new-record commands (New Opportunity in the Contacts menu), and the contact relationship window.
+            For Each kind In {"Contact", "Company", "Group", "Opportunity"}
+                Dim recordType = kind
+                Dim menu = "act-ui://com.act/application/menu/" & If(kind = "Opportunity", "contacts", If(kind = "Company", "companies", kind.ToLowerInvariant() & "s"))
+                menus(menu).AddSubItem(New Core.CommandBarButton("New " & kind, "New " & kind, Nothing, menu & "/new" & kind.ToLowerInvariant(), Nothing))
+                RegisterCommand(menu & "/new" & kind.ToLowerInvariant(), Sub(urn) NewRecord(recordType))
+            Next
+            menus("act-ui://com.act/application/menu/contacts").AddSubItem(New Core.CommandBarButton("Relate Contact...", "Relate Contact...", Nothing, "act-ui://com.act/application/menu/contacts/relatecontact", Nothing))
+            RegisterCommand("act-ui://com.act/application/menu/contacts/relatecontact", Sub(urn) RelateContact())
+        End Sub
+
+        ''' <summary>A new record of a type (Contact, Company, Group, Opportunity), stored and added to the
+        ''' current list of its type, is made current in its detail view; then the list raises AddNewComplete.</summary>
+        Public Sub NewRecord(ByVal recordType As String)
+            Dim record As Act.Framework.MutableEntities.MutableEntity
+            Select Case recordType
+                Case "Contact" : record = ActFramework.Contacts.CreateContact()
+                Case "Company" : record = ActFramework.Companies.CreateCompany()
+                Case "Group" : record = ActFramework.Groups.CreateGroup()
+                Case Else : record = ActFramework.Opportunities.CreateOpportunity()
+            End Select
+            record.Update()
+            Dim list = CallByName(ApplicationState, "Current" & recordType & "List", CallType.Get)
+            Dim index As Integer = list.AddNew(record)
+            ShowDetailView(recordType)
+            CallByName(ApplicationState, "Current" & recordType, CallType.Let, record)
+            CType(list, Act.Shared.Collections.DataList).OnAddNewComplete(index)
+        End Sub
+
+        ''' <summary>Opens the relationship window for the current contact.</summary>
+        Public Sub RelateContact()
+            If ApplicationState.CurrentContact Is Nothing Then Return
+            Using dialog As New Associations.AssociationDialog(ActFramework, ApplicationState.CurrentContact)
+                dialog.ShowDialog(Me)
+            End Using
         End Sub
 
         ''' <summary>Logs on to the database file; the current lists hold all its records.</summary>
         Public Sub LogOn(ByVal databasePath As String, ByVal userName As String, ByVal password As String)
+            ' The host's version is its Act.UI's: that of the assembly of this window's class.
+            ActFramework.HostVersion = [GetType]().Assembly.GetName().Version
             ActFramework.LogOn(databasePath, userName, password)
             _PADFileToOpen = IO.Path.GetFullPath(databasePath)
             ApplicationState.LoadAll(ActFramework)

@@ -50,6 +50,10 @@ Namespace Act.UI
             For Each page In (pages & " libraryTab:Documents").Split(" "c)
                 Tabs.TabPages.Add(New TabPage.ActTabPage(page.Split(":"c)(0), page.Split(":"c)(1).Replace("_", " ")))
             Next
+            ' The Opportunities tab's grid is the host's "theGrid", with its context menu.
+            Dim opportunities = Tabs.TabPages("opportunityTab").Controls("grid")
+            opportunities.Name = "theGrid"
+            opportunities.ContextMenu = New ContextMenu({New MenuItem("&New Opportunity...", Sub() ActApplication.Instance?.NewRecord("Opportunity"))})
             If Tabs.TabPages.ContainsKey("groupsTab") Then
                 Tabs.TabPages("groupsTab").Controls.Clear()
                 For Each part In {"companiesCtrl", "groupsCtrl"}

@@ -15,9 +15,10 @@ Public Class Launcher
     ''' <summary>What failed to load or start, one line each.</summary>
     Public ReadOnly Property Failures As New List(Of String)
 
-    Public Shared Function Start(ByVal folder As String, ByVal database As String, ByVal user As String, ByVal password As String) As Launcher
+    ''' <summary>Starts the host of a version ("17" or "17.0"), by default the database's (its SchemaVersion; 22 when it has none).</summary>
+    Public Shared Function Start(ByVal folder As String, ByVal database As String, ByVal user As String, ByVal password As String, Optional ByVal version As String = Nothing) As Launcher
         ShareByPath(folder)
-        Dim host As New Launcher(New ActApplication())
+        Dim host As New Launcher(HostOfVersion(If(version, If(CStr(XDocument.Load(database).Root.@SchemaVersion), "22.0"))))
         Dim types = LoadPartTypes(folder, host.Failures)
         For Each t In types.Where(Function(x) GetType(IPlugin).IsAssignableFrom(x) AndAlso x.IsClass AndAlso Not x.IsAbstract)
             host.StartPlugin(t)
@@ -44,6 +45,19 @@ Public Class Launcher
             IO.File.Copy(source, target, True)
         Next
     End Sub
+
+    ''' <summary>The main window of a host of that version: add-ons read the host's version from the assembly
+    ''' of its main window's class (Act.UI), so for another version than the stand-in's own the class is
+    ''' made again, by the same name, in an assembly of that version.</summary>
+    Private Shared Function HostOfVersion(ByVal version As String) As ActApplication
+        Dim v As New Version(If(version.Contains("."), version, version & ".0"))
+        Dim own = GetType(ActApplication).Assembly.GetName().Version
+        If v.Major = own.Major AndAlso v.Minor = own.Minor Then Return New ActApplication()
+        Dim name As New AssemblyName("Act.UI.Host") With {.Version = v}
+        Dim t = AppDomain.CurrentDomain.DefineDynamicAssembly(name, Emit.AssemblyBuilderAccess.Run).DefineDynamicModule(name.Name).DefineType(GetType(ActApplication).FullName, TypeAttributes.Public, GetType(ActApplication))
+        t.DefineDefaultConstructor(MethodAttributes.Public)
+        Return CType(Activator.CreateInstance(t.CreateType()), ActApplication)
+    End Function
 
     Private Sub New(ByVal app As ActApplication)
         Me.App = app

@@ -1,4 +1,4 @@
-' The launcher's entry: ActHost.exe [database file] [user] [password]
+' The launcher's entry: ActHost.exe [database file] [user] [password] [host version]
 Module Program
     <STAThread>
     Sub Main(ByVal args As String())
@@ -7,10 +7,11 @@ Module Program
         Dim database = If(args.Length > 0, args(0), IO.Path.Combine(folder, "ActDemo.pad"))
         Dim user = If(args.Length > 1, args(1), "Chris Huffman")
         Dim password = If(args.Length > 2, args(2), "")
+        Dim version = If(args.Length > 3, args(3), Nothing)
         ' The add-on maker's web services stand in on this machine; the settings point the add-ons at them.
         ' So do the file-storage services (Dropbox, OneDrive) the storage add-ons use.
         Using server = ExpoServices.ExpoServer.Start(), storage = StorageServices.StorageServer.Start()
-            Dim host = Launcher.Start(folder, database, user, password)
+            Dim host = Launcher.Start(folder, database, user, password, version)
             Console.WriteLine("Started {0} plug-ins and {1} layout controls.", host.Plugins.Count, host.LayoutControls.Count)
             Application.Run(host.App)
         End Using

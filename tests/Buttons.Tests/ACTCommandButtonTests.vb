@@ -54,7 +54,7 @@ Public Class ACTCommandButtonTests
     Public Sub SelectCommandVerbOffersTheMenusCommandsAndStoresTheChosenOne()
         Dim designer = New LayoutDesigner(Command.GetType())
         Dim offered = Picked(designer, "Contacts", "Record History...")
-        Assert.Equal("File,Edit,View,Lookup,Contacts,Groups,Companies,Schedule,Write,Reports,Tools,Help,Custom Commands|Record History...", offered)
+        Assert.Equal("File,Edit,View,Lookup,Contacts,Groups,Companies,Schedule,Write,Reports,Tools,Help,Custom Commands|New Contact,New Opportunity,Record History...,Relate Contact...", offered)
         Assert.Equal({RecordHistory, "Contacts", "Record History..."}, {CObj(designer.Control).ACTCommand, CObj(designer.Control).ACTCommandCategory, CObj(designer.Control).ACTCommandDisplayName})
         designer.Surface.Dispose()
     End Sub
@@ -63,15 +63,14 @@ Public Class ACTCommandButtonTests
     Public Sub CompanyCommandsOfTheGroupsMenuAreListedUnderCompanies()
         Dim groups = Fixture.App.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/groups")
         Dim company As New CommandBarButton("Add Company to Group", "", Nothing, "act-ui://com.act/application/menu/groups/company/add", Nothing)
-        Dim group As New CommandBarButton("New Group", "", Nothing, "act-ui://com.act/application/menu/groups/new", Nothing)
-        groups.AddSubItem(company) : groups.AddSubItem(group)
+        groups.AddSubItem(company)
         Dim designer = New LayoutDesigner(Command.GetType())
         Try
             Assert.EndsWith("|Add Company to Group", Picked(designer, "Companies", "Add Company to Group"))
             Assert.EndsWith("|New Group", Picked(designer, "Groups", "New Group"))
-            Assert.Equal("act-ui://com.act/application/menu/groups/new", CObj(designer.Control).ACTCommand)
+            Assert.Equal("act-ui://com.act/application/menu/groups/newgroup", CObj(designer.Control).ACTCommand)
         Finally
-            groups.RemoveSubItem(company) : groups.RemoveSubItem(group)
+            groups.RemoveSubItem(company)
             designer.Surface.Dispose()
         End Try
     End Sub

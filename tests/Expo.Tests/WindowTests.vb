@@ -33,7 +33,8 @@ Public Class WindowTests
                                                                  WaitFor(Function() kinds.Count > 0)
                                                                  f.Close()
                                                              End Sub)
-            Assert.Equal(EventOpenWindowsArgs.FormType.NuRecordHistoryDialog, kinds.Single())
+            ' (Once it has closed, the main window in front again is reported too.)
+            Assert.Equal(EventOpenWindowsArgs.FormType.NuRecordHistoryDialog, kinds.First())
         End Using
     End Sub
 

@@ -149,6 +149,44 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
+    Public Sub AListOfTheContactsRelationshipsIsReloadedWhenTheRelationshipWindowCloses()
+        Dim related As New CopyDataBetweenRecords With {.SourceRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact,
+            .SourceDetailedRecordType = CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Contacts_FromAssociated,
+            .TargetRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact, .SecondColumnFieldName = "_Relationship_",
+            .DoNotAutomaticallyUpdateTargetFields = True, .Size = New Size(300, 120)}
+        related.FieldDescriptor = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_RECORD_ID", True)
+        Dim view = Fixture.App.DetailViews("Contact")
+        view.PlaceLayoutControl(related)
+        ' Set while the window is open, cleared by the reload once the main window is in front again.
+        Dim opened = Function() CBool(GetType(CopyDataBetweenRecords).GetField("bOpen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(related))
+        Try
+            Show(0)
+            Dim whileOpen = False
+            Dim seen = Answer(Sub() Fixture.App.RunCommand("act-ui://com.act/application/menu/contacts/relatecontact"),
+                              Sub(f)
+                                  Dim until = Now.AddSeconds(5)
+                                  Do Until opened() OrElse Now > until
+                                      Pump(50)
+                                  Loop
+                                  whileOpen = opened()
+                                  Dim other = Find(Of ComboBox)(f, "contactComboBox")
+                                  other.SelectedIndex = 0
+                                  Find(Of TextBox)(f, "roleTextBox").Text = "Manager"
+                                  Find(Of Button)(f, "okButton").PerformClick()
+                              End Sub)
+            Assert.Equal({"AssociationDialog|Relate Contact"}, seen)
+            Assert.True(whileOpen)
+            Dim reload = Now.AddSeconds(5)
+            Do While opened() AndAlso Now < reload
+                Pump(50)
+            Loop
+            Assert.False(opened())
+        Finally
+            view.PanelDetail.Controls.Remove(related)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CopiedValuesTakeTheTargetFieldsType()
         Dim number = Fixture.App.ActFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.AGE", True)
         Assert.Equal(42, CopyDataBetweenRecords.FormatDataForFieldWriting(number, "41.6"))

@@ -10,7 +10,12 @@ Public Class HostFixture
     Public ReadOnly Host As Launcher
 
     Public Sub New()
-        Host = Launcher.Start(Folder, IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "")
+        Me.New(Nothing)
+    End Sub
+
+    ''' <summary>The launcher started on a host of that version (Nothing: the database's, 22).</summary>
+    Public Sub New(ByVal version As String)
+        Host = Launcher.Start(Folder, IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "", version)
     End Sub
 
     Public ReadOnly Property App As ActApplication

@@ -48,6 +48,7 @@ Namespace ACTExpo
             GroupMainFront = 3
             GroupDetailGeneral = 3
             GroupMaster = 3
+            ContactGroup_Details = 3
             CDTC_GROUP_VIEW = 3
             Opportunity_Details = 4
             Opportunity = 4
@@ -132,7 +133,6 @@ Namespace ACTExpo
             CompanyNotesView = 36
             Company_Insert = 37
             ContactAttachmentsView = 38
-            ContactGroup_Details = 39
             ContactGroup_Insert = 40
             ContactMultiGroup_Details = 41
             ContactMultiGroup_Insert = 42

@@ -9,6 +9,11 @@ Namespace Act.Framework.Companies
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new company, stored by its Update.</summary>
+        Public Function CreateCompany() As Company
+            Return New Company(Framework, Framework.Store.NewRecordRow("TBL_COMPANY"))
+        End Function
+
         ''' <summary>The record as a list of one.</summary>
         Public Function GetCompanyAsCompanyList(ByVal record As Company) As CompanyList
             Return New CompanyList({record})
@@ -70,7 +75,7 @@ Namespace Act.Framework.Companies
         ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
         Public Overrides Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim fd = Framework.Store.Field(name)
-            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, fd)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, New CompanyFieldDescriptor(fd))
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>

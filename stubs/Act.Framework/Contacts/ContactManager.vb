@@ -9,6 +9,24 @@ Namespace Act.Framework.Contacts
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new contact, stored by its Update.</summary>
+        Public Function CreateContact() As Contact
+            Return New Contact(Framework, Framework.Store.NewRecordRow("TBL_CONTACT"))
+        End Function
+
+        ''' <summary>Relates two contacts, each in its role (a row of CONTACT_CONTACT: CONTACTID1, CONTACTID2,
+        ''' CONTACT1_ROLE, CONTACT2_ROLE).</summary>
+        Public Sub RelateContacts(ByVal contact1 As Contact, ByVal role1 As String, ByVal contact2 As Contact, ByVal role2 As String)
+            Dim table = If(Framework.Store.Table("CONTACT_CONTACT"), Framework.Store.Tables.Tables.Add("CONTACT_CONTACT"))
+            For Each column In {"CONTACTID1", "CONTACTID2", "CONTACT1_ROLE", "CONTACT2_ROLE"}
+                If Not table.Columns.Contains(column) Then table.Columns.Add(column, GetType(String))
+            Next
+            Dim row = table.NewRow()
+            row("CONTACTID1") = contact1.ID.ToString() : row("CONTACTID2") = contact2.ID.ToString()
+            row("CONTACT1_ROLE") = role1 : row("CONTACT2_ROLE") = role2
+            table.Rows.Add(row)
+        End Sub
+
         ''' <summary>Every record; the sort order is the data file's.</summary>
         Public Function GetContacts(ByVal sortCriteria As Object) As ContactList
             Return New ContactList(From r In Framework.Store.Table("TBL_CONTACT").Rows.Cast(Of DataRow)() Select New Contact(Framework, r))
@@ -80,7 +98,8 @@ Namespace Act.Framework.Contacts
         ''' the record type ("Contact.Title"); Nothing when none.</summary>
         Public Overrides Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim shown = If(name.StartsWith("Contact."), name.Substring(8), name)
-            Return Framework.Store.FieldsOf("TBL_CONTACT", Nothing).FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, shown, StringComparison.OrdinalIgnoreCase))
+            Dim fd = Framework.Store.FieldsOf("TBL_CONTACT", Nothing).FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, shown, StringComparison.OrdinalIgnoreCase))
+            Return If(fd Is Nothing, Nothing, New ContactFieldDescriptor(fd))
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>

@@ -8,10 +8,10 @@ Namespace Act.Framework.Database
             Me.Framework = framework
         End Sub
 
-        ''' <summary>The database's schema version (the data file's), "major.minor...".</summary>
+        ''' <summary>The database's schema version, "major.minor...": the host's, else the data file's.</summary>
         Public ReadOnly Property SchemaVersion As String
             Get
-                Return Framework.Store.SchemaVersion
+                Return If(Framework.HostVersion?.ToString(2), Framework.Store.SchemaVersion)
             End Get
         End Property
 

@@ -9,6 +9,11 @@ Namespace Act.Framework.Groups
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new group, stored by its Update.</summary>
+        Public Function CreateGroup() As Group
+            Return New Group(Framework, Framework.Store.NewRecordRow("TBL_GROUP"))
+        End Function
+
         ''' <summary>The record as a list of one.</summary>
         Public Function GetGroupAsGroupList(ByVal record As Group) As GroupList
             Return New GroupList({record})
@@ -75,7 +80,7 @@ Namespace Act.Framework.Groups
         ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
         Public Overrides Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim fd = Framework.Store.Field(name)
-            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_GROUP", Nothing, fd)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_GROUP", Nothing, New GroupFieldDescriptor(fd))
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>

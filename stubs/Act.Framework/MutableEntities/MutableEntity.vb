@@ -38,8 +38,9 @@ Namespace Act.Framework.MutableEntities
             Return fd
         End Function
 
-        ''' <summary>Stores the changes; the stand-in keeps them in memory.</summary>
+        ''' <summary>Stores the changes (a new record's row joins its table); the stand-in keeps them in memory.</summary>
         Public Overridable Sub Update()
+            If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
             Row.AcceptChanges()
         End Sub
 

@@ -27,6 +27,12 @@ Namespace Act.Framework.MutableEntities
             End Get
         End Property
 
+        ''' <summary>Adds a new record at the end of the list (the host's new-record commands); its place.</summary>
+        Public Function AddNew(ByVal record As T) As Integer
+            Items.Add(record)
+            Return Items.Count - 1
+        End Function
+
         ''' <summary>The records the user tagged in the list.</summary>
         Public ReadOnly Property TaggedItems As New List(Of T)
 

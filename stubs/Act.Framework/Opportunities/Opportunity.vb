@@ -20,7 +20,7 @@ Namespace Act.Framework.Opportunities
             Return New Contacts.ContactManager(Framework).GetContactsByID(sortCriteria, ids)
         End Function
 
-        ''' <summary>Its product lines (TBL_OPPORTUNITY_PRODUCT rows of its OPPORTUNITYID), sorted.</summary>
+        ''' <summary>Its product lines (TBL_PRODUCTSERVICE rows of its OPPORTUNITYID), sorted.</summary>
         Public Function GetProducts(ByVal sortCriteria As Object) As CustomEntities.CustomEntityList(Of OpportunityProduct)
             Return Framework.Products.OpportunityProductManager.GetCustomSubEntities(Me, sortCriteria)
         End Function
@@ -107,7 +107,7 @@ Namespace Act.Framework.Opportunities
             Return If(Date.TryParse(Text(column), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d), d, Nothing)
         End Function
 
-        ''' <summary>Its product lines (TBL_OPPORTUNITY_PRODUCT rows of its OPPORTUNITYID).</summary>
+        ''' <summary>Its product lines (TBL_PRODUCTSERVICE rows of its OPPORTUNITYID).</summary>
         Public ReadOnly Property Products As OpportunityProductCollection
             Get
                 Return New OpportunityProductCollection(Framework.Products.OpportunityProductManager.GetCustomSubEntities(Me))

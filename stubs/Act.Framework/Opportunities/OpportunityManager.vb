@@ -9,6 +9,14 @@ Namespace Act.Framework.Opportunities
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new opportunity at the first stage of the first sales process, stored by its Update.</summary>
+        Public Function CreateOpportunity() As Opportunity
+            Dim opp As New Opportunity(Framework, Framework.Store.NewRecordRow("TBL_OPPORTUNITY"))
+            Dim first = New StageManager(Framework).Processes.FirstOrDefault()?.Stages.FirstOrDefault()
+            If first IsNot Nothing Then opp.Stage = first
+            Return opp
+        End Function
+
         ''' <summary>The record as a list of one.</summary>
         Public Function GetOpportunityAsOpportunityList(ByVal record As Opportunity) As OpportunityList
             Return New OpportunityList({record})

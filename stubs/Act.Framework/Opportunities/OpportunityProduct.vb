@@ -1,5 +1,5 @@
 ' Stand-in for the host's Act.Framework.Opportunities.OpportunityProduct: a product line of an opportunity,
-' one row of TBL_OPPORTUNITY_PRODUCT in the stand-in database (OPPORTUNITYID: its opportunity).
+' one row of TBL_PRODUCTSERVICE in the stand-in database (OPPORTUNITYID: its opportunity).
 Namespace Act.Framework.Opportunities
     Public Class OpportunityProduct
         Inherits CustomEntities.CustomSubEntity

@@ -1,5 +1,5 @@
 ' Stand-in for the host's product manager (ActFramework.Products): the product catalogue of the
-' stand-in database (TBL_PRODUCT) and the opportunities' product lines (TBL_OPPORTUNITY_PRODUCT).
+' stand-in database (TBL_PRODUCT) and the opportunities' product lines (TBL_PRODUCTSERVICE).
 Namespace Act.Framework.Opportunities
     Public Class ProductManager
         Private ReadOnly Framework As ActFramework
@@ -11,7 +11,7 @@ Namespace Act.Framework.Opportunities
         ''' <summary>The product lines of opportunities, kept as a custom table of the database.</summary>
         Public ReadOnly Property OpportunityProductManager As CustomEntities.CustomSubEntityManager(Of OpportunityProduct)
             Get
-                Return New CustomEntities.CustomSubEntityManager(Of OpportunityProduct)(Framework, New CustomEntities.CustomEntityDescriptor("OPPORTUNITY_PRODUCT", "Opportunity Product", "TBL_OPPORTUNITY_PRODUCT"))
+                Return New CustomEntities.CustomSubEntityManager(Of OpportunityProduct)(Framework, New CustomEntities.CustomEntityDescriptor("OPPORTUNITY_PRODUCT", "Opportunity Product", "TBL_PRODUCTSERVICE"))
             End Get
         End Property
 
@@ -32,9 +32,9 @@ Namespace Act.Framework.Opportunities
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_PRODUCT", Nothing, fd)
         End Function
 
-        ''' <summary>The fields of the opportunities' product lines (TBL_OPPORTUNITY_PRODUCT).</summary>
+        ''' <summary>The fields of the opportunities' product lines (TBL_PRODUCTSERVICE).</summary>
         Public Function GetOpportunityProductFieldDescriptors() As ComponentModel.DBFieldDescriptor()
-            Return Framework.Store.FieldsOf("TBL_OPPORTUNITY_PRODUCT", Nothing).ToArray()
+            Return Framework.Store.FieldsOf("TBL_PRODUCTSERVICE", Nothing).ToArray()
         End Function
     End Class
 End Namespace

@@ -10,6 +10,12 @@ Namespace Act.Shared.Collections
         ''' <summary>Raised when a new record has been added to the list.</summary>
         Public Event AddNewComplete(ByVal sender As Object, ByVal e As DataListChangeEventArgs)
 
+        ''' <summary>Raises AddNewComplete for the new record at that place (the host's new-record commands,
+        ''' once it is the current record).</summary>
+        Public Sub OnAddNewComplete(ByVal index As Integer)
+            RaiseEvent AddNewComplete(Me, New DataListChangeEventArgs(index))
+        End Sub
+
         Private Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetItemEnumerator()
         End Function
