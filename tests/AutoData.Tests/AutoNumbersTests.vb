@@ -1,6 +1,7 @@
 ' 094 AutoNumbers: autonumbers of a table (syntax of date parts, text functions, record fields and the
 ' next number) kept for the database, added and deleted from the main window's list, numbering the
-' current record or every record of the current lookup, writes through the monitor or classic; trial.
+' current record, every record of the current lookup or each new record (AutoRun), writes through the
+' monitor or classic; trial.
 Imports Fenmelix.ACTExpo
 Imports AN = Fenmelix.AutoNumbers
 Imports Answers = System.Collections.Generic.Dictionary(Of String, System.Action(Of System.Windows.Forms.Form))
@@ -81,6 +82,29 @@ Public Class AutoNumbersTests
             {"frmAutoNumbersEdit", Sub(e) Fill(e, "Customer", "C-[NextNumber]", 3, False)}})
         Assert.Equal({"FormTrial", "frmMain", "frmAutoNumbersList", "frmAutoNumbersEdit", "MessageBoxForm|You need to close ACT! for the changes to take effect."}, shown)
         Assert.Equal("C-001", F.Value("CUST_RECORD_ID"))
+        Assert.Contains("NextNumber=2", IO.File.ReadAllText(IniFile))
+    End Sub
+
+    ''' <summary>Numbers new contacts (AutoRun in the INI file's [Contact]), logging on again as the setting is read at logon.</summary>
+    Private Sub NumberNewContacts()
+        IO.File.AppendAllText(IniFile, vbLf & "[Contact]" & vbLf & "AutoRun=1" & vbLf)
+        F.App.LogOff()
+        F.App.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "")
+        F.App.ShowDetailView("Contact")
+    End Sub
+
+    Private Function NewContact() As Act.Framework.Contacts.Contact
+        ModalWindows.Answer(Sub() F.App.RunCommand("act-ui://com.act/application/menu/contacts/newcontact"))
+        Return F.App.ApplicationState.CurrentContact
+    End Function
+
+    <Fact>
+    Public Sub ANewContactGetsTheNextNumber()
+        Add("Customer", "C-[NextNumber]", 3)
+        NumberNewContacts()
+        Dim created = NewContact()
+        Assert.Equal(created.ID, F.App.ApplicationState.CurrentContactList.Last().ID)
+        Assert.Equal("C-001", F.Field("CUST_RECORD_ID").GetValue(created))
         Assert.Contains("NextNumber=2", IO.File.ReadAllText(IniFile))
     End Sub
 
@@ -173,12 +197,14 @@ Public Class AutoNumbersTests
     End Sub
 
     <Fact>
-    Public Sub OnceTheTrialIsOverNeitherTheWindowNorTheButtonRuns()
+    Public Sub OnceTheTrialIsOverNeitherTheWindowNorTheButtonNorANewRecordRuns()
         Add("Late", "[NextNumber]", 0)
+        NumberNewContacts()
         AutoDataHost.TrialUsed(Code, 22)
         Assert.Equal({"FormTrial"}, ModalWindows.Answer(Sub() F.App.RunCommand(Urn)))
         Call New AN.clsButton().Clicked("Late", ACTFunctions.TableType.Contact)
         Assert.Equal("", F.Value("CUST_RECORD_ID"))
+        Assert.Null(F.Field("CUST_RECORD_ID").GetValue(NewContact()))
     End Sub
 
     <Fact>
