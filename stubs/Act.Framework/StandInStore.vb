@@ -83,8 +83,9 @@ Namespace Act.Framework
             Dim list = If(TypeOf criteria Is Act.Shared.Collections.SortCriteria, {CType(criteria, Act.Shared.Collections.SortCriteria)}, TryCast(criteria, IEnumerable(Of Act.Shared.Collections.SortCriteria)))
             If list Is Nothing Then Return rows
             Dim ordered As IOrderedEnumerable(Of DataRow) = Nothing
-            For Each c In list.Where(Function(x) x IsNot Nothing AndAlso TypeOf x.Field Is ComponentModel.DBFieldDescriptor)
-                Dim col = CType(c.Field, ComponentModel.DBFieldDescriptor).ColumnName
+            ' The field, or its property descriptor.
+            For Each c In list.Where(Function(x) x IsNot Nothing AndAlso (TypeOf x.Field Is ComponentModel.DBFieldDescriptor OrElse TypeOf x.Field Is ComponentModel.DBFieldDescriptor.FieldPropertyDescriptor))
+                Dim col = If(TryCast(c.Field, ComponentModel.DBFieldDescriptor), TryCast(c.Field, ComponentModel.DBFieldDescriptor.FieldPropertyDescriptor)?.Field).ColumnName
                 Dim key As Func(Of DataRow, Object) = Function(r) If(r.Table.Columns.Contains(col) AndAlso r(col) IsNot DBNull.Value, r(col), Nothing)
                 Dim down = c.SortDirection = System.ComponentModel.ListSortDirection.Descending
                 If ordered Is Nothing Then

@@ -188,14 +188,36 @@ Public Class QuoteInvoiceMakerTests
 
     <Fact>
     Public Sub TheOpportunityChosenInTheSalesWindowIsWrittenWithItsProduct()
-        QuoteMakerHost.Template("Quote.XCT", "[[C:Contact]]", "[[P:Opportunity Name.ROW1]]")
+        QuoteMakerHost.Template("Quote.XCT", "[[C:Contact]]", "[[P:Opportunity Name.ROW1]]", "[[P:Product Name.ROW1]]")
         Dim answers As New Dictionary(Of String, Action(Of Form)) From {{"frmSales", Sub(f)
                                                                                         Dim list = Find(Of ListView)(f, "lvwSales")
                                                                                         list.Items(0).Selected = True
                                                                                         Find(Of System.Windows.Forms.Button)(f, "btnOK").PerformClick()
                                                                                     End Sub}}
         Merge("Quote.XCT", Nothing, answers)
-        Assert.Contains("[Product1]" & Environment.NewLine & "Opportunity Name=Demo Corp renewal", Data)
+        Assert.Contains("[Product1]" & Environment.NewLine & "Opportunity Name=Demo Corp renewal" & Environment.NewLine & "Product Name=Support plan", Data)
+    End Sub
+
+    <Fact>
+    Public Sub FromTheOpportunityViewTheContactPickedAmongItsContactsIsMergedWithItsProduct()
+        QuoteMakerHost.Template("Quote.XCT", "[[C:Contact]]", "[[P:Product Name.ROW1]]")
+        Fixture.App.ShowDetailView("Opportunity")
+        Fixture.App.ApplicationState.CurrentOpportunity = Fixture.App.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, {New Guid("f0000000-0000-4000-8000-000000000001")})(0)
+        Dim offered As String() = Nothing
+        Try
+            Merge("Quote.XCT", Nothing, New Dictionary(Of String, Action(Of Form)) From {{"frmRecords", Sub(f)
+                                                                                                       Dim list = Find(Of ListBox)(f, "lstRecords")
+                                                                                                       offered = list.Items.Cast(Of Object)().Select(Function(i) list.GetItemText(i)).ToArray()
+                                                                                                       list.SelectedIndex = 1
+                                                                                                       Find(Of System.Windows.Forms.Button)(f, "btnOK").PerformClick()
+                                                                                                   End Sub}})
+        Finally
+            Fixture.App.ShowDetailView("Contact")
+        End Try
+        ' Its contacts by name.
+        Assert.Equal({"Allison Mikola [Demo Corp]", "Chris Huffman [Demo Corp]"}, offered)
+        Assert.Contains("[Fields]" & Environment.NewLine & "Contact=Chris Huffman", Data)
+        Assert.Contains("[Product1]" & Environment.NewLine & "Product Name=Support plan", Data)
     End Sub
 
     <Fact>

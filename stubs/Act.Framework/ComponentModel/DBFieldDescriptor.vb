@@ -126,9 +126,9 @@ Namespace Act.Framework.ComponentModel
             Return New FieldPropertyDescriptor(field)
         End Operator
 
-        Private Class FieldPropertyDescriptor
+        Friend Class FieldPropertyDescriptor
             Inherits System.ComponentModel.PropertyDescriptor
-            Private ReadOnly Field As DBFieldDescriptor
+            Friend ReadOnly Field As DBFieldDescriptor
 
             Public Sub New(ByVal field As DBFieldDescriptor)
                 MyBase.New(field.Name, Nothing)
