@@ -54,7 +54,7 @@ Public Class ACTCommandButtonTests
     Public Sub SelectCommandVerbOffersTheMenusCommandsAndStoresTheChosenOne()
         Dim designer = New LayoutDesigner(Command.GetType())
         Dim offered = Picked(designer, "Contacts", "Record History...")
-        Assert.Equal("File,Edit,View,Lookup,Contacts,Groups,Companies,Schedule,Write,Reports,Tools,Help,Custom Commands|New Contact,New Opportunity,Record History...,Relate Contact...", offered)
+        Assert.Equal("File,Edit,View,Lookup,Contacts,Groups,Companies,Schedule,Write,Reports,Tools,Help,Custom Commands|Record History...,New Contact,New Opportunity,Relate Contact...", offered)
         Assert.Equal({RecordHistory, "Contacts", "Record History..."}, {CObj(designer.Control).ACTCommand, CObj(designer.Control).ACTCommandCategory, CObj(designer.Control).ACTCommandDisplayName})
         designer.Surface.Dispose()
     End Sub

@@ -216,10 +216,11 @@ Public Class LibraryTests
 
     <Fact>
     Public Sub ViewsMapToTheirViewAndTableTypes()
-        Dim expected = {"Contact:ContactDetails:Contact", "Company:CompanyDetails:Company", "Group:GroupDetails:Group", "Opportunity:OpportunityDetails:Opportunity"}
-        Assert.Equal(expected, Host.App.DetailViews.Select(Function(v) v.Key & ":" & ACTFunctions.GetViewType(v.Value).ToString() & ":" & ACTFunctions.GetTableFromView(v.Value).ToString()))
-        Assert.Equal({"Contact:ContactList:Contact", "Company:CompanyList:Company", "Group:GroupList:Group", "Opportunity:OpportunityList:Opportunity"},
-                     Host.App.ListViews.Select(Function(v) v.Key & ":" & ACTFunctions.GetViewType(v.Value).ToString() & ":" & ACTFunctions.GetTableFromView(v.Value).ToString()))
+        ' (A view type's value: its names are many, e.g. ContactGroup_Details is the group detail view's.)
+        Assert.Equal(New ACTFunctions.ViewType() {ACTFunctions.ViewType.ContactDetails, ACTFunctions.ViewType.CompanyDetails, ACTFunctions.ViewType.GroupDetails, ACTFunctions.ViewType.OpportunityDetails}, Host.App.DetailViews.Values.Select(Function(v) ACTFunctions.GetViewType(v)).ToArray())
+        Assert.Equal({"Contact:Contact", "Company:Company", "Group:Group", "Opportunity:Opportunity"}, Host.App.DetailViews.Select(Function(v) v.Key & ":" & ACTFunctions.GetTableFromView(v.Value).ToString()))
+        Assert.Equal(New ACTFunctions.ViewType() {ACTFunctions.ViewType.ContactList, ACTFunctions.ViewType.CompanyList, ACTFunctions.ViewType.GroupList, ACTFunctions.ViewType.OpportunityList}, Host.App.ListViews.Values.Select(Function(v) ACTFunctions.GetViewType(v)).ToArray())
+        Assert.Equal({"Contact:Contact", "Company:Company", "Group:Group", "Opportunity:Opportunity"}, Host.App.ListViews.Select(Function(v) v.Key & ":" & ACTFunctions.GetTableFromView(v.Value).ToString()))
         Host.App.ShowListView("Group")
         Assert.Equal(ACTFunctions.ViewType.GroupList, ACTFunctions.GetCurrentViewType(Host.App))
         Assert.Equal(ACTFunctions.ViewType.None, ACTFunctions.GetViewType(Nothing))

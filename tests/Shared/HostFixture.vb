@@ -13,10 +13,14 @@ Public Class HostFixture
         Me.New(Nothing)
     End Sub
 
-    ''' <summary>The launcher started on a host of that version (Nothing: the database's, 22).</summary>
-    Public Sub New(ByVal version As String)
+    Private Sub New(ByVal version As String)
         Host = Launcher.Start(Folder, IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "", version)
     End Sub
+
+    ''' <summary>The launcher started on a host of that version (a fixture has one public constructor).</summary>
+    Public Shared Function OnVersion(ByVal version As String) As HostFixture
+        Return New HostFixture(version)
+    End Function
 
     Public ReadOnly Property App As ActApplication
         Get

@@ -4,7 +4,7 @@
 
 Public Class Version13Tests
     Implements IDisposable
-    Private ReadOnly Host As HostFixture = New HostFixture("13")
+    Private ReadOnly Host As HostFixture = HostFixture.OnVersion("13")
     Private ReadOnly Templates As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "v13-" & Guid.NewGuid().ToString("N"))).FullName
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -14,7 +14,7 @@ Public Class Version17Host
     Public Host As HostFixture
 
     Public Sub New()
-        ModalWindows.Answer(Sub() Host = New HostFixture("17"), New Dictionary(Of String, Action(Of Form)) From {{"FormTrialSubscription", Sub(f) ModalWindows.Find(Of Button)(f, "btnTry").PerformClick()}})
+        ModalWindows.Answer(Sub() Host = HostFixture.OnVersion("17"), New Dictionary(Of String, Action(Of Form)) From {{"FormTrialSubscription", Sub(f) ModalWindows.Find(Of Button)(f, "btnTry").PerformClick()}})
         Host.App.Show()
     End Sub
 

@@ -7,7 +7,7 @@ Public Class Version25Tests
     Private Host As HostFixture
 
     Public Sub New()
-        ModalWindows.Answer(Sub() Host = New HostFixture("25"))
+        ModalWindows.Answer(Sub() Host = HostFixture.OnVersion("25"))
         Host.App.Show()
     End Sub
 

@@ -4,7 +4,7 @@
 
 Public Class Version7Tests
     Implements IDisposable
-    Private ReadOnly Host As HostFixture = New HostFixture("7")
+    Private ReadOnly Host As HostFixture = HostFixture.OnVersion("7")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Host.Dispose()
