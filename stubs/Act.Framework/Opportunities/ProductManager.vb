@@ -32,9 +32,10 @@ Namespace Act.Framework.Opportunities
             Return If(fd Is Nothing OrElse fd.TableName <> "TBL_PRODUCT", Nothing, fd)
         End Function
 
-        ''' <summary>The fields of the opportunities' product lines (TBL_PRODUCTSERVICE).</summary>
+        ''' <summary>The fields of the opportunities' product lines (TBL_PRODUCTSERVICE), under the table name
+        ''' TBL_OPPORTUNITY_PRODUCT, which the callers of this list read.</summary>
         Public Function GetOpportunityProductFieldDescriptors() As ComponentModel.DBFieldDescriptor()
-            Return Framework.Store.FieldsOf("TBL_PRODUCTSERVICE", Nothing).ToArray()
+            Return Framework.Store.FieldsOf("TBL_PRODUCTSERVICE", Nothing).Select(Function(f) New ComponentModel.DBFieldDescriptor("TBL_OPPORTUNITY_PRODUCT", f.ColumnName, f.DisplayName, f.FieldType, f.PickListName) With {.Size = f.Size}).ToArray()
         End Function
     End Class
 End Namespace
