@@ -69,6 +69,7 @@ Namespace MailChimpService
                     Else
                         Dim bytes = Text.Encoding.UTF8.GetBytes(reply)
                         context.Response.ContentType = "application/json"
+                        context.Response.ContentLength64 = bytes.Length
                         context.Response.OutputStream.Write(bytes, 0, bytes.Length)
                     End If
                 Catch ex As Exception

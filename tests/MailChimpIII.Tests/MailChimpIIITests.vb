@@ -112,7 +112,7 @@ Public Class MailChimpIIITests
                      End Sub)
         Assert.Equal("tester@example.com", remembered)
         Dim emails = CStr(second.GetType().GetField("emails").GetValue(second))
-        Assert.True(MailChimpIIIHost.Wait(campaign.SendTestAsync(emails.Split({","c, ";"c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(e) e.Trim()).ToList())))
+        Assert.True(MailChimpIIIHost.Wait(campaign.SendTestAsync(emails.Split({","c, ";"c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(e) e.Trim()).ToList())), String.Join("; ", campaign.LastExceptions.Select(Function(x) x.ToString())))
         Assert.Equal({"tester@example.com"}, Host.Account.Campaign(campaign.Entity.Id).Tests)
     End Sub
 
