@@ -14,7 +14,7 @@ Public Module Dialogs
                                        If f IsNot Nothing AndAlso closed Then f.Close()
                                        If f Is Nothing OrElse done Then Return
                                        If since = Date.MaxValue Then since = Date.Now
-                                       If ready IsNot Nothing AndAlso Not ready(f) AndAlso Date.Now < since.AddSeconds(5) Then Return
+                                       If ready IsNot Nothing AndAlso Not ready(f) AndAlso Date.Now < since.AddSeconds(30) Then Return
                                        done = True
                                        Try
                                            act(f)
