@@ -129,6 +129,9 @@ Namespace Act.UI
             For Each view In DetailViews.Values
                 view.LoadLayout(ActFramework)
             Next
+            ' The host opens on the contact detail view: it is current at AfterLogon and while the
+            ' layout's controls are made; its ViewLoaded follows (ShowDetailView).
+            MakeCurrent(DetailViews("Contact"))
             RaiseEvent AfterLogon(Me, EventArgs.Empty)
         End Sub
 
@@ -148,11 +151,16 @@ Namespace Act.UI
         Public Sub ShowListView(ByVal recordType As String)
             Dim view = ListViews(recordType)
             Dim current As Object = CallByName(ApplicationState, "Current" & recordType, CallType.Get)
+            ' While the grid is filled and gets its window (where Mono moves its current row to the
+            ' first), the current record stays; then its row is selected.
+            view.Loading = True
             view.ShowList(CType(CallByName(ApplicationState, "Current" & recordType & "List", CallType.Get), IEnumerable(Of Act.Framework.MutableEntities.MutableEntity)))
-            For Each row As DataGridViewRow In CType(view.Grid, DataGridView).Rows
-                If row.Tag Is current Then view.Grid.CurrentCell = row.Cells(0)
+            MakeCurrent(view)
+            view.Loading = False
+            For Each row As C1.Win.C1FlexGrid.Row In CType(view.Grid, DataGridView).Rows
+                If row.DataSource Is current Then view.Grid.CurrentCell = row.Cells(0)
             Next
-            ShowView(view)
+            OnViewLoaded(view)
         End Sub
 
         ''' <summary>The view of that name (its interface, "Act.UI.OpportunityView.OpportunityDetailView" ...) reads
@@ -175,6 +183,12 @@ Namespace Act.UI
         End Sub
 
         Private Sub ShowView(ByVal view As ActView)
+            MakeCurrent(view)
+            OnViewLoaded(view)
+        End Sub
+
+        ''' <summary>Shows a view in front and makes it the current one.</summary>
+        Private Sub MakeCurrent(ByVal view As ActView)
             ' Views shown before stay in the view panel, hidden, as the host keeps them (their
             ' toolbars can be found); the current one is in front.
             For Each shown As Control In ViewHost.Controls
@@ -186,6 +200,10 @@ Namespace Act.UI
             _CurrentView = view
             ShowCommandBars()
             ViewBar.ShowTitle(CType(view, IView).InterfaceDisplayName)
+        End Sub
+
+        ''' <summary>Raises ViewLoaded (and LayoutLoaded for a detail view) and CurrentViewChanged.</summary>
+        Private Sub OnViewLoaded(ByVal view As ActView)
             RaiseEvent ViewLoaded(Me, New ViewEventArgs(view))
             Dim detail = TryCast(view, DetailView)
             If detail IsNot Nothing Then ApplicationState.OnLayoutLoaded(New LayoutDesigner.LayoutFileInfo(CType([Enum].Parse(GetType(LayoutDesigner.LayoutType), detail.RecordType), LayoutDesigner.LayoutType), detail.LayoutName))
@@ -272,6 +290,10 @@ Namespace Act.UI
         End Sub
 
         Private Sub ShowCommandBars()
+            ' The menus shown before go with their drop-downs, each a window of its own under X.
+            For Each item In Menu.Items.OfType(Of ToolStripMenuItem)().Where(Function(i) i.HasDropDownItems).ToList()
+                item.DropDown.Dispose()
+            Next
             Menu.Items.Clear()
             For Each c In Explorer.CommandBarCollection("Connected Menus").ControlCollection
                 Menu.Items.Add(MakeItem(Of ToolStripMenuItem)(c))

@@ -13,12 +13,6 @@ Namespace Act.UI
         Protected Sub New()
             Dock = DockStyle.Fill
             AddHandler Grid.GetUnboundValue, AddressOf OnGetUnboundValue
-            ' Each row, read anew or sorted, keeps its record.
-            AddHandler Grid.AfterDataRefresh, Sub()
-                                                  For i = 1 To Grid.Rows.Count - 1
-                                                      Grid.Rows(i).Tag = Grid.Rows(i).DataSource
-                                                  Next
-                                              End Sub
             ' The grid in the panel "panelMain", the options bar in the dock site "barTopDockSite" above it.
             Dim panelMain As New Panel With {.Name = "panelMain", .Dock = DockStyle.Fill}
             panelMain.Controls.Add(Grid)
@@ -74,14 +68,17 @@ Namespace Act.UI
         ''' <summary>The records of the selected rows, in the list's order.</summary>
         Public ReadOnly Property SelectedRecords As List(Of Act.Framework.MutableEntities.MutableEntity)
             Get
-                Return Grid.SelectedRows.Cast(Of DataGridViewRow)().OrderBy(Function(r) r.Index).Select(Function(r) CType(r.Tag, Act.Framework.MutableEntities.MutableEntity)).ToList()
+                Return Grid.SelectedRows.Cast(Of DataGridViewRow)().OrderBy(Function(r) r.Index).Select(Function(r) CType(CType(r, C1.Win.C1FlexGrid.Row).DataSource, Act.Framework.MutableEntities.MutableEntity)).ToList()
             End Get
         End Property
 
+        ''' <summary>Set while the view is being shown: the grid's row moves then, not the current record.</summary>
+        Friend Loading As Boolean
+
         ''' <summary>The row with the focus is the current record of its type.</summary>
         Private Sub OnCurrentRowChanged(ByVal sender As Object, ByVal e As EventArgs)
-            If Grid.CurrentRow Is Nothing OrElse ActApplication.Instance Is Nothing Then Return
-            Dim record = Grid.CurrentRow.Tag
+            If Loading OrElse Grid.CurrentRow Is Nothing OrElse ActApplication.Instance Is Nothing Then Return
+            Dim record = CType(Grid.CurrentRow, C1.Win.C1FlexGrid.Row).DataSource
             Dim state = ActApplication.Instance.ApplicationState
             Select Case RecordType
                 Case "Contact" : state.CurrentContact = CType(record, Act.Framework.Contacts.Contact)

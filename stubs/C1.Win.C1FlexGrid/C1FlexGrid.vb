@@ -268,6 +268,33 @@ Namespace C1.Win.C1FlexGrid
             If Not e.Cancel Then MyBase.OnCellBeginEdit(e)
         End Sub
 
+        ' Mono's grid moves its current cell to the first row (through none) when it gets its window or
+        ' another binding context; C1's keeps its row, so the row is kept and the moves go unheard.
+        Private Rebinding As Boolean
+
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            KeepRow(Sub() MyBase.OnHandleCreated(e))
+        End Sub
+
+        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+            KeepRow(Sub() MyBase.OnBindingContextChanged(e))
+        End Sub
+
+        Private Sub KeepRow(ByVal rebind As Action)
+            Dim cell = CurrentCellAddress
+            Rebinding = True
+            Try
+                rebind()
+                If cell.Y >= 0 AndAlso cell.Y < MyBase.Rows.Count AndAlso CurrentCellAddress <> cell Then CurrentCell = MyBase.Rows(cell.Y).Cells(cell.X)
+            Finally
+                Rebinding = False
+            End Try
+        End Sub
+
+        Protected Overrides Sub OnCurrentCellChanged(ByVal e As EventArgs)
+            If Not Rebinding Then MyBase.OnCurrentCellChanged(e)
+        End Sub
+
         Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
             MyBase.OnSelectionChanged(e)
             RaiseEvent SelChange(Me, e)
