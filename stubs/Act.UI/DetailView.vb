@@ -117,12 +117,17 @@ Namespace Act.UI
             PanelDetail.Controls.Add(control)
             ' The layout designer names a placed element "New <friendly name><n>", n counting those of its type.
             If Not control.Name.StartsWith("New ") Then control.Name = "New " & Act.Shared.ComponentModel.LayoutToolboxItemFriendlyNameAttribute.GetFriendlyName(control.GetType()) & PanelDetail.Controls.Cast(Of Control)().Count(Function(c) c.GetType() Is control.GetType())
-            ' Binds the control to the layout's list component, as a loaded layout does.
-            Dim bound = False
+            ' Binds the control to the layout's list component, as a loaded layout does. The host
+            ' connects a layout's controls once: only the new control's handlers hear the connection.
+            Dim connected = GetType(Act.Framework.ComponentModel.MutableEntityListComponent).GetField("ConnectedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim before = If(CType(connected.GetValue(ListComponent), [Delegate])?.GetInvocationList(), {})
             For Each p In control.GetType().GetProperties().Where(Function(x) x.CanWrite AndAlso x.PropertyType IsNot GetType(Object) AndAlso x.PropertyType.IsInstanceOfType(ListComponent))
-                p.SetValue(control, ListComponent) : bound = True
+                p.SetValue(control, ListComponent)
             Next
-            If bound AndAlso ListComponent.MutableEntityList IsNot Nothing Then ListComponent.Connect(ListComponent.MutableEntityList)
+            If ListComponent.MutableEntityList Is Nothing Then Return
+            For Each handler In If(CType(connected.GetValue(ListComponent), [Delegate])?.GetInvocationList(), {}).Except(before)
+                handler.DynamicInvoke()
+            Next
         End Sub
 
         ''' <summary>Connects the layout to a record list and shows one of its records.</summary>
