@@ -29,13 +29,20 @@ Public Class ButtonCheckBoxTests
         Return Fixture.App.ApplicationState.CurrentContactList(index)
     End Function
 
-    ''' <summary>The control as a layout saved with it bound to Customer holds it.</summary>
+    ''' <summary>A new control placed as a layout saved with it bound to Customer holds it.</summary>
     Private Function Bind(ByVal c As ButtonCheckBox) As ButtonCheckBox
         c.LayoutType = MyControlDesigner.LayoutType.Contact
         c.ContactFieldDescriptor = Customer
-        If c.Parent Is Nothing Then View.PlaceLayoutControl(c) Else View.ListComponent.Connect(View.ListComponent.MutableEntityList)
+        View.PlaceLayoutControl(c)
         Return c
     End Function
+
+    ''' <summary>The control the launcher placed as the database's layout stores it (contact layout, Customer).</summary>
+    Private ReadOnly Property Launched As ButtonCheckBox
+        Get
+            Return CType(Fixture.LayoutControl(GetType(ButtonCheckBox).FullName), ButtonCheckBox)
+        End Get
+    End Property
 
     Private Shared Function Reel(ByVal c As Control, ByVal name As String) As RadioButton
         Return CType(c.Controls.OfType(Of Panel)().Single(Function(p) p.Name <> "GroupBox1").Controls(name), RadioButton)
@@ -47,7 +54,7 @@ Public Class ButtonCheckBoxTests
 
     <Fact>
     Public Sub ShowsTheCurrentContactsFieldFollowsRecordsAndWritesBackOnSave()
-        Dim c = Bind(CType(Fixture.LayoutControl(GetType(ButtonCheckBox).FullName), ButtonCheckBox))
+        Dim c = Launched
         Fixture.App.ApplicationState.CurrentContact = Contact(0)
         Assert.True(c.CheckedState)
         Fixture.App.ApplicationState.CurrentContact = Contact(1)
@@ -64,7 +71,7 @@ Public Class ButtonCheckBoxTests
 
     <Fact>
     Public Sub EmptyFieldShowsOffAndSavesNo()
-        Dim c = Bind(CType(Fixture.LayoutControl(GetType(ButtonCheckBox).FullName), ButtonCheckBox))
+        Dim c = Launched
         Customer.SetValue(Contact(2), Nothing)
         Fixture.App.ApplicationState.CurrentContact = Contact(2)
         Assert.False(c.CheckedState)

@@ -32,6 +32,12 @@ Public Class ContactGenerateDocumentListTests
     End Sub
 
     <Fact>
+    Public Sub TheOlderListPlacedByTheLauncherPicksSeveralTemplates()
+        Dim list = CType(Fixture.Host.LayoutControl(GetType(JalriBex.ContactGenerateDocumentList).FullName), ListBox)
+        Assert.Equal(SelectionMode.MultiExtended, list.SelectionMode)
+    End Sub
+
+    <Fact>
     Public Sub TheOlderListTakesItsTemplatesFromTheDesignersCollectionEditor()
         Dim designer As New LayoutDesigner(GetType(JalriBex.ContactGenerateDocumentList))
         Try

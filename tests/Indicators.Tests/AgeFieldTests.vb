@@ -28,6 +28,14 @@ Public Class AgeFieldTests
         Assert.Equal(YearsSince(#11/2/1985#), launched.Text)
     End Sub
 
+    <Fact>
+    Public Sub AgeFieldPlacedByLauncherShowsTheContactsAge()
+        Dim launched = Fixture.LayoutControl(AgeField)
+        Dim state = Fixture.App.ApplicationState
+        state.CurrentContact = state.CurrentContactList(1)
+        Assert.Equal(YearsSince(#11/2/1985#), launched.Text)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Designers.ForEach(Sub(d) d.Surface.Dispose())
     End Sub

@@ -31,8 +31,9 @@ Public Class ContactUserRestrictedMemoTests
         Return state.CurrentContact
     End Function
 
-    Private Function Links() As Act.Framework.Contacts.ContactFieldDescriptor
-        Return Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_LINKS", True)
+    ''' <summary>The memo field the launched control is stored on, a field of its own.</summary>
+    Private Function Notes() As Act.Framework.Contacts.ContactFieldDescriptor
+        Return Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_MANAGER_NOTES", True)
     End Function
 
     Private Shared Function Typed(ByVal box As TextBox) As Boolean
@@ -58,21 +59,21 @@ Public Class ContactUserRestrictedMemoTests
         Try
             Assert.Equal({"frmSelectUsers"}, PickUsers(1))
             role.SetValue("UserR", Crypto.EncryptString("Standard"))
-            box = New ContactUserRestrictedMemoFieldInfoBar With {.ContactFieldDescriptor = Links()}
+            box = New ContactUserRestrictedMemoFieldInfoBar With {.ContactFieldDescriptor = Notes()}
             Fixture.App.DetailViews("Contact").PlaceLayoutControl(box)
             Dim allowed As Boolean = True
             Assert.Single(Answer(Sub() allowed = Typed(box)))
             Assert.False(allowed)
         Finally
             role.SetValue("UserR", Crypto.EncryptString("Administrator"))
-            Registry.CurrentUser.CreateSubKey(Users).DeleteValue(Crypto.EncryptString("Links"), False)
+            Registry.CurrentUser.CreateSubKey(Users).DeleteValue(Crypto.EncryptString("Manager Notes"), False)
             If box IsNot Nothing Then box.Parent.Controls.Remove(box) : box.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub RightClickOffersHelpWithManualAndAbout()
-        Dim box As New ContactUserRestrictedMemoFieldInfoBar With {.ContactFieldDescriptor = Links()}
+        Dim box As New ContactUserRestrictedMemoFieldInfoBar With {.ContactFieldDescriptor = Notes()}
         Fixture.App.DetailViews("Contact").PlaceLayoutControl(box)
         Try
             Show(0)
@@ -87,14 +88,17 @@ Public Class ContactUserRestrictedMemoTests
     <Fact>
     Public Sub ShowsTheContactsMemoAndWritesItBack()
         Dim allison = Show(1)
-        Dim before = Links().GetValue(allison)
+        Dim before = Notes().GetValue(allison)
         Assert.Equal(before, Launched.Text)
         Try
+            ' File > Save: the other memo controls of the layout (041's, 029's), on fields of their
+            ' own, write back beside it.
             Launched.Text = "changed"
-            Launched.UpdateValue()
-            Assert.Equal("changed", Links().GetValue(allison))
+            Fixture.App.ShowDetailView("Contact")
+            Assert.True(Fixture.App.RunCommand("act-ui://com.act/application/menu/file/save"))
+            Assert.Equal("changed", Notes().GetValue(allison))
         Finally
-            Links().SetValue(allison, before)
+            Notes().SetValue(allison, before)
         End Try
     End Sub
 

@@ -43,7 +43,7 @@ Public Class InformationBarTests
         Dim launched = Fixture.LayoutControl(GetType(InformationBar).FullName)
         Show(1)
         Assert.True(Own(launched))
-        Assert.Equal("https://example.com/a;C:\Docs\brief.txt", Bar(launched).InfoText)
+        Assert.Equal("Call before visiting", Bar(launched).InfoText)
         Assert.Equal(CInt(InfoBarCtrl.IconIndex.Information), Find(Of Label)(launched, "lblImage").ImageIndex)
         Assert.Equal(SystemColors.Info, Find(Of Label)(launched, "lblImage").BackColor)
         Show(0)
