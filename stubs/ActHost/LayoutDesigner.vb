@@ -1,7 +1,7 @@
 ' The launcher's stand-in for the host's layout designer: a design surface that hosts a layout
 ' control with its LayoutControlDesigner, as a newly placed control, so that the designer's verbs
-' can be run; SaveTo puts the designed control on a record layout as a saved layout would; Show and
-' Close open and close the designer's window.
+' can be run; SaveTo puts the designed control (a tab control with its pages) on a record layout as
+' a saved layout would; Show and Close open and close the designer's window.
 Imports System.ComponentModel
 Imports System.ComponentModel.Design
 
@@ -47,6 +47,10 @@ Public Class LayoutDesigner
         For Each p As PropertyDescriptor In TypeDescriptor.GetProperties(Control.GetType())
             If p.IsReadOnly OrElse p.SerializationVisibility <> DesignerSerializationVisibility.Visible OrElse p.Name = "Name" Then Continue For
             If p.ShouldSerializeValue(Control) Then p.SetValue(copy, p.GetValue(Control))
+        Next
+        ' A tab control's pages are saved with it, in their order.
+        For Each page In If(TryCast(Control, TabControl)?.TabPages.Cast(Of TabPage)(), {})
+            CType(copy, TabControl).TabPages.Add(New TabPage(page.Text) With {.Name = page.Name})
         Next
         view.PlaceLayoutControl(copy)
         Return copy

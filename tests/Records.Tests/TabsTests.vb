@@ -72,6 +72,10 @@ Public Class TabsTests
             Answer(Sub() Find(Of Button)(f, "btnRemove").PerformClick(), Sub(m) m.DialogResult = DialogResult.Yes)
             Assert.Equal({"Notes", "TabPage1"}, Titles(t))
             Assert.Equal({"Notes", "TabPage1"}, Find(Of ComboBox)(f, "ComboBox1").Items.Cast(Of String)().ToArray())
+            ' Saved, the layout holds the tabs as edited.
+            Dim saved = CType(designer.SaveTo(Fixture.App.DetailViews("Contact")), TabControl)
+            Assert.Equal({"Notes", "TabPage1"}, Titles(saved))
+            saved.Parent.Controls.Remove(saved) : saved.Dispose()
             ' Another component selected: the editor closes.
             [Select](designer, designer.Host.RootComponent)
             Pump(1300)
