@@ -325,7 +325,7 @@ Partial Public Class ContactPictureViewer
         ' 
         ' ContextMenu1
         ' 
-        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuAdd, Me.mnuCopy, Me.mnuRotate, Me.mnuSort, Me.mnuSep, Me.mnuSep1, Me.mnuSep3, Me.mnuRemove, Me.mnuClearAll, Me.mnuHelp})
+        Me.ContextMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuCopy, Me.mnuAdd, Me.mnuRotate, Me.mnuSort, Me.mnuSep, Me.mnuRemove, Me.mnuClearAll, Me.mnuSep1, Me.mnuSep3, Me.mnuHelp})
         ' 
         ' mnuCopy
         ' 

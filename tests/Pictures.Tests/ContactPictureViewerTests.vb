@@ -63,6 +63,13 @@ Public Class ContactPictureViewerTests
     End Sub
 
     <Fact>
+    Public Sub PictureMenuHoldsEachItemInItsPlace()
+        Dim shown = CType(Launched.GetType().GetProperty("ContextMenu1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Launched), ContextMenu)
+        Assert.Equal({"Copy", "Add picture", "Rotate", "Sort...", "-", "Remove picture", "Remove all pictures", "-", "Help"}, shown.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray())
+        Assert.Equal({"User's manual", "-", "About..."}, Menu(Launched, "mnuHelp").MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub PictureClickOpensTheViewer()
         Dim title As String = Nothing
         Run("frmView", Sub(f) title = f.Text, Sub() Click(Launched.img))
