@@ -78,6 +78,9 @@ Namespace Act.UI
         ''' <summary>The row with the focus is the current record of its type.</summary>
         Private Sub OnCurrentRowChanged(ByVal sender As Object, ByVal e As EventArgs)
             If Loading OrElse Grid.CurrentRow Is Nothing OrElse ActApplication.Instance Is Nothing Then Return
+            ' The row with the focus is among the selected ones when its record is made current (Mono
+            ' selects it only after this event).
+            Grid.CurrentRow.Selected = True
             Dim record = CType(Grid.CurrentRow, C1.Win.C1FlexGrid.Row).DataSource
             Dim state = ActApplication.Instance.ApplicationState
             Select Case RecordType

@@ -95,6 +95,8 @@ Public Class NavBarTests
     <Fact>
     Public Sub ListSelectionAndDetailPositionStayInStep()
         Dim state = F.App.ApplicationState
+        ' The window on screen, as a user has it: the list's grid gets a window of its own.
+        F.App.Show()
         Show(Sub() F.App.ShowDetailView("Company"))
         Dim companyBar = Bar("Company")
         Item(companyBar, "First").RaiseClick()
@@ -104,6 +106,7 @@ Public Class NavBarTests
         Show(Sub() F.App.ShowListView("Company"))
         Dim grid = F.App.ListViews("Company").Grid
         Assert.Equal(2, grid.Selection.TopRow)
+        Assert.Same(second, state.CurrentCompany)
         Dim listBar = Bar("Company List")
         Assert.Equal("2 of 3", Item(listBar, "Position").Text)
         Item(listBar, "Next").RaiseClick()
@@ -115,6 +118,49 @@ Public Class NavBarTests
         Show(Sub() F.App.ShowDetailView("Company"))
         Assert.Same(third, state.CurrentCompany)
         Assert.Equal("3  of 3", Item(companyBar, "Position").Text.Trim())
+        ' Shown again, the list keeps the company of the detail view.
+        Show(Sub() F.App.ShowListView("Company"))
+        Assert.Same(third, state.CurrentCompany)
+        Assert.Equal("3 of 3", Item(listBar, "Position").Text)
+    End Sub
+
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11.so.6" (ByVal display As IntPtr) As IntPtr
+    Private Declare Function XQueryTree Lib "libX11.so.6" (ByVal display As IntPtr, ByVal w As IntPtr, ByRef root As IntPtr, ByRef parent As IntPtr, ByRef children As IntPtr, ByRef count As Integer) As Integer
+    Private Declare Function XFree Lib "libX11.so.6" (ByVal data As IntPtr) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+
+    ''' <summary>The top-level windows of the display, which the window monitors' GetForegroundWindow
+    ''' (the user32 stand-in) walks at each look.</summary>
+    Private Shared Function TopLevelWindows() As Integer
+        Dim display = XOpenDisplay(IntPtr.Zero)
+        Dim root, parent, children As IntPtr, count As Integer
+        XQueryTree(display, XDefaultRootWindow(display), root, parent, children, count)
+        XFree(children)
+        XCloseDisplay(display)
+        Return count
+    End Function
+
+    ''' <summary>The views switched through as a user does, the window on screen, the group list among them.</summary>
+    Private Sub SwitchViews()
+        ModalWindows.Answer(Sub()
+                                For Each view In {"Group", "Group List", "Contact", "Company", "Company List", "Contact"}
+                                    If view.EndsWith(" List") Then F.App.ShowListView(view.Split(" "c)(0)) Else F.App.ShowDetailView(view)
+                                    Application.DoEvents()
+                                Next
+                            End Sub, New Dictionary(Of String, Action(Of Form)) From {{"FormTrialSubscription", Sub(t) Find(Of Button)(t, "btnTry").PerformClick()}})
+    End Sub
+
+    <Fact>
+    Public Sub ViewSwitchesLeaveNoWindowsBehind()
+        F.App.Show()
+        SwitchViews()
+        Dim before = TopLevelWindows()
+        For i = 1 To 4
+            SwitchViews()
+        Next
+        ' The host's menus leave none (hundreds before); add-ons' own menus and tips leave a few.
+        Assert.InRange(TopLevelWindows() - before, -50, 60)
     End Sub
 
     <Fact>
