@@ -31,6 +31,13 @@ Public Class PurgeNotesHistoryTests
     End Function
 
     <Fact>
+    Public Sub ItsCommandIsInTheToolsMenuFromLogon()
+        ' Added at logon for the view the host shows then, the contact detail view.
+        Dim tools = F.App.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/tools")
+        Assert.Contains(Urn, tools.SubItems.Select(Function(s) s.Urn))
+    End Sub
+
+    <Fact>
     Public Sub PurgesTheCurrentContactsHistoriesStartingWithTheText()
         Dim c = F.Contact(1)
         F.AddHistory(c, "Call Completed", "Call back about renewal", #11/2/2026#)

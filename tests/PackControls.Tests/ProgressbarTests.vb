@@ -62,6 +62,22 @@ Public Class ProgressbarTests
     End Sub
 
     <Fact>
+    Public Sub InTheTrialEachFieldChangeAsksOnceWhateverIsPlacedAfterTheBar()
+        ' The layout's controls are connected once: one placed after the bar leaves it one monitor.
+        Dim other As New Fenmelix.GeneralPack.OpenDocument.Component.OpenDocument
+        Fixture.App.DetailViews("Contact").PlaceLayoutControl(other)
+        Try
+            Show(0)
+            Dim asked = Answering(Sub() Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(Field("AGE"), "58", False, False),
+                                  New Dictionary(Of String, Action(Of Form)) From {{"FormTrial", Sub(f) Find(Of Button)(f, "btnTry").PerformClick()}})
+            Assert.Equal({"FormTrial"}, asked)
+            Assert.Equal(58, CInt(Bar.Value))
+        Finally
+            other.Parent.Controls.Remove(other) : other.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BarFollowsTheValueAndMaximumFieldsWhenAnotherAddOnChangesThem()
         Show(0)
         Bar.MaximumValueFieldDescriptor = Field("CUST_RECORD_ID")
