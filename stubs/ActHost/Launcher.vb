@@ -1,6 +1,6 @@
 ' The launcher (the host program's part): creates the main window, loads every part assembly from a
-' folder, creates each IPlugin class (public or not) and calls OnLoad, logs on (which raises
-' AfterLogon), places each control type marked CustomControl on the detail layout of its record type
+' folder, creates each IPlugin class (public or not) and calls OnLoad, logs on (which makes the
+' contact detail view current and raises AfterLogon), places each control type marked CustomControl on the detail layout of its record type
 ' bound to the current record, with the properties the database's layouts store for it (the fields
 ' it shows: <LayoutControls> in the database file), and shows the contact detail view. Closing the window raises
 ' BeforeLogoff and calls OnUnLoad.
