@@ -39,10 +39,10 @@ Public Class AlleVoTests
                                Dim list = Find(Of ListBox)(f, "ListBox1")
                                listed = list.Items.Cast(Of Act.Framework.ComponentModel.DBFieldDescriptor)().Select(Function(x) x.DisplayName).ToArray()
                                Assert.Equal("Memo field:", Find(Of Label)(f, "lbPleaseChoose").Text)
-                               list.SelectedIndex = 1
+                               list.SelectedIndex = 2
                                Find(Of Button)(f, "btnOK").PerformClick()
                            End Sub}})
-        Assert.Equal({"Linked Contacts", "Links"}, listed)
+        Assert.Equal({"Alert", "Linked Contacts", "Links", "Manager Notes"}, listed)
         Assert.Equal(DialogResult.OK, result)
         Assert.Equal("TBL_CONTACT.CUST_LINKS", picker.ReturnedField.Name)
     End Sub

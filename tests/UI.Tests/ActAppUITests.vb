@@ -39,7 +39,7 @@ Public Class ActAppUITests
         Assert.Contains("Title", ctv.TextFieldList.Select(Function(c) CStr(CObj(c.Control).FieldDescriptor.DisplayName)))
         Assert.Equal({"NuPicklistControl"}, Names(ctv.TextFieldList).Distinct())
         Assert.Equal({"ContactCheckBox"}, Names(ctv.CheckboxFieldList))
-        Assert.Equal({"ContactMemoControl", "ContactMemoControl"}, Names(ctv.MemoFieldList))
+        Assert.Equal({"ContactMemoControl", "ContactMemoControl", "ContactMemoControl", "ContactMemoControl"}, Names(ctv.MemoFieldList))
         Assert.Equal("groupsCtrl", ctv.GroupsTab.GroupGrid.Parent.Name)
         Assert.Equal("companiesCtrl", ctv.GroupsTab.CompanyToolstrip.Parent.Name)
         F.App.ShowDetailView("Group")
