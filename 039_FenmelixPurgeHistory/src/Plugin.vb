@@ -3,7 +3,8 @@ Imports Act.UI
 ''' <summary>
 ''' The add-on's entry point and the criteria its purge and report read: the kind of record (notes
 ''' or histories), the records to scan, the dates, users, history types and Regarding text. Its
-''' command opens the progress window, once the trial window lets it (unless registered).
+''' command opens the window that sets them and runs the purge or the report (FormMain, 109's), once
+''' the trial window lets it (unless registered).
 ''' </summary>
 Public Class Plugin
     Implements IPlugin
@@ -60,15 +61,15 @@ Public Class Plugin
         ACTAPPL.RegisterCommand(Urn, AddressOf ShowInterface)
     End Sub
 
-    ''' <summary>The add-on's command: the trial window unless registered, then the purge with the
-    ''' criteria held here.</summary>
+    ''' <summary>The add-on's command: the trial window unless registered, then the criteria
+    ''' window.</summary>
     Public Shared Sub ShowInterface(ByVal text As String)
         If Not ThisAddon.IsCurrentlyRegistered Then
             Using trial As New FormTrial
                 If trial.ShowDialog() <> DialogResult.Yes Then Return
             End Using
         End If
-        Using frm As New FormPB
+        Using frm As New FormMain
             frm.ShowDialog()
         End Using
     End Sub

@@ -4,7 +4,8 @@ Imports Fenmelix.ACTExpo
 ''' <summary>
 ''' The add-on's entry point and the criteria its purge and report read: the kind of record
 ''' (notes or histories), the records to scan, the dates, users, history types and Regarding text.
-''' Its command opens the progress window, which runs the purge on the current view's table.
+''' Its command opens the window that sets them and runs the purge or the report on the current
+''' view's table (FormMain).
 ''' </summary>
 Public Class Plugin
     Implements IPlugin
@@ -53,9 +54,9 @@ Public Class Plugin
         AddonCommandInterface.AddToolbarButtonAndMenuItem(ACTFunctions.GetCurrentViewType(ACTAPPL))
     End Sub
 
-    ''' <summary>The add-on's command: purges with the criteria held here.</summary>
+    ''' <summary>The add-on's command: the criteria window.</summary>
     Public Shared Sub ShowInterface(ByVal text As String)
-        Using frm As New FormPB
+        Using frm As New FormMain
             frm.ShowDialog()
         End Using
     End Sub

@@ -36,6 +36,54 @@ Public Class MaintenanceHost
         End Using
     End Sub
 
+    ''' <summary>The purge add-ons' command answered: their criteria window (showing the criteria
+    ''' the test set in Plugin) by the button given (btnPurge or btnReport) and closed once that run is
+    ''' over, the question before a purge by Yes, and any other window by the answer given.</summary>
+    Public Shared Function Through(ByVal button As String, ByVal other As Action(Of Form)) As Action(Of Form)
+        Dim pressed = False
+        Return Sub(f)
+                   If f.GetType().Name = "FormMain" Then
+                       If pressed Then Return
+                       pressed = True
+                       f.BeginInvoke(Sub()
+                                         Find(Of Button)(f, button).PerformClick()
+                                         f.Close()
+                                     End Sub)
+                   ElseIf f.GetType().Name = "MessageBoxForm" AndAlso CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)).EndsWith("Do you want to purge them?") Then
+                       f.DialogResult = DialogResult.Yes
+                   Else
+                       other(f)
+                   End If
+               End Sub
+    End Function
+
+    ''' <summary>Runs a purge add-on's command (past its trial window) with Report pressed in its
+    ''' window; returns the report's rows (type=count) and total. The report is the worker thread's
+    ''' window: it is activated (filling its list; Xvfb has no window manager to do it), read and
+    ''' closed on that thread; then the progress window is closed (Mono's windows of two threads can't
+    ''' close at once).</summary>
+    Public Shared Function Report(ByVal command As Action) As Tuple(Of String(), String)
+        Dim rows As String() = Nothing, total As String = Nothing, asked = False
+        Answer(command, Through("btnReport", Sub(f)
+                                                 Select Case f.GetType().Name
+                                                     Case "FormTrial"
+                                                         Find(Of Button)(f, "btnTry").PerformClick()
+                                                     Case "FormPB"
+                                                         If total IsNot Nothing AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(x) x.GetType().Name = "frmReport") Then f.Close()
+                                                     Case "frmReport"
+                                                         If asked Then Return
+                                                         asked = True
+                                                         f.BeginInvoke(Sub()
+                                                                           GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                                                                           rows = Find(Of ListView)(f, "lvwReport").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
+                                                                           total = Find(Of Label)(f, "lblTotal").Text
+                                                                           f.Close()
+                                                                       End Sub)
+                                                 End Select
+                                             End Sub))
+        Return Tuple.Create(rows, total)
+    End Function
+
     Public Shared Function Find(Of T As Control)(ByVal form As Control, ByVal name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function

@@ -1,6 +1,6 @@
-' 039 PurgeHistory: its command (past the trial window) purges the histories or notes of the current
-' contact that meet the criteria its Plugin holds, logs the run, and its report counts them; its
-' date-range picker; nothing runs once the trial is over.
+' 039 PurgeHistory: its command (past the trial window) opens the criteria window (109's), which
+' purges the histories or notes of the current contact that meet them, logging the run, or reports
+' their counts; its date-range picker; nothing runs once the trial is over.
 Imports Microsoft.Win32
 Imports Fenmelix.PurgeHistory
 
@@ -32,12 +32,12 @@ Public Class PurgeHistoryTests
         Plugin.bAllDates = True : Plugin.bAllUsers = True
     End Sub
 
-    ''' <summary>Runs the command: the trial window answered by its button, the progress window closed
-    ''' once the run says OK. Returns the windows seen.</summary>
+    ''' <summary>Runs the command: the trial window answered by its button, Purge in the criteria
+    ''' window, the progress window closed once the run says OK. Returns the windows seen.</summary>
     Private Function Purge(ByVal trialButton As String) As List(Of String)
         Dim seen As New List(Of String)
         MaintenanceHost.Answer(Sub() Assert.True(F.App.RunCommand(Plugin.Urn)),
-                               Sub(f)
+                               MaintenanceHost.Through("btnPurge", Sub(f)
                                    If Not seen.Contains(f.Name) Then seen.Add(f.Name)
                                    If f.Name = "FormTrial" Then
                                        seen.Add("Try enabled: " & MaintenanceHost.Find(Of Button)(f, "btnTry").Enabled)
@@ -47,7 +47,7 @@ Public Class PurgeHistoryTests
                                    ElseIf TypeOf f Is FormPB AndAlso MaintenanceHost.Find(Of Button)(f, "btnCancel").Text = "OK" Then
                                        MaintenanceHost.Find(Of Button)(f, "btnCancel").PerformClick()
                                    End If
-                               End Sub)
+                               End Sub))
         Return seen
     End Function
 
@@ -94,24 +94,8 @@ Public Class PurgeHistoryTests
         F.AddHistory(c, "To-do Not Done", "Count this", #11/10/2026#)
         F.AddHistory(c, "To-do Not Done", "Count this too", #11/10/2026#)
         Criteria(Plugin.RecordType.History, "Count this", True, {"To-do Not Done", "Call Received"})
-        Dim rows As String() = Nothing, total As String = Nothing, asked = False
-        Using pb As New FormPB With {.Type = FormPB.Operation.Report}
-            MaintenanceHost.Answer(Sub() pb.ShowDialog(),
-                                   Sub(f)
-                                       ' Once the report is closed, the progress window is closed (Mono's windows of two threads
-                                       ' can't close at once).
-                                       If f Is pb AndAlso total IsNot Nothing AndAlso Not Application.OpenForms.OfType(Of frmReport)().Any() Then pb.Close()
-                                       If Not TypeOf f Is frmReport OrElse asked Then Return
-                                       asked = True
-                                       ' The worker thread's window, activated (Xvfb has no window manager), read and closed there.
-                                       f.BeginInvoke(Sub()
-                                                         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
-                                                         rows = MaintenanceHost.Find(Of ListView)(f, "lvwReport").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
-                                                         total = MaintenanceHost.Find(Of Label)(f, "lblTotal").Text
-                                                         f.Close()
-                                                     End Sub)
-                                   End Sub)
-        End Using
+        Dim report = MaintenanceHost.Report(Sub() Assert.True(F.App.RunCommand(Plugin.Urn)))
+        Dim rows = report.Item1, total = report.Item2
         Assert.Equal({"To-do Not Done=2"}, rows)
         Assert.Equal("2 records found.", total)
         Assert.Contains("Count this", F.Regardings(c))

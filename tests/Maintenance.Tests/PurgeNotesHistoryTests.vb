@@ -1,6 +1,6 @@
-' 109 PurgeNotesHistory: its command purges the histories or notes of the current record or lookup
-' that meet the criteria its Plugin holds (dates, users, types, Regarding), logs the run, and its
-' report counts them per history type.
+' 109 PurgeNotesHistory: its command's window sets the criteria (dates, users, types, Regarding)
+' and purges, after asking, the histories or notes of the current record or lookup that meet them,
+' logging the run, or reports their counts per history type.
 Imports Fenmelix.PurgeNotesHistory
 
 <Collection("Maintenance")>
@@ -12,7 +12,7 @@ Public Class PurgeNotesHistoryTests
         F = fixture
     End Sub
 
-    ''' <summary>The criteria as the options window leaves them: every date, user and type unless given.</summary>
+    ''' <summary>The criteria the command's window shows: every date, user and type unless given.</summary>
     Private Shared Sub Criteria(ByVal kind As Plugin.RecordType, ByVal target As Plugin.Lookup, ByVal regarding As String, ByVal startsWith As Boolean,
                                 Optional ByVal types As String() = Nothing, Optional ByVal dates As Date() = Nothing, Optional ByVal users As String() = Nothing)
         Plugin.iType = kind : Plugin.iLookup = target
@@ -22,11 +22,11 @@ Public Class PurgeNotesHistoryTests
         Plugin.bAllUsers = users Is Nothing : If users IsNot Nothing Then Plugin.sSelectedUsers = users
     End Sub
 
-    ''' <summary>Runs the add-on's command and closes its progress window once the run says OK;
-    ''' returns the log it wrote.</summary>
+    ''' <summary>Runs the add-on's command, Purge in its window, and closes its progress window once
+    ''' the run says OK; returns the log it wrote.</summary>
     Private Function Purge() As String
         MaintenanceHost.Answer(Sub() Assert.True(F.App.RunCommand(Urn)),
-                               Sub(f) If TypeOf f Is FormPB AndAlso MaintenanceHost.Find(Of Button)(f, "btnCancel").Text = "OK" Then MaintenanceHost.Find(Of Button)(f, "btnCancel").PerformClick())
+                               MaintenanceHost.Through("btnPurge", Sub(f) If TypeOf f Is FormPB AndAlso MaintenanceHost.Find(Of Button)(f, "btnCancel").Text = "OK" Then MaintenanceHost.Find(Of Button)(f, "btnCancel").PerformClick()))
         Return IO.File.ReadAllText(Plugin.LogFile)
     End Function
 
@@ -42,6 +42,43 @@ Public Class PurgeNotesHistoryTests
         Assert.Contains("Regarding: Start with 'CALL'", log)
         Assert.Contains("Target: Current record", log)
         Assert.Contains("1 history records deleted.", log)
+    End Sub
+
+    <Fact>
+    Public Sub TheWindowSetsTheCriteriaAndPurgesOnlyOnceTheUserSaysYes()
+        Dim c = F.Contact(1)
+        F.AddHistory(c, "To-do Done", "Typed in the window", #11/11/2026#)
+        F.AddHistory(c, "Call Completed", "Typed but kept", #11/11/2026#)
+        Criteria(Plugin.RecordType.Notes, Plugin.Lookup.CurrentLookup, "", False)
+        For Each reply In {DialogResult.No, DialogResult.Yes}
+            MaintenanceHost.Answer(Sub() Assert.True(F.App.RunCommand(Urn)),
+                                   Sub(f)
+                                       Select Case f.GetType().Name
+                                           Case "FormMain"
+                                               If f.Tag IsNot Nothing Then Return
+                                               f.Tag = "set"
+                                               MaintenanceHost.Find(Of RadioButton)(f, "rbHistories").Checked = True
+                                               MaintenanceHost.Find(Of RadioButton)(f, "rbCurrentRecord").Checked = True
+                                               Dim types = MaintenanceHost.Find(Of CheckedListBox)(f, "clbTypes")
+                                               types.SetItemChecked(types.Items.IndexOf("To-do Done"), True)
+                                               MaintenanceHost.Find(Of TextBox)(f, "txtRegarding").Text = "Typed"
+                                               MaintenanceHost.Find(Of RadioButton)(f, "rbStartsWith").Checked = True
+                                               f.BeginInvoke(Sub()
+                                                                 MaintenanceHost.Find(Of Button)(f, "btnPurge").PerformClick()
+                                                                 f.Close()
+                                                             End Sub)
+                                           Case "MessageBoxForm"
+                                               f.DialogResult = reply
+                                           Case "FormPB"
+                                               If MaintenanceHost.Find(Of Button)(f, "btnCancel").Text = "OK" Then MaintenanceHost.Find(Of Button)(f, "btnCancel").PerformClick()
+                                       End Select
+                                   End Sub)
+            Assert.Equal(reply = DialogResult.No, F.Regardings(c).Contains("Typed in the window"))
+        Next
+        Assert.Contains("Typed but kept", F.Regardings(c))
+        Dim log = IO.File.ReadAllText(Plugin.LogFile)
+        Assert.Contains("Types: To-do Done", log)
+        Assert.Contains("Regarding: Start with 'Typed'", log)
     End Sub
 
     <Fact>
@@ -107,25 +144,8 @@ Public Class PurgeNotesHistoryTests
         F.AddHistory(c, "Call Left Message", "Report me too", #11/7/2026#)
         F.AddHistory(c, "Meeting Not Held", "Report me as well", #11/7/2026#)
         Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentRecord, "Report", True, {"Call Left Message", "To-do Not Done", "Meeting Not Held"})
-        Dim rows As String() = Nothing, total As String = Nothing, asked = False
-        Using pb As New FormPB With {.Type = FormPB.Operation.Report}
-            MaintenanceHost.Answer(Sub() pb.ShowDialog(),
-                                   Sub(f)
-                                       ' Once the report is closed, the progress window is closed (Mono's windows of two threads
-                                       ' can't close at once).
-                                       If f Is pb AndAlso total IsNot Nothing AndAlso Not Application.OpenForms.OfType(Of frmReport)().Any() Then pb.Close()
-                                       If Not TypeOf f Is frmReport OrElse asked Then Return
-                                       asked = True
-                                       ' The report is the worker thread's window: it is activated (filling its list; Xvfb has no
-                                       ' window manager to do it), read and closed on that thread.
-                                       f.BeginInvoke(Sub()
-                                                         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
-                                                         rows = MaintenanceHost.Find(Of ListView)(f, "lvwReport").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
-                                                         total = MaintenanceHost.Find(Of Label)(f, "lblTotal").Text
-                                                         f.Close()
-                                                     End Sub)
-                                   End Sub)
-        End Using
+        Dim report = MaintenanceHost.Report(Sub() Assert.True(F.App.RunCommand(Urn)))
+        Dim rows = report.Item1, total = report.Item2
         Assert.Equal({"Call Left Message=2", "Meeting Not Held=1"}, rows.OrderBy(Function(r) r))
         Assert.Equal("3 records found.", total)
         Assert.Contains("Report me", F.Regardings(c))
