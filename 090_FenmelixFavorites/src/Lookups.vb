@@ -8,6 +8,12 @@ Public Class Lookups
         Return IO.Path.Combine(folder, b.ID.ToString() & ".xml")
     End Function
 
+    Public Shared Function GetLookup(ByVal b As Bookmark) As Lookup
+        Using s = IO.File.OpenRead(FileOf(b))
+            Return CType(New XmlSerializer(GetType(Lookup)).Deserialize(s), Lookup)
+        End Using
+    End Function
+
     Public Shared Sub SaveLookup(ByVal l As Lookup, ByVal b As Bookmark)
         Using s = IO.File.Create(FileOf(b))
             Dim x As New XmlSerializer(GetType(Lookup))

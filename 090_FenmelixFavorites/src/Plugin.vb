@@ -3,7 +3,8 @@ Imports Fenmelix.ACTExpo
 
 ''' <summary>
 ''' The add-on's entry point: a Favorites menu whose commands add the current record or lookup to the
-''' favorites of the current view's records, organize them and set the options.
+''' favorites of the current view's records, organize them and set the options, and which lists the
+''' favorites (after logon and after each command).
 ''' </summary>
 Public Class Plugin
     Implements IPlugin
@@ -12,11 +13,15 @@ Public Class Plugin
     Public Shared ThisAddon As New FenmelixAddon("Favorites", 0, FenmelixAddon.ActVersion.ACT143, "", "")
 
     Private Const MenuUrn As String = "act-ui://com.act/application/menu/favorites"
+    ''' <summary>The Favorites menu, which lists the favorites below its commands.</summary>
+    Private Shared FavoritesRoot As Act.UI.Core.CommandBarButton
 
     Public Sub OnLoad(ByVal actApp As ActApplication) Implements IPlugin.OnLoad
         ACTAPPL = actApp
         ThisAddon.Registration = New Registration.AddonRegistration(ACTAPPL, ThisAddon, New Byte(15) {}, New Byte(7) {}, False)
+        AddHandler ACTAPPL.AfterLogon, AddressOf AfterLogon
         Dim menu As New Act.UI.Core.CommandBarButton("Favorites", "Favorites", Nothing, MenuUrn, Nothing)
+        FavoritesRoot = menu
         ACTAPPL.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Add(menu)
         AddCommand(menu, "Add to Favorites...", "addrecord", Sub() Show(New frmAddRecordToFavorites))
         AddCommand(menu, "Add Lookup to Favorites...", "addlookup", Sub() Show(New frmAddLookupToFavorites))
@@ -30,9 +35,15 @@ Public Class Plugin
         ACTAPPL.RegisterCommand(urn, Sub(u) run())
     End Sub
 
+    Private Shared Sub AfterLogon(ByVal sender As Object, ByVal e As EventArgs)
+        ThisAddon.Registration.InitializationAfterLogon()
+        FavoritesMenu.Load(FavoritesRoot)
+    End Sub
+
     Private Shared Sub Show(ByVal f As Form)
         f.ShowDialog()
         f.Dispose()
+        FavoritesMenu.Load(FavoritesRoot)
     End Sub
 
     Public Sub OnUnLoad() Implements IPlugin.OnUnLoad

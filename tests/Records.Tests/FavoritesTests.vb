@@ -1,5 +1,5 @@
 ' 090 Favorites: the Favorites menu adds the current record or lookup to the favorites of its kind,
-' organizes them in folders and sets the options.
+' lists them and goes back to one, organizes them in folders and sets the options.
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.Favorites
 Imports Records.Tests.RecordsHost
@@ -51,6 +51,60 @@ Public Class FavoritesTests
         Run("addrecord", Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
         Assert.Equal({"Clients", "Allison Mikola"}, Saved().Select(Function(b) b.Text).ToArray())
         Clear()
+    End Sub
+
+    ''' <summary>A favorite listed in the menu of the contacts' favorites.</summary>
+    Private Function Listed(ByVal caption As String) As Act.UI.Core.CommandBarControl
+        Dim root = Fixture.App.Explorer.CommandBarCollection("Connected Menus").ControlCollection(Menu.TrimEnd("/"c))
+        Dim kind = root.SubItems.Single(Function(c) c.Caption = "Contact Favorites")
+        Return kind.SubItems.Single(Function(c) c.Caption = caption)
+    End Function
+
+    <Fact>
+    Public Sub TheMenuListsTheFavoritesAndOneShowsItsRecord()
+        Clear()
+        Run("addrecord", Sub(f) Find(Of Button)(f, "btnOK").PerformClick())
+        Dim state = Fixture.App.ApplicationState
+        state.CurrentContact = state.CurrentContactList(0)
+        Fixture.App.ShowListView("Contact")
+        Assert.True(Fixture.App.RunCommand(Listed("Allison Mikola").Urn))
+        Assert.Equal("Allison Mikola", state.CurrentContact.FullName)
+        Assert.IsAssignableFrom(Of Act.UI.IContactDetailView)(Fixture.App.CurrentView)
+        Clear()
+    End Sub
+
+    <Fact>
+    Public Sub ALookupsFavoriteBecomesTheCurrentLookupAfterAsking()
+        Clear()
+        Dim state = Fixture.App.ApplicationState
+        Dim everyone = state.CurrentContactList
+        state.CurrentContactList = Fixture.App.ActFramework.Contacts.GetContactsByID(Nothing, {everyone(0).ID, everyone(2).ID})
+        Try
+            Run("addlookup", Sub(f)
+                                 Find(Of RadioButton)(f, "rbStaticLookup").Checked = True
+                                 Find(Of TextBox)(f, "txtText").Text = "Pair"
+                                 Find(Of Button)(f, "btnOK").PerformClick()
+                             End Sub)
+            state.CurrentContactList = everyone
+            Assert.Equal({"MessageBoxForm|Favorites"}, Answer(Sub() Fixture.App.RunCommand(Listed("Pair").Urn), Sub(m) m.DialogResult = DialogResult.Yes))
+            Assert.Equal({everyone(0).ID, everyone(2).ID}, state.CurrentContactList.Cast(Of Act.Framework.Contacts.Contact)().Select(Function(c) c.ID).ToArray())
+            Assert.IsAssignableFrom(Of Act.UI.IContactListView)(Fixture.App.CurrentView)
+        Finally
+            state.CurrentContactList = everyone
+            Fixture.App.ShowDetailView("Contact")
+            Clear()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AboutInTheOptionsShowsTheRegistration()
+        Dim seen = Answer(Sub() Assert.True(Fixture.App.RunCommand(Menu & "options")),
+                          Sub(f)
+                              If TypeOf f Is frmOptions Then CType(f.GetType().GetProperty("mnuAbout", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripMenuItem).PerformClick()
+                              f.Close()
+                          End Sub)
+        Assert.Equal("frmOptions", seen(0).Split("|"c)(0))
+        Assert.Equal(2, seen.Count)
     End Sub
 
     <Fact>
