@@ -125,10 +125,9 @@ Public Class frmAdvancedOptions
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         dlgOpen.Filter = "Program files (*.exe)|*.exe"
-        Dim oCurFile As New IO.FileInfo(txtProgram.Text)
-        If oCurFile.Exists Then
+        If IO.File.Exists(txtProgram.Text) Then
             ' Browsing opens in the folder of the program that is currently set.
-            dlgOpen.InitialDirectory = oCurFile.Directory.FullName
+            dlgOpen.InitialDirectory = IO.Path.GetDirectoryName(txtProgram.Text)
         End If
         dlgOpen.CheckFileExists = True
         If dlgOpen.ShowDialog() = DialogResult.OK Then

@@ -331,7 +331,7 @@ Public Class Merge
         Dim success As Boolean = True
 
         Select Case ACTFunctions.GetCurrentViewType(ACTAPPL)
-            Case ACTFunctions.ViewType.Contacts
+            Case ACTFunctions.ViewType.Contacts, ACTFunctions.ViewType.ContactDetails
                 Contact = ACTAPPL.ApplicationState.CurrentContact
 
                 If pdf.CompanyMergeFields.Count > 0 Then Company = GetCompanyFromContact(Contact)
@@ -352,7 +352,7 @@ Public Class Merge
                     End If
                 End If
 
-            Case ACTFunctions.ViewType.Companies
+            Case ACTFunctions.ViewType.Companies, ACTFunctions.ViewType.CompanyDetails
                 Company = ACTAPPL.ApplicationState.CurrentCompany
 
                 If pdf.ContactMergeFields.Count > 0 Then Contact = GetContactFromCompany(Company)
@@ -377,7 +377,7 @@ Public Class Merge
                     End If
                 End If
 
-            Case ACTFunctions.ViewType.Groups
+            Case ACTFunctions.ViewType.Groups, ACTFunctions.ViewType.GroupDetails
                 Group = ACTAPPL.ApplicationState.CurrentGroup
 
                 If pdf.ContactMergeFields.Count > 0 Then Contact = GetContactFromGroup(Group)
@@ -403,7 +403,7 @@ Public Class Merge
             ' In the opportunity view the single current opportunity fills row 1. Company and
             ' group are taken through the contact when one was found, and from the opportunity
             ' otherwise.
-            Case ACTFunctions.ViewType.Opportunities
+            Case ACTFunctions.ViewType.Opportunities, ACTFunctions.ViewType.OpportunityDetails
                 Opportunities = New List(Of Opportunity)()
                 Opportunities.Add(ACTAPPL.ApplicationState.CurrentOpportunity)
 

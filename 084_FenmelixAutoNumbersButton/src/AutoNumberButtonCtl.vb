@@ -177,8 +177,7 @@ Public Class AutoNumberButtonCtl
 #Region "Tooltip"
     Private _Tooltip As String
     <System.ComponentModel.Category("Appearance"), _
-     System.ComponentModel.Description("Tooltip text to appear when hovering the button."), _
-     System.ComponentModel.Editor(GetType(AutoNumberEditor), GetType(System.Drawing.Design.UITypeEditor))> _
+     System.ComponentModel.Description("Tooltip text to appear when hovering the button.")> _
     Public Property TooltipText As String
         Get
             Return _Tooltip

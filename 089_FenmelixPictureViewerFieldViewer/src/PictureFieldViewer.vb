@@ -103,7 +103,7 @@ Imports Act.Framework.MutableEntities
                 End If
 
                 ' The pictures are rebuilt from the new record with blank titles and no rotation,
-                ' before UpdateControl applies the stored titles and rotations.
+                ' before UpdateControl applies the stored order, titles and rotations.
                 vImages = Me.GetImages
 
                 RemoveAllControls()
@@ -123,6 +123,7 @@ Imports Act.Framework.MutableEntities
         Dim Param2 As String
         Dim Params() As String
         Dim BadParams As Boolean = False
+        Dim intPlaced As Integer
         If _Field IsNot Nothing Then
             Param2 = _Field.GetValue(CurrentRecord)
             If Not Param2 Is Nothing Then
@@ -150,6 +151,9 @@ Imports Act.Framework.MutableEntities
                             If intIndex > -1 Then
                                 vImages(intIndex).Title = Param1(Param.Title)
                                 vImages(intIndex).Rotation = CType(Param1(Param.Rotation), System.Drawing.RotateFlipType)
+                                ' The entries' order is the pictures' order (Sort): each takes the next place.
+                                Dim moved As clsImage = vImages(intIndex)
+                                vImages(intIndex) = vImages(intPlaced) : vImages(intPlaced) = moved : intPlaced += 1
                             Else
                                 BadParams = True
                             End If

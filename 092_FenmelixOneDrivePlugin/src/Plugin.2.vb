@@ -13,7 +13,8 @@ Partial Module Plugin
             Dim frmOptions = New frmMain()
 
             If frmOptions.ShowDialog() = DialogResult.OK Then
-                thisAddon.ApplicationSettings.SetSetting(AppSettings.DATAPATH, frmOptions.txtDefaultRemoteFolderPath.Text, AppSettingsLocation)
+                ' The chosen default folder is read for the next loads.
+                Initialize_DefaultUploadFolder()
             End If
 
             Return e
@@ -29,9 +30,7 @@ Partial Module Plugin
 
             Dim viewContext As FileBrowserContext = New FileBrowserContext
 
-            ' A Nothing default folder throws here, and the catch below reports it under this
-            ' method's name.
-            viewContext.CurrentRemotePath = DefaultUploadFolder.ParentPath
+            viewContext.CurrentRemotePath = DefaultUploadFolder.Path
 
             'choose view between the remote files or stream file associated to the contact
             viewContext.CurrentMode = FileBrowserMode.Browse

@@ -62,15 +62,15 @@ Partial Module Plugin
 
     ''' <summary>
     ''' Reads the database's settings file ("&lt;database&gt;.ini" in the data folder): the default upload
-    ''' folder's id, and that folder from the service when one is set and the user has signed in (no
-    ''' sign-in is asked here).
+    ''' folder's id, and that folder (the root when none is set) from the service when the user has
+    ''' signed in (no sign-in is asked here).
     ''' </summary>
     Public Sub Initialize_DefaultUploadFolder()
         iniSettings = New Fenmelix.ACTExpo.Files.OldIniFile(Path.Combine(thisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.DATAPATH), String.Format("{0}.ini", GetCoreDatabaseName(ACTAPPL))))
         DefaultUploadFolderID = iniSettings.GetKeyValue("OneDrive", "DefaultUploadFolder")
         DefaultUploadFolder = Nothing
         Dim signedIn = CStr(Registry.CurrentUser.CreateSubKey(thisAddon.RegistryKey).GetValue("AccessToken")) <> String.Empty
-        If DefaultUploadFolderID <> String.Empty AndAlso signedIn Then DefaultUploadFolder = GetRemoteFile(DefaultUploadFolderID)
+        If signedIn Then DefaultUploadFolder = GetRemoteFile(DefaultUploadFolderID)
     End Sub
 
     ''' <summary>The contact the host shows.</summary>

@@ -24,8 +24,8 @@ Partial Module Plugin
     Private _currentContact As CurrentContact
     Private _lstRemoteFolders As List(Of Model.File)
     ''' <summary>
-    ''' Its ParentPath is where the file browser opens, so it must be set before the load
-    ''' handler runs.
+    ''' The folder the loaded files go to (its Path), so it must be set before the load handler
+    ''' runs.
     ''' </summary>
     Public DefaultUploadFolder As Model.File
     ''' <summary>

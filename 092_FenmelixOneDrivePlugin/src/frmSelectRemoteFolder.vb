@@ -23,7 +23,8 @@ Public Class frmSelectRemoteFolder
 	Private Sub tmr_tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		CType(sender, Timer).Enabled = False
 
-		Dim lst As List(Of Model.File) = Plugin.CurrentClient.GetContents("/me/SkyDrive")
+		' No client when the sign-in was not completed: the tree stays empty.
+		Dim lst As List(Of Model.File) = Plugin.CurrentClient?.GetContents("/me/SkyDrive")
 		If lst IsNot Nothing Then LoadTreeview(lst)
 		lbStatus.Visible = False
 

@@ -50,7 +50,7 @@ Class ActivityThread
                 'Filter criteria is specified using an ActivityDateFilterCriteria object
                 'associated with a field in Activity
                 Dim lastWeekFilter As ActivityDateFilterCriteria = New ActivityDateFilterCriteria(occurTimeField,
-                    Act.Framework.DateFilterCriteria.DateRange.LastWeek)
+                    Act.Framework.DateFilterCriteria.DateRange.DR_All)
                 Dim statusFilter As ActivityInFilterCriteria = New ActivityInFilterCriteria(activityStatusField, {0, 1})
                 Dim typeFilter As ActivityInFilterCriteria = New ActivityInFilterCriteria(activityTypeIDField, GetActivityIDs())
                 Dim filterCrit() As IActivityFilterCriteria = New IActivityFilterCriteria(2) {lastWeekFilter, statusFilter, typeFilter}

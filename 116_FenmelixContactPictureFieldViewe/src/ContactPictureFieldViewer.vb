@@ -158,7 +158,7 @@ Public Class ContactPictureFieldViewer
         Dim FieldValue As String
         Dim FieldValues() As String
         Dim FieldName, FieldParams() As String
-        Dim idx, fieldIndex, imageIndex As Integer
+        Dim idx, fieldIndex, imageIndex, placed As Integer
         Dim bUpdate As Boolean = False
         ' Every contact change re-reads all pictures and recreates the buttons and context
         ' menu from scratch.
@@ -189,6 +189,9 @@ Public Class ContactPictureFieldViewer
                                         ' The rotation is stored as the numeric RotateFlipType
                                         ' value, so it must parse as an integer here.
                                         vImages(imageIndex).Rotation = CType(CInt(FieldParams(2)), RotateFlipType)
+                                        ' The entries' order is the pictures' order (Sort): each takes the next place.
+                                        Dim moved As clsImage = vImages(imageIndex)
+                                        vImages(imageIndex) = vImages(placed) : vImages(placed) = moved : placed += 1
                                     Else
                                         ' An entry whose field has no picture on this contact
                                         ' is stale. UpdateField rebuilds the value from

@@ -56,7 +56,7 @@ Friend Class Plugin
     ''' <summary>
     ''' Indexed by view type. Only the list, details and contacts-detail views store a grid here.
     ''' </summary>
-    Dim tabGrids As ActFlexGrid() = New ActFlexGrid(3) {}
+    Dim tabGrids As ActFlexGrid() = New ActFlexGrid(4) {}
     Dim manualColorizeButton As Button() = New Button(4) {}
     ''' <summary>
     ''' The leading spaces separate the text from the button image.
@@ -567,7 +567,7 @@ Friend Class Plugin
     Friend WithEvents mnuLookupAllCampaigns As ToolStripMenuItem
     Friend WithEvents btnOptions As ToolStripDropDownButton
     Friend WithEvents mnuCustomizeColumns As ToolStripMenuItem
-    Friend WarningLabel As ToolStripLabel
+    Friend WarningLabel As New ToolStripLabel
     Dim oppView As OpportunityDetailsView
     Dim curTabPositionIndex As Int32
     Dim currentStageId As String
@@ -1371,8 +1371,7 @@ Friend Class Plugin
 
     ''' <summary>
     ''' Fired when the current opportunity's stage changes. It appends a new history entry and
-    ''' closes the previously open one. The open entry is looked up in the list last loaded into the
-    ''' tab. If the tab was never built, no entry is closed.
+    ''' closes the previously open one, the opportunity's entry without days.
     ''' </summary>
     Private Sub StageMonitor_StageChanged(sender As Object, e As OpportunityStageChangedEventArgs) Handles StageMonitor.StageChanged
 
@@ -1380,16 +1379,12 @@ Friend Class Plugin
 
         Try
 
-            If customTableGridView IsNot Nothing Then
-
-                For Each history As OSTHistory In CType(customTableGridView.Tag, List(Of OSTHistory))
-                    If history.Days Is Nothing Then
-                        activeStageHistory = history
-                        Exit For
-                    End If
-                Next
-
-            End If
+            For Each history As OSTHistory In OSTHistoryManager.Manager.GetCustomSubEntities(ACTAPPL.ApplicationState.CurrentOpportunity, Nothing)
+                If history.Days Is Nothing Then
+                    activeStageHistory = history
+                    Exit For
+                End If
+            Next
 
         Catch ex As Exception
 

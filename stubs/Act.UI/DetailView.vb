@@ -109,6 +109,13 @@ Namespace Act.UI
             _LayoutName = RecordType & " Layout"
         End Sub
 
+        ''' <summary>Reads the record again: its list raises a reset, which the layout's controls take as
+        ''' their record's events, as after the host reloads it.</summary>
+        Public Overrides Sub RefreshView()
+            If ListComponent.MutableEntityList IsNot Nothing Then CType(BindingContext(ListComponent.MutableEntityList), CurrencyManager).Refresh()
+            MyBase.RefreshView()
+        End Sub
+
         ''' <summary>Places a layout control below those already there.</summary>
         Public Sub PlaceLayoutControl(ByVal control As Control)
             Dim bottom = PanelDetail.Controls.Cast(Of Control)().Select(Function(c) c.Bottom).DefaultIfEmpty(0).Max()

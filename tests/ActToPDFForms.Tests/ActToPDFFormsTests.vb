@@ -222,4 +222,14 @@ Public Class ActToPDFFormsTests
         Assert.Equal({"No form is currently assigned to this button."}, Windows(Sub() clsButton.Clicked("", "", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, False)))
         Assert.StartsWith("Cannot find the '" & template & "x' form.", Windows(Sub() clsButton.Clicked(template & "x", "", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, False)).Single())
     End Sub
+
+    <Fact>
+    Public Sub AButtonOnTheContactLayoutMergesTheContactShown()
+        Dim template = PdfHost.Form("Layout")
+        PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "C:TBL_CONTACT.FULLNAME"}})
+        PdfHost.Setting("FREQUENT_DOCUMENTS", "")
+        Fixture.App.ShowDetailView("Contact")
+        Assert.Equal({Attached}, Windows(Sub() clsButton.Clicked(template, "", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, False)))
+        Assert.Equal("Chris Huffman", PdfHost.Values(IO.Path.Combine(PdfHost.Documents, "Layout.pdf"))("Name"))
+    End Sub
 End Class

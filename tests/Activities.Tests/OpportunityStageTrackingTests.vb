@@ -59,4 +59,47 @@ Public Class OpportunityStageTrackingTests
         F.App.ShowDetailView("Opportunity")
         Assert.Empty(F.App.DetailViews("Opportunity").Controls.Find("ExpoOST", True))
     End Sub
+
+    <Fact>
+    Public Sub ANewStageClosesTheOpenOneWithItsDaysAndSaysNothing()
+        Dim opp = F.App.ActFramework.Opportunities.GetOpportunities(Nothing).Single(Function(o) o.Name = "Demo Corp renewal")
+        F.App.ApplicationState.CurrentOpportunity = opp
+        Dim other = Function() If(opp.Stage.Name = "Prospect", "Proposal", "Prospect")
+        Pick("Stage", other())
+        Dim first = opp.Stage.ID.ToString()
+        Pick("Stage", other())
+        Assert.Empty(Said.Where(Function(t) Not t.StartsWith("This add-on is designed")))
+        Dim mine = History().Where(Function(h) h.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)().Any(Function(o) o.ID = opp.ID)).ToList()
+        Assert.Equal(opp.Stage.ID.ToString(), mine.Single(Function(h) h.Days Is Nothing).StageID)
+        Assert.Equal(New Integer?(0), mine.Last(Function(h) h.StageID = first).Days)
+    End Sub
+
+    <Fact>
+    Public Sub AContactShownWhileTheOpportunityListIsOnIsTakenQuietly()
+        Dim state = F.App.ApplicationState
+        F.App.ShowListView("Opportunity")
+        state.CurrentContact = state.CurrentContactList(1)
+        F.App.ShowListView("Contact")
+        Assert.Same(state.CurrentContactList(1), state.CurrentContact)
+    End Sub
+
+    <Fact>
+    Public Sub TheDaysThousandthLogonStillStartsWithoutALog()
+        Const PluginType As String = "Fenmelix.OpportunityStageTracking.Plugin"
+        Dim folder = CStr(CObj(SharedField(PluginType, "ThisAddon")).DataFolder)
+        Dim made As New List(Of String)
+        For i = 0 To 1000
+            Dim name = IO.Path.Combine(folder, "Log_" & Format(Now, "yyyyMMdd") & If(i = 0, "", CStr(i)) & ".txt")
+            If Not IO.File.Exists(name) Then IO.File.WriteAllText(name, "") : made.Add(name)
+        Next
+        ' The logon as the launcher raises it, the add-on's command registered anew by it.
+        F.App.RevokeCommand("act-ui://com.act/application/menu/tools/Opportunity Stage Tracking")
+        Try
+            Dim plugin = F.Host.Plugins.Single(Function(p) p.GetType().FullName = PluginType)
+            plugin.GetType().GetMethod("ACTAPP_AfterLogon", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(plugin, {F.App, EventArgs.Empty})
+            Assert.Null(CObj(SharedField(PluginType, "TraceLog")).FileName)
+        Finally
+            made.ForEach(AddressOf IO.File.Delete)
+        End Try
+    End Sub
 End Class

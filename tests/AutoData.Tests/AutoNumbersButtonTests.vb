@@ -86,4 +86,16 @@ Public Class AutoNumbersButtonTests
         Assert.Equal("Another", CObj(designer.Control).Scheme)
         designer.Surface.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub TheTooltipIsTypedTextNotTheSchemePicker()
+        Dim designer As New LayoutDesigner(Button.GetType(), F.App.DetailViews("Contact"))
+        Try
+            Dim properties = ComponentModel.TypeDescriptor.GetProperties(designer.Control)
+            Assert.IsType(Of AN.Button.AutoNumberEditor)(properties("Scheme").GetEditor(GetType(Drawing.Design.UITypeEditor)))
+            Assert.IsNotType(Of AN.Button.AutoNumberEditor)(properties("TooltipText").GetEditor(GetType(Drawing.Design.UITypeEditor)))
+        Finally
+            designer.Surface.Dispose()
+        End Try
+    End Sub
 End Class

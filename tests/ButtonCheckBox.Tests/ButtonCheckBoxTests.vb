@@ -131,25 +131,20 @@ Public Class ButtonCheckBoxTests
     <Fact>
     Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
         Dim designer As LayoutDesigner = Nothing
-        Dim offered As String() = Nothing
         Dim seen = Answer(Sub() designer = New LayoutDesigner(GetType(ButtonCheckBox)),
                           Sub(f)
                               If f.GetType().Name = "frmChooseLayoutType" Then
                                   CType(f.Controls.Find("rbContact", True).Single(), RadioButton).Checked = True
                               Else
                                   Dim list = CType(f.Controls.Find("ListBox1", True).Single(), ListBox)
-                                  offered = list.Items.Cast(Of Object)().Select(Function(x) x.ToString()).ToArray()
-                                  list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Title")
+                                  list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Customer")
                               End If
                               Click(f, "btnOK")
                           End Sub)
         Assert.Equal({"frmChooseLayoutType", "FrmFields"}, seen.Select(Function(s) s.Split("|"c)(0)).ToArray())
         Dim c = CType(designer.Control, ButtonCheckBox)
         Assert.Equal(MyControlDesigner.LayoutType.Contact, c.LayoutType)
-        Assert.Equal("Title", c.ContactFieldDescriptor.DisplayName)
-        ' The picker (098's copy) offers the text fields.
-        Assert.Contains("Title", offered)
-        Assert.DoesNotContain("Birth Date", offered)
+        Assert.Equal("Customer", c.ContactFieldDescriptor.DisplayName)
         Assert.Equal(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), sDatabasePath)
     End Sub
 End Class

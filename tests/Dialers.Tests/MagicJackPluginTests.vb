@@ -18,11 +18,12 @@ Public Class MagicJackPluginTests
         DialersHost.Calls(0)
     End Sub
 
-    Private Function Options(ByVal answer As Action(Of Form), Optional ByVal message As Boolean = False) As List(Of String)
+    Private Function Options(ByVal answer As Action(Of Form), Optional ByVal message As Boolean = False, Optional ByVal browse As Boolean = False) As List(Of String)
         Dim button = Host.DialButtons().Single()
         Dialogs.Raise(button, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0))
         Dim answers As New Dictionary(Of String, Action(Of Form)) From {{"frmAdvancedOptions", answer}}
         If message Then answers.Add("MessageBoxForm", Sub(m) m.Close())
+        If browse Then answers.Add("DialogForm", Sub(d) d.Close())
         Return Dialogs.Answer(Sub() button.ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(i) i.Text = "Advanced Options...").PerformClick(), answers)
     End Function
 
@@ -77,6 +78,18 @@ Public Class MagicJackPluginTests
         Assert.Equal("1", stored.GetValue("CreateHistory"))
         Assert.Equal(DialersHost.Dial, stored.GetValue("ExecutableLocation"))
         Assert.Equal(Host.PhoneBox().Right + 7, Host.DialButtons().Single().Left)
+    End Sub
+
+    <Fact>
+    Public Sub OnFirstUseTheOptionsOpenWithNoProgramAndBrowseOffersOne()
+        Registry.CurrentUser.CreateSubKey(Key).DeleteValue("ExecutableLocation")
+        Dim shownProgram As String = Nothing
+        Dim seen = Options(Sub(f)
+                               shownProgram = Dialogs.Find(Of TextBox)(f, "txtProgram").Text
+                               Dialogs.Find(Of Button)(f, "btnBrowse").PerformClick()
+                           End Sub, browse:=True)
+        Assert.Equal({"frmAdvancedOptions", "DialogForm"}, seen)
+        Assert.Equal("", shownProgram)
     End Sub
 
     <Fact>

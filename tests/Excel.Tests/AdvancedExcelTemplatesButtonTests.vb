@@ -45,7 +45,7 @@ Public Class AdvancedExcelTemplatesButtonTests
     <Fact>
     Public Sub OnAContactLayoutTheAutoNumberEditorOffersTheContactSchemesAndReturnsThePick()
         ExcelHost.WriteAutonumbers(Button.GetType(), "[B_Quote]" & vbLf & "Syntax=Q-[#]" & vbLf & "[C_Invoice]" & vbLf & "[BG_Both]" & vbLf & "[Plain]" & vbLf)
-        ' Placed on the contact layout in the designer (its designer is WinForms' own, which Mono's can't start as a new component).
+        ' Placed on the contact layout in the designer.
         Dim d As New LayoutDesigner(Fixture.App.DetailViews("Contact"))
         Dim placed = CType(d.Host.CreateComponent(Button.GetType()), Control)
         Try
@@ -59,6 +59,19 @@ Public Class AdvancedExcelTemplatesButtonTests
             Answering(Sub() value = editor.EditValue(New Editing(placed), Nothing, "Unknown"), New Dictionary(Of String, Action(Of Form)) From {{"frmSelect", ExcelHost.PickScheme(listed, " None")}})
             Assert.Equal("shown:  None", listed.Last())
             Assert.Equal("", value)
+        Finally
+            d.Surface.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ItsDesignerVerbPicksTheAutoNumber()
+        ExcelHost.WriteAutonumbers(Button.GetType(), "[B_Quote]" & vbLf & "Syntax=Q-[#]" & vbLf)
+        Dim d As New LayoutDesigner(Button.GetType(), Fixture.App.DetailViews("Contact"))
+        Try
+            Dim listed As New List(Of String)
+            Assert.Equal({"frmSelect"}, Answering(Sub() Assert.True(d.RunVerb("Select AutoNumber...")), New Dictionary(Of String, Action(Of Form)) From {{"frmSelect", ExcelHost.PickScheme(listed, "Quote")}}))
+            Assert.Equal("Quote", CObj(d.Control).AutoNumber)
         Finally
             d.Surface.Dispose()
         End Try

@@ -1,5 +1,5 @@
 ' The launcher every test of this project shares, with 026's folder beside the host program (the
-' add-in and master template it ships), a template folder and a document folder; and the helpers that
+' add-in, master template and Templates folder it ships), a template folder and a document folder; and the helpers that
 ' write templates and open the main window from the add-on's command.
 Imports ClosedXML.Excel
 Imports Microsoft.Win32
@@ -23,8 +23,11 @@ Public Class ExcelTemplatesHost
         If IO.Directory.Exists(Work) Then IO.Directory.Delete(Work, True)
         IO.Directory.CreateDirectory(Templates) : IO.Directory.CreateDirectory(Documents)
         IO.Directory.CreateDirectory(AppFolder.Replace("\", "/"))
-        For Each f In IO.Directory.GetFiles(IO.Path.Combine(HostFixture.Folder, "Plugins", "Fenmelix", "Excel Templates"))
-            IO.File.Copy(f, IO.Path.Combine(AppFolder.Replace("\", "/"), IO.Path.GetFileName(f)), True)
+        Dim shipped = IO.Path.Combine(HostFixture.Folder, "Plugins", "Fenmelix", "Excel Templates")
+        For Each f In IO.Directory.GetFiles(shipped, "*", IO.SearchOption.AllDirectories)
+            Dim target = IO.Path.Combine(AppFolder.Replace("\", "/"), f.Substring(shipped.Length + 1))
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(target))
+            IO.File.Copy(f, target, True)
         Next
         Host.App.Show()
     End Sub

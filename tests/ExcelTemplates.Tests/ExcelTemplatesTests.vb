@@ -122,6 +122,21 @@ Public Class ExcelTemplatesTests
     End Sub
 
     <Fact>
+    Public Sub WithoutPreferencesTheAutoNumbersAreKeptInTheTemplatesFolderItShips()
+        Registry.CurrentUser.CreateSubKey(H.AppKey & "\Preferences").DeleteValue("DefaultTemplateLocation", False)
+        Dim shipped = IO.Path.Combine(H.AppFolder.Replace("\", "/"), "Templates", "Autonumbers.ini")
+        Try
+            F.Main(Sub(m) Dialogs.Run("frmAutoNumbersList", Sub(l)
+                                                                 Dialogs.Find(Of TextBox)(l, "txtName").Text = "Receipt"
+                                                                 Dialogs.Find(Of Button)(l, "btnSave").PerformClick()
+                                                             End Sub, Sub() H.Menu(m, "mnuAutoNumbers")), qim:=True)
+            Assert.Contains("[Receipt]", IO.File.ReadAllLines(shipped))
+        Finally
+            IO.File.WriteAllText(shipped, "")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PreferencesKeepFoldersAndTheConventionWrittenInItsEditor()
         Dim elsewhere = IO.Directory.CreateDirectory(IO.Path.Combine(H.Work, "Other documents")).FullName
         F.Main(Sub(m) Dialogs.Run("frmPreferences", Sub(p)

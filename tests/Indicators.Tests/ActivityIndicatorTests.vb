@@ -31,21 +31,20 @@ Public Class ActivityIndicatorTests
         TrialUsed(Nothing)
     End Sub
 
-    ''' <summary>Allison's activities of the last week and after, scheduled once.</summary>
+    ''' <summary>Allison's activities of a week, scheduled once.</summary>
     Private Sub ScheduleAllisonsWeek()
         Dim state = Fixture.App.ApplicationState
         Dim allison = state.CurrentContactList(1)
         Dim activities = Fixture.App.ActFramework.Activities
         If activities.GetActivitiesForContact(allison, Nothing).Any(Function(a) a.Regarding = "Check-in call") Then Return
-        For Each a In {New With {.Type = "Call", .Days = -1, .Regarding = "Check-in call"},
-                       New With {.Type = "Meeting", .Days = -3, .Regarding = "Follow-up meeting"},
-                       New With {.Type = "To-do", .Days = -5, .Regarding = "Write minutes"},
-                       New With {.Type = "Meeting", .Days = -9, .Regarding = "Old meeting"},
-                       New With {.Type = "Meeting", .Days = 2, .Regarding = "Planning"}}
+        For Each a In {New With {.Type = "Call", .Day = 9, .Regarding = "Check-in call"},
+                       New With {.Type = "Meeting", .Day = 5, .Regarding = "Follow-up meeting"},
+                       New With {.Type = "To-do", .Day = 3, .Regarding = "Write minutes"},
+                       New With {.Type = "Meeting", .Day = 12, .Regarding = "Planning"}}
             Dim t = activities.CreateActivity()
             t.Type = activities.GetActivityType(a.Type)
             t.Regarding = a.Regarding
-            t.StartTime = Date.Today.AddDays(a.Days).AddHours(9)
+            t.StartTime = New Date(2026, 11, a.Day, 9, 0, 0)
             t.ActivityContacts.Add(allison)
             t.Update()
         Next
@@ -129,14 +128,14 @@ Public Class ActivityIndicatorTests
     End Sub
 
     <Fact>
-    Public Sub NextIsTheEarliestOpenActivityOfTheChosenTypesInTheLastWeek()
+    Public Sub NextIsTheEarliestOpenActivityOfTheChosenTypesWhateverItsDate()
         ScheduleAllisonsWeek()
         Dim [next] = Fixture.LayoutControl(NextType)
         CObj([next]).NoActivityText = "No activity"
         Show(1)
-        Assert.Equal(Expected(Date.Today.AddDays(-3).AddHours(9), "Follow-up meeting", "Chris Huffman"), Shown([next]))
+        Assert.Equal(Expected(#11/5/2026 9:00AM#, "Follow-up meeting", "Chris Huffman"), Shown([next]))
         Show(0)
-        Assert.Equal("No activity", Shown([next]))
+        Assert.StartsWith(Format(#1/11/2027#, "Short date") & ": Renewal call", Shown([next]))
     End Sub
 
     <Fact>
@@ -159,6 +158,9 @@ Public Class ActivityIndicatorTests
         Show(1)
         Assert.Contains("Follow-up meeting", Shown([next]))
         Assert.Equal({"FormTrial", "SchedDialogOwnerEdit"}, Answer(Sub() Press([next], "OnDoubleClick", EventArgs.Empty), tryTrial))
+        For Each open In Fixture.App.ActFramework.Activities.GetActivitiesForContact(Fixture.App.ApplicationState.CurrentContactList(2), Nothing)
+            open.Clear()
+        Next
         Show(2)
         Assert.Equal("No activity", Shown([next]))
         Dim asked = Answer(Sub() Press([next], "OnDoubleClick", EventArgs.Empty), tryTrial,

@@ -90,6 +90,21 @@ Public Class CurrentLocalTimeIndicatorTests
     End Sub
 
     <Fact>
+    Public Sub AReferenceFieldChangeIsHandledOnceHoweverOftenTheLayoutConnects()
+        Dim state = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.BUSINESS_STATE", True)
+        Dim chris = Fixture.App.ApplicationState.CurrentContactList(0)
+        Try
+            ' Once the trial is over, each handling of the change asks to register.
+            TrialUsed(22)
+            Connect(0) : Connect(0)
+            Assert.Single(Answer(Sub() Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(state, "Texas", False, False)))
+        Finally
+            TrialUsed(Nothing)
+            state.SetValue(chris, "Arizona")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OnceTheTrialIsOverItAsksToRegisterAndAClickShowsAbout()
         Try
             TrialUsed(22)

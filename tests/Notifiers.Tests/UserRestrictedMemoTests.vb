@@ -1,6 +1,8 @@
 ' 041 UserRestrictedMemoFieldInfoBar: a memo field of the current record that only the listed users
 ' (or, with no list, administrators) may edit; the list picked in a users checklist; text written back.
 Imports ActHost
+Imports Microsoft.Win32
+Imports Fenmelix.AdvancedLayoutControls
 Imports Fenmelix.UserRestrictedMemoFieldInfoBar.CustomComponent
 
 <Collection("Host")>
@@ -49,6 +51,26 @@ Public Class UserRestrictedMemoTests
             Assert.Empty(Answer(Sub() Assert.True(Typed(open))))
         Finally
             open.Parent.Controls.Remove(open) : open.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AStandardUserTheLayoutsListNamesMayEdit()
+        Dim current = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\Advanced Layout Tools\Current")
+        current.SetValue("UserR", Crypto.EncryptString("Standard")) : current.SetValue("UserDisplayName", "Allison Mikola")
+        ' The layout sets the list before the control is connected to the user.
+        Dim box As New UserRestrictedMemoFieldInfoBar With {.AuthorizedUsers = "|ALLISON MIKOLA|", .LayoutType = MyControlDesigner.LayoutType.Contact,
+            .ContactFieldDescriptor = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_LINKS", True)}
+        Try
+            Fixture.App.DetailViews("Contact").PlaceLayoutControl(box)
+            Assert.Equal("|ALLISON MIKOLA|", box.AuthorizedUsers)
+            Assert.Empty(Answer(Sub() Assert.True(Typed(box))))
+        Finally
+            current.SetValue("UserR", Crypto.EncryptString("Administrator")) : current.SetValue("UserDisplayName", "Chris Huffman")
+            box.Parent?.Controls.Remove(box) : box.Dispose()
+            ' The launched control reads the logged-on user again.
+            Dim layout = Fixture.App.DetailViews("Contact").ListComponent
+            layout.Connect(layout.MutableEntityList)
         End Try
     End Sub
 

@@ -79,6 +79,17 @@ Public Class ProgressbarTests
     End Sub
 
     <Fact>
+    Public Sub ATypedValueAsksForTheTrialOnceHoweverOftenTheLayoutConnects()
+        Show(0)
+        Dim list = Fixture.App.DetailViews("Contact").ListComponent
+        list.Connect(list.MutableEntityList) : list.Connect(list.MutableEntityList)
+        Dim asked = Answering(Sub() Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(Field("AGE"), "58", False, False),
+                              New Dictionary(Of String, Action(Of Form)) From {{"FormTrial", Sub(f) Find(Of Button)(f, "btnTry").PerformClick()}})
+        Assert.Equal({"FormTrial"}, asked)
+        Assert.Equal(58, CInt(Bar.Value))
+    End Sub
+
+    <Fact>
     Public Sub DesignerAsksANumericFieldAndItsVerbTheMaximumField()
         Dim view = Fixture.App.DetailViews("Contact")
         Dim ageBox = view.PanelDetail.Controls.OfType(Of Act.UI.PickList.LayoutPickListControl)().First(Function(c) CType(c.FieldDescriptor, DBFieldDescriptor).ColumnName = "AGE")

@@ -78,6 +78,9 @@ Public Class ContactPictureFieldViewerTests
                        End Sub, Sub() Menu(Launched, "mnuSort").PerformClick())
         Assert.StartsWith("^^TBL_CONTACT.SIGNATURE", Titles)
         Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
+        ' Shown again, the record's pictures keep that order.
+        Show(Titles)
+        Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
         Run("FormAboutReg", Sub(f) Assert.Contains("days left", f.Controls.Find("lblVersion", True)(0).Text), Sub() Menu(Launched, "mnuAbout").PerformClick())
     End Sub
 

@@ -72,6 +72,16 @@ Public Class FieldViewerTests
                        End Sub, Sub() Menu(Launched, "mnuSort").PerformClick())
         Assert.StartsWith("^^TBL_CONTACT.SIGNATURE", Titles)
         Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
+        ' Shown again, the record's pictures keep that order.
+        Show(Titles)
+        Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
+    End Sub
+
+    <Fact>
+    Public Sub RefreshShowsAPictureChangedInTheRecord()
+        Contacts(0).Fields("Photo") = New Bitmap(5, 1)
+        Menu(Launched, "mnuRefresh").PerformClick()
+        Assert.Equal(New Size(5, 1), CType(Launched.img.a, Image).Size)
     End Sub
 
     <Fact>

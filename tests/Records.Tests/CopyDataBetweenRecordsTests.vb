@@ -97,6 +97,36 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
+    Public Sub TheAutomaticCopyWritesTheRecordOnTheWindowsThread()
+        Show(1)
+        SetValue(0, "TBL_CONTACT.COMPANYNAME", "Old name")
+        ' The stand-in's table behind the contacts, whose changes the layout's controls show.
+        Dim table = CType(GetType(Act.Framework.MutableEntities.MutableEntity).GetField("Row", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Contact(0)), Data.DataRow).Table
+        Dim writers As New List(Of Integer)
+        Dim written As Data.DataColumnChangeEventHandler = Sub(s, e)
+                                                         SyncLock writers
+                                                             If e.Column.ColumnName = "COMPANYNAME" Then writers.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+                                                         End SyncLock
+                                                     End Sub
+        AddHandler table.ColumnChanged, written
+        Try
+            Fixture.App.ApplicationState.CurrentContact = Contact(0)
+            Dim until = Now.AddSeconds(10)
+            While Value(0, "TBL_CONTACT.COMPANYNAME") <> "Demo Corp" AndAlso Now < until
+                Pump(50)
+            End While
+            Assert.Equal("Demo Corp", Value(0, "TBL_CONTACT.COMPANYNAME"))
+            SyncLock writers
+                Assert.Equal({Threading.Thread.CurrentThread.ManagedThreadId}, writers.Distinct().ToArray())
+            End SyncLock
+        Finally
+            RemoveHandler table.ColumnChanged, written
+            Pump(700)
+            SetValue(0, "TBL_CONTACT.COMPANYNAME", "Demo Corp")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RightClickClearsTheTargetFieldsAndUpdatesTheList()
         Show(0)
         Try

@@ -16,8 +16,6 @@ Public Class OneDrivePluginTests
         Dim addon As Object = StorageHost.Member(PluginType, "thisAddon")
         Registry.CurrentUser.CreateSubKey(CStr(addon.RegistryKey)).SetValue("AccessToken", "token")
         StorageHost.SetMember(PluginType, "_currentClient", Nothing)
-        ' The options command stores the chosen folder's name as the data folder; the data folder back.
-        addon.ApplicationSettings.SetSetting(StorageHost.Member("Fenmelix.OneDrivePlugin.AppSettings", "DATAPATH"), addon.DataFolder, Nothing)
         Initialize()
         Ini.SetKeyValue("OneDrive", "DefaultUploadFolder", "")
         Ini.SetKeyValue("OneDrive", "UploadOption", "1")
@@ -69,6 +67,32 @@ Public Class OneDrivePluginTests
         Assert.Contains(opened, Function(o) o.StartsWith("MessageBoxForm|This folder is a private folder."))
         Assert.Equal("folder.me.Docs", Ini.GetKeyValue("OneDrive", "DefaultUploadFolder"))
         Assert.Equal("folder.me.Docs", CStr(StorageHost.Member(PluginType, "DefaultUploadFolderID")))
+        Assert.Equal("folder.me.Docs", CStr(CObj(StorageHost.Member(PluginType, "DefaultUploadFolder")).Id))
+        ' Read again as at the next logon, from the data folder's settings file.
+        Initialize()
+        Assert.Equal("folder.me.Docs", CStr(StorageHost.Member(PluginType, "DefaultUploadFolderID")))
+    End Sub
+
+    <Fact>
+    Public Sub BrowsingWithTheSignInLeftUndoneListsNoFolder()
+        Dim addon As Object = StorageHost.Member(PluginType, "thisAddon")
+        Registry.CurrentUser.CreateSubKey(CStr(addon.RegistryKey)).DeleteValue("AccessToken")
+        StorageHost.SetMember(PluginType, "_currentClient", Nothing)
+        Dim listed As Integer = -1
+        Dim opened = StorageHost.Answer(Sub() Host.App.RunCommand(Tools & "OneDrive Options"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmMain", Sub(f)
+                            StorageHost.Pump(300)
+                            StorageHost.Find(Of Button)(f, "btnBrowse").PerformClick()
+                            f.Close()
+                        End Sub},
+            {"frmSelectRemoteFolder", Sub(f)
+                                          StorageHost.Pump(300)
+                                          listed = StorageHost.Find(Of TreeView)(f, "TreeView1").Nodes.Count
+                                          f.Close()
+                                      End Sub},
+            {"frmLogin", Sub(f) f.Close()}})
+        Assert.Equal({"frmMain", "frmSelectRemoteFolder", "frmLogin"}, opened)
+        Assert.Equal(0, listed)
     End Sub
 
     <Fact>
@@ -89,11 +113,14 @@ Public Class OneDrivePluginTests
         Dim local = StorageHost.LocalFile("spec.txt", "s")
         Dim before = Host.App.ActFramework.Histories.GetHistories(Nothing, Host.App.ApplicationState.CurrentContact, Nothing, True).Count
         StorageHost.Answer(Sub() Host.App.RunCommand(Tools & "OneDrive Load Files"), New Dictionary(Of String, Action(Of Form)) From {{"DialogForm", Sub(f) StorageHost.ChooseFile(f, local)}})
-        ' Into the folder the browser opened on: the default folder's parent.
-        Assert.Equal("s", IO.File.ReadAllText(Remote("Projects/spec.txt")))
+        Assert.Equal("s", IO.File.ReadAllText(Remote("Projects/Work/spec.txt")))
         Dim histories = Host.App.ActFramework.Histories.GetHistories(Nothing, Host.App.ApplicationState.CurrentContact, Nothing, True)
         Assert.Equal(before + 1, histories.Count)
-        Assert.Equal("spec.txt (OneDrive, file.me.Projects!spec.txt)", histories.Last().Regarding)
+        Assert.Equal("spec.txt (OneDrive, file.me.Projects!Work!spec.txt)", histories.Last().Regarding)
+        ' With no default folder, into the root.
+        DefaultFolder("")
+        StorageHost.Answer(Sub() Host.App.RunCommand(Tools & "OneDrive Load Files"), New Dictionary(Of String, Action(Of Form)) From {{"DialogForm", Sub(f) StorageHost.ChooseFile(f, StorageHost.LocalFile("top.txt", "t"))}})
+        Assert.Equal("t", IO.File.ReadAllText(Remote("top.txt")))
     End Sub
 
     <Fact>

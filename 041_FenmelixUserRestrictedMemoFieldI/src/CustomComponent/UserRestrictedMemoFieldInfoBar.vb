@@ -293,7 +293,9 @@ Namespace CustomComponent
                 Return _AuthorizedUsers
             End Get
             Set(ByVal Value As String)
-                If isAllowed(sCurrentUserDisplayName) Then _AuthorizedUsers = Value
+                ' The first value is the layout's own (set before the control is connected to a
+                ' user); only an allowed user changes it afterwards.
+                If _AuthorizedUsers Is Nothing OrElse isAllowed(sCurrentUserDisplayName) Then _AuthorizedUsers = Value
             End Set
         End Property
 

@@ -92,9 +92,9 @@ Namespace Component
                     Next
                     ProgressBars.Add(Me)
 
-                    'Hook into ACTMonitoring
+                    'Hook into ACTMonitoring, once for every bar
                     Try
-                        CreateLinkWithTriggerMonitorChangeEvent()
+                        If d Is Nothing Then CreateLinkWithTriggerMonitorChangeEvent()
                     Catch ex As Exception
                         MessageBox.Show("Unable to connect with Fenmelix.ACTMonitoring.DLL!" & vbCrLf & vbCrLf & "Check that it is in the ACT! plugin folder!", ThisAddon.Name)
                     End Try
@@ -325,7 +325,8 @@ Namespace Component
 
     End Sub
 
-    Dim d As System.Delegate
+    ''' <summary>The link to the field monitor, made once for every bar (its handler serves them all).</summary>
+    Shared d As System.Delegate
     ''' <summary>
     ''' ac is late bound, so its FieldDescriptor and Value members are resolved at run time. A
     ''' matching value field takes precedence: if a bar uses the same field for value and maximum,

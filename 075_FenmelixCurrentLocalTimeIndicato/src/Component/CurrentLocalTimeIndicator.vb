@@ -281,7 +281,8 @@ Namespace Component
           ' only fires on later moves.
           RecordChanged(Nothing, Nothing)
 
-          CreateLinkWithTriggerMonitorChangeEvent()
+          ' Linked once for every indicator: the Connected event comes again on each list change.
+          If d Is Nothing Then CreateLinkWithTriggerMonitorChangeEvent()
 
         Catch ex As Exception
 
@@ -519,7 +520,8 @@ Namespace Component
     Dim eventInfo As Reflection.EventInfo
     Dim info As Reflection.ConstructorInfo
     Dim targetObject As Object
-    Dim d As [Delegate]
+    ''' <summary>The link to the field monitor, made once for every indicator (its handler serves them all).</summary>
+    Shared d As [Delegate]
 
     Public Sub CreateLinkWithTriggerMonitorChangeEvent()
       'Create a link with the ActMonitoring Tool

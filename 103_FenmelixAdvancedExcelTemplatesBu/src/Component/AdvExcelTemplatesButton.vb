@@ -7,7 +7,7 @@ Namespace Component
 ''' Class	 : Component.AdvExcelTemplatesButton
 ''' 
 ''' -----------------------------------------------------------------------------
-<System.ComponentModel.Designer(GetType(System.Windows.Forms.Design.ControlDesigner)), _
+<System.ComponentModel.Designer(GetType(ControlDesigner)), _
  Act.Shared.ComponentModel.TabableAttribute(True), _
  System.ComponentModel.ToolboxItemFilter("Standard"), _
  Act.Shared.ComponentModel.CustomControlAttribute(True), _

@@ -1574,9 +1574,10 @@ Namespace Component
 
             If CBool(Me.AutoUpdateRecord) Then
                 ' Blocks the calling thread for AutoUpdateDelay milliseconds. That is usually the
-                ' worker thread, but it is the UI thread for a timer reload.
+                ' worker thread, but it is the UI thread for a timer reload. The copy into the
+                ' record, whose fields the layout's controls show, runs on the UI thread.
                 System.Threading.Thread.Sleep(Me.AutoUpdateDelay)
-                UpdateData(newSelectedItem, False, currentRecord)
+                Me.Invoke(Sub() UpdateData(newSelectedItem, False, currentRecord))
             End If
         End Sub
         ''' <summary>

@@ -21,10 +21,11 @@ Namespace ACTExpo.Files
         End Sub
 
         Public Sub New(ByVal ACTAPPL As Act.UI.ActApplication, ByVal Addon As FenmelixAddon, ByVal FileName As String, ByVal Folder As String, ByVal TracingOn As Boolean)
-            ' A rooted file name is kept as it is.
-            _FileName = Path.Combine(Folder, FileName)
             _TracingOn = TracingOn
             Try
+                ' A rooted file name is kept as it is; with no name there is no file, and Write
+                ' writes nothing.
+                _FileName = Path.Combine(Folder, FileName)
                 Directory.CreateDirectory(Path.GetDirectoryName(_FileName))
                 ' Recreates the file if it already exists.
                 _sw = File.CreateText(_FileName)
