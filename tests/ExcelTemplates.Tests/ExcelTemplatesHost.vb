@@ -22,6 +22,8 @@ Public Class ExcelTemplatesHost
     Public Sub New()
         If IO.Directory.Exists(Work) Then IO.Directory.Delete(Work, True)
         IO.Directory.CreateDirectory(Templates) : IO.Directory.CreateDirectory(Documents)
+        ' The add-on's folder as it ships, whatever an earlier run left there.
+        If IO.Directory.Exists(AppFolder.Replace("\", "/")) Then IO.Directory.Delete(AppFolder.Replace("\", "/"), True)
         IO.Directory.CreateDirectory(AppFolder.Replace("\", "/"))
         Dim shipped = IO.Path.Combine(HostFixture.Folder, "Plugins", "Fenmelix", "Excel Templates")
         For Each f In IO.Directory.GetFiles(shipped, "*", IO.SearchOption.AllDirectories)
