@@ -72,13 +72,6 @@ Namespace Act.Framework.Contacts
             Return table.Rows.Cast(Of DataRow)().Select(Function(r) New CompanyContactMapItem(r("COMPANYFIELD").ToString(), r("CONTACTFIELD").ToString())).ToArray()
         End Function
 
-        ''' <summary>A new contact record; its Update adds it to the database.</summary>
-        Public Function CreateContact() As Contact
-            Dim row = Framework.Store.Table("TBL_CONTACT").NewRow()
-            row("ID") = Guid.NewGuid()
-            Return New Contact(Framework, row)
-        End Function
-
         Public Function GetContactAsContactList(ByVal contact As Contact) As ContactList
             Return New ContactList({contact})
         End Function
