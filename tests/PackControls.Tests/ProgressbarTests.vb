@@ -68,10 +68,10 @@ Public Class ProgressbarTests
         Fixture.App.DetailViews("Contact").PlaceLayoutControl(other)
         Try
             Show(0)
-            Dim asked = Answering(Sub() Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(Field("AGE"), "58", False, False),
+            Dim asked = Answering(Sub() Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(Field("AGE"), "59", False, False),
                                   New Dictionary(Of String, Action(Of Form)) From {{"FormTrial", Sub(f) Find(Of Button)(f, "btnTry").PerformClick()}})
             Assert.Equal({"FormTrial"}, asked)
-            Assert.Equal(58, CInt(Bar.Value))
+            Assert.Equal(59, CInt(Bar.Value))
         Finally
             other.Parent.Controls.Remove(other) : other.Dispose()
         End Try
