@@ -12,6 +12,7 @@ Friend Class ActivityThread
   Private curActivity As Activity = Nothing
   Private WithEvents _ActivityIndicator As Component.LastActivityIndicator
   Private bStop As Boolean = False
+  Private ui As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
 
   Public Sub New(ByVal ACTAPPL As Act.UI.ActApplication, ByVal CurrentRecord As Object, ByVal ActivityIndicator As Component.LastActivityIndicator)
     _ACTAPPL = ACTAPPL
@@ -72,7 +73,9 @@ Friend Class ActivityThread
 
         End Try
         If Not allActivities Is Nothing Then If allActivities.Count > 0 Then curActivity = allActivities(0)
-        _ActivityIndicator.Timer.Enabled = False
+        ' Mono keeps its timers in a list only their own thread may change (Windows' timer takes a stop
+        ' from another thread itself): the stop goes to the thread that started this lookup.
+        If ui IsNot Nothing Then ui.Send(Sub(x) _ActivityIndicator.Timer.Enabled = False, Nothing) Else _ActivityIndicator.Timer.Enabled = False
         ' bStop is set when the indicator is disposed, so the result is not written to a disposed
         ' control.
         If Not bStop Then

@@ -13,6 +13,7 @@ Class ActivityThread
     Dim curActivity As Activity = Nothing
     WithEvents _ActivityIndicator As Component.NextActivityIndicator
     Dim bStop As Boolean = False
+    Dim ui As SynchronizationContext = SynchronizationContext.Current
     Public Sub New(ByVal ACTAPPL As ActApplication, ByVal CurrentRecord As Object, ByVal ActivityIndicator As Component.NextActivityIndicator)
         _ACTAPPL = ACTAPPL
         _CurrentRecord = CurrentRecord
@@ -79,7 +80,9 @@ Class ActivityThread
                     ' earliest matching activity.
                     Me.curActivity = activities(0)
                 End If
-                _ActivityIndicator.Timer.Enabled = False
+                ' Mono keeps its timers in a list only their own thread may change (Windows' timer takes a stop
+                ' from another thread itself): the stop goes to the thread that started this lookup.
+                If ui IsNot Nothing Then ui.Send(Sub(x) _ActivityIndicator.Timer.Enabled = False, Nothing) Else _ActivityIndicator.Timer.Enabled = False
                 'try not to access the textbox if the form has been closed
                 If bStop Then Exit Sub
                 'No (more) Events found

@@ -61,11 +61,12 @@ Public Class ActivityIndicatorTests
         Designers.ForEach(Sub(d) d.Surface.Dispose())
     End Sub
 
-    ''' <summary>Waits for the worker thread's result: the text once it is no longer empty (the busy
-    ''' dots only move while the window's messages are handled, which this leaves out).</summary>
+    ''' <summary>Waits for the worker thread's result, the window's messages handled meanwhile (the
+    ''' thread stops the busy dots' timer on this thread): the text once it is more than dots.</summary>
     Private Shared Function Shown(ByVal indicator As Control) As String
         Dim until = Now.AddSeconds(10)
         Do While Now < until AndAlso If(indicator.Text, "").Trim("."c) = ""
+            Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
         Threading.Thread.Sleep(50)
