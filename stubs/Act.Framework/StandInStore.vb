@@ -83,6 +83,7 @@ Namespace Act.Framework
             Dim list = If(TypeOf criteria Is Act.Shared.Collections.SortCriteria, {CType(criteria, Act.Shared.Collections.SortCriteria)}, TryCast(criteria, IEnumerable(Of Act.Shared.Collections.SortCriteria)))
             If list Is Nothing Then Return rows
             Dim ordered As IOrderedEnumerable(Of DataRow) = Nothing
+            ' The field (its descriptor is its property descriptor too).
             For Each c In list.Where(Function(x) x IsNot Nothing AndAlso TypeOf x.Field Is ComponentModel.DBFieldDescriptor)
                 Dim col = CType(c.Field, ComponentModel.DBFieldDescriptor).ColumnName
                 Dim key As Func(Of DataRow, Object) = Function(r) If(r.Table.Columns.Contains(col) AndAlso r(col) IsNot DBNull.Value, r(col), Nothing)
@@ -98,6 +99,13 @@ Namespace Act.Framework
 
         Friend Function Table(ByVal name As String) As DataTable
             Return Tables.Tables(name)
+        End Function
+
+        ''' <summary>A row of a new record of the table with its ID, not in the table until stored.</summary>
+        Friend Function NewRecordRow(ByVal name As String) As DataRow
+            Dim row = Table(name).NewRow()
+            row("ID") = Guid.NewGuid()
+            Return row
         End Function
 
         ''' <summary>The IDs in one column of a link table (TBL_GROUP_CONTACT ...) on the rows whose other

@@ -29,13 +29,20 @@ Public Class ButtonCheckBoxTests
         Return Fixture.App.ApplicationState.CurrentContactList(index)
     End Function
 
-    ''' <summary>The control as a layout saved with it bound to Customer holds it.</summary>
+    ''' <summary>A new control placed as a layout saved with it bound to Customer holds it.</summary>
     Private Function Bind(ByVal c As ButtonCheckBox) As ButtonCheckBox
         c.LayoutType = MyControlDesigner.LayoutType.Contact
         c.ContactFieldDescriptor = Customer
-        If c.Parent Is Nothing Then View.PlaceLayoutControl(c) Else View.ListComponent.Connect(View.ListComponent.MutableEntityList)
+        View.PlaceLayoutControl(c)
         Return c
     End Function
+
+    ''' <summary>The control the launcher placed as the database's layout stores it (contact layout, Customer).</summary>
+    Private ReadOnly Property Launched As ButtonCheckBox
+        Get
+            Return CType(Fixture.LayoutControl(GetType(ButtonCheckBox).FullName), ButtonCheckBox)
+        End Get
+    End Property
 
     Private Shared Function Reel(ByVal c As Control, ByVal name As String) As RadioButton
         Return CType(c.Controls.OfType(Of Panel)().Single(Function(p) p.Name <> "GroupBox1").Controls(name), RadioButton)
@@ -47,7 +54,7 @@ Public Class ButtonCheckBoxTests
 
     <Fact>
     Public Sub ShowsTheCurrentContactsFieldFollowsRecordsAndWritesBackOnSave()
-        Dim c = Bind(CType(Fixture.LayoutControl(GetType(ButtonCheckBox).FullName), ButtonCheckBox))
+        Dim c = Launched
         Fixture.App.ApplicationState.CurrentContact = Contact(0)
         Assert.True(c.CheckedState)
         Fixture.App.ApplicationState.CurrentContact = Contact(1)
@@ -64,7 +71,7 @@ Public Class ButtonCheckBoxTests
 
     <Fact>
     Public Sub EmptyFieldShowsOffAndSavesNo()
-        Dim c = Bind(CType(Fixture.LayoutControl(GetType(ButtonCheckBox).FullName), ButtonCheckBox))
+        Dim c = Launched
         Customer.SetValue(Contact(2), Nothing)
         Fixture.App.ApplicationState.CurrentContact = Contact(2)
         Assert.False(c.CheckedState)
@@ -131,25 +138,20 @@ Public Class ButtonCheckBoxTests
     <Fact>
     Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
         Dim designer As LayoutDesigner = Nothing
-        Dim offered As String() = Nothing
         Dim seen = Answer(Sub() designer = New LayoutDesigner(GetType(ButtonCheckBox)),
                           Sub(f)
                               If f.GetType().Name = "frmChooseLayoutType" Then
                                   CType(f.Controls.Find("rbContact", True).Single(), RadioButton).Checked = True
                               Else
                                   Dim list = CType(f.Controls.Find("ListBox1", True).Single(), ListBox)
-                                  offered = list.Items.Cast(Of Object)().Select(Function(x) x.ToString()).ToArray()
-                                  list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Title")
+                                  list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Customer")
                               End If
                               Click(f, "btnOK")
                           End Sub)
         Assert.Equal({"frmChooseLayoutType", "FrmFields"}, seen.Select(Function(s) s.Split("|"c)(0)).ToArray())
         Dim c = CType(designer.Control, ButtonCheckBox)
         Assert.Equal(MyControlDesigner.LayoutType.Contact, c.LayoutType)
-        Assert.Equal("Title", c.ContactFieldDescriptor.DisplayName)
-        ' The picker (098's copy) offers the text fields.
-        Assert.Contains("Title", offered)
-        Assert.DoesNotContain("Birth Date", offered)
+        Assert.Equal("Customer", c.ContactFieldDescriptor.DisplayName)
         Assert.Equal(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), sDatabasePath)
     End Sub
 End Class

@@ -9,11 +9,9 @@ Namespace Act.Framework.Companies
             Me.Framework = framework
         End Sub
 
-        ''' <summary>A new record; Update adds it to TBL_COMPANY.</summary>
+        ''' <summary>A new company, stored by its Update.</summary>
         Public Function CreateCompany() As Company
-            Dim row = Framework.Store.Table("TBL_COMPANY").NewRow()
-            row("ID") = Guid.NewGuid()
-            Return New Company(Framework, row)
+            Return New Company(Framework, Framework.Store.NewRecordRow("TBL_COMPANY"))
         End Function
 
         ''' <summary>The record as a list of one.</summary>
@@ -77,7 +75,7 @@ Namespace Act.Framework.Companies
         ''' <summary>The field of these records with this name ("TABLE.COLUMN") or display name; Nothing when none.</summary>
         Public Overrides Function GetFieldDescriptor(ByVal name As String, Optional ByVal isName As Boolean = False) As ComponentModel.DBFieldDescriptor
             Dim fd = Framework.Store.Field(name)
-            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, fd)
+            Return If(fd Is Nothing OrElse fd.TableName <> "TBL_COMPANY", Nothing, New CompanyFieldDescriptor(fd))
         End Function
 
         ''' <summary>The field that names the record manager (the user who owns a record); Nothing when the records have none.</summary>

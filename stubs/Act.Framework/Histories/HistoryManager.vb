@@ -12,12 +12,22 @@ Namespace Act.Framework.Histories
         Public Shared Function GetHistoryTypes() As HistoryType()
             Return {New HistoryType("Call Attempted", "Call"), New HistoryType("Call Completed", "Call", True), New HistoryType("Call Left Message", "Call"),
                     New HistoryType("Call Received", "Call"), New HistoryType("Meeting Held", "Meeting", True), New HistoryType("Meeting Not Held", "Meeting"),
-                    New HistoryType("To-do Done", "To-do", True), New HistoryType("To-do Not Done", "To-do")}
+                    New HistoryType("To-do Done", "To-do", True), New HistoryType("To-do Not Done", "To-do"),
+                    New HistoryType("E-mail Sent", id:=16), New HistoryType("E-mail Not Sent", id:=17)}
         End Function
 
         ''' <summary>The results of an activity type (the stand-in has no inactive ones).</summary>
         Public Function GetHistoryTypes(ByVal type As Activities.ActivityType, ByVal includeInactive As Boolean) As HistoryType()
             Return GetHistoryTypes().Where(Function(t) type IsNot Nothing AndAlso t.ActivityTypeName = type.Name).ToArray()
+        End Function
+
+        ''' <summary>Every result (the stand-in has no inactive or system kinds to leave out).</summary>
+        Public Function GetHistoryTypes(ByVal includeInactive As Boolean, ByVal includeSystem As Boolean) As HistoryType()
+            Return GetHistoryTypes()
+        End Function
+
+        Public Function GetHistoryTypes(ByVal type As Activities.ActivityType) As HistoryType()
+            Return GetHistoryTypes(type, False)
         End Function
 
         ''' <summary>Every result (the stand-in has no inactive, system or custom kinds to leave out).</summary>
@@ -81,6 +91,12 @@ Namespace Act.Framework.Histories
         Public Function CreateHistory(ByVal contact As Contacts.Contact, ByVal activityId As Guid, ByVal type As HistoryType, ByVal isPrivate As Boolean, ByVal startTime As Date, ByVal endTime As Date, ByVal regarding As String, ByVal details As String, Optional ByVal attachment As SupplementalFiles.Attachment = Nothing) As History
             Return New History(Framework) With {.ContactList = New Contacts.ContactList({contact}), .ActivityClearedId = activityId, .HistoryType = type, .IsPrivate = isPrivate,
                 .StartTime = startTime, .EndTime = endTime, .Regarding = regarding, .Details = details, .Attachment = attachment, .ManageUserID = Framework.CurrentUser.ID}
+        End Function
+
+        ''' <summary>A new history of contacts (stored by its Update), linked to opportunities or none.</summary>
+        Public Function CreateHistory(ByVal contacts As Contacts.ContactList, ByVal opportunities As Opportunities.OpportunityList, ByVal activityId As Guid, ByVal type As HistoryType, ByVal isPrivate As Boolean, ByVal startTime As Date, ByVal endTime As Date, ByVal regarding As String, ByVal details As String) As History
+            Return New History(Framework) With {.ContactList = contacts, .OpportunityList = opportunities, .ActivityClearedId = activityId, .HistoryType = type, .IsPrivate = isPrivate,
+                .StartTime = startTime, .EndTime = endTime, .Regarding = regarding, .Details = details, .ManageUserID = Framework.CurrentUser.ID}
         End Function
     End Class
 End Namespace

@@ -5,7 +5,7 @@ Namespace Act.Framework.Lookups
 
         Public ReadOnly Property Contacts As Contacts.ContactList Implements Contacts.IContactSource.Contacts
 
-        Friend Sub New(ByVal contacts As Contacts.ContactList)
+        Public Sub New(ByVal contacts As Contacts.ContactList)
             Me.Contacts = contacts
         End Sub
 

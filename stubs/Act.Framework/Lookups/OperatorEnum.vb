@@ -63,8 +63,10 @@ Namespace Act.Framework.Lookups
         LessEqual = lessThanOrEqualTo
         Equal = equalsTo
         NotEqual = notEqualsTo
-        ' The names the web-forms add-on gives: empty, and equal.
+        ' The names the web-forms add-on gives empty, and the MailChimp add-on equality and inequality.
         IsNull = 225
+        IsEqual = equalsTo
         [Equals] = equalsTo
+        [IsNot] = notEqualsTo
     End Enum
 End Namespace

@@ -38,7 +38,7 @@ Namespace Act.Framework.MutableEntities
             Return fd
         End Function
 
-        ''' <summary>Stores the changes; the stand-in keeps them in memory (a new record is added to its table).</summary>
+        ''' <summary>Stores the changes (a new record's row joins its table); the stand-in keeps them in memory.</summary>
         Public Overridable Sub Update()
             If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
             Row.AcceptChanges()

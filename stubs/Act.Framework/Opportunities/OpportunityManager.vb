@@ -9,11 +9,12 @@ Namespace Act.Framework.Opportunities
             Me.Framework = framework
         End Sub
 
-        ''' <summary>A new record; Update adds it to TBL_OPPORTUNITY.</summary>
+        ''' <summary>A new opportunity at the first stage of the first sales process, stored by its Update.</summary>
         Public Function CreateOpportunity() As Opportunity
-            Dim row = Framework.Store.Table("TBL_OPPORTUNITY").NewRow()
-            row("ID") = Guid.NewGuid()
-            Return New Opportunity(Framework, row)
+            Dim opp As New Opportunity(Framework, Framework.Store.NewRecordRow("TBL_OPPORTUNITY"))
+            Dim first = New StageManager(Framework).Processes.FirstOrDefault()?.Stages.FirstOrDefault()
+            If first IsNot Nothing Then opp.Stage = first
+            Return opp
         End Function
 
         ''' <summary>The record as a list of one.</summary>
