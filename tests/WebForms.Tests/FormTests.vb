@@ -125,4 +125,25 @@ Public Class MainWindowTests
         Assert.Equal({"MessageBoxForm|A form with this name already exists. Please choose another name.", "MessageBoxForm|You need to give the form a name!", "frmNewName", "frmMain"}, opened)
         Assert.Equal({"First", "Second"}, FormNames(user))
     End Sub
+
+    <Fact>
+    Public Sub ASeriesOfTwoFormsIsSavedOnTheService()
+        Dim user = Host.Account()
+        Dim first = Host.NewForm(user, "Step one", {WebFormsHost.Field("TBL_CONTACT.LASTNAME", "Last Name")})
+        Dim second = Host.NewForm(user, "Step two", {WebFormsHost.Field("TBL_CONTACT.EMAIL", "E-mail")})
+        Dim opened = Host.Main(Sub(f) WebFormsHost.Menu(f, "mnuNewFormSeries"), New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmAddFormSeries", Function(f)
+                                     WebFormsHost.Find(Of TextBox)(f, "txtName").Text = "Sign-up"
+                                     WebFormsHost.Find(Of Button)(f, "btnNext").PerformClick()
+                                     ' The second form is refused until one is picked.
+                                     WebFormsHost.Find(Of ComboBox)(f, "cboForm1").SelectedIndex = 1
+                                     WebFormsHost.Find(Of Button)(f, "btnNext").PerformClick()
+                                     WebFormsHost.Find(Of ComboBox)(f, "cboForm2").SelectedIndex = 2
+                                     WebFormsHost.Find(Of Button)(f, "btnNext").PerformClick()
+                                     Return True
+                                 End Function}})
+        Assert.Equal({"MessageBoxForm|A series needs to have at least 2 forms. You need to select a form #2!", "MessageBoxForm|Your new form series has been successfully saved on online-service.example", "frmAddFormSeries", "frmMain"}, opened)
+        Dim series = Host.Client.GetFormSeriess(user.APIKey, CStr(WebFormsHost.Member("Plugin", "CoreDatabaseName"))).Single()
+        Assert.Equal({"Sign-up", first.ID, second.ID}, {series.Name, series.Form1ID, series.Form2ID})
+    End Sub
 End Class

@@ -16,21 +16,63 @@ Public Class WebFormsHost
 
     Public Shared ReadOnly Server As WebFormsServer
 
-    ' The server starts before the launcher, whose logon reads the setting that points at it.
+    ' The server starts before the launcher, whose logon reads the setting that points at it. Windows
+    ' Forms leaves the thread's synchronization context as the helpers set it (OnWindowThread).
     Shared Sub New()
+        WindowsFormsSynchronizationContext.AutoInstall = False
         Server = WebFormsServer.Start()
     End Sub
 
     Public Sub New()
-        App.Show()
-        App.ShowDetailView("Contact")
-        ' The first server check, half a second after the view loads, ends before the tests begin.
-        Dim limit = Date.Now.AddSeconds(20)
-        Do While Not (TypeOf Member("Plugin", "bg") Is ComponentModel.BackgroundWorker AndAlso Not CType(Member("Plugin", "bg"), ComponentModel.BackgroundWorker).IsBusy) AndAlso Date.Now < limit
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
+        OnWindowThread(Sub()
+                           App.Show()
+                           App.ShowDetailView("Contact")
+                           ' The first server check, half a second after the view loads, ends before the tests begin.
+                           Dim limit = Date.Now.AddSeconds(20)
+                           Do While Not (TypeOf Member("Plugin", "bg") Is ComponentModel.BackgroundWorker AndAlso Not CType(Member("Plugin", "bg"), ComponentModel.BackgroundWorker).IsBusy) AndAlso Date.Now < limit
+                               Application.DoEvents()
+                               Threading.Thread.Sleep(10)
+                           Loop
+                       End Sub)
     End Sub
+
+    ''' <summary>Runs the steps (the add-on's windows, its server checks) on this thread with a window
+    ''' thread's context: Windows Forms' own, except that Mono's HttpWebRequest awaits its response
+    ''' without leaving the context, so a SOAP call that a window made and waited for now and then came
+    ''' back to the blocked thread and hung until its timeout (two minutes); those steps go to the
+    ''' thread pool, where .NET runs them.</summary>
+    Public Shared Sub OnWindowThread(ByVal steps As Action)
+        Dim previous = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowThreadContext())
+        Try
+            steps()
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(previous)
+        End Try
+    End Sub
+
+    Private Class WindowThreadContext
+        Inherits Threading.SynchronizationContext
+        Private ReadOnly Inner As New WindowsFormsSynchronizationContext()
+
+        Public Overrides Sub Post(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
+            Dim runner = TryCast(state, Action)?.Target
+            Dim machine = runner?.GetType().GetField("m_stateMachine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(runner)
+            If machine IsNot Nothing AndAlso machine.GetType().DeclaringType Is GetType(Net.HttpWebRequest) Then
+                Threading.ThreadPool.QueueUserWorkItem(Sub(x) d(x), state)
+            Else
+                Inner.Post(d, state)
+            End If
+        End Sub
+
+        Public Overrides Sub Send(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
+            Inner.Send(d, state)
+        End Sub
+
+        Public Overrides Function CreateCopy() As Threading.SynchronizationContext
+            Return Me
+        End Function
+    End Class
 
     Public ReadOnly Property Service As AutomaticFormService
         Get
@@ -162,10 +204,12 @@ Public Class WebFormsHost
     Public Shared Sub ChecksEnded()
         Dim worker = TryCast(Member("Plugin", "bg"), ComponentModel.BackgroundWorker)
         Dim limit = Date.Now.AddSeconds(20)
-        Do While worker IsNot Nothing AndAlso worker.IsBusy AndAlso Date.Now < limit
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
+        OnWindowThread(Sub()
+                           Do While worker IsNot Nothing AndAlso worker.IsBusy AndAlso Date.Now < limit
+                               Application.DoEvents()
+                               Threading.Thread.Sleep(10)
+                           Loop
+                       End Sub)
     End Sub
 
     ''' <summary>Runs the add-on's server check and waits until the notifier shows its outcome.</summary>
@@ -174,13 +218,15 @@ Public Class WebFormsHost
         ChecksEnded()
         Dim notifier = CType(Member("Plugin", "NewNotifier"), Label)
         notifier.Text = ""
-        Run("Plugin", "CheckServer")
-        Dim worker = CType(Member("Plugin", "bg"), ComponentModel.BackgroundWorker)
-        Dim until = Date.Now.AddSeconds(20)
-        Do While (worker.IsBusy OrElse notifier.Text = "") AndAlso Date.Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        OnWindowThread(Sub()
+                           Run("Plugin", "CheckServer")
+                           Dim worker = CType(Member("Plugin", "bg"), ComponentModel.BackgroundWorker)
+                           Dim until = Date.Now.AddSeconds(20)
+                           Do While (worker.IsBusy OrElse notifier.Text = "") AndAlso Date.Now < until
+                               Application.DoEvents()
+                               Threading.Thread.Sleep(20)
+                           Loop
+                       End Sub)
         Return notifier
     End Function
 
@@ -226,7 +272,7 @@ Public Class WebFormsHost
                                                                        End Sub))
                                    End Sub
             timer.Start()
-            command()
+            OnWindowThread(command)
         End Using
         If failure IsNot Nothing Then Throw New Exception("In " & String.Join(", ", answered), failure)
         Return answered
