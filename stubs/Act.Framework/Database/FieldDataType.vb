@@ -62,5 +62,20 @@ Namespace Act.Framework.Database
         ''' <summary>The names some versions give a one-line number field and a check box.</summary>
         SingleLine1000 = Number
         CheckBox = YesNo
+        ' The names the web-forms add-on gives the host's storage types.
+        UtcDateTime = DateTime
+        UtcDate = DateOnly
+        MemoString = Memo
+        ExtendedString = Memo
+        Binary = Picture
+        SymbolicString = Character
+        RichString = Memo
+        Float = [Decimal]
+        SmallInt = Number
+        BLOB = Picture
+        ''' <summary>The country and state kinds the web-forms add-on offers values for; types of their
+        ''' own (after String), no field descriptor of the stand-in is of them.</summary>
+        Country = [String] + 1
+        CountryState = [String] + 2
     End Enum
 End Namespace

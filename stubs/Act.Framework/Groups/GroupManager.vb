@@ -24,6 +24,11 @@ Namespace Act.Framework.Groups
             Return New GroupList(From r In StandInStore.Sorted(Framework.Store.Table("TBL_GROUP").Rows.Cast(Of DataRow)(), sortCriteria) Select New Group(Framework, r))
         End Function
 
+        ''' <summary>The records that meet every filter criterion, sorted.</summary>
+        Public Function GetGroups(ByVal sortCriteria As Object, ByVal filters As IFilterCriteria()) As GroupList
+            Return New GroupList(GetGroups(sortCriteria).Where(Function(g) If(filters, {}).All(Function(f) f Is Nothing OrElse f.Matches(g))))
+        End Function
+
         ''' <summary>The tagged groups of a list, sorted.</summary>
         Public Function GetTaggedGroups(ByVal sortCriteria As Object, ByVal list As GroupList) As GroupList
             Return GetGroupsByID(sortCriteria, list.TaggedItems.Select(Function(g) g.ID).ToArray())
@@ -73,7 +78,7 @@ Namespace Act.Framework.Groups
         End Function
 
         ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
-        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+        Public Overrides Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_GROUP", types).ToArray()
         End Function
 

@@ -63,7 +63,8 @@ Namespace Act.Framework.Lookups
         LessEqual = lessThanOrEqualTo
         Equal = equalsTo
         NotEqual = notEqualsTo
-        ' The names the MailChimp add-on gives equality and inequality.
+        ' The names the web-forms add-on gives empty, and the MailChimp add-on equality and inequality.
+        IsNull = 225
         IsEqual = equalsTo
         [Equals] = equalsTo
         [IsNot] = notEqualsTo
