@@ -82,7 +82,8 @@ Namespace Act.Framework.ComponentModel
         Friend ReadOnly Property ClrType As Type
             Get
                 Select Case FieldType
-                    Case "Date", "DateTime" : Return GetType(DateTime)
+                    ' UtcDateTime: the date-and-time type's other name, which a type saved by its value may be called.
+                    Case "Date", "DateTime", "UtcDateTime" : Return GetType(DateTime)
                     Case "YesNo" : Return GetType(Boolean)
                     Case "Number", "Currency", "Decimal" : Return GetType(Decimal)
                     Case "Integer" : Return GetType(Integer)
