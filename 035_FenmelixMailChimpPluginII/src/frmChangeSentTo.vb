@@ -3,6 +3,7 @@ Imports Fenmelix.ACTExpo
 Imports Act.Framework
 Imports Act.Framework.Contacts
 Imports Act.Framework.Groups
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Dialog that retargets a campaign to the whole list, a MailChimp group, an existing segment, or a

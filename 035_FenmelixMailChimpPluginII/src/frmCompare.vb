@@ -4,6 +4,7 @@ Imports Act.Shared.Collections
 Imports Fenmelix.MailChimpConnectII.Lists
 Imports Act.Shared
 Imports Act.Framework.Contacts
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Wizard that compares an Act! contact set with a MailChimp list, group or segment by e-mail

@@ -1,5 +1,6 @@
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.MailChimpConnectII
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Four-page wizard: P1 picks the list, P2 the contacts, P3 the update policy and P4 the extra

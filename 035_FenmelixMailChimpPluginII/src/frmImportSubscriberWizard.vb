@@ -8,6 +8,7 @@ Imports Act.Shared.Collections
 Imports Act.UI
 Imports Fenmelix.ActMonitoring
 Imports Act.Framework.Contacts.ExtendedProperties
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' A four-page wizard. P1 picks the list, P2 the subscribers (all, one group, a static segment or a
@@ -405,7 +406,7 @@ Public Class frmImportSubscriberWizard
                     guids.AddRange(li.Keys)
                 Next
                 Dim crits(0) As SortCriteria
-                crits(0) = New SortCriteria(currentList.EmailField, ComponentModel.ListSortDirection.Ascending)
+                crits(0) = New SortCriteria(currentList.EmailField, System.ComponentModel.ListSortDirection.Ascending)
                 ' The batches are merged by contact ID and read again in one GetContactsByID call,
                 ' so ActC holds the union of all batch results.
                 ActC = Plugin.ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, guids.ToArray())
@@ -556,7 +557,7 @@ Public Class frmImportSubscriberWizard
                 ' change the message shown below.
                 If actGroup.State = 3 Then
                     Dim errorMessage As String = Nothing
-                    If Not GroupManager.AddContactsToGroup(actGroup, ActC, errorMessage) Then
+                    If Not ACTExpo.GroupManager.AddContactsToGroup(actGroup, ActC, errorMessage) Then
                         Plugin.TraceLog.Write(String.Format("Looks like we were not able to add contacts to the '{0}' group.", actGroup.Name))
                     End If
                 End If

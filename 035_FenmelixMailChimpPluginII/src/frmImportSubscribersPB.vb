@@ -5,6 +5,7 @@ Imports Act.Framework.Contacts
 Imports Act.Shared.Collections
 
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Runs the import in a BackgroundWorker, then reports the counts in message boxes.

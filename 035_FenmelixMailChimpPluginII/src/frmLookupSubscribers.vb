@@ -4,6 +4,7 @@ Imports Act.Framework
 Imports Act.Framework.Contacts
 Imports Act.Shared.Collections
 Imports Fenmelix.ACTExpo
+Imports Windows = System.Windows
 
 #End Region
 
@@ -216,17 +217,17 @@ Public Class frmLookupSubscribers
 		End If
 
 		'/// Prepare the Criteria and ContactLookup
-		Dim criteriaCol As Lookups.CriteriaColumn = ACTAPPL.ActFramework.Lookups.GetCriteriaColumn(currentList.EmailField)
+		Dim criteriaCol As Act.Framework.Lookups.CriteriaColumn = ACTAPPL.ActFramework.Lookups.GetCriteriaColumn(currentList.EmailField)
 
-		Dim cLookup As Lookups.ContactLookup = Nothing
-		Dim allCriteria(listToConvertInemails.Count - 1) As Lookups.Criteria
+		Dim cLookup As Act.Framework.Lookups.ContactLookup = Nothing
+		Dim allCriteria(listToConvertInemails.Count - 1) As Act.Framework.Lookups.Criteria
 		Dim j As Integer
 		' Every term but the last is joined with Or; the last takes None. For example, 3 emails
 		' give Or, Or, None, which matches a contact whose email field equals any of them.
 		For j = 0 To listToConvertInemails.Count - 2
-			allCriteria(j) = New Lookups.Criteria(Lookups.LogicalOperator.Or, 0, 0, criteriaCol, Lookups.OperatorEnum.Equals, listToConvertInemails(j))
+			allCriteria(j) = New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.Or, 0, 0, criteriaCol, Act.Framework.Lookups.OperatorEnum.Equals, listToConvertInemails(j))
 		Next
-		allCriteria(listToConvertInemails.Count - 1) = New Lookups.Criteria(Lookups.LogicalOperator.None, 0, 0, criteriaCol, Lookups.OperatorEnum.Equals, listToConvertInemails(listToConvertInemails.Count - 1))
+		allCriteria(listToConvertInemails.Count - 1) = New Act.Framework.Lookups.Criteria(Act.Framework.Lookups.LogicalOperator.None, 0, 0, criteriaCol, Act.Framework.Lookups.OperatorEnum.Equals, listToConvertInemails(listToConvertInemails.Count - 1))
 
 		cLookup = ACTAPPL.ActFramework.Lookups.LookupContactsReplace(allCriteria, True, True)
 		' The results are sorted with the current view's sort criteria.

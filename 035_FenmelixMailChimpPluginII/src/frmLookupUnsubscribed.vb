@@ -4,6 +4,7 @@ Imports Act.Framework
 Imports Act.Framework.Contacts
 Imports Act.Framework.Lookups
 Imports Act.Framework.ComponentModel
+Imports Windows = System.Windows
 
 Public Class frmLookupUnsubscribed
 

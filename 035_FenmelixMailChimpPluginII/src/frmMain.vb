@@ -106,10 +106,10 @@ Public Class frmMain
         Dim frmPref As New frmPreferences
         ' Preloads the current data folder so the dialog opens showing it.
         Dim LABEL As TextBox = frmPref.txtDataFolder
-        LABEL.Text = DataPath
+        LABEL.Text = Plugin.DataPath
         If frmPref.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            DataPath = frmPref.ReturnedLocation
+            Plugin.DataPath = frmPref.ReturnedLocation
             ' Provisional text. The reload below rewrites the status from its outcome.
             ToolStripStatusLabel1.Text = "API Key validated by MailChimp Servers."
             ToolStripStatusLabel1.ForeColor = Color.DarkGreen

@@ -12,6 +12,7 @@ Imports Fenmelix.MailChimpConnectII.Lists
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTAppUI
 Imports Fenmelix.ACTMonit
+Imports Windows = System.Windows
 
 ''' <summary>
 ''' Wizard whose tab headers sit above the form's edge. P0 picks the list, P1 the name and template

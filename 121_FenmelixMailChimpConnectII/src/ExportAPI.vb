@@ -24,11 +24,21 @@ Public Class ExportAPI
 	''' key is already in the query string, so callers append further parameters with "&amp;".
 	''' </summary>
 	Private Shared Function GetBaseURLForListFunction(APIKEY As String)
-		Return String.Format("https://{0}.api.mailchimp.com/export/1.0/list?apikey={1}", GetDataCenter(APIKEY), APIKEY)
+		Return String.Format("{0}/export/1.0/list?apikey={1}", GetBaseURL(APIKEY), APIKEY)
 	End Function
 
 	Private Shared Function GetBaseURLForCampaignFunction(APIKEY As String)
-		Return String.Format("https://{0}.api.mailchimp.com/export/1.0/campaignSubscriberActivity?apikey={1}", GetDataCenter(APIKEY), APIKEY)
+		Return String.Format("{0}/export/1.0/campaignSubscriberActivity?apikey={1}", GetBaseURL(APIKEY), APIKEY)
+	End Function
+
+	''' <summary>
+	''' The service of the key's data center: the setting MailChimpServerURL under HKCU\Software\Fenmelix
+	''' names another server (the data center as its path's first part), else MailChimp's host.
+	''' </summary>
+	Private Shared Function GetBaseURL(ByVal APIKEY As String) As String
+		Dim server As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "MailChimpServerURL", ""))
+		If server = "" Then Return String.Format("https://{0}.api.mailchimp.com", GetDataCenter(APIKEY))
+		Return String.Format("{0}/{1}", server, GetDataCenter(APIKEY))
 	End Function
 
 	''' <summary>
@@ -296,7 +306,8 @@ Public Class ExportAPI
 		Dim useField As Integer = -1
 		Dim jss As New JavaScriptSerializer()
 		' Row zero is the header and must parse as a JSON array; otherwise this line throws.
-		Dim obj = CType(jss.Deserialize(Of Object)(rows(0)), Object())
+		' (Mono's serializer gives a JSON array as an ArrayList, taken as the array.)
+		Dim obj = CType(jss.Deserialize(Of Object)(rows(0)), IEnumerable).Cast(Of Object)().ToArray()
 		Dim upp = obj.GetUpperBound(0)
 		For i As Integer = 0 To upp
 			' The header match is case-insensitive and accepts either the field's DisplayName or
@@ -335,7 +346,7 @@ Public Class ExportAPI
 
 			If rows(i) <> String.Empty Then
 				Try
-					Dim member = CType(jss.Deserialize(Of Object)(rows(i)), Object())
+					Dim member = CType(jss.Deserialize(Of Object)(rows(i)), IEnumerable).Cast(Of Object)().ToArray()
 					Try
 						If member(useField) IsNot Nothing Then
 							emails.Add(CStr(member(useField)).ToLower())
@@ -370,7 +381,7 @@ Public Class ExportAPI
 		If rows(0) <> String.Empty Then
 			Dim memberFieldRow As Object() = Nothing
 			Try
-				memberFieldRow = CType(serializer.Deserialize(Of Object)(rows(0)), Object())
+				memberFieldRow = CType(serializer.Deserialize(Of Object)(rows(0)), IEnumerable).Cast(Of Object)().ToArray()
 			Catch exp As Exception
 
 			End Try
@@ -388,7 +399,7 @@ Public Class ExportAPI
 			If rows(i) <> String.Empty Then
 				Dim member = New MailingListMember(listID)
 				Try
-					Dim thismember As Object() = CType(serializer.Deserialize(Of Object)(rows(i)), Object())
+					Dim thismember As Object() = CType(serializer.Deserialize(Of Object)(rows(i)), IEnumerable).Cast(Of Object)().ToArray()
 					For mi As Integer = 0 To thismember.GetUpperBound(0)
 
 						' Values beyond the number of header columns are dropped.

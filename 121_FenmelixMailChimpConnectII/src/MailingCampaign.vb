@@ -380,6 +380,8 @@ Public Class MailingCampaign
         Schedule = 3
         Sending = 4
         Sent = 5
+        ' The status the plug-in (035) also takes as sent; the service gives no campaign this status.
+        status_Error = 6
     End Enum
 
     ''' <summary>

@@ -187,7 +187,7 @@ Public Class MailingList
                 Dim cl As ContactLookup = Nothing
                 ' One criterion per address, joined with Or, so a contact matches if its mapped
                 ' email field equals any of them.
-                Dim Crits As List(Of Criteria) = GetCriteriasFromList(Act.Framework.Lookups.LogicalOperator.Or, Me.EmailField, emailList, Nothing)
+                Dim Crits As List(Of Criteria) = ACTExpo.Lookups.GetCriteriasFromList(Act.Framework.Lookups.LogicalOperator.Or, Me.EmailField, emailList, Nothing)
                 cl = ActApplication.Instance.ActFramework.Lookups.LookupContactsReplace(Crits.ToArray, True, True)
                 ' The result uses the sort order of the contact list currently shown in the
                 ' application, so the application state must be available.
@@ -1246,8 +1246,8 @@ Public Class MailingList
                     For Each ssi As Lists.StaticSegmentResult In returnResult
                         Dim mss As New MailingStaticSegment(Me.ApiKey)
                         mss.List = Me
-                        mss.Id = ssi.StaticSegmentId
-                        mss.Name = ssi.SegmentName
+                        mss.Id = ssi.Id
+                        mss.Name = ssi.Name
                         mss.MemberCount = ssi.memberCount
                         mss.CreateDate = ssi.createdDate.ToLocalTime
                         mss.LastModified = ssi.lastUpdate.ToLocalTime

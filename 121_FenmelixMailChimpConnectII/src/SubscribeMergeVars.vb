@@ -3,6 +3,8 @@ Imports System.Linq
 Imports Fenmelix.MailChimpConnectII.Lists
 
 
+' The class of a subscriber's merge values that MailingList and the client name Lists.SubscribeMergeVars.
+Namespace Lists
 ''' <summary>
 ''' Collects merge-field tags and their values, then renders them as one JSON object. Interest
 ''' groupings are held apart from the tags and appended under "groupings".
@@ -118,3 +120,4 @@ Public Class SubscribeMergeVars
 #End Region
 
 End Class
+End Namespace

@@ -135,7 +135,7 @@ Namespace MailChimpService
 
         ''' <summary>Subscribes an address with its merge values and groups (GROUPINGS: id or name, and its
         ''' groups); Nothing when it went, else the error's answer.</summary>
-        Private Function Subscribe(ByVal l As McList, ByVal email As String, ByVal merges As JObject, ByVal updateExisting As Boolean, ByVal replaceInterests As Boolean) As String
+        Friend Function Subscribe(ByVal l As McList, ByVal email As String, ByVal merges As JObject, ByVal updateExisting As Boolean, ByVal replaceInterests As Boolean) As String
             If email Is Nothing OrElse Not Text.RegularExpressions.Regex.IsMatch(email, "^[^@\s]+@[^@\s]+\.[^@\s]+$") Then Return MailChimpServer.ErrorReply(502, "Invalid Email Address: " & email)
             Dim m = l.Member(email)
             If m IsNot Nothing AndAlso m.Status = "subscribed" AndAlso Not updateExisting Then Return MailChimpServer.ErrorReply(214, email & " is already subscribed to list " & l.Name)

@@ -3,7 +3,8 @@
 '   list: a header line (the column names), then a line per member of the status asked (subscribed by
 '         default, unsubscribed, cleaned), narrowed by a segment of interest-group conditions
 '         (segment[match]=all|any, segment[conditions][n][field]=interests-<grouping id>,
-'         [op]=all|one|none, [value]=groups separated by commas).
+'         [op]=all|one|none, [value]=groups separated by commas; or API 2.0's conditions, Api20.vb:
+'         static_segment eq <id>, a merge field's value; or segment[saved_segment_id]=<id>).
 '   campaignSubscriberActivity: a line per recipient with activity, {"email": [{"action", "timestamp", "url", "type"}]}.
 ' An unknown key gets the error object (code 104) as its only line.
 Imports Newtonsoft.Json
@@ -22,7 +23,7 @@ Namespace MailChimpService
                 Dim status = If(q("status"), "subscribed")
                 Dim fields = l.MergeFields.Where(Function(f) f.Tag <> "EMAIL").OrderBy(Function(f) f.Order).ToList()
                 lines.Add(New JArray({l.MergeFields.First(Function(f) f.Tag = "EMAIL").Name}.Concat(fields.Select(Function(f) f.Name)).Concat({"LAST_CHANGED"})))
-                For Each m In l.WithStatus(status).Where(Function(x) InSegment(x, q))
+                For Each m In l.WithStatus(status).Where(Function(x) InSegment(l, x, q))
                     lines.Add(New JArray({m.Email}.Concat(fields.Select(Function(f) If(m.Merges.ContainsKey(f.Tag), m.Merges(f.Tag), ""))).Concat({m.Changed.ToString("yyyy-MM-dd HH:mm:ss")})))
                 Next
             ElseIf method = "campaignSubscriberActivity" Then
@@ -39,7 +40,8 @@ Namespace MailChimpService
         End Function
 
         ''' <summary>Whether the member meets the segment's interest conditions (no segment: every member).</summary>
-        Private Function InSegment(ByVal m As McMember, ByVal q As Specialized.NameValueCollection) As Boolean
+        Private Function InSegment(ByVal l As McList, ByVal m As McMember, ByVal q As Specialized.NameValueCollection) As Boolean
+            If q("segment[saved_segment_id]") IsNot Nothing Then Return Api20.Selects(l, m, New JObject From {{"saved_segment_id", q("segment[saved_segment_id]")}})
             Dim results As New List(Of Boolean)
             Dim i = 0
             While q(String.Format("segment[conditions][{0}][field]", i)) IsNot Nothing
@@ -48,7 +50,7 @@ Namespace MailChimpService
                 Dim groups = If(q(String.Format("segment[conditions][{0}][value]", i)), "").Split(","c).Select(Function(g) g.Trim()).ToList()
                 Dim id As Integer
                 If Not field.StartsWith("interests-") OrElse Not Integer.TryParse(field.Substring(10), id) Then
-                    results.Add(False)
+                    results.Add(Api20.Condition(l, m, field, op, q(String.Format("segment[conditions][{0}][value]", i))))
                 ElseIf op = "none" Then
                     results.Add(Not groups.Any(Function(g) m.InGroup(id, g)))
                 ElseIf op = "one" Then

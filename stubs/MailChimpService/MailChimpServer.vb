@@ -2,6 +2,7 @@
 ' (localhost, a free port) on one store (MailChimpStore). Where the service has a host per data center
 ' ("<dc>.api..."), the server takes the data center as the first part of the path:
 '   /<dc>/1.3/?method=<name>            API 1.3 (Api13.vb), the parameters as a JSON body
+'   /<dc>/2.0/<section>/<method>.json   API 2.0 (Api20.vb), the parameters as a JSON body
 '   /<dc>/export/1.0/<method>?apikey=   Export API 1.0 (Export10.vb), one JSON line per row
 ' Other API versions go beside these, on the same store. Start points the setting
 ' HKCU\Software\Fenmelix\MailChimpServerURL at it.
@@ -53,6 +54,8 @@ Namespace MailChimpService
                     SyncLock Store
                         If parts.Length >= 2 AndAlso parts(1) = "1.3" Then
                             reply = Api13.Answer(Store, parts(0), context.Request)
+                        ElseIf parts.Length >= 4 AndAlso parts(1) = "2.0" Then
+                            reply = Api20.Answer(Store, parts(0), parts(2) & "/" & parts(3), context.Request, context.Response)
                         ElseIf parts.Length >= 4 AndAlso parts(1) = "export" Then
                             reply = Export10.Answer(Store, parts(0), parts(3), context.Request.QueryString)
                         Else

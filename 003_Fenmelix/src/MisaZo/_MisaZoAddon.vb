@@ -45,6 +45,10 @@ Namespace ACTExpo
          Unknown = CurrentUser
          ' The Excel Quote-Invoice Maker add-on's name: the user's settings (the server's are not rebuilt).
          UserAndServer = CurrentUser
+         ' The MailChimp II add-on's names: its windows' settings of the database (AddOnDB), its data folder (RecordBased), this machine's (Local).
+         AddOnDB = CurrentUser
+         RecordBased = CurrentUser
+         Local = LocalMachine
       End Enum
 
       Public Class StringSetting : Inherits RegistrySetting

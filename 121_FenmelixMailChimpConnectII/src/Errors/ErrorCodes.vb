@@ -207,3 +207,11 @@ Public Class ErrorCodes
 
 End Class
 End Namespace
+
+Namespace Errors
+    ''' <summary>The service's error codes the plug-in (035) tells apart.</summary>
+    Public Enum GenericErrors
+        ''' <summary>A merge field the list requires has no value.</summary>
+        Error250 = 250
+    End Enum
+End Namespace

@@ -37,6 +37,9 @@ Public Class MailChimpAPIException
 		Other = 0
 		NoConnection
 		InvalidAPI
+		' The names the plug-in (035) gives them.
+		UnknownError = NoConnection
+		NotAuthorized = InvalidAPI
 	End Enum
 
 	''' <summary>

@@ -7,7 +7,7 @@ Namespace Lists
   ''' Activity of one member; Email is read from the reply's "email" key.
   ''' </summary>
   <DataContract()>
-  Public Class MemberActivity
+  Partial Public Class MemberActivity
     Private m_Email As EmailParameter
     Private m_Activity As List(Of MemberActivityItem)
 

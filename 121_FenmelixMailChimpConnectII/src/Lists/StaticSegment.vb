@@ -64,8 +64,8 @@ Namespace Lists
       Public Property Data As List(Of MailChimpConnectII.Lists.MemberInfo)
    End Class
 
-   <DataContract()> _
-   Public Class MemberActivity
+   ' The rest of MemberActivity (the member's address and activity list) is in MemberActivity.2.vb.
+   Partial Public Class MemberActivity
       <DataMember(Name:="action")> _
       Public Property Action As String
       ''' <summary>
@@ -144,6 +144,10 @@ Namespace Lists
       Public Property Name As String
       <DataMember(Name:="member_count")> _
       Public Property MemberCount As Integer
+      <DataMember(Name:="created_date")> _
+      Public Property CreatedDate As DateTime
+      <DataMember(Name:="last_update")> _
+      Public Property LastUpdate As DateTime
    End Class
 
    <DataContract()> _

@@ -14,6 +14,12 @@ Namespace Act.Framework.CustomEntities
             Row("CONTACTID") = String.Join(";", contacts.Select(Function(c) c.ID.ToString()))
         End Sub
 
+        ''' <summary>The contacts it is linked to.</summary>
+        Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList
+            Dim ids = If(Row.Table.Columns.Contains("CONTACTID"), Row("CONTACTID").ToString(), "").Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
+            Return Framework.Contacts.GetContactsByID(sortCriteria, ids.Select(Function(i) New Guid(i)).ToArray())
+        End Function
+
         ''' <summary>Links it to the opportunities (OPPORTUNITYID: their IDs, ";").</summary>
         Public Sub SetOpportunities(ByVal opportunities As Opportunities.OpportunityList)
             If Not Row.Table.Columns.Contains("OPPORTUNITYID") Then Row.Table.Columns.Add("OPPORTUNITYID", GetType(String))

@@ -2,6 +2,7 @@
 ' (the rows of its table in the stand-in database) and its fields.
 Namespace Act.Framework.CustomEntities
     Public Class CustomSubEntityManager(Of T As CustomSubEntity)
+        Inherits CustomEntityManager(Of T)
         Private ReadOnly Framework As ActFramework
         Private ReadOnly Entity As CustomEntityDescriptor
 
@@ -36,7 +37,7 @@ Namespace Act.Framework.CustomEntities
         End Function
 
         ''' <summary>The table's records that meet every filter criterion, in the order of the sort criteria.</summary>
-        Public Function GetCustomEntities(Optional ByVal sortCriteria As Object = Nothing, Optional ByVal criteria As Object = Nothing) As CustomEntityList(Of T)
+        Public Overrides Function GetCustomEntities(Optional ByVal sortCriteria As Object = Nothing, Optional ByVal criteria As Object = Nothing) As CustomEntityList(Of T)
             Dim filters = If(TryCast(criteria, IEnumerable), {}).OfType(Of IFilterCriteria)().ToList()
             Return New CustomEntityList(Of T)(From r In StandInStore.Sorted(Table.Rows.Cast(Of DataRow)(), sortCriteria) Select e = NewEntity(r) Where filters.All(Function(f) f.Matches(e)))
         End Function

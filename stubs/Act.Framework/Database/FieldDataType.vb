@@ -60,5 +60,7 @@ Namespace Act.Framework.Database
         ''' <summary>The names some versions give a one-line number field and a check box.</summary>
         SingleLine1000 = Number
         CheckBox = YesNo
+        ''' <summary>The date-and-time type under the name some versions give it.</summary>
+        DateAndTime = DateTime
     End Enum
 End Namespace

@@ -7,11 +7,26 @@ Namespace Act.Framework.Groups
             MyBase.New(framework, row)
         End Sub
 
-        Public ReadOnly Property Name As String
+        Public Property Name As String
             Get
                 Return Text("NAME")
             End Get
+            Set(ByVal value As String)
+                Row("NAME") = value
+            End Set
         End Property
+
+        ''' <summary>Where the record stands: the state of its row (new, stored, changed...).</summary>
+        Public ReadOnly Property State As Integer
+            Get
+                Return CInt(Row.RowState)
+            End Get
+        End Property
+
+        Public Overrides Sub Update()
+            If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
+            MyBase.Update()
+        End Sub
 
         ''' <summary>The parent group (PARENTID), Guid.Empty for a top-level group.</summary>
         Public ReadOnly Property ParentID As Guid
@@ -56,6 +71,11 @@ Namespace Act.Framework.Groups
         Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList
             Dim ids = Members().Select(Function(r) New Guid(CStr(r("CONTACTID")))).ToArray()
             Return New Contacts.ContactManager(Framework).GetContactsByID(sortCriteria, ids)
+        End Function
+
+        ''' <summary>The static members (the stand-in's groups have no others).</summary>
+        Public Function GetStaticContacts(ByVal sortCriteria As Object) As Contacts.ContactList
+            Return GetContacts(sortCriteria)
         End Function
 
         Public Sub AppendStaticContacts(ByVal contacts As Contacts.ContactList)

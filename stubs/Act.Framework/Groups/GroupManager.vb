@@ -9,6 +9,13 @@ Namespace Act.Framework.Groups
             Me.Framework = framework
         End Sub
 
+        ''' <summary>A new group record; its Update adds it to the database.</summary>
+        Public Function CreateGroup() As Group
+            Dim row = Framework.Store.Table("TBL_GROUP").NewRow()
+            row("ID") = Guid.NewGuid()
+            Return New Group(Framework, row)
+        End Function
+
         ''' <summary>The record as a list of one.</summary>
         Public Function GetGroupAsGroupList(ByVal record As Group) As GroupList
             Return New GroupList({record})
@@ -35,7 +42,7 @@ Namespace Act.Framework.Groups
         End Function
 
         ''' <summary>The records with these IDs, in the order of the IDs (unknown IDs are skipped).</summary>
-        Public Function GetGroupsByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As GroupList
+        Public Function GetGroupsByID(ByVal sortCriteria As Object, ByVal ParamArray ids As Guid()) As GroupList
             Dim table = Framework.Store.Table("TBL_GROUP")
             Dim rows = From id In If(ids, {}).Distinct() Let r = table.Rows.Find(id) Where r IsNot Nothing Select r
             Return New GroupList(From r In StandInStore.Sorted(rows.ToList(), sortCriteria) Select New Group(Framework, r))

@@ -5,5 +5,9 @@ Namespace Act.Framework.Lookups
         [Or]
         ' After the last condition (taken as And where it joins one).
         [End]
+        ' The name some versions give Or.
+        Or_Operator = [Or]
+        _OR = [Or]
+        None = [End]
     End Enum
 End Namespace

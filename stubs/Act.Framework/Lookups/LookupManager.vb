@@ -160,6 +160,7 @@ Namespace Act.Framework.Lookups
                 Case OperatorEnum.lessThanOrEqualTo, OperatorEnum.IsLessOrEqualTo : Return order <= 0
                 Case OperatorEnum.srHasPattern, OperatorEnum.IsFilled : Return v <> ""
                 Case OperatorEnum.srHasNoPattern, OperatorEnum.IsEmpty, OperatorEnum.IsNotPopulated : Return v = ""
+                Case OperatorEnum.ContainedInList : Return x.Split(","c).Any(Function(i) String.Equals(v, i.Trim(), StringComparison.OrdinalIgnoreCase))
                 Case OperatorEnum.IsTrue : Return Boolean.TryParse(v, Nothing) AndAlso CBool(v)
                 Case OperatorEnum.IsFalse : Return Not (Boolean.TryParse(v, Nothing) AndAlso CBool(v))
                 Case Else : Return False

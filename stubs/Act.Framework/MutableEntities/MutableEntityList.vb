@@ -2,7 +2,7 @@
 ' GroupList and OpportunityList, records of the stand-in database in a fixed order.
 Namespace Act.Framework.MutableEntities
     Public MustInherit Class MutableEntityList(Of T As MutableEntity)
-        Inherits Act.Shared.Collections.DataList
+        Inherits Act.Shared.Collections.DataList(Of T)
         Implements IEnumerable(Of T), System.ComponentModel.IListSource, System.Collections.IList
 
         Protected ReadOnly Items As List(Of T)
@@ -15,13 +15,13 @@ Namespace Act.Framework.MutableEntities
             dataSource = New ListDataSource(Me.Items.Select(Function(x) x.Framework.Store?.ConnectionString).FirstOrDefault())
         End Sub
 
-        Public ReadOnly Property Count As Integer
+        Public Overrides ReadOnly Property Count As Integer
             Get
                 Return Items.Count
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As T
+        Default Public Overrides ReadOnly Property Item(ByVal index As Integer) As T
             Get
                 Return Items(index)
             End Get

@@ -14,4 +14,12 @@ Namespace Act.Shared.Collections
             Return GetItemEnumerator()
         End Function
     End Class
+
+    ''' <summary>A list of records of one type, by position.</summary>
+    Public MustInherit Class DataList(Of T)
+        Inherits DataList
+
+        Default Public MustOverride ReadOnly Property Item(ByVal index As Integer) As T
+        Public MustOverride ReadOnly Property Count As Integer
+    End Class
 End Namespace
