@@ -52,9 +52,11 @@ Public Class frmCampaigns
         PopulateGrid(True)
     End Sub
 
-    ''' <summary>Reads the list's campaigns (again from MailChimp when asked) and their state.</summary>
+    ''' <summary>Reads the list's campaigns (again from MailChimp when asked) and their state; the campaign
+    ''' selected stays so.</summary>
     Private Sub PopulateGrid(ByVal refresh As Boolean)
         statusForm.Toggle(True)
+        Dim selected = If(currentStatus Is Nothing, Nothing, currentStatus.CampaignId)
         statuses = New List(Of CampaignStatus)
         For Each campaign In currentList.Campaigns(refresh)
             Dim status As New CampaignStatus(campaign)
@@ -62,7 +64,10 @@ Public Class frmCampaigns
             statuses.Add(status)
         Next
         grid.DataSource = ToDataTable(statuses)
-        currentStatus = statuses.FirstOrDefault()
+        Dim index = Math.Max(0, statuses.FindIndex(Function(x) x.CampaignId = selected))
+        currentStatus = If(statuses.Count = 0, Nothing, statuses(index))
+        grid.ClearSelection()
+        If currentStatus IsNot Nothing Then grid.Rows(index).Selected = True
         statusForm.Toggle(False)
     End Sub
 

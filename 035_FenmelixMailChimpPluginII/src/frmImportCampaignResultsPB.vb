@@ -520,7 +520,8 @@ Public Class frmImportCampaignResultsPB
                                 Catch ex As Exception
                                 End Try
                                 If historyHard Then
-                                    CreateHistory(_currentCampaign, c, MailingCampaignMember.StatusType.hard, False)
+                                    hardResult.HistoryHardCreated = CreateHistory(_currentCampaign, c, MailingCampaignMember.StatusType.hard, False)
+                                    hardResult.Update()
                                 End If
                             Else
                                 ' On existing results, history is added only when the flag is off.
