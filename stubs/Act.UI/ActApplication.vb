@@ -119,16 +119,56 @@ Namespace Act.UI
             RegisterCommand("act-ui://com.act/application/menu/schedule/activity", Sub(urn) ScheduleActivity())
             menus("act-ui://com.act/application/menu/contacts").AddSubItem(New Core.CommandBarButton("Record History...", "Record History...", Nothing, "act-ui://com.act/application/menu/contacts/recordhistory", Nothing))
             RegisterCommand("act-ui://com.act/application/menu/contacts/recordhistory", Sub(urn) RecordHistory())
+            ' The new-record commands (New Opportunity in the Contacts menu), and the contact relationship window.
+            For Each kind In {"Contact", "Company", "Group", "Opportunity"}
+                Dim recordType = kind
+                Dim menu = "act-ui://com.act/application/menu/" & If(kind = "Opportunity", "contacts", If(kind = "Company", "companies", kind.ToLowerInvariant() & "s"))
+                menus(menu).AddSubItem(New Core.CommandBarButton("New " & kind, "New " & kind, Nothing, menu & "/new" & kind.ToLowerInvariant(), Nothing))
+                RegisterCommand(menu & "/new" & kind.ToLowerInvariant(), Sub(urn) NewRecord(recordType))
+            Next
+            menus("act-ui://com.act/application/menu/contacts").AddSubItem(New Core.CommandBarButton("Relate Contact...", "Relate Contact...", Nothing, "act-ui://com.act/application/menu/contacts/relatecontact", Nothing))
+            RegisterCommand("act-ui://com.act/application/menu/contacts/relatecontact", Sub(urn) RelateContact())
+        End Sub
+
+        ''' <summary>A new record of a type (Contact, Company, Group, Opportunity), stored and added to the
+        ''' current list of its type, is made current in its detail view; then the list raises AddNewComplete.</summary>
+        Public Sub NewRecord(ByVal recordType As String)
+            Dim record As Act.Framework.MutableEntities.MutableEntity
+            Select Case recordType
+                Case "Contact" : record = ActFramework.Contacts.CreateContact()
+                Case "Company" : record = ActFramework.Companies.CreateCompany()
+                Case "Group" : record = ActFramework.Groups.CreateGroup()
+                Case Else : record = ActFramework.Opportunities.CreateOpportunity()
+            End Select
+            record.Update()
+            Dim list = CallByName(ApplicationState, "Current" & recordType & "List", CallType.Get)
+            Dim index As Integer = list.AddNew(record)
+            ShowDetailView(recordType)
+            CallByName(ApplicationState, "Current" & recordType, CallType.Let, record)
+            CType(list, Act.Shared.Collections.DataList).OnAddNewComplete(index)
+        End Sub
+
+        ''' <summary>Opens the relationship window for the current contact.</summary>
+        Public Sub RelateContact()
+            If ApplicationState.CurrentContact Is Nothing Then Return
+            Using dialog As New Associations.AssociationDialog(ActFramework, ApplicationState.CurrentContact)
+                dialog.ShowDialog(Me)
+            End Using
         End Sub
 
         ''' <summary>Logs on to the database file; the current lists hold all its records.</summary>
         Public Sub LogOn(ByVal databasePath As String, ByVal userName As String, ByVal password As String)
+            ' The host's version is its Act.UI's: that of the assembly of this window's class.
+            ActFramework.HostVersion = [GetType]().Assembly.GetName().Version
             ActFramework.LogOn(databasePath, userName, password)
             _PADFileToOpen = IO.Path.GetFullPath(databasePath)
             ApplicationState.LoadAll(ActFramework)
             For Each view In DetailViews.Values
                 view.LoadLayout(ActFramework)
             Next
+            ' The host opens on the contact detail view: it is current at AfterLogon and while the
+            ' layout's controls are made; its ViewLoaded follows (ShowDetailView).
+            MakeCurrent(DetailViews("Contact"))
             RaiseEvent AfterLogon(Me, EventArgs.Empty)
         End Sub
 
@@ -148,11 +188,16 @@ Namespace Act.UI
         Public Sub ShowListView(ByVal recordType As String)
             Dim view = ListViews(recordType)
             Dim current As Object = CallByName(ApplicationState, "Current" & recordType, CallType.Get)
+            ' While the grid is filled and gets its window (where Mono moves its current row to the
+            ' first), the current record stays; then its row is selected.
+            view.Loading = True
             view.ShowList(CType(CallByName(ApplicationState, "Current" & recordType & "List", CallType.Get), IEnumerable(Of Act.Framework.MutableEntities.MutableEntity)))
-            For Each row As DataGridViewRow In CType(view.Grid, DataGridView).Rows
-                If row.Tag Is current Then view.Grid.CurrentCell = row.Cells(0)
+            MakeCurrent(view)
+            view.Loading = False
+            For Each row As C1.Win.C1FlexGrid.Row In CType(view.Grid, DataGridView).Rows
+                If row.DataSource Is current Then view.Grid.CurrentCell = row.Cells(0)
             Next
-            ShowView(view)
+            OnViewLoaded(view)
         End Sub
 
         ''' <summary>The view of that name (its interface, "Act.UI.OpportunityView.OpportunityDetailView" ...) reads
@@ -175,6 +220,12 @@ Namespace Act.UI
         End Sub
 
         Private Sub ShowView(ByVal view As ActView)
+            MakeCurrent(view)
+            OnViewLoaded(view)
+        End Sub
+
+        ''' <summary>Shows a view in front and makes it the current one.</summary>
+        Private Sub MakeCurrent(ByVal view As ActView)
             ' Views shown before stay in the view panel, hidden, as the host keeps them (their
             ' toolbars can be found); the current one is in front.
             For Each shown As Control In ViewHost.Controls
@@ -186,6 +237,10 @@ Namespace Act.UI
             _CurrentView = view
             ShowCommandBars()
             ViewBar.ShowTitle(CType(view, IView).InterfaceDisplayName)
+        End Sub
+
+        ''' <summary>Raises ViewLoaded (and LayoutLoaded for a detail view) and CurrentViewChanged.</summary>
+        Private Sub OnViewLoaded(ByVal view As ActView)
             RaiseEvent ViewLoaded(Me, New ViewEventArgs(view))
             Dim detail = TryCast(view, DetailView)
             If detail IsNot Nothing Then ApplicationState.OnLayoutLoaded(New LayoutDesigner.LayoutFileInfo(CType([Enum].Parse(GetType(LayoutDesigner.LayoutType), detail.RecordType), LayoutDesigner.LayoutType), detail.LayoutName))
@@ -274,6 +329,10 @@ Namespace Act.UI
         End Sub
 
         Private Sub ShowCommandBars()
+            ' The menus shown before go with their drop-downs, each a window of its own under X.
+            For Each item In Menu.Items.OfType(Of ToolStripMenuItem)().Where(Function(i) i.HasDropDownItems).ToList()
+                item.DropDown.Dispose()
+            Next
             Menu.Items.Clear()
             For Each c In Explorer.CommandBarCollection("Connected Menus").ControlCollection
                 Menu.Items.Add(MakeItem(Of ToolStripMenuItem)(c))

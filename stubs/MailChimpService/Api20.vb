@@ -3,42 +3,12 @@
 ' an error answers with HTTP 500 and {"status": "error", "code", "name", "error"}, an unknown API key (or
 ' one of another data center) with code 104. On the same store as API 1.3, with what API 2.0 adds to it:
 ' a list's static segments (members by e-mail) and saved segments (conditions), a campaign's segment
-' options (whom it goes to) and the addresses its tests were sent to.
+' options (whom it goes to) and the addresses its tests were sent to, kept where the Marketing API v3
+' keeps them (Store30.vb: a list's segments, static or saved; a campaign's segment options and tests).
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 
 Namespace MailChimpService
-    Partial Public Class McList
-        Public Property StaticSegments As New List(Of McStaticSegment)
-        Public Property SavedSegments As New List(Of McSavedSegment)
-
-        Public Function StaticSegment(ByVal id As String) As McStaticSegment
-            Return StaticSegments.FirstOrDefault(Function(s) CStr(s.Id) = id)
-        End Function
-    End Class
-
-    Partial Public Class McCampaign
-        ''' <summary>Whom it goes to: {"match": all|any, "conditions": [{"field", "op", "value"}]} or
-        ''' {"saved_segment_id"}; Nothing for every subscribed member of its list.</summary>
-        Public Property SegmentOpts As JObject
-        Public Property TestEmails As New List(Of String)
-    End Class
-
-    Public Class McStaticSegment
-        Public Property Id As Integer
-        Public Property Name As String
-        Public Property Members As New List(Of String)
-        Public Property Created As Date = Date.UtcNow
-        Public Property Updated As Date = Date.UtcNow
-    End Class
-
-    Public Class McSavedSegment
-        Public Property Id As Integer
-        Public Property Name As String
-        Public Property Options As JObject
-        Public Property Created As Date = Date.UtcNow
-    End Class
-
     Friend Module Api20
 
         Function Answer(ByVal store As MailChimpStore, ByVal dataCenter As String, ByVal method As String, ByVal request As Net.HttpListenerRequest, ByVal response As Net.HttpListenerResponse) As String
@@ -99,7 +69,7 @@ Namespace MailChimpService
         Friend Function Selects(ByVal l As McList, ByVal m As McMember, ByVal options As JObject) As Boolean
             If options Is Nothing Then Return True
             If options("saved_segment_id") IsNot Nothing AndAlso options("saved_segment_id").Type <> JTokenType.Null Then
-                Dim saved = l.SavedSegments.FirstOrDefault(Function(s) CStr(s.Id) = CStr(options("saved_segment_id")))
+                Dim saved = l.Segments.FirstOrDefault(Function(s) s.Type = "saved" AndAlso CStr(s.Id) = CStr(options("saved_segment_id")))
                 Return saved IsNot Nothing AndAlso Selects(l, m, saved.Options)
             End If
             Dim conditions = TryCast(options("conditions"), JArray)
@@ -113,13 +83,18 @@ Namespace MailChimpService
         Friend Function Condition(ByVal l As McList, ByVal m As McMember, ByVal field As String, ByVal op As String, ByVal value As String) As Boolean
             value = If(value, "")
             If field = "static_segment" Then
-                Dim s = l.StaticSegment(value)
-                Dim inIt = s IsNot Nothing AndAlso s.Members.Contains(m.Email, StringComparer.OrdinalIgnoreCase)
-                Return If(op = "ne", Not inIt, inIt)
+                Dim s = StaticSegment(l, value)
+                Dim inIt = s IsNot Nothing AndAlso s.Emails.Contains(m.Email, StringComparer.OrdinalIgnoreCase)
+                Return If(op = "ne" OrElse op = "static_not", Not inIt, inIt)
             End If
             Dim id As Integer
             If field IsNot Nothing AndAlso field.StartsWith("interests-") AndAlso Integer.TryParse(field.Substring(10), id) Then
                 Dim groups = value.Split(","c).Select(Function(g) g.Trim()).ToList()
+                Dim grouping = l.Groupings.FirstOrDefault(Function(g) g.Id = id)
+                ' The Marketing API v3's conditions name interests by their ids.
+                If grouping IsNot Nothing AndAlso op.StartsWith("interest") Then groups = grouping.Groups.Where(Function(n) groups.Contains(McList.InterestId(id, n))).ToList()
+                If op = "interestcontains" Then op = "one"
+                If op = "interestnotcontains" Then op = "none"
                 If op = "none" Then Return Not groups.Any(Function(g) m.InGroup(id, g))
                 If op = "one" Then Return groups.Any(Function(g) m.InGroup(id, g))
                 Return groups.All(Function(g) m.InGroup(id, g))
@@ -127,9 +102,9 @@ Namespace MailChimpService
             Dim tag = If(field, "").ToUpperInvariant()
             Dim actual = If(tag = "EMAIL", m.Email, If(m.Merges.ContainsKey(tag), m.Merges(tag), ""))
             Select Case op
-                Case "eq" : Return String.Equals(actual, value, StringComparison.OrdinalIgnoreCase)
-                Case "ne" : Return Not String.Equals(actual, value, StringComparison.OrdinalIgnoreCase)
-                Case "like" : Return actual.IndexOf(value, StringComparison.OrdinalIgnoreCase) >= 0
+                Case "eq", "is" : Return String.Equals(actual, value, StringComparison.OrdinalIgnoreCase)
+                Case "ne", "not" : Return Not String.Equals(actual, value, StringComparison.OrdinalIgnoreCase)
+                Case "like", "contains" : Return actual.IndexOf(value, StringComparison.OrdinalIgnoreCase) >= 0
                 Case "starts" : Return actual.StartsWith(value, StringComparison.OrdinalIgnoreCase)
                 Case "ends" : Return actual.EndsWith(value, StringComparison.OrdinalIgnoreCase)
             End Select
@@ -141,12 +116,17 @@ Namespace MailChimpService
             Return l.WithStatus("subscribed").Where(Function(m) Selects(l, m, options)).ToList()
         End Function
 
-        Private Function StaticSegmentInfo(ByVal l As McList, ByVal s As McStaticSegment) As JObject
+        ''' <summary>The list's static segment (a tag, as the Marketing API v3 calls it) of that id.</summary>
+        Private Function StaticSegment(ByVal l As McList, ByVal id As String) As McSegment
+            Return l.Segments.FirstOrDefault(Function(s) s.Type = "static" AndAlso CStr(s.Id) = id)
+        End Function
+
+        Private Function StaticSegmentInfo(ByVal l As McList, ByVal s As McSegment) As JObject
             Return New JObject From {{"id", s.Id}, {"name", s.Name}, {"member_count", Recipients(l, StaticOptions(s)).Count},
                 {"created_date", MailChimpServer.Stamp(s.Created)}, {"last_update", MailChimpServer.Stamp(s.Updated)}}
         End Function
 
-        Private Function StaticOptions(ByVal s As McStaticSegment) As JObject
+        Private Function StaticOptions(ByVal s As McSegment) As JObject
             Return New JObject From {{"match", "all"}, {"conditions", New JArray(New JObject From {{"field", "static_segment"}, {"op", "eq"}, {"value", CStr(s.Id)}})}}
         End Function
 
@@ -226,29 +206,29 @@ Namespace MailChimpService
                 Case "segments"
                     Dim type = CStr(p("type"))
                     Dim result As New JObject()
-                    If type Is Nothing OrElse type = "static" Then result("static") = New JArray(l.StaticSegments.Select(Function(s) StaticSegmentInfo(l, s)))
-                    If type Is Nothing OrElse type = "saved" Then result("saved") = New JArray(l.SavedSegments.Select(Function(s) New JObject From {{"id", s.Id}, {"name", s.Name},
-                        {"segment_opts", s.Options}, {"segment_text", String.Join(" and ", s.Options("conditions").Select(Function(c) CStr(c("field")) & " " & CStr(c("op")) & " " & CStr(c("value"))))},
-                        {"created_date", MailChimpServer.Stamp(s.Created)}, {"last_update", MailChimpServer.Stamp(s.Created)}}))
+                    If type Is Nothing OrElse type = "static" Then result("static") = New JArray(l.Segments.Where(Function(s) s.Type = "static").Select(Function(s) StaticSegmentInfo(l, s)))
+                    If type Is Nothing OrElse type = "saved" Then result("saved") = New JArray(l.Segments.Where(Function(s) s.Type = "saved").Select(Function(s) New JObject From {{"id", s.Id}, {"name", s.Name},
+                        {"segment_opts", s.Options}, {"segment_text", String.Join(" and ", If(s.Options?("conditions"), New JArray()).Select(Function(c) CStr(c("field")) & " " & CStr(c("op")) & " " & CStr(c("value"))))},
+                        {"created_date", MailChimpServer.Stamp(s.Created)}, {"last_update", MailChimpServer.Stamp(s.Updated)}}))
                     Return result
                 Case "static-segments"
-                    Return New JArray(l.StaticSegments.Select(Function(s) StaticSegmentInfo(l, s)))
+                    Return New JArray(l.Segments.Where(Function(s) s.Type = "static").Select(Function(s) StaticSegmentInfo(l, s)))
                 Case "static-segment-add"
-                    Dim s As New McStaticSegment With {.Id = If(l.StaticSegments.Count = 0, 1, l.StaticSegments.Max(Function(x) x.Id) + 1), .Name = CStr(p("name"))}
-                    l.StaticSegments.Add(s)
+                    Dim s As New McSegment With {.Id = If(l.Segments.Count = 0, 1, l.Segments.Max(Function(x) x.Id) + 1), .Name = CStr(p("name"))}
+                    l.Segments.Add(s)
                     Return New JObject From {{"id", s.Id}}
             End Select
-            Dim segment = l.StaticSegment(CStr(p("seg_id")))
+            Dim segment = StaticSegment(l, CStr(p("seg_id")))
             If segment Is Nothing Then Return Failure(-100, "ValidationError", "Invalid static segment id: " & CStr(p("seg_id")))
             Select Case method
                 Case "segment-update"
                     segment.Name = CStr(p.SelectToken("opts.name")) : segment.Updated = Date.UtcNow
                     Return New JObject From {{"complete", True}}
                 Case "static-segment-del"
-                    l.StaticSegments.Remove(segment)
+                    l.Segments.Remove(segment)
                     Return New JObject From {{"complete", True}}
                 Case "static-segment-reset"
-                    segment.Members.Clear() : segment.Updated = Date.UtcNow
+                    segment.Emails.Clear() : segment.Updated = Date.UtcNow
                     Return New JObject From {{"complete", True}}
                 Case "static-segment-members-add", "static-segment-members-del"
                     Dim adding = method.EndsWith("add")
@@ -256,14 +236,14 @@ Namespace MailChimpService
                     Dim done = 0
                     For Each address In Addresses(p("batch"))
                         Dim m = l.Member(If(address, ""))
-                        Dim inIt = segment.Members.Contains(If(address, ""), StringComparer.OrdinalIgnoreCase)
+                        Dim inIt = segment.Emails.Contains(If(address, ""), StringComparer.OrdinalIgnoreCase)
                         If adding AndAlso (m Is Nothing OrElse m.Status <> "subscribed") Then
                             errors.Add(BatchError(address, 215, address & " is not subscribed to list " & l.Name))
                         ElseIf Not adding AndAlso Not inIt Then
                             errors.Add(BatchError(address, 215, address & " is not in the segment " & segment.Name))
                         Else
-                            If adding AndAlso Not inIt Then segment.Members.Add(m.Email)
-                            If Not adding Then segment.Members.RemoveAll(Function(x) String.Equals(x, address, StringComparison.OrdinalIgnoreCase))
+                            If adding AndAlso Not inIt Then segment.Emails.Add(m.Email)
+                            If Not adding Then segment.Emails.RemoveAll(Function(x) String.Equals(x, address, StringComparison.OrdinalIgnoreCase))
                             done += 1
                         End If
                     Next
@@ -275,7 +255,7 @@ Namespace MailChimpService
 
         Private Function CampaignInfo(ByVal c As McCampaign) As JObject
             Return New JObject From {{"id", c.Id}, {"list_id", c.ListId}, {"title", c.Title}, {"subject", c.Subject}, {"status", c.Status},
-                {"send_time", MailChimpServer.Stamp(c.SendTime)}, {"emails_sent", c.Recipients.Count}, {"segment_opts", If(c.SegmentOpts, JValue.CreateNull())}}
+                {"send_time", MailChimpServer.Stamp(c.SendTime)}, {"emails_sent", c.Recipients.Count}, {"segment_opts", If(c.SegmentOptions, JValue.CreateNull())}}
         End Function
 
         Private Function Campaign(ByVal account As McAccount, ByVal method As String, ByVal p As JObject) As JToken
@@ -301,14 +281,14 @@ Namespace MailChimpService
                 Case "campaigns/content"
                     Return New JObject From {{"html", cmp.Html}, {"text", cmp.Text}}
                 Case "campaigns/ready"
-                    Dim count = Recipients(list, cmp.SegmentOpts).Count
+                    Dim count = Recipients(list, cmp.SegmentOptions).Count
                     Dim items As New JArray(New JObject From {{"type", If(draft, "success", "error")}, {"heading", "Status"}, {"details", "The campaign is " & cmp.Status & "."}},
                                             New JObject From {{"type", If(count > 0, "success", "error")}, {"heading", "Recipients"}, {"details", count & " recipient(s)."}},
                                             New JObject From {{"type", If(String.IsNullOrEmpty(cmp.Subject), "error", "success")}, {"heading", "Subject Line"}, {"details", If(cmp.Subject, "")}})
                     Return New JObject From {{"is_ready", items.All(Function(i) CStr(i("type")) = "success")}, {"items", items}}
                 Case "campaigns/replicate"
                     Dim copy As New McCampaign With {.Id = Guid.NewGuid().ToString("N").Substring(0, 10), .ListId = cmp.ListId, .Title = cmp.Title & " (copy)", .Subject = cmp.Subject,
-                        .Status = "save", .Html = cmp.Html, .Text = cmp.Text, .SegmentOpts = If(cmp.SegmentOpts Is Nothing, Nothing, CType(cmp.SegmentOpts.DeepClone(), JObject))}
+                        .Status = "save", .Html = cmp.Html, .Text = cmp.Text, .SegmentOptions = If(cmp.SegmentOptions Is Nothing, Nothing, CType(cmp.SegmentOptions.DeepClone(), JObject))}
                     account.Campaigns.Add(copy)
                     Return CampaignInfo(copy)
                 Case "campaigns/update"
@@ -320,7 +300,7 @@ Namespace MailChimpService
                         Case "segment_opts"
                             If Not draft Then Return Failure(313, "Campaign_InvalidStatus", "This campaign has been sent and can't be changed.")
                             Dim opts = TryCast(value, JObject)
-                            cmp.SegmentOpts = If(opts Is Nothing OrElse Not opts.HasValues, Nothing, opts)
+                            cmp.SegmentOptions = If(opts Is Nothing OrElse Not opts.HasValues, Nothing, opts)
                         Case Else
                             Return Failure(312, "Campaign_InvalidOption", "Invalid option: " & CStr(p("name")))
                     End Select
@@ -329,7 +309,7 @@ Namespace MailChimpService
                     account.Campaigns.Remove(cmp)
                     Return New JObject From {{"complete", True}}
                 Case "campaigns/send-test"
-                    cmp.TestEmails.AddRange(p("test_emails").Values(Of String)().Select(Function(e) e.Trim()))
+                    cmp.Tests.AddRange(p("test_emails").Values(Of String)().Select(Function(e) e.Trim()))
                     Return New JObject From {{"complete", True}}
                 Case "campaigns/send", "campaigns/schedule"
                     If Not draft Then Return Failure(313, "Campaign_InvalidStatus", "The campaign is " & cmp.Status & ".")
@@ -337,7 +317,7 @@ Namespace MailChimpService
                         cmp.Status = "schedule"
                         cmp.SendTime = Date.Parse(CStr(p("schedule_time")), Globalization.CultureInfo.InvariantCulture)
                     Else
-                        Dim members = Recipients(list, cmp.SegmentOpts)
+                        Dim members = Recipients(list, cmp.SegmentOptions)
                         If members.Count = 0 Then Return Failure(311, "Campaign_InvalidContent", "The campaign has no recipients.")
                         cmp.Status = "sent" : cmp.SendTime = Date.UtcNow
                         cmp.Recipients.AddRange(members.Select(Function(m) m.Email))

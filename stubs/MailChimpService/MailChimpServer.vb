@@ -4,6 +4,7 @@
 '   /<dc>/1.3/?method=<name>            API 1.3 (Api13.vb), the parameters as a JSON body
 '   /<dc>/2.0/<section>/<method>.json   API 2.0 (Api20.vb), the parameters as a JSON body
 '   /<dc>/export/1.0/<method>?apikey=   Export API 1.0 (Export10.vb), one JSON line per row
+'   /<dc>/3.0/<path>                    Marketing API v3 (Api30.vb), the key in basic authentication
 ' Other API versions go beside these, on the same store. Start points the setting
 ' HKCU\Software\Fenmelix\MailChimpServerURL at it.
 Imports System.Net
@@ -56,6 +57,10 @@ Namespace MailChimpService
                             reply = Api13.Answer(Store, parts(0), context.Request)
                         ElseIf parts.Length >= 4 AndAlso parts(1) = "2.0" Then
                             reply = Api20.Answer(Store, parts(0), parts(2) & "/" & parts(3), context.Request, context.Response)
+                        ElseIf parts.Length >= 3 AndAlso parts(1) = "3.0" Then
+                            Dim status As Integer
+                            reply = Api30.Answer(Store, parts(0), String.Join("/", parts.Skip(2)), context.Request, status)
+                            context.Response.StatusCode = status
                         ElseIf parts.Length >= 4 AndAlso parts(1) = "export" Then
                             reply = Export10.Answer(Store, parts(0), parts(3), context.Request.QueryString)
                         Else
@@ -67,6 +72,7 @@ Namespace MailChimpService
                     Else
                         Dim bytes = Text.Encoding.UTF8.GetBytes(reply)
                         context.Response.ContentType = "application/json"
+                        context.Response.ContentLength64 = bytes.Length
                         context.Response.OutputStream.Write(bytes, 0, bytes.Length)
                     End If
                 Catch ex As Exception

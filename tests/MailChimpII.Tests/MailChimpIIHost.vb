@@ -35,11 +35,14 @@ Public Class MailChimpIIHost
         Next
     End Sub
 
-    ''' <summary>The service's data as its file has it, the valid key, the Newsletter list's Email and
+    ''' <summary>The service's data as its file has it with a static segment (VIP: chris) and a saved one
+    ''' (Event Goers: the Events group) in Newsletter, the valid key, the Newsletter list's Email and
     ''' first-name fields mapped, history types (e-mail sent or not sent, to-do done for an open), every window open to all.</summary>
     Public Sub Reset()
         EnsureTables()
         Server.Store.Accounts = MailChimpStore.Load(IO.Path.Combine(Folder, "MailChimp.json")).Accounts
+        Account.List(Newsletter).Segments.AddRange({New McSegment With {.Id = 1, .Name = "VIP", .Emails = New List(Of String) From {"chris@example.com"}},
+            New McSegment With {.Id = 7, .Name = "Event Goers", .Type = "saved", .Options = Newtonsoft.Json.Linq.JObject.Parse("{""match"": ""all"", ""conditions"": [{""field"": ""interests-101"", ""op"": ""one"", ""value"": ""Events""}]}")}})
         Plugin("ApiKey") = Key
         GlobalFile.SetKeyValue("General", "ApiKey", Key)
         GlobalFile.SetKeyValue("General", "AdminRequired", "0")

@@ -259,8 +259,8 @@ Public Class MailChimpPluginIITests
                                      MailChimpIIHost.WaitFor(Function() u.DialogResult = DialogResult.OK)
                                  End Sub}}, yes:=True)
         Assert.Contains("MessageBoxForm|The segment was successfully replaced. It now contains 2 subscribers.", opened)
-        Dim segment = News.StaticSegments.Single(Function(x) x.Name = "From Lookup")
-        Assert.Equal({"brian@example.org", "chris@example.com"}, segment.Members.OrderBy(Function(m) m))
+        Dim segment = News.Segments.Single(Function(x) x.Name = "From Lookup")
+        Assert.Equal({"brian@example.org", "chris@example.com"}, segment.Emails.OrderBy(Function(m) m))
         Assert.Equal("subscribed", News.Member("brian@example.org").Status)
     End Sub
     ''' <summary>Runs the new-campaign wizard on Newsletter from Spring News: the name, the target (its radio,
@@ -294,7 +294,7 @@ Public Class MailChimpPluginIITests
         Assert.Contains("MessageBoxForm|The test has been sent.", opened)
         Assert.Contains("MessageBoxForm|The campaign was successfully queued for sending on MailChimp Servers!", opened)
         Dim summer = Host.Account.Campaigns.Single(Function(c) c.Title = "Summer News")
-        Assert.Equal("sent|chris@example.com|test@example.com", summer.Status & "|" & String.Join(",", summer.Recipients) & "|" & String.Join(",", summer.TestEmails))
+        Assert.Equal("sent|chris@example.com|test@example.com", summer.Status & "|" & String.Join(",", summer.Recipients) & "|" & String.Join(",", summer.Tests))
     End Sub
 
     <Fact>
@@ -303,8 +303,8 @@ Public Class MailChimpPluginIITests
         Dim opened = NewCampaign("Lookup News", "rbCurrentLookup", "", "", "rbSchedule", False)
         Assert.Contains("MessageBoxForm|The new campaign has been scheduled successfully!", opened)
         Dim campaign = Host.Account.Campaigns.Single(Function(c) c.Title = "Lookup News")
-        Dim segment = News.StaticSegment(CStr(campaign.SegmentOpts("conditions")(0)("value")))
-        Assert.Equal("schedule|allison@example.com,chris@example.com", campaign.Status & "|" & String.Join(",", segment.Members.OrderBy(Function(m) m)))
+        Dim segment = News.Segments.Single(Function(x) x.Id = CInt(campaign.SegmentOptions("conditions")(0)("value")))
+        Assert.Equal("schedule|allison@example.com,chris@example.com", campaign.Status & "|" & String.Join(",", segment.Emails.OrderBy(Function(m) m)))
         Assert.StartsWith("Lookup News @", segment.Name)
     End Sub
     <Fact>
@@ -343,7 +343,7 @@ Public Class MailChimpPluginIITests
                                           End Sub},
             {"frmSelectLookup", Sub(s) MailChimpIIHost.Press(s, "rbReplace", "btnOK")}})
         Assert.Contains("MessageBoxForm|The target of the campaign has been modified successfully.", opened)
-        Dim condition = autumn.SegmentOpts("conditions")(0)
+        Dim condition = autumn.SegmentOptions("conditions")(0)
         Assert.Equal("Fall News|interests-101 all Events", autumn.Title & "|" & CStr(condition("field")) & " " & CStr(condition("op")) & " " & CStr(condition("value")))
         Assert.Equal({"chris@example.com"}, Host.CurrentEmails())
     End Sub

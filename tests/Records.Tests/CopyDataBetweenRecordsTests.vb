@@ -97,6 +97,36 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
+    Public Sub TheAutomaticCopyWritesTheRecordOnTheWindowsThread()
+        Show(1)
+        SetValue(0, "TBL_CONTACT.COMPANYNAME", "Old name")
+        ' The stand-in's table behind the contacts, whose changes the layout's controls show.
+        Dim table = CType(GetType(Act.Framework.MutableEntities.MutableEntity).GetField("Row", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Contact(0)), Data.DataRow).Table
+        Dim writers As New List(Of Integer)
+        Dim written As Data.DataColumnChangeEventHandler = Sub(s, e)
+                                                         SyncLock writers
+                                                             If e.Column.ColumnName = "COMPANYNAME" Then writers.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+                                                         End SyncLock
+                                                     End Sub
+        AddHandler table.ColumnChanged, written
+        Try
+            Fixture.App.ApplicationState.CurrentContact = Contact(0)
+            Dim until = Now.AddSeconds(10)
+            While Value(0, "TBL_CONTACT.COMPANYNAME") <> "Demo Corp" AndAlso Now < until
+                Pump(50)
+            End While
+            Assert.Equal("Demo Corp", Value(0, "TBL_CONTACT.COMPANYNAME"))
+            SyncLock writers
+                Assert.Equal({Threading.Thread.CurrentThread.ManagedThreadId}, writers.Distinct().ToArray())
+            End SyncLock
+        Finally
+            RemoveHandler table.ColumnChanged, written
+            Pump(700)
+            SetValue(0, "TBL_CONTACT.COMPANYNAME", "Demo Corp")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RightClickClearsTheTargetFieldsAndUpdatesTheList()
         Show(0)
         Try
@@ -145,6 +175,44 @@ Public Class CopyDataBetweenRecordsTests
             Next
         Finally
             view.PanelDetail.Controls.Remove(groups)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AListOfTheContactsRelationshipsIsReloadedWhenTheRelationshipWindowCloses()
+        Dim related As New CopyDataBetweenRecords With {.SourceRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact,
+            .SourceDetailedRecordType = CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Contacts_FromAssociated,
+            .TargetRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact, .SecondColumnFieldName = "_Relationship_",
+            .DoNotAutomaticallyUpdateTargetFields = True, .Size = New Size(300, 120)}
+        related.FieldDescriptor = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_RECORD_ID", True)
+        Dim view = Fixture.App.DetailViews("Contact")
+        view.PlaceLayoutControl(related)
+        ' Set while the window is open, cleared by the reload once the main window is in front again.
+        Dim opened = Function() CBool(GetType(CopyDataBetweenRecords).GetField("bOpen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(related))
+        Try
+            Show(0)
+            Dim whileOpen = False
+            Dim seen = Answer(Sub() Fixture.App.RunCommand("act-ui://com.act/application/menu/contacts/relatecontact"),
+                              Sub(f)
+                                  Dim until = Now.AddSeconds(5)
+                                  Do Until opened() OrElse Now > until
+                                      Pump(50)
+                                  Loop
+                                  whileOpen = opened()
+                                  Dim other = Find(Of ComboBox)(f, "contactComboBox")
+                                  other.SelectedIndex = 0
+                                  Find(Of TextBox)(f, "roleTextBox").Text = "Manager"
+                                  Find(Of Button)(f, "okButton").PerformClick()
+                              End Sub)
+            Assert.Equal({"AssociationDialog|Relate Contact"}, seen)
+            Assert.True(whileOpen)
+            Dim reload = Now.AddSeconds(5)
+            Do While opened() AndAlso Now < reload
+                Pump(50)
+            Loop
+            Assert.False(opened())
+        Finally
+            view.PanelDetail.Controls.Remove(related)
         End Try
     End Sub
 

@@ -10,8 +10,17 @@ Public Class HostFixture
     Public ReadOnly Host As Launcher
 
     Public Sub New()
-        Host = Launcher.Start(Folder, IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "")
+        Me.New(Nothing)
     End Sub
+
+    Private Sub New(ByVal version As String)
+        Host = Launcher.Start(Folder, IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "", version)
+    End Sub
+
+    ''' <summary>The launcher started on a host of that version (a fixture has one public constructor).</summary>
+    Public Shared Function OnVersion(ByVal version As String) As HostFixture
+        Return New HostFixture(version)
+    End Function
 
     Public ReadOnly Property App As ActApplication
         Get

@@ -23,11 +23,6 @@ Namespace Act.Framework.Groups
             End Get
         End Property
 
-        Public Overrides Sub Update()
-            If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
-            MyBase.Update()
-        End Sub
-
         ''' <summary>The parent group (PARENTID), Guid.Empty for a top-level group.</summary>
         Public ReadOnly Property ParentID As Guid
             Get
