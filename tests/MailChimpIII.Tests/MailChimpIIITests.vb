@@ -122,7 +122,7 @@ Public Class MailChimpIIITests
                          ("Action", "ACTION", Act.Framework.Database.FieldDataType.Character), ("URL", "URL", Act.Framework.Database.FieldDataType.Character),
                          ("Action Date", "ACTION_DATE", Act.Framework.Database.FieldDataType.DateTime))
         Dim contact = Host.App.ApplicationState.CurrentContact
-        Dim am As New MCActivityEntityManager()
+        Dim am As New Fenmelix.MailChimpConnectII.MCActivityEntityManager()
         For Each a In {("c0ffee0001", "open", "", 1), ("c0ffee0001", "click", "http://www.example.com/spring", 2), ("c0ffee0002", "open", "", 3)}
             Dim r = am.Manager.CreateCustomEntity()
             r.Manager = am
