@@ -249,7 +249,7 @@ Public Class Plugin
             Case Act.Framework.Database.FieldDataType.Number
                 column = New DataGridViewTextBoxColumn()
                 If width = -1 Then width = 60
-            Case Act.Framework.Database.FieldDataType.DateOnly, Act.Framework.Database.FieldDataType.DateTime
+            Case Act.Framework.Database.FieldDataType.DateOnly, Act.Framework.Database.FieldDataType.DateTime, Act.Framework.Database.FieldDataType.DateAndTime
                 column = New DataGridViewTextBoxColumn()
                 column.DefaultCellStyle.Format = "d"
                 If width = -1 Then width = 120

@@ -59,6 +59,7 @@ Namespace Act.Framework.ComponentModel
             Get
                 Select Case FieldType
                     Case "Date" : Return Database.FieldDataType.DateOnly
+                    Case "DateAndTime" : Return Database.FieldDataType.DateTime
                     Case "Phone" : Return Database.FieldDataType.PhoneNumber
                     Case "Email" : Return Database.FieldDataType.EmailAddress
                     Case Else : Return CType([Enum].Parse(GetType(Database.FieldDataType), FieldType, True), Database.FieldDataType)
@@ -75,7 +76,7 @@ Namespace Act.Framework.ComponentModel
         Friend ReadOnly Property ClrType As Type
             Get
                 Select Case FieldType
-                    Case "Date", "DateTime" : Return GetType(DateTime)
+                    Case "Date", "DateTime", "DateAndTime" : Return GetType(DateTime)
                     Case "YesNo" : Return GetType(Boolean)
                     Case "Number", "Currency", "Decimal" : Return GetType(Decimal)
                     Case "Integer" : Return GetType(Integer)

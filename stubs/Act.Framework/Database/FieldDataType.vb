@@ -62,7 +62,8 @@ Namespace Act.Framework.Database
         ''' <summary>The names some versions give a one-line number field and a check box.</summary>
         SingleLine1000 = Number
         CheckBox = YesNo
-        ''' <summary>The date-and-time type under the name some versions give it.</summary>
-        DateAndTime = DateTime
+        ''' <summary>The date-and-time type under the name some versions give it (its own value, so that
+        ''' DateTime shows as DateTime; a field of it holds dates as DateTime's does).</summary>
+        DateAndTime = 19
     End Enum
 End Namespace

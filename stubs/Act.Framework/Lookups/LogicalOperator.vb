@@ -5,9 +5,10 @@ Namespace Act.Framework.Lookups
         [Or]
         ' After the last condition (taken as And where it joins one).
         [End]
-        ' The name some versions give Or.
-        Or_Operator = [Or]
-        _OR = [Or]
-        None = [End]
+        ' The names some versions give Or and End (their own values, so that Or shows as Or; lookups
+        ' read them as Or and End).
+        Or_Operator = 3
+        _OR = 4
+        None = 5
     End Enum
 End Namespace

@@ -101,11 +101,14 @@ Namespace Act.Framework.Lookups
         End Function
 
         ''' <summary>Whether the record meets the conditions, each joined to the next by its logical operator
-        ''' (End, after the last, as And; And before Or) within their parentheses.</summary>
+        ''' (End or None, after the last, as And; Or_Operator and _OR as Or; And before Or) within their parentheses.</summary>
         Private Function Meets(ByVal record As MutableEntities.MutableEntity, ByVal criteria As Criteria()) As Boolean
             Dim tokens As New List(Of Object)
             For i = 0 To criteria.Length - 1
-                If i > 0 Then tokens.Add(If(criteria(i - 1).LogicalOperator = LogicalOperator.End, LogicalOperator.And, If(criteria(i - 1).LogicalOperator, LogicalOperator.And)))
+                If i > 0 Then
+                    Dim op = If(criteria(i - 1).LogicalOperator, LogicalOperator.And)
+                    tokens.Add(If(op = LogicalOperator.Or OrElse op = LogicalOperator.Or_Operator OrElse op = LogicalOperator._OR, LogicalOperator.Or, LogicalOperator.And))
+                End If
                 tokens.AddRange(Enumerable.Repeat(Of Object)("(", criteria(i).OpenParentheses))
                 tokens.Add(Test(criteria(i), record))
                 tokens.AddRange(Enumerable.Repeat(Of Object)(")", criteria(i).CloseParentheses))
