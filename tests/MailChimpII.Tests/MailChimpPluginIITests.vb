@@ -308,6 +308,16 @@ Public Class MailChimpPluginIITests
         Assert.StartsWith("Lookup News @", segment.Name)
     End Sub
     <Fact>
+    Public Sub NewCampaignToAllIsSavedAndToAGroupSavedSegmentOrHostGroupSentToItsMembers()
+        For Each t In {("All", "rbAll", "", "", "rbSave", "save|"), ("Group", "rbMailingGroup", "cboMailingGroups", "Events", "rbSendNow", "sent|allison@example.com,evan@example.net"),
+                       ("Saved", "rbSavedSegment", "cboSavedSegments", "Event Goers", "rbSendNow", "sent|allison@example.com,evan@example.net"), ("Host", "rbActGroup", "cboActGroups", "Customers", "rbSendNow", "sent|chris@example.com")}
+            Dim opened = NewCampaign(t.Item1 & " News", t.Item2, t.Item3, t.Item4, t.Item5, False)
+            Assert.Contains(If(t.Item5 = "rbSave", "MessageBoxForm|The new campaign has been saved successfully!", "MessageBoxForm|The campaign was successfully queued for sending on MailChimp Servers!"), opened)
+            Dim campaign = Host.Account.Campaigns.Single(Function(c) c.Title = t.Item1 & " News")
+            Assert.Equal(t.Item6, campaign.Status & "|" & String.Join(",", campaign.Recipients.OrderBy(Function(m) m)))
+        Next
+    End Sub
+    <Fact>
     Public Sub ManagedCampaignsAreRetargetedRenamedAndTheirRecipientsLookedUp()
         ImportResults("Spring News")
         Dim lists = CType(Host.Plugin("MCListManager"), MCListEntityManager)
