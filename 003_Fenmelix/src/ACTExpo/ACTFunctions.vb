@@ -217,6 +217,22 @@ Namespace ACTExpo
             vtOutLook = 122
         End Enum
 
+        ' The names the Automatic Web Forms add-on (012) gives views and the host version it is
+        ' built for: constants of the module it imports rather than more names in the enums, whose
+        ' ToString (the binary search of their sorted names) another name would move to another
+        ' of a value's names (other parts show those).
+        Public Const ContactDetailsFront As ViewType = ViewType.ContactList
+        Public Const CompanyDetailsFront As ViewType = ViewType.CompanyList
+        Public Const GroupDetailsFront As ViewType = ViewType.GroupList
+        Public Const OpportunityDetailsFront As ViewType = ViewType.OpportunityList
+        Public Const ActivityMainFileAttachment As ViewType = ViewType.AttachmentView
+        Public Const CompanyMainFileAttachment As ViewType = ViewType.CompanyAttachmentsView
+        Public Const ContactMainFileAttachment As ViewType = ViewType.ContactAttachmentsView
+        Public Const GroupMainFileAttachment As ViewType = ViewType.GroupAttachmentsView
+        Public Const OpportunityMainFileAttachment As ViewType = ViewType.OpportunityAttachmentsView
+        ''' <summary>The host version 012 is built for, v14.1 (ACT 2012).</summary>
+        Public Const v14_1 As FenmelixAddon.ActVersion = FenmelixAddon.ActVersion.ACT2012
+
         ''' <summary>
         ''' The host's tables. None (0) is an unknown table; the four main entities are 1 to 4, which
         ''' parts use as indexes of five-slot arrays; each value has the names parts use for it, and

@@ -47,6 +47,10 @@ Namespace Act.Framework.CustomEntities
             Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria, criteria).Where(Function(e) e.IsFor(record)))
         End Function
 
+        Public Overrides Function GetCustomEntitiesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As CustomEntityList(Of T)
+            Return New CustomEntityList(Of T)(GetCustomEntities(sortCriteria).Where(Function(e) If(ids, {}).Contains(e.ID)))
+        End Function
+
         ''' <summary>A new record; Update adds it to the table.</summary>
         Public Function CreateCustomEntity() As T
             Dim row = Table.NewRow()

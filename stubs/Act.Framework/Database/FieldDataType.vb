@@ -62,8 +62,23 @@ Namespace Act.Framework.Database
         ''' <summary>The names some versions give a one-line number field and a check box.</summary>
         SingleLine1000 = Number
         CheckBox = YesNo
+        ' The names the web-forms add-on gives the host's storage types.
+        UtcDateTime = DateTime
+        UtcDate = DateOnly
+        MemoString = Memo
+        ExtendedString = Memo
+        Binary = Picture
+        SymbolicString = Character
+        RichString = Memo
+        Float = [Decimal]
+        SmallInt = Number
+        BLOB = Picture
+        ''' <summary>The country and state kinds the web-forms add-on offers values for; types of their
+        ''' own (after String), no field descriptor of the stand-in is of them.</summary>
+        Country = [String] + 1
+        CountryState = [String] + 2
         ''' <summary>The date-and-time type under the name some versions give it (its own value, so that
         ''' DateTime shows as DateTime; a field of it holds dates as DateTime's does).</summary>
-        DateAndTime = 19
+        DateAndTime = [String] + 3
     End Enum
 End Namespace

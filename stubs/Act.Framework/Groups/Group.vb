@@ -12,7 +12,7 @@ Namespace Act.Framework.Groups
                 Return Text("NAME")
             End Get
             Set(ByVal value As String)
-                Row("NAME") = value
+                SetColumn("NAME", value)
             End Set
         End Property
 
@@ -22,6 +22,16 @@ Namespace Act.Framework.Groups
                 Return CInt(Row.RowState)
             End Get
         End Property
+
+        ''' <summary>The group's static opportunities become exactly these (TBL_OPPORTUNITY_GROUP).</summary>
+        Public Sub SetStaticOpportunities(ByVal opportunities As Opportunities.OpportunityList)
+            For Each o In Framework.Opportunities.GetOpportunitiesByGroup(ID)
+                o.UpdateGroups(Nothing, {ID})
+            Next
+            For Each o In opportunities
+                o.UpdateGroups({ID}, Nothing)
+            Next
+        End Sub
 
         ''' <summary>The parent group (PARENTID), Guid.Empty for a top-level group.</summary>
         Public ReadOnly Property ParentID As Guid

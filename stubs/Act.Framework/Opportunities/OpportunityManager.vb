@@ -27,6 +27,14 @@ Namespace Act.Framework.Opportunities
             Return New OpportunityList(From r In Framework.Store.Table("TBL_OPPORTUNITY").Rows.Cast(Of DataRow)() Select New Opportunity(Framework, r))
         End Function
 
+        ''' <summary>The field of the opportunity records with this name ("TABLE.COLUMN") or display
+        ''' name, also after the record type ("Opportunity.Name"); Nothing when none.</summary>
+        Public Function GetOpportunityFieldDescriptor(ByVal name As String, Optional ByVal isName As Object = False) As OpportunityFieldDescriptor
+            Dim shown = If(name.StartsWith("Opportunity."), name.Substring(12), name)
+            Dim fd = Framework.Store.FieldsOf("TBL_OPPORTUNITY", Nothing).FirstOrDefault(Function(f) String.Equals(f.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(f.DisplayName, shown, StringComparison.OrdinalIgnoreCase))
+            Return If(fd Is Nothing, Nothing, New OpportunityFieldDescriptor(fd))
+        End Function
+
         ''' <summary>The records with these IDs, in the order of the sort criteria (else of the IDs).</summary>
         Public Function GetOpportunitiesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As OpportunityList
             Dim table = Framework.Store.Table("TBL_OPPORTUNITY")
@@ -54,7 +62,7 @@ Namespace Act.Framework.Opportunities
         End Function
 
         ''' <summary>The fields of these records whose type is one of the types (every field when none are given).</summary>
-        Public Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
+        Public Overrides Function GetFieldDescriptors(ByVal ParamArray types As Database.FieldDataType()) As ComponentModel.DBFieldDescriptor()
             Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", types).ToArray()
         End Function
 
