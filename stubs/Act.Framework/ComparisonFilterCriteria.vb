@@ -25,6 +25,8 @@ Namespace Act.Framework
             Dim c As Integer
             If TypeOf v Is String OrElse TypeOf Value Is String OrElse v Is Nothing OrElse Value Is Nothing Then
                 c = String.Compare(If(v, "").ToString(), If(Value, "").ToString(), StringComparison.OrdinalIgnoreCase)
+            ElseIf IsNumeric(v) AndAlso IsNumeric(Value) AndAlso Not TypeOf v Is Boolean Then
+                c = CDbl(v).CompareTo(CDbl(Value))
             Else
                 c = Comparer.Default.Compare(v, Value)
             End If

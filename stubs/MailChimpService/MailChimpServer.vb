@@ -2,6 +2,7 @@
 ' (localhost, a free port) on one store (MailChimpStore). Where the service has a host per data center
 ' ("<dc>.api..."), the server takes the data center as the first part of the path:
 '   /<dc>/1.3/?method=<name>            API 1.3 (Api13.vb), the parameters as a JSON body
+'   /<dc>/2.0/<section>/<method>.json   API 2.0 (Api20.vb), the parameters as a JSON body
 '   /<dc>/export/1.0/<method>?apikey=   Export API 1.0 (Export10.vb), one JSON line per row
 '   /<dc>/3.0/<path>                    Marketing API v3 (Api30.vb), the key in basic authentication
 ' Other API versions go beside these, on the same store. Start points the setting
@@ -54,6 +55,8 @@ Namespace MailChimpService
                     SyncLock Store
                         If parts.Length >= 2 AndAlso parts(1) = "1.3" Then
                             reply = Api13.Answer(Store, parts(0), context.Request)
+                        ElseIf parts.Length >= 4 AndAlso parts(1) = "2.0" Then
+                            reply = Api20.Answer(Store, parts(0), parts(2) & "/" & parts(3), context.Request, context.Response)
                         ElseIf parts.Length >= 3 AndAlso parts(1) = "3.0" Then
                             Dim status As Integer
                             reply = Api30.Answer(Store, parts(0), String.Join("/", parts.Skip(2)), context.Request, status)

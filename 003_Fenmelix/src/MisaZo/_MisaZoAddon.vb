@@ -45,6 +45,9 @@ Namespace ACTExpo
          Unknown = CurrentUser
          ' The Excel Quote-Invoice Maker add-on's name: the user's settings (the server's are not rebuilt).
          UserAndServer = CurrentUser
+         ' The MailChimp II add-on's names: its windows' settings of the database (AddOnDB), its data folder (RecordBased).
+         AddOnDB = CurrentUser
+         RecordBased = CurrentUser
          ' The Automatic Web Forms add-on's names: the user's settings (UserSettings, UserApp, Local) and the machine's (Machine).
          UserSettings = CurrentUser
          UserApp = CurrentUser

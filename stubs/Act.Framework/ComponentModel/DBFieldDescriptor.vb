@@ -59,6 +59,7 @@ Namespace Act.Framework.ComponentModel
             Get
                 Select Case FieldType
                     Case "Date" : Return Database.FieldDataType.DateOnly
+                    Case "DateAndTime" : Return Database.FieldDataType.DateTime
                     Case "Phone" : Return Database.FieldDataType.PhoneNumber
                     Case "Email" : Return Database.FieldDataType.EmailAddress
                     Case Else : Return CType([Enum].Parse(GetType(Database.FieldDataType), FieldType, True), Database.FieldDataType)
@@ -83,7 +84,7 @@ Namespace Act.Framework.ComponentModel
             Get
                 Select Case FieldType
                     ' UtcDateTime: the date-and-time type's other name, which a type saved by its value may be called.
-                    Case "Date", "DateTime", "UtcDateTime" : Return GetType(DateTime)
+                    Case "Date", "DateTime", "UtcDateTime", "DateAndTime" : Return GetType(DateTime)
                     Case "YesNo" : Return GetType(Boolean)
                     Case "Number", "Currency", "Decimal" : Return GetType(Decimal)
                     Case "Integer" : Return GetType(Integer)

@@ -77,5 +77,8 @@ Namespace Act.Framework.Database
         ''' own (after String), no field descriptor of the stand-in is of them.</summary>
         Country = [String] + 1
         CountryState = [String] + 2
+        ''' <summary>The date-and-time type under the name some versions give it (its own value, so that
+        ''' DateTime shows as DateTime; a field of it holds dates as DateTime's does).</summary>
+        DateAndTime = [String] + 3
     End Enum
 End Namespace

@@ -16,6 +16,13 @@ Namespace Act.Framework.Groups
             End Set
         End Property
 
+        ''' <summary>Where the record stands: the state of its row (new, stored, changed...).</summary>
+        Public ReadOnly Property State As Integer
+            Get
+                Return CInt(Row.RowState)
+            End Get
+        End Property
+
         ''' <summary>The group's static opportunities become exactly these (TBL_OPPORTUNITY_GROUP).</summary>
         Public Sub SetStaticOpportunities(ByVal opportunities As Opportunities.OpportunityList)
             For Each o In Framework.Opportunities.GetOpportunitiesByGroup(ID)
@@ -69,6 +76,11 @@ Namespace Act.Framework.Groups
         Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList
             Dim ids = Members().Select(Function(r) New Guid(CStr(r("CONTACTID")))).ToArray()
             Return New Contacts.ContactManager(Framework).GetContactsByID(sortCriteria, ids)
+        End Function
+
+        ''' <summary>The static members (the stand-in's groups have no others).</summary>
+        Public Function GetStaticContacts(ByVal sortCriteria As Object) As Contacts.ContactList
+            Return GetContacts(sortCriteria)
         End Function
 
         Public Sub AppendStaticContacts(ByVal contacts As Contacts.ContactList)
