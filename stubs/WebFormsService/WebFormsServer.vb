@@ -33,8 +33,7 @@ Namespace WebFormsService
             Me.Url = url
             Listener.Prefixes.Add(url & "/")
             Listener.Start()
-            Dim t As New Threading.Thread(AddressOf Serve) With {.IsBackground = True}
-            t.Start()
+            Accept()
             Registry.SetValue(SettingsKey, Setting, url)
             ' The add-ons' clients in this process send their requests without first waiting for
             ' "100 Continue": between Mono's client and listener that exchange now and then went
@@ -42,28 +41,37 @@ Namespace WebFormsService
             ServicePointManager.FindServicePoint(New Uri(url)).Expect100Continue = False
         End Sub
 
-        Private Sub Serve()
-            While Listener.IsListening
-                Dim context As HttpListenerContext
-                Try
-                    context = Listener.GetContext()
-                Catch ex As Exception
-                    ' Stopped (Dispose), or one connection failed: go on while listening.
-                    Continue While
-                End Try
-                ' Each request on a thread of its own: one client that is slow to send or read holds no other.
-                ' Every answer closes its connection: the client's next request on a connection the
-                ' listener was closing went unanswered until the client's timeout.
-                Threading.ThreadPool.QueueUserWorkItem(Sub()
-                                                           Try
-                                                               context.Response.KeepAlive = False
-                                                               Answer(context)
-                                                           Catch ex As Exception
-                                                               context.Response.StatusCode = 500
-                                                           End Try
-                                                           context.Response.Close()
-                                                       End Sub)
-            End While
+        ''' <summary>Waits for the next request without a thread of its own (a thread left waiting in
+        ''' GetContext, which Mono's listener doesn't end when closed, now and then made Mono abort
+        ''' while it unloaded the program's domain).</summary>
+        Private Sub Accept()
+            Try
+                Listener.BeginGetContext(AddressOf Accepted, Nothing)
+            Catch ex As Exception
+                ' Stopped (Dispose).
+            End Try
+        End Sub
+
+        ''' <summary>Answers a request (on a pool thread: one client that is slow to send or read holds
+        ''' no other). Every answer closes its connection: the client's next request on a connection
+        ''' the listener was closing went unanswered until the client's timeout.</summary>
+        Private Sub Accepted(ByVal result As IAsyncResult)
+            Dim context As HttpListenerContext
+            Try
+                context = Listener.EndGetContext(result)
+            Catch ex As Exception
+                ' Stopped (Dispose), or one connection failed: go on while listening.
+                If Listener.IsListening Then Accept()
+                Return
+            End Try
+            Accept()
+            Try
+                context.Response.KeepAlive = False
+                Answer(context)
+            Catch ex As Exception
+                context.Response.StatusCode = 500
+            End Try
+            context.Response.Close()
         End Sub
 
         Private Sub Answer(ByVal context As HttpListenerContext)
