@@ -45,26 +45,38 @@ Namespace EvernoteServices
             Processor = New NoteStore.Processor(NoteStore)
             Listener.Prefixes.Add(url & "/")
             Listener.Start()
-            Dim t As New Threading.Thread(AddressOf Serve) With {.IsBackground = True}
-            t.Start()
+            Accept()
             Registry.SetValue(SettingsKey, "EvernoteServerURL", url)
         End Sub
 
-        Private Sub Serve()
-            While Listener.IsListening
-                Dim context As HttpListenerContext
-                Try
-                    context = Listener.GetContext()
-                Catch ex As Exception
-                    Return
-                End Try
-                Try
-                    Answer(context)
-                Catch ex As Exception
-                    context.Response.StatusCode = 500
-                End Try
-                context.Response.Close()
-            End While
+        ''' <summary>Waits for the next request without a thread of its own (a thread left waiting in
+        ''' GetContext, which Mono's listener doesn't end when closed, could make Mono abort while it
+        ''' unloaded the program's domain).</summary>
+        Private Sub Accept()
+            Try
+                Listener.BeginGetContext(AddressOf Accepted, Nothing)
+            Catch ex As Exception
+                ' Stopped (Dispose).
+            End Try
+        End Sub
+
+        ''' <summary>Answers a request, then waits for the next: one request at a time.</summary>
+        Private Sub Accepted(ByVal result As IAsyncResult)
+            Dim context As HttpListenerContext
+            Try
+                context = Listener.EndGetContext(result)
+            Catch ex As Exception
+                ' Stopped (Dispose), or one connection failed: go on while listening.
+                If Listener.IsListening Then Accept()
+                Return
+            End Try
+            Try
+                Answer(context)
+            Catch ex As Exception
+                context.Response.StatusCode = 500
+            End Try
+            context.Response.Close()
+            Accept()
         End Sub
 
         Private Sub Answer(ByVal context As HttpListenerContext)
