@@ -358,8 +358,8 @@ Public Class MailChimpPluginIITests
         Assert.Equal({"chris@example.com"}, Host.CurrentEmails())
     End Sub
     ''' <summary>Compares the current lookup with Newsletter's Events group: the comparison's radio, then
-    ''' the action's radio and button on its page.</summary>
-    Private Function Compare(ByVal kind As String, ByVal action As String, ByVal button As String) As List(Of String)
+    ''' the action's radio, its choices and button on its page.</summary>
+    Private Function Compare(ByVal kind As String, ByVal action As String, ByVal button As String, Optional ByVal choices As Action(Of Form) = Nothing) As List(Of String)
         Return Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuCompare"), New Dictionary(Of String, Action(Of Form)) From {
             {"frmCompare", Sub(c)
                                MailChimpIIHost.WaitFor(Function() CType(Find(c, "cboLists"), ComboBox).Items.Count > 0)
@@ -368,7 +368,9 @@ Public Class MailChimpPluginIITests
                                MailChimpIIHost.WaitFor(Function() CType(Find(c, "TabControl1"), TabControl).SelectedTab.Name = "P1")
                                MailChimpIIHost.Press(c, "rbCurrentLookup", "rbMailingGroup")
                                MailChimpIIHost.Choose(c, "cboMailingGroups", "Events")
-                               MailChimpIIHost.Press(c, "btnNext", kind, "btnNext", action, button)
+                               MailChimpIIHost.Press(c, "btnNext", kind, "btnNext", action)
+                               choices?.Invoke(c)
+                               MailChimpIIHost.Press(c, button)
                            End Sub},
             {"frmSelectLookup", Sub(s) MailChimpIIHost.Press(s, "rbReplace", "btnOK")}}, yes:=True)
     End Function
@@ -381,6 +383,30 @@ Public Class MailChimpPluginIITests
         Dim opened = Compare("rbInMC", "rbUnsubscribePR3", "btnActionPR3")
         Assert.Contains("MessageBoxForm|All selected subscribers were unsubscribed successfully from the 'Newsletter' list.", opened)
         Assert.Equal("subscribed|unsubscribed", News.Member("allison@example.com").Status & "|" & News.Member("evan@example.net").Status)
+    End Sub
+
+    <Fact>
+    Public Sub CompareExportsTheContactsOnlyInTheHostToTheListItsGroupAndSegment()
+        Host.Lookup("allison@example.com", "brian@example.org")
+        Dim opened = Compare("rbInAct", "rbExportPR2", "btnActionPR2", Sub(c)
+                                                                          MailChimpIIHost.Choose(c, "cboMailingGroupsPR2", "Products")
+                                                                          MailChimpIIHost.Choose(c, "cboSegmentsPR2", "VIP")
+                                                                      End Sub)
+        Assert.Contains("MessageBoxForm|All contacts were exported successfully.", opened)
+        Dim brian = News.Member("brian@example.org")
+        Assert.Equal("subscribed|True|False", brian.Status & "|" & brian.InGroup(101, "Products") & "|" & News.Member("allison@example.com").InGroup(101, "Products"))
+        Assert.Equal({"brian@example.org", "chris@example.com"}, News.Segments.Single(Function(x) x.Name = "VIP").Emails.OrderBy(Function(m) m))
+    End Sub
+
+    <Fact>
+    Public Sub CompareCopiesToASegmentOrDeletesTheSubscribersOnlyInMailChimp()
+        Host.Lookup("allison@example.com")
+        Dim opened = Compare("rbInMC", "rbCopyPR3", "btnActionPR3", Sub(c) MailChimpIIHost.Choose(c, "cboSegmentsPR3", "VIP"))
+        Assert.Contains("MessageBoxForm|All selected subscribers were copied successfully to the 'VIP' segment!", opened)
+        Assert.Equal({"chris@example.com", "evan@example.net"}, News.Segments.Single(Function(x) x.Name = "VIP").Emails.OrderBy(Function(m) m))
+        opened = Compare("rbInMC", "rbDeletePR3", "btnActionPR3")
+        Assert.Contains("MessageBoxForm|All selected subscribers were deleted successfully.", opened)
+        Assert.Equal("subscribed|True", News.Member("allison@example.com").Status & "|" & (News.Member("evan@example.net") Is Nothing))
     End Sub
 
     <Fact>
