@@ -167,12 +167,13 @@ Public Class frmLookupSpecificCampaign
             MessageBox.Show("You need to select a campaign!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             cboCampaigns.Focus()
         Else
-            ' frmSelectLookup supplies the lookup type passed to DisplayLookup.
+            ' frmSelectLookup supplies the lookup type and the display choice passed to DisplayLookup (it
+            ' keeps that choice in the settings of the part it is built with, 034's).
             Dim _frm As New frmSelectLookup
             If _frm.ShowDialog = DialogResult.OK Then
                 ' Let run the Lookup stuff...
                 Dim cList As ContactList = GetContacts()
-                If DisplayLookup(cList, _frm.ReturnedLookup, ThisAddon.ApplicationSettings.GetSetting(DISPLAY_IN_LIST, ACTExpo.ApplicationSettings.Location.CurrentUser)) Then DialogResult = Windows.Forms.DialogResult.OK
+                If DisplayLookup(cList, _frm.ReturnedLookup, _frm.bDisplayInList) Then DialogResult = Windows.Forms.DialogResult.OK
             End If
 
         End If
