@@ -286,6 +286,10 @@ Namespace WebFormsService
                     SetMember(el, contract, "APIKey", a.APIKey)
                     SetMember(el, contract, "CreateDate", Now) : SetMember(el, contract, "EditDate", Now)
                     SetMember(el, contract, "DisplayName", Value(el, "Name"))
+                    ' A new form's data says its groups have no borders until the pages window
+                    ' saves them (the add-on reads the value as a Boolean).
+                    Dim grouping = el.Element(Ns + "Data")?.Element(Ns + "DisplayGroupingsAsGroup")
+                    If grouping IsNot Nothing AndAlso grouping.Parent.Element(Ns + "GroupUseBorders") Is Nothing Then grouping.AddBeforeSelf(New XElement(Ns + "GroupUseBorders", "false"))
                     If isForm Then Forms.Add(TableInfo(el)) Else Series.Add(el)
                     Return el
                 Case "DuplicateForm", "DuplicateFormSeries"

@@ -1,7 +1,8 @@
 ' 012's import rules on the web-forms service's stand-in: the import settings window saving a
 ' form's rules, duplicates (update the one match, skip, or the Duplicate Management window's
 ' choices), the group and history the imported records get, the field map's conversions, and the
-' trial's quota (a paid account imports beyond it).
+' trial's quota (a paid account imports beyond it); a child result whose parent is not found,
+' imported under the parent the user picks.
 Imports Fenmelix.AutomaticWebForms.AutoForms
 Imports Act.Framework.Contacts
 
@@ -151,6 +152,32 @@ Public Class ImportTests
         Assert.Equal("Updated", updated.FirstName)
         Assert.Equal("updated@example.com", CStr(updated.Fields("TBL_CONTACT.EMAIL", True)))
         Assert.Contains("MessageBoxForm|2 records are potentially duplicates of existing records and need to be treated manually. Do you want to do this now?", opened)
+        Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+
+    <Fact>
+    Public Sub AChildResultWhoseParentIsNotFoundIsImportedUnderTheParentPicked()
+        Dim user = Host.Account()
+        Dim form = Host.NewForm(user, Unique("Call-back note "), {WebFormsHost.Field("NoteText", "Note")}, 6)
+        Dim parent = Existing("Paula", Unique("Parent"), Unique("paula") & "@example.com")
+        form.CustomTableInfo = New FormCustomTableInfo With {.MainTable = "1", .MainTableReferenceFieldSchema = WebFormsHost.Field("TBL_CONTACT.EMAIL", "E-mail")}
+        Host.Client.UpdateForm(form)
+        Host.Post(form.ID, New KeyValuePair(Of String, String)("ref", "nobody@example.com"), New KeyValuePair(Of String, String)("f0", "Call me back"))
+        Dim asked = Host.Import(form)
+        Assert.Contains("MessageBoxForm|1 form result could not be imported because we could not identify the parent Contact, based on the 'E-mail' field. Do you want to treat it manually now?", asked)
+        ' The window stays open beside the host's views: the user shows the parent and picks it.
+        Dim orphans = Application.OpenForms.OfType(Of Fenmelix.AutomaticWebForms.frmResultsWithoutParent)().Single()
+        Host.App.ApplicationState.CurrentContact = parent
+        Dim opened = WebFormsHost.Answer(Sub()
+                                             WebFormsHost.Find(Of Button)(orphans, "btnSelectParent").PerformClick()
+                                             Dim picker = Application.OpenForms.OfType(Of Fenmelix.AutomaticWebForms.frmSelectRecord)().Single()
+                                             WebFormsHost.Find(Of Button)(picker, "Button1").PerformClick()
+                                             Assert.Equal(parent.FullName, WebFormsHost.Find(Of ListView)(orphans, "lvw").Items(0).SubItems(1).Text)
+                                             WebFormsHost.Find(Of Button)(orphans, "btnOK").PerformClick()
+                                         End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmImportResultsPB", AddressOf WebFormsHost.Ended}}).Where(Function(x) x <> "frmImportResultsPB")
+        Assert.Equal({"MessageBoxForm|1 Note was created successfully."}, opened)
+        Dim notes = Framework.Notes.GetNotes(Nothing, parent, Nothing, True).Cast(Of Act.Framework.Notes.Note)().ToList()
+        Assert.Equal({"Call me back"}, notes.Select(Function(n) n.NoteText))
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
     End Sub
 

@@ -1,7 +1,7 @@
 ' 012's windows that keep a form's settings on the web-forms service's stand-in, and what the
 ' service does with them: validation settings and records uploaded for pre-filled validation forms
-' (their submissions updating the records they validate), the ticket number and the e-mail to the
-' submitter (the service's triggers, for Pro accounts), the opt-in settings; resetting import data
+' (their submissions updating the records they validate, asked or directly), the ticket number
+' and the e-mail to the submitter (the service's triggers, for Pro accounts); resetting import data
 ' so that imported results are imported again; and the account's windows (buying or extending with
 ' a transaction code is refused, the about box).
 Imports Fenmelix.AutomaticWebForms.AutoForms
@@ -78,6 +78,26 @@ Public Class SettingsTests
         Assert.Contains("frmDetailsAndMergeOptions", imported)
         Dim updated = Framework.Contacts.GetContacts(Nothing).Where(Function(c) c.LastName = last).Single()
         Assert.Equal("new@example.com", CStr(updated.Fields("TBL_CONTACT.EMAIL", True)))
+        Assert.Empty(Host.Client.GetValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+
+    <Fact>
+    Public Sub ValidationResultsToImportDirectlyUpdateTheirRecordsWithoutAsking()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, Unique("Direct validation "))
+        Dim last = Unique("Direct")
+        Dim contact = Framework.Contacts.CreateContact()
+        contact.Fields("TBL_CONTACT.LASTNAME", True) = last
+        contact.Fields("TBL_CONTACT.EMAIL", True) = "before@example.com"
+        contact.Update()
+        Host.Client.SetValidationSettings(form.ID, user.APIKey, New ValidationSettings With {.FormID = form.ID, .Data = New ValidationSettingsData With {.ValidationURLField = "TBL_CONTACT.WEBSITE", .ValidationImportDirectly = True}})
+        Dim upload = Host.Client.UploadRecord(New ValidationData With {.RecordID = contact.ID.ToString()}, user.APIKey, form.ID)
+        Host.Post(form.ID & "&Validating=" & upload.ValidationID, New KeyValuePair(Of String, String)("f0", "Dora"), New KeyValuePair(Of String, String)("f1", last), New KeyValuePair(Of String, String)("f2", "after@example.com"))
+        Dim opened = Host.Import(form)
+        Assert.DoesNotContain("frmDetailsAndMergeOptions", opened)
+        Dim updated = Framework.Contacts.GetContacts(Nothing).Where(Function(c) c.LastName = last).Single()
+        Assert.Equal("after@example.com", CStr(updated.Fields("TBL_CONTACT.EMAIL", True)))
+        Assert.Equal("Dora", updated.FirstName)
         Assert.Empty(Host.Client.GetValidationResultsNotAlreadyImported(form.ID, user.APIKey))
     End Sub
 
