@@ -1,7 +1,7 @@
 Option Strict Off
 
 Imports Fenmelix.MisaZo
-Imports Fenmelix.MisaZo.ACTFunctions
+Imports Fenmelix.ACTExpo
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
 Imports Act.Framework

@@ -57,7 +57,7 @@ Partial Public Class ACTRecords
                     CType(alternativeRecord, Act.Framework.Opportunities.Opportunity).UpdateContacts(primaryRecordIds, Nothing)
                 ElseIf TypeOf primaryRecord Is Company Then
                     CType(alternativeRecord, Act.Framework.Opportunities.Opportunity).UpdateCompanies(primaryRecordIds, Nothing)
-                ElseIf TypeOf primaryRecord Is Group Then
+                ElseIf TypeOf primaryRecord Is Act.Framework.Groups.Group Then
                     CType(alternativeRecord, Act.Framework.Opportunities.Opportunity).UpdateGroups(primaryRecordIds, Nothing)
                 End If
                 ' The new opportunity is saved here, before the secondary record is attached to

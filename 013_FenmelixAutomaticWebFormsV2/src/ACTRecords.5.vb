@@ -97,7 +97,7 @@ Partial Public Class ACTRecords
             ' A failed product records its message and the loop goes on. The result is the last
             ' product that was added.
             Try
-                AddProductToOpp = OpportunityManager.AddProductToOpportunity(opp, newProd, Plugin.ACTAPPL)
+                AddProductToOpp = Fenmelix.ACTExpo.OpportunityManager.AddProductToOpportunity(opp, newProd, Plugin.ACTAPPL)
             Catch ex As Exception
                 importIssues.Add(ex.Message)
             End Try

@@ -64,8 +64,8 @@ Partial Public Class ACTRecords
                                 ' Expects "HH:mm". The time replaces any time already on
                                 ' DisplayDate, because it is added to the date part only.
                                 Dim splt = frd.Value.ToString.Split(":")
-                                actRecord.DisplayDate = DateAdd(DateInterval.Hour, splt(0), actRecord.DisplayDate.Date)
-                                actRecord.DisplayDate = DateAdd(DateInterval.Minute, splt(1), actRecord.DisplayDate)
+                                actRecord.DisplayDate = DateAdd(DateInterval.Hour, CDbl(splt(0)), CDate(actRecord.DisplayDate.Date))
+                                actRecord.DisplayDate = DateAdd(DateInterval.Minute, CDbl(splt(1)), CDate(actRecord.DisplayDate))
                             End If
                         Case "ManageUserName"
                             Dim manageuser As User = ACTFunctions.GetActiveUserByContactFullName(Plugin.ACTAPPL, frd.Value)

@@ -17,6 +17,10 @@ Public Class CustomerStatus
       None
       Regular
       Pro
+      ' The names the windows give the levels: the free (trial) account, the first paid level.
+      FreeVersion = None
+      Basic = Regular
+      Standard = Regular
    End Enum
    Public Enum TypeOfAttachmentStatus
       OK

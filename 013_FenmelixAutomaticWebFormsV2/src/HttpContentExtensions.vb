@@ -2,6 +2,7 @@ Imports System.Net
 Imports System.Net.Http
 Imports Newtonsoft.Json
 Public Module HttpContentExtensions
+    <System.Runtime.CompilerServices.Extension>
     Public Function ReadJsonResponse(Of T)(ByVal response As WebResponse) As T
         ReadJsonResponse = Nothing
 
@@ -55,6 +56,7 @@ Public Module HttpContentExtensions
         ReadApiCommandxmlResponse = CType(mySerializer.Deserialize(r), T)
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function ReadApiReportingxmlResponse(Of T)(ByVal response As WebResponse) As T
         ReadApiReportingxmlResponse = Nothing
 

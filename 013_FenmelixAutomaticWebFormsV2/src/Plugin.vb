@@ -2303,7 +2303,7 @@ Public Class Plugin
             Try
                 ' The token is requested with the first item's settings and reused for every item
                 ' in the loop.
-                token = BeyondTrust.SendPostRequestJsonResponse(Of AccessToken)("oauth2/token", "grant_type=client_credentials", BeyondTrustMissingSurveyDetailsList(0).Settings).v
+                token = BeyondTrust.SendPostRequestJsonResponse(Of AccessToken)("oauth2/token", "grant_type=client_credentials", BeyondTrustMissingSurveyDetailsList(0).Settings).AccessToken
                 bt_log.Write("Token found")
             Catch ex As Exception
                 bt_log.Write("Failed getting token")
@@ -2699,7 +2699,7 @@ Public Class Plugin
         Dim details As New List(Of BeyondTrustMissingSurveyDetails)
 
         ' Nothing is returned unless CustomerUserStatus("B") is True.
-        If CustomerUserStatus("B") Then
+        If CustomerUserStatus.HasActiveAddonSubscription("B") Then
             Dim settings As List(Of BeyondTrustSettings) = Nothing
             Try
                 settings = ServiceClient.GetAllBeyondTrustSettings(CustomerUser.APIKey)

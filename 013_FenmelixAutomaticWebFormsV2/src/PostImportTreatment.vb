@@ -59,7 +59,7 @@ Module PostImportTreatment
                 details = "a history record"
             End If
             ' Service type "T" never creates activities, and its prompt never mentions one.
-            If CustomerUser.ServiceType <> "T" Then
+            If Plugin.CustomerUser.ServiceType <> "T" Then
                 If ats IsNot Nothing AndAlso ats.ActivityTemplates IsNot Nothing AndAlso ats.ActivityTemplates.Count > 0 Then
                     ' In VB string comparison Nothing equals String.Empty, so " and " is added
                     ' only when the history text is present. Both parts give "a history record and
@@ -80,7 +80,7 @@ Module PostImportTreatment
             CreateHistory(newRecord, parentRecords, afr, currentForm, vfis)
         End If
 
-        If CustomerUser.ServiceType <> "T" Then
+        If Plugin.CustomerUser.ServiceType <> "T" Then
             If ats IsNot Nothing AndAlso ats.ActivityTemplates IsNot Nothing AndAlso ats.ActivityTemplates.Count > 0 Then
                 Dim ErrMessage As String = Nothing
                 ' Only the first template of the scheme is used. The ByRef flag is True once the
@@ -298,7 +298,7 @@ Module PostImportTreatment
                         'We want to bring up the activity before the date specified on the activity template. So we recalculate the lead time based on a new start time
                         'The new start time will vary depending on how long it takes to the end user to create the activity
                         'This addition will ensure to save some time on the processing time
-                        Dim iMinutesInFuture As Integer = MinutesToAddToGetToSafeNext5minuteIncrement()
+                        Dim iMinutesInFuture As Integer = Various.MinutesToAddToGetToSafeNext5minuteIncrement()
                         ' iMinutesInFuture is computed once and reused, so the comparison below
                         ' and the new start time share one offset.
                         Dim newStartTime As Date = Now.AddMinutes(iMinutesInFuture)
@@ -457,7 +457,7 @@ Module PostImportTreatment
             consents += vbCrLf & currentForm.Data.ConsentText3
         End If
         If consents <> String.Empty Then
-            consents = StripAllHTMLTags(consents)
+            consents = Various.StripAllHTMLTags(consents)
         End If
         h.Details = String.Format("Consent - IP Address: {1}{0}UTC Time: {2}{0}{3}",
                                   vbCrLf, result.IP, result.CreateDate.ToString("g"), consents)

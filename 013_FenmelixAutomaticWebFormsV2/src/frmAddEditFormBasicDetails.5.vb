@@ -182,7 +182,7 @@ Partial Public Class frmAddEditFormBasicDetails
 
 
     Private Sub btnHTMLIntro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHTMLIntro.Click
-        Dim f As New frmEditHtmlWithFields(txtIntroduction.Text, "Edit Form Introductory Text", GetFieldList)
+        Dim f As New frmEditLabel2(txtIntroduction.Text, "Edit Form Introductory Text", GetFieldList)
         ' The text changes only when the editor closes with OK; Cancel keeps the old text.
         If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtIntroduction.Text = f.ReturnedText
@@ -190,7 +190,7 @@ Partial Public Class frmAddEditFormBasicDetails
     End Sub
 
     Private Sub btnHTMLThankYou_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHTMLThankYou.Click
-        Dim f As New frmEditHtmlWithFields(txtThankYouMessage.Text, "Edit Thank You Message", GetFieldList)
+        Dim f As New frmEditLabel2(txtThankYouMessage.Text, "Edit Thank You Message", GetFieldList)
         If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtThankYouMessage.Text = f.ReturnedText
         End If
@@ -738,14 +738,14 @@ Partial Public Class frmAddEditFormBasicDetails
 
 
     Private Sub btnHTMLDisclaimer_Click(sender As Object, e As EventArgs) Handles btnHTMLConsent.Click
-        Dim f As New frmEditLabel(txtConsent.Text, "Edit 1rd Consent/Condition Text")
+        Dim f As New frmHTMLEditor(txtConsent.Text, "Edit 1rd Consent/Condition Text")
         If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtConsent.Text = f.ReturnedText
         End If
     End Sub
 
     Private Sub btnHTMLConsent2_Click(sender As Object, e As EventArgs) Handles btnHTMLConsent2.Click
-        Dim f As New frmEditLabel(txtConsent2.Text, "Edit 2nd Consent/Condition Text")
+        Dim f As New frmHTMLEditor(txtConsent2.Text, "Edit 2nd Consent/Condition Text")
         If f.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             txtConsent2.Text = f.ReturnedText
         End If

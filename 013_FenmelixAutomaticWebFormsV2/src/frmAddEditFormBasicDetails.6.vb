@@ -6,7 +6,7 @@ Partial Public Class frmAddEditFormBasicDetails
 
 #Region "Start Page"
     Private Sub btnHTMLConsent3_Click(sender As Object, e As EventArgs) Handles btnHTMLConsent3.Click
-        Dim frm As New frmEditLabel(Me.txtConsent3.Text, "Edit 3rd Consent/Condition Text")
+        Dim frm As New frmHTMLEditor(Me.txtConsent3.Text, "Edit 3rd Consent/Condition Text")
         ' Only OK copies the edited text back; cancelling or closing the editor keeps the current
         ' consent text.
         If frm.ShowDialog() = DialogResult.OK Then

@@ -199,7 +199,7 @@ Public Class frmConvertFromV1
         End If
 
         ' Email to submitter settings
-        Dim emailToSubmitter As EmailToSubmitterSettings = ServiceClient.GetEmailToSubmitterSettings(oldForm.ID, CustomerUser.APIKey)
+        Dim emailToSubmitter As EmailToSubmitterSettings = ServiceClient.GetEmailToSubmitterSettings(oldForm.ID, Plugin.CustomerUser.APIKey)
         If emailToSubmitter IsNot Nothing AndAlso emailToSubmitter.Data IsNot Nothing AndAlso emailToSubmitter.Data IsNot Nothing Then
             Dim subject As String = emailToSubmitter.Data.Subject
             Dim body As String = emailToSubmitter.Data.Body
@@ -212,7 +212,7 @@ Public Class frmConvertFromV1
 
         ' Typed as Object, so the member access here is late-bound. It is cast to
         ' DoubleOptInSettings only when saved.
-        Dim doubleOptIn As Object = ServiceClient.GetDoubleOptInSettings(oldForm.ID, CustomerUser.APIKey)
+        Dim doubleOptIn As Object = ServiceClient.GetDoubleOptInSettings(oldForm.ID, Plugin.CustomerUser.APIKey)
         If doubleOptIn IsNot Nothing AndAlso doubleOptIn.Data IsNot Nothing AndAlso doubleOptIn.Data.EmailToSubmitterData IsNot Nothing Then
             Dim subject As String = doubleOptIn.Data.EmailToSubmitterData.Subject
             Dim body As String = doubleOptIn.Data.EmailToSubmitterData.Body
@@ -224,28 +224,28 @@ Public Class frmConvertFromV1
         Dim ticketNumberSettings As TicketNumberSettings = oldForm.TicketNumberSettings
 
         ' Form Email notifications
-        Dim formEmailNotifications As EmailNotification = ServiceClient.GetEmailNotification(oldForm.ID, CustomerUser.APIKey)
+        Dim formEmailNotifications As EmailNotification = ServiceClient.GetEmailNotification(oldForm.ID, Plugin.CustomerUser.APIKey)
 
         ' AddFormV2 must come first because every settings call needs the new form's ID. An
         ' exception in any call skips all the calls after it.
         Try
             ' And save everything!
-            newForm = ServiceClient.AddFormV2(CustomerUser.CustomerID, CustomerUser.APIKey, newForm)
+            newForm = ServiceClient.AddFormV2(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, newForm)
 
             If emailToSubmitter IsNot Nothing Then
-                ServiceClient.SetEmailToSubmitterSettings(newForm.ID, CustomerUser.APIKey, emailToSubmitter)
+                ServiceClient.SetEmailToSubmitterSettings(newForm.ID, Plugin.CustomerUser.APIKey, emailToSubmitter)
             End If
 
             If doubleOptIn IsNot Nothing Then
-                ServiceClient.SetDoubleOptInSettings(newForm.ID, CustomerUser.APIKey, CType(doubleOptIn, DoubleOptInSettings))
+                ServiceClient.SetDoubleOptInSettings(newForm.ID, Plugin.CustomerUser.APIKey, CType(doubleOptIn, DoubleOptInSettings))
             End If
 
             If ticketNumberSettings IsNot Nothing Then
-                ServiceClient.SetTicketNumberSettings(newForm.ID, CustomerUser.APIKey, ticketNumberSettings)
+                ServiceClient.SetTicketNumberSettings(newForm.ID, Plugin.CustomerUser.APIKey, ticketNumberSettings)
             End If
 
             If formEmailNotifications IsNot Nothing Then
-                ServiceClient.SetEmailNotification(newForm.ID, CustomerUser.APIKey, formEmailNotifications)
+                ServiceClient.SetEmailNotification(newForm.ID, Plugin.CustomerUser.APIKey, formEmailNotifications)
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("Error saving the new form: {0}", ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)

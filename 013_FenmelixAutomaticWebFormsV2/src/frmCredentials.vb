@@ -125,7 +125,7 @@ Public Class frmCredentials
 
       Dim newCredential As AutoForms.Credential = Nothing
       Dim frm As New frmAddEditCredential(Nothing, ReturnedCredentials.CredentialList)
-      If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
          ReturnedCredentials.CredentialList.Add(frm.ReturnedCredential)
          LoadCredentials(frm.ReturnedCredential)
       End If
@@ -143,7 +143,7 @@ Public Class frmCredentials
          Dim selectedCredential As AutoForms.Credential = TryCast(curListItem.Tag, AutoForms.Credential)
          If selectedCredential IsNot Nothing Then
             Dim frm As New frmAddEditCredential(selectedCredential, ReturnedCredentials.CredentialList)
-            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                ' The edited credential is removed and appended, so it moves to the end of the
                ' list.
                ReturnedCredentials.CredentialList.Remove(selectedCredential)

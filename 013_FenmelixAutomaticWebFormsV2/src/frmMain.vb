@@ -45,19 +45,19 @@ Public Class frmMain
       Control.CheckForIllegalCrossThreadCalls = False
 
       ' If there is no customer ID or API key, we show a window to get them
-      If CustomerUser Is Nothing OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.CUSTOMERID) = String.Empty OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.APIKEY) = String.Empty Then
+      If Plugin.CustomerUser Is Nothing OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.CUSTOMERID) = String.Empty OrElse ThisAddon.ApplicationSettings.GetSetting(AppSettings.APIKEY) = String.Empty Then
          Dim frm As New frmSubscriptionInfo
          frm.ShowDialog()
 
          ' If after the closing of the frmSubscription, the customerUser value is still nothing then the user didn't finish registration, 
          ' therefore we quit the app
-         If CustomerUser Is Nothing Then
+         If Plugin.CustomerUser Is Nothing Then
             Me.Close()
          End If
       End If
 
       ' Checked again because frmSubscriptionInfo may have set CustomerUser.
-      If CustomerUser IsNot Nothing Then
+      If Plugin.CustomerUser IsNot Nothing Then
 
          ' Load gdpr detail
          EnableDisableDownloadGDPR()
@@ -68,12 +68,12 @@ Public Class frmMain
          lbLastImportDate.Text = ""
 
          ' Depending on the service type: if it is a Trial, we show the label subscribe otherwise we show the extend label
-         mnuSubscribe.Visible = CustomerUser.ServiceType = "T"
+         mnuSubscribe.Visible = Plugin.CustomerUser.ServiceType = "T"
          ' ServiceType "T" is a trial; only trials see Subscribe, and only non-trials see the
          ' add-on and Extend items.
-         mnuSubscribeAddon.Visible = CustomerUser.ServiceType <> "T"
+         mnuSubscribeAddon.Visible = Plugin.CustomerUser.ServiceType <> "T"
 
-         mnuExtend.Visible = CustomerUser.ServiceType <> "T"
+         mnuExtend.Visible = Plugin.CustomerUser.ServiceType <> "T"
 
       Else
          Me.Close()
@@ -116,7 +116,7 @@ Public Class frmMain
 
    Private Sub mnuNewForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNewForm.Click
       Dim frm As New frmAddEditFormBasicDetails(existingFormNames, existingForms)
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          If frm.returnedForm IsNot Nothing Then
             LoadFormsFromServer(frm.returnedForm.DisplayName)
          End If
@@ -208,7 +208,7 @@ Public Class frmMain
    Private Sub mnuDeleteForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteForm.Click
       If currentForm IsNot Nothing Then
          If Not IsFormPrivateAndItsCredentialsAreUsedByOthers(currentForm) Then
-            If MessageBox.Show(String.Format("Are you sure you want to delete the form called '{0}'?", currentForm.Name), ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+            If MessageBox.Show(String.Format("Are you sure you want to delete the form called '{0}'?", currentForm.Name), ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                If ServiceClient.DeleteFormV2(currentForm) Then
                   MessageBox.Show("The form has been successfully deleted.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                   LoadFormsFromServer(ThisAddon.ApplicationSettings.GetSetting(AppSettings.LASTFORM))
@@ -250,7 +250,7 @@ Public Class frmMain
             ' Re-reading the user here keeps the subscription status current without restarting
             ' Act!. Only EndpointNotFoundException aborts; any other exception is ignored and the
             ' previous CustomerUser stays in use.
-            CustomerUser = ServiceClient.GetUser(ThisAddon.ApplicationSettings.GetSetting(AppSettings.CUSTOMERID), ThisAddon.ApplicationSettings.GetSetting(AppSettings.APIKEY))
+            Plugin.CustomerUser = ServiceClient.GetUser(ThisAddon.ApplicationSettings.GetSetting(AppSettings.CUSTOMERID), ThisAddon.ApplicationSettings.GetSetting(AppSettings.APIKEY))
          Catch ex As Exception
             If TypeOf ex Is EndpointNotFoundException Then
                MessageBox.Show(String.Format("Unable to connect to server.{0}Detailed message: {1}", vbCrLf, ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -261,8 +261,8 @@ Public Class frmMain
 
          ' Here we load from the server the list of forms
          Try
-            existingForms = ServiceClient.GetFormsV2(CustomerUser.APIKey, CoreDatabaseName)
-            existingFormSeries = ServiceClient.GetFormSeriessV2(CustomerUser.APIKey, CoreDatabaseName)
+            existingForms = ServiceClient.GetFormsV2(Plugin.CustomerUser.APIKey, CoreDatabaseName)
+            existingFormSeries = ServiceClient.GetFormSeriessV2(Plugin.CustomerUser.APIKey, CoreDatabaseName)
          Catch ex As Exception
             notConnected = True
             If TypeOf ex Is EndpointNotFoundException Then
@@ -358,7 +358,7 @@ Public Class frmMain
             If CustomerUserStatus.RegistrationType = CustomerStatus.TypeOfRegistration.RegisteredCloseToRenew Then
                ' The day count is the end date minus today's UTC date. For example, today the 10th
                ' and DateEnd the 12th give 2, which shows "Subscription expires in 2 days."
-               Dim daysBeforeExpiring As Integer = DateDiff("d", DateTime.UtcNow.Date, CustomerUser.DateEnd.Date)
+               Dim daysBeforeExpiring As Integer = DateDiff("d", DateTime.UtcNow.Date, Plugin.CustomerUser.DateEnd.Date)
 
                If daysBeforeExpiring = 0 Then
                   ToolStripStatusLabel1.ForeColor = Color.DarkRed
@@ -375,7 +375,7 @@ Public Class frmMain
             ElseIf CustomerUserStatus.RegistrationType = CustomerStatus.TypeOfRegistration.NotRegisteredAnymore Then
                ' Negative when the end date is past. For example, DateEnd the 8th and today the
                ' 10th give -2, which shows "expired 2 days ago".
-               Dim daysBeforeExpiring As Integer = DateDiff("d", DateTime.UtcNow.Date, CustomerUser.DateEnd.Date)
+               Dim daysBeforeExpiring As Integer = DateDiff("d", DateTime.UtcNow.Date, Plugin.CustomerUser.DateEnd.Date)
 
                If daysBeforeExpiring = -1 Then
                   ToolStripStatusLabel1.ForeColor = Color.DarkRed
@@ -411,7 +411,7 @@ Public Class frmMain
 
          Case GDPRStatusEnum.MissingTolerated
             ToolStripStatusLabel1.ForeColor = Color.Red
-            ToolStripStatusLabel1.Text = String.Format("You have until {0} to complete your GDPR declaration.", CustomerUser.GDPRLimit.ToLongDateString())
+            ToolStripStatusLabel1.Text = String.Format("You have until {0} to complete your GDPR declaration.", Plugin.CustomerUser.GDPRLimit.ToLongDateString())
             btnGDPRDeclaration.Visible = True
          Case Else
             btnGDPRDeclaration.Visible = False
@@ -436,7 +436,7 @@ Public Class frmMain
    Private Sub bgwGetUnsyncedResults_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwGetUnsyncedResults.DoWork
       If ServiceClient IsNot Nothing Then
          If currentForm IsNot Nothing Then
-            lstFormResultsNotAlreadyImported = ServiceClient.GetFormResultsNotAlreadyImported(currentForm.ID, CustomerUser.APIKey)
+            lstFormResultsNotAlreadyImported = ServiceClient.GetFormResultsNotAlreadyImported(currentForm.ID, Plugin.CustomerUser.APIKey)
             currentLastSession = ServiceClient.GetLastImportSession(currentForm.ID)
          End If
       End If
@@ -583,10 +583,10 @@ Public Class frmMain
    Private Sub mnuSubscribe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSubscribe.Click
       Dim frm As New frmBuySubscription
       Dim dateExpire As DateTime
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          Dim ErrorMsg As String = Nothing
          ' dateExpire and ErrorMsg are read back after this call, which fills them.
-         If ServiceClient.RegisterTransactionCode(CustomerUser.CustomerID, CustomerUser.APIKey, frm.ReturnedTransactionCode, frm.ReturnedPhoneNumber, dateExpire, ErrorMsg) Then
+         If ServiceClient.RegisterTransactionCode(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, frm.ReturnedTransactionCode, frm.ReturnedPhoneNumber, dateExpire, ErrorMsg) Then
             ' Only mnuSubscribe is hidden here. Extend and add-on visibility follow ServiceType on
             ' the next load.
             MessageBox.Show(String.Format("Your subscription is active until {0}! Please restart Act!", Format(dateExpire, "Long Date")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -601,10 +601,10 @@ Public Class frmMain
    Private Sub mnuExtend_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles mnuExtend.Click
       Dim frm As New frmExtendSubscription
       Dim dateExpire As DateTime
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          Dim ErrorMsg As String = Nothing
 
-         If ServiceClient.RegisterTransactionCode(CustomerUser.CustomerID, CustomerUser.APIKey, frm.ReturnedTransactionCode, frm.ReturnedPhoneNumber, dateExpire, ErrorMsg) Then
+         If ServiceClient.RegisterTransactionCode(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, frm.ReturnedTransactionCode, frm.ReturnedPhoneNumber, dateExpire, ErrorMsg) Then
             MessageBox.Show(String.Format("Your subscription is now active until {0}!", Format(dateExpire, "Long Date")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
          Else
             MessageBox.Show(ErrorMsg, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -623,7 +623,7 @@ Public Class frmMain
 
    Private Sub mnuMemoryManagement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMemoryManagement.Click
       Dim frm As New frmMemoryManagementOptions
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          ' The replacement client is used by every service call made after this point.
          ServiceClient = GetAutoFormsServiceClient()
 
@@ -642,7 +642,7 @@ Public Class frmMain
          MessageBox.Show("You need to create at least 2 forms before being able to create a form series!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
       Else
          Dim frm As New frmAddFormSeries(Nothing, existingForms, Me)
-         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             If frm.returnedFormSeries IsNot Nothing Then
                LoadFormsFromServer(frm.returnedFormSeries.DisplayName)
             Else
@@ -656,7 +656,7 @@ Public Class frmMain
 
       If currentFormSeries IsNot Nothing Then
          Dim frm As New frmAddFormSeries(currentFormSeries, existingForms, Me)
-         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             If frm.returnedFormSeries IsNot Nothing Then
                LoadFormsFromServer(frm.returnedFormSeries.DisplayName)
             Else
@@ -675,7 +675,7 @@ Public Class frmMain
 
    Private Sub mnuDeleteFormSeries_Click(sender As Object, e As EventArgs) Handles mnuDeleteFormSeries.Click
       If currentFormSeries IsNot Nothing Then
-         If MessageBox.Show(String.Format("Are you sure you want to delete the series called ""{0}""?", currentFormSeries.Name), ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
+         If MessageBox.Show(String.Format("Are you sure you want to delete the series called ""{0}""?", currentFormSeries.Name), ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
             If ServiceClient.DeleteFormSeries(currentFormSeries) Then
                MessageBox.Show("The form series has been successfully deleted.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                LoadFormsFromServer(ThisAddon.ApplicationSettings.GetSetting(AppSettings.LASTFORM))
@@ -694,10 +694,10 @@ Public Class frmMain
 
    Private Sub mnuDuplicateForm_Click(sender As Object, e As EventArgs) Handles mnuDuplicateForm.Click
       Dim frm As New frmNewName(Me, True, False, Nothing)
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          ' Uses SelectedItem rather than currentForm. This menu is enabled only while a form is
          ' selected.
-         Dim newForm = ServiceClient.DuplicateFormv2(CustomerUser.CustomerID, CustomerUser.APIKey, cboForms.SelectedItem, frm.txtName.Text)
+         Dim newForm = ServiceClient.DuplicateFormv2(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, cboForms.SelectedItem, frm.txtName.Text)
          If newForm IsNot Nothing Then
             MessageBox.Show("The form has been successfully duplicated.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             LoadFormsFromServer(newForm.DisplayName)
@@ -710,8 +710,8 @@ Public Class frmMain
 
    Private Sub mnuDuplicateFormSeries_Click(sender As Object, e As EventArgs) Handles mnuDuplicateFormSeries.Click
       Dim frm As New frmNewName(Me, False, False, Nothing)
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-         Dim newFormSeries = ServiceClient.DuplicateFormSeries(CustomerUser.CustomerID, CustomerUser.APIKey, cboForms.SelectedItem, frm.txtName.Text)
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+         Dim newFormSeries = ServiceClient.DuplicateFormSeries(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, cboForms.SelectedItem, frm.txtName.Text)
          If newFormSeries IsNot Nothing Then
             MessageBox.Show("The form series has been successfully duplicated.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             LoadFormsFromServer(newFormSeries.DisplayName)
@@ -725,7 +725,7 @@ Public Class frmMain
    Private Sub mnuRenameForm_Click(sender As Object, e As EventArgs) Handles mnuRenameForm.Click
       ' DirectCast throws if a series is selected; the menu is disabled in that case.
       Dim frm As New frmNewName(Me, True, True, DirectCast(cboForms.SelectedItem, AutoFormV2).Name)
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          Dim renamedForm = ServiceClient.RenameFormv2(cboForms.SelectedItem, frm.txtName.Text)
          If renamedForm IsNot Nothing Then
             MessageBox.Show("The form has been successfully renamed.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -738,7 +738,7 @@ Public Class frmMain
 
    Private Sub mnuRenameFormSeries_Click(sender As Object, e As EventArgs) Handles mnuRenameFormSeries.Click
       Dim frm As New frmNewName(Me, False, True, DirectCast(cboForms.SelectedItem, FormSeries).Name)
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          Dim renamedFormSeries = ServiceClient.RenameFormSeries(cboForms.SelectedItem, frm.txtName.Text)
          If renamedFormSeries IsNot Nothing Then
             MessageBox.Show("The form series has been successfully renamed.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -777,7 +777,7 @@ Public Class frmMain
 
    Private Sub mnuUploadRecords_Click(sender As Object, e As EventArgs) Handles mnuUploadRecords.Click
       If currentForm IsNot Nothing Then
-         If canFormBeUsedForValidationV2(currentForm) Then
+         If canFormBeUsedForValidation(currentForm) Then
             Dim formTableType = CType(currentForm.EntityTypeID, ACTFunctions.TableType)
             ' The form's entity type must equal the main entity of the current Act! view. For
             ' example, a Company form cannot upload while a Contact view is open.
@@ -788,10 +788,10 @@ Public Class frmMain
 
             Dim importSettings = ServiceClient.GetImportSettings(currentForm.ID)
             Dim frm As New frmUploadRecords(currentForm, importSettings)
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                ' The cached per-form upload count is dropped so that Basic Details queries it
                ' again.
-               AllFormsUploadCount = ServiceClient.GetAllUploadedCount(CustomerUser.APIKey)
+               AllFormsUploadCount = ServiceClient.GetAllUploadedCount(Plugin.CustomerUser.APIKey)
 
                If dicFormID_UploadCount.ContainsKey(currentForm.ID) Then
                   dicFormID_UploadCount.Remove(currentForm.ID)
@@ -811,7 +811,7 @@ Public Class frmMain
       ' Abort from the upload manager sets this window's DialogResult. When this window was shown
       ' with ShowDialog, that closes it and returns OK to its caller.
       If frm.ShowDialog = DialogResult.Abort Then
-         DialogResult = Windows.Forms.DialogResult.OK
+         DialogResult = System.Windows.Forms.DialogResult.OK
       Else
          Try
             ACTAPPL.RefreshLoadedViews()
@@ -913,7 +913,7 @@ Public Class frmMain
    Private Sub mnuEditFormStyle_Click(sender As Object, e As EventArgs) Handles mnuEditFormStyle.Click
       Dim frm As New frmEditStyle(currentForm)
       ' The list is reloaded only when the dialog returns Cancel.
-      If frm.ShowDialog = Windows.Forms.DialogResult.Cancel Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.Cancel Then
          LoadFormsFromServer(currentForm.DisplayName)
       End If
    End Sub
@@ -928,9 +928,9 @@ Public Class frmMain
       If Not UserRoles.isAdministrator(ACTAPPL) Then
          MessageBox.Show("Sorry. You need to be an administrator of the database!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
       Else
-         Dim frm As New frmSyncOptions(ACTAPPL, ThisAddon)
+         Dim frm As New Fenmelix.ACTExpo.Forms.frmSyncOptions(ACTAPPL, ThisAddon)
 
-         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' Check if the database selection has changed
             Dim GUIDString As String = ApplicationKey.GetValue(ACTFunctions.GetCoreDatabaseName(ACTAPPL), ACTFunctions.GetCoreDatabaseName(ACTAPPL))
 
@@ -993,7 +993,7 @@ Public Class frmMain
    Private Sub mnuTicketNumber_Click(sender As Object, e As EventArgs) Handles mnuTicketNumber.Click
       If CustomerUserStatus.AccountType = CustomerStatus.TypeOfPaidAccount.Pro Then
          Dim frm As New frmTicketNumber(Me)
-         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             ' Reselects the same item by DisplayName after the reload.
             LoadFormsFromServer(cboForms.SelectedItem.DisplayName)
          End If
@@ -1005,7 +1005,7 @@ Public Class frmMain
 
    Private Sub mnuOptinSettings_Click(sender As Object, e As EventArgs) Handles mnuOptinSettings.Click
       Dim frm As New frmOptinSettings(Me)
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          LoadFormsFromServer(cboForms.SelectedItem.DisplayName)
       End If
    End Sub
@@ -1032,13 +1032,13 @@ Public Class frmMain
    Private Sub mnuConvert_Click(sender As Object, e As EventArgs) Handles mnuConvert.Click
       ' This local list of older-format forms shadows the existingForms field and leaves the field
       ' unchanged.
-      Dim existingForms = ServiceClient.GetForms(CustomerUser.APIKey, CoreDatabaseName)
+      Dim existingForms = ServiceClient.GetForms(Plugin.CustomerUser.APIKey, CoreDatabaseName)
 
       If existingForms Is Nothing OrElse existingForms.Count = 0 Then
          MessageBox.Show("You don't have any form using an older format.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
       Else
          Dim frm As New frmConvertFromV1(existingForms, Me)
-         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             LoadFormsFromServer(frm.returnedForm.DisplayName)
          End If
 
@@ -1084,7 +1084,7 @@ Public Class frmMain
    Private Sub mnuDeclaration_Click(sender As Object, e As EventArgs) Handles mnuDeclaration.Click
       Dim frm As New frmGDPRDeclaration
 
-      If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+      If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
          EnableDisableDownloadGDPR()
          UpdateToolStripURL()
       End If
@@ -1097,7 +1097,7 @@ Public Class frmMain
    ''' </summary>
    Private Sub EnableDisableDownloadGDPR()
       ' Activate or deactivate the contract download menu
-      currentGdpr = ServiceClient.GetGdprDeclarationDetails(CustomerUser)
+      currentGdpr = ServiceClient.GetGdprDeclarationDetails(Plugin.CustomerUser)
       If currentGdpr IsNot Nothing AndAlso currentGdpr.Contract <> String.Empty Then
          mnuDownloadGDPR.Enabled = True
       Else
@@ -1145,9 +1145,9 @@ Public Class frmMain
          MessageBox.Show("You need to subscribe to a paid plan first!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
       Else
          Dim frm As New frmSubscribeAddon
-         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim ErrorMsg As String = Nothing
-            If ServiceClient.RegisterAddonTransactionCode(CustomerUser.CustomerID, CustomerUser.APIKey, frm.ReturnedTransactionCode, dateExpire, ErrorMsg) Then
+            If ServiceClient.RegisterAddonTransactionCode(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, frm.ReturnedTransactionCode, dateExpire, ErrorMsg) Then
                MessageBox.Show(String.Format("Your add-on subscription is active until {0}! Please restart Act!", Format(dateExpire, "Long Date")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                MessageBox.Show(ErrorMsg, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1157,11 +1157,11 @@ Public Class frmMain
    End Sub
 
    Private Sub mnuPaymentSettings_Click(sender As Object, e As EventArgs) Handles mnuPaymentSettings.Click
-      Dim status As AddonSubscriptionStatus = ServiceClient.GetAddonSubscriptionStatus(CustomerUser.APIKey, "P")
+      Dim status As AddonSubscriptionStatus = ServiceClient.GetAddonSubscriptionStatus(Plugin.CustomerUser.APIKey, "P")
 
       ' Any status other than DoesNotExist or Expired opens the settings.
       If status.Status = SubscriptionStatusEnum.DoesNotExist Then
-         If MessageBox.Show("To use this option, you need to subscription to the Payment Add-on service. Do you want to see more information about this service?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+         If MessageBox.Show("To use this option, you need to subscription to the Payment Add-on service. Do you want to see more information about this service?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
             Process.Start("http://actaddons.formsvendor.example/addons.aspx")
          End If
       ElseIf status.Status = SubscriptionStatusEnum.Expired Then
@@ -1173,11 +1173,11 @@ Public Class frmMain
    End Sub
 
    Private Sub mnuBeyondTrustSettings_Click(sender As Object, e As EventArgs) Handles mnuBeyondTrustSettings.Click
-      Dim status As AddonSubscriptionStatus = ServiceClient.GetAddonSubscriptionStatus(CustomerUser.APIKey, "B")
+      Dim status As AddonSubscriptionStatus = ServiceClient.GetAddonSubscriptionStatus(Plugin.CustomerUser.APIKey, "B")
 
       ' Any status other than DoesNotExist or Expired opens the settings.
       If status.Status = SubscriptionStatusEnum.DoesNotExist Then
-         If MessageBox.Show("To use this option, you need to subscription to the BeyondTrust Add-on service. Do you want to see more information about this service?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+         If MessageBox.Show("To use this option, you need to subscription to the BeyondTrust Add-on service. Do you want to see more information about this service?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
             Process.Start("http://actaddons.formsvendor.example/addons.aspx")
          End If
       ElseIf status.Status = SubscriptionStatusEnum.Expired Then

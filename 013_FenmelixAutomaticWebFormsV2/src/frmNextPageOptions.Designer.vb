@@ -27,7 +27,7 @@ Partial Class frmNextPageOptions
         Me.rbRegularPage = New System.Windows.Forms.RadioButton
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.btnAdd = New System.Windows.Forms.Button
-        Me.lvw = New Fenmelix.ACTExpo.Controls.ListViewWCombo
+        Me.lvw = New Global.ListViewWCombo
         Me.ColumnHeader3 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader4 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
@@ -299,7 +299,7 @@ Partial Class frmNextPageOptions
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents txtFloating As System.Windows.Forms.TextBox
-    Friend WithEvents lvw As Fenmelix.ACTExpo.Controls.ListViewWCombo
+    Friend WithEvents lvw As Global.ListViewWCombo
     Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList

@@ -94,12 +94,12 @@ Public Class frmNextPageOptions
 
         End If
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
     End Sub
 
     Private Sub btnCancel_Click(sender As System.Object, e As System.EventArgs) Handles btnCancel.Click
-        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub rbForm_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles rbForm.CheckedChanged
@@ -258,7 +258,7 @@ Public Class frmNextPageOptions
 
     Private Sub mnuAddVariable_Click(sender As Object, e As System.EventArgs) Handles mnuAddVariable.Click
         Dim frm As New frmAddPostValue()
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim I As New ListViewItem(Trim(frm.txtValue.Text))
             I.SubItems.Add(Trim(frm.txtVariable.Text))
             lvw.Items.Add(I)

@@ -172,5 +172,5 @@ Partial Class frmResetImportData
     Friend WithEvents btnClose As System.Windows.Forms.Button
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents cboForms As System.Windows.Forms.ComboBox
-    Friend WithEvents chkNonAdmin As Windows.Forms.CheckBox
+    Friend WithEvents chkNonAdmin As System.Windows.Forms.CheckBox
 End Class

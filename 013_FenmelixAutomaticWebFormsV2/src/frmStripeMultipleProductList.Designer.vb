@@ -31,7 +31,7 @@ Partial Class frmStripeMultipleProductList
         Me.cboQtyFields = New System.Windows.Forms.ComboBox()
         Me.btnSave = New System.Windows.Forms.Button()
         Me.txtFloating = New System.Windows.Forms.TextBox()
-        Me.lvw = New Fenmelix.ACTExpo.Controls.ListViewWCombo()
+        Me.lvw = New Global.ListViewWCombo()
         Me.ColumnHeader3 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ColumnHeader4 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
@@ -200,7 +200,7 @@ Partial Class frmStripeMultipleProductList
     Friend WithEvents btnCancel As Button
     Friend WithEvents GroupBox1 As GroupBox
     Friend WithEvents cboProductsFields As ComboBox
-    Friend WithEvents lvw As ACTExpo.Controls.ListViewWCombo
+    Friend WithEvents lvw As Global.ListViewWCombo
     Friend WithEvents ColumnHeader3 As ColumnHeader
     Friend WithEvents ColumnHeader4 As ColumnHeader
     Friend WithEvents btnSave As Button

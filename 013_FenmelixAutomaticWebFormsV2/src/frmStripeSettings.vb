@@ -11,7 +11,7 @@ Public Class frmStripeSettings
     Friend newSettings As New StripeSettings
 
 	Private Sub frmAddonPaymentSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		currentStripeSettings = ServiceClient.GetStripeSettings(_currentForm.ID, CustomerUser.APIKey)
+		currentStripeSettings = ServiceClient.GetStripeSettings(_currentForm.ID, Plugin.CustomerUser.APIKey)
 		' PopulateFields must run before the email field search below, because that search walks
 		' the combo items it adds.
 		PopulateFields()
@@ -180,7 +180,7 @@ Public Class frmStripeSettings
 		' The settings are updated if any existed at load and added otherwise. That choice is
 		' never re-checked against the service.
 		If Not currentStripeSettings Is Nothing Then
-            If ServiceClient.UpdateStripeSettings(_currentForm.ID, CustomerUser.APIKey, newSettings) = True Then
+            If ServiceClient.UpdateStripeSettings(_currentForm.ID, Plugin.CustomerUser.APIKey, newSettings) = True Then
                 MessageBox.Show("Your Stripe settings have been updated successfully on portal.example.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' DialogResult is set only on success, so a failed save leaves the dialog open
                 ' with the user's input intact.
@@ -190,7 +190,7 @@ Public Class frmStripeSettings
             End If
         Else
 
-            If ServiceClient.AddStripeSettings(_currentForm.ID, CustomerUser.APIKey, newSettings) = True Then
+            If ServiceClient.AddStripeSettings(_currentForm.ID, Plugin.CustomerUser.APIKey, newSettings) = True Then
                 MessageBox.Show("Your Stripe settings have been added successfully to portal.example.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.DialogResult = DialogResult.OK
             Else

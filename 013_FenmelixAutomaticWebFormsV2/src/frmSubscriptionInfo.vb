@@ -29,7 +29,7 @@ Public Class frmSubscriptionInfo
         If Registered Then btnValidate.Text = "Copy"
 
         If Registered = False Then
-            Dim frmLogin As New frmLogin
+            Dim frmLogin As New frmSubscription
 
             If frmLogin.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 txtAPIKey.Text = frmLogin.ReturnedAPIKey

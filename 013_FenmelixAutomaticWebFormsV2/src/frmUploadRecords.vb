@@ -152,7 +152,7 @@ Public Class frmUploadRecords
 						PropagateURLToContacts(record, vURL)
 					End If
 					MessageBox.Show("Record uploaded successfully!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
-					Me.DialogResult = Windows.Forms.DialogResult.OK
+					Me.DialogResult = System.Windows.Forms.DialogResult.OK
 				Else
 					MessageBox.Show("Unable to upload the record!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 				End If
@@ -209,7 +209,7 @@ Public Class frmUploadRecords
 
 	Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
 		bStop = True
-		Me.DialogResult = Windows.Forms.DialogResult.Cancel
+		Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 	End Sub
 
 	Private Sub BackgroundWorker1_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork

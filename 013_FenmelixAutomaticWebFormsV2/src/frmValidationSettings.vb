@@ -63,7 +63,7 @@ Public Class frmValidationSettings
                 Me.cboValidationURLField.TypeOfField = CType(CInt(currentForm.EntityTypeID), ACTExpo.ACTFunctions.TableType)
         End Select
 
-        Dim ValidationSettings As ValidationSettings = ServiceClient.GetValidationSettings(currentForm.ID, CustomerUser.APIKey)
+        Dim ValidationSettings As ValidationSettings = ServiceClient.GetValidationSettings(currentForm.ID, Plugin.CustomerUser.APIKey)
 
         ' A missing response and missing Data both reset to defaults with no field selected.
         If ValidationSettings IsNot Nothing Then
@@ -99,7 +99,7 @@ Public Class frmValidationSettings
             ValidationSettings.Data = vsd
         End If
 
-        If ServiceClient.SetValidationSettings(currentForm.ID, CustomerUser.APIKey, ValidationSettings) Then
+        If ServiceClient.SetValidationSettings(currentForm.ID, Plugin.CustomerUser.APIKey, ValidationSettings) Then
             MessageBox.Show("Your validation settings have been successfully updated on submitserver.example server!",
                             ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
 

@@ -9,6 +9,13 @@ Namespace Act.UI
             Me.Time = time : Me.Text = text
         End Sub
 
+        ''' <summary>The lead time in minutes (the scheduling times count minutes).</summary>
+        Public ReadOnly Property Minutes As Integer
+            Get
+                Return CInt(Time)
+            End Get
+        End Property
+
         Public Overrides Function ToString() As String
             Return Text
         End Function

@@ -404,6 +404,15 @@ Namespace ACTExpo
             New KeyValuePair(Of String, ViewType)("Act.UI.ICalendarView", ViewType.Calendar),
             New KeyValuePair(Of String, ViewType)("Act.UI.IDashboardView", ViewType.Dashboard)}
 
+        ''' <summary>The country code of the phone number on the user's own contact record ("44"); empty when
+        ''' the user has no record or the number names no country.</summary>
+        Public Function GetMyRecordCountryCode(ByVal ACTAPPL As Act.UI.ActApplication) As String
+            Dim myRecord = ACTAPPL.ActFramework.CurrentUser.Contact
+            Dim fd = ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor("Phone", True)
+            If myRecord Is Nothing OrElse fd Is Nothing Then Return String.Empty
+            Return New Act.Framework.Phones.PhoneNumber(CStr(If(fd.GetValue(myRecord), ""))).CountryCode
+        End Function
+
         Public Function GetCurrentViewType(ByVal ACTAPPL As Act.UI.ActApplication) As ViewType
             Return GetViewType(ACTAPPL.CurrentView)
         End Function

@@ -66,6 +66,9 @@ Public Class FenmelixAddon
         MultiUser = 0
         ' An add-on for every version of the host.
         AllActVersions = 1
+        ' The Automatic Web Forms II add-on's names: ACT 2016 (v18), and its first generation's versions 2010 to 2014.
+        Act2016 = ACTv18
+        Act2010_2014 = ACT2010
     End Enum
 
     Private _name As String

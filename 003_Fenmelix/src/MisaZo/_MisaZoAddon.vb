@@ -48,6 +48,12 @@ Namespace ACTExpo
          ' The MailChimp II add-on's names: its windows' settings of the database (AddOnDB), its data folder (RecordBased).
          AddOnDB = CurrentUser
          RecordBased = CurrentUser
+         ' The Automatic Web Forms II add-on's names: its user's settings (HKCU, Roaming), read where they were written
+         ' (Either), and its connection sizes, which its memory options window keeps for the user (COMPUTERSCOPE).
+         HKCU = CurrentUser
+         Roaming = CurrentUser
+         Either = CurrentUser
+         COMPUTERSCOPE = CurrentUser
          ' The Automatic Web Forms add-on's names: the user's settings (UserSettings, UserApp, Local) and the machine's (Machine).
          UserSettings = CurrentUser
          UserApp = CurrentUser

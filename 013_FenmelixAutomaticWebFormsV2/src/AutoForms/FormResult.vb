@@ -96,7 +96,7 @@ Namespace AutoForms
 <KnownType(GetType(List(Of FormUploadCountV2)))>
 <KnownType(GetType(List(Of RecordType)))>
 <KnownType(GetType(RecordType))>
-<KnownType(GetType(Act.Framework.ACTRecord.ArrayOfGuid))>
+<KnownType(GetType(ArrayOfGuid))>
 <KnownType(GetType(UploadedDetails))>
 <KnownType(GetType(List(Of UploadedDetails)))>
 <KnownType(GetType(GalleryItem))>
@@ -111,8 +111,8 @@ Namespace AutoForms
 <KnownType(GetType(FormSeriesSettings))>
 <KnownType(GetType(ParentChildRelation))>
 <KnownType(GetType(List(Of AutoForms.FormSeries)))>
-<KnownType(GetType(List(Of CredMgmt.Credential)))>
-<KnownType(GetType(CredMgmt.Credential))>
+<KnownType(GetType(List(Of AutoForms.Credential)))>
+<KnownType(GetType(AutoForms.Credential))>
 <KnownType(GetType(AutoForms.FormResult))>
 <KnownType(GetType(AutoForms.FieldSchema))>
 <KnownType(GetType(List(Of AutoForms.FieldSchemaData)))>
@@ -120,15 +120,15 @@ Namespace AutoForms
 <KnownType(GetType(List(Of AutoForms.FileAttachment)))>
 <KnownType(GetType(AutoForms.FileAttachment))>
 <KnownType(GetType(AutoForms.DoubleOptInDetails))>
-<KnownType(GetType(List(Of Fenmelix.AutomaticWebForms.FormResult)))>
-<KnownType(GetType(Fenmelix.AutomaticWebForms.DownloadFile))>
-<KnownType(GetType(Act.Framework.ACTRecordInfo))>
-<KnownType(GetType(Fenmelix.AutomaticWebForms.FormImportSettings))>
-<KnownType(GetType(Fenmelix.AutomaticWebForms.FormImportSettingsData))>
-<KnownType(GetType(Fenmelix.AutomaticWebForms.DuplicateManagementAction))>
-<KnownType(GetType(Fenmelix.AutomaticWebForms.RecordManagerSettings))>
-<KnownType(GetType(Fenmelix.AutomaticWebForms.RecordManagerEnum))>
-<KnownType(GetType(Fenmelix.AutoForms.Turns))>
+<KnownType(GetType(List(Of AutoForms.FormResult)))>
+<KnownType(GetType(AutoForms.DownloadFile))>
+<KnownType(GetType(AutoForms.ACTRecordInfo))>
+<KnownType(GetType(AutoForms.FormImportSettings))>
+<KnownType(GetType(AutoForms.FormImportSettingsData))>
+<KnownType(GetType(AutoForms.DuplicateManagementAction))>
+<KnownType(GetType(AutoForms.RecordManagerSettings))>
+<KnownType(GetType(AutoForms.RecordManagerEnum))>
+<KnownType(GetType(AutoForms.Turns))>
 Public Class FormResultData
     Inherits Object
     Implements System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged

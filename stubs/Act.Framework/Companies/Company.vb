@@ -7,10 +7,13 @@ Namespace Act.Framework.Companies
             MyBase.New(framework, row)
         End Sub
 
-        Public ReadOnly Property Name As String
+        Public Property Name As String
             Get
                 Return Text("NAME")
             End Get
+            Set(ByVal value As String)
+                SetColumn("NAME", value)
+            End Set
         End Property
 
         ''' <summary>The contacts of the company (their COMPANYID).</summary>

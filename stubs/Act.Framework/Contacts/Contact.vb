@@ -44,6 +44,12 @@ Namespace Act.Framework.Contacts
             MyBase.Update()
         End Sub
 
+        ''' <summary>Links the contact to a company (its COMPANYID and COMPANYNAME).</summary>
+        Public Sub SetCompanyLink(ByVal company As Companies.Company)
+            SetColumn("COMPANYID", company.ID.ToString())
+            SetColumn("COMPANYNAME", company.Name)
+        End Sub
+
         ''' <summary>The ID of the company the contact is linked to (its COMPANYID), Guid.Empty if none.</summary>
         Public ReadOnly Property CompanyID As Guid
             Get

@@ -6,5 +6,7 @@ Namespace Act.Framework.CustomEntities
         Public MustOverride Function GetCustomEntities(Optional ByVal sortCriteria As Object = Nothing, Optional ByVal criteria As Object = Nothing) As CustomEntityList(Of T)
         ''' <summary>The table's records with these IDs, in the order of the sort criteria.</summary>
         Public MustOverride Function GetCustomEntitiesByID(ByVal sortCriteria As Object, ByVal ids As Guid()) As CustomEntityList(Of T)
+        ''' <summary>A new record of the table; Update adds it.</summary>
+        Public MustOverride Function CreateEntity() As T
     End Class
 End Namespace

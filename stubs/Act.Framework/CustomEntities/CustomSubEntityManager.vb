@@ -58,7 +58,7 @@ Namespace Act.Framework.CustomEntities
             Return NewEntity(row)
         End Function
 
-        Public Function CreateEntity() As T
+        Public Overrides Function CreateEntity() As T
             Return CreateCustomEntity()
         End Function
 

@@ -80,5 +80,28 @@ Namespace Act.Framework.Database
         ''' <summary>The date-and-time type under the name some versions give it (its own value, so that
         ''' DateTime shows as DateTime; a field of it holds dates as DateTime's does).</summary>
         DateAndTime = [String] + 3
+        ''' <summary>The names the web-forms add-on (second generation) gives the host's storage types.</summary>
+        CharacterFixed = Character
+        CharacterVariable = Character
+        CharacterDate = DateOnly
+        UnicodeString = [String]
+        StringList = [String]
+        Hyperlink = URL
+        Comment = Memo
+        Notes = Memo
+        Picklist = Character
+        iSHMapPlace = Character
+        Lookup_Integer = Number
+        File = Picture
+        DateTimeField = DateTime
+        UTCDateTimeField = DateTime
+        Date_To_Second_Field = DateTime
+        SmallInteger = Number
+        Real = [Decimal]
+        Money = Currency
+        Number_Integer = Number
+        Number_Float = [Decimal]
+        Number_Decimal = [Decimal]
+        Guid = Character
     End Enum
 End Namespace

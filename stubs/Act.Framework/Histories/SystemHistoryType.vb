@@ -14,5 +14,7 @@ Namespace Act.Framework.Histories
         AttachmentOnly
         ' A file attached by an add-on's import.
         AttachedFile
+        ' A general history (the web-forms add-on's consent records).
+        GeneralCommunication
     End Enum
 End Namespace

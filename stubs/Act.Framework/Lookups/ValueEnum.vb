@@ -5,5 +5,7 @@ Namespace Act.Framework.Lookups
         Yes
         No
         Empty
+        ' The empty value under the name the web-forms add-on (second generation) gives it.
+        ActNULLValue = Empty
     End Enum
 End Namespace

@@ -4,5 +4,8 @@ Namespace Act.Framework.MutableEntities
     Public Enum FieldNameType
         Unknown
         DisplayNameInEnglish
+        ''' <summary>The names the web-forms add-on (second generation) gives them: the real name, the display name.</summary>
+        DBFieldName = Unknown
+        DisplayName = Unknown
     End Enum
 End Namespace

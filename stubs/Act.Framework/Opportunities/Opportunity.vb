@@ -14,7 +14,7 @@ Namespace Act.Framework.Opportunities
         End Property
 
         ''' <summary>The contacts of the opportunity (TBL_OPPORTUNITY_CONTACT: OPPORTUNITYID, CONTACTID).</summary>
-        Public Function GetContacts(ByVal sortCriteria As Object) As Contacts.ContactList
+        Public Function GetContacts(Optional ByVal sortCriteria As Object = Nothing) As Contacts.ContactList
             Dim links = Framework.Store.Table("TBL_OPPORTUNITY_CONTACT")
             Dim ids = If(links Is Nothing, {}, links.Rows.Cast(Of DataRow)().Where(Function(r) String.Equals(r("OPPORTUNITYID").ToString(), ID.ToString(), StringComparison.OrdinalIgnoreCase)).Select(Function(r) New Guid(CStr(r("CONTACTID")))).ToArray())
             Return New Contacts.ContactManager(Framework).GetContactsByID(sortCriteria, ids)

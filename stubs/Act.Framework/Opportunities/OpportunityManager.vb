@@ -87,6 +87,11 @@ Namespace Act.Framework.Opportunities
             Return Framework.Store.FieldsOf("TBL_OPPORTUNITY", Nothing).FirstOrDefault(Function(f) f.DisplayName = "Record Manager")
         End Function
 
+        ''' <summary>The opportunities that meet every filter criterion.</summary>
+        Public Function GetOpportunities(ByVal sortCriteria As Object, ByVal criteria As IFilterCriteria()) As OpportunityList
+            Return New OpportunityList(GetOpportunities(sortCriteria).Where(Function(o) If(criteria, {}).All(Function(c) c Is Nothing OrElse c.Matches(o))))
+        End Function
+
         ''' <summary>The same with a filter (the stand-in's lists are not filtered).</summary>
         Public Function GetOpportunitiesByContact(ByVal contactId As Guid, ByVal sortCriteria As Object, ByVal filter As Object) As OpportunityList
             Return GetOpportunitiesByContact(contactId, sortCriteria)

@@ -15,6 +15,11 @@ Namespace Act.Framework.Opportunities
             End Get
         End Property
 
+        ''' <summary>The catalogue's products.</summary>
+        Public Function GetProducts() As ProductList
+            Return New ProductList(Framework.Store.Table("TBL_PRODUCT").Rows.Cast(Of DataRow)().Where(Function(r) r.RowState <> DataRowState.Deleted).Select(Function(r) New Product(Framework, r)))
+        End Function
+
         ''' <summary>The catalogue's product with this name; Nothing when none.</summary>
         Public Function GetProductByName(ByVal name As String) As Product
             Dim row = Framework.Store.Table("TBL_PRODUCT").Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) String.Equals(r("NAME").ToString(), name, StringComparison.OrdinalIgnoreCase))

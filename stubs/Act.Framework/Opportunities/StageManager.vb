@@ -32,6 +32,11 @@ Namespace Act.Framework.Opportunities
             Return Processes.SelectMany(Function(p) p.Stages).FirstOrDefault(Function(s) s.ID = id)
         End Function
 
+        ''' <summary>The stages of every process with this name.</summary>
+        Public Function GetStages(ByVal name As String) As Stage()
+            Return Processes.SelectMany(Function(p) p.Stages).Where(Function(s) String.Equals(s.Name, name, StringComparison.OrdinalIgnoreCase)).ToArray()
+        End Function
+
         ''' <summary>The stages of a process (TBL_STAGE rows whose PROCESS is its name).</summary>
         Public Function GetStages(ByVal process As Process) As Stage()
             Dim table = Framework.Store.Table("TBL_STAGE")

@@ -17,6 +17,9 @@ Namespace Act.Framework.PickLists
             End Get
         End Property
 
+        ''' <summary>The kind of the list's values (the stand-in's lists hold text).</summary>
+        Public ReadOnly Property Type As PickListType = PickListType.Text
+
         Public Overrides Function ToString() As String
             Return Name
         End Function

@@ -9,5 +9,7 @@ Namespace Act.Framework.SupplementalFiles
         FilePath
         Other
         AttachmentFile = History
+        ' A file attached to a history, under the name the web-forms add-on (second generation) gives it.
+        File = History
     End Enum
 End Namespace
