@@ -220,6 +220,13 @@ Public Class Plugin
                 End If
             End If
         End If
+        ' The setting WebFormsServerURL under HKCU\Software\Fenmelix names the local server (its
+        ' address in ServerAddress' local entry), else the maker's.
+        Dim localServer As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "WebFormsServerURL", Nothing))
+        If localServer <> String.Empty Then
+            ServerAddress(1) = localServer
+            CurrentServer = 1
+        End If
         ' CreateSubKey opens the key or creates it when it does not exist.
         ApplicationKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(ThisAddon.RegistryKey & "\" & "Application")
         ' The value is looked up under the real core database name and defaults to that same name.
