@@ -47,4 +47,363 @@ Partial Public Class frmAddEditFormBasicDetails
         End Select
     End Function
 
+#Region "Pages"
+
+    Private Sub btnNext_Click(sender As Object, e As EventArgs) Handles btnNext.Click
+        Select Case True
+            Case tcWizard.SelectedTab Is P1_Start
+                If txtName.Text.Trim = String.Empty Then
+                    MessageBox.Show("You need to give the form a name!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    txtName.Focus()
+                    Exit Sub
+                End If
+                If _currentForm Is Nothing AndAlso _lstExistingFormNames IsNot Nothing AndAlso _lstExistingFormNames.Any(Function(n) String.Equals(n, txtName.Text.Trim, StringComparison.OrdinalIgnoreCase)) Then
+                    MessageBox.Show("A form with this name already exists. Please choose another name.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    txtName.Focus()
+                    Exit Sub
+                End If
+                If rbOther.Checked AndAlso cboOtherTables.SelectedIndex = -1 AndAlso cboOtherTables.Text = String.Empty Then
+                    MessageBox.Show("You need to select a table for the form!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    cboOtherTables.Focus()
+                    Exit Sub
+                End If
+                If IsCustomTableForm() Then
+                    SelectTab(TabPageIndex.P2_SubEntity)
+                    If Not p2SubEntityInitialized Then
+                        p2SubEntityInitialized = True
+                        If _currentForm IsNot Nothing Then
+                            Select Case GetFormParentTableType(_currentForm)
+                                Case TableType.Contact : rbParentContact.Checked = True
+                                Case TableType.Company : rbParentCompany.Checked = True
+                                Case TableType.Group : rbParentGroup.Checked = True
+                                Case TableType.Opportunity : rbParentOpportunity.Checked = True
+                            End Select
+                        End If
+                        InitializeReferenceField()
+                    End If
+                Else
+                    ShowFieldsPage()
+                End If
+            Case tcWizard.SelectedTab Is P2_SubEntity
+                If GetParentTableType() = TableType.None Then
+                    MessageBox.Show("You need to select the type of the parent records!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End If
+                If cboReferenceField.SelectedIndex = -1 Then
+                    MessageBox.Show("You need to select the field that identifies the parent record!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    cboReferenceField.Focus()
+                    Exit Sub
+                End If
+                parentReferenceFieldIndex = cboReferenceField.SelectedIndex
+                customTableParentEntityID = GetParentTableType()
+                ShowFieldsPage()
+            Case tcWizard.SelectedTab Is P3_Fields
+                If sltFields.lstTarget.Items.Count = 0 Then
+                    MessageBox.Show("You need to select at least one field!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End If
+                If rbOther.Checked AndAlso Not CheckOtherTablesFieldRequirements(cboOtherTables.Text) Then Exit Sub
+                LoadGridWithData()
+                SelectTab(TabPageIndex.P4_FieldOptions)
+            Case tcWizard.SelectedTab Is P4_FieldOptions
+                dg.EndEdit()
+                SaveTempFieldInfo()
+                SelectTab(TabPageIndex.P5_TextOptions)
+            Case tcWizard.SelectedTab Is P5_TextOptions
+                SelectTab(TabPageIndex.P6_ConfirmationPage)
+        End Select
+    End Sub
+
+    Private Sub btnPrevious_Click(sender As Object, e As EventArgs) Handles btnPrevious.Click
+        Select Case True
+            Case tcWizard.SelectedTab Is P6_NextPage : SelectTab(TabPageIndex.P5_TextOptions)
+            Case tcWizard.SelectedTab Is P5_TextOptions : SelectTab(TabPageIndex.P4_FieldOptions)
+            Case tcWizard.SelectedTab Is P4_FieldOptions
+                dg.EndEdit()
+                SaveTempFieldInfo()
+                SelectTab(TabPageIndex.P3_Fields)
+            Case tcWizard.SelectedTab Is P3_Fields : SelectTab(If(IsCustomTableForm(), TabPageIndex.P2_SubEntity, TabPageIndex.P1_Start))
+            Case Else : SelectTab(TabPageIndex.P1_Start)
+        End Select
+    End Sub
+
+    Private Sub ShowFieldsPage()
+        SelectTab(TabPageIndex.P3_Fields)
+        If Not _AllowChangesInField Then
+            sltFields.btnAddAll.Enabled = False
+            sltFields.btnAdd.Enabled = False
+            AddHandler sltFields.btnAddAll.EnabledChanged, AddressOf Block_Enabled
+            AddHandler sltFields.btnAdd.EnabledChanged, AddressOf Block_Enabled
+            lbAddingIsDisabled.Visible = True
+        End If
+    End Sub
+
+    ''' <summary>A form on a custom table: its records hang under a parent record.</summary>
+    Private Function IsCustomTableForm() As Boolean
+        Return rbOther.Checked AndAlso Not {NOTE, HISTORY, ACTIVITY, OPPORTUNITY}.Contains(cboOtherTables.Text)
+    End Function
+
+    Private Function GetParentTableType() As TableType
+        If rbParentContact.Checked Then Return TableType.Contact
+        If rbParentCompany.Checked Then Return TableType.Company
+        If rbParentGroup.Checked Then Return TableType.Group
+        If rbParentOpportunity.Checked Then Return TableType.Opportunity
+        Return TableType.None
+    End Function
+
+    ''' <summary>The parent table's fields, the edited form's reference field selected.</summary>
+    Private Sub InitializeReferenceField()
+        Dim tt = GetParentTableType()
+        If tt = TableType.None Then Exit Sub
+        cboReferenceField.TypeOfField = tt
+        cboReferenceField.Populate2(Plugin.ACTAPPL)
+        cboReferenceField.DisplayMember = "DisplayName"
+        Dim info = If(_currentForm Is Nothing, Nothing, _currentForm.CustomTableInfo)
+        If info IsNot Nothing AndAlso info.MainTableReferenceFieldSchema IsNot Nothing Then
+            For i = 0 To cboReferenceField.Items.Count - 1
+                If TypeOf cboReferenceField.Items(i) Is DBFieldDescriptor AndAlso CType(cboReferenceField.Items(i), DBFieldDescriptor).Name = info.MainTableReferenceFieldSchema.RealName Then cboReferenceField.SelectedIndex = i
+            Next
+            txtLabelRefField.Text = info.MainTableReferenceFieldSchema.Label
+        End If
+    End Sub
+
+    Private Sub rbParent_CheckedChanged(sender As Object, e As EventArgs) Handles rbParentContact.CheckedChanged, rbParentCompany.CheckedChanged, rbParentGroup.CheckedChanged, rbParentOpportunity.CheckedChanged
+        If CType(sender, RadioButton).Checked AndAlso p2SubEntityInitialized Then InitializeReferenceField()
+    End Sub
+
+    ''' <summary>The field options grid: a row per chosen field with its label, mandatory and hidden
+    ''' flags and default value, as the form (or the options already set) holds them.</summary>
+    Private Sub LoadGridWithData()
+        Dim rows As New List(Of FieldShortDetails)
+        For Each mtf As MultiTableField In sltFields.lstTarget.Items
+            Dim row As New FieldShortDetails With {.Field = mtf, .Label = mtf.DisplayName, .DefaultValue = ""}
+            Dim known = If(tempFormItems.FirstOrDefault(Function(f) f.DisplayName = mtf.DisplayName),
+                           If(_currentForm?.FieldDetailsAndSchemas, New List(Of FieldDetailsAndSchema)).FirstOrDefault(Function(f) f.DisplayName = mtf.DisplayName))
+            If known IsNot Nothing Then
+                If known.Label <> String.Empty Then row.Label = known.Label
+                row.Mandatory = known.Mandatory
+                row.Hidden = known.Hidden
+                row.DefaultValue = If(known.DefaultValue, "")
+            ElseIf mtf.FieldDescriptor IsNot Nothing Then
+                row.Mandatory = Not ACTFunctions.GetAllowEmptyAttribute(mtf.FieldDescriptor)
+            End If
+            rows.Add(row)
+        Next
+        dg.DataSource = New BindingSource With {.DataSource = ToDataTable(rows)}
+        dg.Columns("Field").Visible = False
+        dg.Columns("FieldDisplayName").HeaderText = "Field Name"
+        dg.Columns("FieldDisplayName").ReadOnly = True
+        dg.Columns("FieldDisplayName").DisplayIndex = 0
+        dg.Columns("Label").DisplayIndex = 1
+        dg.Columns("Mandatory").DisplayIndex = 2
+        dg.Columns("Hidden").DisplayIndex = 3
+        dg.Columns("DefaultValue").HeaderText = "Default Value"
+    End Sub
+
+#End Region
+
+#Region "Handlers"
+
+    Private Sub txtName_KeyDown(sender As Object, e As KeyEventArgs) Handles txtName.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            e.SuppressKeyPress = True
+            btnNext.PerformClick()
+        End If
+    End Sub
+
+    Private Sub btnCredentials_Click(sender As Object, e As EventArgs) Handles btnCredentials.Click
+        Dim f As New frmCredentials(_currentForm, temporaryCredentials)
+        If f.ShowDialog() = DialogResult.OK Then temporaryCredentials = f.ReturnedCredentials
+    End Sub
+
+    Private Sub txtIntroduction_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles txtIntroduction.MouseDoubleClick
+        btnHTMLIntro_Click(sender, e)
+    End Sub
+
+    Private Sub txtThankYouMessage_DoubleClick(sender As Object, e As EventArgs) Handles txtThankYouMessage.DoubleClick
+        btnHTMLThankYou_Click(sender, e)
+    End Sub
+
+    Private Sub txtReturnURL_TextChanged(sender As Object, e As EventArgs) Handles txtReturnURL.TextChanged
+        btnURLOptions.Enabled = txtReturnURL.Text <> String.Empty
+    End Sub
+
+    Private Sub btnURLOptions_Click(sender As Object, e As EventArgs) Handles btnURLOptions.Click
+        Dim f As New frmNextPageOptions(sltFields.lstTarget.Items.OfType(Of MultiTableField)().ToList(), returnURLSettings, temporaryReturnUrlTarget)
+        If f.ShowDialog() = DialogResult.OK Then
+            returnURLSettings = f.ReturnedSettings
+            temporaryReturnUrlTarget = f.cboTarget.Text
+        End If
+    End Sub
+
+    ''' <summary>A right click on a row selects it, so the context menu acts on it.</summary>
+    Private Sub dg_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dg.CellMouseDown
+        If e.Button = MouseButtons.Right AndAlso e.RowIndex >= 0 Then
+            skipCellMouseUp = True
+            dg.CurrentCell = dg.Rows(e.RowIndex).Cells(Math.Max(0, e.ColumnIndex))
+        End If
+    End Sub
+
+    ''' <summary>A label can't be emptied: the form shows it in front of the field.</summary>
+    Private Sub dg_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dg.CellValidating
+        If dg.Columns(e.ColumnIndex).Name = "Label" AndAlso CStr(e.FormattedValue).Trim = String.Empty Then
+            MessageBox.Show("The label can't be empty.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            e.Cancel = True
+        End If
+    End Sub
+
+    Private Sub mnuEditLabel_Click(sender As Object, e As EventArgs) Handles mnuEditLabel.Click
+        If dg.CurrentRow Is Nothing Then Exit Sub
+        Dim cell = dg.CurrentRow.Cells("Label")
+        Dim f As New frmHTMLEditor(CStr(If(cell.Value, "")), "Edit Label")
+        If f.ShowDialog() = DialogResult.OK Then cell.Value = f.ReturnedText
+    End Sub
+
+    Private Sub mnuResetLabels_Click(sender As Object, e As EventArgs) Handles mnuResetLabels.Click
+        For Each row As DataGridViewRow In dg.Rows
+            row.Cells("Label").Value = row.Cells("FieldDisplayName").Value
+        Next
+    End Sub
+
+    ''' <summary>The settings of the current row's field by its kind: drop-down, check box, date or memo.</summary>
+    Private Sub mnuEditSettings_Click(sender As Object, e As EventArgs) Handles mnuEditSettings.Click
+        If dg.CurrentRow Is Nothing Then Exit Sub
+        currentIndex = dg.CurrentRow.Index
+        currentField = TryCast(sltFields.lstTarget.Items(currentIndex), MultiTableField)
+        If currentField Is Nothing OrElse currentField.FieldDescriptor Is Nothing Then Exit Sub
+        Dim fd = currentField.FieldDescriptor
+        Dim kind = GetFieldType(fd)
+        Select Case kind
+            Case TypeOfField.Checkbox
+                currentEditType = EditType.CheckboxSettings
+                Dim f As New frmCheckboxSettings(fd, If(dicDD.ContainsKey(fd), dicDD(fd), New DropdownDetails(kind, False, False)))
+                If f.ShowDialog() = DialogResult.OK Then dicDD(fd) = f.ReturnedDDD
+            Case TypeOfField.Date
+                Dim f As New frmDateSettings(fd, If(dicYearSpans.ContainsKey(fd), dicYearSpans(fd), Nothing))
+                If f.ShowDialog() = DialogResult.OK Then dicYearSpans(fd) = f.ReturnedYearSpan
+            Case TypeOfField.Memo
+                Dim f As New frmMemoSettings(If(dicMemoRowCount.ContainsKey(fd), dicMemoRowCount(fd), 0))
+                If f.ShowDialog() = DialogResult.OK Then dicMemoRowCount(fd) = f.ReturnedRowCount
+            Case TypeOfField.Text, TypeOfField.Numeric, TypeOfField.Decimal, TypeOfField.Currency, TypeOfField.URL, TypeOfField.Email, TypeOfField.Phone, TypeOfField.Time
+                MessageBox.Show("This field has no additional settings.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Case Else
+                currentEditType = EditType.DropdownSettings
+                ddd = If(dicDD.ContainsKey(fd), dicDD(fd), New DropdownDetails(kind, False, False))
+                Dim f As New frmDropdownList(fd, ddd)
+                If f.ShowDialog() = DialogResult.OK Then dicDD(fd) = f.ReturnedDDD
+        End Select
+    End Sub
+
+    Private Sub mnuEditValidationSettings_Click(sender As Object, e As EventArgs) Handles mnuEditValidationSettings.Click
+        If dg.CurrentRow Is Nothing Then Exit Sub
+        Dim field = TryCast(sltFields.lstTarget.Items(dg.CurrentRow.Index), MultiTableField)
+        If field Is Nothing Then Exit Sub
+        Dim f As New frmEditFieldValidationSettings(disabledFields.Contains(field.DisplayName))
+        If f.ShowDialog() = DialogResult.OK Then
+            disabledFields.Remove(field.DisplayName)
+            If f.chkReadOnly.Checked Then disabledFields.Add(field.DisplayName)
+        End If
+    End Sub
+
+#End Region
+
+#Region "Saving"
+
+    Private Function GetEntityType() As TableType
+        If rbContact.Checked Then Return TableType.Contact
+        If rbCompany.Checked Then Return TableType.Company
+        If rbGroup.Checked Then Return TableType.Group
+        If rbOpportunity.Checked Then Return TableType.Opportunity
+        Select Case cboOtherTables.Text
+            Case NOTE : Return TableType.Note
+            Case HISTORY : Return TableType.History
+            Case ACTIVITY : Return TableType.Activity
+            Case OPPORTUNITY : Return TableType.tOther_custom_tables
+            Case Else : Return TableType.CustomTable
+        End Select
+    End Function
+
+    Private Sub btnSaveClose_Click(sender As Object, e As EventArgs) Handles btnSaveClose.Click
+        If SaveForm() Then
+            If returnedForm IsNot Nothing AndAlso _currentForm Is Nothing Then
+                returnedDoYouWantToOpenImportSettings = MessageBox.Show("The form has been created. Do you want to edit its import settings now?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes
+            End If
+            DialogResult = DialogResult.OK
+        End If
+    End Sub
+
+    Private Sub btnApply_Click(sender As Object, e As EventArgs) Handles btnApply.Click
+        If SaveForm() Then
+            _currentForm = returnedForm
+            txtName.Enabled = False
+            gbType.Enabled = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Saves the form on the server: a new one is added to the account, an edited one updated, with
+    ''' its fields as the field options page left them, its texts, consents, next page, parent table
+    ''' and credentials.
+    ''' </summary>
+    Private Function SaveForm() As Boolean
+        dg.EndEdit()
+        If tcWizard.SelectedTab Is P4_FieldOptions Then SaveTempFieldInfo()
+        If tempFormItems.Count = 0 Then
+            MessageBox.Show("You need to select at least one field!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End If
+        Dim af As AutoFormV2 = If(_currentForm, New AutoFormV2())
+        af.Name = txtName.Text.Trim
+        af.APIKey = Plugin.CustomerUser.APIKey
+        af.DatabaseName = Plugin.CoreDatabaseName
+        af.EntityTypeID = CInt(GetEntityType()).ToString
+        af.isPrivateAccess = rbPrivateAccess.Checked
+        af.FieldDetailsAndSchemas = New List(Of FieldDetailsAndSchema)(tempFormItems)
+        If af.Data Is Nothing Then af.Data = New AutoFormDataV2 With {.FormColumnSpan = 6}
+        af.Data.Title = txtTitle.Text
+        af.Data.IntroductoryText = txtIntroduction.Text
+        af.Data.ConsentText = txtConsent.Text
+        af.Data.ConsentText2 = txtConsent2.Text
+        af.Data.ConsentText3 = txtConsent3.Text
+        af.Data.ThankYouMessage = txtThankYouMessage.Text
+        af.Data.SubmitButtonText = txtSubmitText.Text
+        af.Data.ReturnUrl = txtReturnURL.Text
+        af.Data.ReturnUrlDescription = txtReturnURLDescription.Text
+        af.Data.ReturnUrlTarget = temporaryReturnUrlTarget
+        af.ReturnURLSettings = returnURLSettings
+        If IsCustomTableForm() Then
+            Dim info = If(af.CustomTableInfo, New FormCustomTableInfo())
+            info.MainTable = CInt(GetParentTableType()).ToString
+            info.CustomTableName = cboOtherTables.Text
+            Dim refField = TryCast(cboReferenceField.SelectedItem, DBFieldDescriptor)
+            If refField IsNot Nothing Then
+                info.MainTableReferenceFieldSchema = New FieldDetailsAndSchema With {.RealName = refField.Name, .DisplayName = refField.DisplayName, .Label = If(txtLabelRefField.Text <> String.Empty, txtLabelRefField.Text, refField.DisplayName), .FieldType = TypeOfField.Text, .Mandatory = True}
+            End If
+            af.CustomTableInfo = info
+        End If
+        If temporaryCredentials IsNot Nothing Then af.UseCredentialFrom = temporaryCredentials.UseCredentialFrom
+
+        Dim saved As AutoFormV2 = Nothing
+        Try
+            saved = If(_currentForm Is Nothing, Plugin.ServiceClient.AddFormV2(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, af), Plugin.ServiceClient.UpdateFormV2(af))
+            If saved IsNot Nothing AndAlso temporaryCredentials IsNot Nothing AndAlso rbPrivateAccess.Checked Then
+                For Each c In temporaryCredentials.CredentialList
+                    c.FormID = saved.ID
+                Next
+                Plugin.ServiceClient.UpdateCredentials(temporaryCredentials.CredentialList)
+            End If
+        Catch ex As Exception
+            Plugin.TreatConnectionIssues(ex)
+        End Try
+        If saved Is Nothing Then
+            MessageBox.Show("An error occurred: unable to save the form on the Automatic Web Forms server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End If
+        returnedForm = saved
+        isDirty = True
+        Return True
+    End Function
+
+#End Region
+
 End Class
