@@ -24,6 +24,11 @@ Public Class ColorInfo
   Public Property GroupBackgroundColor As String
   Public Property TextInGroupColor As String
   Public Property FormBorderColor As String
+  ' The colours the second generation's forms add.
+  Public Property GroupBorderColor As String
+  Public Property TextboxErrorHighlightForeColor As String
+  Public Property ButtonBackgroundColor As String
+  Public Property ButtonTextColor As String
 End Class
 
 Public Class FontInfo
@@ -46,5 +51,6 @@ End Class
 
 Public Class RoundCornerInfo
   Public Property FormRoundCornerRadius As String
+  Public Property GroupRoundCornerRadius As String
   Public Property FieldRoundCornerRadius As String
 End Class
