@@ -2603,6 +2603,7 @@ Public Class Plugin
             sqlStreamWriter.WriteLine(sqlCommand1.CommandText)
             trans = sqlCommand1.Connection.BeginTransaction()
             sqlCommand1.Transaction = trans
+            sqlCommand1.ExecuteNonQuery()
             trans.Commit()
             bt_log.Write(String.Format("Survey imported successfully through SQL for session Id {0}", details.ExternalIdGuid))
         Catch ex As Exception
