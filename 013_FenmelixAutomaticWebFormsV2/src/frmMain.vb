@@ -35,9 +35,9 @@ Public Class frmMain
 
    ''' <summary>
    ''' Runs on open and again from mnuSubscriptionInfo_Click with Nothing arguments, so every step
-   ''' must tolerate a second run. Cross-thread checks are turned off because both background
-   ''' workers write to cboForms, labels and the status strip straight from their DoWork threads;
-   ''' with the checks on, WinForms would throw InvalidOperationException there.
+   ''' must tolerate a second run. Cross-thread checks are turned off for the code that still reaches
+   ''' the window from a worker's thread (the form list's worker hands its changes to the window's
+   ''' thread).
    ''' </summary>
    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -236,12 +236,16 @@ Public Class frmMain
    ''' failure below the combo stays empty.
    ''' </summary>
    Private Sub bgwGetForms_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwGetForms.DoWork
+      ' The window's controls change on its own thread: Mono threw when they changed from this one
+      ' while the window was laid out.
+      Invoke(New MethodInvoker(Sub()
       cboForms.Items.Clear()
       existingFormNames.Clear()
       existingFormSeriesNames.Clear()
       lnkURL.Text = ""
       lbLastImportDate.Text = ""
       currentLastSession = Nothing
+                               End Sub))
 
       ' With no ServiceClient the lists stay cleared and notConnected keeps its previous value.
       If ServiceClient IsNot Nothing Then
@@ -275,6 +279,7 @@ Public Class frmMain
 
          notConnected = False
 
+         Invoke(New MethodInvoker(Sub()
          If existingForms IsNot Nothing Then
             ' The panel covers the labels in the group box only when the server returned no forms.
             ' If the list is Nothing, the panel's visibility is left as it was.
@@ -302,8 +307,8 @@ Public Class frmMain
                ' An item must be selected, we find it by display name
                For Each it In cboForms.Items
                   If it.DisplayName = ItemToSelectDisplayName Then
-                     ' Setting SelectedItem fires cboForms_SelectedIndexChanged on this worker
-                     ' thread, which in turn starts bgwGetUnsyncedResults.
+                     ' Setting SelectedItem fires cboForms_SelectedIndexChanged (on the window's
+                     ' thread), which in turn starts bgwGetUnsyncedResults.
                      cboForms.SelectedItem = it
                      Exit For
                   End If
@@ -317,6 +322,7 @@ Public Class frmMain
             End If
          End If
 
+                                  End Sub))
       End If
    End Sub
 
