@@ -134,7 +134,7 @@ Public Class frmMain
    ''' <summary>
    ''' Keeps the form menus and the series menus mutually exclusive. For a form, the status URL is
    ''' refreshed when bgwGetUnsyncedResults completes, through ToggleToolStripLabel(False); for a
-   ''' series it is refreshed here. During a reload this handler runs on bgwGetForms' thread.
+   ''' series it is refreshed here. During a reload bgwGetForms' worker sets the selection on the window's thread.
    ''' </summary>
    Private Sub cboForms_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboForms.SelectedIndexChanged
 
