@@ -6,7 +6,8 @@
 ' kept as the add-on sends them (their elements), and given back as they were saved; results are
 ' made by the forms' pages. The service writes the data contracts it makes in the order of the
 ' members of its schema (Contracts). The second generation's add-on (013) talks to the same
-' service: its operations go into Answer beside these.
+' service: its V2 forms are kept beside these and its own operations are in
+' AutomaticFormServiceV2.vb.
 Imports System.Xml
 
 Namespace WebFormsService
@@ -20,12 +21,12 @@ Namespace WebFormsService
             {"AutoForm", {"ID", "APIKey", "Name", "DatabaseName", "CreateDate", "EditDate", "FieldDetailsAndSchemas", "Data", "FieldSchemaID", "FieldDetailsID", "StyleID", "EntityTypeID", "CustomTableInfo", "Pages", "CustomStyleSheetContent", "ValidatorsOffset", "ReturnURLSettings", "isPrivateAccess", "UseCredentialFrom", "AttachmentDetails", "Version", "AllowSingleValidationOnly", "DoubleOptinSettings", "TicketNumberSettings", "DisplayName"}},
             {"FormSeries", {"ID", "APIKey", "Name", "DatabaseName", "Form1ID", "Form2ID", "Form3ID", "Settings", "CreateDate", "EditDate", "IsPrivateAccess", "UseCredentialsFrom", "DisplayName"}},
             {"Credential", {"ID", "FormID", "FormSeriesID", "Username", "Password", "isActive"}},
-            {"CustomerUser", {"APIKey", "Company", "CustomerID", "FirstName", "LastName", "Phone", "Email", "ServiceType", "MaxDatabases", "AttachmentQuota", "UploadRecordQuota", "DateStart", "DateEnd", "CreateDate", "EditDate", "ImportCountLeft", "HideLogo"}},
+            {"CustomerUser", {"APIKey", "Company", "CustomerID", "FirstName", "LastName", "Phone", "Email", "ServiceType", "MaxDatabases", "AttachmentQuota", "UploadRecordQuota", "DateStart", "DateEnd", "CreateDate", "EditDate", "ImportCountLeft", "HideLogo", "KeepAfterImportPeriod", "GDPRLimit", "AllowUpdate"}},
             {"FormResult", {"ID", "Data", "EntityID", "CreateDate", "FieldSchema", "IP", "SecurityCode", "ToBeImported", "RelationToParent", "Attachments", "RecordIDToValidate", "DoubleOptInDetails", "IsTiedToNonImportedParent"}},
             {"FieldSchema", {"ID", "CreateDate", "Data", "FormID", "EntityTypeID"}},
             {"FieldSchemaData", {"DisplayName", "RealName", "FieldType", "FieldLength", "Disabled"}},
             {"FormResultRelationship", {"ChildResultID", "ParentResultID", "ReferenceValue", "ParentEntityType", "ClientDBParentID", "Relation"}},
-            {"ImportSession", {"ID", "FormID", "Date", "UserID", "ImportCount"}},
+            {"ImportSession", {"ID", "FormID", "Date", "UserID", "Automatic", "ImportCount"}},
             {"FormImportSettings", {"ID", "Data", "FormID", "CreateDate", "EditDate"}},
             {"FormImportSettingsData", {"CreateNewGroup", "HistoryID", "HistoryOptinID", "RegardingSyntax", "GroupID", "GroupNameSyntax", "DisplayLookup", "DuplicateCheckFields", "DuplicateManagementAction", "ValidationURLField", "ValidationImportDirectly", "RecordManagerSettings"}},
             {"FileAttachment", {"ID", "FileName", "FormResultID", "APIKey", "Size", "Description"}},
@@ -34,9 +35,15 @@ Namespace WebFormsService
             {"FormUploadCount", {"AllCount", "ValidatedCount", "NotValidatedAndOlderThanDaysCount", "Days", "Form"}},
             {"FormStats", {"FormID", "ResultCount", "LastResultDate"}},
             {"TicketNumberSettings", {"NextNumber", "Data"}},
-            {"SoftUpdate", {"Software", "Level", "Version", "Description", "URL", "CreateDate"}}}
+            {"SoftUpdate", {"Software", "Level", "Version", "Description", "URL", "CreateDate"}},
+            {"AutoFormV2", {"ID", "APIKey", "Name", "DatabaseName", "CreateDate", "EditDate", "FieldDetailsAndSchemas", "Data", "FieldSchemaID", "FieldDetailsID", "StyleID", "EntityTypeID", "CustomTableInfo", "Pages", "CustomStyleSheetContent", "ReturnURLSettings", "isPrivateAccess", "UseCredentialFrom", "Version", "DoubleOptinSettings", "TicketNumberSettings", "NoCaptcha", "DisplayName"}},
+            {"FormUploadCountV2", {"AllCount", "ValidatedCount", "NotValidatedAndOlderThanDaysCount", "Days", "Form"}},
+            {"AddonSubscription", {"SubscriptionId", "AddonType", "ApiKey", "TransactionCode", "DateStart", "DateEnd", "CreateDate", "EditDate"}},
+            {"GdprDeclarationDetails", {"APIKey", "CustomerID", "FirstName", "LastName", "Company", "Phone", "Email", "Address1", "Address2", "Country", "BasedInEU", "ProcessEUData", "ActUsername",
+                "Personal_Name", "Personal_Revenu", "Personal_Bank", "Personal_Identity", "Personal_Health", "Personal_NextOfKin", "Personal_Other1", "Personal_Other2", "Personal_Other3",
+                "Cat_Clients", "Cat_Prospects", "Cat_Employees", "Cat_Other1", "Cat_Other2", "Cat_Other3", "CreateDate", "EditDate", "Contract"}}}
 
-        Public Class Account
+        Partial Public Class Account
             Public CustomerID As String = Guid.NewGuid().ToString("N").Substring(0, 10).ToUpperInvariant()
             Public APIKey As String = Guid.NewGuid().ToString()
             Public FirstName, LastName, Email, Company, Phone As String
@@ -197,7 +204,8 @@ Namespace WebFormsService
             Return Make("CustomerUser", "APIKey", a.APIKey, "Company", a.Company, "CustomerID", a.CustomerID, "FirstName", a.FirstName, "LastName", a.LastName, "Phone", a.Phone,
                 "Email", a.Email, "ServiceType", a.ServiceType, "MaxDatabases", a.MaxDatabases, "AttachmentQuota", a.AttachmentQuota, "UploadRecordQuota", a.UploadRecordQuota,
                 "DateStart", a.DateStart, "DateEnd", a.DateEnd, "CreateDate", a.DateStart, "EditDate", a.DateStart,
-                "ImportCountLeft", If(IsPaid(a), 100000, TrialQuota - ImportedLast30Days(a)), "HideLogo", IsPaid(a))
+                "ImportCountLeft", If(IsPaid(a), 100000, TrialQuota - ImportedLast30Days(a)), "HideLogo", IsPaid(a),
+                "KeepAfterImportPeriod", a.KeepPeriod, "GDPRLimit", a.GdprLimit, "AllowUpdate", True)
         End Function
 
         ''' <summary>A result's element: its values in the order of its schema's fields.</summary>
@@ -231,6 +239,12 @@ Namespace WebFormsService
 
         Private Function Operation(ByVal request As XElement, ByVal response As XElement) As Object
             Dim op = request.Name.LocalName
+            ' 013's operations on V2 forms that work as the V1 ones do, on the forms of that contract.
+            Dim formContract = "AutoForm"
+            If SameAsV1.ContainsKey(op) Then
+                op = SameAsV1(op)
+                formContract = "AutoFormV2"
+            End If
             Dim arg = Function(name As String) request.Element(Ns + name)
             Dim s = Function(name As String) CStr(arg(name))
             Select Case op
@@ -280,7 +294,7 @@ Namespace WebFormsService
                     Dim isForm = op = "AddForm"
                     Dim a = AccountOf(s("APIKey"))
                     If a Is Nothing OrElse a.CustomerID <> s("CustomerID") Then Return Nothing
-                    Dim contract = If(isForm, "AutoForm", "FormSeries")
+                    Dim contract = If(isForm, formContract, "FormSeries")
                     Dim el As New XElement(Ns + contract, arg(If(isForm, "af", "fs")).Attributes(), arg(If(isForm, "af", "fs")).Nodes())
                     SetMember(el, contract, "ID", Guid.NewGuid().ToString())
                     SetMember(el, contract, "APIKey", a.APIKey)
@@ -293,7 +307,7 @@ Namespace WebFormsService
                     Dim a = AccountOf(s("APIKey"))
                     Dim original = If(isForm, Form(Value(arg("af"), "ID")), OneSeries(Value(arg("fs"), "ID")))
                     If a Is Nothing OrElse original Is Nothing Then Return Nothing
-                    Dim contract = If(isForm, "AutoForm", "FormSeries")
+                    Dim contract = If(isForm, formContract, "FormSeries")
                     Dim el = New XElement(original)
                     SetMember(el, contract, "ID", Guid.NewGuid().ToString())
                     SetMember(el, contract, "Name", s(If(isForm, "NewFormName", "NewFormSeriesName")))
@@ -301,7 +315,7 @@ Namespace WebFormsService
                     SetMember(el, contract, "CreateDate", Now) : SetMember(el, contract, "EditDate", Now)
                     If isForm Then
                         Forms.Add(el)
-                        For Each kind In {"ImportSettings", "ActivityTemplateScheme", "ValidationSettings", "EmailNotification", "EmailToSubmitterSettings", "DoubleOptInSettings"}
+                        For Each kind In {"ImportSettings", "ActivityTemplateScheme", "ValidationSettings", "EmailNotification", "EmailToSubmitterSettings", "DoubleOptInSettings", "FormTrackingData", "SaveAndResumeDetails"}
                             Dim copy = Setting(kind, Value(original, "ID"))
                             If copy IsNot Nothing Then Settings(kind & "|" & Value(el, "ID")) = New XElement(copy)
                         Next
@@ -313,7 +327,7 @@ Namespace WebFormsService
                     Dim isForm = op = "RenameForm"
                     Dim el = If(isForm, Form(Value(arg("af"), "ID")), OneSeries(Value(arg("fs"), "ID")))
                     If el Is Nothing Then Return Nothing
-                    Dim contract = If(isForm, "AutoForm", "FormSeries")
+                    Dim contract = If(isForm, formContract, "FormSeries")
                     SetMember(el, contract, "Name", s("NewName")) : SetMember(el, contract, "DisplayName", s("NewName")) : SetMember(el, contract, "EditDate", Now)
                     Return el
                 Case "UpdateForm", "UpdateFormSeries", "Mgt_UpdateFormData"
@@ -321,7 +335,7 @@ Namespace WebFormsService
                     Dim sent = If(op = "UpdateForm", arg("af"), arg("fs"))
                     Dim el = If(op = "Mgt_UpdateFormData", Form(s("FormID")), If(isForm, Form(Value(sent, "ID")), OneSeries(Value(sent, "ID"))))
                     If el Is Nothing Then Return Nothing
-                    Dim contract = If(isForm, "AutoForm", "FormSeries")
+                    Dim contract = If(isForm, formContract, "FormSeries")
                     If op = "Mgt_UpdateFormData" Then
                         SetMember(el, contract, "Data", arg("Data"))
                     Else
@@ -347,17 +361,19 @@ Namespace WebFormsService
                     End If
                     Return True
                 Case "GetForms", "Mgt_GetFormByAPIKey"
-                    Return Forms.Where(Function(f) Value(f, "APIKey") = s("APIKey") AndAlso (op <> "GetForms" OrElse String.Equals(Value(f, "DatabaseName"), s("DatabaseName"), StringComparison.OrdinalIgnoreCase))).ToList()
+                    Return Forms.Where(Function(f) f.Name.LocalName = formContract AndAlso Value(f, "APIKey") = s("APIKey") AndAlso (op <> "GetForms" OrElse String.Equals(Value(f, "DatabaseName"), s("DatabaseName"), StringComparison.OrdinalIgnoreCase))).ToList()
                 Case "GetPrivateFormsWithSpecificCredentials"
-                    Return Forms.Where(Function(f) Value(f, "APIKey") = s("APIKey") AndAlso Value(f, "isPrivateAccess") = "true" AndAlso Credentials.Any(Function(c) Value(c, "FormID") = Value(f, "ID"))).ToList()
+                    Return Forms.Where(Function(f) f.Name.LocalName = formContract AndAlso Value(f, "APIKey") = s("APIKey") AndAlso (s("DatabaseName") Is Nothing OrElse String.Equals(Value(f, "DatabaseName"), s("DatabaseName"), StringComparison.OrdinalIgnoreCase)) AndAlso
+                        Value(f, "isPrivateAccess") = "true" AndAlso Credentials.Any(Function(c) Value(c, "FormID") = Value(f, "ID"))).ToList()
                 Case "GetForm"
                     Dim el = Form(s("FormID"))
-                    Return If(el IsNot Nothing AndAlso Value(el, "APIKey") = s("APIKey"), el, Nothing)
+                    Return If(el IsNot Nothing AndAlso el.Name.LocalName = formContract AndAlso Value(el, "APIKey") = s("APIKey"), el, Nothing)
                 Case "GetRemainingFormsCount"
                     Dim a = AccountOf(s("APIKey"))
                     Return If(a Is Nothing, 0, Math.Max(0, If(IsPaid(a), 1000, 5) - Forms.Where(Function(f) Value(f, "APIKey") = a.APIKey).Count()))
                 Case "GetFormSeriess"
-                    Return Series.Where(Function(f) Value(f, "APIKey") = s("APIKey") AndAlso String.Equals(Value(f, "DatabaseName"), s("DatabaseName"), StringComparison.OrdinalIgnoreCase)).ToList()
+                    Return Series.Where(Function(f) Value(f, "APIKey") = s("APIKey") AndAlso String.Equals(Value(f, "DatabaseName"), s("DatabaseName"), StringComparison.OrdinalIgnoreCase) AndAlso
+                        If(Form(Value(f, "Form1ID"))?.Name.LocalName, "AutoForm") = formContract).ToList()
                 Case "GetFormSeries"
                     Dim el = OneSeries(s("FormSeriesID"))
                     Return If(el IsNot Nothing AndAlso Value(el, "APIKey") = s("APIKey"), el, Nothing)
@@ -474,8 +490,8 @@ Namespace WebFormsService
                     If formEl Is Nothing OrElse Value(formEl, "APIKey") <> s("APIKey") Then Return False
                     Dim sent = request.Elements().Last()
                     Settings(kind & "|" & s("FormID")) = sent
-                    If kind = "DoubleOptInSettings" Then SetMember(formEl, "AutoForm", "DoubleOptinSettings", sent)
-                    If kind = "TicketNumberSettings" Then SetMember(formEl, "AutoForm", "TicketNumberSettings", sent)
+                    If kind = "DoubleOptInSettings" Then SetMember(formEl, formEl.Name.LocalName, "DoubleOptinSettings", sent)
+                    If kind = "TicketNumberSettings" Then SetMember(formEl, formEl.Name.LocalName, "TicketNumberSettings", sent)
                     Return True
 
                 ' Records uploaded for pre-filled validation forms
@@ -499,7 +515,7 @@ Namespace WebFormsService
                     Return Uploads.Where(Function(u) u.FormID = Value(arg("af"), "ID")).Count()
                 Case "GetListFormUploadCount"
                     Dim days = CInt(s("Days"))
-                    Return arg("FormList").Elements().Select(Function(f) UploadCount(Value(f, "ID"), f, days)).ToList()
+                    Return arg("FormList").Elements().Select(Function(f) UploadCount(Value(f, "ID"), f, days, If(formContract = "AutoForm", "FormUploadCount", "FormUploadCountV2"))).ToList()
                 Case "GetFormUploadedRecordIDs"
                     Return Uploads.Where(Function(u) u.FormID = Value(arg("af"), "ID")).Select(Function(u) New XElement(Ns + "guid", u.RecordID)).ToList()
                 Case "GetUploadedRecordIDs"
@@ -512,19 +528,19 @@ Namespace WebFormsService
                     Dim count = Uploads.RemoveAll(Function(u) wanted.Contains(u.RecordID) AndAlso (formID Is Nothing OrElse u.FormID = formID))
                     Return If(op = "DeleteUploadedRecords", CObj(True), count)
             End Select
-            Throw New NotSupportedException(op)
+            Return OperationV2(request, response)
         End Function
 
         ''' <summary>A form's custom-table information, empty for a form of a main record type: the
         ''' service keeps one with every form, and the add-on reads it without a check.</summary>
         Private Shared Function TableInfo(ByVal form As XElement) As XElement
-            If form.Element(Ns + "CustomTableInfo") Is Nothing Then SetMember(form, "AutoForm", "CustomTableInfo", New XElement(Ns + "CustomTableInfo"))
+            If form.Element(Ns + "CustomTableInfo") Is Nothing Then SetMember(form, form.Name.LocalName, "CustomTableInfo", New XElement(Ns + "CustomTableInfo"))
             Return form
         End Function
 
-        Private Function UploadCount(ByVal formID As String, ByVal form As XElement, ByVal days As Integer) As XElement
+        Private Function UploadCount(ByVal formID As String, ByVal form As XElement, ByVal days As Integer, ByVal contract As String) As XElement
             Dim list = Uploads.Where(Function(u) u.FormID = formID).ToList()
-            Return Make("FormUploadCount", "AllCount", list.Count, "ValidatedCount", list.Where(Function(u) u.Validated).Count(),
+            Return Make(contract, "AllCount", list.Count, "ValidatedCount", list.Where(Function(u) u.Validated).Count(),
                 "NotValidatedAndOlderThanDaysCount", list.Where(Function(u) Not u.Validated AndAlso u.Uploaded < Now.AddDays(-days)).Count(), "Days", days, "Form", form)
         End Function
 
