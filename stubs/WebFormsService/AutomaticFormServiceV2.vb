@@ -74,7 +74,8 @@ Namespace WebFormsService
                     SetMember(el, "AutoFormV2", "EditDate", Now)
                     Return el
                 Case "GetAllBeyondTrustSettings"
-                    Return Forms.Where(Function(f) Value(f, "APIKey") = s("APIKey")).Select(Function(f) Setting("BeyondTrustSettings", Value(f, "ID"))).Where(Function(x) x IsNot Nothing).ToList()
+                    Return Forms.Where(Function(f) Value(f, "APIKey") = s("APIKey")).Select(Function(f) Setting("BeyondTrustSettings", Value(f, "ID"))).Where(Function(x) x IsNot Nothing).
+                        Select(Function(x) New XElement(Ns + "BeyondTrustSettings", x.Attributes(), x.Nodes())).ToList()
                 Case "RegisterAutomaticImportSession"
                     Dim el = CType(Operation(New XElement(Ns + "RegisterImportSession", request.Nodes()), response), XElement)
                     SetMember(el, "ImportSession", "Automatic", True)
