@@ -28,7 +28,7 @@ Namespace WebFormsService
             {"FormResultRelationship", {"ChildResultID", "ParentResultID", "ReferenceValue", "ParentEntityType", "ClientDBParentID", "Relation"}},
             {"ImportSession", {"ID", "FormID", "Date", "UserID", "Automatic", "ImportCount"}},
             {"FormImportSettings", {"ID", "Data", "FormID", "CreateDate", "EditDate"}},
-            {"FormImportSettingsData", {"CreateNewGroup", "HistoryID", "HistoryOptinID", "RegardingSyntax", "GroupID", "GroupNameSyntax", "DisplayLookup", "DuplicateCheckFields", "DuplicateManagementAction", "ValidationURLField", "ValidationImportDirectly", "RecordManagerSettings"}},
+            {"FormImportSettingsData", {"IsAutomatic", "CreateNewGroup", "HistoryID", "HistoryOptinID", "RegardingSyntax", "GroupID", "GroupNameSyntax", "DisplayLookup", "DuplicateCheckFields", "DuplicateManagementAction", "ValidationURLField", "ValidationImportDirectly", "RecordManagerSettings", "HistoryConsentsID"}},
             {"FileAttachment", {"ID", "FileName", "FormResultID", "APIKey", "Size", "Description"}},
             {"DownloadFile", {"FileAttachment", "Content"}},
             {"ValidationRecordInfo", {"RecordID", "ValidationID"}},
@@ -470,7 +470,7 @@ Namespace WebFormsService
                 Case "GetImportSettings"
                     Dim el = Setting("ImportSettings", s("FormID"))
                     If el Is Nothing AndAlso Form(s("FormID")) IsNot Nothing Then
-                        el = Make("FormImportSettings", "ID", Guid.NewGuid().ToString(), "Data", Make("FormImportSettingsData", "CreateNewGroup", False, "DisplayLookup", True, "DuplicateManagementAction", "AlwaysPrompt", "ValidationImportDirectly", False), "FormID", s("FormID"))
+                        el = Make("FormImportSettings", "ID", Guid.NewGuid().ToString(), "Data", Make("FormImportSettingsData", "IsAutomatic", False, "CreateNewGroup", False, "DisplayLookup", True, "DuplicateManagementAction", "AlwaysPrompt", "ValidationImportDirectly", False), "FormID", s("FormID"))
                         Settings("ImportSettings|" & s("FormID")) = el
                     End If
                     Return el
