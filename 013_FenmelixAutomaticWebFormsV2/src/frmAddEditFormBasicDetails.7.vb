@@ -25,6 +25,9 @@ Partial Public Class frmAddEditFormBasicDetails
         End Select
         btnPrevious.Enabled = TabIndex <> TabPageIndex.P1_Start
         btnNext.Enabled = TabIndex <> TabPageIndex.P6_ConfirmationPage
+        ' The form may be saved once its fields have been chosen (they are read from the field options page).
+        btnSaveClose.Enabled = TabIndex >= TabPageIndex.P4_FieldOptions
+        btnApply.Enabled = btnSaveClose.Enabled
     End Sub
 
     ''' <summary>The kind of input a field gets on the form, from its type and drop-down settings.</summary>
@@ -129,6 +132,7 @@ Partial Public Class frmAddEditFormBasicDetails
 
     Private Sub ShowFieldsPage()
         SelectTab(TabPageIndex.P3_Fields)
+        If sltFields.lstSource.Items.Count = 0 AndAlso sltFields.lstTarget.Items.Count = 0 Then LoadFieldLists()
         If Not _AllowChangesInField Then
             sltFields.btnAddAll.Enabled = False
             sltFields.btnAdd.Enabled = False
@@ -306,6 +310,32 @@ Partial Public Class frmAddEditFormBasicDetails
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' Fills the fields page the first time it shows: the fields of the form's table and of the
+    ''' secondary tables checked (cboHiddenFields), an existing form's fields in the target and the
+    ''' others in the source, or for a new form the fields each record type starts with.
+    ''' </summary>
+    Private Sub LoadFieldLists()
+        Dim tt = GetEntityType()
+        Dim tableName = If(rbOther.Checked, cboOtherTables.Text, Nothing)
+        cboHiddenFields.MainTypeOfField = If(tt = TableType.tOther_custom_tables, TableType.Opportunity, tt)
+        cboHiddenFields.CustomTableName = If(tt = TableType.CustomTable, tableName, Nothing)
+        cboHiddenFields.SecondaryTables = lstSecondaryRecords.CheckedItems.Cast(Of Object)().Select(Function(x) If(TypeOf x Is CustomTable, DirectCast(x, CustomTable).DisplayName, x.ToString().Substring(1))).ToList()
+        cboHiddenFields.Populate2(Plugin.ACTAPPL)
+        If _currentForm IsNot Nothing Then
+            Dim fields = cboHiddenFields.Items.OfType(Of MultiTableField)().ToList()
+            For Each fd In _currentForm.FieldDetailsAndSchemas.Where(Function(x) x IsNot Nothing)
+                Dim mtf = fields.FirstOrDefault(Function(x) x.DisplayName = fd.DisplayName)
+                If mtf IsNot Nothing AndAlso AddItemToTarget(mtf) Then displayNamesAlreadyAdded.Add(mtf.DisplayName)
+            Next
+            LoadAllFieldsInSourceList()
+        ElseIf tt = TableType.Contact Then
+            LoadAllFieldsAndContactSpecialFieldsInSourceList()
+        Else
+            LoadAllCustomTableFieldsInSourceList(If(tableName, cboHiddenFields.MainTypeOfField.ToString()))
+        End If
+    End Sub
 
 #Region "Saving"
 
