@@ -1,5 +1,7 @@
 ' 013's rules on the web-forms service's stand-in: the unattended automatic import left to paid
-' accounts (written to its log), and the BeyondTrust settings refused once its add-on subscription has expired.
+' accounts (written to its log), the GDPR block once an account's time to declare has passed, and
+' the BeyondTrust settings refused once its add-on subscription has expired, the import settings'
+' duplicate-check fields offering only the fields not yet chosen.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
 <Collection("WebFormsV2")>
@@ -30,6 +32,47 @@ Public Class RuleTests
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
         Dim log = CStr(CObj(WebFormsV2Host.Member("Plugin", "ThisAddon")).DataFolder) & "\AutomaticImportsLog_" & Now.ToString("dd") & ".txt"
         Assert.Contains("Automatic V2", IO.File.ReadAllText(log))
+    End Sub
+
+    <Fact>
+    Public Sub GdprBlockStopsImportsOnceTheTimeToDeclareHasPassed()
+        Dim user = Host.Account()
+        Host.Service.Accounts.Single(Function(a) a.CustomerID = user.CustomerID).GdprLimit = Now.Date.AddDays(-1)
+        Dim form = Host.NewForm(user, "Blocked V2", {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Last Name")})
+        Host.Submit(form, "BlockedV2")
+        ' The status is read once a session, at the first server check.
+        Dim unknown = [Enum].ToObject(WebFormsV2Host.Member("Plugin", "CurrentGDPRStatus").GetType(), 0)
+        WebFormsV2Host.SetMember("Plugin", "CurrentGDPRStatus", unknown)
+        Try
+            Assert.Equal({"frmGDPRBlock", "frmGDPRDeclaration"}, WebFormsV2Host.Answer(Sub() Host.CheckServer()))
+            Dim item = Host.NotifierItems().Single()
+            Assert.Equal({"frmGDPRBlock", "frmGDPRDeclaration"}, WebFormsV2Host.Answer(Sub() item.DropDownItems(0).PerformClick()))
+            Assert.Empty(Contacts("BlockedV2"))
+            Assert.Single(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+        Finally
+            WebFormsV2Host.SetMember("Plugin", "CurrentGDPRStatus", unknown)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DuplicateCheckFieldsOfferOnlyTheFieldsNotYetChosen()
+        Dim user = Host.Account()
+        Dim form = Host.NewForm(user, "Duplicates V2", {WebFormsV2Host.Field("TBL_CONTACT.FIRSTNAME", "First Name"), WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Last Name"), WebFormsV2Host.Field("TBL_CONTACT.EMAIL", "E-mail", TypeOfField.Email)})
+        Dim second As String() = Nothing, third As String() = Nothing
+        Dim opened = Host.Main(Sub(f) WebFormsV2Host.Menu(f, "mnuEditImportSettings"), New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmImportSettings", Function(f)
+                                      Dim dup = Function(n As Integer) WebFormsV2Host.Find(Of ComboBox)(f, "cboDup" & n)
+                                      dup(1).SelectedItem = "Last Name"
+                                      second = dup(2).Items.Cast(Of String)().ToArray()
+                                      dup(2).SelectedItem = "E-mail"
+                                      third = dup(3).Items.Cast(Of String)().ToArray()
+                                      WebFormsV2Host.Find(Of Button)(f, "btnOK").PerformClick()
+                                      Return True
+                                  End Function}})
+        Assert.Equal({"frmImportSettings", "frmMain"}, opened)
+        Assert.Equal({"", "First Name", "E-mail"}, second)
+        Assert.Equal({"", "First Name"}, third)
+        Assert.Equal("Last Name,E-mail", Host.Client.GetImportSettings(form.ID).Data.DuplicateCheckFields)
     End Sub
 
     <Fact>
