@@ -107,9 +107,14 @@ Public Class WebFormsV2Host
         Return AddonType(typeName).GetMethod(method, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(Nothing, args)
     End Function
 
+    Private Shared OwnClient As AutomaticFormServiceSoapClient
+
+    ''' <summary>The tests' own client of the service, made as the add-on makes its own (each server
+    ''' check replaces the add-on's, so a test's call could meet one being opened).</summary>
     Public Shared ReadOnly Property Client As AutomaticFormServiceSoapClient
         Get
-            Return CType(Member("Plugin", "ServiceClient"), AutomaticFormServiceSoapClient)
+            If OwnClient Is Nothing Then OwnClient = CType(Run("Plugin", "GetAutoFormsServiceClient"), AutomaticFormServiceSoapClient)
+            Return OwnClient
         End Get
     End Property
 
