@@ -1,5 +1,5 @@
 ' 013 AutomaticWebFormsV2 as the launcher joins it, on the web-forms service's stand-in: the trial
-' login, the server check's count of a V2 form's waiting results and their import into contacts.
+' login, the account's information, the server check's count of a V2 form's waiting results and their import into contacts.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
 <Collection("WebFormsV2")>
@@ -29,6 +29,27 @@ Public Class AutomaticWebFormsV2Tests
         Dim account = Host.Service.Accounts.Single(Function(a) a.Email = "vera@example.com")
         Assert.Equal(account.CustomerID, CStr(WebFormsV2Host.Settings.GetValue("CustomerID")))
         Assert.Equal("T", CType(WebFormsV2Host.Member("Plugin", "CustomerUser"), CustomerUser).ServiceType)
+    End Sub
+
+    <Fact>
+    Public Sub AccountInformationShowsTheLoggedInAccount()
+        Dim user = Host.Account()
+        Dim info As New Dictionary(Of String, String)
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsV2Host.Menu(f, "mnuSubscriptionInfo")
+                                   WebFormsV2Host.Reloaded(f)
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmSubscriptionInfo", Function(f)
+                                        For Each name In {"lbCustomerID", "lbLastname", "lbEmail", "lbEndDate"}
+                                            info(name) = WebFormsV2Host.Find(Of Label)(f, name).Text
+                                        Next
+                                        Return True
+                                    End Function}})
+        Assert.Equal({"frmSubscriptionInfo", "frmMain"}, opened)
+        Assert.Equal(user.CustomerID, info("lbCustomerID"))
+        Assert.Equal("User", info("lbLastname"))
+        Assert.Equal(user.Email, info("lbEmail"))
+        Assert.Equal("30 form results", info("lbEndDate"))
     End Sub
 
     <Fact>

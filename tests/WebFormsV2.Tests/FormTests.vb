@@ -22,7 +22,7 @@ Public Class FormTests
         Host.NewForm(user, "Listed V2", {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Last Name")})
         Dim names As List(Of String) = Nothing
         Dim opened = Host.Main(Sub(f) names = WebFormsV2Host.Find(Of ComboBox)(f, "cboForms").Items.Cast(Of Object)().Select(Function(x) CStr(CallByName(x, "Name", CallType.Get))).ToList())
-        Assert.True(opened.Count = 1, String.Join(" #### ", opened))
+        Assert.Equal({"frmMain"}, opened)
         Assert.Equal({"Listed V2"}, names)
     End Sub
 
