@@ -98,6 +98,15 @@ Public Class frmMain
          ' Here we load from the server the list of forms
          ItemToSelectDisplayName = displayNameToSelect
          ToggleToolStripLabel(True)
+         ' The lists and labels are cleared here, on the window's thread, before the worker starts:
+         ' the worker's changes go to the window's thread (Invoke), and Mono threw when they came
+         ' while the window was still being laid out on loading.
+         cboForms.Items.Clear()
+         existingFormNames.Clear()
+         existingFormSeriesNames.Clear()
+         lnkURL.Text = ""
+         lbLastImportDate.Text = ""
+         currentLastSession = Nothing
          bgwGetForms.RunWorkerAsync()
       End If
 
@@ -236,17 +245,6 @@ Public Class frmMain
    ''' failure below the combo stays empty.
    ''' </summary>
    Private Sub bgwGetForms_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwGetForms.DoWork
-      ' The window's controls change on its own thread: Mono threw when they changed from this one
-      ' while the window was laid out.
-      Invoke(New MethodInvoker(Sub()
-      cboForms.Items.Clear()
-      existingFormNames.Clear()
-      existingFormSeriesNames.Clear()
-      lnkURL.Text = ""
-      lbLastImportDate.Text = ""
-      currentLastSession = Nothing
-                               End Sub))
-
       ' With no ServiceClient the lists stay cleared and notConnected keeps its previous value.
       If ServiceClient IsNot Nothing Then
          ' We update the customer information . Indeed if the customer status was changed manually in the db (for example, when we moved a trial user to paid customer), then if the user doesn't restart Act! then its customer status is no updated. Therefore we need to load its status everytime
