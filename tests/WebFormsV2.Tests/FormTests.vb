@@ -1,5 +1,6 @@
 ' 013's V2 forms through its windows: the main window listing the account's V2 forms, the form
-' wizard creating a V2 form on the service and updating it (an empty name refused).
+' wizard creating a V2 form on the service and updating it, editing a form's fields from the main
+' window (its fields in the target), an empty name refused.
 Imports Fenmelix.AutomaticWebFormsV2
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
@@ -51,6 +52,32 @@ Public Class FormTests
         Assert.Equal("Join us now", saved.Data.Title)
         Assert.Contains("TBL_CONTACT.EMAIL", saved.FieldDetailsAndSchemas.Select(Function(x) x.RealName))
         Assert.Equal(TypeOfField.Email, saved.FieldDetailsAndSchemas.Single(Function(x) x.RealName = "TBL_CONTACT.EMAIL").FieldType)
+    End Sub
+
+    <Fact>
+    Public Sub WizardEditsAFormsFieldsFromTheMainWindow()
+        Dim user = Host.Account()
+        Host.NewForm(user, "Edited V2", {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name")})
+        Dim target As String() = Nothing
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsV2Host.SelectForm(f, "Edited V2")
+                                   WebFormsV2Host.Menu(f, "mnuEditFormBasicDetails")
+                                   WebFormsV2Host.Reloaded(f)
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmAddEditFormBasicDetails", Function(f)
+                                               Click(f, "btnNext")
+                                               target = WebFormsV2Host.Find(Of ListBox)(f, "lstTarget").Items.Cast(Of Fenmelix.ACTExpo.MultiTableField)().Select(Function(x) x.DisplayName).ToArray()
+                                               Dim source = WebFormsV2Host.Find(Of ListBox)(f, "lstSource")
+                                               source.SelectedItem = source.Items.OfType(Of Fenmelix.ACTExpo.MultiTableField)().First(Function(x) x.DisplayName = "Contact | First Name")
+                                               Click(f, "btnAdd")
+                                               Click(f, "btnNext")
+                                               Click(f, "btnSaveClose")
+                                               Return True
+                                           End Function}})
+        Assert.Equal({"frmAddEditFormBasicDetails", "frmMain"}, opened)
+        Assert.Equal({"Contact | Last Name"}, target)
+        Dim saved = Host.Client.GetV2Forms(user.APIKey, CStr(WebFormsV2Host.Member("Plugin", "CoreDatabaseName"))).Single()
+        Assert.Equal({"TBL_CONTACT.LASTNAME", "TBL_CONTACT.FIRSTNAME"}, saved.FieldDetailsAndSchemas.Select(Function(x) x.RealName))
     End Sub
 
     <Fact>
