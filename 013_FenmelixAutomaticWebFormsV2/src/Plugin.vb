@@ -220,6 +220,13 @@ Public Class Plugin
                 End If
             End If
         End If
+        ' The setting WebFormsServerURL under HKCU\Software\Fenmelix names the local server (its
+        ' address in ServerAddress' local entry), else the maker's.
+        Dim localServer As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Fenmelix", "WebFormsServerURL", Nothing))
+        If localServer <> String.Empty Then
+            ServerAddress(1) = localServer
+            CurrentServer = 1
+        End If
         ' CreateSubKey opens the key or creates it when it does not exist.
         ApplicationKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(ThisAddon.RegistryKey & "\" & "Application")
         ' The value is looked up under the real core database name and defaults to that same name.
@@ -2303,7 +2310,7 @@ Public Class Plugin
             Try
                 ' The token is requested with the first item's settings and reused for every item
                 ' in the loop.
-                token = BeyondTrust.SendPostRequestJsonResponse(Of AccessToken)("oauth2/token", "grant_type=client_credentials", BeyondTrustMissingSurveyDetailsList(0).Settings).v
+                token = BeyondTrust.SendPostRequestJsonResponse(Of AccessToken)("oauth2/token", "grant_type=client_credentials", BeyondTrustMissingSurveyDetailsList(0).Settings).AccessToken
                 bt_log.Write("Token found")
             Catch ex As Exception
                 bt_log.Write("Failed getting token")
@@ -2596,6 +2603,7 @@ Public Class Plugin
             sqlStreamWriter.WriteLine(sqlCommand1.CommandText)
             trans = sqlCommand1.Connection.BeginTransaction()
             sqlCommand1.Transaction = trans
+            sqlCommand1.ExecuteNonQuery()
             trans.Commit()
             bt_log.Write(String.Format("Survey imported successfully through SQL for session Id {0}", details.ExternalIdGuid))
         Catch ex As Exception
@@ -2699,7 +2707,7 @@ Public Class Plugin
         Dim details As New List(Of BeyondTrustMissingSurveyDetails)
 
         ' Nothing is returned unless CustomerUserStatus("B") is True.
-        If CustomerUserStatus("B") Then
+        If CustomerUserStatus.HasActiveAddonSubscription("B") Then
             Dim settings As List(Of BeyondTrustSettings) = Nothing
             Try
                 settings = ServiceClient.GetAllBeyondTrustSettings(CustomerUser.APIKey)
