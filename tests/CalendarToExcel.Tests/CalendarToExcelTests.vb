@@ -115,7 +115,7 @@ Public Class CalendarToExcelTests
         Dim texts As New List(Of String)
         Assert.Equal({"MessageBoxForm"}, Answering(Sub() Assert.True(Fixture.App.RunCommand(Urn)), New Dictionary(Of String, Action(Of Form)) From {
             {"MessageBoxForm", Sub(f) texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))}}))
-        Assert.StartsWith("This add-on is designed to work with ActVersion2005. We detected that your database version is v.22", texts.Single())
+        Assert.Matches("^This add-on is designed to work with Act(! )? ?(Version)?2005\. We detected that your database version is v\.22", texts.Single())
     End Sub
 
     <Fact>

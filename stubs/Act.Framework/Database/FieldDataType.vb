@@ -80,28 +80,29 @@ Namespace Act.Framework.Database
         ''' <summary>The date-and-time type under the name some versions give it (its own value, so that
         ''' DateTime shows as DateTime; a field of it holds dates as DateTime's does).</summary>
         DateAndTime = [String] + 3
-        ''' <summary>The names the web-forms add-on (second generation) gives the host's storage types.</summary>
-        CharacterFixed = Character
-        CharacterVariable = Character
-        CharacterDate = DateOnly
-        UnicodeString = [String]
-        StringList = [String]
-        Hyperlink = URL
-        Comment = Memo
-        Notes = Memo
-        Picklist = Character
-        iSHMapPlace = Character
-        Lookup_Integer = Number
-        File = Picture
-        DateTimeField = DateTime
-        UTCDateTimeField = DateTime
-        Date_To_Second_Field = DateTime
-        SmallInteger = Number
-        Real = [Decimal]
-        Money = Currency
-        Number_Integer = Number
-        Number_Float = [Decimal]
-        Number_Decimal = [Decimal]
-        Guid = Character
+        ''' <summary>The host's storage types, which the web-forms add-on (second generation) names: types of
+        ''' their own, as DateAndTime is, so that the types above keep their names.</summary>
+        CharacterFixed = [String] + 4
+        CharacterVariable = [String] + 5
+        CharacterDate = [String] + 6
+        UnicodeString = [String] + 7
+        StringList = [String] + 8
+        Hyperlink = [String] + 9
+        Comment = [String] + 10
+        Notes = [String] + 11
+        Picklist = [String] + 12
+        iSHMapPlace = [String] + 13
+        Lookup_Integer = [String] + 14
+        File = [String] + 15
+        DateTimeField = [String] + 16
+        UTCDateTimeField = [String] + 17
+        Date_To_Second_Field = [String] + 18
+        SmallInteger = [String] + 19
+        Real = [String] + 20
+        Money = [String] + 21
+        Number_Integer = [String] + 22
+        Number_Float = [String] + 23
+        Number_Decimal = [String] + 24
+        Guid = [String] + 25
     End Enum
 End Namespace
