@@ -184,6 +184,39 @@ Public Class TrackingAndOptionsTests
     End Sub
 
     <Fact>
+    Public Sub StripeProductsOfADropdownsValuesAreSavedWithTheSettings()
+        Dim user = Host.Paid(Host.Account(), "B")
+        Dim plan = WebFormsV2Host.Field("TBL_CONTACT.USER1", "Plan", TypeOfField.DropdownLimitedToList_Text)
+        plan.DropdownItems = "Gold~Silver"
+        Dim form = Host.NewForm(user, "Products V2", {plan})
+        Host.Service.MakeAddonPaid(user.CustomerID, "P", Now.Date.AddYears(1))
+        Dim opened = FromMenu("mnuPaymentSettings", New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmPaymentSettings", Function(f)
+                                       Ctl(Of CheckBox)(f, "chkStripeEnabled").Checked = True
+                                       Click(f, "btnStripeSettings")
+                                       Return Click(f, "btnCancel")
+                                   End Function},
+            {"frmStripeSettings", Function(f)
+                                      Ctl(Of CheckBox)(f, "chkStripeEmailPrefill").Checked = False
+                                      Ctl(Of RadioButton)(f, "rbTest").Checked = True
+                                      Ctl(Of TextBox)(f, "txtPublishableKeyTest").Text = "pk_test_1"
+                                      Ctl(Of TextBox)(f, "txtSecretKeyTest").Text = "sk_test_1"
+                                      Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 1
+                                      Ctl(Of RadioButton)(f, "rbStripeMultipleProductsTest").Checked = True
+                                      Click(f, "btnStripeMultipleProductsTest")
+                                      Return Click(f, "btnOK")
+                                  End Function},
+            {"frmStripeMultipleProductList", Function(f)
+                                                 Ctl(Of ListView)(f, "lvw").Items(0).SubItems(1).Text = "price_gold"
+                                                 Click(f, "btnSave")
+                                                 Return Click(f, "btnOK")
+                                             End Function}})
+        Assert.Equal({"frmStripeMultipleProductList", "MessageBoxForm|Your Stripe settings have been added successfully to portal.example.", "frmStripeSettings", "frmPaymentSettings", "frmMain"}, opened)
+        Dim product = CType(Host.Client.GetStripeSettings(form.ID, user.APIKey).ProductDetailsTest, StripeProductDetails).ProductList.Single()
+        Assert.Equal({"Plan", "Gold", "price_gold"}, {product.ProductField, product.ProductFieldValue, product.StripeProductId})
+    End Sub
+
+    <Fact>
     Public Sub AddonTransactionCodeIsRegisteredWithTheService()
         Dim user As CustomerUser = Nothing
         PaidForm("A", user)
