@@ -2,7 +2,8 @@
 ' (the multiple databases window), a V1 form converted into a V2 form, a form series added and
 ' edited, the GDPR declaration lifting the block, an imported result reset for import; then their
 ' rules: a new database refused once the account's quota is used, a converted form's name in use,
-' a series needing two forms, a declaration outside the EU without its notices and contract.
+' a series needing two forms, a declaration outside the EU without its notices and contract, a
+' session whose result was imported again in a later one.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
 <Collection("WebFormsV2")>
@@ -27,11 +28,10 @@ Public Class FormAdminTests
         Return WebFormsV2Host.Find(Of ComboBox)(f, "cboForms").Items.Cast(Of Object)().Select(Function(x) CStr(CallByName(x, "Name", CallType.Get))).ToArray()
     End Function
 
-    Private Shared Function Pick(ByVal f As Form, ByVal combo As String, ByVal name As String) As Boolean
+    Private Shared Sub Pick(ByVal f As Form, ByVal combo As String, ByVal name As String)
         Dim c = WebFormsV2Host.Find(Of ComboBox)(f, combo)
         c.SelectedItem = c.Items.Cast(Of Object)().First(Function(x) TypeOf x IsNot String AndAlso CStr(CallByName(x, "Name", CallType.Get)) = name)
-        Return True
-    End Function
+    End Sub
 
     Private Function Forms(ByVal user As CustomerUser, ParamArray names As String()) As AutoFormV2()
         Return names.Select(Function(n) Host.NewForm(user, n, {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Last Name")})).ToArray()
