@@ -1,0 +1,68 @@
+' 013's import jobs beyond the plain import, on the web-forms service's stand-in: potential
+' duplicates treated in the Duplicate Management window.
+Imports Fenmelix.AutomaticWebFormsV2.AutoForms
+Imports Act.Framework.Contacts
+
+<Collection("WebFormsV2")>
+Public Class ImportTests
+    Private ReadOnly Host As WebFormsV2Host
+
+    Public Sub New(ByVal host As WebFormsV2Host)
+        Me.Host = host
+    End Sub
+
+    Private Shared ReadOnly Property Framework As Act.Framework.ActFramework
+        Get
+            Return Act.UI.ActApplication.Instance.ActFramework
+        End Get
+    End Property
+
+    Private Shared Function Contacts(ByVal lastName As String) As List(Of Contact)
+        Return Framework.Contacts.GetContacts(Nothing).Where(Function(c) c.LastName = lastName).ToList()
+    End Function
+
+    ''' <summary>A contact already in the database.</summary>
+    Private Shared Function Existing(ByVal firstName As String, ByVal lastName As String) As Contact
+        Dim c = Framework.Contacts.CreateContact()
+        c.Fields("TBL_CONTACT.FIRSTNAME", True) = firstName
+        c.Fields("TBL_CONTACT.LASTNAME", True) = lastName
+        c.Update()
+        Return c
+    End Function
+
+    Private Function ContactForm(ByVal user As CustomerUser, ByVal name As String) As AutoFormV2
+        Return Host.NewForm(user, name, {WebFormsV2Host.Field("TBL_CONTACT.FIRSTNAME", "Contact | First Name"), WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name")})
+    End Function
+
+    Private Shared Function Unique(ByVal name As String) As String
+        Return name & Guid.NewGuid().ToString("N").Substring(0, 6)
+    End Function
+
+    <Fact>
+    Public Sub TheDuplicateWindowImportsAnywayOrUpdatesTheMatch()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, "Prompt V2")
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Contact | Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.AlwaysPrompt
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim anyway = Unique("Anyway"), update = Unique("Update")
+        Existing("First", anyway)
+        Existing("Second", update)
+        Host.Submit(form, "Again", anyway)
+        Host.Submit(form, "Updated", update)
+        Dim choices As New Queue(Of String)({"btnImportAnyway", "btnUpdateWithResult"})
+        Dim opened = Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmDuplicateManagement", Function(f)
+                                           Dim choice = choices.Dequeue()
+                                           If choice = "btnUpdateWithResult" Then WebFormsV2Host.Find(Of ListView)(f, "lvwDuplicates").Items(0).Selected = True
+                                           WebFormsV2Host.Find(Of Button)(f, choice).PerformClick()
+                                           Return True
+                                       End Function}})
+        Assert.Equal({"Again", "First"}, Contacts(anyway).Select(Function(c) c.FirstName).OrderBy(Function(x) x))
+        Assert.Equal("Updated", Contacts(update).Single().FirstName)
+        Assert.Contains("MessageBoxForm|2 records are potentially duplicates of existing records and need to be treated manually. Do you want to do this now?", opened)
+        Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+End Class
