@@ -65,4 +65,30 @@ Public Class ImportTests
         Assert.Contains("MessageBoxForm|2 records are potentially duplicates of existing records and need to be treated manually. Do you want to do this now?", opened)
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
     End Sub
+
+    <Fact>
+    Public Sub AChildResultWhoseParentIsNotFoundIsImportedUnderTheParentPicked()
+        Dim user = Host.Account()
+        Dim form = Host.NewForm(user, Unique("Call-back note "), {WebFormsV2Host.Field("NoteText", "Note")}, 6)
+        Dim parent = Existing("Paula", Unique("Parent"))
+        form.CustomTableInfo = New FormCustomTableInfo With {.MainTable = "1", .MainTableReferenceFieldSchema = WebFormsV2Host.Field("TBL_CONTACT.EMAIL", "E-mail")}
+        Host.Client.UpdateFormV2(form)
+        Host.Post(form.ID, New KeyValuePair(Of String, String)("ref", "nobody@example.com"), New KeyValuePair(Of String, String)("f0", "Call me back"))
+        Dim asked = Host.Import(form)
+        Assert.Contains("MessageBoxForm|1 form result could not be imported because we could not identify the parent Contact, based on the 'E-mail' field. Do you want to treat it manually now?", asked)
+        ' The window stays open beside the host's views: the user shows the parent and picks it.
+        Dim orphans = Application.OpenForms.OfType(Of Fenmelix.AutomaticWebFormsV2.frmResultsWithoutParent)().Single()
+        Host.App.ApplicationState.CurrentContact = parent
+        Dim opened = WebFormsV2Host.Answer(Sub()
+                                               WebFormsV2Host.Find(Of Button)(orphans, "btnSelectParent").PerformClick()
+                                               Dim picker = Application.OpenForms.OfType(Of Fenmelix.AutomaticWebFormsV2.frmSelectRecord)().Single()
+                                               WebFormsV2Host.Find(Of Button)(picker, "Button1").PerformClick()
+                                               Assert.Equal(parent.FullName, WebFormsV2Host.Find(Of ListView)(orphans, "lvw").Items(0).SubItems(1).Text)
+                                               WebFormsV2Host.Find(Of Button)(orphans, "btnOK").PerformClick()
+                                           End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmImportResultsPB", AddressOf WebFormsV2Host.Ended}}).Where(Function(x) x <> "frmImportResultsPB")
+        Assert.Equal({"MessageBoxForm|1 Note was created successfully."}, opened)
+        Dim notes = Framework.Notes.GetNotes(Nothing, parent, Nothing, True).Cast(Of Act.Framework.Notes.Note)().ToList()
+        Assert.Equal({"Call me back"}, notes.Select(Function(n) n.NoteText))
+        Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
 End Class
