@@ -91,4 +91,70 @@ Public Class ImportTests
         Assert.Equal({"Call me back"}, notes.Select(Function(n) n.NoteText))
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
     End Sub
+
+    Private Shared Function Click(ByVal f As Form, ByVal button As String) As Boolean
+        WebFormsV2Host.Find(Of Button)(f, button).PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>A contact form whose validation links go to the contact's web site field.</summary>
+    Private Function ValidationForm(ByVal user As CustomerUser, ByVal name As String) As AutoFormV2
+        Dim form = ContactForm(user, name)
+        Host.Client.SetValidationSettings(form.ID, user.APIKey, New ValidationSettings With {.FormID = form.ID, .Data = New ValidationSettingsData With {.ValidationURLField = "TBL_CONTACT.WEBSITE"}})
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub UploadingTheCurrentRecordGivesItsValidationLink()
+        Dim user = Host.Account()
+        Dim form = ValidationForm(user, Unique("Upload V2 "))
+        Dim contact = Existing("Uma", Unique("Upload"))
+        Host.App.ApplicationState.CurrentContact = contact
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsV2Host.SelectForm(f, form.Name)
+                                   WebFormsV2Host.Menu(f, "mnuUploadRecords")
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmUploadRecords", Function(f) Click(f, "btnOK")}})
+        Assert.Equal({"MessageBoxForm|Record uploaded successfully!", "frmUploadRecords", "frmMain"}, opened)
+        Dim upload = Host.Service.Uploads.Single(Function(u) u.FormID = form.ID)
+        Assert.Equal(contact.ID.ToString(), upload.RecordID)
+        Assert.EndsWith("&Validating=" & upload.ValidationID, CStr(contact.Fields("TBL_CONTACT.WEBSITE", True)))
+    End Sub
+
+    <Fact>
+    Public Sub AValidationResultUpdatesTheRecordItValidates()
+        Dim user = Host.Account()
+        Dim form = ValidationForm(user, Unique("Validation V2 "))
+        Dim last = Unique("Valid")
+        Dim contact = Existing("Vera", last)
+        Dim upload = Host.Client.UploadRecord(New ValidationData With {.RecordID = contact.ID.ToString()}, user.APIKey, form.ID)
+        Host.Post(form.ID & "&Validating=" & upload.ValidationID, New KeyValuePair(Of String, String)("f0", "Veronica"), New KeyValuePair(Of String, String)("f1", last))
+        Dim opened = Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmDetailsAndMergeOptions", Function(f) Click(f, "btnImportAll")}})
+        Assert.Contains("frmDetailsAndMergeOptions", opened)
+        Dim updated = Contacts(last).Single()
+        Assert.Equal(contact.ID, updated.ID)
+        Assert.Equal("Veronica", updated.FirstName)
+        Assert.Empty(Host.Client.GetValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+
+    <Fact>
+    Public Sub TheUploadedRecordsWindowCountsAndDeletesAFormsUploads()
+        Dim user = Host.Account()
+        Dim form = ValidationForm(user, Unique("Uploads V2 "))
+        For Each last In {"One", "Two"}
+            Host.Client.UploadRecord(New ValidationData With {.RecordID = Existing("Up", Unique(last)).ID.ToString()}, user.APIKey, form.ID)
+        Next
+        Dim counts As String() = Nothing
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsV2Host.SelectForm(f, form.Name)
+                                   WebFormsV2Host.Menu(f, "mnuUploadLookup")
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmManageUploadedRecords", Function(f)
+                                             Dim row = WebFormsV2Host.Find(Of ListView)(f, "lvw").SelectedItems(0)
+                                             counts = row.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text).ToArray()
+                                             Return Click(f, "btnDeleteForm")
+                                         End Function}})
+        Assert.Equal({form.Name, "2", "0", "0"}, counts)
+        Assert.Equal({"MessageBoxForm|Delete the records uploaded for the form '" & form.Name & "'?", "frmManageUploadedRecords", "frmMain"}, opened)
+        Assert.Empty(Host.Service.Uploads.Where(Function(u) u.FormID = form.ID))
+    End Sub
 End Class
