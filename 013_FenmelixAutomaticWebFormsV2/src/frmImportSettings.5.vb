@@ -64,7 +64,7 @@ Partial Public Class frmImportSettings
     Private Sub Changed(sender As Object, e As EventArgs) Handles cboGroups.SelectedIndexChanged, cboHistoryResults.SelectedIndexChanged, cboHistoryResultsOptin.SelectedIndexChanged, cboRMFormFields.SelectedIndexChanged,
         chkAddToGroup.CheckedChanged, chkCreateActivity.CheckedChanged, chkCreateHistory.CheckedChanged, chkCreateHistoryConsent.CheckedChanged, chkCreateHistoryOptin.CheckedChanged, chkDisplayLookup.CheckedChanged,
         chkRecordManager.CheckedChanged, chkTimeless.CheckedChanged, rbActivitySeriesSpecificUser.CheckedChanged, rbActivitySpecificUser.CheckedChanged, rbAlwaysAsk.CheckedChanged, rbAlwaysIgnore.CheckedChanged,
-        rbExistingGroup.CheckedChanged, rbNewGroup.CheckedChanged, rbUpdateOnlyIfOneMatch.CheckedChanged, txtHistoryRegardingSyntax.TextChanged, txtNewGroupSyntax.TextChanged, cboCreationType.SelectedIndexChanged
+        rbExistingGroup.CheckedChanged, rbNewGroup.CheckedChanged, rbUpdateOnlyIfOneMatch.CheckedChanged, rbRMSpecificUser.CheckedChanged, rbRMFieldBased.CheckedChanged, rbRMTurnBased.CheckedChanged, txtHistoryRegardingSyntax.TextChanged, txtNewGroupSyntax.TextChanged, cboCreationType.SelectedIndexChanged
         If (sender Is chkAddToGroup OrElse sender Is rbExistingGroup) AndAlso chkAddToGroup.Checked AndAlso cboGroups.Items.Count = 0 Then PopulateGroups()
         EnableControls()
         If Not bLoading2 Then bDirty = True

@@ -157,4 +157,85 @@ Public Class ImportTests
         Assert.Equal({"MessageBoxForm|Delete the records uploaded for the form '" & form.Name & "'?", "frmManageUploadedRecords", "frmMain"}, opened)
         Assert.Empty(Host.Service.Uploads.Where(Function(u) u.FormID = form.ID))
     End Sub
+
+    ''' <summary>Opens the form's import settings from the main window, sets its record managers
+    ''' as given (the window that button opens answered as given) and saves them.</summary>
+    Private Function RecordManagerSettings(ByVal form As AutoFormV2, ByVal settings As Action(Of Form), ByVal window As String, ByVal answer As Func(Of Form, Boolean)) As List(Of String)
+        Return Host.Main(Sub(f)
+                             WebFormsV2Host.SelectForm(f, form.Name)
+                             WebFormsV2Host.Menu(f, "mnuEditImportSettings")
+                         End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmImportSettings", Function(f)
+                                      Dim tabs = WebFormsV2Host.Find(Of TabControl)(f, "tc")
+                                      tabs.SelectedTab = tabs.TabPages("tpRecordManager")
+                                      WebFormsV2Host.Find(Of CheckBox)(f, "chkRecordManager").Checked = True
+                                      settings(f)
+                                      Return Click(f, "btnOK")
+                                  End Function}, {window, answer}})
+    End Function
+
+    Private Shared ReadOnly Property Users As Act.Framework.Users.User()
+        Get
+            Return Framework.Users.Users.Take(2).ToArray()
+        End Get
+    End Property
+
+    Private Shared Sub Pick(ByVal list As ComboBox, ByVal user As Act.Framework.Users.User)
+        list.SelectedItem = list.Items.OfType(Of Act.Framework.Users.User)().First(Function(u) u.ID = user.ID)
+    End Sub
+
+    <Fact>
+    Public Sub RecordManagersAreGivenInTurnsAndTheTurnIsKept()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, Unique("Turns V2 "))
+        Dim opened = RecordManagerSettings(form, Sub(f)
+                                                     WebFormsV2Host.Find(Of RadioButton)(f, "rbRMTurnBased").Checked = True
+                                                     Click(f, "btnRMTurns")
+                                                 End Sub, "frmRMTurns", Function(f)
+                                                                            Dim list = WebFormsV2Host.Find(Of CheckedListBox)(f, "lstUsers")
+                                                                            list.SetItemChecked(0, True)
+                                                                            list.SetItemChecked(1, True)
+                                                                            Return Click(f, "btnOK")
+                                                                        End Function)
+        Assert.Equal({"frmRMTurns", "frmImportSettings", "frmMain"}, opened)
+        Dim last = Unique("Turn")
+        Host.Submit(form, "One", last)
+        Host.Submit(form, "Two", last)
+        Host.Import(form)
+        ' Each of the two users checked manages one of the two contacts; the next turn is saved.
+        Dim turns = Host.Client.GetImportSettings(form.ID).Data.RecordManagerSettings.Turns
+        Dim checkedUsers = turns.ConcatenatedUserIDs.Split(","c).Select(Function(id) New Guid(id)).ToArray()
+        Assert.Equal(2, checkedUsers.Distinct().Count())
+        Assert.Equal(checkedUsers.OrderBy(Function(x) x), Contacts(last).Select(Function(c) c.RecordManagerID).OrderBy(Function(x) x))
+        Assert.Equal(2, turns.LastPositionUsed)
+    End Sub
+
+    <Fact>
+    Public Sub RecordManagersFollowTheFieldsValueElseTheDefault()
+        Dim user = Host.Account()
+        Dim region = WebFormsV2Host.Field("TBL_CONTACT.DEPARTMENT", "Contact | Department", TypeOfField.Dropdown_Text)
+        region.DropdownItems = "North~South"
+        Dim form = Host.NewForm(user, Unique("Values V2 "), {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name"), region})
+        Dim opened = RecordManagerSettings(form, Sub(f)
+                                                     WebFormsV2Host.Find(Of RadioButton)(f, "rbRMFieldBased").Checked = True
+                                                     Dim fields = WebFormsV2Host.Find(Of ComboBox)(f, "cboRMFormFields")
+                                                     fields.SelectedIndex = 0
+                                                     Click(f, "btnRMValues")
+                                                 End Sub, "frmRMAssignmentThroughValues", Function(f)
+                                                                                              ' The user clicks the manager cell of "South" and picks the second user; the first is the default.
+                                                                                              Dim list = WebFormsV2Host.Find(Of ListView)(f, "lvw")
+                                                                                              Dim cell = list.Items(1).Bounds
+                                                                                              GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {New MouseEventArgs(MouseButtons.Left, 1, list.Columns(0).Width + 5, cell.Y + 2, 0)})
+                                                                                              Pick(WebFormsV2Host.Find(Of ComboBox)(f, "cboFloating"), Users(1))
+                                                                                              Pick(WebFormsV2Host.Find(Of ComboBox)(f, "cboUserDefault"), Users(0))
+                                                                                              Return Click(f, "btnOK")
+                                                                                          End Function)
+        Assert.Equal({"frmRMAssignmentThroughValues", "frmImportSettings", "frmMain"}, opened)
+        Dim south = Unique("South"), north = Unique("North")
+        Host.Submit(form, south, "South")
+        Host.Submit(form, north, "North")
+        Host.Import(form)
+        Assert.Equal(Users(1).ID, Contacts(south).Single().RecordManagerID)
+        Assert.Equal(Users(0).ID, Contacts(north).Single().RecordManagerID)
+    End Sub
 End Class
