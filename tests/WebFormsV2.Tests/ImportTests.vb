@@ -1,5 +1,9 @@
 ' 013's import jobs beyond the plain import, on the web-forms service's stand-in: potential
-' duplicates treated in the Duplicate Management window.
+' duplicates (the Duplicate Management window; update the one match, skip, leave undecided), a
+' child result whose parent is not found imported under the parent picked, records uploaded for
+' validation forms (refused without a link field or for other tables' fields) and the uploads
+' window, validation results updating their records (skipped once the record is gone), and record
+' managers given in turns or by a field's value.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 Imports Act.Framework.Contacts
 
@@ -237,5 +241,116 @@ Public Class ImportTests
         Host.Import(form)
         Assert.Equal(Users(1).ID, Contacts(south).Single().RecordManagerID)
         Assert.Equal(Users(0).ID, Contacts(north).Single().RecordManagerID)
+    End Sub
+
+    Private Function Waiting(ByVal form As AutoFormV2, ByVal user As CustomerUser) As Integer
+        Return Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey).Count
+    End Function
+
+    <Fact>
+    Public Sub UpdateIfOneMatchUpdatesTheOnlyMatchAndLeavesSeveralToTheUser()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, Unique("One match V2 "))
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Contact | Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.UpdateIfOneMatch
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim one = Unique("One"), two = Unique("Two")
+        Dim only = Existing("Old", one)
+        Existing("First", two)
+        Existing("Second", two)
+        Host.Submit(form, "New", one)
+        Host.Submit(form, "Third", two)
+        ' The user declines to import the result matching two contacts: it is never offered again.
+        Dim opened = Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmDuplicateManagement", Function(f) Click(f, "btnNoImport")}})
+        Assert.Single(opened.Where(Function(x) x = "frmDuplicateManagement"))
+        Assert.Equal(only.ID, Contacts(one).Single().ID)
+        Assert.Equal("New", Contacts(one).Single().FirstName)
+        Assert.Equal({"First", "Second"}, Contacts(two).Select(Function(c) c.FirstName).OrderBy(Function(x) x))
+        Assert.Equal(0, Waiting(form, user))
+    End Sub
+
+    <Fact>
+    Public Sub ResultsMatchingARecordAreSkippedWhenTheRuleSaysSo()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, Unique("Ignore V2 "))
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Contact | Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.AlwaysIgnore
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim last = Unique("Skip")
+        Existing("Kept", last)
+        Host.Submit(form, "Skipped", last)
+        Dim opened = Host.Import(form)
+        Assert.DoesNotContain("frmDuplicateManagement", opened)
+        Assert.Equal("Kept", Contacts(last).Single().FirstName)
+    End Sub
+
+    <Fact>
+    Public Sub AResultLeftUndecidedInTheDuplicateWindowStaysOnTheServer()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, Unique("Undecided V2 "))
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Contact | Last Name"
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim last = Unique("Later")
+        Existing("Here", last)
+        Host.Submit(form, "Later", last)
+        Dim opened = Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmDuplicateManagement", Function(f) Click(f, "btnCancel")}})
+        Assert.Contains("MessageBoxForm|This form result will remain on the AutomaticWebForms server as not yet imported.", opened)
+        Assert.Equal("Here", Contacts(last).Single().FirstName)
+        Assert.Equal(1, Waiting(form, user))
+    End Sub
+
+    <Fact>
+    Public Sub UploadIsRefusedWithoutAValidationLinkFieldOrForAFormOfOtherTables()
+        Dim user = Host.Account()
+        Dim plain = ContactForm(user, Unique("No link V2 "))
+        Dim mixed = Host.NewForm(user, Unique("Mixed V2 "), {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name"), WebFormsV2Host.Field("TBL_COMPANY.NAME", "Company | Company")})
+        Host.App.ApplicationState.CurrentContact = Existing("Nora", Unique("NoLink"))
+        Dim opened = Host.Main(Sub(f)
+                                   For Each form In {plain, mixed}
+                                       WebFormsV2Host.SelectForm(f, form.Name)
+                                       WebFormsV2Host.Menu(f, "mnuUploadRecords")
+                                   Next
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmUploadRecords", Function(f) Click(f, "btnOK")}})
+        Assert.Equal({"MessageBoxForm|This form has not been assigned a Validation URL field. Before you can upload records to the server, you need to choose a field to store the validation URL. This is done using Forms>Edit Form>Validation Settings menu.", "frmUploadRecords",
+                      "MessageBoxForm|This option is only available for Contact, Company, Group or Opportunity form without secondary table.", "frmMain"}, opened)
+        Assert.Empty(Host.Service.Uploads.Where(Function(u) u.FormID = plain.ID OrElse u.FormID = mixed.ID))
+    End Sub
+
+    <Fact>
+    Public Sub AValidationResultWhoseRecordIsGoneIsSkippedAndKept()
+        Dim user = Host.Account()
+        Dim form = ValidationForm(user, Unique("Gone V2 "))
+        ' The record uploaded is no longer in the database.
+        Dim upload = Host.Client.UploadRecord(New ValidationData With {.RecordID = Guid.NewGuid().ToString()}, user.APIKey, form.ID)
+        Host.Post(form.ID & "&Validating=" & upload.ValidationID, New KeyValuePair(Of String, String)("f0", "Gina"), New KeyValuePair(Of String, String)("f1", Unique("Gone")))
+        Dim opened = Host.Import(form)
+        Assert.Contains("MessageBoxForm|1 validation record has been skipped because the original record does not exists in the database anymore.", opened)
+        Assert.DoesNotContain("frmDetailsAndMergeOptions", opened)
+        Assert.Single(Host.Client.GetValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+
+    <Fact>
+    Public Sub ChildResultsWithoutAParentPickedAreNotImportedAndStayOnTheServer()
+        Dim user = Host.Account()
+        Dim form = Host.NewForm(user, Unique("Orphan note "), {WebFormsV2Host.Field("NoteText", "Note")}, 6)
+        form.CustomTableInfo = New FormCustomTableInfo With {.MainTable = "1", .MainTableReferenceFieldSchema = WebFormsV2Host.Field("TBL_CONTACT.EMAIL", "E-mail")}
+        Host.Client.UpdateFormV2(form)
+        Host.Post(form.ID, New KeyValuePair(Of String, String)("ref", "nobody@example.com"), New KeyValuePair(Of String, String)("f0", "Orphan"))
+        Host.Import(form)
+        Dim orphans = Application.OpenForms.OfType(Of Fenmelix.AutomaticWebFormsV2.frmResultsWithoutParent)().Single()
+        Dim opened = WebFormsV2Host.Answer(Sub()
+                                               Click(orphans, "btnOK")
+                                               Assert.True(orphans.Visible)
+                                               Click(orphans, "btnCancel")
+                                           End Sub)
+        Assert.Equal("MessageBoxForm|You have not assigned any of the form results in this list. There is nothing to import!", opened(0))
+        Assert.False(orphans.Visible)
+        Assert.Equal(1, Waiting(form, user))
     End Sub
 End Class
