@@ -303,20 +303,16 @@ Partial Public Class frmEditStyle
 
     ''' <summary>Reads a style file and takes the groups chosen of it into the window (saved with Apply or OK).</summary>
     Private Sub ImportStyle(ByVal fileName As String)
-        Dim s As StyleInfo
+        Dim s As StyleInfo, groups As XDocument
         Try
-            Using r As New IO.StreamReader(fileName)
-                s = CType(New Xml.Serialization.XmlSerializer(GetType(StyleInfo)).Deserialize(r), StyleInfo)
-            End Using
+            groups = XDocument.Load(fileName)
+            s = CType(New Xml.Serialization.XmlSerializer(GetType(StyleInfo)).Deserialize(groups.CreateReader()), StyleInfo)
         Catch ex As Exception
             MessageBox.Show(String.Format("Unable to read the style file {0}!", fileName), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
-        Dim available As New List(Of frmStyleOptions.Sections)
-        If s.GeneralInfo IsNot Nothing Then available.Add(frmStyleOptions.Sections.GeneralInfo)
-        If s.ColorInfo IsNot Nothing Then available.Add(frmStyleOptions.Sections.ColorInfo)
-        If s.FontInfo IsNot Nothing Then available.Add(frmStyleOptions.Sections.FontInfo)
-        If s.RoundCornerInfo IsNot Nothing Then available.Add(frmStyleOptions.Sections.RoundCornerInfo)
+        ' The groups the file holds (a new StyleInfo has them all, so the ones left out of an export are read from the file).
+        Dim available = [Enum].GetValues(GetType(frmStyleOptions.Sections)).Cast(Of frmStyleOptions.Sections)().Where(Function(x) groups.Root.Element(x.ToString()) IsNot Nothing).ToList()
         Dim options As New frmStyleOptions(available, IO.Path.GetFileNameWithoutExtension(fileName))
         If options.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim d As New AutoFormDataV2()
