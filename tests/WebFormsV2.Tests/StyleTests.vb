@@ -98,6 +98,20 @@ Public Class StyleTests
     End Sub
 
     <Fact>
+    Public Sub StyleTheServiceRefusesKeepsTheWindowOpen()
+        Dim closed As Boolean
+        Dim opened = Edit("Lost V2", "mnuEditFormStyle", New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmEditStyle", Function(f)
+                                 Host.Service.Forms.RemoveAll(Function(x) CStr(x.Element(WebFormsService.AutomaticFormService.Ns + "Name")) = "Lost V2")
+                                 Click(f, "btnOK")
+                                 closed = f.DialogResult <> DialogResult.None
+                                 Return Click(f, "btnCancel")
+                             End Function}})
+        Assert.Equal({"MessageBoxForm|An error occurred: unable to save the style on the Automatic Web Forms server!", "frmEditStyle", "frmMain"}, opened)
+        Assert.False(closed)
+    End Sub
+
+    <Fact>
     Public Sub StyleFileCarriesOnlyTheGroupsChosen()
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".style")
         Dim exporting = True, offered As String() = Nothing
@@ -172,6 +186,22 @@ Public Class StyleTests
     End Sub
 
     <Fact>
+    Public Sub CustomStyleSheetApplySavesItAtOnce()
+        Dim opened = Edit("Sheet applied V2", "mnuEditFormStyle", New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmEditStyle", Function(f)
+                                 Click(f, "btnCustomStyleSheet")
+                                 Return Click(f, "btnCancel")
+                             End Function},
+            {"frmCustomStyleSheet", Function(f)
+                                        WebFormsV2Host.Find(Of TextBox)(f, "txtStyle").Text = "h1 {" & vbCrLf & "color: blue;" & vbCrLf & "}"
+                                        Click(f, "btnApply")
+                                        Return Click(f, "btnCancel")
+                                    End Function}})
+        Assert.Equal({"frmCustomStyleSheet", "frmEditStyle", "frmMain"}, opened)
+        Assert.Equal("h1 {color: blue;}", Saved().CustomStyleSheetContent)
+    End Sub
+
+    <Fact>
     Public Sub LayoutEditorSavesSpansOnTheService()
         Dim opened = Edit("Layout V2", "mnuEditLayout", New Dictionary(Of String, Func(Of Form, Boolean)) From {
             {"frmEditLayout", Function(f)
@@ -202,5 +232,20 @@ Public Class StyleTests
                               End Function}})
         Assert.Equal({"MessageBoxForm|There was nothing new to save!", "frmEditLayout", "frmMain"}, opened)
         Assert.Equal(4, span)
+    End Sub
+
+    <Fact>
+    Public Sub LayoutRefusesASpanOverTwelve()
+        Dim opened = Edit("Too wide V2", "mnuEditLayout", New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmEditLayout", Function(f)
+                                  Dim dg = WebFormsV2Host.Find(Of DataGridView)(f, "dg")
+                                  dg.CurrentCell = dg(dg.Columns("ColumnSpan").Index, 0)
+                                  dg.BeginEdit(True)
+                                  dg.EditingControl.Text = "13"
+                                  dg.EndEdit()
+                                  Return Click(f, "btnOK")
+                              End Function}})
+        Assert.Equal({"MessageBoxForm|The span value cannot exceed 12!", "frmEditLayout", "frmMain"}, opened)
+        Assert.Null(Saved().FieldDetailsAndSchemas(0).LayoutData)
     End Sub
 End Class
