@@ -1,6 +1,7 @@
 ' 013's style editor from the main window (colours, sizes and a Google font saved on the service,
-' reverted; style files exported and imported by group, a gallery style), its custom style sheet and
-' the layout editor (spans saved on the service, nothing new refused).
+' reverted, kept open when the service refuses them; style files exported and imported by group, a
+' gallery style), its custom style sheet (with the style, or at once by Apply) and the layout editor
+' (spans saved on the service, nothing new or a span over 12 refused).
 Imports Fenmelix.AutomaticWebFormsV2
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
