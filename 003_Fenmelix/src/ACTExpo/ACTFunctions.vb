@@ -321,6 +321,7 @@ Namespace ACTExpo
             Signature = 15
             Subform = 16
             Export = 17
+            ''' <summary>013's BeyondTrust lists: the opportunity fields its survey job writes (CboACTFields.Populate2).</summary>
             Rep = 18
             Second = 19
             MainTable = 20

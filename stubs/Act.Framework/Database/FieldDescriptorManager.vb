@@ -22,8 +22,8 @@ Namespace Act.Framework.Database
         ''' name, type and length.</summary>
         Public Sub Save(ByVal field As FieldDescriptor)
             Dim store = Framework.Store
-            Dim table = store.Table(field.Entity.TableName)
-            If table Is Nothing Then Throw New InvalidOperationException("The table " & field.Entity.DisplayName & " does not exist.")
+            Dim table = store.Table(field.TableName)
+            If table Is Nothing Then Throw New InvalidOperationException("The table " & field.TableName & " does not exist.")
             Dim length = TryCast(If(field.Attributes.ContainsKey(FieldProperty.Length), field.Attributes(FieldProperty.Length), Nothing), LengthAttribute)
             Dim fd As New ComponentModel.DBFieldDescriptor(table.TableName, field.Alias, field.DisplayName, field.DataType.ToString(), Nothing) With {.Size = If(length Is Nothing, 0, length.Length)}
             store.Fields.RemoveAll(Function(f) f.Name = fd.Name)

@@ -3,7 +3,7 @@ Namespace Act.Framework.Database
     Public Class Table
         Public ReadOnly Property Name As String
 
-        Friend Sub New(ByVal name As String)
+        Public Sub New(ByVal name As String)
             Me.Name = name
         End Sub
 

@@ -169,7 +169,7 @@ Namespace ACTExpo.Controls
                     aFieldDescriptors = ACTAPP.ActFramework.Companies.GetFieldDescriptors(aDataTypes)
                 Case TableType.Group
                     aFieldDescriptors = ACTAPP.ActFramework.Groups.GetFieldDescriptors(aDataTypes)
-                Case TableType.Opportunity
+                Case TableType.Opportunity, TableType.Rep
                     aFieldDescriptors = ACTAPP.ActFramework.Opportunities.GetFieldDescriptors(aDataTypes)
                 Case TableType.Product
                     aFieldDescriptors = ACTAPP.ActFramework.Products.OpportunityProductManager.GetCustomEntityFieldDescriptors(aDataTypes)
