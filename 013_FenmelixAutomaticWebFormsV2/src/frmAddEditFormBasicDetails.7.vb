@@ -302,10 +302,10 @@ Partial Public Class frmAddEditFormBasicDetails
         If dg.CurrentRow Is Nothing Then Exit Sub
         Dim field = TryCast(sltFields.lstTarget.Items(dg.CurrentRow.Index), MultiTableField)
         If field Is Nothing Then Exit Sub
-        Dim f As New frmEditFieldValidationSettings(disabledFields.Contains(field.DisplayName))
+        Dim f As New frmEditFieldValidationSettings(disabledFields.Contains(field.Name))
         If f.ShowDialog() = DialogResult.OK Then
-            disabledFields.Remove(field.DisplayName)
-            If f.chkReadOnly.Checked Then disabledFields.Add(field.DisplayName)
+            disabledFields.Remove(field.Name)
+            If f.chkReadOnly.Checked Then disabledFields.Add(field.Name)
         End If
     End Sub
 

@@ -2,7 +2,8 @@
 ' (stubs/BeyondTrust): its settings window behind the add-on subscription "B" (saved once paid,
 ' refused without one), its survey job in the server check (exit surveys imported into the
 ' opportunities of their support sessions once the add-on is paid; sessions without a survey marked
-' abandoned after 48 hours), and editing a form whose fields are stored without their table's name.
+' abandoned after 48 hours), and the wizard editing a form whose fields are stored without their
+' table's name (found, and a field's read-only choice saved).
 Imports BeyondTrust
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
@@ -150,7 +151,7 @@ Public Class BeyondTrustTests
     End Sub
 
     <Fact>
-    Public Sub EditingAFormFindsFieldsStoredWithoutTheirTable()
+    Public Sub EditingAFormFindsFieldsStoredWithoutTheirTableAndSavesTheirReadOnlyChoice()
         Dim user = Host.Account()
         Host.NewForm(user, "Plain V2", {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Last Name")})
         Dim target As String() = Nothing
@@ -162,8 +163,20 @@ Public Class BeyondTrustTests
             {"frmAddEditFormBasicDetails", Function(f)
                                                WebFormsV2Host.Find(Of Button)(f, "btnNext").PerformClick()
                                                target = WebFormsV2Host.Find(Of ListBox)(f, "lstTarget").Items.Cast(Of Fenmelix.ACTExpo.MultiTableField)().Select(Function(x) x.DisplayName).ToArray()
+                                               WebFormsV2Host.Find(Of Button)(f, "btnNext").PerformClick()
+                                               Dim grid = WebFormsV2Host.Find(Of DataGridView)(f, "dg")
+                                               grid.CurrentCell = grid.Rows(0).Cells("Label")
+                                               CType(WebFormsV2Host.Field(f, "mnuEditValidationSettings"), ToolStripMenuItem).PerformClick()
+                                               WebFormsV2Host.Find(Of Button)(f, "btnSaveClose").PerformClick()
                                                Return True
-                                           End Function}})
+                                           End Function},
+            {"frmEditFieldValidationSettings", Function(f)
+                                                   WebFormsV2Host.Find(Of CheckBox)(f, "chkReadOnly").Checked = True
+                                                   WebFormsV2Host.Find(Of Button)(f, "btnOK").PerformClick()
+                                                   Return True
+                                               End Function}})
         Assert.Equal({"Contact | Last Name"}, target)
+        Dim saved = Host.Client.GetV2Forms(user.APIKey, CStr(WebFormsV2Host.Member("Plugin", "CoreDatabaseName"))).Single().FieldDetailsAndSchemas.Single()
+        Assert.Equal({"TBL_CONTACT.LASTNAME", "True"}, {saved.RealName, saved.Disabled.ToString()})
     End Sub
 End Class
