@@ -327,13 +327,40 @@ Partial Public Class frmAddEditFormBasicDetails
             Dim fields = cboHiddenFields.Items.OfType(Of MultiTableField)().ToList()
             For Each fd In _currentForm.FieldDetailsAndSchemas.Where(Function(x) x IsNot Nothing)
                 Dim mtf = fields.FirstOrDefault(Function(x) x.DisplayName = fd.DisplayName)
-                If mtf IsNot Nothing AndAlso AddItemToTarget(mtf) Then displayNamesAlreadyAdded.Add(mtf.DisplayName)
+                If mtf IsNot Nothing AndAlso AddItemToTarget(mtf) Then
+                    displayNamesAlreadyAdded.Add(mtf.DisplayName)
+                    LoadFieldSettings(mtf, fd)
+                End If
             Next
             LoadAllFieldsInSourceList()
         ElseIf tt = TableType.Contact Then
             LoadAllFieldsAndContactSpecialFieldsInSourceList()
         Else
             LoadAllCustomTableFieldsInSourceList(If(tableName, cboHiddenFields.MainTypeOfField.ToString()))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' An edited form's settings of a field put where the field options page keeps them (layout,
+    ''' read-only, drop-down and check box, date, time, e-mail, phone, memo, attachment, signature),
+    ''' so that saving the form again keeps them.
+    ''' </summary>
+    Private Sub LoadFieldSettings(ByVal mtf As MultiTableField, ByVal fd As FieldDetailsAndSchema)
+        If fd.LayoutData IsNot Nothing Then dicLayoutData(mtf.DisplayName) = fd.LayoutData
+        If fd.AttachmentDetails IsNot Nothing Then dicAttachmentDetails(mtf) = fd.AttachmentDetails
+        If fd.SignatureDetails IsNot Nothing Then dicSignatureDetails(mtf) = fd.SignatureDetails
+        Dim f = TryCast(mtf.FieldDescriptor, DBFieldDescriptor)
+        If f Is Nothing Then Exit Sub
+        If fd.Disabled Then disabledFields.Add(f.Name)
+        If fd.YearSpan IsNot Nothing Then dicYearSpans(f) = fd.YearSpan
+        If fd.TimeDetails IsNot Nothing Then dicTimeDetails(f) = fd.TimeDetails
+        If fd.EmailSecondLabel <> String.Empty Then dicEmailSecondLabel(f) = fd.EmailSecondLabel
+        If fd.PhoneDetails IsNot Nothing Then dicPhoneDetails(f) = fd.PhoneDetails
+        If fd.MemoRowCount > 0 Then dicMemoRowCount(f) = fd.MemoRowCount
+        ' Drop-down settings were saved as the field's kind and its items ("Description^Value" when descriptions show).
+        If fd.IndividualItemsDetails IsNot Nothing OrElse fd.FieldType = TypeOfField.DropdownDoNotShowList Then
+            dicDD(f) = New DropdownDetails(fd.FieldType, fd.DisplayAsRadioButtons, If(fd.DropdownItems, "").Contains("^")) With {
+                .DoNotSortDropdownItemsWhenDescriptions = fd.DoNotSortDropdownItemsWhenDescriptions, .IndividualItemsDetails = If(fd.IndividualItemsDetails, New InvididualItemsDetails)}
         End If
     End Sub
 
