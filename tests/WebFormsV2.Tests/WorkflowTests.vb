@@ -2,7 +2,7 @@
 ' window, from the pages-and-sections window) and the relationship of a series' two contacts (from
 ' the form series window), each saved on the service; then their rules: branches to a page beyond
 ' the last one dropped, a yes/no field branching on No and Yes, the relationship offered only
-' between two contact forms.
+' between two contact forms, an edited series keeping its relationship unless it is changed.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
 <Collection("WebFormsV2")>
@@ -173,5 +173,34 @@ Public Class WorkflowTests
                                          Return True
                                      End Function)
         Assert.Equal({False, True}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub AnEditedSeriesKeepsItsRelationshipUnlessItIsChanged()
+        Dim user = Host.Account()
+        Dim pair = {"Employer", "Employee"}.Select(Function(n) Host.NewForm(user, n, {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Last Name")})).ToArray()
+        Host.Client.AddFormSeries(user.CustomerID, user.APIKey, New FormSeries With {.Name = "Series V2", .APIKey = user.APIKey, .DatabaseName = Core, .Form1ID = pair(0).ID, .Form2ID = pair(1).ID,
+            .Settings = New FormSeriesSettings With {.Relation1to2 = New ParentChildRelation With {.ParentChild = "Manager", .ChildParent = "Reports to"}}})
+        Dim seeded As String() = Nothing
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsV2Host.SelectForm(f, "Series V2")
+                                   WebFormsV2Host.Menu(f, "mnuEditFormSeries")
+                                   WebFormsV2Host.Reloaded(f)
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmAddFormSeries", Function(f)
+                                     Click(f, "btnNext")
+                                     Click(f, "btnRelationship1to2")
+                                     Click(f, "btnNext")
+                                     Return True
+                                 End Function},
+            {"frmRelationship", Function(f)
+                                    seeded = {"cboRelationParentToChild", "cboRelationChildToParent"}.Select(Function(c) WebFormsV2Host.Find(Of ComboBox)(f, c).Text).ToArray()
+                                    Click(f, "btnCancel")
+                                    Return True
+                                End Function}})
+        Assert.Equal({"frmRelationship", "MessageBoxForm|Changes have been successfully saved on online-service.example", "frmAddFormSeries", "frmMain"}, opened)
+        Assert.Equal({"Manager", "Reports to"}, seeded)
+        Dim saved = Host.Client.GetFormSeriessV2(user.APIKey, Core).Single().Settings.Relation1to2
+        Assert.Equal({"Manager", "Reports to"}, {saved.ParentChild, saved.ChildParent})
     End Sub
 End Class
