@@ -34,13 +34,17 @@ Public Class FormSettingsTests
             WebFormsV2Host.Field("TBL_CONTACT.EMAIL", "Contact | E-mail", TypeOfField.Email)})
     End Function
 
-    ''' <summary>Opens the window of the main window's menu item on the form and answers the windows as given.</summary>
+    ''' <summary>Opens the window of the main window's menu item on the form and answers the windows as given;
+    ''' waits for the server check the add-on starts once its main window has closed (it writes on the
+    ''' notifier from its own thread, which must not meet the next window's drawing).</summary>
     Private Function FromMenu(ByVal menu As String, ByVal answers As Dictionary(Of String, Func(Of Form, Boolean))) As List(Of String)
-        Return Host.Main(Sub(f)
-                             WebFormsV2Host.SelectForm(f, "Settings V2")
-                             WebFormsV2Host.Menu(f, menu)
-                             WebFormsV2Host.Reloaded(f)
-                         End Sub, answers)
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsV2Host.SelectForm(f, "Settings V2")
+                                   WebFormsV2Host.Menu(f, menu)
+                                   WebFormsV2Host.Reloaded(f)
+                               End Sub, answers)
+        WebFormsV2Host.ChecksEnded()
+        Return opened
     End Function
 
     ''' <summary>Selects the item of a list whose field (a field descriptor or a field of several tables) has the name.</summary>
