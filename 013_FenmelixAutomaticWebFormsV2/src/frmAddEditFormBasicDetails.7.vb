@@ -416,7 +416,7 @@ Partial Public Class frmAddEditFormBasicDetails
         Dim saved As AutoFormV2 = Nothing
         Try
             saved = If(_currentForm Is Nothing, Plugin.ServiceClient.AddFormV2(Plugin.CustomerUser.CustomerID, Plugin.CustomerUser.APIKey, af), Plugin.ServiceClient.UpdateFormV2(af))
-            If saved IsNot Nothing AndAlso temporaryCredentials IsNot Nothing AndAlso rbPrivateAccess.Checked Then
+            If saved IsNot Nothing AndAlso temporaryCredentials?.CredentialList IsNot Nothing AndAlso rbPrivateAccess.Checked Then
                 For Each c In temporaryCredentials.CredentialList
                     c.FormID = saved.ID
                 Next

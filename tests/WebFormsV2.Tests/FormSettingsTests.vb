@@ -275,6 +275,29 @@ Public Class FormSettingsTests
     End Sub
 
     <Fact>
+    Public Sub CredentialsCanBeThoseOfAnotherPrivateForm()
+        Dim user = Host.Account()
+        Dim other = Host.NewForm(user, "Shared logins", {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name")})
+        Dim form = ContactForm(user)
+        For Each af In {other, form}
+            af.isPrivateAccess = True
+            Host.Client.UpdateFormV2(af)
+            Host.Client.UpdateCredentials(New List(Of Credential) From {New Credential With {.FormID = af.ID, .Username = af.Name, .Password = "pw", .isActive = True}})
+        Next
+        Dim offered As String() = Nothing
+        Dim opened = Wizard(Sub(f) Click(f, "btnCredentials"), Nothing, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmCredentials", Steps(Sub(f)
+                                         Dim list = WebFormsV2Host.Find(Of ComboBox)(f, "cboFormsWithCredentials")
+                                         offered = list.Items.OfType(Of AutoFormV2)().Select(Function(x) x.Name).ToArray()
+                                         list.SelectedIndex = 1
+                                         Click(f, "btnOK")
+                                     End Sub)}})
+        Assert.Equal({"frmCredentials", "frmAddEditFormBasicDetails", "frmMain"}, opened)
+        Assert.Equal({"Shared logins"}, offered)
+        Assert.Equal(other.ID, Host.Client.GetFormV2(form.ID, user.APIKey).UseCredentialFrom)
+    End Sub
+
+    <Fact>
     Public Sub NextPageOptionsPostTheNamedFieldsToTheNextPage()
         Dim user = Host.Account()
         Dim form = ContactForm(user)
