@@ -2,7 +2,7 @@
 ' ?SID=<series> for a series' first form; &Validating=<id> pre-fills an uploaded record) and its
 ' submission, which becomes a form result waiting for import: its values in the order of the
 ' form's fields, the form's field schema, the parent's reference value (a sub-record's form) or
-' parent result (&PR=<result>), and the record it validates. Mandatory fields and a private form's
+' parent result (&PR=<result>; in a series, the series' relation to it), and the record it validates. Mandatory fields and a private form's
 ' credentials are checked first; then the form's triggers run: a ticket number (the next one, in
 ' the form's syntax) goes into its target field, and the e-mail to the submitter, its fields'
 ' [names] replaced by the values sent, goes into the outbox.
@@ -122,8 +122,13 @@ Namespace WebFormsService
                 End If
                 r.Schema = Make("FieldSchema", "ID", If(Value(form, {"FieldSchemaID"}), formID), "CreateDate", CDate(form.Element(Ns + "EditDate")), "Data", schema, "FormID", formID, "EntityTypeID", Value(form, {"EntityTypeID"}))
                 If posted.ContainsKey("ref") OrElse query.ContainsKey("PR") Then
+                    ' A series' next form after its first: the parent is of the first form's kind, with the series' relation between the two.
+                    Dim parentID = If(query.ContainsKey("PR"), Results.FirstOrDefault(Function(x) x.ID = query("PR"))?.FormID, Nothing)
+                    Dim parentForm = If(parentID Is Nothing, Nothing, Forms.FirstOrDefault(Function(x) Value(x, {"ID"}) = parentID))
+                    Dim series = If(parentForm Is Nothing, Nothing, Me.Series.FirstOrDefault(Function(x) Value(x, {"Form1ID"}) = Value(parentForm, {"ID"}) AndAlso (Value(x, {"Form2ID"}) = formID OrElse Value(x, {"Form3ID"}) = formID)))
                     r.Relation = Make("FormResultRelationship", "ChildResultID", r.ID, "ParentResultID", If(query.ContainsKey("PR"), query("PR"), Nothing),
-                        "ReferenceValue", If(posted.ContainsKey("ref"), posted("ref"), Nothing), "ParentEntityType", Value(form, {"CustomTableInfo", "MainTable"}))
+                        "ReferenceValue", If(posted.ContainsKey("ref"), posted("ref"), Nothing), "ParentEntityType", If(series Is Nothing, Value(form, {"CustomTableInfo", "MainTable"}), Value(parentForm, {"EntityTypeID"})),
+                        "Relation", series?.Element(Ns + "Settings")?.Element(Ns + If(Value(series, {"Form2ID"}) = formID, "Relation1to2", "Relation1to3")))
                 End If
                 Dim upload = UploadOf(query)
                 If upload IsNot Nothing AndAlso upload.FormID = formID Then
