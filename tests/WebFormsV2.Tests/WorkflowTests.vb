@@ -147,7 +147,7 @@ Public Class WorkflowTests
                                                            Return True
                                                        End Function,
                                Function(f)
-                                   ' The relation is typed: the stand-in database's relationships have no list.
+                                   ' The relation is typed, as the window allows (a value the relationship list lacks).
                                    WebFormsV2Host.Find(Of ComboBox)(f, "cboRelationParentToChild").Text = "Manager"
                                    WebFormsV2Host.Find(Of ComboBox)(f, "cboRelationChildToParent").Text = "Reports to"
                                    Click(f, "btnOK")
