@@ -82,6 +82,13 @@ Public Class QuoteMakerHost
         Return texts
     End Function
 
+    ''' <summary>The macros run so far (Excel's stand-in adds to them on the add-in's thread, under their lock).</summary>
+    Public Shared Function Ran() As String()
+        SyncLock Excel.Application.Runs
+            Return Excel.Application.Runs.ToArray()
+        End SyncLock
+    End Function
+
     Public Shared ReadOnly Property ExcelSettings As RegistryKey
         Get
             Return Registry.CurrentUser.CreateSubKey("Software\VB and VBA Program Settings\Excel Quote-Invoice Maker\Settings")
@@ -130,7 +137,7 @@ Public Class QuoteInvoiceMakerTests
                                              Return True
                                          End Function, answers)
         End Using
-        QuoteMakerHost.Until(Function() Excel.Application.Runs.Any(Function(r) r.StartsWith("Addin_ExcelQuoteInvoiceMaker.xla!AddIn_Start")))
+        QuoteMakerHost.Until(Function() QuoteMakerHost.Ran().Any(Function(r) r.StartsWith("Addin_ExcelQuoteInvoiceMaker.xla!AddIn_Start")))
         Return texts
     End Function
 
@@ -165,7 +172,7 @@ Public Class QuoteInvoiceMakerTests
         Assert.Contains("[Fields]" & Environment.NewLine & "Contact=Chris Huffman" & Environment.NewLine & "Title=President" & Environment.NewLine & "[MyRecordFields]" & Environment.NewLine & "Contact=Chris Huffman", Data)
         ' The scheme's next number moves on, keeping its width.
         Assert.Contains("Next=0100", IO.File.ReadAllText(IO.Path.Combine(QuoteMakerHost.Templates, "Autonumbers.ini")))
-        Dim run = Excel.Application.Runs.Single(Function(r) r.StartsWith("Addin_ExcelQuoteInvoiceMaker.xla!AddIn_Start"))
+        Dim run = QuoteMakerHost.Ran().Single(Function(r) r.StartsWith("Addin_ExcelQuoteInvoiceMaker.xla!AddIn_Start"))
         Assert.EndsWith(IO.Path.Combine(QuoteMakerHost.Temp, "Quote.xlsm"), run)
         Dim key = QuoteMakerHost.ExcelSettings
         Assert.Equal("False", key.GetValue("EditTemplate"))
@@ -280,8 +287,8 @@ Public Class QuoteInvoiceMakerTests
             Find(Of ListBox)(f, "lstTemplates").SelectedItem = "Quote.XCT"
             Find(Of System.Windows.Forms.Button)(f, "btnEdit").PerformClick()
         End Using
-        QuoteMakerHost.Until(Function() Excel.Application.Runs.Any())
-        Assert.EndsWith(IO.Path.Combine(QuoteMakerHost.Templates, "Quote.XCT"), Excel.Application.Runs.Single())
+        QuoteMakerHost.Until(Function() QuoteMakerHost.Ran().Any())
+        Assert.EndsWith(IO.Path.Combine(QuoteMakerHost.Templates, "Quote.XCT"), QuoteMakerHost.Ran().Single())
         Assert.Equal("True", QuoteMakerHost.ExcelSettings.GetValue("EditTemplate"))
         Dim fields = IO.File.ReadAllText(QuoteMakerHost.Temp & "db_QIM.fld")
         Assert.Contains("Opportunity Name=TBL_OPPORTUNITY.NAME", fields)
@@ -362,7 +369,7 @@ Public Class QuoteInvoiceMakerTests
         button.Template = IO.Path.Combine(QuoteMakerHost.Templates, "Quote.XCT")
         button.AutoNumber = "Quotes"
         Assert.Equal({"FormTrial"}, Answering(Sub() button.Button_Click(Nothing, EventArgs.Empty), Trial))
-        QuoteMakerHost.Until(Function() Excel.Application.Runs.Any())
+        QuoteMakerHost.Until(Function() QuoteMakerHost.Ran().Any())
         Assert.Contains("AutoNumber=Q-0099", Data)
         button.Template = IO.Path.Combine(QuoteMakerHost.Templates, "Gone.XCT")
         Dim texts = QuoteMakerHost.Until(Function()
