@@ -32,7 +32,7 @@ Public Class frmNewName
             Exit Sub
         End If
         For Each item In _frmMain.cboForms.Items
-            If (TypeOf item Is AutoForms.AutoForm) = _isForm AndAlso String.Equals(item.Name, name, StringComparison.OrdinalIgnoreCase) AndAlso Not String.Equals(name, _currentName, StringComparison.OrdinalIgnoreCase) Then
+            If (TypeOf item IsNot AutoForms.FormSeries) = _isForm AndAlso String.Equals(item.Name, name, StringComparison.OrdinalIgnoreCase) AndAlso Not String.Equals(name, _currentName, StringComparison.OrdinalIgnoreCase) Then
                 MessageBox.Show(String.Format("A {0} with this name already exists. Please choose another name.", kind), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
