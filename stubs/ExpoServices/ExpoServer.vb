@@ -34,40 +34,10 @@ Namespace ExpoServices
             Me.Url = url
             Listener.Prefixes.Add(url & "/")
             Listener.Start()
-            Accept()
+            RequestLoop.Start(Listener, AddressOf Answer)
             For Each name In Settings
                 Registry.SetValue(SettingsKey, name, url)
             Next
-        End Sub
-
-        ''' <summary>Waits for the next request without a thread of its own (a thread left waiting in
-        ''' GetContext, which Mono's listener doesn't end when closed, could make Mono abort while it
-        ''' unloaded the program's domain).</summary>
-        Private Sub Accept()
-            Try
-                Listener.BeginGetContext(AddressOf Accepted, Nothing)
-            Catch ex As Exception
-                ' Stopped (Dispose).
-            End Try
-        End Sub
-
-        ''' <summary>Answers a request, then waits for the next: one request at a time.</summary>
-        Private Sub Accepted(ByVal result As IAsyncResult)
-            Dim context As HttpListenerContext
-            Try
-                context = Listener.EndGetContext(result)
-            Catch ex As Exception
-                ' Stopped (Dispose), or one connection failed: go on while listening.
-                If Listener.IsListening Then Accept()
-                Return
-            End Try
-            Try
-                Answer(context)
-            Catch ex As Exception
-                context.Response.StatusCode = 500
-            End Try
-            context.Response.Close()
-            Accept()
         End Sub
 
         Private Sub Answer(ByVal context As HttpListenerContext)

@@ -36,62 +36,36 @@ Namespace MailChimpService
             Me.Store = store
             Listener.Prefixes.Add(url & "/")
             Listener.Start()
-            Accept()
+            RequestLoop.Start(Listener, AddressOf Answer)
             Registry.SetValue(SettingsKey, "MailChimpServerURL", url)
         End Sub
 
-        ''' <summary>Waits for the next request without a thread of its own (a thread left waiting in
-        ''' GetContext, which Mono's listener doesn't end when closed, could make Mono abort while it
-        ''' unloaded the program's domain).</summary>
-        Private Sub Accept()
-            Try
-                Listener.BeginGetContext(AddressOf Accepted, Nothing)
-            Catch ex As Exception
-                ' Stopped (Dispose).
-            End Try
-        End Sub
-
-        ''' <summary>Answers a request, then waits for the next: one request at a time.</summary>
-        Private Sub Accepted(ByVal result As IAsyncResult)
-            Dim context As HttpListenerContext
-            Try
-                context = Listener.EndGetContext(result)
-            Catch ex As Exception
-                ' Stopped (Dispose), or one connection failed: go on while listening.
-                If Listener.IsListening Then Accept()
-                Return
-            End Try
-            Try
-                Dim parts = context.Request.Url.AbsolutePath.Trim("/"c).Split("/"c)
-                Dim reply As String
-                SyncLock Store
-                    If parts.Length >= 2 AndAlso parts(1) = "1.3" Then
-                        reply = Api13.Answer(Store, parts(0), context.Request)
-                    ElseIf parts.Length >= 4 AndAlso parts(1) = "2.0" Then
-                        reply = Api20.Answer(Store, parts(0), parts(2) & "/" & parts(3), context.Request, context.Response)
-                    ElseIf parts.Length >= 3 AndAlso parts(1) = "3.0" Then
-                        Dim status As Integer
-                        reply = Api30.Answer(Store, parts(0), String.Join("/", parts.Skip(2)), context.Request, status)
-                        context.Response.StatusCode = status
-                    ElseIf parts.Length >= 4 AndAlso parts(1) = "export" Then
-                        reply = Export10.Answer(Store, parts(0), parts(3), context.Request.QueryString)
-                    Else
-                        reply = Nothing
-                    End If
-                End SyncLock
-                If reply Is Nothing Then
-                    context.Response.StatusCode = 404
+        Private Sub Answer(ByVal context As HttpListenerContext)
+            Dim parts = context.Request.Url.AbsolutePath.Trim("/"c).Split("/"c)
+            Dim reply As String
+            SyncLock Store
+                If parts.Length >= 2 AndAlso parts(1) = "1.3" Then
+                    reply = Api13.Answer(Store, parts(0), context.Request)
+                ElseIf parts.Length >= 4 AndAlso parts(1) = "2.0" Then
+                    reply = Api20.Answer(Store, parts(0), parts(2) & "/" & parts(3), context.Request, context.Response)
+                ElseIf parts.Length >= 3 AndAlso parts(1) = "3.0" Then
+                    Dim status As Integer
+                    reply = Api30.Answer(Store, parts(0), String.Join("/", parts.Skip(2)), context.Request, status)
+                    context.Response.StatusCode = status
+                ElseIf parts.Length >= 4 AndAlso parts(1) = "export" Then
+                    reply = Export10.Answer(Store, parts(0), parts(3), context.Request.QueryString)
                 Else
-                    Dim bytes = Text.Encoding.UTF8.GetBytes(reply)
-                    context.Response.ContentType = "application/json"
-                    context.Response.ContentLength64 = bytes.Length
-                    context.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                    reply = Nothing
                 End If
-            Catch ex As Exception
-                context.Response.StatusCode = 500
-            End Try
-            context.Response.Close()
-            Accept()
+            End SyncLock
+            If reply Is Nothing Then
+                context.Response.StatusCode = 404
+            Else
+                Dim bytes = Text.Encoding.UTF8.GetBytes(reply)
+                context.Response.ContentType = "application/json"
+                context.Response.ContentLength64 = bytes.Length
+                context.Response.OutputStream.Write(bytes, 0, bytes.Length)
+            End If
         End Sub
 
         ''' <summary>The service's error answer: {"error": message, "code": number}.</summary>

@@ -32,46 +32,20 @@ Namespace StorageServices
             IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "onedrive", "Public"))
             Listener.Prefixes.Add(url & "/")
             Listener.Start()
-            Accept()
+            RequestLoop.Start(Listener, AddressOf Answer)
             Registry.SetValue(SettingsKey, "DropboxServerURL", url & "/dropbox")
             Registry.SetValue(SettingsKey, "OneDriveServerURL", url & "/onedrive")
         End Sub
 
-        ''' <summary>Waits for the next request without a thread of its own (a thread left waiting in
-        ''' GetContext, which Mono's listener doesn't end when closed, could make Mono abort while it
-        ''' unloaded the program's domain).</summary>
-        Private Sub Accept()
-            Try
-                Listener.BeginGetContext(AddressOf Accepted, Nothing)
-            Catch ex As Exception
-                ' Stopped (Dispose).
-            End Try
-        End Sub
-
-        ''' <summary>Answers a request, then waits for the next: one request at a time.</summary>
-        Private Sub Accepted(ByVal result As IAsyncResult)
-            Dim context As HttpListenerContext
-            Try
-                context = Listener.EndGetContext(result)
-            Catch ex As Exception
-                ' Stopped (Dispose), or one connection failed: go on while listening.
-                If Listener.IsListening Then Accept()
-                Return
-            End Try
-            Try
-                Dim reply = If(context.Request.Url.AbsolutePath.StartsWith("/dropbox/"), Dropbox(context), OneDrive(context))
-                If reply Is Nothing Then
-                    context.Response.StatusCode = 404
-                ElseIf reply.Type <> JTokenType.Bytes Then
-                    Dim bytes = Text.Encoding.UTF8.GetBytes(reply.ToString())
-                    context.Response.ContentType = "application/json"
-                    context.Response.OutputStream.Write(bytes, 0, bytes.Length)
-                End If
-            Catch ex As Exception
-                context.Response.StatusCode = 500
-            End Try
-            context.Response.Close()
-            Accept()
+        Private Sub Answer(ByVal context As HttpListenerContext)
+            Dim reply = If(context.Request.Url.AbsolutePath.StartsWith("/dropbox/"), Dropbox(context), OneDrive(context))
+            If reply Is Nothing Then
+                context.Response.StatusCode = 404
+            ElseIf reply.Type <> JTokenType.Bytes Then
+                Dim bytes = Text.Encoding.UTF8.GetBytes(reply.ToString())
+                context.Response.ContentType = "application/json"
+                context.Response.OutputStream.Write(bytes, 0, bytes.Length)
+            End If
         End Sub
 
         ''' <summary>The body of an upload: the file part of a multipart form, else the whole body.</summary>
