@@ -1,23 +1,9 @@
-' The web-forms tests' one launcher (012, or 013 where V2 is defined: WebFormsV2.Tests builds this file
-' too) with the web-forms service's stand-in, as ActHost.exe starts them, and the helpers that reach
-' the add-on, make accounts, forms and submissions, and answer its windows.
+' The web-forms tests' one launcher (012) with the web-forms service's stand-in, as ActHost.exe
+' starts them, and the helpers that reach the add-on, make accounts, forms and submissions, and
+' answer its windows.
 Imports WebFormsService
-Imports Microsoft.Win32
-#If V2 Then
-Imports Fenmelix.AutomaticWebFormsV2.AutoForms
-Imports HostAutoForm = Fenmelix.AutomaticWebFormsV2.AutoForms.AutoFormV2
-Imports HostAutoFormData = Fenmelix.AutomaticWebFormsV2.AutoForms.AutoFormDataV2
-
-<CollectionDefinition("WebFormsV2")>
-Public Class WebFormsV2Collection
-    Implements ICollectionFixture(Of WebFormsV2Host)
-End Class
-
-Public Class WebFormsV2Host
-#Else
 Imports Fenmelix.AutomaticWebForms.AutoForms
-Imports HostAutoForm = Fenmelix.AutomaticWebForms.AutoForms.AutoForm
-Imports HostAutoFormData = Fenmelix.AutomaticWebForms.AutoForms.AutoFormData
+Imports Microsoft.Win32
 
 <CollectionDefinition("WebForms")>
 Public Class WebFormsCollection
@@ -25,18 +11,10 @@ Public Class WebFormsCollection
 End Class
 
 Public Class WebFormsHost
-#End If
     Inherits HostFixture
     Implements IDisposable
 
     Public Shared ReadOnly Server As WebFormsServer
-#If V2 Then
-    Private Const AddonNamespace As String = "Fenmelix.AutomaticWebFormsV2"
-    Private Const Command As String = "act-ui://com.act/application/menu/tools/Automatic Web Forms II"
-#Else
-    Private Const AddonNamespace As String = "Fenmelix.AutomaticWebForms"
-    Private Const Command As String = "act-ui://com.act/application/menu/tools/Automatic Web Forms"
-#End If
 
     ' The server starts before the launcher, whose logon reads the setting that points at it. Windows
     ' Forms leaves the thread's synchronization context as the helpers set it (OnWindowThread).
@@ -103,10 +81,10 @@ Public Class WebFormsHost
     End Property
 
     Private Shared Function AddonType(ByVal typeName As String) As Type
-        Return GetType(HostAutoForm).Assembly.GetType(AddonNamespace & "." & typeName)
+        Return GetType(AutoForm).Assembly.GetType("Fenmelix.AutomaticWebForms." & typeName)
     End Function
 
-    ''' <summary>A shared field or property of the add-on's class, by its name in the add-on's namespace.</summary>
+    ''' <summary>A shared field or property of the add-on's class, by its name in Fenmelix.AutomaticWebForms.</summary>
     Public Shared Function Member(ByVal typeName As String, ByVal name As String) As Object
         Dim flags = Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
         Dim f = AddonType(typeName).GetField(name, flags)
@@ -129,24 +107,11 @@ Public Class WebFormsHost
         Return AddonType(typeName).GetMethod(method, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(Nothing, args)
     End Function
 
-#If V2 Then
-    Private Shared OwnClient As AutomaticFormServiceSoapClient
-
-    ''' <summary>The tests' own client of the service, made as the add-on makes its own (each server
-    ''' check replaces the add-on's, so a test's call could meet one being opened).</summary>
-    Public Shared ReadOnly Property Client As AutomaticFormServiceSoapClient
-        Get
-            If OwnClient Is Nothing Then OwnClient = CType(Run("Plugin", "GetAutoFormsServiceClient"), AutomaticFormServiceSoapClient)
-            Return OwnClient
-        End Get
-    End Property
-#Else
     Public Shared ReadOnly Property Client As AutomaticFormServiceSoapClient
         Get
             Return CType(Member("Plugin", "ServiceClient"), AutomaticFormServiceSoapClient)
         End Get
     End Property
-#End If
 
     ''' <summary>The add-on's settings key (its registry key's Application).</summary>
     Public Shared ReadOnly Property Settings As RegistryKey
@@ -184,7 +149,7 @@ Public Class WebFormsHost
 
     ''' <summary>Saves a form's import settings on the service (its other settings as the service
     ''' keeps them by default).</summary>
-    Public Sub ImportSettings(ByVal form As HostAutoForm, ByVal change As Action(Of FormImportSettingsData))
+    Public Sub ImportSettings(ByVal form As AutoForm, ByVal change As Action(Of FormImportSettingsData))
         Dim fis = Client.GetImportSettings(form.ID)
         change(fis.Data)
         Client.SetImportSettings(fis)
@@ -192,7 +157,7 @@ Public Class WebFormsHost
 
     ''' <summary>Imports the form's waiting results as a user does, through the notifier's item of the
     ''' form after a server check, answering the windows as given; returns the windows answered.</summary>
-    Public Function Import(ByVal form As HostAutoForm, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
+    Public Function Import(ByVal form As AutoForm, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
         CheckServer()
         Dim item = NotifierItems().Single(Function(i) i.Text.StartsWith(form.Name & " ("))
         Dim all = If(answers, New Dictionary(Of String, Func(Of Form, Boolean)))
@@ -206,18 +171,14 @@ Public Class WebFormsHost
     End Function
 
     ''' <summary>A new form of the account on the service, creating records of the type (contacts by default).</summary>
-    Public Function NewForm(ByVal user As CustomerUser, ByVal name As String, ByVal fields As FieldDetailsAndSchema(), Optional ByVal entityType As Integer = 1) As HostAutoForm
-        Dim af As New HostAutoForm With {.Name = name, .DatabaseName = CStr(Member("Plugin", "CoreDatabaseName")), .EntityTypeID = entityType.ToString(),
-            .FieldDetailsAndSchemas = fields.ToList(), .Data = New HostAutoFormData With {.Title = name, .SubmitButtonText = "Send", .ThankYouMessage = "Thank you!"}}
-#If V2 Then
-        Return Client.AddFormV2(user.CustomerID, user.APIKey, af)
-#Else
+    Public Function NewForm(ByVal user As CustomerUser, ByVal name As String, ByVal fields As FieldDetailsAndSchema(), Optional ByVal entityType As Integer = 1) As AutoForm
+        Dim af As New AutoForm With {.Name = name, .DatabaseName = CStr(Member("Plugin", "CoreDatabaseName")), .EntityTypeID = entityType.ToString(),
+            .FieldDetailsAndSchemas = fields.ToList(), .Data = New AutoFormData With {.Title = name, .SubmitButtonText = "Send", .ThankYouMessage = "Thank you!"}}
         Return Client.AddForm(user.CustomerID, user.APIKey, af)
-#End If
     End Function
 
     ''' <summary>Submits the form's page with the values of its fields in order (f0, f1, ...); returns the page answered.</summary>
-    Public Function Submit(ByVal form As HostAutoForm, ParamArray values As String()) As String
+    Public Function Submit(ByVal form As AutoForm, ParamArray values As String()) As String
         Return Post(form.ID, values.Select(Function(v, i) New KeyValuePair(Of String, String)("f" & i, v)).ToArray())
     End Function
 
@@ -340,7 +301,7 @@ Public Class WebFormsHost
                              steps(f)
                              Return True
                          End Function
-        Return Answer(Sub() App.RunCommand(Command), all)
+        Return Answer(Sub() App.RunCommand("act-ui://com.act/application/menu/tools/Automatic Web Forms"), all)
     End Function
 
     ''' <summary>Waits (running the message loop) until the main window has reloaded its forms.</summary>
