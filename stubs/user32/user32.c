@@ -1,5 +1,6 @@
 /* Stand-in for the few Windows user32 calls the parts make (GetForegroundWindow, GetWindowText,
- * GetWindowRect, LockWindowUpdate), for Mono's WinForms on X11, where a window handle is an X window.
+ * GetWindowRect, LockWindowUpdate, GetDesktopWindow, GetWindow, SetWindowPos), for Mono's WinForms on
+ * X11, where a window handle is an X window.
  * Without a window manager (Xvfb) X keeps no foreground window, so the top-most mapped top-level
  * window stands for it. It also stands in for kernel32's ini-file calls the parts declare
  * (GetPrivateProfileString[A], GetPrivateProfileIntA, GetPrivateProfileSectionNamesA,
@@ -85,16 +86,22 @@ static int window_text(Window w, char *text, int size)
 int GetWindowText(void *hwnd, char *text, int size) { return window_text((Window)hwnd, text, size); }
 int GetWindowTextA(void *hwnd, char *text, int size) { return window_text((Window)hwnd, text, size); }
 
-/* A control's handle is its client area; the window around it holds the border, as Windows counts it. */
+/* A control's handle is its client area; the window around it holds the border, as Windows counts it
+ * (for a form, the top-level window). */
+static Window frame_of(Window w)
+{
+    Window root, parent = parent_of(w, &root);
+    return parent && parent != root ? parent : w;
+}
+
 int GetWindowRect(void *hwnd, RECT *rect)
 {
     XErrorHandler previous = begin();
     XWindowAttributes attributes;
-    Window child, root, w = (Window)hwnd, parent;
+    Window child, w;
     int x = 0, y = 0;
     if (!display) return 0;
-    parent = parent_of(w, &root);
-    if (parent && parent != root) w = parent;
+    w = frame_of((Window)hwnd);
     if (XGetWindowAttributes(display, w, &attributes) &&
         XTranslateCoordinates(display, w, attributes.root, 0, 0, &x, &y, &child)) {
         rect->left = x; rect->top = y;
@@ -105,6 +112,54 @@ int GetWindowRect(void *hwnd, RECT *rect)
 
 /* Mono's WinForms paints on its own; locking a window against redraw has nothing to hold back. */
 int LockWindowUpdate(void *hwnd) { return 1; }
+
+/* The desktop window, whose children are the top-level windows, is the X root window. */
+void *GetDesktopWindow(void)
+{
+    XErrorHandler previous = begin();
+    Window root;
+    if (!display) return NULL;
+    root = DefaultRootWindow(display);
+    end(previous);
+    return (void *)root;
+}
+
+#define GW_HWNDNEXT 2
+#define GW_CHILD 5
+
+/* Windows orders a window's children top first, X bottom first: GW_CHILD is the top-most child,
+ * GW_HWNDNEXT the sibling just below; no caller asks for the other relations. */
+void *GetWindow(void *hwnd, int command)
+{
+    XErrorHandler previous = begin();
+    Window root, parent, of, *children = NULL, w = (Window)hwnd, found = 0;
+    unsigned int count, i;
+    if (!display) return NULL;
+    of = command == GW_CHILD ? w : command == GW_HWNDNEXT ? parent_of(w, &root) : 0;
+    if (of && XQueryTree(display, of, &root, &parent, &children, &count)) {
+        if (command == GW_CHILD && count > 0) found = children[count - 1];
+        for (i = 1; command == GW_HWNDNEXT && i < count; i++) if (children[i] == w) found = children[i - 1];
+    }
+    if (children) XFree(children);
+    return end(previous) ? (void *)found : NULL;
+}
+
+#define HWND_TOPMOST -1
+#define SWP_NOZORDER 0x4
+
+/* The callers keep place and size (SWP_NOMOVE | SWP_NOSIZE) and make a window top-most or not
+ * top-most. Top-most raises its top-level window over all others; with no window manager (Xvfb)
+ * nothing keeps it there once another is raised or shown, so no window stays top-most, and not
+ * top-most leaves the stacking as Windows leaves that of a window that is not top-most. */
+int SetWindowPos(void *hwnd, int after, int x, int y, int cx, int cy, unsigned int flags)
+{
+    XErrorHandler previous = begin();
+    Window w;
+    if (!display) return 0;
+    w = frame_of((Window)hwnd);
+    if (after == HWND_TOPMOST && !(flags & SWP_NOZORDER)) XRaiseWindow(display, w);
+    return end(previous);
+}
 
 /* kernel32's private-profile (ini file) calls, as Windows reads and writes them: [sections] of
  * key=value lines, names matched without regard to case, '\' taken as the path separator. */

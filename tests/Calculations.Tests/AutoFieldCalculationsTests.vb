@@ -34,8 +34,14 @@ Public Class AutoFieldCalculationsTests
     <Fact>
     Public Sub AFieldChangeRunsTheAssignedCalculationOnTheCurrentRecord()
         H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", "Lcase([TBL_CONTACT.JOBTITLE]) & "".doc"""))
-        TypeTitle("Sales Manager")
+        Dim window As Form = Nothing
+        H.Run(Sub() F.Type("JOBTITLE", "Sales Manager"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmProgressBar", Sub(p)
+                                   window = p
+                                   H.Activate(p)
+                               End Sub}})
         Assert.Equal("sales manager.doc", F.Value("CUST_DOCUMENT"))
+        Assert.Equal(DialogResult.OK, window.DialogResult)
     End Sub
 
     <Fact>

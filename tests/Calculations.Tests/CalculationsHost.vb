@@ -50,8 +50,7 @@ Public Class CalculationsHost
                                            ElseIf f.GetType().Name = "FormTrial" Then
                                                f.BeginInvoke(New MethodInvoker(Sub() ModalWindows.Find(Of Button)(shown, "btnTry").PerformClick()))
                                            ElseIf text Is Nothing Then
-                                               ' No window manager here: the window is activated as one would.
-                                               f.BeginInvoke(New MethodInvoker(Sub() GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(shown, {EventArgs.Empty})))
+                                               f.BeginInvoke(New MethodInvoker(Sub() Activate(shown)))
                                            Else
                                                texts.Add(CStr(text))
                                                f.BeginInvoke(New MethodInvoker(AddressOf shown.Close))
@@ -63,6 +62,11 @@ Public Class CalculationsHost
         End Using
         Return texts
     End Function
+
+    ''' <summary>Activates a window as one would: there is no window manager here.</summary>
+    Public Shared Sub Activate(ByVal f As Form)
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+    End Sub
 
     ''' <summary>Calls a shared member of one of 010's types by name.</summary>
     Public Shared Function Invoke(ByVal typeName As String, ByVal member As String, ByVal ParamArray args As Object()) As Object
