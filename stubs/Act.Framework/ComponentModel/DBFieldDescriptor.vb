@@ -122,14 +122,19 @@ Namespace Act.Framework.ComponentModel
         Public Overrides Sub SetValue(ByVal entity As Object, ByVal value As Object)
             Dim row = RowOf(entity)
             If Not row.Table.Columns.Contains(ColumnName) Then row.Table.Columns.Add(ColumnName, ClrType)
-            row(ColumnName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, If(ClrType.IsInstanceOfType(value), value, Convert.ChangeType(value, ClrType)))
+            Dim stored = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso ClrType IsNot GetType(String)), DBNull.Value, If(ClrType.IsInstanceOfType(value), value, Convert.ChangeType(value, ClrType)))
+            ' A text longer than the field's size: the host keeps what the size allows, then raises FieldSizeException.
+            Dim tooLong = Size > 0 AndAlso TypeOf stored Is String AndAlso CStr(stored).Length > Size
+            If tooLong Then stored = CStr(stored).Substring(0, Size)
+            row(ColumnName) = stored
             ' The host splits a contact's name into its first and last names (the last word).
             If TableName = "TBL_CONTACT" AndAlso ColumnName = "FULLNAME" AndAlso TypeOf value Is String AndAlso row.Table.Columns.Contains("FIRSTNAME") AndAlso row.Table.Columns.Contains("LASTNAME") Then
-                Dim name = CStr(value).Trim()
+                Dim name = CStr(stored).Trim()
                 Dim cut = name.LastIndexOf(" "c)
                 row("FIRSTNAME") = If(cut < 0, "", name.Substring(0, cut).Trim())
                 row("LASTNAME") = name.Substring(cut + 1)
             End If
+            If tooLong Then Throw New FieldSizeException("The field " & DisplayName & " holds at most " & Size & " characters.")
         End Sub
 
         Public Overrides Function ToString() As String
