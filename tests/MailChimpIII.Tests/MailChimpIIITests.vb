@@ -1,7 +1,7 @@
 ' 082 MailchimpPluginIII on 033 MailchimpConnectIII as the launcher joins them (082's Plugin written from
-' its callers), on the MailChimp service's stand-in: the API keys window, a campaign's recipients changed,
-' its checks, a test e-mail, a contact's activities, the e-mails not in the host; 033's calls as 082's
-' windows and its missing main window make them; then the rules they rest on.
+' its callers), on the MailChimp service's stand-in: its command's main window, the API keys window, a
+' campaign's recipients changed, its checks, a test e-mail, a contact's activities, the e-mails not in
+' the host; 033's calls as 082's windows and its main window make them; then the rules they rest on.
 Imports Fenmelix.MailchimpConnectIII.Mailchimp.Net.Models
 
 <Collection("MailChimpIII")>
@@ -25,6 +25,29 @@ Public Class MailChimpIIITests
     Private Function Show(ByVal f As Form, ByVal action As Action(Of Form)) As List(Of String)
         Return ModalWindows.Answer(Sub() f.ShowDialog(), New Dictionary(Of String, Action(Of Form)) From {{f.GetType().Name, action}})
     End Function
+
+    <Fact>
+    Public Sub CommandOpensTheMainWindowWhoseCampaignGetsATest()
+        Dim listed As String = Nothing, told = False
+        Dim opened = ModalWindows.Answer(Sub() Host.App.RunCommand("act-ui://com.act/application/menu/tools/Mailchimp Plugin III"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmMain", Sub(f)
+                            MailChimpIIIHost.Choose(f, "cboLists", "Customers")
+                            Dim grid = CType(Find(f, "grid"), DataGridView)
+                            MailChimpIIIHost.WaitFor(Function() grid.Rows.Count > 0)
+                            listed = String.Join("|", grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("colCampaign").Value) & ":" & CStr(r.Cells("colDetails").Value)))
+                            grid.CurrentCell = grid.Rows(0).Cells(0)
+                            CType(Find(f, "btnSendTest"), Button).PerformClick()
+                            MailChimpIIIHost.WaitFor(Function() told)
+                        End Sub},
+            {"frmSendATest", Sub(f)
+                                 Find(f, "txtEmails").Text = "tester@example.com, second@example.com"
+                                 CType(Find(f, "btnOK"), Button).PerformClick()
+                             End Sub},
+            {"MessageBoxForm", Sub(f) told = True}})
+        Assert.Equal({"frmMain", "frmSendATest", "MessageBoxForm|The test has been sent."}, opened)
+        Assert.Equal("Customer Survey:Not Ready.", listed)
+        Assert.Equal({"tester@example.com", "second@example.com"}, Host.Account.Campaign("c0ffee0002").Tests)
+    End Sub
 
     <Fact>
     Public Sub ApiKeysWindowStoresTheValidatedKeysAndRefusesAnInvalidOne()
