@@ -649,9 +649,9 @@ Public Class frmImportSubscriberWizard
     Private Sub cboGroups_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboGroups.SelectedIndexChanged
 
         ' loading is True from construction until Load restores a remembered list. Only when it is
-        ' False does picking a group switch to the existing-group option and clear the new-group
-        ' name.
-        If Not loading Then
+        ' False does picking a group (not the clearing by a typed new-group name) switch to the
+        ' existing-group option and clear the new-group name.
+        If Not loading AndAlso cboGroups.SelectedIndex <> -1 Then
             ' we check the appropriate radio button
             rbExistingGroup.Checked = True
             ' and clean the newgroup textbox

@@ -85,6 +85,40 @@ Public Class MailChimpPluginIITests
         Assert.Equal({"allison@example.com", "chris@example.com", "evan@example.net"}, group.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact)().Select(Function(c) c.ValidEmailAddress).OrderBy(Function(e) e))
     End Sub
 
+    <Fact>
+    Public Sub ANewGroupNamePastedOrTypedKeyByKeyIsKeptWhenTheWizardRemembersAList()
+        ' The list an earlier import or export left remembered; a segment of a subscriber not yet in
+        ' the database.
+        Dim remembered = GetType(Fenmelix.MailChimpPluginII.Plugin).Assembly.GetType("Fenmelix.MailChimpPluginII.AppSettings").GetField("WINDOWIMPORTCONTACTS_LISTID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        CObj(Host.Plugin("ThisAddon")).ApplicationSettings.SetSetting(remembered.GetValue(Nothing), MailChimpIIHost.Newsletter, Fenmelix.ACTExpo.ApplicationSettings.Location.Registry)
+        Dim email = "g9-" & Guid.NewGuid().ToString("N") & "@example.com", typed = "G9 Imported " & Guid.NewGuid().ToString("N"), kept As New List(Of String)
+        News.Members.Add(New MailChimpService.McMember With {.Email = email})
+        News.Segments.Add(New MailChimpService.McSegment With {.Id = 9, .Name = "G9", .Emails = New List(Of String) From {email}})
+        Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuImportList"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmImportSubscriberWizard", Sub(w)
+                                              ' Once: the command, registered again at each logon of the
+                                              ' shared launcher, may open it again.
+                                              If kept.Count > 0 Then Return
+                                              MailChimpIIHost.Press(w, "btnNext", "rbStaticSegment")
+                                              MailChimpIIHost.Choose(w, "cboStaticSegments", "G9")
+                                              MailChimpIIHost.Press(w, "btnNext")
+                                              Dim name = Find(w, "txtNewGroup"), groups = CType(Find(w, "cboGroups"), ComboBox)
+                                              name.Text = "Pasted at once"
+                                              kept.Add(name.Text)
+                                              groups.SelectedIndex = 0
+                                              For Each key In typed
+                                                  name.Text &= key
+                                              Next
+                                              kept.Add(name.Text)
+                                              MailChimpIIHost.Press(w, "btnNext", "chkAddExisting", "btnImport")
+                                              MailChimpIIHost.WaitFor(Function() w.DialogResult = DialogResult.OK)
+                                          End Sub},
+            {"frmImportSubscribersPB", Sub(p) MailChimpIIHost.WaitFor(Function() p.DialogResult = DialogResult.OK)}}, yes:=True)
+        Assert.Equal({"Pasted at once", typed}, kept)
+        Dim group = Host.App.ActFramework.Groups.GetGroups(Nothing).Cast(Of Act.Framework.Groups.Group)().Single(Function(g) g.Name = typed)
+        Assert.Equal({email}, group.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact)().Select(Function(c) c.ValidEmailAddress))
+    End Sub
+
     ''' <summary>Imports a campaign's results with every history chosen.</summary>
     Private Function ImportResults(ByVal campaign As String) As List(Of String)
         Return Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuImportCampaign"), New Dictionary(Of String, Action(Of Form)) From {
