@@ -189,9 +189,8 @@ Friend Class Plugin
             End If
         Next
 
-        ' With no matching name the first entry is chosen, which needs the list to hold at least
-        ' one item.
-        If curAutoNumber Is Nothing Then
+        ' With no matching name the first entry is chosen; with no scheme for the table, none.
+        If curAutoNumber Is Nothing AndAlso frm.cboAutoNumber.Items.Count > 0 Then
             frm.cboAutoNumber.SelectedIndex = 0
         Else
             frm.cboAutoNumber.SelectedItem = curAutoNumber
