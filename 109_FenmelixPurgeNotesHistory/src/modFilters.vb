@@ -45,8 +45,9 @@ Module modFilters
     End Function
 
     ''' <summary>
-    ''' Ignores sSelectedTypes and always filters on the one given type. With dates and users both
-    ''' limited, this gives three criteria.
+    ''' Ignores sSelectedTypes and filters on the one given type; Nothing (no type chosen) adds no
+    ''' type criterion, every type, as GetHistoryFilter() does. With dates and users both limited,
+    ''' this gives three criteria.
     ''' </summary>
     Public Function GetHistoryFilter(ByVal Type As String) As IFilterCriteria()
 
@@ -67,6 +68,7 @@ Module modFilters
             End If
         End If
 
+        If Type Is Nothing Then Return filters
         sTypeArray(0) = Type
 
         If filters(filters.GetUpperBound(0)) Is Nothing Then

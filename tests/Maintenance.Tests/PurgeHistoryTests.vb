@@ -1,6 +1,7 @@
 ' 039 PurgeHistory: its command (past the trial window) opens the criteria window (109's), which
 ' purges the histories or notes of the current contact that meet them, logging the run, or reports
-' their counts; its date-range picker; nothing runs once the trial is over.
+' their counts (of every type where none is ticked); its date-range picker; nothing runs once the
+' trial is over.
 Imports Microsoft.Win32
 Imports Fenmelix.PurgeHistory
 
@@ -99,6 +100,17 @@ Public Class PurgeHistoryTests
         Assert.Equal({"To-do Not Done=2"}, rows)
         Assert.Equal("2 records found.", total)
         Assert.Contains("Count this", F.Regardings(c))
+    End Sub
+
+    <Fact>
+    Public Sub TheReportWithNoTypeTickedCountsTheHistoriesOfEveryType()
+        Dim c = F.Contact(1)
+        F.AddHistory(c, "Call Completed", "Any type one", #11/12/2026#)
+        F.AddHistory(c, "Meeting Held", "Any type two", #11/12/2026#)
+        Criteria(Plugin.RecordType.History, "Any type", True)
+        Dim report = MaintenanceHost.Report(Sub() Assert.True(F.App.RunCommand(Plugin.Urn)))
+        Assert.Equal({"=2"}, report.Item1)
+        Assert.Equal("2 records found.", report.Item2)
     End Sub
 
     <Fact>

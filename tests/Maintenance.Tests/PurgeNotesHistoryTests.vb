@@ -1,6 +1,6 @@
 ' 109 PurgeNotesHistory: its command's window sets the criteria (dates, users, types, Regarding)
 ' and purges, after asking, the histories or notes of the current record or lookup that meet them,
-' logging the run, or reports their counts per history type.
+' logging the run, or reports their counts per history type (of every type where none is chosen).
 Imports Fenmelix.PurgeNotesHistory
 
 <Collection("Maintenance")>
@@ -156,5 +156,17 @@ Public Class PurgeNotesHistoryTests
         Assert.Equal({"Call Left Message=2", "Meeting Not Held=1"}, rows.OrderBy(Function(r) r))
         Assert.Equal("3 records found.", total)
         Assert.Contains("Report me", F.Regardings(c))
+    End Sub
+
+    <Fact>
+    Public Sub TheReportWithNoTypeTickedCountsTheHistoriesOfEveryType()
+        Dim c = F.Contact(2)
+        F.AddHistory(c, "Call Completed", "Every type one", #11/12/2026#)
+        F.AddHistory(c, "To-do Done", "Every type two", #11/12/2026#)
+        F.AddHistory(c, "Meeting Held", "Every type three", #11/12/2026#)
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.CurrentRecord, "Every type", True)
+        Dim report = MaintenanceHost.Report(Sub() Assert.True(F.App.RunCommand(Urn)))
+        Assert.Equal({"=3"}, report.Item1)
+        Assert.Equal("3 records found.", report.Item2)
     End Sub
 End Class
