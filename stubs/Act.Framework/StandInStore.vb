@@ -51,7 +51,7 @@ Namespace Act.Framework
             IsSubscriber = root.@Subscriber = "true"
             ConnectionString = String.Format("Provider=SQLOLEDB;Data Source={0};Initial Catalog={1};Integrated Security=SSPI;Connect Timeout=3", root.@Server, DatabaseName)
             For Each f In root.<Fields>.<Field>
-                Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList) With {.Size = CInt(If(f.@Size, "0"))})
+                Fields.Add(New ComponentModel.DBFieldDescriptor(f.@Table, f.@Column, f.@Display, f.@Type, f.@PickList) With {.Size = CInt(If(f.@Size, "0")), .PropertyName = f.@Name})
             Next
             For Each t In root.<Table>
                 Dim table = Tables.Tables.Add(t.@Name)

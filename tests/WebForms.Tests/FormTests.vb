@@ -1,6 +1,6 @@
 ' 012's forms on the service, through its windows: the form wizard creating and editing a form
-' (an empty name refused), and rename, duplicate, delete and copying a form's URL from the main
-' window.
+' (an empty name refused; a History form made from the main window), and rename, duplicate, delete
+' and copying a form's URL from the main window.
 Imports Fenmelix.AutomaticWebForms
 Imports Fenmelix.AutomaticWebForms.AutoForms
 
@@ -60,6 +60,46 @@ Public Class FormTests
                                            End Function}})
         Assert.Equal("MessageBoxForm|You need to give the form a name!", opened(0))
         Assert.Equal("P1_Start", page)
+    End Sub
+
+    <Fact>
+    Public Sub AHistoryFormIsMadeFromTheMainWindowWithItsRegardingAndResultFields()
+        Dim user = Host.Paid(Host.Account())
+        Dim target As String() = Nothing
+        Dim settingsShown = False
+        Dim opened = Host.Main(Sub(f)
+                                   WebFormsHost.Menu(f, "mnuNewForm")
+                                   ' A new form's import settings open once the main window has listed it.
+                                   Dim limit = Date.Now.AddSeconds(20)
+                                   Do Until settingsShown OrElse Date.Now > limit
+                                       Application.DoEvents()
+                                       Threading.Thread.Sleep(20)
+                                   Loop
+                               End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmAddEditFormBasicDetails", Function(f)
+                                               WebFormsHost.Find(Of TextBox)(f, "txtName").Text = "Call log"
+                                               WebFormsHost.Find(Of RadioButton)(f, "rbOther").Checked = True
+                                               WebFormsHost.Find(Of ComboBox)(f, "cboOtherTables").SelectedItem = "History"
+                                               Click(f, "btnNext")
+                                               WebFormsHost.Find(Of RadioButton)(f, "rbParentContact").Checked = True
+                                               Dim reference = WebFormsHost.Find(Of ComboBox)(f, "cboReferenceField")
+                                               reference.SelectedItem = reference.Items.OfType(Of Act.Framework.ComponentModel.DBFieldDescriptor)().First(Function(x) x.Name = "TBL_CONTACT.EMAIL")
+                                               Click(f, "btnNext")
+                                               target = WebFormsHost.Find(Of ListBox)(f, "lstTarget").Items.Cast(Of Act.Framework.ComponentModel.DBFieldDescriptor)().Select(Function(x) x.DisplayName).ToArray()
+                                               Click(f, "btnNext")
+                                               Click(f, "btnNext")
+                                               Click(f, "btnSaveClose")
+                                               Return True
+                                           End Function},
+            {"frmImportSettings", Function(f)
+                                      settingsShown = True
+                                      Return True
+                                  End Function}})
+        Assert.Equal({"Regarding", "Result"}, target)
+        Assert.Equal({"MessageBoxForm|The form has been created. Do you want to edit its import settings now?", "frmAddEditFormBasicDetails", "frmImportSettings", "frmMain"}, opened)
+        Dim saved = Host.Client.GetForms(user.APIKey, CStr(WebFormsHost.Member("Plugin", "CoreDatabaseName"))).Single()
+        Assert.Equal("5", saved.EntityTypeID)
+        Assert.Equal({"Regarding", "HistoryType"}, saved.FieldDetailsAndSchemas.Select(Function(x) x.RealName))
     End Sub
 End Class
 

@@ -10,6 +10,8 @@ Namespace Act.Framework.ComponentModel
         Public ReadOnly Property PickListName As String
         ''' <summary>The characters a text field holds (the data file's Size), 0 for no limit.</summary>
         Friend Property Size As Integer
+        ''' <summary>The name the host gives a history's or note's field (its record's property: Regarding, NoteText), the data file's Name.</summary>
+        Friend Property PropertyName As String
 
         Friend Sub New(ByVal table As String, ByVal column As String, ByVal display As String, ByVal type As String, ByVal pickList As String)
             TableName = table : ColumnName = column : DisplayName = display
@@ -37,9 +39,10 @@ Namespace Act.Framework.ComponentModel
             End Get
         End Property
 
-        ''' <summary>The real name, TABLE.COLUMN; an activity's field is named by the activity's property (StartTime).</summary>
+        ''' <summary>The real name, TABLE.COLUMN; an activity's, history's or note's field is named by its record's property (StartTime).</summary>
         Public Overrides ReadOnly Property Name As String
             Get
+                If PropertyName IsNot Nothing Then Return PropertyName
                 If TableName = "TBL_ACTIVITY" Then Return ColumnName
                 Return TableName & "." & ColumnName
             End Get
