@@ -2,8 +2,9 @@
 ' duplicates (the Duplicate Management window; update the one match, skip, leave undecided), a
 ' child result whose parent is not found imported under the parent picked, records uploaded for
 ' validation forms (refused without a link field or for other tables' fields) and the uploads
-' window, validation results updating their records (skipped once the record is gone), and record
-' managers given in turns or by a field's value.
+' window, validation results updating their records (skipped once the record is gone), record
+' managers given in turns or by a field's value, and the import settings window reopened (the
+' history type saved shows again).
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 Imports Act.Framework.Contacts
 
@@ -352,5 +353,36 @@ Public Class ImportTests
         Assert.Equal("MessageBoxForm|You have not assigned any of the form results in this list. There is nothing to import!", opened(0))
         Assert.False(orphans.Visible)
         Assert.Equal(1, Waiting(form, user))
+    End Sub
+
+    ''' <summary>Opens the form's import settings from the main window once for each step, which
+    ''' sets the window before OK is pressed.</summary>
+    Private Function SettingsWindow(ByVal form As AutoFormV2, ParamArray steps As Action(Of Form)()) As List(Of String)
+        Dim queue As New Queue(Of Action(Of Form))(steps)
+        Return Host.Main(Sub(f)
+                             WebFormsV2Host.SelectForm(f, form.Name)
+                             For Each s In steps
+                                 WebFormsV2Host.Menu(f, "mnuEditImportSettings")
+                             Next
+                         End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmImportSettings", Function(f)
+                                      queue.Dequeue()(f)
+                                      Return Click(f, "btnOK")
+                                  End Function}})
+    End Function
+
+    <Fact>
+    Public Sub TheSavedHistoryTypeShowsWhenTheImportSettingsAreReopened()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user, Unique("History type V2 "))
+        Dim shown As String = Nothing
+        Dim opened = SettingsWindow(form, Sub(f)
+                                              WebFormsV2Host.Find(Of CheckBox)(f, "chkCreateHistory").Checked = True
+                                              Dim types = WebFormsV2Host.Find(Of ComboBox)(f, "cboHistoryResults")
+                                              types.SelectedItem = types.Items.Cast(Of Act.Framework.Histories.HistoryType)().Single(Function(t) t.Name = "Meeting Held")
+                                          End Sub, Sub(f) shown = WebFormsV2Host.Find(Of ComboBox)(f, "cboHistoryResults").Text)
+        Assert.Equal({"frmImportSettings", "frmImportSettings", "frmMain"}, opened)
+        Assert.Equal("Meeting Held", shown)
+        Assert.Equal("6", Host.Client.GetImportSettings(form.ID).Data.HistoryID)
     End Sub
 End Class

@@ -52,6 +52,15 @@ Namespace Act.Framework.Histories
         Public ReadOnly Property IsActive As Boolean = True
         Public ReadOnly Property IsUserRecordable As Boolean = True
 
+        ''' <summary>Types from two calls are equal when they are one type (their IDs equal).</summary>
+        Public Overrides Function Equals(ByVal obj As Object) As Boolean
+            Return TypeOf obj Is HistoryType AndAlso CType(obj, HistoryType).HistoryTypeGuid = HistoryTypeGuid
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return HistoryTypeGuid.GetHashCode()
+        End Function
+
         Public Overrides Function ToString() As String
             Return Name
         End Function
