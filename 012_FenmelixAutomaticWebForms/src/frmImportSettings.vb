@@ -315,7 +315,7 @@ Public Class frmImportSettings
             at.isTimeless = chkTimeless.Checked
             at.Duration = CInt(updDuration.Value)
             at.LeadMinutes = LeadMinutes(Math.Max(0, cboLeadTimes.SelectedIndex))
-            at.SchedForID = If(rbActivitySpecificUser.Checked AndAlso cboActivityScheduledFor.SelectedItem IsNot Nothing, CType(cboActivityScheduledFor.SelectedItem, Act.Framework.Users.User).ID.ToString, "")
+            at.SchedForID = If(rbActivitySpecificUser.Checked AndAlso cboActivityScheduledFor.SelectedItem IsNot Nothing, CType(cboActivityScheduledFor.SelectedItem, Act.Framework.Users.User).ID.ToString, Guid.Empty.ToString)
             at.ActivitySeriesID = ""
             ats.ActivityTemplates.Add(at)
         End If

@@ -206,7 +206,7 @@ Partial Public Class frmImportSettings
 
     ''' <summary>The activity (or activity series) the window describes.</summary>
     Private Function ActivityTemplateOfWindow() As ActivityTemplate
-        Dim at As New ActivityTemplate With {.ActivitySeriesID = "", .SchedForID = ""}
+        Dim at As New ActivityTemplate With {.ActivitySeriesID = "", .SchedForID = Guid.Empty.ToString}
         If cboCreationType.SelectedIndex = 1 Then
             If cboActivitySeries.SelectedItem IsNot Nothing Then at.ActivitySeriesID = CType(cboActivitySeries.SelectedItem, Act.Framework.ActivitySeries.ActivitySeries).Key.ToString
             at.DaysAfter = CInt(updActivitySeriesDaysAfterImport.Value)

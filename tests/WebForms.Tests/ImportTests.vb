@@ -2,7 +2,7 @@
 ' form's rules, duplicates (update the one match, skip, or the Duplicate Management window's
 ' choices), the group and history the imported records get, the field map's conversions, and the
 ' trial's quota (a paid account imports beyond it); a child result whose parent is not found,
-' imported under the parent the user picks.
+' imported under the parent the user picks; the default activity made for every result imported.
 Imports Fenmelix.AutomaticWebForms.AutoForms
 Imports Act.Framework.Contacts
 
@@ -199,5 +199,27 @@ Public Class ImportTests
         Finally
             Host.Service.TrialQuota = quota
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub EveryResultImportedGetsTheDefaultActivity()
+        Dim user = Host.Paid(Host.Account())
+        Dim form = ContactForm(user, Unique("Activity form "))
+        Host.Main(Sub(f)
+                      WebFormsHost.SelectForm(f, form.Name)
+                      WebFormsHost.Menu(f, "mnuEditImportSettings")
+                  End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmImportSettings", Function(f)
+                                      WebFormsHost.Find(Of CheckBox)(f, "chkCreateActivity").Checked = True
+                                      WebFormsHost.Find(Of Button)(f, "btnOK").PerformClick()
+                                      Return True
+                                  End Function}})
+        Dim last = Unique("Follow-up")
+        Host.Submit(form, "One", last, "one@example.com")
+        Host.Submit(form, "Two", last, "two@example.com")
+        Host.Import(form)
+        Assert.Equal({"One", "Two"}, Contacts(last).Select(Function(c) c.FirstName).OrderBy(Function(x) x))
+        Assert.All(Contacts(last), Sub(c) Assert.Single(Framework.Activities.GetActivitiesForContact(c, Nothing).Cast(Of Object)()))
+        Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
     End Sub
 End Class

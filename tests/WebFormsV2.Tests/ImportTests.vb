@@ -3,8 +3,8 @@
 ' child result whose parent is not found imported under the parent picked, records uploaded for
 ' validation forms (refused without a link field or for other tables' fields) and the uploads
 ' window, validation results updating their records (skipped once the record is gone), record
-' managers given in turns or by a field's value, and the import settings window reopened (the
-' history type saved shows again).
+' managers given in turns or by a field's value, the import settings window reopened (the
+' history type saved shows again) and its default activity made for every result imported.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 Imports Act.Framework.Contacts
 
@@ -384,5 +384,19 @@ Public Class ImportTests
         Assert.Equal({"frmImportSettings", "frmImportSettings", "frmMain"}, opened)
         Assert.Equal("Meeting Held", shown)
         Assert.Equal("6", Host.Client.GetImportSettings(form.ID).Data.HistoryID)
+    End Sub
+
+    <Fact>
+    Public Sub EveryResultImportedGetsTheDefaultActivity()
+        Dim user = Host.Paid(Host.Account())
+        Dim form = ContactForm(user, Unique("Activity V2 "))
+        SettingsWindow(form, Sub(f) WebFormsV2Host.Find(Of CheckBox)(f, "chkCreateActivity").Checked = True)
+        Dim last = Unique("Follow-up")
+        Host.Submit(form, "One", last)
+        Host.Submit(form, "Two", last)
+        Host.Import(form)
+        Assert.Equal({"One", "Two"}, Contacts(last).Select(Function(c) c.FirstName).OrderBy(Function(x) x))
+        Assert.All(Contacts(last), Sub(c) Assert.Single(Framework.Activities.GetActivitiesForContact(c, Nothing).Cast(Of Object)()))
+        Assert.Equal(0, Waiting(form, user))
     End Sub
 End Class
