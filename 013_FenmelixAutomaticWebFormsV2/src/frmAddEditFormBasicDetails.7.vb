@@ -319,7 +319,7 @@ Partial Public Class frmAddEditFormBasicDetails
     Private Sub LoadFieldLists()
         Dim tt = GetEntityType()
         Dim tableName = If(rbOther.Checked, cboOtherTables.Text, Nothing)
-        cboHiddenFields.MainTypeOfField = If(tt = TableType.tOther_custom_tables, TableType.Opportunity, tt)
+        cboHiddenFields.MainTypeOfField = If(tableName = OPPORTUNITY, TableType.Opportunity, tt)
         cboHiddenFields.CustomTableName = If(tt = TableType.CustomTable, tableName, Nothing)
         cboHiddenFields.SecondaryTables = lstSecondaryRecords.CheckedItems.Cast(Of Object)().Select(Function(x) If(TypeOf x Is CustomTable, DirectCast(x, CustomTable).DisplayName, x.ToString().Substring(1))).ToList()
         cboHiddenFields.Populate2(Plugin.ACTAPPL)

@@ -1,6 +1,7 @@
 ' 013's V2 forms through its windows: the main window listing the account's V2 forms, the form
 ' wizard creating a V2 form on the service and updating it, editing a form's fields from the main
-' window (its fields in the target), an empty name refused.
+' window (its fields in the target), an empty name refused, a custom table's form (its fields page
+' listing the table's own fields).
 Imports Fenmelix.AutomaticWebFormsV2
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
@@ -92,5 +93,27 @@ Public Class FormTests
                                            End Function}})
         Assert.Equal("MessageBoxForm|You need to give the form a name!", opened(0))
         Assert.Equal("P1_Start", page)
+    End Sub
+
+    <Fact>
+    Public Sub ACustomTableFormsFieldsPageListsTheTablesFields()
+        Host.Account()
+        Dim fields As String() = Nothing
+        Dim opened = Host.Main(Sub(f) WebFormsV2Host.Menu(f, "mnuNewForm"), New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmAddEditFormBasicDetails", Function(f)
+                                               WebFormsV2Host.Find(Of TextBox)(f, "txtName").Text = "Stages V2"
+                                               WebFormsV2Host.Find(Of RadioButton)(f, "rbOther").Checked = True
+                                               Dim tables = WebFormsV2Host.Find(Of ComboBox)(f, "cboOtherTables")
+                                               tables.SelectedItem = tables.Items.OfType(Of Fenmelix.ACTExpo.CustomTable)().Single(Function(t) t.DisplayName = "Stage Tracking")
+                                               Click(f, "btnNext")
+                                               WebFormsV2Host.Find(Of RadioButton)(f, "rbParentOpportunity").Checked = True
+                                               WebFormsV2Host.Find(Of ComboBox)(f, "cboReferenceField").SelectedIndex = 0
+                                               Click(f, "btnNext")
+                                               fields = WebFormsV2Host.Find(Of ListBox)(f, "lstSource").Items.Cast(Of Fenmelix.ACTExpo.MultiTableField)().Select(Function(x) x.DisplayName).ToArray()
+                                               Return True
+                                           End Function}})
+        Assert.Equal({"frmAddEditFormBasicDetails", "frmMain"}, opened)
+        Assert.Contains("Stage Tracking | Stage Name", fields)
+        Assert.All(fields, Sub(x) Assert.StartsWith("Stage Tracking | ", x))
     End Sub
 End Class
