@@ -147,7 +147,7 @@ Public Class Plugin
         OppTabCommandText = OppTabIconSettings.GetKeyValue("Command", "Text", OppTabCommandText)
         OppTabShowIconWithoutText = OppTabIconSettings.GetKeyValue("Command", "ShowText", "1") = "0"
         For Each oppTab In OppTabAdded
-            For Each b In oppTab.Controls.OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.OfType(Of ToolStripButton)()).Where(Function(x) x.ToolTipText.EndsWith(" with " & ThisAddon.Name))
+            For Each b In CType(SearchLayout.ControlByType("System.Windows.Forms.ToolStrip", oppTab), ToolStrip).Items.OfType(Of ToolStripButton)().Where(Function(x) x.ToolTipText.EndsWith(" with " & ThisAddon.Name))
                 b.Text = OppTabCommandText
                 b.ToolTipText = OppTabCommandText & " with " & ThisAddon.Name
                 b.DisplayStyle = If(OppTabShowIconWithoutText, ToolStripItemDisplayStyle.Image, ToolStripItemDisplayStyle.ImageAndText)

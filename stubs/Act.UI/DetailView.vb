@@ -51,7 +51,7 @@ Namespace Act.UI
                 Tabs.TabPages.Add(New TabPage.ActTabPage(page.Split(":"c)(0), page.Split(":"c)(1).Replace("_", " ")))
             Next
             ' The Opportunities tab's grid is the host's "theGrid", with its context menu.
-            Dim opportunities = Tabs.TabPages("opportunityTab").Controls("grid")
+            Dim opportunities = Tabs.TabPages("opportunityTab").Controls.Find("grid", True)(0)
             opportunities.Name = "theGrid"
             opportunities.ContextMenu = New ContextMenu({New MenuItem("&New Opportunity...", Sub() ActApplication.Instance?.NewRecord("Opportunity"))})
             If Tabs.TabPages.ContainsKey("groupsTab") Then

@@ -10,14 +10,14 @@ Namespace Act.UI
         Friend Sub New(ByVal view As DetailView)
             Me.View = view
             Dim page = view.Tabs.TabPages("libraryTab")
-            Grid = CType(page.Controls("grid"), Act.Shared.Windows.Forms.ActFlexGrid)
+            Grid = CType(page.Controls.Find("grid", True)(0), Act.Shared.Windows.Forms.ActFlexGrid)
             Grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect
             For Each c In {"AttachmentDisplayName:Name", "AttachmentFileSizeDisplay:Size", "AttachmentFileType:Type", "AttachmentLastModified:Modified", "AttachmentFileName:File"}
                 Grid.Columns.Add(c.Split(":"c)(0), c.Split(":"c)(1))
             Next
             Dim add As New ToolStripDropDownButton("Add Document") With {.Name = "addDocumentButton"}
             add.DropDownItems.Add("File...", Nothing, AddressOf AddFile)
-            CType(page.Controls("toolStrip"), ToolStrip).Items.Add(add)
+            CType(page.Controls.Find("toolStrip", True)(0), ToolStrip).Items.Add(add)
             Grid.ContextMenu = New ContextMenu({New MenuItem("&Open", Sub() If Selected() IsNot Nothing Then Process.Start(CStr(Selected()("AttachmentFileName")))),
                                                 New MenuItem("&Remove", AddressOf Remove)})
             AddHandler view.Tabs.SelectedIndexChanged, Sub() If view.Tabs.SelectedTab Is page Then Fill()

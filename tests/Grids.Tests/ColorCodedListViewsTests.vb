@@ -183,7 +183,7 @@ Public Class ColorCodedListViewsTests
         ' opportunities tab's grid with its default when the grid's data comes.
         CType(Dialogs.SharedField("Fenmelix.ColorCodedListViews.Plugin", "ViewsWithGrid"), Array).SetValue(Nothing, CInt(Fenmelix.ACTExpo.ACTFunctions.ViewType.ContactDetails))
         F.App.ShowDetailView("Contact")
-        Dim tabGrid = CType(F.App.DetailViews("Contact").Tabs.TabPages("opportunityTab").Controls("theGrid"), C1.Win.C1FlexGrid.C1FlexGrid)
+        Dim tabGrid = CType(F.App.DetailViews("Contact").Tabs.TabPages("opportunityTab").Controls.Find("theGrid", True).Single(), C1.Win.C1FlexGrid.C1FlexGrid)
         tabGrid.Columns.Add("Name", "Name")
         tabGrid.DataSource = {"A", "B"}
         Assert.Equal(Color.LightGreen.ToArgb(), tabGrid.GetCellStyle(1, 0).BackColor.ToArgb())

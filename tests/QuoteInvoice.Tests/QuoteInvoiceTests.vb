@@ -47,10 +47,10 @@ Public Class QuoteInvoiceTests
     <Fact>
     Public Sub TheOpportunitiesTabGetsTheButtonAndGridMenuItemWhoseClicksRefuseThisHostAndOpportunitiesChosenInAGridAreMergedWithoutAsking()
         Dim tab = Fixture.App.DetailViews("Contact").Tabs.TabPages("opportunityTab")
-        Dim button = tab.Controls.OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Create Quote or Invoice")
+        Dim button = tab.Controls.Find("toolStrip", True).OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Create Quote or Invoice")
         Assert.Contains("designed to work with", QuoteHost.Messages(Sub() button.PerformClick()).Single())
         ' Its item on the context menu of the tab's grid (theGrid), refused alike.
-        Dim item = tab.Controls("theGrid").ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Name = "QIMOppTab")
+        Dim item = tab.Controls.Find("theGrid", True).Single().ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Name = "QIMOppTab")
         Assert.Equal("Create Quote or Invoice...", item.Text)
         Assert.Contains("designed to work with", QuoteHost.Messages(Sub() item.PerformClick()).Single())
         ' The opportunity list view (the last view type the add-on counts) takes nothing.

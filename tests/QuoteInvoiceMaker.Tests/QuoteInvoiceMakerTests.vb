@@ -156,7 +156,7 @@ Public Class QuoteInvoiceMakerTests
     Public Sub TheOpportunitiesTabGetsTheCommandWhichAsksForAnOpportunityFirst()
         ' (065, loaded beside it for its record chooser, puts its own button after it.)
         Dim tab = Fixture.App.DetailViews("Contact").Tabs.TabPages("opportunityTab")
-        Dim button = tab.Controls.OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)().First(Function(b) b.Text = "Create Quote or Invoice")
+        Dim button = tab.Controls.Find("toolStrip", True).OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)().First(Function(b) b.Text = "Create Quote or Invoice")
         Dim texts As New List(Of String)
         Dim answers As New Dictionary(Of String, Action(Of Form))(Trial)
         answers("MessageBoxForm") = Sub(f) texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
@@ -352,6 +352,7 @@ Public Class QuoteInvoiceMakerTests
             Next
             Assert.EndsWith("\", CStr(QuoteMakerHost.Setting("TEMP_FOLDER_LOCATION")))
             Assert.Equal("Make a quote", QuoteMakerHost.Member("Plugin", "OppTabCommandText"))
+            Assert.Contains(Fixture.App.DetailViews("Contact").Tabs.TabPages("opportunityTab").Controls.Find("toolStrip", True).OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)(), Function(b) b.Text = "Make a quote")
             Assert.Contains("Text=Make a quote", IO.File.ReadAllText(IO.Path.Combine(QuoteMakerHost.Templates, "IconSettings.ini")))
         Finally
             QuoteMakerHost.Setting("CLOSETIMER_DELAY", before)

@@ -37,7 +37,7 @@ Public Class DropboxPluginTests
 
     ''' <summary>The Documents tab's "File (Upload to Dropbox)" item.</summary>
     Private Function UploadItem() As ToolStripItem
-        Dim strip = CType(Host.App.DetailViews("Contact").Tabs.TabPages("libraryTab").Controls("toolStrip"), ToolStrip)
+        Dim strip = CType(Host.App.DetailViews("Contact").Tabs.TabPages("libraryTab").Controls.Find("toolStrip", True).Single(), ToolStrip)
         Return CType(strip.Items("addDocumentButton"), ToolStripDropDownButton).DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Name = "AddToDropbox")
     End Function
 

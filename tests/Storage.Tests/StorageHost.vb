@@ -103,7 +103,7 @@ Public Class StorageHost
         Dim tabs = App.DetailViews("Contact").Tabs
         tabs.SelectedIndex = 0
         tabs.SelectedTab = tabs.TabPages("libraryTab")
-        Return CType(tabs.TabPages("libraryTab").Controls("grid"), Act.Shared.Windows.Forms.ActFlexGrid)
+        Return CType(tabs.TabPages("libraryTab").Controls.Find("grid", True).Single(), Act.Shared.Windows.Forms.ActFlexGrid)
     End Function
 
     ''' <summary>Opens the grid's context menu with the row of that document selected (none: no row), as

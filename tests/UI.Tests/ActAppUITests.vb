@@ -51,12 +51,13 @@ Public Class ActAppUITests
         F.App.ShowDetailView("Contact")
         Dim cv As New ContactDetailsView(F.App.CurrentView)
         Dim history = F.App.DetailViews("Contact").Tabs.TabPages("historyTab")
-        Assert.Same(history, cv.HistoryTab.TheGrid.Parent)
-        Assert.Same(history, cv.HistoryTab.Toolstrip.Parent)
+        ' As in the host, they sit on the tab's own page control, two levels below the tab page.
+        Assert.Same(history, cv.HistoryTab.TheGrid.Parent.Parent)
+        Assert.Same(history, cv.HistoryTab.Toolstrip.Parent.Parent)
         Assert.Same(cv.HistoryTab.Toolstrip, cv.HistoryActTab.Toolstrip)
-        Assert.Equal("notesTab", cv.NotesTab.TheGrid.Parent.Name)
-        Assert.Equal("notesTab", cv.NotesActTab.TheGrid.Parent.Name)
-        Assert.Equal("contactAssociationTab", cv.RelationshipsActTab.Toolstrip.Parent.Name)
+        Assert.Equal("notesTab", cv.NotesTab.TheGrid.Parent.Parent.Name)
+        Assert.Equal("notesTab", cv.NotesActTab.TheGrid.Parent.Parent.Name)
+        Assert.Equal("contactAssociationTab", cv.RelationshipsActTab.Toolstrip.Parent.Parent.Name)
         ' A pair for each page holding a grid, the user tab left out.
         Dim pairs = cv.GridToolStripPairs()
         Assert.Equal(cv.TabControl.TabPages.Count - 1, pairs.Count)

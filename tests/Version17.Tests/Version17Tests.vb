@@ -1,7 +1,8 @@
 ' The launcher started on host v17, which the version checks of 065 (made for v17) and 126 (made for
 ' 2013 to v20) accept, as the host they were made for would: 065's command opens its main window, and
 ' a new opportunity made by the host's new-opportunity command gets 126's first stage in its stage
-' history. (Their refusal of v22 is tested where the launcher runs on the database's version.)
+' history, and 126's stage alerts on contact changes leave the views whole. (Their refusal of v22 is
+' tested where the launcher runs on the database's version.)
 
 <CollectionDefinition("Version17")>
 Public Class Version17Collection
@@ -56,5 +57,22 @@ Public Class Version17Tests
         Dim logged = History().Skip(before).Single()
         Assert.Equal({"1. Prospect", "Standard Sales", opp.Stage.ID.ToString()}, {logged.StageName, logged.ProcessName, logged.StageID})
         Assert.Equal(opp.ID, logged.GetOpportunities(Nothing).Single().ID)
+    End Sub
+
+    <Fact>
+    Public Sub ContactChangesAfterTheContactDetailViewLeaveTheContactListItsToolbarButtons()
+        ' The detail view's load gives 126 its Opportunities tab's grid, whose tab page a contact
+        ' change marks with the contact's worst stage alert.
+        App.ShowDetailView("Contact")
+        Dim first = App.ApplicationState.CurrentContact
+        Try
+            App.ApplicationState.CurrentContact = App.ApplicationState.CurrentContactList.First(Function(c) c IsNot first)
+            App.ShowListView("Contact")
+            Dim bar = App.ListViews("Contact").Controls.Find("Contact List Toolbar", True).OfType(Of DevComponents.DotNetBar.Bar)().Single()
+            Assert.NotNull(bar.Items.Item("act-ui://com.act/application/menu/tools/Excel Quote-Invoice Maker II"))
+        Finally
+            App.ApplicationState.CurrentContact = first
+            App.ShowDetailView("Contact")
+        End Try
     End Sub
 End Class
