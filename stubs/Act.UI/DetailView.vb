@@ -50,10 +50,16 @@ Namespace Act.UI
             For Each page In (pages & " libraryTab:Documents").Split(" "c)
                 Tabs.TabPages.Add(New TabPage.ActTabPage(page.Split(":"c)(0), page.Split(":"c)(1).Replace("_", " ")))
             Next
-            ' The Opportunities tab's grid is the host's "theGrid", with its context menu.
-            Dim opportunities = Tabs.TabPages("opportunityTab").Controls.Find("grid", True)(0)
-            opportunities.Name = "theGrid"
-            opportunities.ContextMenu = New ContextMenu({New MenuItem("&New Opportunity...", Sub() ActApplication.Instance?.NewRecord("Opportunity"))})
+            ' The Opportunities tab's grid is the host's "theGrid", with its context menu: the record's
+            ' opportunities, a row each, read again when the view shows another record or is shown.
+            Opportunities = CType(Tabs.TabPages("opportunityTab").Controls.Find("grid", True)(0), Act.Shared.Windows.Forms.ActFlexGrid)
+            Opportunities.Name = "theGrid"
+            Opportunities.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+            For Each c In {"Name:Opportunity Name", "Stage:Stage", "Status:Status", "ProductTotal:Total", "EstimatedCloseDate:Est. Close Date"}
+                Opportunities.Columns.Add(c.Split(":"c)(0), c.Split(":"c)(1))
+            Next
+            AddHandler VisibleChanged, Sub() If Visible Then FillOpportunities()
+            Opportunities.ContextMenu = New ContextMenu({New MenuItem("&New Opportunity...", Sub() ActApplication.Instance?.NewRecord("Opportunity"))})
             If Tabs.TabPages.ContainsKey("groupsTab") Then
                 Tabs.TabPages("groupsTab").Controls.Clear()
                 For Each part In {"companiesCtrl", "groupsCtrl"}
@@ -67,6 +73,16 @@ Namespace Act.UI
             ' A tab of the layout's own (a user tab) and the layout's context menu.
             Tabs.TabPages.Add(New System.Windows.Forms.TabPage("User Fields") With {.Name = "userFieldsTab"})
             PanelDetail.ContextMenu = New ContextMenu((From t In {"Cu&t", "&Copy", "&Paste", "-", "&Schedule Activity...", "&Record History...", "-", "&Properties..."} Select New MenuItem(t)).ToArray())
+        End Sub
+
+        Private ReadOnly Opportunities As Act.Shared.Windows.Forms.ActFlexGrid
+
+        ''' <summary>Reads the Opportunities tab's grid: the opportunities of the record the view shows.</summary>
+        Private Sub FillOpportunities()
+            Dim fw = ActApplication.Instance?.ActFramework
+            If fw Is Nothing OrElse Not fw.IsLoggedOn OrElse RecordType = "Opportunity" Then Return
+            Dim record = TryCast(CallByName(ActApplication.Instance.ApplicationState, "Current" & RecordType, CallType.Get), Act.Framework.MutableEntities.MutableEntity)
+            If record IsNot Nothing Then Opportunities.DataSource = CallByName(fw.Opportunities, "GetOpportunitiesBy" & RecordType, CallType.Method, record.ID, Nothing)
         End Sub
 
         ''' <summary>The name of the layout the view shows; Nothing until it is loaded.</summary>
@@ -148,6 +164,7 @@ Namespace Act.UI
             Dim manager = CType(BindingContext(list), CurrencyManager)
             Dim index = manager.List.IndexOf(record)
             If index >= 0 Then manager.Position = index
+            FillOpportunities()
         End Sub
 
         ''' <summary>The host's save: each updateable control writes its value into the current record,

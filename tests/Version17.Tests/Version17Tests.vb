@@ -1,8 +1,10 @@
 ' The launcher started on host v17, which the version checks of 065 (made for v17) and 126 (made for
-' 2013 to v20) accept, as the host they were made for would: 065's command opens its main window, and
-' a new opportunity made by the host's new-opportunity command gets 126's first stage in its stage
-' history, and 126's stage alerts on contact changes leave the views whole. (Their refusal of v22 is
-' tested where the launcher runs on the database's version.)
+' 2013 to v20) accept, as the host they were made for would: 065's command opens its main window, its
+' Opportunities tab button merges the opportunity picked in the tab's grid, a new opportunity made by
+' the host's new-opportunity command gets 126's first stage in its stage history, and 126's stage
+' alerts on contact changes leave the views whole. (Their refusal of v22 is tested where the launcher
+' runs on the database's version.) 065's templates and documents go to folders of this run's own
+' (QuoteInvoice.Tests' helpers).
 
 <CollectionDefinition("Version17")>
 Public Class Version17Collection
@@ -69,10 +71,39 @@ Public Class Version17Tests
             App.ApplicationState.CurrentContact = App.ApplicationState.CurrentContactList.First(Function(c) c IsNot first)
             App.ShowListView("Contact")
             Dim bar = App.ListViews("Contact").Controls.Find("Contact List Toolbar", True).OfType(Of DevComponents.DotNetBar.Bar)().Single()
-            Assert.NotNull(bar.Items.Item("act-ui://com.act/application/menu/tools/Excel Quote-Invoice Maker II"))
+            Assert.NotNull(bar.Items.Item(QuoteMaker))
         Finally
             App.ApplicationState.CurrentContact = first
             App.ShowDetailView("Contact")
         End Try
+    End Sub
+
+    Private Const QuoteMaker As String = "act-ui://com.act/application/menu/tools/Excel Quote-Invoice Maker II"
+
+    ''' <summary>065's main window answered: a template of one cell (A1) made and chosen, Excel, not
+    ''' opened, OK; the merged document's cells.</summary>
+    Private Function Quote(ByVal command As Action, ByVal a1 As String) As List(Of String)
+        QuoteHost.Setting("TEMPLATE_FOLDER", IO.Directory.CreateDirectory(IO.Path.Combine(QuoteHost.Documents, "templates")).FullName)
+        QuoteHost.Setting("DOCUMENT_FOLDER", QuoteHost.Documents)
+        QuoteHost.Setting("TEMP_FOLDER_LOCATION", IO.Directory.CreateDirectory(IO.Path.Combine(QuoteHost.Documents, "temp")).FullName & IO.Path.DirectorySeparatorChar)
+        Dim name = Guid.NewGuid().ToString("N") & ".xlsx"
+        QuoteHost.Template(name, New Dictionary(Of String, String) From {{"A1", a1}})
+        Dim opened = ModalWindows.Answer(command, New Dictionary(Of String, Action(Of Form)) From {{"FormMain", Sub(f)
+                                                                                                                     ModalWindows.Find(Of ListBox)(f, "lstTemplates").SelectedItem = name
+                                                                                                                     ModalWindows.Find(Of CheckBox)(f, "chkOpenDocument").Checked = False
+                                                                                                                     ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()
+                                                                                                                 End Sub}})
+        Assert.Contains("MessageBoxForm|The file has been successfully attached to the History tab.", opened)
+        Return QuoteHost.Cells(IO.Path.Combine(QuoteHost.Documents, name))
+    End Function
+
+    <Fact>
+    Public Sub TheQuoteMakersOpportunitiesTabButtonMergesTheOpportunitySelectedInTheTabsGrid()
+        App.ShowDetailView("Contact")
+        Dim page = App.DetailViews("Contact").Tabs.TabPages("opportunityTab")
+        Dim grid = CType(page.Controls.Find("theGrid", True).Single(), C1.Win.C1FlexGrid.C1FlexGrid)
+        grid.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().Single(Function(r) TryCast(r.DataSource, Act.Framework.Opportunities.Opportunity)?.Name = "Demo Corp renewal").Selected = True
+        Dim button = page.Controls.Find("toolStrip", True).OfType(Of ToolStrip)().Single().Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Create Quote or Invoice")
+        Assert.Equal({"Demo Corp renewal"}, Quote(Sub() button.PerformClick(), "[[O:Opportunity Name.Row1]]"))
     End Sub
 End Class
