@@ -398,7 +398,7 @@ Public Class Merge
         Dim currentView As ACTFunctions.ViewType = ACTFunctions.GetCurrentViewType(ACTAPPL)
 
         Select Case currentView
-            Case ACTFunctions.ViewType.Contact
+            Case ACTFunctions.ViewType.Contacts, ACTFunctions.ViewType.Contact
                 ' Contact View
                 Me.Contact = ACTAPPL.ApplicationState.CurrentContact
 
@@ -425,7 +425,7 @@ Public Class Merge
                     bSuccess = GetOpportunitiesFromContact(Me.Contact, Nothing, Me.Products)
                 End If
 
-            Case ACTFunctions.ViewType.Company
+            Case ACTFunctions.ViewType.Companies, ACTFunctions.ViewType.Company
                 ' Company View
                 Me.Company = ACTAPPL.ApplicationState.CurrentCompany
 
@@ -450,7 +450,7 @@ Public Class Merge
                     bSuccess = GetOpportunitiesFromCompany(Me.Company, Nothing, Me.Products)
                 End If
 
-            Case ACTFunctions.ViewType.Group
+            Case ACTFunctions.ViewType.Groups, ACTFunctions.ViewType.Group
                 ' Group View
                 Me.Group = ACTAPPL.ApplicationState.CurrentGroup
 

@@ -1,10 +1,10 @@
 ' The launcher started on host v17, which the version checks of 065 (made for v17) and 126 (made for
-' 2013 to v20) accept, as the host they were made for would: 065's command opens its main window, its
-' Opportunities tab button merges the opportunity picked in the tab's grid, a new opportunity made by
-' the host's new-opportunity command gets 126's first stage in its stage history, and 126's stage
-' alerts on contact changes leave the views whole. (Their refusal of v22 is tested where the launcher
-' runs on the database's version.) 065's templates and documents go to folders of this run's own
-' (QuoteInvoice.Tests' helpers).
+' 2013 to v20) accept, as the host they were made for would: 065's command opens its main window and
+' merges the current record from a list view too, its Opportunities tab button merges the opportunity
+' picked in the tab's grid, a new opportunity made by the host's new-opportunity command gets 126's
+' first stage in its stage history, and 126's stage alerts on contact changes leave the views whole.
+' (Their refusal of v22 is tested where the launcher runs on the database's version.) 065's templates
+' and documents go to folders of this run's own (QuoteInvoice.Tests' helpers).
 
 <CollectionDefinition("Version17")>
 Public Class Version17Collection
@@ -96,6 +96,16 @@ Public Class Version17Tests
         Assert.Contains("MessageBoxForm|The file has been successfully attached to the History tab.", opened)
         Return QuoteHost.Cells(IO.Path.Combine(QuoteHost.Documents, name))
     End Function
+
+    <Fact>
+    Public Sub TheQuoteMakersCommandOnTheContactListMergesTheCurrentContact()
+        App.ShowListView("Contact")
+        Try
+            Assert.Equal({"Quote for " & App.ApplicationState.CurrentContact.FullName}, Quote(Sub() App.RunCommand(QuoteMaker), "Quote for [[C:Contact]]"))
+        Finally
+            App.ShowDetailView("Contact")
+        End Try
+    End Sub
 
     <Fact>
     Public Sub TheQuoteMakersOpportunitiesTabButtonMergesTheOpportunitySelectedInTheTabsGrid()
