@@ -18,6 +18,10 @@ Public Class Launcher
     ''' <summary>Starts the host of a version ("17" or "17.0"), by default the database's (its SchemaVersion; 22 when it has none).</summary>
     Public Shared Function Start(ByVal folder As String, ByVal database As String, ByVal user As String, ByVal password As String, Optional ByVal version As String = Nothing) As Launcher
         ShareByPath(folder)
+        ' This thread is the host's window thread: its context is the launcher's (WindowThreadContext),
+        ' which Windows Forms' own would replace when a control is made.
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowThreadContext())
         Dim host As New Launcher(HostOfVersion(If(version, If(CStr(XDocument.Load(database).Root.@SchemaVersion), "22.0"))))
         Dim types = LoadPartTypes(folder, host.Failures)
         For Each t In types.Where(Function(x) GetType(IPlugin).IsAssignableFrom(x) AndAlso x.IsClass AndAlso Not x.IsAbstract)

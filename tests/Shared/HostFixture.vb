@@ -8,6 +8,8 @@ Public Class HostFixture
 
     Public Shared ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
     Public ReadOnly Host As Launcher
+    ''' <summary>The context the launcher gave its window thread (this one).</summary>
+    Private Shared WindowThread As Threading.SynchronizationContext
 
     Public Sub New()
         Me.New(Nothing)
@@ -15,6 +17,27 @@ Public Class HostFixture
 
     Private Sub New(ByVal version As String)
         Host = Launcher.Start(Folder, IO.Path.Combine(Folder, "ActDemo.pad"), "Chris Huffman", "", version)
+        WindowThread = Threading.SynchronizationContext.Current
+        ' While a test runs, the thread's context is the test runner's: it runs what is posted to it
+        ' (a background worker's end) on a thread of its own, and waits for it after the test. A
+        ' window that a test makes puts Windows Forms' context in its place, as before the launcher
+        ' kept its own; OnWindowThread runs steps on the launcher's.
+        WindowsFormsSynchronizationContext.AutoInstall = True
+    End Sub
+
+    ''' <summary>Runs the steps (windows, web-service calls made while they wait) as on the
+    ''' launcher's window thread: with the context the launcher gave it, which Windows Forms leaves
+    ''' in place, as ActHost.exe runs them.</summary>
+    Public Shared Sub OnWindowThread(ByVal steps As Action)
+        Dim previous = Threading.SynchronizationContext.Current, install = WindowsFormsSynchronizationContext.AutoInstall
+        Threading.SynchronizationContext.SetSynchronizationContext(WindowThread)
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Try
+            steps()
+        Finally
+            WindowsFormsSynchronizationContext.AutoInstall = install
+            Threading.SynchronizationContext.SetSynchronizationContext(previous)
+        End Try
     End Sub
 
     ''' <summary>The launcher started on a host of that version (a fixture has one public constructor).</summary>

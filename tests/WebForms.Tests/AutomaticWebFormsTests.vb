@@ -69,4 +69,43 @@ Public Class AutomaticWebFormsTests
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
         Assert.Equal("MessageBoxForm|1 ACT! record was created successfully.", opened.Last())
     End Sub
+
+    <Fact>
+    Public Sub ARequestTheWindowThreadWaitsForComesBackWhileItsConnectionIsBusy()
+        ' A request begun on the launcher's window thread, which then blocks until the answer (as a
+        ' window's call to the service does), waits inside Mono's HttpWebRequest for the service's one
+        ' connection, held by a form's submission still being sent. That step came back to the
+        ' context the request was begun on: on Windows Forms' own, the blocked window thread, which
+        ' hung until the timeout.
+        Dim form = Host.NewForm(Host.Account(), "Busy", {WebFormsHost.Field("FirstName", "First Name")})
+        Dim url = WebFormsHost.Server.Url & "/form.aspx?ID=" & form.ID
+        Dim point = Net.ServicePointManager.FindServicePoint(New Uri(url))
+        Dim limit = point.ConnectionLimit
+        point.ConnectionLimit = 1
+        Try
+            Dim busy = CType(Net.WebRequest.Create(url), Net.HttpWebRequest)
+            busy.Method = "POST"
+            busy.ContentType = "application/x-www-form-urlencoded"
+            busy.ContentLength = 6
+            Dim body = busy.GetRequestStream()
+            body.Write(Text.Encoding.ASCII.GetBytes("f0="), 0, 3)
+            Dim sent = Threading.Tasks.Task.Run(Sub()
+                                                    Threading.Thread.Sleep(500)
+                                                    body.Write(Text.Encoding.ASCII.GetBytes("Ann"), 0, 3)
+                                                    body.Close()
+                                                    busy.GetResponse().Close()
+                                                End Sub)
+            Dim page As Net.WebResponse = Nothing
+            WebFormsHost.OnWindowThread(Sub()
+                                            Dim request = Net.WebRequest.Create(url)
+                                            Dim answer = request.BeginGetResponse(Nothing, Nothing)
+                                            If answer.AsyncWaitHandle.WaitOne(10000) Then page = request.EndGetResponse(answer)
+                                        End Sub)
+            Assert.NotNull(page)
+            page.Close()
+            sent.Wait()
+        Finally
+            point.ConnectionLimit = limit
+        End Try
+    End Sub
 End Class

@@ -16,14 +16,15 @@ Public Class WebFormsHost
 
     Public Shared ReadOnly Server As WebFormsServer
 
-    ' The server starts before the launcher, whose logon reads the setting that points at it. Windows
-    ' Forms leaves the thread's synchronization context as the helpers set it (OnWindowThread).
+    ' The server starts before the launcher, whose logon reads the setting that points at it.
     Shared Sub New()
-        WindowsFormsSynchronizationContext.AutoInstall = False
         Server = WebFormsServer.Start()
     End Sub
 
     Public Sub New()
+        ' Windows Forms leaves the runner's context in place here also where a test makes a window
+        ' outside OnWindowThread steps, so that the service calls made there don't wait for this thread.
+        WindowsFormsSynchronizationContext.AutoInstall = False
         OnWindowThread(Sub()
                            App.Show()
                            App.ShowDetailView("Contact")
@@ -35,44 +36,6 @@ Public Class WebFormsHost
                            Loop
                        End Sub)
     End Sub
-
-    ''' <summary>Runs the steps (the add-on's windows, its server checks) on this thread with a window
-    ''' thread's context: Windows Forms' own, except that Mono's HttpWebRequest awaits its response
-    ''' without leaving the context, so a SOAP call that a window made and waited for now and then came
-    ''' back to the blocked thread and hung until its timeout (two minutes); those steps go to the
-    ''' thread pool, where .NET runs them.</summary>
-    Public Shared Sub OnWindowThread(ByVal steps As Action)
-        Dim previous = Threading.SynchronizationContext.Current
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowThreadContext())
-        Try
-            steps()
-        Finally
-            Threading.SynchronizationContext.SetSynchronizationContext(previous)
-        End Try
-    End Sub
-
-    Private Class WindowThreadContext
-        Inherits Threading.SynchronizationContext
-        Private ReadOnly Inner As New WindowsFormsSynchronizationContext()
-
-        Public Overrides Sub Post(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
-            Dim runner = TryCast(state, Action)?.Target
-            Dim machine = runner?.GetType().GetField("m_stateMachine", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(runner)
-            If machine IsNot Nothing AndAlso machine.GetType().DeclaringType Is GetType(Net.HttpWebRequest) Then
-                Threading.ThreadPool.QueueUserWorkItem(Sub(x) d(x), state)
-            Else
-                Inner.Post(d, state)
-            End If
-        End Sub
-
-        Public Overrides Sub Send(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
-            Inner.Send(d, state)
-        End Sub
-
-        Public Overrides Function CreateCopy() As Threading.SynchronizationContext
-            Return Me
-        End Function
-    End Class
 
     Public ReadOnly Property Service As AutomaticFormService
         Get
