@@ -217,6 +217,29 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
+    Public Sub AListOfTheContactsRelationshipsStaysEmptyAndTheLauncherGoesOn()
+        ' No SQL Server here, and Mono has no OLE DB: 044's connection for the list is half made and
+        ' throws again when finalized, on the finalizer thread. The launcher's program reports that
+        ' and goes on, as this runner does: its config sets Mono's legacy policy for such exceptions.
+        Dim related As New CopyDataBetweenRecords With {.SourceRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact,
+            .SourceDetailedRecordType = CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Contacts_FromAssociated,
+            .TargetRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact, .SecondColumnFieldName = "_Relationship_",
+            .DoNotAutomaticallyUpdateTargetFields = True}
+        related.FieldDescriptor = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_RECORD_ID", True)
+        Dim view = Fixture.App.DetailViews("Contact")
+        view.PlaceLayoutControl(related)
+        Try
+            Show(0)
+            Assert.Equal(2, related.Columns.Count)
+            Assert.Empty(related.Items)
+        Finally
+            view.PanelDetail.Controls.Remove(related)
+        End Try
+        Dim config = Xml.Linq.XDocument.Load(IO.Path.Combine(HostFixture.Folder, "ActHost.exe.config"))
+        Assert.Equal("1", config.Root.Element("runtime").Element("legacyUnhandledExceptionPolicy").Attribute("enabled").Value)
+    End Sub
+
+    <Fact>
     Public Sub CopiedValuesTakeTheTargetFieldsType()
         Dim number = Fixture.App.ActFramework.Contacts.GetFieldDescriptor("TBL_CONTACT.AGE", True)
         Assert.Equal(42, CopyDataBetweenRecords.FormatDataForFieldWriting(number, "41.6"))
