@@ -69,23 +69,36 @@ Public Class Launcher
     End Sub
 
     ''' <summary>Every type of every assembly in the folder but the host's own (Act.*, ActHost); other
-    ''' libraries hold no plug-in or layout control, so they add nothing.</summary>
+    ''' libraries hold no plug-in or layout control, so they add nothing. A type that can't load (its
+    ''' fields name a class of another add-on's assembly that isn't there) is left out and listed; the
+    ''' rest of its add-on and the other add-ons load.</summary>
     Public Shared Function LoadPartTypes(ByVal folder As String, ByVal failures As List(Of String)) As List(Of Type)
         Dim types As New List(Of Type)
         For Each file In IO.Directory.GetFiles(folder, "*.dll").OrderBy(Function(f) f)
             Dim name = IO.Path.GetFileNameWithoutExtension(file)
             If name.StartsWith("Act.", StringComparison.OrdinalIgnoreCase) OrElse name = "ActHost" Then Continue For
+            Dim found As IEnumerable(Of Type)
             Try
                 Dim asm = Assembly.LoadFrom(file)
                 Try
-                    types.AddRange(asm.GetTypes())
+                    found = asm.GetTypes()
                 Catch ex As ReflectionTypeLoadException
-                    types.AddRange(ex.Types.Where(Function(t) t IsNot Nothing))
+                    found = ex.Types.Where(Function(t) t IsNot Nothing)
                     failures.Add(name & ": " & ex.LoaderExceptions.FirstOrDefault()?.Message)
                 End Try
             Catch ex As Exception
                 failures.Add(name & ": " & ex.Message)
+                Continue For
             End Try
+            For Each t In found
+                Try
+                    ' Mono loads a type's fields when it is first compared with another.
+                    GetType(IPlugin).IsAssignableFrom(t)
+                    types.Add(t)
+                Catch ex As TypeLoadException
+                    failures.Add(t.FullName & ": " & ex.Message)
+                End Try
+            Next
         Next
         Return types
     End Function

@@ -222,4 +222,32 @@ Public Class SalesLookupTests
             Assert.StartsWith("MessageBoxForm|The code is invalid.", SalesLookupHost.Menu(m, "mnuAbout", typed("AB-CD"))(1))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheLauncherStarts008InAFolderWithout016sAssembly()
+        ' The README's one-dialer start leaves 016's assembly out, whose field class some of 008's
+        ' types hold: the launcher's scan (in a domain of its own, on a copy of this folder without
+        ' it) lists those and leaves them out, and 008's plug-in is started as the others are.
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "dialer-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        For Each file In IO.Directory.GetFiles(HostFixture.Folder).Where(Function(x) IO.Path.GetFileName(x) <> "Fenmelix.ClickDialer.dll")
+            IO.File.Copy(file, IO.Path.Combine(folder, IO.Path.GetFileName(file)))
+        Next
+        Dim domain = AppDomain.CreateDomain("dialer", Nothing, New AppDomainSetup With {.ApplicationBase = folder})
+        Try
+            domain.DoCallBack(AddressOf ScanAsTheLauncherDoes)
+            Assert.Contains("Fenmelix.AdvSalesLookupExportReports.Plugin", CType(domain.GetData("plugins"), String()))
+            Assert.Contains(CType(domain.GetData("failures"), String()), Function(x) x.StartsWith("Fenmelix.AdvSalesLookupExportReports.frmSubTotalOptions+FieldFunction: "))
+        Finally
+            AppDomain.Unload(domain)
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    Private Shared Sub ScanAsTheLauncherDoes()
+        Dim failures As New List(Of String)
+        Dim types = ActHost.Launcher.LoadPartTypes(AppDomain.CurrentDomain.BaseDirectory, failures)
+        AppDomain.CurrentDomain.SetData("plugins", types.Where(Function(t) GetType(Act.UI.IPlugin).IsAssignableFrom(t)).Select(Function(t) t.FullName).ToArray())
+        AppDomain.CurrentDomain.SetData("failures", failures.ToArray())
+    End Sub
 End Class
