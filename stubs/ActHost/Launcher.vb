@@ -18,6 +18,10 @@ Public Class Launcher
     ''' <summary>Starts the host of a version ("17" or "17.0"), by default the database's (its SchemaVersion; 22 when it has none).</summary>
     Public Shared Function Start(ByVal folder As String, ByVal database As String, ByVal user As String, ByVal password As String, Optional ByVal version As String = Nothing) As Launcher
         ShareByPath(folder)
+        ' This thread is the host's window thread: its context is the launcher's (WindowThreadContext),
+        ' which Windows Forms' own would replace when a control is made.
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowThreadContext())
         Dim host As New Launcher(HostOfVersion(If(version, If(CStr(XDocument.Load(database).Root.@SchemaVersion), "22.0"))))
         Dim types = LoadPartTypes(folder, host.Failures)
         For Each t In types.Where(Function(x) GetType(IPlugin).IsAssignableFrom(x) AndAlso x.IsClass AndAlso Not x.IsAbstract)
@@ -65,23 +69,36 @@ Public Class Launcher
     End Sub
 
     ''' <summary>Every type of every assembly in the folder but the host's own (Act.*, ActHost); other
-    ''' libraries hold no plug-in or layout control, so they add nothing.</summary>
+    ''' libraries hold no plug-in or layout control, so they add nothing. A type that can't load (its
+    ''' fields name a class of another add-on's assembly that isn't there) is left out and listed; the
+    ''' rest of its add-on and the other add-ons load.</summary>
     Public Shared Function LoadPartTypes(ByVal folder As String, ByVal failures As List(Of String)) As List(Of Type)
         Dim types As New List(Of Type)
         For Each file In IO.Directory.GetFiles(folder, "*.dll").OrderBy(Function(f) f)
             Dim name = IO.Path.GetFileNameWithoutExtension(file)
             If name.StartsWith("Act.", StringComparison.OrdinalIgnoreCase) OrElse name = "ActHost" Then Continue For
+            Dim found As IEnumerable(Of Type)
             Try
                 Dim asm = Assembly.LoadFrom(file)
                 Try
-                    types.AddRange(asm.GetTypes())
+                    found = asm.GetTypes()
                 Catch ex As ReflectionTypeLoadException
-                    types.AddRange(ex.Types.Where(Function(t) t IsNot Nothing))
+                    found = ex.Types.Where(Function(t) t IsNot Nothing)
                     failures.Add(name & ": " & ex.LoaderExceptions.FirstOrDefault()?.Message)
                 End Try
             Catch ex As Exception
                 failures.Add(name & ": " & ex.Message)
+                Continue For
             End Try
+            For Each t In found
+                Try
+                    ' Mono loads a type's fields when it is first compared with another.
+                    GetType(IPlugin).IsAssignableFrom(t)
+                    types.Add(t)
+                Catch ex As TypeLoadException
+                    failures.Add(t.FullName & ": " & ex.Message)
+                End Try
+            Next
         Next
         Return types
     End Function
