@@ -322,6 +322,13 @@ Namespace Act.UI
             MyBase.Dispose(disposing)
         End Sub
 
+        ''' <summary>Under Mono a modal window's ShowDialog sets every other open form's Enabled to False, and
+        ''' to True when it closes, which repaints this window and its layouts and raises their
+        ''' EnabledChanged at each modal round trip. On the host's platform a modal window disables the main
+        ''' window natively, its Enabled, layouts and events untouched; nothing else here sets it.</summary>
+        Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
+        End Sub
+
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
             RaiseEvent UIClosing(Me, EventArgs.Empty)
             If ActFramework.IsLoggedOn Then LogOff()

@@ -43,6 +43,27 @@ Public Class EditModeTests
     End Sub
 
     <Fact>
+    Public Sub AnUnlockFromTheToolbarOutlastsItsTrialWindowAndTypingReachesTheFieldMonitor()
+        Dim changed As New List(Of String)
+        Dim monitor As New Fenmelix.Monitor.TriggerMonitor("EditMode.Tests")
+        AddHandler monitor.ChangeEvent, Sub(ac) changed.Add(ac.Name)
+        Dim toolbar = CType(F.App.Controls.Find("ViewToolbar", True)(0), ToolStrip)
+        ModalWindows.Answer(Sub() toolbar.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Switch to unlock mode").PerformClick())
+        ' Past the second after which a repaint of the layout re-locks it.
+        EditModeHost.Pump(1500)
+        Dim title = F.Box("JOBTITLE"), before = title.Text
+        Assert.True(title.Textbox.Enabled)
+        Try
+            title.Textbox.Focus() : EditModeHost.Pump(50)
+            title.Textbox.Text = "CEO"
+            F.Box("EMAIL").Textbox.Focus() : EditModeHost.Pump(50)
+            Assert.Contains("TBL_CONTACT.JOBTITLE", changed)
+        Finally
+            F.App.ApplicationState.CurrentContact.Fields("TBL_CONTACT.JOBTITLE", True) = before
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ARecordChangeLocksTheLayoutAgain()
         F.DoubleClickLayout()
         Assert.True(F.Box("JOBTITLE").Controls(0).Enabled)
