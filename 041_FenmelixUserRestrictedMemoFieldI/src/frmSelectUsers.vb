@@ -11,7 +11,6 @@ Public Class frmSelectUsers
 	''' </summary>
 	Public ReturnedValue As String = ""
 	Dim bClose As Boolean = False
-	Private ACTFM As New ActFramework()
 
 	Public Sub New(ByVal Alreadyselected As String)
 		MyBase.New()

@@ -9,7 +9,8 @@ Module Dialogs
         Dim seen As New List(Of Form)
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
-                                       For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible AndAlso Not seen.Contains(x)).ToList()
+                                       ' Only the last one opened, which a user can reach (Mono shows a window before its Load, which may open another).
+                                       For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).Reverse().Take(1).Where(Function(x) Not seen.Contains(x)).ToList()
                                            Dim a = answers.FirstOrDefault(Function(p) p.Key = f.GetType().Name)
                                            seen.Add(f)
                                            If a.Value Is Nothing Then f.Close() Else f.BeginInvoke(Sub() a.Value.Invoke(f))

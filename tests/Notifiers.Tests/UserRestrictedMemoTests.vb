@@ -105,6 +105,38 @@ Public Class UserRestrictedMemoTests
     End Sub
 
     <Fact>
+    Public Sub AUserWithAPasswordLogsOnInTheLogonWindowAndPicksTheAuthorisedUsers()
+        Dim app = Fixture.App, database = IO.Path.Combine(HostFixture.Folder, "ActDemo.pad")
+        Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
+        app.LogOff() : app.LogOn(database, "Allison Mikola", "secret")
+        Dim box As New UserRestrictedMemoFieldInfoBar With {.AuthorizedUsers = "|ALLISON MIKOLA|", .LayoutType = MyControlDesigner.LayoutType.Contact,
+            .ContactFieldDescriptor = app.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_LINKS", True)}
+        Try
+            app.DetailViews("Contact").PlaceLayoutControl(box)
+            Dim offered As String() = Nothing
+            Dim seen = Answer(Sub() box.EditAuthorizedUsers = True,
+                              [When]("FormLogon", Sub(f)
+                                                      Find(Of TextBox)(f, "txtPassword").Text = "secret"
+                                                      Find(Of Button)(f, "btnOK").PerformClick()
+                                                  End Sub),
+                              [When]("frmSelectUsers", Sub(f)
+                                                           Dim list = Find(Of CheckedListBox)(f, "ListBox1")
+                                                           offered = list.Items.Cast(Of Act.Framework.Users.User)().Select(Function(u) u.DisplayName).ToArray()
+                                                           For i = 0 To list.Items.Count - 1
+                                                               If offered(i) = "Brian Dunn" Then list.SetItemChecked(i, True)
+                                                           Next
+                                                           Find(Of Button)(f, "btnOK").PerformClick()
+                                                       End Sub))
+            Assert.Equal({"FormLogon", "frmSelectUsers"}, seen)
+            Assert.Equal({"Chris Huffman", "Allison Mikola", "Brian Dunn"}, offered)
+            Assert.Equal("|ALLISON MIKOLA||BRIAN DUNN|", box.AuthorizedUsers)
+        Finally
+            box.Parent?.Controls.Remove(box) : box.Dispose()
+            app.LogOff() : app.LogOn(database, "Chris Huffman", "")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RightClickOffersHelpWithManualAndAbout()
         Show(0)
         Dim menu = MenuOf(Launched, Launched)
