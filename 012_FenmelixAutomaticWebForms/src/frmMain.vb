@@ -90,6 +90,14 @@ Public Class frmMain
             'get forms in this database and server
             ItemToSelectName = FormToSelect
             ToggleToolStripLabel(True)
+            ' Lists and labels are cleared first, on the window's thread (Mono laid the link out on
+            ' both threads when the worker cleared it), so a failed connection leaves them empty.
+            Me.cboForms.Items.Clear()
+            Me.existingFormNames.Clear()
+            Me.existingFormSeriesNames.Clear()
+            Me.lnkURL.Text = ""
+            Me.lbLastImportDate.Text = ""
+            currentLastSession = Nothing
             Me.bgwGetForms.RunWorkerAsync()
         End If
     End Sub
@@ -239,18 +247,7 @@ Public Class frmMain
 
 #End Region
 
-    ''' <summary>
-    ''' Lists and labels are cleared first, so a failed connection leaves an empty combo and empty
-    ''' name lists.
-    ''' </summary>
     Private Sub bgwGetForms_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwGetForms.DoWork
-        Me.cboForms.Items.Clear()
-        Me.existingFormNames.Clear()
-        Me.existingFormSeriesNames.Clear()
-        Me.lnkURL.Text = ""
-        Me.lbLastImportDate.Text = ""
-        currentLastSession = Nothing
-
         'connect to the server
         If ServiceClient Is Nothing Then
             Exit Sub
@@ -285,6 +282,8 @@ Public Class frmMain
             ' lets FormClosing save LASTFORM again.
             notConnected = False
 
+            ' The list is filled and selected on the window's thread, where the selection sets the link.
+            Invoke(New MethodInvoker(Sub()
             If existingForms IsNot Nothing Then
                 ' The no-form panel depends only on the form count. It is shown even when series
                 ' exist, and left unchanged when the list is Nothing.
@@ -327,6 +326,7 @@ Public Class frmMain
                 End If
 
             End If
+                                     End Sub))
 
         End If
     End Sub
