@@ -4,7 +4,7 @@
 ' validation forms (refused without a link field or for other tables' fields) and the uploads
 ' window, validation results updating their records (skipped once the record is gone), record
 ' managers given in turns or by a field's value, the import settings window reopened (the
-' history type saved shows again) and its default activity made for every result imported.
+' history type saved shows again, and imports record it) and its default activity made for every result imported.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 Imports Act.Framework.Contacts
 
@@ -372,18 +372,22 @@ Public Class ImportTests
     End Function
 
     <Fact>
-    Public Sub TheSavedHistoryTypeShowsWhenTheImportSettingsAreReopened()
+    Public Sub TheSavedHistoryTypeShowsWhenTheImportSettingsAreReopenedAndTheImportRecordsIt()
         Dim user = Host.Account()
         Dim form = ContactForm(user, Unique("History type V2 "))
         Dim shown As String = Nothing
+        ' A result that is not the first of its activity type.
         Dim opened = SettingsWindow(form, Sub(f)
                                               WebFormsV2Host.Find(Of CheckBox)(f, "chkCreateHistory").Checked = True
                                               Dim types = WebFormsV2Host.Find(Of ComboBox)(f, "cboHistoryResults")
-                                              types.SelectedItem = types.Items.Cast(Of Act.Framework.Histories.HistoryType)().Single(Function(t) t.Name = "Meeting Held")
+                                              types.SelectedItem = types.Items.Cast(Of Act.Framework.Histories.HistoryType)().Single(Function(t) t.Name = "Call Completed")
                                           End Sub, Sub(f) shown = WebFormsV2Host.Find(Of ComboBox)(f, "cboHistoryResults").Text)
         Assert.Equal({"frmImportSettings", "frmImportSettings", "frmMain"}, opened)
-        Assert.Equal("Meeting Held", shown)
-        Assert.Equal("6", Host.Client.GetImportSettings(form.ID).Data.HistoryID)
+        Assert.Equal("Call Completed", shown)
+        Dim last = Unique("Called")
+        Host.Submit(form, "Cora", last)
+        Host.Import(form)
+        Assert.Equal({"Call Completed"}, Framework.Histories.GetHistories(Nothing, Contacts(last).Single(), Nothing, True).Cast(Of Act.Framework.Histories.History)().Select(Function(h) h.HistoryType.Name))
     End Sub
 
     <Fact>

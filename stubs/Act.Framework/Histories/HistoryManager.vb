@@ -8,11 +8,11 @@ Namespace Act.Framework.Histories
             Me.Framework = framework
         End Sub
 
-        ''' <summary>The history types (results) of each activity type, in the order offered.</summary>
+        ''' <summary>The history types (results) of each activity type, in the order offered, each with its own number.</summary>
         Public Shared Function GetHistoryTypes() As HistoryType()
-            Return {New HistoryType("Call Attempted", "Call"), New HistoryType("Call Completed", "Call", True), New HistoryType("Call Left Message", "Call"),
-                    New HistoryType("Call Received", "Call"), New HistoryType("Meeting Held", "Meeting", True), New HistoryType("Meeting Not Held", "Meeting"),
-                    New HistoryType("To-do Done", "To-do", True), New HistoryType("To-do Not Done", "To-do"),
+            Return {New HistoryType("Call Attempted", "Call", id:=2), New HistoryType("Call Completed", "Call", True, 1), New HistoryType("Call Left Message", "Call", id:=3),
+                    New HistoryType("Call Received", "Call", id:=4), New HistoryType("Meeting Held", "Meeting", True, 6), New HistoryType("Meeting Not Held", "Meeting", id:=5),
+                    New HistoryType("To-do Done", "To-do", True, 7), New HistoryType("To-do Not Done", "To-do", id:=8),
                     New HistoryType("E-mail Sent", id:=16), New HistoryType("E-mail Not Sent", id:=17)}
         End Function
 

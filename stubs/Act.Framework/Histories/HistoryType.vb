@@ -9,28 +9,21 @@ Namespace Act.Framework.Histories
         ''' <summary>The result that clearing an activity of its type records unless another is chosen.</summary>
         Public ReadOnly Property IsDefault As Boolean
 
-        ''' <summary>The number of a kind of the host's own (an e-mail sent), 0 for a result of an activity type.</summary>
-        Private ReadOnly Id As Integer
+        ''' <summary>Its own number, which the add-ons save a type by and find it again by (16 for an
+        ''' e-mail sent; 0 for a type of the host's own records).</summary>
+        Public ReadOnly Property HistoryTypeId As Integer
 
         Public Sub New(ByVal name As String, Optional ByVal activityTypeName As String = Nothing, Optional ByVal isDefault As Boolean = False, Optional ByVal id As Integer = 0)
             Me.Name = name
-            Me.Id = id
+            HistoryTypeId = id
             Me.ActivityTypeName = activityTypeName
             Me.IsDefault = isDefault
         End Sub
 
-        ''' <summary>The kind of history it records: 1 for a call, 6 for a meeting, 7 for a to-do (0 for a note), 16 for an e-mail sent.</summary>
-        Public ReadOnly Property HistoryTypeId As Integer
-            Get
-                If Id <> 0 Then Return Id
-                Return If(ActivityTypeName = "Call", 1, If(ActivityTypeName = "Meeting", 6, If(ActivityTypeName = "To-do", 7, 0)))
-            End Get
-        End Property
-
-        ''' <summary>The number of the activity type it is a result of (its HistoryTypeId).</summary>
+        ''' <summary>The number of the activity type it is a result of (its ActivityTypeId in the database's activity types), 0 for none.</summary>
         Public ReadOnly Property ActivityTypeID As Integer
             Get
-                Return HistoryTypeId
+                Return If(ActFramework.LastLogOn?.Activities.GetActivityType(ActivityTypeName)?.ActivityTypeId, 0)
             End Get
         End Property
         ''' <summary>Its unique ID; the stand-in makes it from the name, so it stays between logons.</summary>
