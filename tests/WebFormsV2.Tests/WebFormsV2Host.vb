@@ -263,6 +263,9 @@ Public Class WebFormsV2Host
     ''' <summary>Opens the add-on's main window through its command and, once it has loaded, runs the
     ''' steps on it (their windows answered as given); returns the windows answered.</summary>
     Public Function Main(ByVal steps As Action(Of Form), Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
+        ' A server check the add-on started itself replaces and opens its service client on its worker;
+        ' the window's load opening that client at the same time fails under Mono (no lock there).
+        ChecksEnded()
         Dim all = If(answers, New Dictionary(Of String, Func(Of Form, Boolean)))
         all("frmMain") = Function(f)
                              If Not Loaded(f) Then Return False
