@@ -9,7 +9,6 @@ Friend Module Module1
 	Public cAppVersion As String = "4.4.0"
 	Public cSoftwareCode As String = "NPC"
 	Public cTrialDays As Integer = 21
-  Public ACTFM As New ActFramework
   Public fACTdbFile As FileInfoExt
   Public Bug As Boolean
 

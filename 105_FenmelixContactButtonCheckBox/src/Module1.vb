@@ -32,7 +32,20 @@ Public Module Module1
 #End Region
 
 #Region "ACTFM"
-    Public ACTFM As New ActFramework
+    Private m_ACTFM As New ActFramework
+    ''' <summary>
+    ''' The framework of every part on these globals, which FormLogon logs on. A designer drops it
+    ''' (Nothing) after its pick; the next reader gets a new one.
+    ''' </summary>
+    Public Property ACTFM As ActFramework
+        Get
+            If m_ACTFM Is Nothing Then m_ACTFM = New ActFramework
+            Return m_ACTFM
+        End Get
+        Set(ByVal value As ActFramework)
+            m_ACTFM = value
+        End Set
+    End Property
 #End Region
 
 #Region "DB Data Storage"

@@ -1,6 +1,7 @@
 ' 046 GroupNotifier: the icon of the first condition a field of the current group meets; designer
 ' asks the group field and adds its caption; right-click menu.
 Imports ActHost
+Imports Microsoft.Win32
 Imports Fenmelix.GroupNotifier.CustomComponent
 
 <Collection("Host")>
@@ -67,6 +68,56 @@ Public Class GroupNotifierTests
             Assert.Equal(d.Control.Left - 20, caption.Right)
         Finally
             d.Surface.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Logs the host on as the user, with a notifier (036) and a group notifier placed on the
+    ''' group layout reading the pack's logon details, as the layouts of that session do.</summary>
+    Private Sub SessionOf(ByVal user As String, ByVal password As String)
+        Dim app = Fixture.App
+        Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
+        app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), user, password)
+        Dim category = app.ActFramework.Groups.GetGroupFieldDescriptor("TBL_GROUP.CATEGORY", True)
+        For Each placed As Control In {New Fenmelix.Notifier.CustomComponent.Notifier With {.LayoutType = Fenmelix.Notifier.CustomComponent.MyControlDesigner.LayoutType.Group, .GroupFieldDescriptor = category},
+                                       New GroupNotifier With {.GroupFieldDescriptor = category}}
+            app.DetailViews("Group").PlaceLayoutControl(placed)
+            Shown(1)
+            placed.Parent.Controls.Remove(placed) : placed.Dispose()
+        Next
+    End Sub
+
+    ''' <summary>The notifier's and the group notifier's field pickers ask her password in the pack's
+    ''' logon window and list the fields of the framework it logged on (the notifier's designer drops it
+    ''' after its pick).</summary>
+    <Fact>
+    Public Sub AUserWithAPasswordLogsOnInEachPickersLogonWindowAndPicksTheField()
+        Dim password = [When]("FormLogon", Sub(f)
+                                               Find(Of TextBox)(f, "txtPassword").Text = "secret"
+                                               Find(Of Button)(f, "btnOK").PerformClick()
+                                           End Sub)
+        Dim offered As New List(Of String())
+        Dim category = [When]("FrmFields", Sub(f)
+                                               Dim list = Find(Of ListBox)(f, "ListBox1")
+                                               offered.Add(list.Items.Cast(Of Object)().Select(Function(x) x.ToString()).ToArray())
+                                               list.SelectedItem = list.Items.Cast(Of Object)().FirstOrDefault(Function(x) x.ToString() = "Category")
+                                               Find(Of Button)(f, "btnOK").PerformClick()
+                                           End Sub)
+        Dim notifier As LayoutDesigner = Nothing, group As LayoutDesigner = Nothing
+        SessionOf("Allison Mikola", "secret")
+        Try
+            Dim seen = Answer(Sub() notifier = New LayoutDesigner(GetType(Fenmelix.Notifier.CustomComponent.Notifier)),
+                              [When]("frmChooseLayoutType", Sub(f)
+                                                                Find(Of RadioButton)(f, "rbGroup").Checked = True
+                                                                Find(Of Button)(f, "btnOK").PerformClick()
+                                                            End Sub), password, category)
+            seen.AddRange(Answer(Sub() group = New LayoutDesigner(GetType(GroupNotifier)), password, category))
+            Assert.Equal({"frmChooseLayoutType", "FormLogon", "FrmFields", "FormLogon", "FrmFields"}, seen)
+            Assert.All(offered, Sub(fields) Assert.Equal({"Category", "Created", "Description", "Group"}, fields))
+            Assert.Equal("Category", CType(notifier.Control, Fenmelix.Notifier.CustomComponent.Notifier).GroupFieldDescriptor.DisplayName)
+            Assert.Equal("Category", CType(group.Control, GroupNotifier).GroupFieldDescriptor.DisplayName)
+        Finally
+            notifier?.Surface.Dispose() : group?.Surface.Dispose()
+            SessionOf("Chris Huffman", "")
         End Try
     End Sub
 
