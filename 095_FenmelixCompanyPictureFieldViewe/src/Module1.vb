@@ -25,7 +25,12 @@ Module Module1
     Public cSoftwareCode As String = "PVP" 'THIS MUST STAY CONSTANT
     Public cTrialDays As Integer = 21 '< ********** TRIAL LENGTH
 
-    Public ACTFM As New Act.Framework.ActFramework
+    ''' <summary>The General Pack's framework, which its logon window (FormLogon) logs on.</summary>
+    Public ReadOnly Property ACTFM As Act.Framework.ActFramework
+        Get
+            Return Fenmelix.Contact_ButtonCheckBox.Module1.ACTFM
+        End Get
+    End Property
 
     Public cAppKey As String = "Software\Fenmelix\" + cAppName
     Public cPluginKey As String = "Software\Fenmelix\Advanced Layout Tools"

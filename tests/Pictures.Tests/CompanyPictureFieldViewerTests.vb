@@ -106,6 +106,29 @@ Public Class CompanyPictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub AUserWithAPasswordLogsOnInTheLogonWindowAndPicksThePictureFields()
+        Dim bound = {"CompanyFieldDescriptor", "Field0", "Field1"}
+        LogOnAs(Fixture.App, "Allison Mikola", "secret", Launched, "Company", bound)
+        Dim d = Fixture.Designer(Viewer)
+        Try
+            Dim offered As String() = Nothing
+            Run("FormLogon", AddressOf EnterPassword,
+                Sub() Run("FrmFields", Sub(f)
+                                           Dim source = Find(Of ListBox)(f, "lstSource")
+                                           offered = source.Items.Cast(Of Object)().Select(Function(x) x.ToString()).ToArray()
+                                           source.SelectedIndex = Array.IndexOf(offered, "Building")
+                                           Find(Of Button)(f, "btnAdd").PerformClick()
+                                           Find(Of Button)(f, "btnOK").PerformClick()
+                                       End Sub, Sub() Paint(d.Control), Function(f) Find(Of ListBox)(f, "lstSource").Items.Count > 0))
+            Assert.Equal({"Building", "Logo"}, offered)
+            Assert.Equal("Building", CObj(d.Control).Field0.ToString())
+        Finally
+            d.Surface.Dispose()
+            LogOnAs(Fixture.App, "Chris Huffman", "", Launched, "Company", bound)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EntriesOfFieldsNotShownAreDroppedFromTheField()
         Show("^^TBL_COMPANY.OLD" & vbTab & "x" & vbTab & "0|TBL_COMPANY.LOGO" & vbTab & "Mine" & vbTab & "1")
         Assert.Equal("^^TBL_COMPANY.LOGO" & vbTab & "Mine" & vbTab & "1|TBL_COMPANY.BUILDING" & vbTab & vbTab & "0", Titles)

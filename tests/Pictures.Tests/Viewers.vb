@@ -54,4 +54,19 @@ Module Viewers
         view.PlaceLayoutControl(placed)
         Return placed
     End Function
+
+    ''' <summary>Logs the host on as the user and has a viewer like the launched one, placed on the
+    ''' layout and removed, read the pack's logon details in that session, as a session's layouts do.</summary>
+    Public Sub LogOnAs(ByVal app As Act.UI.ActApplication, ByVal user As String, ByVal password As String, ByVal launched As Control, ByVal view As String, ByVal ParamArray bound As String())
+        Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
+        app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), user, password)
+        Dim placed = PlaceLike(launched, app.DetailViews(view), bound)
+        placed.Parent.Controls.Remove(placed) : placed.Dispose()
+    End Sub
+
+    ''' <summary>Answers the pack's logon window with Allison Mikola's password.</summary>
+    Public Sub EnterPassword(ByVal logon As Form)
+        Find(Of TextBox)(logon, "txtPassword").Text = "secret"
+        Find(Of Button)(logon, "btnOK").PerformClick()
+    End Sub
 End Module
