@@ -15,10 +15,6 @@ Public Class FrmPictureFields
     Dim bClose As Boolean = False
     Dim m_OrigFields() As DBFieldDescriptor
     Dim _LayoutType As CustomComponent.MyControlDesigner.LayoutType
-    ''' <summary>
-    ''' This form has its own framework instance, which Load logs on and Closed logs off.
-    ''' </summary>
-    Dim ACTFM As New ActFramework
 
     Public Sub New(ByVal LayoutType As CustomComponent.MyControlDesigner.LayoutType)
         MyBase.New()
@@ -111,7 +107,7 @@ Public Class FrmPictureFields
     End Sub
 
     ''' <summary>
-    ''' Same logon flow as FrmFields, run against the instance declared on this form.
+    ''' Same logon flow as FrmFields.
     ''' </summary>
     Private Function LogonFM(ByVal DBName As FileInfoExt, ByVal DBPath As String, ByVal User As String, ByVal Password As String) As Boolean
 

@@ -115,6 +115,14 @@ Public Module Module1
     End Property
     Public ExpReg As New FenmelixRegistrationInfo(1, 11, 2, "6,4,3,?,1,7,9,2,8,?,7", "PICTUREFIELDVIEWER")
     Public Log As clsTraceLog
-    Public ACTFM As Act.Framework.ActFramework
+    ''' <summary>The General Pack's framework, which its logon window (FormLogon) logs on.</summary>
+    Public Property ACTFM As Act.Framework.ActFramework
+        Get
+            Return Fenmelix.Contact_ButtonCheckBox.Module1.ACTFM
+        End Get
+        Set(ByVal value As Act.Framework.ActFramework)
+            Fenmelix.Contact_ButtonCheckBox.Module1.ACTFM = value
+        End Set
+    End Property
     Public Declare Function LockWindowUpdate Lib "user32" (ByVal Hwnd As Integer) As Integer
 End Module

@@ -101,6 +101,39 @@ Public Class PictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub AUserWithAPasswordLogsOnInTheLogonWindowAndPicksTheFields()
+        Dim bound = {"LayoutType", "ContactFieldDescriptor", "PictureFields"}
+        LogOnAs(Fixture.App, "Allison Mikola", "secret", Launched, "Contact", bound)
+        Dim d As ActHost.LayoutDesigner = Nothing
+        Try
+            ' The picture fields' window logs on again; the logon window it opens is closed.
+            Run("frmChooseLayoutType", Sub(f)
+                                           Find(Of RadioButton)(f, "rbContact").Checked = True
+                                           Find(Of Button)(f, "btnOK").PerformClick()
+                                       End Sub,
+                Sub() Run("FormLogon", AddressOf EnterPassword,
+                Sub() Run("FrmFields", Sub(f)
+                                           Dim l = Find(Of ListBox)(f, "ListBox1")
+                                           l.SelectedIndex = l.Items.Cast(Of Object)().Select(Function(o) o.ToString()).ToList().IndexOf("Links")
+                                           Find(Of Button)(f, "btnOK").PerformClick()
+                                       End Sub,
+                Sub() Run("FrmPictureFields", Sub(f)
+                                                  Dim source = Find(Of ListBox)(f, "lstSource")
+                                                  source.SelectedIndex = source.Items.Cast(Of Object)().Select(Function(o) o.ToString()).ToList().IndexOf("Signature")
+                                                  Find(Of Button)(f, "btnAdd").PerformClick()
+                                                  Find(Of Button)(f, "btnOK").PerformClick()
+                                              End Sub, Sub() d = Fixture.Designer(Viewer), Function(f) Find(Of ListBox)(f, "lstSource").Items.Count > 0),
+                          Function(f) Find(Of ListBox)(f, "ListBox1").Items.Count > 0)))
+            Dim placed As Object = d.Control
+            Assert.Equal("Links", placed.ContactFieldDescriptor.ToString())
+            Assert.Equal({"TBL_CONTACT.SIGNATURE"}, CType(placed.PictureFields, IEnumerable(Of String)).ToArray())
+        Finally
+            If d IsNot Nothing Then d.Surface.Dispose()
+            LogOnAs(Fixture.App, "Chris Huffman", "", Launched, "Contact", bound)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OnceTheTrialIsOverPicturesAreWithheld()
         WithTrialOver("PVP", Sub()
                                  Dim placed As Object = PlaceLike(Launched, Fixture.App.DetailViews("Contact"), "LayoutType", "ContactFieldDescriptor", "PictureFields")
