@@ -188,13 +188,21 @@ Public Class MailChimpIIITests
         Assert.Equal({"EMAIL", "FNAME"}, Host.List("Newsletter").FieldMap.Keys.Select(Function(k) k.Tag).OrderBy(Function(t) t))
     End Sub
 
-    ''' <summary>Runs a batch of the list's and waits for its monitor to see it finished (at most 30 s).</summary>
+    ''' <summary>Runs a batch of the list's and waits for its monitor to see it finished (at most 30 s). The
+    ''' monitor's tick comes back to this thread after its await, as to the host's window thread, so the
+    ''' batch's log line is written when the wait ends.</summary>
     Private Function RunBatch(ByVal l As SupraList, ByVal item As BatchMonitorItem, ByVal folder As String) As BatchEventArgs
         Dim done As BatchEventArgs = Nothing
-        Dim monitor As New BatchMonitor("Members", l.Manager, folder)
-        monitor.Items.Add(item)
-        AddHandler monitor.OperationCompleted, Sub(s, e) done = e
-        MailChimpIIIHost.WaitFor(Function() done IsNot Nothing)
+        Dim previous = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Try
+            Dim monitor As New BatchMonitor("Members", l.Manager, folder)
+            monitor.Items.Add(item)
+            AddHandler monitor.OperationCompleted, Sub(s, e) done = e
+            MailChimpIIIHost.WaitFor(Function() done IsNot Nothing)
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(previous)
+        End Try
         Return done
     End Function
 
