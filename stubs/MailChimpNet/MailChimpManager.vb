@@ -116,7 +116,8 @@ Namespace Mailchimp.Net.Core
             Dim r = CType(WebRequest.Create(Options.BaseUrl & path), HttpWebRequest)
             r.Method = method
             r.Headers("Authorization") = "Basic " & Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("anystring:" & Options.ApiKey))
-            r.KeepAlive = False
+            ' The connection is kept alive (HTTP's default): on one that is not, Mono closes it once it has read
+            ' an answer without content, now and then before its own write of the request ended ("operation aborted").
             If body Is Nothing AndAlso method <> "GET" AndAlso method <> "DELETE" Then r.ContentLength = 0
             If body IsNot Nothing Then
                 r.ContentType = "application/json"
