@@ -6,14 +6,16 @@ Imports Fenmelix.ACTExpo
 Public Module Dialogs
     ''' <summary>Runs a command and answers each modal window that opens meanwhile, from a timer of the
     ''' UI thread as a user would: by the action given for its type name, else by closing it. Returns
-    ''' the type names of the windows in the order they opened.</summary>
+    ''' the type names of the windows in the order they were answered.</summary>
     Public Function Answering(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
         Dim opened As New List(Of String)
         Dim failure As Exception = Nothing
         Dim seen As New List(Of Form)
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
-                                       For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible AndAlso Not seen.Contains(x)).ToList()
+                                       ' The newest window first, one a tick: one opened by another's Load is answered before
+                                       ' that one, which under Mono is visible while it still loads.
+                                       For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible AndAlso Not seen.Contains(x)).Reverse().Take(1).ToList()
                                            seen.Add(f) : opened.Add(f.GetType().Name)
                                            Try
                                                If answers IsNot Nothing AndAlso answers.ContainsKey(f.GetType().Name) Then answers(f.GetType().Name)(f)

@@ -108,4 +108,35 @@ Public Class OpenDocumentTests
             designer.Surface.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AUserWithAPasswordLogsOnInTheDesignersLogonWindowAndPicksAField()
+        Dim app = Fixture.Host.App
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
+        app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Allison Mikola", "secret")
+        ' The add-on reads who is logged on at its first designer use in the session.
+        GetType(OpenDocument).Assembly.GetType("Fenmelix.OpenDocument.Module1").GetField("sDatabasePath").SetValue(Nothing, "")
+        Dim designer As LayoutDesigner = Nothing
+        Try
+            Dim seen = Shown(Sub() designer = New LayoutDesigner(GetType(OpenDocument)), New Dictionary(Of String, Action(Of Form)) From {
+                {"frmChooseLayoutType", Sub(f)
+                                            Find(Of RadioButton)(f, "rbContact").Checked = True
+                                            Find(Of Button)(f, "btnOK").PerformClick()
+                                        End Sub},
+                {"FormLogon", Sub(f)
+                                  Find(Of TextBox)(f, "txtPassword").Text = "secret"
+                                  Find(Of Button)(f, "btnOK").PerformClick()
+                              End Sub},
+                {"FrmFields", Sub(f)
+                                  Dim list = Find(Of ListBox)(f, "ListBox1")
+                                  list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Document")
+                                  Find(Of Button)(f, "btnOK").PerformClick()
+                              End Sub}})
+            Assert.Equal({"frmChooseLayoutType", "FormLogon", "FrmFields"}, seen)
+            Assert.Equal("Document", CType(designer.Control, OpenDocument).ContactFieldDescriptor.DisplayName)
+        Finally
+            If designer IsNot Nothing Then designer.Surface.Dispose()
+            app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "")
+        End Try
+    End Sub
 End Class
