@@ -11,15 +11,6 @@ Module Module1
     Public sCurrentUserName As String
     Public fACTdbFile As FileInfoExt
     Public Bug As Boolean
-    ''' <summary>The General Pack's framework, which its logon window (FormLogon) logs on.</summary>
-    Public Property ACTFM As Act.Framework.ActFramework
-        Get
-            Return Fenmelix.Contact_ButtonCheckBox.Module1.ACTFM
-        End Get
-        Set(ByVal value As Act.Framework.ActFramework)
-            Fenmelix.Contact_ButtonCheckBox.Module1.ACTFM = value
-        End Set
-    End Property
 
     Public Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As IntPtr, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
