@@ -112,8 +112,7 @@ Public Class OpenDocumentTests
     <Fact>
     Public Sub AUserWithAPasswordLogsOnInTheDesignersLogonWindowAndPicksAField()
         Dim app = Fixture.Host.App
-        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
-        app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Allison Mikola", "secret")
+        HostFixture.LogOnAs(app, "Allison Mikola", "secret")
         ' The add-on reads who is logged on at its first designer use in the session.
         GetType(OpenDocument).Assembly.GetType("Fenmelix.OpenDocument.Module1").GetField("sDatabasePath").SetValue(Nothing, "")
         Dim designer As LayoutDesigner = Nothing
@@ -136,7 +135,7 @@ Public Class OpenDocumentTests
             Assert.Equal("Document", CType(designer.Control, OpenDocument).ContactFieldDescriptor.DisplayName)
         Finally
             If designer IsNot Nothing Then designer.Surface.Dispose()
-            app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "")
+            HostFixture.LogOnAs(app, "Chris Huffman", "")
         End Try
     End Sub
 End Class

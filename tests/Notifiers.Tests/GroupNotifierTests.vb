@@ -1,7 +1,6 @@
 ' 046 GroupNotifier: the icon of the first condition a field of the current group meets; designer
 ' asks the group field and adds its caption; right-click menu.
 Imports ActHost
-Imports Microsoft.Win32
 Imports Fenmelix.GroupNotifier.CustomComponent
 
 <Collection("Host")>
@@ -75,8 +74,7 @@ Public Class GroupNotifierTests
     ''' group layout reading the pack's logon details, as the layouts of that session do.</summary>
     Private Sub SessionOf(ByVal user As String, ByVal password As String)
         Dim app = Fixture.App
-        Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
-        app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), user, password)
+        HostFixture.LogOnAs(app, user, password)
         Dim category = app.ActFramework.Groups.GetGroupFieldDescriptor("TBL_GROUP.CATEGORY", True)
         For Each placed As Control In {New Fenmelix.Notifier.CustomComponent.Notifier With {.LayoutType = Fenmelix.Notifier.CustomComponent.MyControlDesigner.LayoutType.Group, .GroupFieldDescriptor = category},
                                        New GroupNotifier With {.GroupFieldDescriptor = category}}

@@ -106,9 +106,8 @@ Public Class UserRestrictedMemoTests
 
     <Fact>
     Public Sub AUserWithAPasswordLogsOnInTheLogonWindowAndPicksTheAuthorisedUsers()
-        Dim app = Fixture.App, database = IO.Path.Combine(HostFixture.Folder, "ActDemo.pad")
-        Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
-        app.LogOff() : app.LogOn(database, "Allison Mikola", "secret")
+        Dim app = Fixture.App
+        HostFixture.LogOnAs(app, "Allison Mikola", "secret")
         Dim box As New UserRestrictedMemoFieldInfoBar With {.AuthorizedUsers = "|ALLISON MIKOLA|", .LayoutType = MyControlDesigner.LayoutType.Contact,
             .ContactFieldDescriptor = app.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_LINKS", True)}
         Try
@@ -132,7 +131,7 @@ Public Class UserRestrictedMemoTests
             Assert.Equal("|ALLISON MIKOLA||BRIAN DUNN|", box.AuthorizedUsers)
         Finally
             box.Parent?.Controls.Remove(box) : box.Dispose()
-            app.LogOff() : app.LogOn(database, "Chris Huffman", "")
+            HostFixture.LogOnAs(app, "Chris Huffman", "")
         End Try
     End Sub
 

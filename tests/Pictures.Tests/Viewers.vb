@@ -58,8 +58,7 @@ Module Viewers
     ''' <summary>Logs the host on as the user and has a viewer like the launched one, placed on the
     ''' layout and removed, read the pack's logon details in that session, as a session's layouts do.</summary>
     Public Sub LogOnAs(ByVal app As Act.UI.ActApplication, ByVal user As String, ByVal password As String, ByVal launched As Control, ByVal view As String, ByVal ParamArray bound As String())
-        Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
-        app.LogOff() : app.LogOn(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), user, password)
+        HostFixture.LogOnAs(app, user, password)
         Dim placed = PlaceLike(launched, app.DetailViews(view), bound)
         placed.Parent.Controls.Remove(placed) : placed.Dispose()
     End Sub

@@ -40,6 +40,13 @@ Public Class HostFixture
         End Try
     End Sub
 
+    ''' <summary>Logs the host on again as the user, with no password that the add-ons saved for a
+    ''' database (their logon windows ask it again).</summary>
+    Public Shared Sub LogOnAs(ByVal app As ActApplication, ByVal user As String, ByVal password As String)
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
+        app.LogOff() : app.LogOn(IO.Path.Combine(Folder, "ActDemo.pad"), user, password)
+    End Sub
+
     ''' <summary>The launcher started on a host of that version (a fixture has one public constructor).</summary>
     Public Shared Function OnVersion(ByVal version As String) As HostFixture
         Return New HostFixture(version)
