@@ -214,18 +214,12 @@ Public Class WebFormsV2Host
     Public Shared Function Answer(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
         Dim answered As New List(Of String)
         Dim failure As Exception = Nothing
-        ' Answers are posted through a control of their own: a window's handle may be made anew while
-        ' it is being shown, which drops what was posted to the old one.
-        Using timer As New Timer With {.Interval = 50}, invoker As New Control()
-            invoker.CreateControl()
+        Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
                                        Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
-                                       ' Under Mono a Close made while a window is still being shown is lost (a message box
-                                       ' answered from the loop that shows it): one answered and still open is closed again.
-                                       If f IsNot Nothing AndAlso Equals(f.Tag, "answered") Then f.Close()
                                        If f Is Nothing OrElse f.Tag IsNot Nothing Then Return
                                        f.Tag = "answering"
-                                       invoker.BeginInvoke(New MethodInvoker(Sub()
+                                       f.BeginInvoke(New MethodInvoker(Sub()
                                                                            Try
                                                                                Dim name = f.GetType().Name
                                                                                Dim text = CStr(If(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance), f.GetType().GetField("m_sMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance))?.GetValue(f))
