@@ -2,7 +2,7 @@
 ' record-history dialog that the button fills in.
 <Collection("Host")>
 Public Class HistoryButtonTests
-    Implements IClassFixture(Of ButtonsFixture)
+    Implements IClassFixture(Of ButtonsFixture), IDisposable
 
     Private ReadOnly Fixture As HostFixture
 
@@ -11,6 +11,10 @@ Public Class HistoryButtonTests
         Fixture.App.Show()
         Fixture.App.ShowDetailView("Contact")
         Fixture.App.ApplicationState.CurrentContact = Fixture.App.ApplicationState.CurrentContactList(1)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UnmarkActive()
     End Sub
 
     Private ReadOnly Property Button As Control
@@ -51,18 +55,4 @@ Public Class HistoryButtonTests
         Assert.Equal("Call|Call Left Message|45 minutes|Voicemail", filled)
         Assert.Equal({"Call Left Message|45|Voicemail"}, rows.Select(Function(r) r("RESULT") & "|" & r("DURATION") & "|" & r("REGARDING")))
     End Sub
-
-    ''' <summary>Makes the window the active one of the display, as a window manager would, so that the
-    ''' keys the button sends reach its focused control.</summary>
-    Private Shared Sub MarkActive(ByVal f As Form)
-        Dim display = XOpenDisplay(IntPtr.Zero)
-        XChangeProperty(display, XDefaultRootWindow(display), XInternAtom(display, "_NET_ACTIVE_WINDOW", 0), New IntPtr(33), 32, 0, f.Handle, 1)
-        XCloseDisplay(display)
-    End Sub
-
-    Private Declare Function XOpenDisplay Lib "libX11" (ByVal name As IntPtr) As IntPtr
-    Private Declare Function XInternAtom Lib "libX11" (ByVal display As IntPtr, ByVal name As String, ByVal onlyIfExists As Integer) As IntPtr
-    Private Declare Function XDefaultRootWindow Lib "libX11" (ByVal display As IntPtr) As IntPtr
-    Private Declare Function XChangeProperty Lib "libX11" (ByVal display As IntPtr, ByVal window As IntPtr, ByVal [property] As IntPtr, ByVal type As IntPtr, ByVal format As Integer, ByVal mode As Integer, ByRef data As IntPtr, ByVal count As Integer) As Integer
-    Private Declare Function XCloseDisplay Lib "libX11" (ByVal display As IntPtr) As Integer
 End Class

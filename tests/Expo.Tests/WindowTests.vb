@@ -6,7 +6,13 @@ Imports Fenmelix.ActWinMonitoring
 
 <Collection("Host")>
 Public Class WindowTests
+    Implements IDisposable
+
     Private Const RecordHistory As String = "act-ui://com.act/application/menu/contacts/recordhistory"
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UnmarkActive()
+    End Sub
 
     ''' <summary>The history window's activity type, result, whether its link and the focus on the
     ''' regarding text, once the part has acted on it (at most 5 s).</summary>
