@@ -207,8 +207,9 @@ Public Class WebFormsV2Host
     ''' <summary>
     ''' Runs a command and answers the windows it opens, the top one first, as a user would: by the
     ''' answer given for its type name, which returns False while the window is not ready (it is
-    ''' asked again, never waited for), else by closing it; a message box is closed (OK) or, for a
-    ''' question (Yes and No), answered Yes. Returns the windows in the order they were answered, a message box
+    ''' asked again, never waited for), else by closing it (Cancel, as its close box does: Mono ignores
+    ''' a close while the display's focus is on another modal window); a message box is closed or, for
+    ''' a question (Yes and No), answered Yes. Returns the windows in the order they were answered, a message box
     ''' as "MessageBoxForm|its text", an error report as "FormError|its text".
     ''' </summary>
     Public Shared Function Answer(ByVal command As Action, Optional ByVal answers As Dictionary(Of String, Func(Of Form, Boolean)) = Nothing) As List(Of String)
@@ -231,11 +232,11 @@ Public Class WebFormsV2Host
                                                                                answered.Add(If(text Is Nothing, name, name & "|" & text.TrimEnd()))
                                                                                Dim buttons = f.GetType().GetField("msgbox_buttons", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)
                                                                                If buttons IsNot Nothing AndAlso {MessageBoxButtons.YesNo, MessageBoxButtons.YesNoCancel}.Contains(CType(buttons, MessageBoxButtons)) Then f.DialogResult = DialogResult.Yes
-                                                                               If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
+                                                                               If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Cancel
                                                                            Catch ex As Exception
                                                                                failure = ex
                                                                                f.Tag = "answered"
-                                                                               f.Close()
+                                                                               f.DialogResult = DialogResult.Cancel
                                                                            End Try
                                                                        End Sub))
                                    End Sub
