@@ -20,9 +20,10 @@ namespace Fenmelix.Company_InfoBarUserRestrictedMemoField
                 // occurrence rather than just the prefix and suffix. For C:\Data\report.v1.txt it
                 // gives report.v1, but a name that repeats the extension text inside it loses that
                 // part too.
-                return m_fFile.FullName
-                    .Replace(m_fFile.DirectoryName, "")
-                    .Replace(m_fFile.Extension, "")
+                string strName = m_fFile.FullName.Replace(m_fFile.DirectoryName, "");
+                if (m_fFile.Extension.Length > 0)
+                    strName = strName.Replace(m_fFile.Extension, "");
+                return strName
                     .Replace(Module1.GetFolderSeparator(m_fFile.DirectoryName).ToString(), "");
             }
         }
