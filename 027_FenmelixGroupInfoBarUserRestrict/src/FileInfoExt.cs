@@ -19,7 +19,13 @@ namespace Fenmelix.Group_InfoBarUserRestrictedMemoField
                 // Each Replace strips every occurrence of its text, not just the first: the
                 // folder, then the extension, then the separator character, so "C:\Docs\a.txt"
                 // gives "a".
-                return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(Conversions.ToString(Module1.GetFolderSeparator(m_fFile.DirectoryName)), "");
+                string sCore = m_fFile.FullName.Replace(m_fFile.DirectoryName, "");
+                if (m_fFile.Extension.Length > 0)
+                {
+                    sCore = sCore.Replace(m_fFile.Extension, "");
+                }
+
+                return sCore.Replace(Conversions.ToString(Module1.GetFolderSeparator(m_fFile.DirectoryName)), "");
             }
         }
 
