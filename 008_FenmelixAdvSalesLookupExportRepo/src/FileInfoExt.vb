@@ -8,7 +8,9 @@ Public Class FileInfoExt
 
     Public ReadOnly Property CoreFileName() As String
         Get
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace("\", "").Replace(IO.Path.DirectorySeparatorChar, "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace("\", "").Replace(IO.Path.DirectorySeparatorChar, "")
         End Get
     End Property
 

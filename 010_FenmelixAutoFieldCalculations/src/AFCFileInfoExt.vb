@@ -65,7 +65,9 @@ Public Class AFCFileInfoExt
             If _fFile.FullName <> String.Empty Then
 
                 ' remplace le répertoire et l'extension par ""
-                Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "")
+                Dim sName As String = _fFile.FullName.Replace(_fFile.DirectoryName, "")
+                If _fFile.Extension <> "" Then sName = sName.Replace(_fFile.Extension, "")
+                Return sName.Replace("\", "")
             Else
                 ' pas de fichier spécifié. Retour d'une chaine vide.
             End If

@@ -15,7 +15,9 @@ Public Class FileInfoExt
             ' Removes the directory, then the extension, then the separator, so
             ' "C:\Docs\report.pdf" gives "report". Replace removes every match, so the same
             ' text elsewhere in the path is removed as well.
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(Fenmelix.Contact_InformationBar.GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(Fenmelix.Contact_InformationBar.GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
 

@@ -11,7 +11,9 @@ Public Class FileInfoExt
 #Region "Properties"
     Public ReadOnly Property CoreFileName() As String
         Get
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator, "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator, "")
         End Get
     End Property
     Public Sub Delete()

@@ -12,7 +12,9 @@ Public Class FileInfoExt
         Get
             ' Every occurrence is removed by text replacement. For example, C:\D\a.txt.txt gives
             ' "a", and C:\D\notes.txt gives "notes".
-            Return (m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), ""))
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
     Public Sub Delete()

@@ -181,7 +181,7 @@ Public Class FormMain
         sExtension = xlsDocs.Extension
         ' The name without its extension goes through RemoveIllegalCharacters and the extension is
         ' put back. The FileInfo is then rebuilt in the same folder with the cleaned name.
-        sDocName = RemoveIllegalCharacters(xlsDocs.Name.Replace(xlsDocs.Extension, "")) & sExtension
+        sDocName = RemoveIllegalCharacters(If(sExtension = "", xlsDocs.Name, xlsDocs.Name.Replace(sExtension, ""))) & sExtension
         xlsDocs = New FileInfo(xlsDocs.FullName.Replace(xlsDocs.Name, sDocName))
 
         ' The temp copy always gets an .XLS extension, e.g. "Quote.XBT" becomes sWinTmpDir &

@@ -14,10 +14,10 @@ Public Class FileInfoExt
     Public ReadOnly Property CoreFileName() As String
         Get
             ' Example: "C:\Pics\photo.jpg" becomes "\photo.jpg", then "\photo", then "photo".
-            ' Replace removes every occurrence. With no extension, Extension is empty and
-            ' Replace throws ArgumentException.
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, _
-            "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), _
+            ' Replace removes every occurrence; a name with no extension keeps its whole name.
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), _
             "")
         End Get
     End Property

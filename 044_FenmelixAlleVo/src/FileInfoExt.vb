@@ -8,7 +8,9 @@ Public Class FileInfoExt
 
     Public ReadOnly Property CoreFileName() As String
         Get
-            Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "")
+            Dim sName As String = _fFile.FullName.Replace(_fFile.DirectoryName, "")
+            If _fFile.Extension <> "" Then sName = sName.Replace(_fFile.Extension, "")
+            Return sName.Replace("\", "")
 
         End Get
     End Property

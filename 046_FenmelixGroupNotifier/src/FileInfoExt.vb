@@ -10,7 +10,9 @@ Public Class FileInfoExt
             ' Replace removes every occurrence of the directory, the extension and the separator
             ' text, not just the first. For C:\Data\report.pdf the directory and ".pdf" are taken
             ' out before the separator.
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
     Public Sub Delete()

@@ -215,7 +215,9 @@ Public Class FileInfoExt
 
     Public ReadOnly Property CoreFileName() As String
         Get
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
 

@@ -11,7 +11,9 @@ Public Class FileInfoExt
             ' Strips the folder, the extension and the separator from the full name. For example,
             ' C:\docs\report.pdf gives "report". Any repeat of those texts inside the name is
             ' stripped too.
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(CStr(GetFolderSeparator(m_fFile.DirectoryName)), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(CStr(GetFolderSeparator(m_fFile.DirectoryName)), "")
         End Get
     End Property
 

@@ -22,7 +22,9 @@ Public Class FileInfoExt
         Get
             ' "C:\T\a.tpl" minus "C:\T" gives "\a.tpl", minus ".tpl" gives "\a", minus "\" gives
             ' "a". Replace removes every occurrence, not just the leading or trailing one.
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
     Public Sub Delete()

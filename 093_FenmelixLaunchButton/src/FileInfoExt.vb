@@ -10,7 +10,9 @@ Public Class FileInfoExt
             ' Replace removes every occurrence of the directory and the extension in the full
             ' path, not only the leading or trailing one. For "C:\Docs\report.txt" the two Replace
             ' calls leave "\report" before the separator is removed.
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
     Public Sub Delete()

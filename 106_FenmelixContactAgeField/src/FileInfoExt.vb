@@ -14,7 +14,9 @@ Public Class FileInfoExt
         Get
             ' Replace removes every occurrence, not just the ends. In "report.txt.txt" both copies
             ' of ".txt" are removed.
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
 

@@ -14,7 +14,9 @@ Public Class FileInfoExt
         Get
             ' Removes the directory, the extension and the separator from the full path. For
             ' example, "C:\Data\report.txt" gives "report".
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
 

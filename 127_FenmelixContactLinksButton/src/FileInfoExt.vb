@@ -8,7 +8,9 @@ Public Class FileInfoExt
         Get
             ' Removes the folder, then the extension, then the folder separator, leaving the bare
             ' name; "C:\Docs\report.txt" first loses "C:\Docs" and then ".txt".
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "").Replace(m_fFile.Extension, "").Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName.Replace(GetFolderSeparator(m_fFile.DirectoryName), "")
         End Get
     End Property
     Public Sub Delete()

@@ -16,8 +16,9 @@ Public Class FileInfoExt
         Get
             ' Strips the directory, the extension and the separator, e.g. "C:\Docs\report.txt"
             ' gives "report".
-            Return m_fFile.FullName.Replace(m_fFile.DirectoryName, "") _
-                .Replace(m_fFile.Extension, "") _
+            Dim sName As String = m_fFile.FullName.Replace(m_fFile.DirectoryName, "")
+            If m_fFile.Extension <> "" Then sName = sName.Replace(m_fFile.Extension, "")
+            Return sName _
                 .Replace(CStr(GetFolderSeparator(m_fFile.DirectoryName)), "")
         End Get
     End Property

@@ -43,6 +43,15 @@ Public Class ExcelTemplatesTests
     End Sub
 
     <Fact>
+    Public Sub TemplateWithoutExtensionIsCopiedUnderTheExcelExtensionAndRun()
+        Dim template = H.Template("Bare", "[[C:Company]]")
+        Dim bare = IO.Path.ChangeExtension(template, Nothing)
+        IO.File.Move(template, bare)
+        F.Main(Sub(m) Generate(m, bare))
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp(".XLS")}, Excel.Application.Runs)
+    End Sub
+
+    <Fact>
     Public Sub QuoteWritesTheChosenOpportunitysProductsAndNamesTheCopyByConventionAndAutoNumber()
         IO.File.WriteAllLines(IO.Path.Combine(H.Templates, "Autonumbers.ini"), {"[Quote]", "Syntax=Q-[#]", "Next=007"})
         H.Preferences("[AutoNumber] Left([TBL_CONTACT.COMPANYNAME];4) Initials([TBL_CONTACT.FULLNAME])")

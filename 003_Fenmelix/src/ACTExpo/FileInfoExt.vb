@@ -35,7 +35,9 @@ Public Class FileInfoExt
 
             ' Example: "C:\Data\Sales.pad" loses "C:\Data", ".pad" and "\" (or the system's separator, "/"), giving "Sales".
             ' Replace removes every occurrence, not just the first.
-            Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "").Replace(IO.Path.DirectorySeparatorChar, "")
+            Dim sName As String = _fFile.FullName.Replace(_fFile.DirectoryName, "")
+            If _fFile.Extension <> "" Then sName = sName.Replace(_fFile.Extension, "")
+            Return sName.Replace("\", "").Replace(IO.Path.DirectorySeparatorChar, "")
         End Get
     End Property
 

@@ -17,7 +17,9 @@ Friend Class FileInfoExt
     Get
       ' Strips the directory, the extension and (back)slashes, e.g. "C:\Data\report.txt" gives
       ' "report".
-      Return _fFile.FullName.Replace(_fFile.DirectoryName, "").Replace(_fFile.Extension, "").Replace("\", "").Replace("/", "")
+      Dim sName As String = _fFile.FullName.Replace(_fFile.DirectoryName, "")
+      If _fFile.Extension <> "" Then sName = sName.Replace(_fFile.Extension, "")
+      Return sName.Replace("\", "").Replace("/", "")
     End Get
   End Property
 
