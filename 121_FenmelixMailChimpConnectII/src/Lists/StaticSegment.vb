@@ -64,7 +64,7 @@ Namespace Lists
       Public Property Data As List(Of MailChimpConnectII.Lists.MemberInfo)
    End Class
 
-   ' The rest of MemberActivity (the member's address and activity list) is in MemberActivity.2.vb.
+   ' The rest of MemberActivity (the member's address and activity list) is in MemberActivity.ActivityList.vb.
    Partial Public Class MemberActivity
       <DataMember(Name:="action")> _
       Public Property Action As String
