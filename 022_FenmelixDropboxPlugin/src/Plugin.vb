@@ -1,6 +1,6 @@
-Imports Fenmelix.DropboxPlugin.DropForNet.Models
+Imports Fenmelix.DropboxPlugin.DropNet.Models
 Imports System.IO
-Imports Fenmelix.DropboxPlugin.DropForNet
+Imports Fenmelix.DropboxPlugin.DropNet
 Imports Microsoft.Win32
 Imports Act.UI
 Imports Fenmelix.ActAppUI

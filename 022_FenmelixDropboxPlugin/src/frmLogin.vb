@@ -9,13 +9,13 @@ Public Class frmLogin
     ''' the authorize URL exist.
     ''' </summary>
     Dim tmr As Timer = New Timer
-    Private _newClient As DropForNet.DropNetClient
+    Private _newClient As DropNet.DropNetClient
     Private authorizedUrl As String
 
     Private Sub frmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'get OAuth token
-            _newClient = New DropForNet.DropNetClient(Plugin.clientID, Plugin.clientSecret, DropForNet.DropNetClient.AuthenticationMethod.OAuth1)
+            _newClient = New DropNet.DropNetClient(Plugin.clientID, Plugin.clientSecret, DropNet.DropNetClient.AuthenticationMethod.OAuth1)
 
             Dim tokens = _newClient.GetToken()
             If Not tokens Is Nothing And Not tokens.Token Is Nothing Then
@@ -36,7 +36,7 @@ Public Class frmLogin
     End Sub
 
     Private Sub tmr_tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim userLogin As DropForNet.Models.UserLogin = Nothing
+        Dim userLogin As DropNet.Models.UserLogin = Nothing
         Try
             ' This fails until the user has authorized, so any exception just means try again on
             ' the next tick.
@@ -73,7 +73,7 @@ Public Class frmLogin
         ' Polling is detached first so a tick cannot also save the token; this button makes one
         ' final attempt and closes either way.
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
-        Dim userLogin As DropForNet.Models.UserLogin = Nothing
+        Dim userLogin As DropNet.Models.UserLogin = Nothing
         Try
             userLogin = _newClient.GetAccessToken()
 

@@ -5,7 +5,7 @@ Imports Act.Framework
 Public Class frmLogin2
 
     Dim tmr As Timer = New Timer
-    Private _newClient As DropForNet.DropNetClient
+    Private _newClient As DropNet.DropNetClient
     Private authorizedUrl As String
 
     Private Sub frmLogin2_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -17,7 +17,7 @@ Public Class frmLogin2
     Private Sub frmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'get OAuth token
-            _newClient = New DropForNet.DropNetClient(Plugin.clientID, Plugin.clientSecret, DropForNet.DropNetClient.AuthenticationMethod.OAuth1)
+            _newClient = New DropNet.DropNetClient(Plugin.clientID, Plugin.clientSecret, DropNet.DropNetClient.AuthenticationMethod.OAuth1)
 
             Dim tokens = _newClient.GetToken()
             If Not tokens Is Nothing And Not tokens.Token Is Nothing Then
@@ -46,7 +46,7 @@ Public Class frmLogin2
     End Sub
 
     Private Sub tmr_tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim userLogin As DropForNet.Models.UserLogin = Nothing
+        Dim userLogin As DropNet.Models.UserLogin = Nothing
         Try
             userLogin = _newClient.GetAccessToken()
         Catch

@@ -1,4 +1,4 @@
-Imports Fenmelix.DropboxPlugin.DropForNet
+Imports Fenmelix.DropboxPlugin.DropNet
 
 
 Public Class frmMain

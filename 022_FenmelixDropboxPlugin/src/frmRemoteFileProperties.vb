@@ -1,9 +1,9 @@
 #Region "Imports"
 
 Imports System.Globalization
-Imports Fenmelix.DropboxPlugin.DropForNet
-Imports Fenmelix.DropboxPlugin.DropForNet.Exceptions
-Imports Fenmelix.DropboxPlugin.DropForNet.Models
+Imports Fenmelix.DropboxPlugin.DropNet
+Imports Fenmelix.DropboxPlugin.DropNet.Exceptions
+Imports Fenmelix.DropboxPlugin.DropNet.Models
 
 #End Region
 

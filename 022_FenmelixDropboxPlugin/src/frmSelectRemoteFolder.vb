@@ -1,4 +1,4 @@
-Imports Fenmelix.DropboxPlugin.DropForNet
+Imports Fenmelix.DropboxPlugin.DropNet
 
 ''' <summary>
 ''' Browses the Dropbox folders (a folder's sub-folders are read when it is selected); OK returns the

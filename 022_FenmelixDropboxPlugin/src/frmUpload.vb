@@ -1,5 +1,5 @@
 Imports System.IO
-Imports Fenmelix.DropboxPlugin.DropForNet
+Imports Fenmelix.DropboxPlugin.DropNet
 
 ''' <summary>
 ''' Uploads a file into the default Dropbox upload folder. A DialogResult of Yes means returnedURL

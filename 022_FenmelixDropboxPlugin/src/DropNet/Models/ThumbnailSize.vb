@@ -1,4 +1,4 @@
-Namespace DropForNet.Models
+Namespace DropNet.Models
     ''' <summary>
     ''' Underlying values run 0 to 4 in declaration order, Small first.
     ''' </summary>

@@ -1,8 +1,8 @@
-' Stand-in for the Dropbox client library's models (022 names the library DropForNet): a file or
+' Stand-in for the Dropbox client library's models (DropNet, in 022's namespace): a file or
 ' folder's metadata, a share link, and a user's tokens, as the service sends them.
 Imports Newtonsoft.Json
 
-Namespace Fenmelix.DropboxPlugin.DropForNet.Models
+Namespace Fenmelix.DropboxPlugin.DropNet.Models
     Public Class MetaData
         Public Property Path As String
         Public Property Is_Dir As Boolean
@@ -34,7 +34,7 @@ Namespace Fenmelix.DropboxPlugin.DropForNet.Models
     End Class
 End Namespace
 
-Namespace Fenmelix.DropboxPlugin.DropForNet.Exceptions
+Namespace Fenmelix.DropboxPlugin.DropNet.Exceptions
     Public Class DropboxException
         Inherits Exception
 

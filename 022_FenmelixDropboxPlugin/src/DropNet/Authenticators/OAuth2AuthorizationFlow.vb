@@ -1,4 +1,4 @@
-Namespace DropForNet.Authenticators
+Namespace DropNet.Authenticators
     ''' <summary>
     ''' Token returns the access token directly; Code returns a code exchanged later.
     ''' </summary>

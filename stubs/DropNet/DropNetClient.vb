@@ -1,10 +1,10 @@
-' Stand-in for the Dropbox client library's DropNetClient (022 names it DropForNet): sign-in, metadata,
+' Stand-in for the Dropbox client library's DropNetClient (DropNet, in 022's namespace): sign-in, metadata,
 ' upload, share link and delete, over HTTP to the storage services' stand-in named by the setting
 ' HKCU\Software\Fenmelix\DropboxServerURL. Sign-in is not rebuilt: the token service hands out tokens.
 Imports System.Net
 Imports Newtonsoft.Json
 
-Namespace Fenmelix.DropboxPlugin.DropForNet
+Namespace Fenmelix.DropboxPlugin.DropNet
     Public Class DropNetClient
         Public Enum AuthenticationMethod
             OAuth1
