@@ -79,8 +79,8 @@ Partial Public Class frmAddEditFormBasicDetails
             ' user closes it.
             If Me._curForm.StyleID <> String.Empty Then
                 'This form has a Style
-                Dim oon As New frmWarningChanges()
-                oon.ShowDialog()
+                Dim warningWindow As New frmWarningChanges()
+                warningWindow.ShowDialog()
             End If
         End If
 

@@ -278,12 +278,12 @@ Partial Public Class frmAddEditFormBasicDetails
             If True Then
                 ' Add remaining items to source
                 For i As Integer = 0 To Me.cboHiddenFields.Items.Count - 1
-                    Dim aaa As DBFieldDescriptor = Nothing
+                    Dim hiddenField As DBFieldDescriptor = Nothing
                     Try
                         ' Items holds both DBFieldDescriptor objects and the String pseudo-fields.
                         ' Assigning a String here throws, and the Catch below handles the
                         ' pseudo-fields, so the exception itself is the type test.
-                        aaa = Me.cboHiddenFields.Items.Item(i)
+                        hiddenField = Me.cboHiddenFields.Items.Item(i)
                     Catch ex As Exception
                         If TypeOf (Me.cboHiddenFields.Items.Item(i)) Is String Then
                             If Me.cboHiddenFields.Items.Item(i) = Plugin.ACTNOTE Then
@@ -309,10 +309,10 @@ Partial Public Class frmAddEditFormBasicDetails
                             End If
                         End If
                     End Try
-                    If Not aaa Is Nothing Then
+                    If Not hiddenField Is Nothing Then
                         ' Matched by descriptor Name against the saved RealName values.
-                        If lstCurFieldNames.Contains(aaa.Name) = False Then
-                            Me.sltFields.AddToSource(aaa)
+                        If lstCurFieldNames.Contains(hiddenField.Name) = False Then
+                            Me.sltFields.AddToSource(hiddenField)
                         End If
                     End If
                 Next
