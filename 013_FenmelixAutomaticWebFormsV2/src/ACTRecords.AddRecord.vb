@@ -539,8 +539,8 @@ Partial Public Class ACTRecords
 							Case TableType.Contact
 								' Contact parents are added one by one to ActivityContacts. The
 								' other parent types are set as a whole list.
-								For Each Conact As Contact In parentRecordAsRecordList
-									primaryRecord.ActivityContacts.Add(Conact)
+								For Each parentContact As Contact In parentRecordAsRecordList
+									primaryRecord.ActivityContacts.Add(parentContact)
 								Next
 							Case TableType.Company
 								primaryRecord.SetCompanies(parentRecordAsRecordList)

@@ -51,9 +51,9 @@ Partial Public Class ACTRecords
 
                 newRecord = ACTAPPL.ActFramework.Contacts.CreateContact()
 
-                Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
-                If recordManger IsNot Nothing Then
-                    newRecord.SetRecordManager(recordManger)
+                Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
+                If recordManager IsNot Nothing Then
+                    newRecord.SetRecordManager(recordManager)
                 End If
                 ' The contact is saved before it is linked to the parent, and saved again at the
                 ' common Update further down. A "can't insert again" message from that second save
@@ -87,9 +87,9 @@ Partial Public Class ACTRecords
             Case TableType.COMPANY
 
                 newRecord = ACTAPPL.ActFramework.Companies.CreateCompany
-                Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
-                If recordManger IsNot Nothing Then
-                    newRecord.SetRecordManager(recordManger)
+                Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
+                If recordManager IsNot Nothing Then
+                    newRecord.SetRecordManager(recordManager)
                 End If
                 ' A placeholder name is set before the first save. The imported values are applied
                 ' only after the common save below.
@@ -115,9 +115,9 @@ Partial Public Class ACTRecords
                 newRecord = ACTAPPL.ActFramework.Groups.CreateGroup
 
 
-                Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
-                If recordManger IsNot Nothing Then
-                    newRecord.SetRecordManager(recordManger)
+                Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
+                If recordManager IsNot Nothing Then
+                    newRecord.SetRecordManager(recordManager)
                 End If
                 CType(newRecord, Group).Name = "New Group"
                 newRecord.Update()
@@ -138,9 +138,9 @@ Partial Public Class ACTRecords
             Case TableType.OPPORTUNITY
 
                 newRecord = ACTAPPL.ActFramework.Opportunities.CreateOpportunity
-                Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
-                If recordManger IsNot Nothing Then
-                    newRecord.SetRecordManager(recordManger)
+                Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, Nothing)
+                If recordManager IsNot Nothing Then
+                    newRecord.SetRecordManager(recordManager)
                 End If
                 newRecord.Update()
 
@@ -193,9 +193,9 @@ Partial Public Class ACTRecords
                             ' first parent item as context for the record manager lookup. The
                             ' extra Update runs only when a manager is found. Otherwise the common
                             ' Update below is the first save.
-                            Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
-                            If recordManger IsNot Nothing Then
-                                CType(newRecord, CustomSubEntity).SetRecordManager(recordManger)
+                            Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
+                            If recordManager IsNot Nothing Then
+                                CType(newRecord, CustomSubEntity).SetRecordManager(recordManager)
                                 newRecord.Update()
                             End If
 
@@ -220,9 +220,9 @@ Partial Public Class ACTRecords
                 ' The creator is always the current user. The manager is replaced only when the
                 ' import settings yield a record manager.
                 newRecord.CreateUserID = ACTAPPL.ActFramework.CurrentUser.ID
-                Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
-                If recordManger IsNot Nothing Then
-                    CType(newRecord, Act.Framework.Notes.Note).ManageUserID = recordManger.ID
+                Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
+                If recordManager IsNot Nothing Then
+                    CType(newRecord, Act.Framework.Notes.Note).ManageUserID = recordManager.ID
                 End If
 
                 Select Case GetTableFromRecord(parentRecord, ACTAPPL)
@@ -241,9 +241,9 @@ Partial Public Class ACTRecords
 
                 newRecord = ACTAPPL.ActFramework.Histories.CreateHistory()
                 newRecord.CreateUserID = ACTAPPL.ActFramework.CurrentUser.ID
-                Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
-                If recordManger IsNot Nothing Then
-                    CType(newRecord, Act.Framework.Histories.History).ManageUserID = recordManger.ID
+                Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
+                If recordManager IsNot Nothing Then
+                    CType(newRecord, Act.Framework.Histories.History).ManageUserID = recordManager.ID
                 End If
 
                 Select Case GetTableFromRecord(parentRecord, ACTAPPL)
@@ -269,11 +269,11 @@ Partial Public Class ACTRecords
 
                 ' The organizer changes only when the manager has granted calendar access. If the
                 ' lookup fails or finds nothing, the activity keeps its default organizer.
-                Dim recordManger As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
-                If recordManger IsNot Nothing Then
+                Dim recordManager As User = GetRecordManagerAccordingToImportSettings(secondaryImportData, importSettingsData, contactList(0))
+                If recordManager IsNot Nothing Then
                     Dim calDeleg As CalendarDelegateGrantor = Nothing
                     Try
-                        calDeleg = ACTAPPL.ActFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(recordManger.ID)
+                        calDeleg = ACTAPPL.ActFramework.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(recordManager.ID)
                     Catch ex As Exception
 
                     End Try

@@ -246,9 +246,9 @@ Partial Class frmAddEditFormBasicDetails
                             'Fill dropdowns items use activitytype
                             Dim actType() As ActivityType = Plugin.ACTAPPL.ActFramework.Activities.GetActivityTypes(False)
                             Dim l As New List(Of String)
-                            For Each acttt In actType
+                            For Each activityTypeItem In actType
                                 'Load all activity types 
-                                l.Add(acttt.Name)
+                                l.Add(activityTypeItem.Name)
                             Next
 
                             'Add the item only if there is at least one item in the list.
