@@ -33,7 +33,7 @@ Partial Friend Class Plugin
     Friend Shared AppSettingsLocation As ACTExpo.ApplicationSettings.Location
     Friend Shared WithEvents WinMonitor As ActWinMonitoring.OpenWindowsMonitor
 
-    Shared bHistoryWindoxFixDLLExists As Boolean
+    Shared bHistoryWindowFixDLLExists As Boolean
 
 
     Public Shared DataFile As ACTExpo.Files.OldIniFile
@@ -94,7 +94,7 @@ Partial Friend Class Plugin
         ' The file's presence only decides whether the {DOWN} keystroke is sent for versions
         ' before v17.
         Dim dllHistoryFix As New IO.FileInfo(Application.StartupPath & "\Plugins\Fenmelix.HistoryWindowFix.dll")
-        bHistoryWindoxFixDLLExists = dllHistoryFix.Exists
+        bHistoryWindowFixDLLExists = dllHistoryFix.Exists
 
         ' DataFile and Log exist only after the first logon, so code using them must not run
         ' earlier.
@@ -739,7 +739,7 @@ Partial Friend Class Plugin
                                 ' {DOWN} keystroke goes to the focused activity combo and
                                 ' moves its selection one entry.
                                 If ACTFunctions.GetCurrentVersionOfACT(ACTAPPL) < ACTFunctions.version.v17 Then
-                                    If Not bHistoryWindoxFixDLLExists Then
+                                    If Not bHistoryWindowFixDLLExists Then
                                         System.Windows.Forms.SendKeys.Send("{DOWN}")
                                     End If
 
