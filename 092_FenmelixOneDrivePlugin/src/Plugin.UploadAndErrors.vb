@@ -83,7 +83,7 @@ Partial Module Plugin
 
             file = uplBP.UploadFromDisk(fullname, remotePath)
 
-            ShowLggedInfo()
+            ShowLoggedInfo()
 
             Return file
 
@@ -94,7 +94,7 @@ Partial Module Plugin
         End Try
     End Function
 
-    Public Sub ShowLggedInfo()
+    Public Sub ShowLoggedInfo()
 
     End Sub
 
