@@ -252,7 +252,7 @@ Partial Public Class frmAddEditFormBasicDetails
         ' entered by the user. If the value is not found, AddNewValue 
         ' will be set to true. 
         Dim AddNewValue As Boolean = _
-            If((cb.Items.IndexOf(cb.Text) = -1), True, False)
+            cb.Items.IndexOf(cb.Text) = -1
 
         ' If the value is found, store it in newValue. If it is not 
         ' found, add it to the Items collection add store it in newValue. 
