@@ -59,8 +59,7 @@ Partial Module Plugin
     Public Sub ActivationFailed(ByVal ErrorMessage As String)
         ' Nothing or empty messages show no box at all.
         If Not String.IsNullOrEmpty(ErrorMessage) Then
-            Dim myActivationError As String = String.Concat("Connection Error: (", ErrorMessage, ")", Environment.NewLine)
-            MessageBox.Show(myActivationError)
+            MessageBox.Show(String.Concat("Connection Error: (", ErrorMessage, ")", Environment.NewLine))
         End If
 
     End Sub
