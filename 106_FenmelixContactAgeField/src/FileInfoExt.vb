@@ -21,7 +21,7 @@ Public Class FileInfoExt
     End Property
 
     Sub Delete()
-        CType(m_fFile, FileSystemInfo).Delete()
+        m_fFile.Delete()
     End Sub
 
     ReadOnly Property Exists() As Boolean
@@ -49,13 +49,13 @@ Public Class FileInfoExt
 
     ReadOnly Property Extension() As String
         Get
-            Return CType(m_fFile, FileSystemInfo).Extension
+            Return m_fFile.Extension
         End Get
     End Property
 
     ReadOnly Property Fullname() As String
         Get
-            Return CType(m_fFile, FileSystemInfo).FullName
+            Return m_fFile.FullName
         End Get
     End Property
 
@@ -70,8 +70,8 @@ Public Class FileInfoExt
     ReadOnly Property GetDriveLetter() As String
         Get
             ' With no ":" in the path, as in a UNC path, this returns Nothing.
-            If CType(m_fFile, FileSystemInfo).FullName.IndexOf(":") > -1 Then
-                Return CType(m_fFile, FileSystemInfo).FullName.Substring(0, 1)
+            If m_fFile.FullName.IndexOf(":") > -1 Then
+                Return m_fFile.FullName.Substring(0, 1)
             Else
                 'NA (used by Imge etc.)
             End If
@@ -80,11 +80,11 @@ Public Class FileInfoExt
 
     ReadOnly Property FullNameWithoutDriveLetter() As String
         Get
-            If CType(m_fFile, FileSystemInfo).FullName.IndexOf(":") > -1 Then
+            If m_fFile.FullName.IndexOf(":") > -1 Then
                 ' Drops the first two characters. For example, "C:\dir\file" gives "\dir\file".
-                Return CType(m_fFile, FileSystemInfo).FullName.Substring(2)
+                Return m_fFile.FullName.Substring(2)
             Else
-                Return CType(m_fFile, FileSystemInfo).FullName
+                Return m_fFile.FullName
             End If
         End Get
     End Property
