@@ -98,10 +98,10 @@ Public Class clsCompanyView
                     Next
                 End If
             Next
-            ' Drops the spare slot. With no custom tabs the bound goes from 0 to -1, which
-            ' leaves an empty array rather than one that holds Nothing.
-            ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
         End If
+        ' Drops the spare slot. With no custom tabs the bound goes from 0 to -1, which
+        ' leaves an empty array rather than one that holds Nothing.
+        ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
 
     End Sub
 
