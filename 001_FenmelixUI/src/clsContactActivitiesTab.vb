@@ -34,6 +34,7 @@ Public Class clsContactActivitiesTab
                 Exit For
             End If
         Next
+        If _Page Is Nothing Then Exit Sub
         With _Page
             For a = 0 To .Controls.Count - 1
                 If .Controls(a).GetType.ToString = "C1.Win.C1FlexGrid.C1FlexGrid" Then
