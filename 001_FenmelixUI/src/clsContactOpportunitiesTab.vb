@@ -31,6 +31,7 @@ Public Class clsContactOpportunitiesTab
         Next
 
         'Get references to the grid and to the toolbar that contains the buttons
+        If _Page Is Nothing Then Exit Sub
         For i = 0 To _Page.Controls.Count - 1
 
             'Check if this is the grid
