@@ -20,15 +20,15 @@ Public Class clsTraceLog
     End Sub
 
     ''' <summary>
-    ''' Turns tracing on and creates the file immediately.
+    ''' Sets tracing from TracingOn and creates the file immediately when it is on.
     ''' </summary>
     Public Sub New(ByVal FileName As String, ByVal Appname As String, ByVal Version As String, ByVal TracingOn As Boolean)
         _FileName = FileName
         _AppName = Appname
         _Version = Version
-        _TracingOn = True
+        _TracingOn = TracingOn
 
-        InitializeLogFile()
+        If TracingOn Then InitializeLogFile()
     End Sub
 
     Private Sub InitializeLogFile()
@@ -75,7 +75,7 @@ Public Class clsTraceLog
     End Sub
 
     ''' <summary>
-    ''' Returns the machine value followed by the user value. Either may be empty. On error,
+    ''' Returns the machine value, else the user value. Either may be empty. On error,
     ''' whatever was read so far is returned.
     ''' </summary>
     Private Function GetInfoFromACTReg(ByVal KeyName As String, ByVal ValueName As String) As String
@@ -83,12 +83,18 @@ Public Class clsTraceLog
         Dim s As String
 
         Try
-            ' CreateSubKey creates the key if it is absent, and it needs write access to do so.
-            rk = Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            s = rk.GetValue(ValueName)
-            rk = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
+            ' OpenSubKey opens the key read-only and returns Nothing if it is absent.
+            rk = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If Not rk Is Nothing Then
+                s = rk.GetValue(ValueName)
+                rk.Close()
+            End If
+            If s = "" Then rk = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName) Else rk = Nothing
 
-            s = s & rk.GetValue(ValueName)
+            If Not rk Is Nothing Then
+                s = rk.GetValue(ValueName)
+                rk.Close()
+            End If
 
         Catch e As Exception
             'do nothing
