@@ -133,8 +133,8 @@ Namespace Common
                 MAX_ENTRY, _
                 Me.Filename _
                 )
-            ' Convert the ASCII values to a String.
-            Dim allSections As String = System.Text.Encoding.ASCII.GetString(sectionsByte)
+            ' Convert the ANSI values to a String.
+            Dim allSections As String = System.Text.Encoding.Default.GetString(sectionsByte)
 
             ' The sections names are separated by a Null character.
             ' Two consecutive Null characters signal the end of the string.
