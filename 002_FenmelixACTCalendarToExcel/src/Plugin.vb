@@ -117,8 +117,9 @@ Friend Class Plugin
 		' is shown.
 		Call InitializeDefaultLocations()
 
-		Dim pane As New frmMain(ACTFunctions.GetCurrentViewType(ACTAPPL))
-		pane.ShowDialog()
+		Using pane As New frmMain(ACTFunctions.GetCurrentViewType(ACTAPPL))
+			pane.ShowDialog()
+		End Using
 	End Sub
 
 	Friend Shared Sub InitializeDefaultLocations()
