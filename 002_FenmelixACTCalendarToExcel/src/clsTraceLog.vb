@@ -18,8 +18,8 @@ Public Class clsTraceLog
     Sub New(ByVal ACTAPP As ACT.UI.ActApplication, ByVal FileName As String, ByVal TracingOn As Boolean)
         _ACTAPP = ACTAPP
         _FileName = FileName
-        _TracingOn = True
-        InitializeLogFile()
+        _TracingOn = TracingOn
+        If TracingOn Then InitializeLogFile()
     End Sub
 
     ' Try to create log file. If it exists, it will be overwritten
@@ -46,6 +46,7 @@ Public Class clsTraceLog
         End Get
         Set(ByVal Value As Boolean)
             _TracingOn = Value
+            If Value AndAlso _sw Is Nothing Then InitializeLogFile()
         End Set
     End Property
 
@@ -64,10 +65,18 @@ Public Class clsTraceLog
     Private Function GetInfoFromACTReg(ByVal KeyName As String, ByVal ValueName As String) As String
         Dim oKeyACT As RegistryKey
         Try
-            oKeyACT = Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = oKeyACT.GetValue(ValueName)
-            oKeyACT = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = GetInfoFromACTReg & oKeyACT.GetValue(ValueName)
+            oKeyACT = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If oKeyACT IsNot Nothing Then
+                GetInfoFromACTReg = oKeyACT.GetValue(ValueName)
+                oKeyACT.Close()
+            End If
+            If GetInfoFromACTReg = "" Then
+                oKeyACT = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+                If oKeyACT IsNot Nothing Then
+                    GetInfoFromACTReg = oKeyACT.GetValue(ValueName)
+                    oKeyACT.Close()
+                End If
+            End If
         Catch ex As Exception
         End Try
     End Function
