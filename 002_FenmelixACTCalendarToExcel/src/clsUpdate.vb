@@ -50,7 +50,7 @@ Public Class clsUpdate
         Try
             response = request.GetResponse
         Catch ex As Exception
-            If ex.Message.IndexOf("(404) Not Found.") > -1 Then
+            If TypeOf ex Is System.Net.WebException AndAlso TypeOf CType(ex, System.Net.WebException).Response Is System.Net.HttpWebResponse AndAlso CType(CType(ex, System.Net.WebException).Response, System.Net.HttpWebResponse).StatusCode = System.Net.HttpStatusCode.NotFound Then
                 Return UpdateStatus.NotFoundError
             Else
                 Return UpdateStatus.NotConnectedError
@@ -75,12 +75,34 @@ Public Class clsUpdate
             NewDownloadURL = mMatch.Groups("match").Value
         End If
 
-        If NewestVersion > _curVersion Then
+        If IsNewerVersion(NewestVersion, _curVersion) Then
             GetStatus = UpdateStatus.Obsolete
         Else
             GetStatus = UpdateStatus.UpToDate
         End If
 
+    End Function
+
+    ' compares dot-separated versions part by part, numerically where both parts are numbers
+    Private Function IsNewerVersion(ByVal a As String, ByVal b As String) As Boolean
+        If a Is Nothing Then a = ""
+        If b Is Nothing Then b = ""
+        Dim pa() As String = a.Split("."c)
+        Dim pb() As String = b.Split("."c)
+        For i As Integer = 0 To Math.Max(pa.Length, pb.Length) - 1
+            Dim sa As String = ""
+            Dim sb As String = ""
+            If i < pa.Length Then sa = pa(i)
+            If i < pb.Length Then sb = pb(i)
+            Dim na As Long
+            Dim nb As Long
+            If Long.TryParse(sa, na) AndAlso Long.TryParse(sb, nb) Then
+                If na <> nb Then Return na > nb
+            ElseIf sa <> sb Then
+                Return String.CompareOrdinal(sa, sb) > 0
+            End If
+        Next
+        Return False
     End Function
 
     'read-only Propertie(s)
