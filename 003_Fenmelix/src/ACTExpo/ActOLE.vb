@@ -68,9 +68,14 @@ Public Class ActOLE
     Private Function ReactivateConnection() As System.Data.ConnectionState
 
         If _Connection.State <> ConnectionState.Open Then
+            Dim _Old As OleDb.OleDbConnection = _Connection
             CloseConnection()
             _Connection = Nothing
-            Return OpenConnection()
+            Dim _State As System.Data.ConnectionState = OpenConnection()
+            If Not _Command Is Nothing AndAlso _Command.Connection Is _Old Then
+                _Command.Connection = _Connection
+            End If
+            Return _State
         Else
             'Déjà connectée
             Return ConnectionState.Open
@@ -94,7 +99,7 @@ Public Class ActOLE
             End If
             ' The command is bound on first read. If it was read before OpenConnection, it stays
             ' unbound and is bound on a later read. A connection created later by
-            ' ReactivateConnection is not passed on to a command that is already bound.
+            ' ReactivateConnection replaces the old one on a command that was bound to it.
             If _Command.Connection Is Nothing Then
                 'On change pas la connection après, donc on peut rester avec.
                 _Command.Connection = _Connection
