@@ -98,11 +98,9 @@ Namespace ACTExpo
             End If
             Return Me.DBFieldDescriptor.GetValue(record)
         End Function
-        Public ReadOnly Property ToString As String
-            Get
-                Return Me.DisplayName
-            End Get
-        End Property
+        Public Overrides Function ToString() As String
+            Return Me.DisplayName
+        End Function
     End Class
     ''' <summary>
     ''' Works with the framework descriptors directly. Date and time are not split, so callers
