@@ -63,8 +63,7 @@ Namespace ACTExpo
             Key = Registry.CurrentUser.CreateSubKey(_Addon.RegistryKey & "\Application\Integrate")
 
             ' The tag is how a view's button is found again.
-            ' RemoveToolbarButtonsAndMenuItemFromAllViews rebuilds this same "Fenmelix" & Code
-            ' form, so it only matches buttons that use this default tag.
+            ' RemoveToolbarButtonsAndMenuItemFromAllViews uses this stored tag to find the buttons.
             _ToolbarButtonTagID = "Fenmelix" & _Addon.Code
 
         End Sub
@@ -181,6 +180,8 @@ Namespace ACTExpo
                         Key.SetValue("ToolbarTask", CStr(CInt(Value)))
                     Case ACTFunctions.ViewType.Calendar
                         Key.SetValue("ToolbarCalendar", CStr(CInt(Value)))
+                    Case ACTFunctions.ViewType.ReportList
+                        Key.SetValue("ToolbarReports", CStr(CInt(Value)))
                     Case ACTFunctions.ViewType.Dashboard
                         Key.SetValue("ToolbarDashBoard", CStr(CInt(Value)))
                     Case ACTFunctions.ViewType.HistoryList
@@ -213,7 +214,7 @@ Namespace ACTExpo
         ''' add therefore replaces the button in place rather than duplicating it.
         ''' </summary>
         Private Sub AddToolbarButton(ByVal Bar As Bar, ByVal ButtonName As String, ByVal ToolbarButtonTagID As String, ByVal Icon As Drawing.Icon, ByVal urn As String)
-            Dim Position As Int32
+            Dim Position As Int32 = -1
             Try
                 If Not (Bar Is Nothing) Then
                     'Ensure it isn't already in the toolbar       
@@ -230,10 +231,9 @@ Namespace ACTExpo
                     End If
                     ToolBarButton.Tag = ToolbarButtonTagID
 
-                    ' Position stays 0 when no earlier button was found. The same path is taken
-                    ' when the earlier button sat at index 0, so in that case the new button is
-                    ' appended at the end.
-                    If Position > 0 Then
+                    ' Position stays -1 when no earlier button was found, and in that case the new
+                    ' button is appended at the end.
+                    If Position >= 0 Then
                         Bar.Items.Add(ToolBarButton, Position)
                     Else
                         Bar.Items.Add(ToolBarButton)
@@ -277,7 +277,7 @@ Namespace ACTExpo
 
 
         Public Sub RemoveToolbarButtonsAndMenuItemFromAllViews()
-            RemoveToolbarButtonsFromAllViews("Fenmelix" & _Addon.Code)
+            RemoveToolbarButtonsFromAllViews(_ToolbarButtonTagID)
         End Sub
 
 
