@@ -30,8 +30,9 @@ Public Class ContactNameManager
         Try
             If Not c.LastName = String.Empty Then
                 ' For "Dr. Ann Smith Jr." with LastName "Smith", idx = 8 + 5 = 13, giving "Jr.".
-                Dim idx As Integer = c.FullName.IndexOf(c.LastName) + c.LastName.Length
-                ret = c.FullName.Substring(idx).Trim()
+                Dim pos As Integer = c.FullName.IndexOf(c.LastName)
+                Dim idx As Integer = pos + c.LastName.Length
+                If pos >= 0 Then ret = c.FullName.Substring(idx).Trim()
             End If
         Catch ex As Exception
             'Ignore formatting error
