@@ -58,5 +58,21 @@ Public Class ComboCollection(Of TComboBoxItem)
         Return ItemsBase.Contains(value)
     End Function
 
+    Public Shadows ReadOnly Property Count() As Integer
+        Get
+            Return ItemsBase.Count
+        End Get
+    End Property
+
+    Public Shadows Sub Clear()
+        ItemsBase.Clear()
+        RaiseEvent UpdateItems(Me, Nothing)
+    End Sub
+
+    Public Shadows Sub RemoveAt(ByVal index As Integer)
+        ItemsBase.RemoveAt(index)
+        RaiseEvent UpdateItems(Me, Nothing)
+    End Sub
+
 End Class
 End Namespace
