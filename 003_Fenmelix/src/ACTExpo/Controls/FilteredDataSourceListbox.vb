@@ -77,7 +77,7 @@ Public Class FilteredDatasourceListbox
                 Me.Listbox.Items.Add(NoItemFoundString)
                 Me.Listbox.Enabled = False
             Else
-                Me.Listbox.DataSource = _originalDatasource
+                Me.Listbox.DataSource = _originalDatasource.ToList
                 Me.Listbox.DisplayMember = Me.DisplayMember
                 Me.FilterTextbox.Enabled = True
                 Me.Listbox.Enabled = True
@@ -150,7 +150,7 @@ Public Class FilteredDatasourceListbox
                 Dim listboxSelectedItem = Listbox.SelectedItem
 
                 If txtFilter.Text = "" Then
-                    lstBox.DataSource = Me.OriginalDatasource
+                    lstBox.DataSource = Me.OriginalDatasource.ToList
                 Else
                     ' filter the listbox
                     Dim result = Me.OriginalDatasource.Where(Function(c) GetPropertyValue(c).IndexOf(Me.FilterTextbox.Text, System.StringComparison.InvariantCultureIgnoreCase) >= 0)
