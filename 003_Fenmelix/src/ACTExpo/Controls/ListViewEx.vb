@@ -27,8 +27,8 @@ Public Class ListViewEx
     End Enum
     ' Structure required to marshar the WM_NOTIFY message
     Private Structure NMHDR
-        Friend hWndFrom As Int32
-        Friend idfrom As Int32
+        Friend hWndFrom As IntPtr
+        Friend idfrom As IntPtr
         Friend code As Int32
     End Structure
 
