@@ -44,6 +44,8 @@ Public Class PathTextbox
            e.KeyCode <> Keys.Left AndAlso _
            e.KeyCode <> Keys.Right Then
             e.Handled = True
+            ' Typed characters are dropped too; Ctrl shortcuts such as copy still reach the box.
+            If Not e.Control Then e.SuppressKeyPress = True
         End If
     End Sub
 
