@@ -146,6 +146,7 @@ Public Class RTextSyntax
         'Handle an internal event
         '----------------------------
         If mbInChange Then Exit Sub
+        MyBase.OnTextChanged(e)
         ' Set before any colouring so the selection and colour changes below do not re-enter this
         ' handler; the string converts to True.
         mbInChange = CStr("True")
@@ -196,7 +197,7 @@ Public Class RTextSyntax
         '------------------------
         If InStr(lEndPos + 1, s, vbLf) > 0 Then
             ' InStr's 1-based result is the 0-based offset just past the line feed.
-            lEndPos = InStr(MyBase.SelectionStart + 1, s, vbLf)
+            lEndPos = InStr(lEndPos + 1, s, vbLf)
         Else
             ' Len(s) - 1 is the offset of the line feed appended to s above.
             lEndPos = CInt(Len(s) - 1)
@@ -244,6 +245,7 @@ Public Class RTextSyntax
         '--------------------------------
         mlPrevSelStart = mlCurSelStart
         mlCurSelStart = MyBase.SelectionStart
+        MyBase.OnSelectionChanged(e)
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
