@@ -52,6 +52,7 @@ Public Class RemoteLinkedLabel
             tmr.Interval = 10000
             tmr.Enabled = True
             AddHandler tmr.Tick, AddressOf tmr_tick
+            AddHandler Me.Disposed, Sub(s As Object, ev As EventArgs) tmr.Dispose()
         End If
     End Sub
 
