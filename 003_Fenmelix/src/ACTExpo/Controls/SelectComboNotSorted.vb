@@ -53,7 +53,7 @@ Public Class SelectComboNotSorted
             myEx.Source = sError
 
         End If
-        If MyBase.Size.Width < iMinControlHeight Then
+        If MyBase.Size.Height < iMinControlHeight Then
             Dim myEx As New ApplicationException(sError)
             myEx.Source = sError
 
