@@ -22,7 +22,7 @@ Partial Public Class SelectComboSorted
             Dim ex As ApplicationException = New ApplicationException(msg)
             ex.Source = msg
         End If
-        If (Me.Size.Width < iMinControlHeight) Then
+        If (Me.Size.Height < iMinControlHeight) Then
             Dim ex As ApplicationException = New ApplicationException(msg)
             ex.Source = msg
         End If
