@@ -14,36 +14,41 @@ Namespace ACTExpo
         Public Sub EncryptFile(ByVal PlainFilePath As String, ByVal EncryptedFilePath As String)
             Dim encryptTransform As ICryptoTransform = mProvider.CreateEncryptor
             Dim source As New BinaryReader(File.OpenRead(PlainFilePath))
-            Dim dest As FileStream = File.OpenWrite(EncryptedFilePath)
-            Dim cryptStream As New CryptoStream(dest, encryptTransform, CryptoStreamMode.Write)
             Try
-                While True
-                    Dim filebyte As Byte = source.ReadByte
-                    cryptStream.WriteByte(filebyte)
-                End While
-            Catch
-                cryptStream.FlushFinalBlock()
-                cryptStream.Flush()
+                Dim dest As FileStream = File.Create(EncryptedFilePath)
+                Dim cryptStream As New CryptoStream(dest, encryptTransform, CryptoStreamMode.Write)
+                Try
+                    While True
+                        Dim filebyte As Byte = source.ReadByte
+                        cryptStream.WriteByte(filebyte)
+                    End While
+                Catch ex As EndOfStreamException
+                    cryptStream.FlushFinalBlock()
+                    cryptStream.Flush()
+                Finally
+                    cryptStream.Close()
+                End Try
+            Finally
+                source.Close()
             End Try
-            cryptStream.Close()
-            source.Close()
         End Sub
 
         Public Sub DecryptFile(ByVal EncryptedFilePath As String, ByVal DecryptedFilePath As String)
             Dim encryptTransform As ICryptoTransform = Crypto.mProvider.CreateDecryptor
             Dim cryptStream As New CryptoStream(File.OpenRead(EncryptedFilePath), encryptTransform, CryptoStreamMode.Read)
             Dim source As New BinaryReader(cryptStream)
-            Dim dest As New BinaryWriter(File.OpenWrite(DecryptedFilePath))
+            Dim dest As New BinaryWriter(File.Create(DecryptedFilePath))
             Try
                 While True
                     Dim filebyte As Byte = source.ReadByte
                     dest.Write(filebyte)
                 End While
-            Catch
+            Catch ex As EndOfStreamException
                 dest.Flush()
+            Finally
+                dest.Close()
+                source.Close()
             End Try
-            dest.Close()
-            source.Close()
         End Sub
 
         Public Shared Function EncryptString(ByVal AString As String) As String
