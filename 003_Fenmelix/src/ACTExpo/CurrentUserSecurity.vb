@@ -80,10 +80,11 @@ Public Class CurrentUserSecurity
             If _currentUser.User.Equals(currentRule.IdentityReference) OrElse _currentPrincipal.IsInRole(DirectCast(currentRule.IdentityReference, SecurityIdentifier)) Then
 
                 If currentRule.AccessControlType.Equals(AccessControlType.Deny) Then
-                    ' A rule counts only if it covers every requested bit. For example, asking for
-                    ' Read Or Write against a rule granting only Read gives Read, which is not
-                    ' equal to the request, so the rule is ignored.
-                    If (currentRule.FileSystemRights And right) = right Then
+                    ' A deny rule counts if it covers any requested bit. An allow rule counts only
+                    ' if it covers every requested bit. For example, asking for Read Or Write
+                    ' against an allow rule granting only Read gives Read, which is not equal to
+                    ' the request, so that allow rule is ignored.
+                    If (currentRule.FileSystemRights And right) <> 0 Then
                         If currentRule.IsInherited Then
                             inheritedDeny = True
                         Else
