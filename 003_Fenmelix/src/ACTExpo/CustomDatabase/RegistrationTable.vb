@@ -80,6 +80,7 @@ Public Class RegistrationTable
         End If
         ' The database stays locked for maintenance until UnlockDatabase below.
         Act.UI.ActApplication.Instance.ActFramework.Database.LockDatabase(DatabaseLockReason.Maintenance)
+        Try
         Dim ced As CustomEntityDescriptor = Act.UI.ActApplication.Instance.ActFramework.CustomEntities.CreateCustomSubEntity(LicenseEntity.TableName,
                                                                                                                           LicenseEntity.TableDisplayName,
                                                                                                                           ParentEntity.Company,
@@ -105,7 +106,9 @@ Public Class RegistrationTable
             ' True only when the sub-entity descriptor was created.
             success = True
         End If
+        Finally
         Act.UI.ActApplication.Instance.ActFramework.Database.UnlockDatabase()
+        End Try
         Return success
     End Function
 #End Region
@@ -135,8 +138,9 @@ Public Class RegistrationTable
                     Try
                         Act.UI.ActApplication.Instance.ActFramework.CustomEntities.DeleteCustomEntity(ced)
                     Catch ex As Exception
-                        ' A delete error is shown to the user here rather than returned.
+                        ' A delete error is shown to the user here and the function then returns False.
                         MessageBox.Show(String.Format("Error while deleting '{0}' table.{1}{2}", ced.DisplayName, vbCrLf, ex.Message), "Database Registration Table", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Throw
                     End Try
                     Exit For
 
