@@ -57,7 +57,7 @@ Public Class DatabaseRegistryKey
 			Try
 				' Only the base row is read. The suffixed chunk rows are not considered.
 				command.CommandText = "Select EDITDATE FROM TBL_SETTING WHERE NAME Like @name"
-				command.Parameters.AddWithValue("@name", Name)
+				command.Parameters.AddWithValue("@name", Name.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]"))
 				dr = command.ExecuteReader
 				If dr.HasRows Then
 					dr.Read()
@@ -102,22 +102,23 @@ Public Class DatabaseRegistryKey
 
 		Dim dr As SqlClient.SqlDataReader = Nothing
 
-		' The rows are read in the order Name, Name1 … Name9 and appended. Missing rows and rows
-		' that fail are skipped, and the result stays Nothing when no row exists.
+		' The rows are read in the order Name, Name1 … Name9 and appended. Missing rows are
+		' skipped, a failed read makes the result Nothing, and it stays Nothing when no row exists.
 		For Each key As String In GetKeyIncrementedNames()
 			Try
 				command.CommandText = "Select SETTINGSTRINGVALUE FROM TBL_SETTING WHERE NAME Like @name"
 				' The same command is reused for every key, so the previous @name parameter must
 				' be removed before it is added again.
 				command.Parameters.Clear()
-				command.Parameters.AddWithValue("@name", key)
+				command.Parameters.AddWithValue("@name", key.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]"))
 				dr = command.ExecuteReader
 				If dr.HasRows Then
 					dr.Read()
 					retour &= dr(0).ToString
 				End If
 			Catch ex As Exception
-
+				retour = Nothing
+				Exit For
 			Finally
 				Try
 					dr.Close()
@@ -179,21 +180,26 @@ Public Class DatabaseRegistryKey
 
 		' For each of the ten slots: an existing row with text is updated, an existing row whose
 		' chunk is empty is deleted so that leftovers from a longer earlier value disappear, and a
-		' missing row is inserted only when it has text. The returned flag reflects only the last
-		' operation performed, and it is False when none ran.
+		' missing row is inserted only when it has text. The returned flag is False when any
+		' operation fails, and it is False when none ran.
+		Dim failed As Boolean
 		For i As Integer = 0 To keys.Count - 1
 			If KeyAlreadyExists(keys(i), connection) = True Then
 				If chunks(i) <> String.Empty Then
 					retour = Update(chunks(i), keys(i), connection)
+					If Not retour Then failed = True
 				Else
 					retour = Delete(keys(i), connection)
+					If Not retour Then failed = True
 				End If
 			Else 'Insert
 				If chunks(i) <> String.Empty Then
 					retour = Insert(chunks(i), keys(i), connection)
+					If Not retour Then failed = True
 				End If
 			End If
 		Next
+		If failed Then retour = False
 
 		If activateCloseConection = True Then
 			Try
@@ -225,7 +231,7 @@ Public Class DatabaseRegistryKey
 			command.Parameters.AddWithValue("@value", value)
 			command.Parameters.AddWithValue("@editUserId", ActApplication.Instance.ActFramework.CurrentUser.ID.ToString())
 			' Stored as UTC so that LastEdited can convert it to local time.
-			command.Parameters.AddWithValue("@editDate", Date.UtcNow.ToString())
+			command.Parameters.AddWithValue("@editDate", Date.UtcNow)
 			' True only when exactly one row was affected. Errors leave the result False.
 			retour = command.ExecuteNonQuery = 1
 		Catch ex As Exception
@@ -252,7 +258,7 @@ Public Class DatabaseRegistryKey
 			command.CommandText = "UPDATE TBL_SETTING  SET [SETTINGSTRINGVALUE]=@value,[EDITUSERID]=@editUserId,[EDITDATE] = @editDate WHERE [NAME]=@name"
 			command.Parameters.AddWithValue("@value", value)
 			command.Parameters.AddWithValue("@editUserId", ActApplication.Instance.ActFramework.CurrentUser.ID.ToString())
-			command.Parameters.AddWithValue("@editDate", Date.UtcNow.ToString)
+			command.Parameters.AddWithValue("@editDate", Date.UtcNow)
 			command.Parameters.AddWithValue("@name", name)
 			retour = command.ExecuteNonQuery = 1
 		Catch ex As Exception
@@ -293,6 +299,7 @@ Public Class DatabaseRegistryKey
 	''' <returns><c>true</c> if [the specified connection] [key already exists] [the specified name]; otherwise, <c>false</c>.</returns>
 	Public Function KeyAlreadyExists(ByVal name As String, ByVal connection As ACTConnection) As Boolean
 		' Any row matching the name makes this True. Errors leave it False.
+		Dim activateCloseConection As Boolean = connection Is Nothing
 		If connection Is Nothing Then
 			connection = New ACTConnection()
 		End If
@@ -303,7 +310,8 @@ Public Class DatabaseRegistryKey
 		command.Connection = connection.StartSession(ActApplication.Instance)
 		Try
 			command.CommandText = "SELECT * FROM TBL_SETTING WHERE NAME LIKE @name"
-			command.Parameters.AddWithValue("@name", name)
+			' LIKE treats [, % and _ as patterns, so they are escaped to match the name alone.
+			command.Parameters.AddWithValue("@name", name.Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]"))
 			dr = command.ExecuteReader
 
 			retour = dr.HasRows
@@ -316,7 +324,7 @@ Public Class DatabaseRegistryKey
 			Catch ex As Exception
 
 			End Try
-
+			If activateCloseConection = True Then connection.CloseConexion()
 		End Try
 
 		Return retour
@@ -337,7 +345,7 @@ Public Class DatabaseRegistryKey
 		End If
 		' The split happens after every 450 characters, and Singleline makes line breaks count as
 		' characters. For example, 1000 characters give 450, 450 and 100.
-		Dim tempChunks As New List(Of String)(System.Text.RegularExpressions.Regex.Split(input, "(?<=\G.{" & CStr(SETTING_FIELD_LENGTH) & "})", System.Text.RegularExpressions.RegexOptions.Singleline))
+		Dim tempChunks As New List(Of String)(System.Text.RegularExpressions.Regex.Split(If(input, String.Empty), "(?<=\G.{" & CStr(SETTING_FIELD_LENGTH) & "})", System.Text.RegularExpressions.RegexOptions.Singleline))
 		For i As Integer = 0 To tempChunks.Count - 1
 			' Empty pieces, such as a trailing one, and pieces made only of whitespace leave their
 			' slot empty, so that row is deleted or not written.
