@@ -34,7 +34,7 @@ Public Class ExecutingAssemblyInformation
             Dim v As Reflection.AssemblyVersionAttribute = Nothing
             ' A failed lookup is ignored and leads to the file version fallback below.
             Try
-                v = CType(Attribute.GetCustomAttribute(_assembly, GetType(System.Reflection.AssemblyVersionAttribute)), Reflection.AssemblyVersionAttribute)
+                v = New Reflection.AssemblyVersionAttribute(_assembly.GetName().Version.ToString())
             Catch ex As Exception
             End Try
             If v IsNot Nothing Then
