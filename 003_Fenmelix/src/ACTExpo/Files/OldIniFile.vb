@@ -49,7 +49,7 @@ Partial Public Class OldIniFile
 
         Dim info1 As New System.IO.FileInfo(_FileFullPath)
         If info1.Exists = False Then
-            info1.Create()
+            info1.Create().Close()
         End If
 
     End Sub
