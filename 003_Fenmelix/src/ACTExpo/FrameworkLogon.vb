@@ -23,12 +23,13 @@ Public Class FrameworkLogon
         Try
             ACTFM.LogOn(PadFile, Username, pwd)
         Catch ex As Exception
-            ' LogOn is not called again after the prompt. The result is the framework's state
-            ' after the first attempt.
+            ' LogOn is called again with the password returned by the prompt. The result is the
+            ' framework's state after that attempt.
             Dim frmDBLogon As New FormLogon(PadFile, Username)
 
             If frmDBLogon.ShowDialog() = DialogResult.OK Then
                 DBPasswordManager.SaveEncryptedPassword(PadFile, Username, frmDBLogon.ReturnedValidPassword)
+                ACTFM.LogOn(PadFile, Username, frmDBLogon.ReturnedValidPassword)
             End If
         End Try
         ' True only when the framework reports being logged on.
@@ -58,6 +59,7 @@ Public Class FrameworkLogon
             If frmDBLogon.ShowDialog() = DialogResult.OK Then
                 ' Saved under the same registry layout that RetrieveDBPassword reads.
                 DBPasswordManager.SaveEncryptedPassword(PadFile, Username, frmDBLogon.ReturnedValidPassword)
+                ACTFM.LogOn(PadFile, Username, frmDBLogon.ReturnedValidPassword)
             End If
         End Try
         Return ACTFM.IsLoggedOn
