@@ -52,6 +52,9 @@ Public Class Layouts
                     ' The same Output is passed down, so a match found deeper stops the deeper
                     ' calls at their entry check.
                     SearchContainerForControl(Of t)(topControl.Controls(iX), name, Output)
+                    If Output IsNot Nothing Then
+                        Exit For
+                    End If
                 End If
             Else
                 Output = topControl.Controls(iX)
