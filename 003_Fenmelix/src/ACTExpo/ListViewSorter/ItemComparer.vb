@@ -97,9 +97,8 @@ Public Class ItemComparer
                result = 1
             Else
                ' return numeric string value in comparison
-               If IsNumeric(x.Text) AndAlso IsNumeric(y.Text) Then
-                  Dim c As Decimal = Decimal.Parse(x.Text)
-                  Dim d As Decimal = Decimal.Parse(y.Text)
+               Dim c, d As Decimal
+               If IsNumeric(x.Text) AndAlso IsNumeric(y.Text) AndAlso Decimal.TryParse(x.Text, c) AndAlso Decimal.TryParse(y.Text, d) Then
                   result = Decimal.Compare(c, d)
                Else
                   Dim a, b As String
