@@ -7,9 +7,9 @@ Public Class ListViewWithScrollEvent
 
    Public Function HIWORD(ByVal dw As Integer) As Integer
       If (dw And &H80000000) <> 0 Then
-         Return ((dw \ 65535) - 1)
+         Return (dw >> 16)
       Else
-         Return (dw \ 65535)
+         Return (dw \ 65536)
       End If
    End Function
 
