@@ -153,6 +153,10 @@ Namespace ACTExpo
                     result = ACTFunctions.TableType.Opportunity
                 Case "Product"
                     result = ACTFunctions.TableType.Product
+                Case "Other", Nothing
+                    result = ACTFunctions.TableType.Other
+                Case Else
+                    result = ACTFunctions.TableType.Custom
             End Select
             Return result
         End Function
