@@ -66,9 +66,9 @@ Public Class PhoneManager
           record.Update()
           Result = phoneNU
         Catch ex As Exception
-          ' Retries with the United States mask and the raw number left unformatted. Result stays
-          ' Nothing on this path, whatever the retry does.
-          SetPhone(actFM, record, phoneField, rawNumber)
+          ' Retries with the United States mask and the raw number left unformatted. Result is
+          ' the number the retry saved, or Nothing if the retry fails as well.
+          Result = TryCast(SetPhone(actFM, record, phoneField, rawNumber), PhoneNumber)
         End Try
       End If
     End If
