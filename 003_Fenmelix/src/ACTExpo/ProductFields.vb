@@ -88,7 +88,7 @@ Public Class ProductFieldsManager
           If realName Then
             ' A duplicate key throws ArgumentException, so the fields after it are dropped.
             AllFields.Add(ACTFLD(i).Name, PRDSPField)
-          Else
+          ElseIf Not AllFields.ContainsKey(ACTFLD(i).DisplayName) Then
             AllFields.Add(ACTFLD(i).DisplayName, PRDSPField)
           End If
         Next i
