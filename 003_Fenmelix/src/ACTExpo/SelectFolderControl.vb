@@ -26,7 +26,7 @@ Public Class SelectFolderControl
     ''' </summary>
     Public ReadOnly Property Textbox() As TextBox
         Get
-            Return Me._Textbox
+            Return Me.txtFolder
         End Get
     End Property
 
@@ -36,7 +36,7 @@ Public Class SelectFolderControl
     ''' </summary>
     Public ReadOnly Property BrowseButton() As Button
         Get
-            Return Me._BrowseButton
+            Return Me.btnBrowse
         End Get
     End Property
 
@@ -46,7 +46,7 @@ Public Class SelectFolderControl
     ''' </summary>
     Public ReadOnly Property ContextualMenu() As ContextMenuStrip
         Get
-            Return Me._ContextualMenu
+            Return Me.ContextMenuStrip1
         End Get
     End Property
 
@@ -181,18 +181,21 @@ Public Class SelectFolderControl
 
     ''' <summary>
     ''' Probes the folder by listing its files, then by creating and deleting a randomly named file.
-    ''' Only a folder holding at least one file confirms read, so an empty folder reports
-    ''' WriteNoRead or NoReadNoWrite. GetFiles runs outside any Try.
+    ''' A successful listing confirms read, even for an empty folder. A failed listing counts
+    ''' as no read access.
     ''' </summary>
     Private Function GetPermissionCheck(ByVal di As System.IO.DirectoryInfo) As PermissionCheckEnum
         GetPermissionCheck = PermissionCheckEnum.Unknown
         'check read
         Dim fis As System.IO.FileInfo()
-        fis = di.GetFiles()
-        ' An empty array has an upper bound of -1, so this holds for one or more files.
-        If fis.GetUpperBound(0) >= 0 Then
-            GetPermissionCheck = PermissionCheckEnum.ReadConfirmed
-        End If
+        Try
+            fis = di.GetFiles()
+            ' Any returned array, empty or not, means the folder could be listed.
+            If fis IsNot Nothing Then
+                GetPermissionCheck = PermissionCheckEnum.ReadConfirmed
+            End If
+        Catch ex As Exception
+        End Try
         'check write
         Dim tpm As String
         ' A random file name keeps the probe from overwriting an existing file.
