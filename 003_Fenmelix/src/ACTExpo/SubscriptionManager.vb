@@ -443,6 +443,7 @@ Public Class SubscriptionManager
             result = True
         Catch ex As Exception
         End Try
+        key.Close()
         Return result
     End Function
 
@@ -459,6 +460,7 @@ Public Class SubscriptionManager
             result = True
         Catch ex As Exception
         End Try
+        key.Close()
         Return result
     End Function
 
@@ -545,8 +547,10 @@ Public Class StatusNotification
         For Each day As Integer In days
             ' CreateSubKey makes the Notifications key if it is absent. A missing value reads as
             ' Nothing and is passed to NotificationDismissal as is.
-            Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey(String.Format("{0}\Notifications", Addon.RegistryKey))
-            Dim valueString As String = key.GetValue(CStr(day))
+            Dim valueString As String
+            Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(String.Format("{0}\Notifications", Addon.RegistryKey))
+                valueString = key.GetValue(CStr(day))
+            End Using
             Select Case day
                 Case 1
                     NotificationMinus1 = New NotificationDismissal(valueString)
@@ -572,6 +576,7 @@ Public Class StatusNotification
             key.DeleteSubKey("Notifications", True)
         Catch ex As Exception
         End Try
+        key.Close()
     End Sub
 
     Sub DeleteBelow(days As DayEnum)
@@ -588,6 +593,7 @@ Public Class StatusNotification
                 End Try
             End If
         Next
+        key.Close()
 
     End Sub
 
@@ -595,10 +601,11 @@ Public Class StatusNotification
         Dim dismissal As NotificationDismissal = New NotificationDismissal()
         dismissal.DismissedBy = user.UserLogOn
         dismissal.DismissedDate = Now
-        Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey(String.Format("{0}\Notifications", Addon.RegistryKey))
-        ' The value name is the day number, for example "15", matching the names read by the
-        ' constructor.
-        key.SetValue(day, dismissal.ToString)
+        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(String.Format("{0}\Notifications", Addon.RegistryKey))
+            ' The value name is the day number, for example "15", matching the names read by the
+            ' constructor.
+            key.SetValue(day, dismissal.ToString)
+        End Using
     End Sub
 
     Public ReadOnly Property ToString As String
