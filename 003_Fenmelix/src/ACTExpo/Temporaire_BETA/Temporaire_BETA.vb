@@ -66,7 +66,7 @@ Public Module Temporaire_BETA
 
             Finally
                 Try
-                    dr.Close()
+                    If dr IsNot Nothing Then dr.Close()
                     oleDriver.CloseConnection()
                 Catch ex As Exception
 
@@ -114,7 +114,7 @@ Public Module Temporaire_BETA
 
             Finally
                 Try
-                    dr.Close()
+                    If dr IsNot Nothing Then dr.Close()
                     oleDriver.CloseConnection()
                 Catch ex As Exception
 
@@ -176,7 +176,7 @@ Public Module Temporaire_BETA
 
             Finally
                 Try
-                    dr.Close()
+                    If dr IsNot Nothing Then dr.Close()
                     oleDriver.CloseConnection()
                 Catch ex As Exception
 
@@ -224,7 +224,7 @@ Public Module Temporaire_BETA
 
             Finally
                 Try
-                    dr.Close()
+                    If dr IsNot Nothing Then dr.Close()
                     oleDriver.CloseConnection()
                 Catch ex As Exception
 
