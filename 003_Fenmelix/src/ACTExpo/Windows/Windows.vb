@@ -158,7 +158,10 @@ ByVal cy As Integer, ByVal wFlags As Integer) As Integer
         Do While hwndTemp <> 0
             'Search children.
             'Recursive call to discover any children.
-            FindWindowLike(hwndTemp, WindowText)
+            nRet = FindWindowLike(hwndTemp, WindowText)
+            If nRet <> 0 Then
+                Return nRet
+            End If
             sTemp = Space(255)
             'Get the window's title.
             nRet = GetWindowText(hwndTemp, sTemp, 255)
@@ -223,7 +226,7 @@ ByVal cy As Integer, ByVal wFlags As Integer) As Integer
 
         'FindExecutable returns an integer greater than 32 if successful. 
         'Otherwise it returns an error code
-        If intRet >= 32 Then
+        If intRet > 32 Then
             Return sb.ToString
         Else
             Return String.Format("Error: ({0})", intRet)
