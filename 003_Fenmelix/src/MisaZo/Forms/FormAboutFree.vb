@@ -65,6 +65,7 @@ Public Class FormAboutFree
         InfoDialog.Information += CallingAsmInfo.Title + " v." + CallingAsmInfo.Version + vbCrLf + CallingAsmInfo.Location + vbCrLf + vbCrLf
         InfoDialog.Information += EntryAsmInfo.ToString + vbCrLf + EntryAsmInfo.Location
         InfoDialog.ShowDialog()
+        InfoDialog.Dispose()
     End Sub
 
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
