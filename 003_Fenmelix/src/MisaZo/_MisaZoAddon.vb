@@ -230,6 +230,7 @@ Namespace ACTExpo
             ' Passing False means a value that is already absent raises no error. The key itself
             ' is created if it did not exist.
             regkey.DeleteValue(Pref.Name, False)
+            regkey.Close()
             Return True
          Else
             Return False
@@ -365,6 +366,7 @@ Namespace ACTExpo
 
             End If
 
+            regkey.Close()
             Return True
          Else
             Return False
