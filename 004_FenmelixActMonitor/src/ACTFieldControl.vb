@@ -269,7 +269,7 @@ Public Class ACTFieldControl : Implements System.IComparable
     End Sub
 
     Sub ACTControl_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
-        If LastEnter = Me.ColumnName Then Return
+        If LastEnter = Me.Name Then Return
         LastEnter = Me.Name
         RaiseEvent Enter(Me)
         Plugin.Log.Write("Monitored Enter Event Raised: " & Me.ColumnName)
@@ -358,7 +358,7 @@ Public Class ACTFieldControl : Implements System.IComparable
         Dim ac As ACTFieldControl = CType(o, ACTFieldControl)
 
         If ac.FieldType = Me._ft Then
-            Return ac.ColumnName = Me.ColumnName
+            Return String.Compare(Me.ColumnName, ac.ColumnName)
         Else
             Return 0
         End If
@@ -416,6 +416,15 @@ Public Class ACTFieldControl : Implements System.IComparable
         If _ActControl IsNot Nothing Then
             FlashBackColor = BackColor
             FlashForeColor = ForeColor
+
+            If FlashTimer IsNot Nothing Then
+                If FlashTimer.Enabled Then
+                    _ActControl.BackColor = Me.OldBackColor
+                    _ActControl.ForeColor = Me.OldForeColor
+                End If
+                FlashTimer.Enabled = False
+                FlashTimer.Dispose()
+            End If
 
             ' Restarts the tick count, so a new flash always runs the full six ticks.
             Count = 0
