@@ -25,16 +25,16 @@ End Function
             Case "TBL_GROUP"
                 Return Monitor.GetControl(Monitor.LayoutType.Group, TableName & "." & ColumnName)
             Case Else
-                ' IndexOf > 0 needs the word after the first character, so a name starting
-                ' with it misses. Contacts, Companies, then Groups are tried; first hit wins,
+                ' IndexOf >= 0 matches the word anywhere in the name, including at the start.
+                ' Contacts, Companies, then Groups are tried; first hit wins,
                 ' none returns Nothing.
-                If TableName.IndexOf("Contacts") > 0 Then
+                If TableName.IndexOf("Contacts") >= 0 Then
                     Return Monitor.GetControl(Monitor.LayoutType.Contact, TableName & "." & ColumnName)
                 End If
-                If TableName.IndexOf("Companies") > 0 Then
+                If TableName.IndexOf("Companies") >= 0 Then
                     Return Monitor.GetControl(Monitor.LayoutType.Company, TableName & "." & ColumnName)
                 End If
-                If TableName.IndexOf("Groups") > 0 Then
+                If TableName.IndexOf("Groups") >= 0 Then
                     Return Monitor.GetControl(Monitor.LayoutType.Group, TableName & "." & ColumnName)
                 End If
         End Select
