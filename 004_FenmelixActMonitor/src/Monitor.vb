@@ -67,6 +67,10 @@ Friend Class Monitor
         
         ctl = Nothing
 
+        If TopControl Is Nothing Then
+            Exit Sub
+        End If
+
         ' Only these three detail views are scanned; any other view leaves all tables
         ' untouched.
         If TopControl.Name = "ContactDetailView" Then
