@@ -21,8 +21,8 @@ Public Class Plugin
     ''' does not.
     ''' </summary>
     Private ContactDetailTitle As String = "|contact detail|kontaktdetail|detail contactpersoon|details contactpersoon|détails du contact|"
-    Private GroupDetailTitle As String = "|group detail|gruppendetail|bedrijfsdetail|bedrijfsdetails|détails du groupe|"
-    Private CompanyDetailTitle As String = "|company detail|firmendetails|groepsdetail|groepsdetails|détails de la société|"
+    Private GroupDetailTitle As String = "|group detail|gruppendetail|groepsdetail|groepsdetails|détails du groupe|"
+    Private CompanyDetailTitle As String = "|company detail|firmendetails|bedrijfsdetail|bedrijfsdetails|détails de la société|"
 
     Private Key As Microsoft.Win32.RegistryKey
     Private UserApplicationFolder As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData)
@@ -66,6 +66,10 @@ Public Class Plugin
     Public Sub ACTAPP_AfterLogoff(ByVal Sender As System.Object, ByVal e As System.EventArgs)
         Try
             ' Clearing the flags lets the timer scan each detail view again after the next logon.
+            If Timer IsNot Nothing Then
+                Timer.Enabled = False
+                Timer.Dispose()
+            End If
             Timer = Nothing
             bContactScanDone = False
             bCompanyScanDone = False
