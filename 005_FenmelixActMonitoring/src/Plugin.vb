@@ -35,7 +35,7 @@ Public Class Plugin
     Private bEachViewOpensInOwnWindow As Boolean
     ''' <summary>
     ''' Indexed by view type value 0 to 4. Used only when StartUp/IsMDI is True, so each view
-    ''' type is scanned once, by its first loaded instance.
+    ''' type is scanned once, by its first loaded instance, and again when the designer closes.
     ''' </summary>
     Private bAlreadyScanned(4) As Boolean
 
@@ -138,6 +138,9 @@ Public Class Plugin
     Private Sub LayoutDesignerMonitor_LayoutDesignerClose() Handles LayoutDesignerMonitor.LayoutDesignerClose, LayoutDesignerMonitor.DefineFieldClose
         If Not ACTAPPL Is Nothing Then
             If Not ACTAPPL.CurrentView Is Nothing Then
+                If Not GetViewType(ACTAPPL.CurrentView) > bAlreadyScanned.GetUpperBound(0) Then
+                    bAlreadyScanned(GetViewType(ACTAPPL.CurrentView)) = False
+                End If
                 Me.ViewLoaded(Nothing, New Act.UI.ViewEventArgs(ACTAPPL.CurrentView))
             End If
         End If
