@@ -150,6 +150,7 @@ Friend Class Plugin
 
         RemoveHandler ACTAPPL.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
         RemoveHandler ACTAPPL.ViewLoaded, AddressOf ACTAPP_ViewLoaded
+        RemoveHandler ACTAPPL.UIClosing, AddressOf ACTAPP_UIClosing
         ThisAddon.Registration.ResetUser()
 
     End Sub
@@ -168,6 +169,7 @@ Friend Class Plugin
 
         Dim frm As New FormMain
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
 
