@@ -77,10 +77,11 @@ Public Class ThreadScanTemplate
       ' was altered.
       Try
         bCultureChanged = True
-        ThisThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
         oAddin = oExcel.Workbooks.Open(ThisAddOn.DataFolder & "\" & ADDIN_XLA, AddToMRU:=False)
       Catch exx As Exception
         MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & exx.Message & vbCr & ThisAddOn.DataFolder & "\" & ADDIN_XLA, ThisAddOn.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        CloseExcel()
         Exit Sub
       End Try
     End Try
@@ -90,6 +91,8 @@ Public Class ThreadScanTemplate
         oWorkBook = oExcel.Workbooks.Open(_TempFileToScan, Editable:=False, AddToMRU:=False)
       Catch ex As Exception
         MessageBox.Show("The template " & _TempFileToScan & " cannot be opened." & vbCrLf & ex.Message, ThisAddOn.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        CloseExcel()
+        Exit Sub
       End Try
       ' Failure to turn off AutoRecover is ignored and does not stop the scan.
       Try
