@@ -62,6 +62,8 @@ Public Class ThreadOpenExcel
 
     Private Sub Start()
         Dim AlreadyOpenedExcel As String = ""
+        ThisThread = Thread.CurrentThread
+        origCulture = ThisThread.CurrentCulture
 
         AlreadyOpenedExcel = GetAlreadyOpenedExcel()
 
@@ -90,8 +92,12 @@ Public Class ThreadOpenExcel
                     ThisThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
                     oAddin = oExcel.Workbooks.Open(ThisAddon.DataFolder & "\" & ADDIN_XLA, _
                         AddToMru:=False)
-                    oAddin.Installed = False
-                    oAddin.Installed = True
+                    Try
+                        oAddin.Installed = False
+                        oAddin.Installed = True
+                    Catch ex3 As Exception
+
+                    End Try
                 Catch ex2 As Exception
                     MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & ex2.Message & vbCr & ThisAddon.DataFolder & "\" & ADDIN_XLA, ThisAddon.Name, _
       MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -107,6 +113,7 @@ Public Class ThreadOpenExcel
             Catch ex As Exception
                 MessageBox.Show("The template " & _File & " cannot be opened." & vbNewLine & ex.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ' The add-in may already be open at this point.
+                CloseExcel()
                 Return
             End Try
 
@@ -192,7 +199,7 @@ Public Class ThreadOpenExcel
                 ' fails, Start returns and skips every remaining step.
                 oExcel.Application.Run(ADDIN_XLA & "!AddIn_Start")
             Catch ex As Exception
-                If ex.Message.ToLower.Contains("thrown by the target of the invocation") Then
+                If ex.Message.ToLower.Contains("thrown by the target of an invocation") Then
                     MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & ex.Message & vbCr & ThisAddon.DataFolder & "\" & ADDIN_XLA _
                     & vbCrLf & vbCrLf & "This error can occur as well if you're using EXCEL 64-bit. The add-on is only compatible with Excel 32-bit. If this is the case, either install Excel 32-bit or upgrade to Advanced Excel Templates II.", _
                     ThisAddon.Name, _
@@ -201,6 +208,7 @@ Public Class ThreadOpenExcel
                     MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & ex.Message & vbCr & ThisAddon.DataFolder & "\" & ADDIN_XLA, ThisAddon.Name, _
                MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
+                CloseExcel()
                 Return
             End Try
 
@@ -270,18 +278,18 @@ Public Class ThreadOpenExcel
             ' Only the process found as started by this run is killed, and Excel instances
             ' already open are left alone.
             KillExcelProcess(ProcessCreatedByUs)
+        Finally
+            If bCultureChanged Then
+                ThisThread.CurrentCulture = origCulture
+            End If
         End Try
-
-        If bCultureChanged Then
-            ThisThread.CurrentCulture = origCulture
-        End If
 
     End Sub
 
     Private Function IsSheetEmpty(ByVal sh As Object) As Boolean
         ' A sheet counts as empty only when its used range is A1 alone and A1 holds no value.
         ' And evaluates both sides.
-        If sh.UsedRange.Address = "$A$1" And sh.Range("A1").Cells.Value = Nothing Then
+        If sh.UsedRange.Address = "$A$1" And sh.Range("A1").Cells.Value Is Nothing Then
             Return True
         Else
             Return False
