@@ -32,6 +32,10 @@ Public Class ThreadProgressBar
   Private Sub Start()
     curTreatment = New RecordListTreatment(_RecordList, _th, _curTable)
     curTreatment.TreatNextRecord()
+    _frm.Invoke(New MethodInvoker(AddressOf ShowStartPosition))
+  End Sub
+
+  Private Sub ShowStartPosition()
     _frm.ProgressBar1.Value = curTreatment.Position
     _frm.lblMessage.Text = "Processing record #" & curTreatment.Position
     _frm.TopMost = True
