@@ -183,12 +183,13 @@ Module modNamingConventionTreatment
                     ' example, "Left(Smith;2)" is 4 + 7 + 2 = 13 characters. Arguments are
                     ' separated by ";", not ",".
                     ArgumentString = GetAllArgs(Convention, StartPos + FunctionName.Length)
+                    If ArgumentString Is Nothing Then Continue For
                     'Split arguments
                     ArgList = ArgumentString.Split(";")
                     'Get function value
                     NewPartialName = GetValue(FunctionName, ArgList)
                     'Replace function name, arguments and brackets with new value in syntax
-                    Convention = Convention.Replace(Convention.Substring(StartPos, FunctionName.Length + ArgumentString.Length + 2), NewPartialName)
+                    Convention = Convention.Remove(StartPos, FunctionName.Length + ArgumentString.Length + 2).Insert(StartPos, NewPartialName)
                 Next i
             End If
         End If
@@ -257,7 +258,7 @@ Module modNamingConventionTreatment
                     'Yes, so add length of function name
                     lngPosition += aryFunctions(i).Length
                     If Len(Syntax) > lngPosition Then
-                        If Syntax.Substring(lngPosition, 1) = "(" Then
+                        If Syntax.Substring(lngPosition, 1) = "(" AndAlso Not (aryFunctions(i) = "Trim" AndAlso lngPosition > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(lngPosition - 5, 1)))) Then
                             'Add to collection classes
                             FunctionsList.Add(lngPosition - aryFunctions(i).Length, aryFunctions(i))
                         End If
