@@ -96,7 +96,7 @@ Public Class Merge
                 RecordList = ACTFunctions.GetCurrentRecordList(Plugin.ACTAPPL)
 
                 For Each Record In RecordList
-                    LoadSourceRecordData(Record, useMonitor AndAlso ACTFunctions.isCurrentRecord(Plugin.ACTAPPL, RecordList(0)))
+                    LoadSourceRecordData(Record, useMonitor AndAlso ACTFunctions.isCurrentRecord(Plugin.ACTAPPL, Record))
                     ' False here gives the per-record file the extension of FileFormat, so PDF
                     ' output is named ".PDF" directly.
                     Dim FileName As String = GetNewNameBasedOnNamingConvention(Record, currentTable, False, FolderName)
@@ -145,6 +145,7 @@ Public Class Merge
 
             Case Merge.TypeOfMerge.SingleRecord, Merge.TypeOfMerge.MultipleRecordsSingleFile
                 Dim TempResult As New List(Of String)
+                Dim TempRecordIndex As New List(Of Integer)
                 Dim iCount As Int32
                 Dim dictionarySheetName_RecordID As Dictionary(Of String, String) = New Dictionary(Of String, String)
                 If MergeType = TypeOfMerge.SingleRecord Then
@@ -184,6 +185,7 @@ Public Class Merge
                             LoadSourceRecordData(RecordList(iCount), useMonitor AndAlso ACTFunctions.isCurrentRecord(Plugin.ACTAPPL, RecordList(iCount)))
                             If MergeData(TempConsolidateResult) Then
                                 TempResult.Add(TempConsolidateResult)
+                                TempRecordIndex.Add(iCount)
                                 GenerateDocument = GenerateDocument And True
                             Else
                                 GenerateDocument = False
@@ -209,12 +211,13 @@ Public Class Merge
                                     ' throws on a duplicate key.
                                     Dim SheetName As String = $"{ExcelSheet.Name}({iRecordCounter + 1})" ' append record order to sheet name to avoid duplicate sheet names in the tabs
                                     oExcelFile.Worksheets.AddCopy(SheetName, ExcelSheet)
-                                    dictionarySheetName_RecordID.Add(SheetName, RecordList(iRecordCounter + 1).ID.ToString)
+                                    dictionarySheetName_RecordID.Add(SheetName, RecordList(TempRecordIndex(iRecordCounter)).ID.ToString)
                                 Next
 
                                 Try
                                     Dim fi As New IO.FileInfo(TempResult(iRecordCounter))
                                     fi.Delete()
+                                    IO.File.Delete(IO.Path.ChangeExtension(fi.FullName, ".tmp"))
                                 Catch ex As Exception
                                     'Do nothing
                                 End Try
@@ -275,6 +278,9 @@ Public Class Merge
                             Next
                         End If
 
+                    Else
+                        FileFormat = FormatOfFileEntered
+                        GenerateDocument = False
                     End If
 
                 End If
@@ -362,6 +368,7 @@ Public Class Merge
                                         Dim Column As ExcelColumn = ws.Columns(j)
                                         Dim Pic As ExcelPicture = ws.Pictures.Add(ImageFilePath, New AnchorCell(Column, Row, True))
                                         Pic.Position.Mode = PositioningMode.Move
+                                        UpdateCell(Cell, PH, "")
                                     Else
                                         'We got the value
                                         UpdateCell(Cell, PH, dictionaryPlaceholdersData.Item(PH))
@@ -439,6 +446,7 @@ Public Class Merge
                     StayHere = True
                 End If
                 RealFilePath = filename.Replace(".PDF", Template.Extension)
+                If Not StayHere Then RealFilePath = GetIncrementedFileNameIfNecessary(RealFilePath)
                 ef.Save(RealFilePath)
 
 
@@ -619,7 +627,7 @@ Public Class Merge
     End Sub
 
     Private Sub UpdateCell(Cell As ExcelCell, placeholder As Placeholder, valueToReplacePlaceholder As Object)
-        If TypeOf (valueToReplacePlaceholder) Is String Then valueToReplacePlaceholder = valueToReplacePlaceholder.ToString.Replace(Chr(13) & Chr(10), vbNewLine)
+        If TypeOf (valueToReplacePlaceholder) Is String Then valueToReplacePlaceholder = valueToReplacePlaceholder.ToString.Replace(Chr(13) & Chr(10), vbLf)
 
         If valueToReplacePlaceholder IsNot Nothing Then
             ' A cell holding nothing but the placeholder takes the raw value, so numbers, dates
