@@ -66,7 +66,7 @@ Public Class Template
         Dim rv As String = Nothing
         ' The name is the temp folder setting joined with the current time to the second, plus the
         ' template's own extension. The copy overwrites any file already at that path.
-        rv = String.Format("{0}{1}", System.IO.Path.Combine(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.TEMP_FOLDER_LOCATION), Format(Now, "yyyyMMddhhmmss")), Me.Extension)
+        rv = String.Format("{0}{1}", System.IO.Path.Combine(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.TEMP_FOLDER_LOCATION), Format(Now, "yyyyMMddHHmmss")), Me.Extension)
         Try
             IO.File.Copy(TemplateName, rv, True)
         Catch ex As Exception
