@@ -163,5 +163,6 @@ Public Class frmAdvancedPreferences
     Private Sub txtExcelFile_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtExcelFile.KeyDown
         ' do not accept any text from the keyboard!
         e.Handled = True
+        e.SuppressKeyPress = True
     End Sub
 End Class
