@@ -48,7 +48,7 @@ Public Class frmTemplateSettings
 
         ' OK stays open when the box is ticked but no field is picked, so a name can never be read
         ' from an empty selection.
-        If chkSaveAutoNumber.Checked AndAlso cboAutonumberTransferField.SelectedItem Is Nothing Then
+        If chkSaveAutoNumber.Checked AndAlso Not TypeOf cboAutonumberTransferField.SelectedItem Is Act.Framework.ComponentModel.DBFieldDescriptor Then
             MessageBox.Show("Please select a field for the AutoNumber or uncheck the Save the AutoNumber checkbox!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Hand)
             cboAutonumberTransferField.Focus()
             Exit Sub
@@ -97,12 +97,13 @@ Public Class frmTemplateSettings
     End Sub
 
     Private Sub btnEditor_Click(sender As Object, e As EventArgs) Handles btnEditor.Click
-        Dim oForm As New frmSyntaxEditor(txtNamingConvention.Text)
-        oForm.rtbSyntax.Text = txtNamingConvention.Text
-        ' On Cancel the naming convention is left unchanged.
-        If oForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            txtNamingConvention.Text = oForm.rtbSyntax.Text
-        End If
+        Using oForm As New frmSyntaxEditor(txtNamingConvention.Text)
+            oForm.rtbSyntax.Text = txtNamingConvention.Text
+            ' On Cancel the naming convention is left unchanged.
+            If oForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                txtNamingConvention.Text = oForm.rtbSyntax.Text
+            End If
+        End Using
     End Sub
 
     ''' <summary>
