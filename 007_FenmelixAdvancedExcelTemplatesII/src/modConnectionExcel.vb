@@ -61,11 +61,13 @@ Module modConnectionExcel
         Catch ex As Exception
         End Try
 
-        Listen()
-
         ' Ticks always pass False, so the confirmation or sound is not suppressed on this
         ' path.
-        TreatDataReturnedFromExcel(returned, False)
+        Try
+            TreatDataReturnedFromExcel(returned, False)
+        Finally
+            Listen()
+        End Try
     End Sub
 
     ''' <summary>
@@ -395,6 +397,7 @@ Module modConnectionExcel
         End Select
 
         Dim fieldNames As List(Of String) = Nothing
+        Dim updatedCount As Integer = 0
 
         For Each sectionName As String In sections
             If sectionName <> "Records" Then
@@ -420,19 +423,20 @@ Module modConnectionExcel
                     Next
                     ' One Update per record, after all its fields are set.
                     record.Update()
+                    updatedCount += 1
                 End If
             End If
         Next
 
         Dim message As String = Nothing
 
-        ' The count is every section except "Records", including skipped IDs. For example, 4
-        ' sections give "3 records were updated successfully."; 2 sections give "1 record was
-        ' updated successfully."
-        If sections.Count - 1 = 0 Then
+        ' The count is the number of records actually updated; skipped IDs are not counted.
+        ' For example, 3 updated records give "3 records were updated successfully."; 1 gives
+        ' "1 record was updated successfully."
+        If updatedCount = 0 Then
             message = "There was no data to be imported into Act!"
         Else
-            message = $"{sections.Count - 1} record{CStr(IIf(sections.Count - 1 > 1, "s were", " was"))} updated successfully."
+            message = $"{updatedCount} record{CStr(IIf(updatedCount > 1, "s were", " was"))} updated successfully."
         End If
 
         MessageBox.Show(message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
