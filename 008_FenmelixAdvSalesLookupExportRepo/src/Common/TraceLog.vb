@@ -17,7 +17,7 @@ Friend Class TraceLog
             End If
         End If
 
-        _TracingOn = True
+        _TracingOn = TracingOn
         InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
     End Sub
 
@@ -43,6 +43,9 @@ Friend Class TraceLog
 
     Public Sub Close()
         'Make it explicit when I'm trying to close the file (the garbage collector'll take his time anyway)
+        If _sw IsNot Nothing Then
+            _sw.Close()
+        End If
         Me.Finalize()
     End Sub
 
@@ -70,11 +73,15 @@ Friend Class TraceLog
         Dim s As String = ""
         Try
             ' Read local system Registry
-            Dim RegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            s = RegKey.GetValue(ValueName)
+            Dim RegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If RegKey IsNot Nothing Then
+                s = RegKey.GetValue(ValueName)
+                RegKey.Close()
+            End If
             ' Read current user Registry
             RegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
             s &= RegKey.GetValue(ValueName)
+            RegKey.Close()
         Catch ex As Exception
 
         End Try
