@@ -33,7 +33,8 @@ Public Class Update
         Try
             resp = req.GetResponse()
         Catch ex As Exception
-            If ex.Message.IndexOf("(404) Not Found.") > -1 Then
+            Dim wex As System.Net.WebException = TryCast(ex, System.Net.WebException)
+            If wex IsNot Nothing AndAlso TypeOf wex.Response Is System.Net.HttpWebResponse AndAlso CType(wex.Response, System.Net.HttpWebResponse).StatusCode = System.Net.HttpStatusCode.NotFound Then
                 'There's no info for this code and this ACT version
                 Return UpdateStatus.NotFoundError
             Else
@@ -62,11 +63,19 @@ Public Class Update
             downloadURL = m.Groups("match").Value
         End If
 
-        If NewestVersion > _curVersion Then
+        If IsNewer(NewestVersion, _curVersion) Then
             Return UpdateStatus.Obsolete
         Else
             Return UpdateStatus.UpToDate
         End If
+    End Function
+
+    Private Function IsNewer(ByVal newest As String, ByVal current As String) As Boolean
+        Try
+            Return New Version(newest) > New Version(current)
+        Catch
+            Return newest > current
+        End Try
     End Function
 
     Public ReadOnly Property GetUpdateStatus() As UpdateStatus
