@@ -67,9 +67,9 @@ Friend Class FormError
 
 	Private Sub LinkLabel2_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
 		Try
-            ' Line breaks become %0D and ampersands become underscores, because a raw "&" would
-            ' start a new mailto field. A failure to start a mail client is ignored.
-            Process.Start("mailto:support@company.example?Subject=" & m_sSubject & "&Body=" & m_sMessage.Replace(vbCrLf, "%0D").Replace("&", "_"))
+            ' The body is percent-encoded, because a raw "&" would start a new mailto field.
+            ' A failure to start a mail client is ignored.
+            Process.Start("mailto:support@company.example?Subject=" & m_sSubject & "&Body=" & Uri.EscapeDataString(m_sMessage))
         Catch ex As Exception
         End Try
 	End Sub
