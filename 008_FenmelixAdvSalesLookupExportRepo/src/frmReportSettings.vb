@@ -207,7 +207,7 @@ Partial Public Class frmReportSettings
 					Else
 						For a = 0 To VirtualList.Items.Count - 1
 							f = VirtualList.Items(a)
-							If (f.TableName & "." & f.ColumnName) = AlreadyIn(i) Then
+							If StrComp(f.TableName & "." & f.ColumnName, AlreadyIn(i), CompareMethod.Text) = 0 Then
 								SelectComboNotSorted1.lstTarget.Items.Add(f)
 								Exit For
 							End If
@@ -386,6 +386,7 @@ Partial Public Class frmReportSettings
 				rbAbove = rbAbove3
 		End Select
 
+		Key.Close()
 		Key = Registry.CurrentUser.CreateSubKey(cVBAAppKey & "\Report")
 		' Index 0 is always the "_None" entry added by PopulateSortCombo, so only a higher index
 		' holds a field descriptor.
@@ -588,7 +589,7 @@ Partial Public Class frmReportSettings
 				If MessageBox.Show("You can't have a title and a sub-total above the section." & vbCr _
 				& "Click Yes to add a title (the sub-total will be moved to the bottom of the section) " & vbCr _
 				& "or No to abort." & vbCr, ThisAddon.Name, MessageBoxButtons.YesNo, _
-				  MessageBoxIcon.Question, MessageBoxDefaultButton.Button3) = DialogResult.Yes Then
+				  MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
 					rbAbove3.Enabled = Not chkTitle3.Checked
 					rbBelow3.Checked = True
 				Else
