@@ -49,7 +49,7 @@ Partial Class frmTemplateFolder
         '
         'btnBrowse
         '
-        Me.btnBrowse.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnBrowse.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnBrowse.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.btnBrowse.Location = New System.Drawing.Point(272, 24)
         Me.btnBrowse.Name = "btnBrowse"
