@@ -35,7 +35,7 @@ Class xmlIniReader
                     _sIniFile = sTmpIni
                     _bCopied = True
                 Catch ex As Exception
-                    ' / Problem copying -> Will not load settings
+                    ' / Problem copying -> The original is read in place
                 End Try
             End If
         End If
@@ -116,7 +116,7 @@ Class xmlIniReader
         sSection = ""
 
         For Each xN In _xIniDoc.DocumentElement.ChildNodes
-            If sSection.IndexOf(xN.Name) = -1 Then
+            If Array.IndexOf(sSections, xN.Name) = -1 Then
                 sSection = sSection & xN.Name
                 sSections(sSections.GetUpperBound(0)) = xN.Name
                 ReDim Preserve sSections(sSections.GetUpperBound(0) + 1)
@@ -157,7 +157,8 @@ Class xmlIniReader
         xNl = _xIniDoc.SelectNodes("/Settings/" & sSection)
         If Not xNl Is Nothing Then
 
-            For Each xN In xNl
+            For i As Integer = xNl.Count - 1 To 0 Step -1
+                xN = xNl(i)
                 _xIniDoc.DocumentElement.RemoveChild(xN)
             Next
 
