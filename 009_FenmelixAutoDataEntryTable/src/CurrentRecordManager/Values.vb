@@ -144,6 +144,9 @@ Namespace CurrentRecordManager
                             ' changed. Exceptions from handlers are swallowed, so a failing
                             ' listener does not fail the write.
                             ac.RaiseExitEvent()
+                        Catch ex As Exception
+                        End Try
+                        Try
                             ' Both sides go through the same formatter, so the change event fires
                             ' only when the formatted values differ.
                             If FormattedValue <> FormatValueForWritingToField(Field, OldValue) Then
@@ -193,9 +196,9 @@ Namespace CurrentRecordManager
                             ACTAPPL.UIOpportunityManager.SelectOpportunityColumn(selectField.TableName, selectField.ColumnName)
                     End Select
                     If ac.Value <> Value Then
-                        ' SendKeys reads +, ^, %, ~, braces and parentheses as key codes, and
-                        ' FormattedValue is sent unescaped.
-                        SendKeys.Send(FormattedValue)
+                        ' SendKeys reads +, ^, %, ~, braces and parentheses as key codes, so
+                        ' FormattedValue is escaped before it is sent.
+                        SendKeys.Send(EscapeSendKeys(FormattedValue))
                         If DoNotRaiseEvents = False Then
                             ' This path raises no events itself. The TAB that leaves the field is
                             ' sent only when events are wanted.
@@ -213,6 +216,19 @@ Namespace CurrentRecordManager
                 Exit Sub
             End If
         End Sub
+
+        Private Function EscapeSendKeys(ByVal Text As String) As String
+            If Text Is Nothing Then Return Text
+            Dim sb As New System.Text.StringBuilder()
+            For Each c As Char In Text
+                If "+^%~(){}[]".IndexOf(c) >= 0 Then
+                    sb.Append("{"c).Append(c).Append("}"c)
+                Else
+                    sb.Append(c)
+                End If
+            Next
+            Return sb.ToString()
+        End Function
 
     End Module
 
