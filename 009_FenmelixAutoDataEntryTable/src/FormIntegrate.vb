@@ -14,6 +14,7 @@ Public Class FormIntegrate
 	End Sub
 
 	Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+		Key.Close()
 		Me.Close()
 	End Sub
 	
@@ -25,6 +26,7 @@ Public Class FormIntegrate
 		Key.SetValue("ToolbarCalendar", IIf(chkCalendar.Checked, -1, 0))
 		Key.SetValue("ToolbarOpportunity", IIf(chkOpportunity.Checked, -1, 0))
 		Key.SetValue("ToolbarTask", IIf(chkTask.Checked, -1, 0))
+		Key.Close()
 		Me.Close()
 	End Sub
 	
