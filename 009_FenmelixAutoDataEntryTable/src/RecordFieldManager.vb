@@ -15,7 +15,11 @@ Public Class RecordFieldManager
                 End Try
             Case 7
                 ' CInt rounds half to even, so 12.5 gives 12 and 13.5 gives 14.
-                If IsNumeric(NewValue) Then Return CInt(NewValue) Else Return Nothing
+                Try
+                    If IsNumeric(NewValue) Then Return CInt(NewValue) Else Return Nothing
+                Catch ex As OverflowException
+                    Return Nothing
+                End Try
             Case 8, 9
                 If IsNumeric(NewValue) Then Return CDec(NewValue) Else Return Nothing
             Case 10, 11, 12, 13
