@@ -16,16 +16,17 @@ Public Class RecordManagerMonitor
         ' AlwaysDisable is read only here, so setting it after a control is found has no effect on
         ' that control.
         If _AlwaysDisable Then
-            ' The control is not disabled now; it is turned off again each time its Enabled value
+            ' The control is disabled now and is turned off again each time its Enabled value
             ' changes.
             AddHandler RecordManagerControl.EnabledChanged, AddressOf Disable
+            RecordManagerControl.Enabled = False
         End If
         RaiseEvent NewRecordManagerControlFound(RecordManagerControl)
     End Sub
     Public Event NewRecordManagerControlFound(ByVal RecordManagerControl As Control)
     Private Sub Disable(ByVal sender As Object, ByVal e As EventArgs)
-        ' Acts on the last control found, not on the sender.
-        _rmControl.Enabled = False
+        ' Acts on the sender, the control whose Enabled value changed.
+        CType(sender, Control).Enabled = False
     End Sub
     ''' <summary>
     ''' Set to true if the control has to be disabled (Enabled = false)
