@@ -123,16 +123,14 @@ Module WriteToField
                 End If
             Case Act.Framework.Database.FieldDataType.Double
                 If IsNumeric(NewValue) Then
-                    Dim dCurrency As Decimal
-                    dCurrency = CDec(NewValue)
-                    ' The value is rounded to a whole number before writing. A value outside the
-                    ' Integer range throws here, before the Try.
-                    Dim iInteger As Integer = CInt(dCurrency.ToString("0"))
+                    Dim dCurrency As Double
+                    dCurrency = CDbl(NewValue)
+                    ' The value is written as a Double, keeping any fraction.
                     Try
-                        SetFieldValue(Record, Field, iInteger, CStr(iInteger), OldValue)
-                        sResult = iInteger.ToString
+                        SetFieldValue(Record, Field, dCurrency, CStr(dCurrency), OldValue)
+                        sResult = CStr(dCurrency)
                     Catch ex As Exception
-                        MessageBox.Show("Unable to write the value '" + iInteger.ToString + "' to field " + Field.Name + ".", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Unable to write the value '" + CStr(dCurrency) + "' to field " + Field.Name + ".", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
                 Else
                     If NewValue = "" Then
@@ -143,9 +141,9 @@ Module WriteToField
                     End If
                 End If
             Case Act.Framework.Database.FieldDataType.Phone
-                ' Strips ( ) - and . so that "(555) 123-4567" becomes "555 1234567". An empty
+                ' Strips ( ) - . and spaces so that "(555) 123-4567" becomes "5551234567". An empty
                 ' NewValue stays empty, fails IsNumeric and reaches the clearing branch.
-                Dim sPhoneNumber As String = NewValue.Replace("(", "").Replace(")", "").Replace("-", "").Replace(".", "")
+                Dim sPhoneNumber As String = NewValue.Replace("(", "").Replace(")", "").Replace("-", "").Replace(".", "").Replace(" ", "")
                 If IsNumeric(sPhoneNumber) Then
                     Try
                         SetFieldValue(Record, Field, CStr(sPhoneNumber), sPhoneNumber, OldValue)
@@ -185,10 +183,21 @@ Module WriteToField
                 End If
             Case Act.Framework.Database.FieldDataType.YesNo
                 Dim bYesNo As Boolean
+                If NewValue = "" Then
+                    SetFieldValue(Record, Field, CStr(""), "", OldValue)
+                    sResult = ""
+                    Exit Select
+                End If
                 Try
-                    ' CBool accepts "True"/"False" or numeric text (nonzero is True). Any other
-                    ' text, including "", throws.
-                    bYesNo = CBool(NewValue)
+                    ' CBool accepts "True"/"False" or numeric text (nonzero is True); "Yes"/"No"
+                    ' are also accepted. Any other text throws.
+                    If String.Equals(NewValue, "Yes", StringComparison.OrdinalIgnoreCase) Then
+                        bYesNo = True
+                    ElseIf String.Equals(NewValue, "No", StringComparison.OrdinalIgnoreCase) Then
+                        bYesNo = False
+                    Else
+                        bYesNo = CBool(NewValue)
+                    End If
                 Catch ex As Exception
                     MessageBox.Show("Unable to write the value '" + NewValue + "' to field " + Field.Name + "." + vbCr + "because this field accepts only Yes/No values.", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' Leaves the Select with sResult still Nothing.
@@ -223,6 +232,9 @@ Module WriteToField
                 ' The exit event is always raised. The change event is raised only when the
                 ' written text differs from OldValue.
                 ctl.RaiseExitEvent()
+            Catch ex As Exception
+            End Try
+            Try
                 If ValueToString <> OldValue Then
                     ctl.RaiseChangeEvent()
                 End If
