@@ -207,7 +207,7 @@ End Sub
 ''' </summary>
 Public Sub RemoveDataSet(ByVal ds As clsDataSet)
     If _dataSets IsNot Nothing Then
-        Dim pos As Integer
+        Dim pos As Integer = -1
         For i As Integer = 0 To _dataSets.GetUpperBound(0)
             If _dataSets(i).ReferenceValue = ds.ReferenceValue Then
                 If ds.AssociatedValues = _dataSets(i).AssociatedValues Then
@@ -216,6 +216,7 @@ Public Sub RemoveDataSet(ByVal ds As clsDataSet)
                 End If
             End If
         Next
+        If pos < 0 Then Exit Sub
         ' Removing the only row sets DataSets back to Nothing rather than leaving an empty
         ' array.
         If _dataSets.GetUpperBound(0) = 0 Then
