@@ -2,7 +2,7 @@ Public Class frmInput
 
     Private _Scheme As clsScheme
     Public ReturnedDS As clsDataSet
-    Private _txtBoxes(0 To 0) As System.Windows.Forms.TextBox
+    Private _txtBoxes() As System.Windows.Forms.TextBox = New System.Windows.Forms.TextBox() {}
     Private _ds As clsDataSet
 
     Private LeftPos As Integer = 15
@@ -61,7 +61,7 @@ Public Class frmInput
                     AddTextBox2emeCol(i + 1, DisplayNames(i))
                 Next
 
-                ' With several columns, the first column always holds 10 rows, so its tenth box
+                ' With two columns, the first column always holds 10 rows, so its tenth box
                 ' sets the group height. That box's top is 18 + 9 * 25 + 3 = 246.
                 txtbx = _txtBoxes(9)
                 ' With the designer width of 282 doubled to 564 and Left at 16, the form width is
@@ -83,7 +83,7 @@ Public Class frmInput
                     AddTextBox3emeCol(i + 1, DisplayNames(i))
                 Next
 
-                txtbx = _txtBoxes(9)
+                txtbx = _txtBoxes(If(DisplayNames.GetUpperBound(0) - 20 > 9, DisplayNames.GetUpperBound(0), 9))
                 Me.Width = GroupBox2.Left * 2 + GroupBox2.Width + 10
 
             End If
