@@ -270,6 +270,7 @@ Partial Public Class frmMain
         ' CreateSubKey opens the key or creates it. The value is named after the core database
         ' name, and a missing value reads as an empty string.
         Dim oldDatabase As String = CStr(regKey2.GetValue(ACTFunctions.GetCoreDatabaseName(Plugin.ACTAPPL), String.Empty))
+        regKey2.Close()
 
         ' create the form
         Dim frmSyncOptions As New Fenmelix.ACTExpo.Forms.frmSyncOptions(Plugin.ACTAPPL, Plugin.ThisAddon)
@@ -280,6 +281,7 @@ Partial Public Class frmMain
         If dr = DialogResult.OK Then
             regKey2 = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application")
             Dim newDatabase As String = CStr(regKey2.GetValue(ACTFunctions.GetCoreDatabaseName(Plugin.ACTAPPL), String.Empty))
+            regKey2.Close()
 
             ' check if the database has changed
             If oldDatabase.ToLower <> newDatabase.ToLower Then
@@ -296,6 +298,7 @@ Partial Public Class frmMain
 
                 ' get the new ini settings path
                 Plugin.DataPathToBeUsed = CStr(regKey2.GetValue("DataPath", Plugin.ThisAddon.DataFolder) & "\" & newDatabase & ".ini")
+                regKey2.Close()
 
                 ' reload the list
                 Plugin.curSchemes = LoadSaveSettings.LoadSettings(Plugin.DataPathToBeUsed)
