@@ -36,13 +36,14 @@ Module modPopulateTable
             End If
         Next
 
-        Dim rgApp As RegistryKey = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application")
+        Using rgApp As RegistryKey = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application")
         For i As Integer = 0 To lvw.Columns.Count - 1
             Dim sTemp As String = CType(rgApp.GetValue("ColWidth" & OriginalReferenceFieldName & i), String)
             If Not sTemp Is Nothing Then
                 If IsNumeric(sTemp) Then lvw.Columns(i).Width = CType(sTemp, Integer)
             End If
         Next
+        End Using
     End Sub
 
     Friend Sub ResizeColumns(ByVal lvw As ListView, ByVal Scheme As clsScheme)
