@@ -107,7 +107,9 @@ Module modStart
 
     End Sub
     Sub LaunchIt(ByVal Action As String)
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
+        RemoveHandler Application.ThreadException, AddressOf GlobalExceptionControl
         AddHandler Application.ThreadException, AddressOf GlobalExceptionControl
 
         Dim frmMainForm As frmMain
