@@ -87,7 +87,8 @@ Module modTreatScheme
                             PictureFile = New IO.FileInfo(curDirectory & "\" & ds.ReferenceValue & ".jpg")
                             If PictureFile.Exists() Then
                                 Plugin.Log.Write("picture file found")
-                                Dim pict As System.Drawing.Image = System.Drawing.Image.FromFile(PictureFile.FullName)
+                                ' Read from a copy of its bytes, so the file stays unlocked; the record keeps the image.
+                                Dim pict As System.Drawing.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(PictureFile.FullName)))
                                 fldDesc.SetValue(ACTFunctions.GetCurrentRecord(Plugin.ACTAPPL), pict)
                                 UpdateNeeded = True
                             Else
