@@ -254,7 +254,7 @@ Public Class ACTFieldControl
 
                     End Try
 
-                    If _ActControlObject.GetType().ToString().ToLower().IndexOf("buttoncheckbox") = 0 Then
+                    If _ActControlObject.GetType().ToString().ToLower().IndexOf("buttoncheckbox") > 0 Then
                         CObj(GetCurrentRecord(Plugin.ACTAPPL)).Update()
                     End If
 
@@ -333,7 +333,7 @@ Public Class ACTFieldControl
 
     Public Sub ACTControl_Enter(sender As Object, e As System.EventArgs)
 
-        If LastEnter <> ColumnName Then
+        If LastEnter <> Name Then
             'This is a genuine entry into the control, as the LastEnter(field and View) is the field and view
             'This is to stop a multiple entry event being raised.
             'This (LastEnter) is re-set to "" during the exit event, so enter will always double down if not prevented.
@@ -370,13 +370,16 @@ Public Class ACTFieldControl
         Try
 
 
-            If LastEnter <> ColumnName Then
-                'This is a genuine exit from the control, as the LastEnter field and view is the field and view
+            If LastValidated <> Name Then
+                'This is a genuine exit from the control, as LastValidated is not yet this field and view
                 'This is to stop a multiple exit event being raised.
                 LastValidated = Name
                 ' Cleared so that the next Enter on any field is treated as a genuine entry.
                 LastEnter = ""
-                RaiseEvent Validated(Me)
+                Try
+                    RaiseEvent Validated(Me)
+                Catch
+                End Try
                 Try
                     Plugin.Log.Write("Monitored Validated Event Raised: " & ColumnName)
                 Catch
@@ -429,7 +432,7 @@ Public Class ACTFieldControl
         If Not TypeOf o Is ACTFieldControl Then Return 0
         Dim obj As ACTFieldControl = CType(o, ACTFieldControl)
 
-        Return (obj.ColumnName = ColumnName)
+        Return String.Compare(ColumnName, obj.ColumnName)
     End Function
 
     ''' <summary>
@@ -483,6 +486,14 @@ Public Class ACTFieldControl
             _Control.ForeColor = ForeColor) Then
 
             Exit Sub 'Already flashing this color.
+        End If
+        If FlashTimer IsNot Nothing Then
+            FlashTimer.Enabled = False
+            FlashTimer.Dispose()
+            If Count < 6 Then
+                _Control.BackColor = OldBackColor
+                _Control.ForeColor = OldForeColor
+            End If
         End If
         FlashBackColor = BackColor
         FlashForeColor = ForeColor
