@@ -12,6 +12,7 @@ Namespace Common
                 Dim fErr As FormError
                 fErr = New FormError(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version, "Unhandled Exception" & Chr(13) & ex.ToString)
                 fErr.ShowDialog()
+                fErr.Dispose()
             End If
         End Sub
 
@@ -25,6 +26,7 @@ Namespace Common
                 Dim fErr As FormError
                 fErr = New FormError(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version, "Global Exception" & Chr(13) & e.ToString)
                 fErr.ShowDialog()
+                fErr.Dispose()
             End If
         End Sub
 
@@ -35,6 +37,7 @@ Namespace Common
             Dim fErr As FormError
             fErr = New FormError(Message)
             fErr.ShowDialog()
+            fErr.Dispose()
         End Sub
 
     End Module
