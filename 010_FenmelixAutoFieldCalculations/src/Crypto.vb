@@ -20,7 +20,7 @@ Public Class Crypto
         'Encrypt the contents of the file
         Dim ICT As ICryptoTransform = mProvider.CreateEncryptor()
         Dim inputStream As BinaryReader = New BinaryReader(System.IO.File.OpenRead(PlainFilePath))
-        Dim fs As FileStream = System.IO.File.OpenWrite(EncryptedFilePath)
+        Dim fs As FileStream = System.IO.File.Create(EncryptedFilePath)
         Dim cs As CryptoStream = New CryptoStream(fs, ICT, CryptoStreamMode.Write)
         Dim bin As Byte
         Try
@@ -46,7 +46,7 @@ Public Class Crypto
         'cryptostream is a stream, reading and writing must be done on a byte level
         Dim bin As Byte
         Dim sr As BinaryReader = New BinaryReader(cs)
-        Dim OutputStream As BinaryWriter = New BinaryWriter(System.IO.File.OpenWrite(DecryptedFilePath))
+        Dim OutputStream As BinaryWriter = New BinaryWriter(System.IO.File.Create(DecryptedFilePath))
         Try
             'cycle thru the contents of the file (applying the magic through the cryptostream)
             While True
@@ -56,7 +56,7 @@ Public Class Crypto
                 OutputStream.Write(bin)
             End While
 
-        Catch End2 As System.Exception
+        Catch End2 As EndOfStreamException
             OutputStream.Flush()
         End Try
         OutputStream.Close()
