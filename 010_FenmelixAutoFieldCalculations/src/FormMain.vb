@@ -72,6 +72,7 @@ Partial Public Class FormMain
         End If
 
         ' The key is reopened here because the update branch above may have been skipped.
+        Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
         sLastTrigger = Key.GetValue("LastTrigger")
 
@@ -96,7 +97,7 @@ Partial Public Class FormMain
                 sTypeName = "Company"
                 fFieldType = FieldType.Company
                 rbCurRecord.Enabled = False
-                rbCurLookup.Checked = False
+                rbCurLookup.Checked = True
                 rbAll.Enabled = False
             Case "Act.UI.IGroupDetailView"
                 sTypeName = "Group"
@@ -107,7 +108,7 @@ Partial Public Class FormMain
                 sTypeName = "Group"
                 fFieldType = FieldType.Group
                 rbCurRecord.Enabled = False
-                rbCurLookup.Checked = False
+                rbCurLookup.Checked = True
                 rbAll.Enabled = False
         End Select
 
@@ -234,13 +235,19 @@ Partial Public Class FormMain
                         Dim frmCalc As New frmCalc(New clsCalculation(fCTList), CType(iTarget, frmCalc.Target))
                         frmCalc.ShowDialog()
                 End Select
+            Else
+                Me.Cursor = Cursors.Default
+                MessageBox.Show("The selected calculation file cannot be found: " & fCTList.Fullname, cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End If
         Else
             Me.Cursor = Cursors.Default
             MessageBox.Show("Unknown calculation series name: " & cboTriggers.Text, cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End If
 
         'Set the top-level key
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
         ' The last run file is stored so the next Load can preselect it if it still exists. The
         ' empty-series path exits above, so nothing is stored for it.
@@ -426,6 +433,7 @@ Partial Public Class FormMain
         If Not sDataPath = frmPref.ReturnedLocation Then
             sDataPath = frmPref.ReturnedLocation
             'Save in key
+            If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
             ' The data directory is stored under DataFile in the Application key.
             Key.SetValue("DataFile", sDataPath)
