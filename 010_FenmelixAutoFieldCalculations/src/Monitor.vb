@@ -278,7 +278,8 @@ Friend Class Monitor
         'est augmenté...
         If Not currentDict Is Nothing Then
             'On vérifie que le layout a été scanné:
-            If currentDict.Count = 0 Then
+            If currentDict.Count = 0 AndAlso _
+                type = ACTExpo.ACTFunctions.GetCurrentViewType(Plugin.ACTAPPL) Then
                 'semble tjs fonctionner:
                 Scan(Plugin.ACTAPPL.CurrentView)
             End If
