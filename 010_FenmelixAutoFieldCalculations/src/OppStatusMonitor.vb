@@ -24,14 +24,14 @@ Public Class OppStatusMonitor
         If ACTExpo.ACTFunctions.GetCurrentViewType(Plugin.ACTAPPL) = ACTExpo.ACTFunctions.ViewType.OppLayout Then
             InitializeControls(e.View)
         Else
-            ' The buttons are Nothing when no opportunity layout was found yet; the Try absorbs
-            ' the error that RemoveHandler raises then.
+            ' The buttons are Nothing when no opportunity layout was found yet; each one is
+            ' checked before its handler is removed.
             Try
-                RemoveHandler InactiveRadio.Click, AddressOf Radio_Click
-                RemoveHandler LostRadio.Click, AddressOf Radio_Click
+                If InactiveRadio IsNot Nothing Then RemoveHandler InactiveRadio.Click, AddressOf Radio_Click
+                If LostRadio IsNot Nothing Then RemoveHandler LostRadio.Click, AddressOf Radio_Click
 
-                RemoveHandler WonRadio.Click, AddressOf Radio_Click
-                RemoveHandler OpenRadio.Click, AddressOf Radio_Click
+                If WonRadio IsNot Nothing Then RemoveHandler WonRadio.Click, AddressOf Radio_Click
+                If OpenRadio IsNot Nothing Then RemoveHandler OpenRadio.Click, AddressOf Radio_Click
                 InactiveRadio = Nothing
                 LostRadio = Nothing
                 WonRadio = Nothing
