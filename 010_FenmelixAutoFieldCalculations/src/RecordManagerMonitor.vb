@@ -19,6 +19,7 @@ Public Class RecordManagerMonitor
         ' a control already found.
         If _AlwaysDisable Then
             AddHandler RecordManagerControl.EnabledChanged, AddressOf Disable
+            RecordManagerControl.Enabled = False
         End If
         RaiseEvent NewRecordManagerControlFound(RecordManagerControl)
     End Sub
@@ -26,7 +27,7 @@ Public Class RecordManagerMonitor
     ''' Sets the control back to disabled each time its Enabled state changes.
     ''' </summary>
     Private Sub Disable(ByVal sender As Object, ByVal e As EventArgs)
-        _rmControl.Enabled = False
+        DirectCast(sender, Control).Enabled = False
     End Sub
     Public Property AlwaysDisable As Boolean
         Get
