@@ -51,7 +51,7 @@ Friend Class ThreadCalc
         ' RecordList is late-bound and must provide Count, an indexer, RefreshData, and
         ' per-record ID and Update.
         Dim c As Integer = RecordList.Count
-        frm.TopMost = True
+        frm.Invoke(New MethodInvoker(Sub() frm.TopMost = True))
         frm.UpdateCancelButton("Cancel")
 
         Dim tx As String = Nothing
@@ -121,7 +121,14 @@ Friend Class ThreadCalc
                         xmlf.Close(False)
                     Next
                 End If
-            Catch
+            Catch ex As Exception
+                If Not Errored Then
+                    If Plugin.MessageboxShow(ex.Message & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to stop running the calculation for the current lookup?", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+                        Plugin.OperationCancelled = True
+                    Else
+                        Errored = True
+                    End If
+                End If
             End Try
             ' With c = 4, the bar shows 50 after the second record. An empty list never
             ' reaches this division.
@@ -129,7 +136,17 @@ Friend Class ThreadCalc
             frm.UpdateLabel(i + 1 & tx & c)
 
             ' Update runs for every record, including skipped or failed ones.
-            RecordList(i).Update()
+            Try
+                RecordList(i).Update()
+            Catch ex As Exception
+                If Not Errored Then
+                    If Plugin.MessageboxShow(ex.Message & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to stop running the calculation for the current lookup?", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+                        Plugin.OperationCancelled = True
+                    Else
+                        Errored = True
+                    End If
+                End If
+            End Try
 
             If Plugin.OperationCancelled Then Exit For
         Next
