@@ -113,13 +113,14 @@ Friend Class clsCalculation
             Return New clsCalcSyntax(sCalc)
         End Get
         Set(ByVal Value As clsCalcSyntax)
-            ' The syntax is stored with field IDs. sCalc is already replaced before the check,
-            ' but the file is written only when no "Unknown_Field" marker is found.
-            sCalc = Value.SyntaxWithFieldIDs
-            If sCalc.IndexOf("Unknown_Field") > -1 Then
+            ' The syntax is stored with field IDs. sCalc and the file are updated only when no
+            ' "Unknown_Field" marker is found.
+            Dim sNewCalc As String = Value.SyntaxWithFieldIDs
+            If sNewCalc.IndexOf("Unknown_Field") > -1 Then
                 Throw New Exception("This calculation contains unrecognized fields! You should verify its syntax." & Chr(13) & Chr(13) & _
                 "Open the syntax editor and make sure you use the field dropdown list to insert a field.")
             End If
+            sCalc = sNewCalc
             Call ChangeValue("Calculation", "Calc", sCalc)
         End Set
     End Property
