@@ -96,8 +96,10 @@ Friend Class clsCalculationFile
             Select Case Value
                 Case ScopeType.ForAllDBs
                     Call ChangeValue("DB", "Path", String.Empty)
+                    db = Nothing
                 Case ScopeType.ForThisDB
                     Call ChangeValue("DB", "Path", Plugin.ACTAPPL.PADFileToOpen)
+                    db = New clsAFCFile(Plugin.ACTAPPL.PADFileToOpen)
             End Select
         End Set
     End Property
