@@ -111,13 +111,13 @@ Friend Class Calculation
             Return New CalcSyntax(sCalc, _Table, True)
         End Get
         Set(ByVal Value As CalcSyntax)
-            sCalc = Value.SyntaxWithFieldIDs
             ' Text containing "Unknown_Field" is rejected before ChangeValue, so it never reaches
             ' the file.
-            If sCalc.IndexOf("Unknown_Field") > -1 Then
+            If Value.SyntaxWithFieldIDs.IndexOf("Unknown_Field") > -1 Then
                 Throw New Exception("This calculation contains unrecognized fields! You should verify its syntax." & vbCr _
                     & vbCr & "Open the syntax editor and make sure you use the field dropdown list to insert a field.")
             End If
+            sCalc = Value.SyntaxWithFieldIDs
             ChangeValue("Calculation", "Calc", sCalc)
         End Set
     End Property
