@@ -14,7 +14,7 @@ Public Class clsMenusAndToolbars
 
             'remove toolbar items
             Dim index As Integer
-            Dim toolbars() As String = New String() {"Contact Detail Toolbar", "Company Detail Toolbar", "Group Detail Toolbar", "Contact List Toolbar", "Opportunity List Toolbar", "Calendar Toolbar"}
+            Dim toolbars() As String = New String() {"Contact Detail Toolbar", "Company Detail Toolbar", "Group Detail Toolbar", "Contact List Toolbar", "Opportunity List Toolbar", "CalendarToolbar", "Task List Toolbar"}
             For index = 0 To toolbars.GetUpperBound(0)
                 Try
                     Dim tc As Act.UI.Core.CommandBarControl = ACTAPP.Explorer.CommandBarCollection.Item(toolbars(index)).ControlCollection.Item(urn)
