@@ -17,8 +17,8 @@ Public Class clsTraceLog
     Public Sub New(ByVal ACTAPP As ActApplication, ByVal FileName As String, ByVal AppName As String, ByVal Version As String, ByVal TracingOn As Boolean)
         _ACTAPP = ACTAPP
         _FileName = FileName
-        _TracingOn = True
-        InitializeLogFile(AppName, Version)
+        _TracingOn = TracingOn
+        If TracingOn Then InitializeLogFile(AppName, Version)
     End Sub
 
     Private Sub InitializeLogFile(ByVal AppName As String, ByVal Version As String)
@@ -65,11 +65,13 @@ Public Class clsTraceLog
             Dim Key As RegistryKey
 
             'Make me easy on permissions and look for this value in HKLM first.
-            Key = Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = Key.GetValue(ValueName)
+            Key = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If Key IsNot Nothing Then GetInfoFromACTReg = Key.GetValue(ValueName) : Key.Close()
 
-            Key = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = GetInfoFromACTReg & Key.GetValue(ValueName)
+            If String.IsNullOrEmpty(GetInfoFromACTReg) Then
+                Key = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+                If Key IsNot Nothing Then GetInfoFromACTReg = Key.GetValue(ValueName) : Key.Close()
+            End If
 
         Catch ex As Exception
 
