@@ -36,7 +36,7 @@ Public Class clsUpdate
         Try
             response = request.GetResponse()
         Catch ex As Exception
-            If ex.Message.IndexOf("(404) Not Found.") > -1 Then
+            If TypeOf ex Is WebException AndAlso TypeOf CType(ex, WebException).Response Is HttpWebResponse AndAlso CType(CType(ex, WebException).Response, HttpWebResponse).StatusCode = HttpStatusCode.NotFound Then
                 Return UpdateStatus.NotFoundError
             End If
             Return UpdateStatus.NotConnectedError
@@ -60,10 +60,27 @@ Public Class clsUpdate
             downloadURL = match.Groups("match").Value
         End If
 
-        If NewestVersion > _curVersion Then
+        If CompareVersions(NewestVersion, _curVersion) > 0 Then
             Return UpdateStatus.Obsolete
         End If
         Return UpdateStatus.UpToDate
+    End Function
+
+    Private Shared Function CompareVersions(ByVal a As String, ByVal b As String) As Integer
+        Dim pa() As String = If(a, "").Split("."c)
+        Dim pb() As String = If(b, "").Split("."c)
+        For i As Integer = 0 To Math.Max(pa.Length, pb.Length) - 1
+            Dim sa As String = If(i < pa.Length, pa(i), "0")
+            Dim sb As String = If(i < pb.Length, pb(i), "0")
+            Dim na, nb, c As Integer
+            If Integer.TryParse(sa, na) AndAlso Integer.TryParse(sb, nb) Then
+                c = na.CompareTo(nb)
+            Else
+                c = String.CompareOrdinal(sa, sb)
+            End If
+            If c <> 0 Then Return c
+        Next
+        Return 0
     End Function
 
     Public ReadOnly Property GetUpdateStatus() As UpdateStatus
