@@ -156,12 +156,26 @@ Friend Class frmCalc
                 Case Common.CurrentView.ViewType.GroupDetail
                     Plugin.cCurrentGroup = Plugin.ACTAPPL.ApplicationState.CurrentGroup   ' Get current record
                     Process_Calcs(Plugin.cCurrentGroup, _iTarget, _File, True)     ' Process calculations
-                    Me.Close()                                              ' Close the window
+                    If _iTarget = Target.CurrentRecord Then                 ' close the window
+                        Me.Close()
+                    Else
+                        Me.ProgressBar1.Value = 100
+                        Me.lblMessage.Text = Me.Total & " contacts processed out of " & Me.Total
+                        Me.btnClose.Text = "Close"
+                        Me.Cursor = Cursors.Default
+                    End If
 
                 Case Common.CurrentView.ViewType.CompanyDetail
                     Plugin.cCurrentCompany = Plugin.ACTAPPL.ApplicationState.CurrentCompany
                     Process_Calcs(Plugin.cCurrentCompany, _iTarget, _File, True)
-                    Me.Close()
+                    If _iTarget = Target.CurrentRecord Then
+                        Me.Close()
+                    Else
+                        Me.ProgressBar1.Value = 100
+                        Me.lblMessage.Text = Me.Total & " contacts processed out of " & Me.Total
+                        Me.btnClose.Text = "Close"
+                        Me.Cursor = Cursors.Default
+                    End If
 
             End Select
         End If
@@ -244,8 +258,12 @@ Friend Class frmCalc
                 End Try
 
                 ' Record.ID must not be Nothing; the thread defers its updates for this record
-                ' until the end.
-                LaunchCalcContactThread(cl, Record.ID.ToString)
+                ' until the end. Only a contact record can match a contact in the list.
+                If TypeOf Record Is Act.Framework.Contacts.Contact Then
+                    LaunchCalcContactThread(cl, Record.ID.ToString)
+                Else
+                    LaunchCalcContactThread(cl, String.Empty)
+                End If
         End Select
 
     End Sub
