@@ -72,11 +72,12 @@ Friend Class frmDelete
                 End If
                 Try
                     ' The file is deleted first, then its assignments are removed and saved.
-                    ' Failures are swallowed, so the list is rebuilt either way.
+                    ' Failures are reported to the user, and the list is rebuilt either way.
                     clc.File.Delete()
                     Plugin.AssignmentMgr.Remove(clc.File)
                     Plugin.AssignmentMgr.SaveAllAssignments()
                 Catch ex As Exception
+                    MessageBox.Show("'" & tmpfi.DisplayName & "' could not be deleted completely:" & vbCrLf & ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
                 ' Rebuilding from the data folder makes the list match the files still on disk.
                 Populate(m_FieldType, Nothing)
