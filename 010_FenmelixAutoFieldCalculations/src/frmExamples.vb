@@ -155,12 +155,19 @@ Friend Class frmExamples
                 lstFunctions_MouseUp(Nothing, Nothing)
             Else
                 btnSave_Click(Nothing, Nothing)
+                ' A cancelled save leaves the edits in place, so the following MouseUp must not load over them.
+                bSkip = bChanged
             End If
         End If
 
     End Sub
 
     Private Sub lstFunctions_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstFunctions.MouseUp
+        If bSkip Then
+            bSkip = False
+            Exit Sub
+        End If
+
         ' Nothing is selected when the list is empty.
         If lstFunctions.SelectedIndex < 0 Then Exit Sub
 
@@ -173,12 +180,20 @@ Friend Class frmExamples
 
             Dim _file As System.IO.StreamReader = System.IO.File.OpenText(fInfo.FullName)
 
-            rtfExample.Rtf = _file.ReadToEnd
+            Try
+                Dim sContent As String = _file.ReadToEnd
+                Try
+                    rtfExample.Rtf = sContent
+                Catch ex As ArgumentException
+                    rtfExample.Text = sContent
+                End Try
 
-            ' This must come after the Rtf assignment, because that assignment raises TextChanged
-            ' and sets the flag again.
-            bChanged = False
-            _file.Close()
+                ' This must come after the Rtf assignment, because that assignment raises TextChanged
+                ' and sets the flag again.
+                bChanged = False
+            Finally
+                _file.Close()
+            End Try
         End If
 
     End Sub
