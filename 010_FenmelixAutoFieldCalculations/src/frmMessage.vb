@@ -19,6 +19,7 @@ Public Class frmMessage
         ' first run keeps the designer size.
         Dim w As String = key.GetValue("msg_" & calculationName & "_width")
         Dim h As String = key.GetValue("msg_" & calculationName & "_height")
+        key.Close()
 
         If w <> String.Empty Then
             Me.Width = CInt(w)
@@ -33,8 +34,10 @@ Public Class frmMessage
     Private Sub frmMessage_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Runs on every close, including the button clicks that set DialogResult, so the size is
         ' saved each time.
+        key = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\" & "Application")
         key.SetValue("msg_" & calculationName & "_width", Me.Width)
         key.SetValue("msg_" & calculationName & "_height", Me.Height)
+        key.Close()
     End Sub
 
     Private Sub frmMessage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
