@@ -134,7 +134,7 @@ Friend Class frmProgressBar
                 Me.Cursor = Cursors.Default
             Else
                 Me.Cursor = Cursors.Default
-                DialogResult = DialogResult.OK
+                If DialogResult = DialogResult.None Then DialogResult = DialogResult.OK
             End If
 
         End If
