@@ -18,6 +18,7 @@ Public Class frmPrompt
         Dim h As String = key.GetValue("prompt_" & calculationName & "_height")
         If w <> String.Empty Then Me.Width = CInt(w)
         If h <> String.Empty Then Me.Height = CInt(h)
+        key.Close()
 
 
     End Sub
@@ -29,8 +30,10 @@ Public Class frmPrompt
     Private Sub frmPrompt_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' This runs on every close, including Cancel. It also runs when the required-value handler
         ' refuses the close.
+        key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(ThisAddon.RegistryKey & "\Application")
         key.SetValue("prompt_" & calculationName & "_width", Me.Width)
         key.SetValue("prompt_" & calculationName & "_height", Me.Height)
+        key.Close()
     End Sub
 
     Private Sub frmPrompt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
