@@ -211,8 +211,12 @@ Friend Class frmSyntaxEditor
 
         If bNoSkipACTFields Then
             If (CboACTFields.SelectedIndex > -1) Then
-                Dim FieldSelected As Act.Framework.ComponentModel.DBFieldDescriptor = CboACTFields.Items(CboACTFields.SelectedIndex)
-                rtbSyntax.SelectedText = "[" & FieldSelected.DisplayName & "]"
+                Dim FieldSelected As Act.Framework.ComponentModel.DBFieldDescriptor = TryCast(CboACTFields.Items(CboACTFields.SelectedIndex), Act.Framework.ComponentModel.DBFieldDescriptor)
+                If FieldSelected IsNot Nothing Then
+                    rtbSyntax.SelectedText = "[" & FieldSelected.DisplayName & "]"
+                Else
+                    rtbSyntax.SelectedText = "[" & CboACTFields.Items(CboACTFields.SelectedIndex).ToString() & "]"
+                End If
             End If
         End If
         bNoSkipACTFields = False
@@ -306,7 +310,7 @@ Friend Class frmSyntaxEditor
         Functions(27, 0) = "MaxC()"
         Functions(27, 1) = "MaxC(<value1>;<value2>;<...>)"
         Functions(28, 0) = "Count()"
-        Functions(28, 1) = "Count(1<value1>;<value2>;<...>)"
+        Functions(28, 1) = "Count(<value1>;<value2>;<...>)"
         Functions(29, 0) = "CountC()"
         Functions(29, 1) = "CountC(<value1>;<value2>;<...>)"
         Functions(30, 0) = "CountBlank()"
@@ -447,8 +451,9 @@ Friend Class frmSyntaxEditor
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EDITOR_TOP, CStr(Me.Top), ACTExpo.ApplicationSettings.Location.UserSetting)
     End Sub
     Private Sub mnuExamples_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExamples.Click, btnExamples.Click
-        Dim examples As New frmExamples()
-        examples.ShowDialog()
+        Using examples As New frmExamples()
+            examples.ShowDialog()
+        End Using
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Setting DialogResult closes the form when it is shown with ShowDialog.
