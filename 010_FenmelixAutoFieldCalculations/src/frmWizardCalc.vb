@@ -173,7 +173,7 @@ Friend Class frmWizardCalc
                     Return False
                 Else
                     ' Once the user agrees to overwrite, later passes through page one do not ask
-                    ' again.
+                    ' again unless the name is changed.
                     bNameExistsOkay = True
                 End If
             End If
@@ -354,12 +354,13 @@ Friend Class frmWizardCalc
     Private Sub btnEditor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditor.Click
         ' Page two does not advance while the target field is empty, so a field is selected by the
         ' time this button is reachable.
-        Dim frm As New frmSyntaxEditor(TargetRecords, CboTargetField.Items(CboTargetField.SelectedIndex).DisplayName)
+        Using frm As New frmSyntaxEditor(TargetRecords, CboTargetField.Items(CboTargetField.SelectedIndex).DisplayName)
 
-        frm.rtbSyntax.Text = rtbSyntax.Text
-        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            rtbSyntax.Text = frm.rtbSyntax.Text
-        End If
+            frm.rtbSyntax.Text = rtbSyntax.Text
+            If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                rtbSyntax.Text = frm.rtbSyntax.Text
+            End If
+        End Using
     End Sub
 
     Private Function NameExists(ByVal Name As String) As Boolean
@@ -386,6 +387,10 @@ Friend Class frmWizardCalc
 
     Private Sub txtCalc_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCalc.Enter
         btnNext.Enabled = True
+    End Sub
+
+    Private Sub txtCalc_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCalc.TextChanged
+        bNameExistsOkay = False
     End Sub
 
     Private ActiveCalc As Calculation
