@@ -153,8 +153,8 @@ Friend Class frmWizardTrigger
                     txtCalc.Focus()
                     Return False
                 End If
-                ' Once the user agrees to overwrite, the prompt is not shown again while this form
-                ' is open.
+                ' Once the user agrees to overwrite, the prompt is not shown again unless the name
+                ' is changed.
                 bNameExistsOkay = True
             End If
         Else
@@ -390,6 +390,10 @@ Friend Class frmWizardTrigger
         End If
     End Sub
 
+    Private Sub txtCalc_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCalc.TextChanged
+        bNameExistsOkay = False
+    End Sub
+
     Private Sub txtCalc_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCalc.Enter
         ' Re-enables Next on entry so Validating can judge the name again when focus leaves.
         btnNext.Enabled = True
@@ -424,11 +428,11 @@ Friend Class frmWizardTrigger
                 chkAvailableAll.Checked = False
             End If
         End If
-        ' A scope change changes which calculations the source may show, so the next move to P3
-        ' refills the list.
+        ' A scope change changes which calculations the source may show, so the source list is
+        ' refilled now while the target list is kept.
         If bLoadOnlyAllDBCalcs <> chkAvailableAll.Checked Then
-            bAlreadyPopulated = False
             bLoadOnlyAllDBCalcs = chkAvailableAll.Checked
+            PopulateCalcList(Nothing, TargetRecords, True)
         End If
     End Sub
 
