@@ -35,7 +35,7 @@ Module modMultipleRecordFunctions
               ' Values are added while the running value is empty or numeric. After a non-numeric
               ' value is joined, later values are appended: "a" then 3 gives "a3".
               If IsNumeric(searchValue) AndAlso (value = String.Empty OrElse IsNumeric(value)) Then
-                value = value + searchValue
+                value = CStr(If(String.IsNullOrEmpty(value), 0D, CDec(value)) + CDec(searchValue))
               Else
                 value = value & searchValue
               End If
