@@ -54,8 +54,9 @@ Module modProcessCalculation
                         Plugin.CurrentTargetFieldValue = calc.TargetField.GetValue(Record)
                     End If
                 Catch ex As Exception
-                    ' A failed read only shows a message. Processing goes on with whatever
-                    ' CurrentTargetFieldValue already held.
+                    ' A failed read only shows a message. Processing goes on with an empty
+                    ' CurrentTargetFieldValue.
+                    Plugin.CurrentTargetFieldValue = String.Empty
                     Plugin.MessageboxShow("Unable to retrieve current value of field " & calc.TargetField.DisplayName & " for " & Record.Fullname & ".", MessageBoxButtons.OK, MessageBoxIcon.Hand)
                 End Try
             End If
@@ -130,9 +131,9 @@ Module modProcessCalculation
 
             If Calculation <> String.Empty Then
                 NewValue = Eval(Calculation, True)
-                ' Turns ChrW(30) and ChrW(31) back into the parentheses masked during field
-                ' substitution, and turns "¸" into a double quote.
-                If NewValue <> String.Empty Then NewValue = NewValue.Replace("¸", """").Replace(ChrW(30), "(").Replace(ChrW(31), ")")
+                ' Turns ChrW(30), ChrW(31) and ChrW(29) back into the parentheses and semicolons
+                ' masked during field substitution, and turns "¸" into a double quote.
+                If NewValue <> String.Empty Then NewValue = NewValue.Replace("¸", """").Replace(ChrW(30), "(").Replace(ChrW(31), ")").Replace(ChrW(29), ";")
             End If
 
             Plugin.Log.Write("Result: " & NewValue)
@@ -362,8 +363,8 @@ Module modProcessCalculation
 
         'number of digits in original numbers should be the same
         Dim iLength As Int32 = Number.Length
-        '1. covert number to singles
-        Dim iNumber As String = CSng(Number) + incrementBy
+        '1. covert number to decimal
+        Dim iNumber As String = CDec(Number) + incrementBy
         '2. if number of digits of newnumber is < number of digits of original number then add a 0 in front and so on
         Dim iFinalLength As Int32
         ' The result is left-padded with zeros back to the original width. For example, "0041"
@@ -375,6 +376,12 @@ Module modProcessCalculation
         Next
 
         Return iNumber
+    End Function
+
+    Private Function LoadImageCopy(ByVal FileName As String) As Image
+        Using source As Image = Image.FromFile(FileName)
+            Return New Bitmap(source)
+        End Using
     End Function
 
     Private Function WriteData(ByVal Record As Object, ByVal CurrentRecord As Boolean, ByVal CurrentRecordOff As Boolean, ByVal Field As DBFieldDescriptor, ByVal Overwrite As Plugin.OverwriteType, ByVal NewValue As Object, ByVal oldValue As Object, ByVal AppendChar As String, ByVal FlashControlAfterUpdate As Boolean, ByVal DoNotRaiseEvent As Boolean) As String
@@ -401,7 +408,7 @@ Module modProcessCalculation
                                 ' the function falls through to Return Nothing.
                                 Dim Path As FileInfo = New FileInfo(NewValue)
                                 If Path.Exists Then
-                                    Dim I As Image = Image.FromFile(Path.FullName)
+                                    Dim I As Image = LoadImageCopy(Path.FullName)
                                     If I Is Nothing = False Then
                                         Field.SetValue(Record, I)
                                         Record.Update()
@@ -423,7 +430,7 @@ Module modProcessCalculation
                         If Field.ACTFieldType = FieldDataType.Picture Then
                             Dim Path As FileInfo = New FileInfo(NewValue)
                             If Path.Exists Then
-                                Dim I As Image = Image.FromFile(Path.FullName)
+                                Dim I As Image = LoadImageCopy(Path.FullName)
                                 If I Is Nothing = False Then
                                     Field.SetValue(Record, I)
                                 End If
@@ -445,7 +452,11 @@ Module modProcessCalculation
                     Try
                         If CurrentRecord Then
                             If CurrentRecordOff Or Field.ACTFieldType = FieldDataType.Picture Then
-                                Field.SetValue(Record, NewValue)
+                                If Field.ACTFieldType = FieldDataType.Picture Then
+                                    Field.SetValue(Record, LoadImageCopy(CStr(NewValue)))
+                                Else
+                                    Field.SetValue(Record, NewValue)
+                                End If
                                 Record.Update()
                                 Plugin.ACTAPPL.CurrentView.RefreshView()
                                 Return NewValue
@@ -454,7 +465,7 @@ Module modProcessCalculation
                                 Return CurrentRecordManager.Values.SetFieldValue(Field, NewValue, oldValue, FlashControlAfterUpdate, DoNotRaiseEvent, Plugin.Log)
                             End If
                         Else
-                            Field.SetValue(Record, NewValue)
+                            Field.SetValue(Record, If(Field.ACTFieldType = FieldDataType.Picture, LoadImageCopy(CStr(NewValue)), NewValue))
                             Return NewValue
                         End If
                     Catch ex As Exception
