@@ -150,7 +150,6 @@ Public Class CalculationButtonCtl
     Dim _Tooltip As String
 
     <Category("Appearance"), Description("Tooltip text to appear when hovering the button.")> _
-    <System.ComponentModel.Editor(GetType(CalculationEditor), GetType(UITypeEditor))> _
     Public Property TooltipText() As String
         Get
             ' Returns the stored copy, which is Nothing until the property is first set.
