@@ -69,6 +69,7 @@ Namespace Component
 				' as a layout edit.
 				RaiseComponentChanged(Nothing, Nothing, Nothing)
 			End If
+			frmScheme.Dispose()
 		End Sub
 
 	End Class
