@@ -54,6 +54,7 @@ Public Class frmSelect
 	End Sub
 
 	Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+		If cbo.SelectedItem Is Nothing Then Exit Sub
 		ReturnedValue = cbo.SelectedItem.DisplayName
 		Me.DialogResult = DialogResult.OK
 	End Sub
