@@ -184,8 +184,8 @@ Public Class ACTRecords
                                             'update record
                                             RecordUpdated = True
                                             ' RecordUpdated is set before the record is loaded. If
-                                            ' the ID no longer resolves, actRecord stays Nothing
-                                            ' and the code below treats it as a create.
+                                            ' the ID no longer resolves, actRecord stays Nothing,
+                                            ' and the record is then created and counted as new.
                                             Select Case etID
                                                 Case TableType.Contact
                                                     Dim ctcList As ContactList = ActApplication.Instance.ActFramework.Contacts.GetContactsByID(Nothing, lstDups.ToArray)
@@ -208,6 +208,7 @@ Public Class ACTRecords
                                                         actrecord = oppList(0)
                                                     End If
                                             End Select
+                                            If actRecord Is Nothing Then RecordUpdated = False
                                         Else
                                             '>1 record found
                                             summary.ResultsTemporarilySkippedBecauseDuplicatesFound.Add(currentResult, lstDups)
@@ -282,18 +283,21 @@ Public Class ACTRecords
                                     Case TableType.Company
                                         Dim cv As CompanyList = ActApplication.Instance.ActFramework.Companies.GetCompaniesByID(Nothing, com)
                                         If cv IsNot Nothing And cv.Count > 0 Then
-                                            LinkParentAndChild(cv(0), ActApplication.Instance.ActFramework.Contacts.GetContactAsContactList(actrecord))
+                                            Dim pr As Object = LinkParentAndChild(cv(0), actRecord)
+                                            If pr IsNot Nothing Then pr.Update()
                                         End If
                                     Case TableType.Group
                                         Dim gv As GroupList = ActApplication.Instance.ActFramework.Groups.GetGroupsByID(Nothing, com)
                                         If gv IsNot Nothing And gv.Count > 0 Then
-                                            LinkParentAndChild(gv(0), ActApplication.Instance.ActFramework.Contacts.GetContactAsContactList(actrecord))
+                                            Dim pr As Object = LinkParentAndChild(gv(0), actRecord)
+                                            If pr IsNot Nothing Then pr.Update()
                                         End If
                                     Case TableType.Opportunity
                                         Dim ov As OpportunityList = ActApplication.Instance.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, com)
                                         If ov IsNot Nothing And ov.Count > 0 Then
                                             Dim o As Opportunity = ov(0)
-                                            LinkParentAndChild(ov(0), actRecord)
+                                            Dim pr As Object = LinkParentAndChild(ov(0), actRecord)
+                                            If pr IsNot Nothing Then pr.Update()
                                         End If
                                 End Select
                             End If
@@ -334,7 +338,8 @@ Public Class ACTRecords
                                     Case TableType.Opportunity
                                         Dim ov As OpportunityList = ActApplication.Instance.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, com)
                                         If ov IsNot Nothing And ov.Count > 0 Then
-                                            LinkParentAndChild(ov(0), actRecord)
+                                            Dim pr As Object = LinkParentAndChild(ov(0), actRecord)
+                                            If pr IsNot Nothing Then pr.Update()
                                         End If
                                 End Select
                             End If
@@ -486,9 +491,14 @@ Public Class ACTRecords
 
                         parentRecords = Data.GetACTParentRecords(currentResult, currentForm)
                         If parentRecords Is Nothing OrElse parentRecords.Count = 0 Then
-                            summary.ChildResultsWithoutParent.Add(currentResult)
+                            If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Add(currentResult)
+                            End If
                             Return AddRecordResult.CantImport
                         Else
+                            If summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Remove(currentResult)
+                            End If
                             actRecord = ActApplication.Instance.ActFramework.Notes.CreateNote()
                             'new 2010 09 02
                             actRecord.CreateUserID = ActApplication.Instance.ActFramework.CurrentUser.ID
@@ -513,9 +523,14 @@ Public Class ACTRecords
                     Case TableType.History
                         parentRecords = Data.GetACTParentRecords(currentResult, currentForm)
                         If parentRecords Is Nothing OrElse parentRecords.Count = 0 Then
-                            summary.ChildResultsWithoutParent.Add(currentResult)
+                            If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Add(currentResult)
+                            End If
                             Return AddRecordResult.CantImport
                         Else
+                            If summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Remove(currentResult)
+                            End If
                             actRecord = ActApplication.Instance.ActFramework.Histories.CreateHistory()
                             'new 2010 09 02
                             actRecord.CreateUserID = ActApplication.Instance.ActFramework.CurrentUser.ID
@@ -537,9 +552,14 @@ Public Class ACTRecords
                     Case TableType.Activity
                         parentRecords = Data.GetACTParentRecords(currentResult, currentForm)
                         If parentRecords Is Nothing OrElse parentRecords.Count = 0 Then
-                            summary.ChildResultsWithoutParent.Add(currentResult)
+                            If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Add(currentResult)
+                            End If
                             Return AddRecordResult.CantImport
                         Else
+                            If summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Remove(currentResult)
+                            End If
                             actRecord = ActApplication.Instance.ActFramework.Activities.CreateActivity()
                             Dim rm As User = GetRecordManagerAccordingToImportSettings(currentresult, importData, Plugin.LastPositionUsed, parentRecords(0))
                             If rm IsNot Nothing Then
@@ -570,9 +590,14 @@ Public Class ACTRecords
                         Dim oppFrom As String
                         parentRecords = Data.GetACTParentRecords(currentResult, currentForm)
                         If parentRecords Is Nothing OrElse parentRecords.Count = 0 Then
-                            summary.ChildResultsWithoutParent.Add(currentResult)
+                            If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Add(currentResult)
+                            End If
                             Return AddRecordResult.CantImport
                         Else
+                            If summary.ChildResultsWithoutParent.Contains(currentResult) Then
+                                summary.ChildResultsWithoutParent.Remove(currentResult)
+                            End If
                             actRecord = ActApplication.Instance.ActFramework.Opportunities.CreateOpportunity
                             ' The kind of parent is found from the runtime type name of the list.
                             ' Only the first parent record is linked, and any other list type
@@ -657,6 +682,7 @@ Public Class ACTRecords
                                         ' Exactly one ":" is required. "09:15" gives 9 h 15 min,
                                         ' while "09:15:00" or "915" is ignored and leaves the time
                                         ' at midnight.
+                                        If fData.Value Is Nothing Then Exit Select
                                         Dim sts As String() = CType(fData.Value, String).Split(CChar(":"))
                                         If sts.GetUpperBound(0) = 1 Then
                                             duration = New TimeSpan(0, CInt(sts(0)), CInt(sts(1)), 0)
@@ -765,6 +791,7 @@ Public Class ACTRecords
                                         ' As for histories, only a single "H:M" pair is taken:
                                         ' "13:45" gives 13 h 45 min. Any other shape leaves the
                                         ' time at midnight.
+                                        If fData.Value Is Nothing Then Exit Select
                                         Dim sts As String() = CType(fData.Value, String).Split(CChar(":"))
                                         If sts.GetUpperBound(0) = 1 Then
                                             duration = New TimeSpan(0, CInt(sts(0)), CInt(sts(1)), 0)
@@ -1274,6 +1301,7 @@ Public Class ACTRecords
         frm.ShowDialog()
         DupWindowResult = frm.ReturnedResult
         ACTRecord = frm.ReturnedRecord
+        frm.Dispose()
 
         ' NoDecision leaves the result on the server to be imported later. Nothing is written.
         If DupWindowResult = DuplicateTreatmentResult.NoDecision Then
@@ -1732,7 +1760,7 @@ Public Class ACTRecords
                 Case FieldDataType.RichString
                     ' Bare line feeds from the web form become CR LF, so "a" LF "b" becomes "a" CR
                     ' LF "b".
-                    value = CStr(value).Replace(vbLf, vbCrLf)
+                    value = CStr(value).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
                 Case FieldDataType.Float, FieldDataType.Decimal
                     If IsNumeric(value) Then
                         Dim dp As DecimalPrecisionAttribute = GetDecimalPrecisionAttribute(f)
@@ -2048,7 +2076,7 @@ Public Class ACTRecords
     ''' </summary>
     Friend Shared Function SaveDownloadedFileToComputer(ByVal Content As Byte(), ByVal fileName As String) As Boolean
         Dim MemStream As IO.MemoryStream
-        Dim FStream As IO.FileStream
+        Dim FStream As IO.FileStream = Nothing
         Try
             MemStream = New IO.MemoryStream(Content)
             FStream = New IO.FileStream(filename, IO.FileMode.Create)
@@ -2059,7 +2087,9 @@ Public Class ACTRecords
             MemStream = Nothing
             Return True
         Catch ex As Exception
-
+            Plugin.Log.Write(String.Format("Error while saving downloaded file: {0}", ex.Message))
+        Finally
+            If FStream IsNot Nothing Then FStream.Close()
         End Try
     End Function
 
@@ -2280,11 +2310,11 @@ Public Class ACTRecords
                             If sTurns.Count > 0 Then
                                 ' LastPositionUsed indexes the comma-separated user list. With
                                 ' three users, positions 0, 1 and 2 give the first, second and
-                                ' third user, and any position at or past the end gives the first.
+                                ' third user, and any position at or past the end wraps around.
                                 If LastPositionUsed < sTurns.Count Then
                                     userid = sTurns(LastPositionUsed)
                                 Else
-                                    userid = sTurns(0)
+                                    userid = sTurns(LastPositionUsed Mod sTurns.Count)
                                 End If
                             End If
                         End If
