@@ -86,6 +86,7 @@ Public Class Display
       ' "12:10PM". Anything after the minutes is dropped. Other cultures get the value
       ' unchanged.
       If dfi.AMDesignator = "AM" Then
+        If Value Is Nothing OrElse Not Value.ToString.Contains(":") Then Return ValueToDisplay
         Dim s() As String = Split(Value, ":")
         If CDbl(s(0)) > 12 Then
           ValueToDisplay = String.Format("{0}:{1}{2}", CDbl(s(0)) - 12, s(1), _
@@ -94,7 +95,7 @@ Public Class Display
           ValueToDisplay = String.Format("{0}:{1}{2}", s(0), s(1), _
                                          "PM")
         Else
-          ValueToDisplay = String.Format("{0}:{1}{2}", s(0), s(1), _
+          ValueToDisplay = String.Format("{0}:{1}{2}", If(CDbl(s(0)) = 0, "12", s(0)), s(1), _
                                          "AM")
         End If
       Else
