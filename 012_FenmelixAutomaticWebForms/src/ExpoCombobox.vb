@@ -115,8 +115,10 @@ Public Class ExpoComboBox
         Dim currentfield As DBFieldDescriptor = Nothing
 
         ' Clearing first keeps the previous row's suggestions and text out of this edit.
+        skip = True
         Items.Clear()
         Text = ""
+        skip = False
         ' Populate the combo list Items with values suited to the field type.
 
         Try
