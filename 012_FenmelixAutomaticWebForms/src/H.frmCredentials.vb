@@ -151,6 +151,7 @@ Public Class frmCredentials
         Else
 
             Dim cred As AutoForms.Credential = Nothing
+            If ReturnedCredentials.CredentialList Is Nothing Then ReturnedCredentials.CredentialList = New TemporaryCredentials().CredentialList
             Dim add As New frmAddEditCredential(Nothing, ReturnedCredentials.CredentialList)
             If add.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 ReturnedCredentials.CredentialList.Add(add.ReturnedCredential)
@@ -217,7 +218,7 @@ Public Class frmCredentials
 
         lvw.Items.Clear()
 
-        If ReturnedCredentials IsNot Nothing Then
+        If ReturnedCredentials IsNot Nothing AndAlso ReturnedCredentials.CredentialList IsNot Nothing Then
             For Each cred As AutoForms.Credential In ReturnedCredentials.CredentialList
                 If cred IsNot Nothing Then
                     Dim listItem As New System.Windows.Forms.ListViewItem(cred.Username)
