@@ -118,8 +118,9 @@ Public Class NewNotifier
             ' Compares the displayed text, so it must match the exact string GenerateLabel writes.
             If Me.Text = "Unregistered" Then
                 'open plugin
-                Dim f As New frmMain()
-                f.ShowDialog()
+                Using f As New frmMain()
+                    f.ShowDialog()
+                End Using
             End If
         End If
     End Sub
@@ -219,7 +220,9 @@ Public Class NewNotifier
             If mnuResultsDropdown.Items.Count > 0 Then
                 ' A single update entry is not treated as new data.
                 If mnuResultsDropdown.Items.Count = 1 AndAlso (Not mnuResultsDropdown.Items(0).Tag Is Nothing AndAlso Me.mnuResultsDropdown.Items(0).Tag.GetType Is GetType(SoftStatus)) Then
-                    'nop
+                    Me.Text = "Update available"
+                    Me.BackColor = Color.Yellow
+                    Me.ForeColor = Color.Black
                 Else
                     Me.Text = "New Data"
                     Me.BackColor = Color.Green
@@ -263,8 +266,9 @@ Public Class NewNotifier
     End Sub
 
     Private Sub mnuOpen_Click(sender As Object, e As EventArgs) Handles mnuOpen.Click
-        Dim f As New frmMain()
-        f.ShowDialog()
+        Using f As New frmMain()
+            f.ShowDialog()
+        End Using
 
         ' Runs only after the modal window has closed.
         Plugin.CheckServer()
