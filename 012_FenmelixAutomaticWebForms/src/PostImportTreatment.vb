@@ -192,7 +192,7 @@ Module PostImportTreatment
           ' below.
           newActivities = ActivitySeriesManager.Schedule(ActivitySerieToSchedule, StartDate, Plugin.ActivityScheduledForUser, cList)
         Catch ex As Exception
-
+          ErrMessage = ex.Message
         End Try
 
         ' Partial scheduling counts as failure, e.g. "1 activity created out of 3 in the series".
@@ -202,7 +202,7 @@ Module PostImportTreatment
           Dim ActivitiesCreated As Integer = 0
           If newActivities IsNot Nothing Then ActivitiesCreated = newActivities.Count
           Result = False
-          ErrMessage = String.Format("{0} activit{1} created out of {2} in the series", ActivitiesCreated, IIf(ActivitiesCreated > 1, "ies", "y"), ActivitySerieToSchedule.Items.Count)
+          ErrMessage = String.Format("{0} activit{1} created out of {2} in the series", ActivitiesCreated, IIf(ActivitiesCreated > 1, "ies", "y"), ActivitySerieToSchedule.Items.Count) & IIf(ErrMessage <> String.Empty, ": " & ErrMessage, "")
         End If
 
       Else
@@ -381,6 +381,7 @@ Module PostImportTreatment
     Try
       History.Update()
     Catch ex As Exception
+      MessageBox.Show(String.Format("Unable to save the opt-in history.{0}Cause: {1}", vbNewLine, ex.Message), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
 
   End Sub
@@ -413,6 +414,7 @@ Module PostImportTreatment
     Try
       History.Update()
     Catch ex As Exception
+      MessageBox.Show(String.Format("Unable to save the double opt-in history.{0}Cause: {1}", vbNewLine, ex.Message), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
 
   End Sub
@@ -453,6 +455,7 @@ Module PostImportTreatment
       Try
         History.Update()
       Catch ex As Exception
+        MessageBox.Show(String.Format("Unable to save the double opt-in history.{0}Cause: {1}", vbNewLine, ex.Message), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
       End Try
     End If
 
