@@ -182,7 +182,7 @@ Partial Public Class frmAddEditFormBasicDetails
 
                             If dbfield IsNot Nothing Then
 
-                                If dicDD.Count = 0 Then
+                                If Not dicDD.ContainsKey(dbfield) Then
                                     Dim reftype As TypeOfField = GetDropdownListType(dbfield, cboReferenceField.TypeOfField)
                                     ' Only a positive type is registered. The entry starts with
                                     ' both options False. SaveTempFieldInfo gives a
