@@ -231,6 +231,8 @@ Partial Public Class frmAddEditFormBasicDetails
             ' picking only.
             cb.DropDownStyle = ComboBoxStyle.DropDown
 
+            RemoveHandler cb.Validating, _
+                New System.ComponentModel.CancelEventHandler(AddressOf cboDefaultValue_Validating)
             AddHandler cb.Validating, _
                 New System.ComponentModel.CancelEventHandler(AddressOf cboDefaultValue_Validating)
 
