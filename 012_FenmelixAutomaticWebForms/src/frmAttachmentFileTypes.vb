@@ -48,41 +48,41 @@ Public Class frmAttachmentFileTypes
         ' row, while a lone "JPG" is not found and falls through to the manual box.
         If _curFileTypes <> String.Empty Then
             Dim workingTypes As String = _curFileTypes.ToUpper
-            If _curFileTypes.ToUpper.Contains(BMP) Then
+            If HasGroup(_curFileTypes.ToUpper, BMP) Then
                 liBMP.Checked = True
-                workingTypes = workingTypes.Replace(BMP, "")
+                workingTypes = RemoveGroup(workingTypes, BMP)
             End If
-            If _curFileTypes.ToUpper.Contains(JPEG) Then
+            If HasGroup(_curFileTypes.ToUpper, JPEG) Then
                 liJPEG.Checked = True
-                workingTypes = workingTypes.Replace(JPEG, "")
+                workingTypes = RemoveGroup(workingTypes, JPEG)
             End If
-            If _curFileTypes.ToUpper.Contains(GIF) Then
+            If HasGroup(_curFileTypes.ToUpper, GIF) Then
                 liGIF.Checked = True
-                workingTypes = workingTypes.Replace(GIF, "")
+                workingTypes = RemoveGroup(workingTypes, GIF)
             End If
-            If _curFileTypes.ToUpper.Contains(PNG) Then
+            If HasGroup(_curFileTypes.ToUpper, PNG) Then
                 liPNG.Checked = True
-                workingTypes = workingTypes.Replace(PNG, "")
+                workingTypes = RemoveGroup(workingTypes, PNG)
             End If
-            If _curFileTypes.ToUpper.Contains(DOC) Then
+            If HasGroup(_curFileTypes.ToUpper, DOC) Then
                 liDOC.Checked = True
-                workingTypes = workingTypes.Replace(DOC, "")
+                workingTypes = RemoveGroup(workingTypes, DOC)
             End If
-            If _curFileTypes.ToUpper.Contains(PPT) Then
+            If HasGroup(_curFileTypes.ToUpper, PPT) Then
                 liPPT.Checked = True
-                workingTypes = workingTypes.Replace(PPT, "")
+                workingTypes = RemoveGroup(workingTypes, PPT)
             End If
-            If _curFileTypes.ToUpper.Contains(XLS) Then
+            If HasGroup(_curFileTypes.ToUpper, XLS) Then
                 liXLS.Checked = True
-                workingTypes = workingTypes.Replace(XLS, "")
+                workingTypes = RemoveGroup(workingTypes, XLS)
             End If
-            If _curFileTypes.ToUpper.Contains(PDF) Then
+            If HasGroup(_curFileTypes.ToUpper, PDF) Then
                 liPDF.Checked = True
-                workingTypes = workingTypes.Replace(PDF, "")
+                workingTypes = RemoveGroup(workingTypes, PDF)
             End If
-            If _curFileTypes.ToUpper.Contains(ZIP) Then
+            If HasGroup(_curFileTypes.ToUpper, ZIP) Then
                 liZIP.Checked = True
-                workingTypes = workingTypes.Replace(ZIP, "")
+                workingTypes = RemoveGroup(workingTypes, ZIP)
             End If
 
             ' Removing ticked groups leaves separators behind; turning commas into spaces lets
@@ -137,6 +137,14 @@ Public Class frmAttachmentFileTypes
         ' Setting DialogResult closes the modal dialog; the Exit Sub paths keep it open.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
+
+    Private Function HasGroup(ByVal types As String, ByVal group As String) As Boolean
+        Return ("," & types & ",").Contains("," & group & ",")
+    End Function
+
+    Private Function RemoveGroup(ByVal types As String, ByVal group As String) As String
+        Return ("," & types & ",").Replace("," & group & ",", ",")
+    End Function
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
