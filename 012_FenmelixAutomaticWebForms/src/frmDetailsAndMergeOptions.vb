@@ -210,6 +210,8 @@ Public Class frmDetailsAndMergeOptions
 
                     End Try
 
+                Else
+                    _lvi.SubItems.Add("")
                 End If
 
                 ' Evaluated after any FULLNAME swap, so the merged row shows the record's current
@@ -562,10 +564,10 @@ Public Class frmDetailsAndMergeOptions
                 Else
 
                     Try
-                        ' A value the field rejects is dropped silently and is not reported in
-                        ' ProblemField.
+                        ' A value the field rejects is not set and is reported in ProblemField.
                         lvidRAWValue.SetValue(_record, o)
                     Catch ex As Exception
+                        ProblemField.Add(String.Format("{0}: {1} ({2})", lvidRAWValue.DisplayName, o, ex.Message))
                     End Try
 
                 End If
@@ -724,7 +726,7 @@ Public Class frmDetailsAndMergeOptions
 
         Plugin.ACTAPPL.CurrentView.RefreshView()
 
-        ' Shown whenever the loop finishes, even if some field values were silently dropped above.
+        ' Shown whenever the loop finishes, even if some field values were rejected and noted above.
         MessageBox.Show("The existing record has been successfully updated in ACT!.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Me.ReturnedResult = ACTRecords.DuplicateTreatmentResult.UpdatedExisting
