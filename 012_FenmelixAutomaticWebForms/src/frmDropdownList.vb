@@ -98,11 +98,12 @@ Public Class frmDropdownList
     End Sub
 
     Private Sub chkAllowMultiSelect_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAllowMultiSelect.CheckedChanged
-        Me.chkDisplayAsRadioButtons.Enabled = Me.chkLimitToList.Checked AndAlso Not Me.chkDisplayAsRadioButtons.Checked
+        Me.chkDisplayAsRadioButtons.Enabled = Me.chkLimitToList.Checked AndAlso Not Me.chkAllowMultiSelect.Checked
+        If Me.chkAllowMultiSelect.Checked Then Me.chkDisplayAsRadioButtons.Checked = False
     End Sub
 
     Private Sub chkLimitToList_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkLimitToList.CheckedChanged
-        Me.chkDisplayAsRadioButtons.Enabled = Me.chkLimitToList.Checked AndAlso Not Me.chkDisplayAsRadioButtons.Checked
+        Me.chkDisplayAsRadioButtons.Enabled = Me.chkLimitToList.Checked AndAlso Not Me.chkAllowMultiSelect.Checked
         ' Unchecking Limit to List also clears the radio-button option.
         If Not Me.chkLimitToList.Checked Then Me.chkDisplayAsRadioButtons.Checked = False
     End Sub
