@@ -115,7 +115,7 @@ Public Class frmDuplicateManagement
         For iRecord As Integer = 0 To lstDuplicateRecords.Count - 1
             ' For each duplicate found, we'll add a lvwitem to the duplicate check fields table 
             Dim lvi As ListViewItem = Nothing
-            If lstDuplicateCheckFields(0).GetValue(lstDuplicateRecords(iRecord)) IsNot Nothing Then
+            If lstDuplicateCheckFields.Count > 0 AndAlso lstDuplicateCheckFields(0).GetValue(lstDuplicateRecords(iRecord)) IsNot Nothing Then
                 Dim sFirstValue As String = Display.FormatFieldValueForDisplay(lstDuplicateCheckFields(0), lstDuplicateRecords(iRecord))
                 lvi = New ListViewItem(sFirstValue)
             Else
@@ -373,6 +373,7 @@ Public Class frmDuplicateManagement
                         End Select
 
                     End If
+                    frmMerge.Dispose()
 
 
                 End If
