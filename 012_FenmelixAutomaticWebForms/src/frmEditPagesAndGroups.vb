@@ -127,7 +127,7 @@ Public Class frmEditPagesAndGroups
 
                         End Try
                     Else
-                        LastFieldRealName = _curForm.FieldDetailsAndSchemas(_curForm.Pages.Count - 1).RealName
+                        LastFieldRealName = _curForm.FieldDetailsAndSchemas(_curForm.FieldDetailsAndSchemas.Count - 1).RealName
                     End If
 
                     ' VB string comparison treats Nothing as equal to String.Empty, so this also
@@ -594,6 +594,7 @@ Public Class frmEditPagesAndGroups
             If f.ShowDialog = Windows.Forms.DialogResult.OK Then
                 userButton.Tag = f.ReturnedDetails
             End If
+            f.Dispose()
         End If
     End Sub
 
@@ -788,6 +789,7 @@ Public Class frmEditPagesAndGroups
         If f.ShowDialog = Windows.Forms.DialogResult.OK Then
             lsttxtIntro(bSourcePageIndex).Text = f.ReturnedText
         End If
+        f.Dispose()
     End Sub
 
     Private Sub cboNextPage_Dropdown(ByVal sender As System.Object, ByVal e As System.EventArgs)
