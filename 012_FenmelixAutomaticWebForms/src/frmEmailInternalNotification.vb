@@ -42,11 +42,19 @@ Public Class frmEmailInternalNotification
     End Sub
 
     Private Sub cboForms_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboForms.SelectedIndexChanged
+        If cboForms.SelectedItem Is curForm Then Exit Sub
         If bDirty Then
             If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                 Save()
+                If bDirty Then
+                    cboForms.SelectedItem = curForm
+                    Exit Sub
+                End If
+                ' Saving here only stores the previous form's settings; the dialog stays open.
+                Me.DialogResult = Windows.Forms.DialogResult.None
             End If
         End If
+        curForm = CType(cboForms.SelectedItem, AutoForm)
         Try
             emNotification = Plugin.ServiceClient.GetEmailNotification(CType(cboForms.SelectedItem, AutoForm).ID, Plugin.CustomerUser.APIKey)
         Catch ex As Exception
@@ -69,17 +77,19 @@ Public Class frmEmailInternalNotification
     End Sub
 
     Private Sub Save()
+        If curForm Is Nothing Then Return
         emNotification = New EmailNotification
         emNotification.Email = txtEmail.Text
         emNotification.WithData = rbSendWithData.Checked
         ' Stays False when the call throws, so the error message follows the connection handling.
         Dim Success As Boolean
         Try
-            Success = Plugin.ServiceClient.SetEmailNotification(CType(cboForms.SelectedItem, AutoForm).ID, Plugin.CustomerUser.APIKey, emNotification)
+            Success = Plugin.ServiceClient.SetEmailNotification(curForm.ID, Plugin.CustomerUser.APIKey, emNotification)
         Catch ex As Exception
             Plugin.TreatConnectionIssues(ex)
         End Try
         If Success Then
+            bDirty = False
             MessageBox.Show("Your e-mail notification settings have been successfully updated on formhost.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' Only a successful save ends the dialog.
             Me.DialogResult = Windows.Forms.DialogResult.OK
