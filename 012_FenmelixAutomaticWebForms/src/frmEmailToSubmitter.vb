@@ -12,6 +12,7 @@ Public Class frmEmailToSubmitter
     Private emailSettingsData As EmailToSubmitterData
     Private bDirty As Boolean
     Private bLoading As Boolean = True
+    Private bReverting As Boolean
     Friend returnedEmailSettingsData As EmailToSubmitterData
 
 #Region "Constructors"
@@ -92,9 +93,17 @@ Public Class frmEmailToSubmitter
     Private Sub cboForms_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboForms.SelectedIndexChanged
         ' The old form's changes are saved before currentForm is switched below. Save(False) keeps
         ' the dialog open.
+        If Me.bReverting Then Exit Sub
         If Me.bDirty Then
             If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                 Me.Save(False)
+                If Me.bDirty Then
+                    ' The save did not go through, so the previous form and its edits stay.
+                    Me.bReverting = True
+                    Me.cboForms.SelectedItem = Me.currentForm
+                    Me.bReverting = False
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -174,7 +183,11 @@ Public Class frmEmailToSubmitter
         Else
             ' This branch only runs when settings were loaded for this form. They are then sent
             ' with no Data. With nothing loaded, there is nothing to send.
-            If Me.emailSettingsData Is Nothing Then Exit Sub
+            If Me.emailSettingsData Is Nothing Then
+                Me.bDirty = False
+                If close Then Me.DialogResult = DialogResult.OK
+                Exit Sub
+            End If
         End If
         Select Case Me._emailType
             Case EmailType.EmailToSubmitter
@@ -187,6 +200,7 @@ Public Class frmEmailToSubmitter
                 End Try
                 If saveOK Then
                     MessageBox.Show("Your e-mail to subscriber settings have been successfully updated on service.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Me.bDirty = False
                     If close Then Me.DialogResult = DialogResult.OK
                 Else
                     MessageBox.Show("Unable to update your e-mail to subscriber settings on service.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -211,6 +225,7 @@ Public Class frmEmailToSubmitter
             Me.cboEmailField.Enabled = Me.chkEmailActive.Checked
             Me.txtFrom.Enabled = Me.chkEmailActive.Checked
         End If
+        Me.bDirty = True
     End Sub
 
     Private Sub btnEditMessage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditMessage.Click
