@@ -41,11 +41,17 @@ Public Class frmGallery
             Next
 
             cboCategory.SelectedItem = ThisAddon.ApplicationSettings.GetSetting(AppSettings.LAST_GALLERYCATEGORY, ApplicationSettings.Location.User)
+            Dim pageIndex As Integer = 0
+            If cboCategory.SelectedIndex < 0 Then
+                cboCategory.SelectedIndex = 0
+            Else
+                Integer.TryParse(CStr(ThisAddon.ApplicationSettings.GetSetting(AppSettings.LAST_GALLERYPAGE, ApplicationSettings.Location.User)), pageIndex)
+            End If
 
             ' Set here because the guarded handler does not set it while loading.
             currentCategoryName = cboCategory.SelectedItem
 
-            LoadPage(ThisAddon.ApplicationSettings.GetSetting(AppSettings.LAST_GALLERYPAGE, ApplicationSettings.Location.User), cboCategory.SelectedItem)
+            LoadPage(pageIndex, cboCategory.SelectedItem)
         End If
 
         bLoading = False
