@@ -68,18 +68,20 @@ Public Class frmImportResultsPB
 
                 If _isValidation = False Then
                     Dim r As ACTRecords.AddRecordResult
+                    Dim addFailed As Boolean = False
                     Dim rec As Object = Nothing
                     Dim lkp As Object = Nothing
                     Try
                         r = ACTRecords.AddRecord(currentResult, _currentForm, importSettings.Data, importSummary, rec, lkp, False)
                     Catch ex As Exception
                         ErrorMessage = ex.Message
+                        addFailed = True
                         rec = Nothing
                     End Try
 
                     ' Results skipped for lack of a match are still registered as imported with
                     ' the service. They are counted here for the closing message.
-                    If r = ACTRecords.AddRecordResult.PermanentlySkippedBecauseNoDuplicateFound Then
+                    If Not addFailed AndAlso r = ACTRecords.AddRecordResult.PermanentlySkippedBecauseNoDuplicateFound Then
                         IfNoDuplicateFoundDoNotCreateRecordCount += 1
                         Try
                             Plugin.ServiceClient.RegisterSuccessfulResultImport(_importSession.ID, currentResult.ID)
@@ -117,7 +119,7 @@ Public Class frmImportResultsPB
                             ' ImportCount is fixed at load. With 3 results, the first gives
                             ' CInt(33.33) = 33 and the last gives 100.
                             Me.BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / ImportCount))
-                            Me.lbProgress.Text = $"{importSummary.ResultsTreatedCount} record{IIf(importSummary.ResultsTreatedCount > 1, "s", "")} updated out of {ImportCount}."
+                            Me.Invoke(New MethodInvoker(Sub() Me.lbProgress.Text = $"{importSummary.ResultsTreatedCount} record{IIf(importSummary.ResultsTreatedCount > 1, "s", "")} updated out of {ImportCount}."))
                         End If
                     End If
 
@@ -161,7 +163,7 @@ Public Class frmImportResultsPB
                         importSummary.lstValidationResultsNotImportedBecauseMissingRecord.Add(currentResult)
                     End If
                     Me.BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / ImportCount))
-                    Me.lbProgress.Text = $"{importSummary.ResultsTreatedCount} record{IIf(importSummary.ResultsTreatedCount > 1, "s", "")} treated out of {ImportCount}."
+                    Me.Invoke(New MethodInvoker(Sub() Me.lbProgress.Text = $"{importSummary.ResultsTreatedCount} record{IIf(importSummary.ResultsTreatedCount > 1, "s", "")} treated out of {ImportCount}."))
                 End If
 
                 ' Cancellation is checked only after a result is fully handled, so the current
@@ -180,6 +182,9 @@ Public Class frmImportResultsPB
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         Me.btnCancel.Text = "Close"
         Me.Cursor = Cursors.Default
+        If e.Error IsNot Nothing Then
+            ErrorMessage = e.Error.Message
+        End If
         ' ErrorMessage holds only the last error caught. When set, the skipped-record message is
         ' not shown.
         If ErrorMessage <> String.Empty Then
