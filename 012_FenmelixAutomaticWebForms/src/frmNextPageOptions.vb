@@ -43,6 +43,7 @@ Public Class frmNextPageOptions
         Me.Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.NEXTPAGE_WIDTH, Fenmelix.ACTExpo.ApplicationSettings.Location.User))
         Me.Height = CInt(Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.NEXTPAGE_HEIGHT, Fenmelix.ACTExpo.ApplicationSettings.Location.User))
         Me.lvw.Columns(0).Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.NEXTPAGE_COL0, Fenmelix.ACTExpo.ApplicationSettings.Location.User))
+        frmNextPageOptions_Resize(Me, System.EventArgs.Empty)
 
     End Sub
 
@@ -162,13 +163,15 @@ Public Class frmNextPageOptions
         For i As Integer = 0 To cColumnWithCombo - 1
             dWidthOfNoncomboColumns += lvw.Columns(i).Width
         Next
+        If lvw.GetItemAt(e.X, e.Y) IsNot Nothing Then dWidthOfNoncomboColumns += lvw.GetItemAt(e.X, e.Y).Bounds.X
 
         ' mouse coordinates are relative to the list view, not the screen
         If e.X < dWidthOfNoncomboColumns Then
             lvItem = lvw.GetItemAt(e.X, e.Y)
             If lvItem IsNot Nothing AndAlso lvItem.Tag Is Nothing Then
-                Dim frm As New frmAddPostValue(lvItem)
-                frm.ShowDialog()
+                Using frm As New frmAddPostValue(lvItem)
+                    frm.ShowDialog()
+                End Using
             End If
         Else
             lvItem = lvw.GetItemAt(e.X, e.Y)
@@ -187,7 +190,7 @@ Public Class frmNextPageOptions
                     Else
                         'Need cropping
                         ComboRect.Width = lvw.Columns(cColumnWithCombo).Width + ComboRect.Left
-                        ComboRect.X = dWidthOfNoncomboColumns
+                        ComboRect.X = 0
                     End If
                 Else    'Is the ROW CLICKED to the RIGHT of the maximum width shown by the listview?
                     If dWidthOfNoncomboColumns + lvw.Columns(cColumnWithCombo).Width > lvw.Width Then
@@ -246,17 +249,18 @@ Public Class frmNextPageOptions
     End Sub
 
     Private Sub mnuAddVariable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddVariable.Click
-        Dim frm As New frmAddPostValue
-        If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim lv As New ListViewItem(Trim(frm.txtValue.Text))
-            lv.SubItems.Add(Trim(frm.txtVariable.Text))
-            lvw.Items.Add(lv)
-            lv.EnsureVisible()
-            lvw.SelectedItems.Clear()
-            lv.Selected = True
-            lvw.Focus()
+        Using frm As New frmAddPostValue
+            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim lv As New ListViewItem(Trim(frm.txtValue.Text))
+                lv.SubItems.Add(Trim(frm.txtVariable.Text))
+                lvw.Items.Add(lv)
+                lv.EnsureVisible()
+                lvw.SelectedItems.Clear()
+                lv.Selected = True
+                lvw.Focus()
 
-        End If
+            End If
+        End Using
     End Sub
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
