@@ -81,10 +81,11 @@ Public Class frmResetImportData
                         ' have been".
                         MessageBox.Show(String.Format("{0} form result{1} been added to the list of form results to be imported.", frmViewer.lstResultsToBeImportedAgain.Count, IIf(frmViewer.lstResultsToBeImportedAgain.Count > 1, "s have", " has")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
-                        MessageBox.Show(String.Format("Error trying to add the {0} form results{1} to the list of form results to be imported.", frmViewer.lstResultsToBeImportedAgain.Count, IIf(frmViewer.lstResultsToBeImportedAgain.Count > 1, "s", "")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show(String.Format("Error trying to add the {0} form result{1} to the list of form results to be imported.", frmViewer.lstResultsToBeImportedAgain.Count, IIf(frmViewer.lstResultsToBeImportedAgain.Count > 1, "s", "")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End If
             End If
+            frmViewer.Dispose()
         Else
             ' Index 3 assumes the generated columns follow SessionEnhanced's property order (ID,
             ' Date, User, Imported). Only the first selected row's import count decides singular
@@ -125,7 +126,7 @@ Public Class frmResetImportData
 
         'Read Session from the Server
         'Store the result in Grid.
-        If ServiceClient Is Nothing Then Exit Sub
+        If ServiceClient Is Nothing OrElse _curForm Is Nothing Then Exit Sub
         Dim lstSessions As List(Of AutoForms.ImportSession) = ServiceClient.GetImportSessions(_curForm.ID, rngFrom)
         If lstSessions IsNot Nothing Then
             lbNoData.Visible = False
