@@ -60,6 +60,8 @@ Public Class frmSelectRecord
                     If lst.Count > 1 Then
                         MessageBox.Show("Please make sure you only select one record!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+                    ElseIf ACTExpo.ACTFunctions.GetMainEntityTypeFromView(Plugin.ACTAPPL) <> Data.GetFormParentTableType(_frmResultsWithoutParent._curForm) Then
+                        MessageBox.Show("Sorry but the selected record is not of the required parent type!", "Wrong parent type", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
                         Me.selectedRecord = lst(0)
                     End If
