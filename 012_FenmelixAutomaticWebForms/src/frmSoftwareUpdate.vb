@@ -31,7 +31,7 @@ Public Class frmSoftwareUpdate
         Try
             downloadFile = Plugin.ServiceClient.GetLastUpdate(Me._lstUpdates(Me._lstUpdates.Count - 1).URL)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Dim filePath = Path.Combine(Path.GetTempPath, Path.GetFileName(Me._lstUpdates(Me._lstUpdates.Count - 1).URL))
 
@@ -45,6 +45,8 @@ Public Class frmSoftwareUpdate
             Try
                 Process.Start(filePath)
             Catch ex As Exception
+                MessageBox.Show(ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
             End Try
             Plugin.ACTAPPL.Close()
         End If
