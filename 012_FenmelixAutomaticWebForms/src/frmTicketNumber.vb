@@ -10,6 +10,7 @@ Public Class frmTicketNumber
     Private currentForm As AutoForm
     Private bLoading As Boolean = True
     Private bDirty As Boolean
+    Private prevItem As Object
 
 #Region " Constructors "
 
@@ -45,6 +46,7 @@ Public Class frmTicketNumber
     End Sub
 
     Private Sub cboForms_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboForms.SelectedIndexChanged
+        If cboForms.SelectedItem Is prevItem Then Exit Sub
         ' if last auto form is dirty
         ' save it...
         If bDirty Then
@@ -52,6 +54,10 @@ Public Class frmTicketNumber
             ' Save(False) keeps the dialog open.
             If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                 Save(False)
+                If bDirty Then
+                    cboForms.SelectedItem = prevItem
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -69,10 +75,12 @@ Public Class frmTicketNumber
 
             chkTicketNumber.Checked = True
             txtNextNumber.Text = currentForm.TicketNumberSettings.NextNumber
-            If Not currentForm.TicketNumberSettings.Data Is Nothing Then txtSyntax.Text = currentForm.TicketNumberSettings.Data.Syntax
+            If Not currentForm.TicketNumberSettings.Data Is Nothing Then txtSyntax.Text = currentForm.TicketNumberSettings.Data.Syntax Else txtSyntax.Text = "[#]"
             If Not currentForm.TicketNumberSettings.Data Is Nothing AndAlso Not currentForm.TicketNumberSettings.Data.TargetField Is Nothing Then
 
                 cboTargetField.Populate2(Plugin.ACTAPPL, currentForm.TicketNumberSettings.Data.TargetField.RealName)
+            Else
+                cboTargetField.Populate2(Plugin.ACTAPPL)
             End If
 
         Else
@@ -88,6 +96,7 @@ Public Class frmTicketNumber
 
         ' set dirty = false
         bDirty = False
+        prevItem = cboForms.SelectedItem
 
 
     End Sub
@@ -109,6 +118,7 @@ Public Class frmTicketNumber
 #Region " Noob Funcs "
 
     Private Sub Save(ByVal close As Boolean)
+        If currentForm Is Nothing Then Exit Sub
         ' This check runs before the checkbox is read, so turning numbering off also needs [#] in
         ' the syntax.
         If txtSyntax.Text.IndexOf("[#]") = -1 Then
@@ -160,6 +170,7 @@ Public Class frmTicketNumber
             End If
             ' The dialog only closes when the service reports success and close was asked for.
             If Plugin.ServiceClient.SetTicketNumberSettings(currentForm.ID, Plugin.CustomerUser.APIKey, tns) Then
+                bDirty = False
                 MessageBox.Show("Your ticket number settings have been successfully updated on submissions.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 If close Then
                     Me.DialogResult = DialogResult.OK
@@ -198,6 +209,7 @@ Public Class frmTicketNumber
         cboTargetField.Enabled = chkTicketNumber.Checked
         txtNextNumber.Enabled = chkTicketNumber.Checked
         txtSyntax.Enabled = chkTicketNumber.Checked
+        bDirty = True
     End Sub
 
 
