@@ -13,8 +13,6 @@ Public Class frmUploadRecords
     Dim fURL As DBFieldDescriptor
 
     Private Sub frmUploadRecordsForValidation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' This lets DoWork set the progress bar and status label from the worker thread.
-        Control.CheckForIllegalCrossThreadCalls = False
         lbFormName.Text = String.Format("Form: {0}", _curForm.Name)
     End Sub
 
@@ -30,6 +28,9 @@ Public Class frmUploadRecords
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        If BackgroundWorker1.IsBusy Then
+            Exit Sub
+        End If
 
         ' Local import settings are tried first; server validation settings are used only when
         ' they give no URL field.
@@ -229,17 +230,21 @@ Public Class frmUploadRecords
                 Dim r = curLookup.Item(i)
                 ' The service's results are matched to records by position within the page, so the
                 ' link is written only when the ID at that position matches this record.
-                If r.ID.ToString = lstVRInfo(i - startAt).RecordID Then
+                If i - startAt < lstVRInfo.Count AndAlso r.ID.ToString = lstVRInfo(i - startAt).RecordID Then
                     fURL.SetValue(r, String.Format("https://www.formvalidation.example/form.aspx?ID={0}&Validating={1}", _curForm.ID, lstVRInfo(i - startAt).ValidationID))
                     r.Update()
                 End If
-                pb.Value = i + 1
-                lbStatus.Text = String.Format("{0} URL Validation field{1} updated out of {2}", i + 1, If(i > 0, "s", ""), curLookup.count)
+                Me.Invoke(New System.Action(Of Integer)(AddressOf ShowProgress), i)
                 If bStop Then
                     Exit For
                 End If
             Next
         End If
+    End Sub
+
+    Private Sub ShowProgress(ByVal i As Integer)
+        pb.Value = i + 1
+        lbStatus.Text = String.Format("{0} URL Validation field{1} updated out of {2}", i + 1, If(i > 0, "s", ""), curLookup.count)
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
@@ -248,6 +253,11 @@ Public Class frmUploadRecords
         ' it finished.
         PageIndex += 1
         If bStop Then
+            Exit Sub
+        End If
+        If Not e.Error Is Nothing Then
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(String.Format("Unable to upload the records! {0}", e.Error.Message), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
         ' Another page starts only while its first index is inside the lookup; with 75 records,
