@@ -55,11 +55,16 @@ Public Class frmValidationSettings
 
     Private Sub cboForms_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboForms.SelectedIndexChanged
 
+        If cboForms.SelectedItem Is currentForm Then Exit Sub
         ' Save runs before currentForm is reassigned, so pending edits go to the previously
         ' selected form. The first selection never gets here because bDirty is still False.
         If Me.bDirty Then
             If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
                 Me.Save(False)
+                If Me.bDirty Then
+                    cboForms.SelectedItem = currentForm
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -112,6 +117,8 @@ Public Class frmValidationSettings
 
     Private Sub Save(ByVal close As Boolean)
 
+        If currentForm Is Nothing Then Return
+
         Dim validationSettings As New AutoForms.ValidationSettings
         validationSettings.FormID = currentForm.ID
 
@@ -125,6 +132,7 @@ Public Class frmValidationSettings
         End If
 
         If Plugin.ServiceClient.SetValidationSettings(currentForm.ID, Plugin.CustomerUser.APIKey, validationSettings) Then
+            bDirty = False
             MessageBox.Show("Your validation settings have been successfully updated on AutomaticWebForms.com server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' When saving on a form switch, the dialog stays open; on failure it stays open too.
             If close Then
