@@ -137,7 +137,7 @@ Partial Public Class ACTRecords
 											Select Case importedRecordType
 												Case ACTFunctions.TableType.Contact
 													Dim dupContacts = Plugin.ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, allUpdateableDuplicates.ToArray)
-													If (dupContacts.count = 1 OrElse ifDuplicateSelectFirst = True) Then
+													If (dupContacts.count = 1 OrElse (ifDuplicateSelectFirst = True AndAlso dupContacts.count > 0)) Then
 														'We should never check here if allUpdateableDuplicates.Count > 1 but dupRecords.Count=1.
 														'	this would mean that there are multiple duplicates that match, but only one has the appropriate "belongs to"
 														'	This should be taken into account, and handled somehow, but should not be treated here with the rest (here there is
@@ -146,21 +146,22 @@ Partial Public Class ACTRecords
 													End If
 												Case ACTFunctions.TableType.Company
 													Dim dupCompanies = Plugin.ACTAPPL.ActFramework.Companies.GetCompaniesByID(Nothing, allUpdateableDuplicates.ToArray)
-													If (dupCompanies.count = 1 OrElse ifDuplicateSelectFirst = True) Then
+													If (dupCompanies.count = 1 OrElse (ifDuplicateSelectFirst = True AndAlso dupCompanies.count > 0)) Then
 														primaryRecord = dupCompanies(0)
 													End If
 												Case ACTFunctions.TableType.Group
 													Dim dupGroups = Plugin.ACTAPPL.ActFramework.Groups.GetGroupsByID(Nothing, allUpdateableDuplicates.ToArray)
-													If (dupGroups.count = 1 OrElse ifDuplicateSelectFirst = True) Then
+													If (dupGroups.count = 1 OrElse (ifDuplicateSelectFirst = True AndAlso dupGroups.count > 0)) Then
 														primaryRecord = dupGroups(0)
 													End If
 												Case ACTFunctions.TableType.Opportunity
 													Dim dupOpportunities = Plugin.ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, allUpdateableDuplicates.ToArray)
-													If (dupOpportunities.count = 1 OrElse ifDuplicateSelectFirst = True) Then
+													If (dupOpportunities.count = 1 OrElse (ifDuplicateSelectFirst = True AndAlso dupOpportunities.count > 0)) Then
 														primaryRecord = dupOpportunities(0)
 													End If
 
 											End Select
+											If primaryRecord Is Nothing Then isContact = False
 
 										Else
 											' Several matches are handled like AlwaysPrompt: the
@@ -230,22 +231,25 @@ Partial Public Class ACTRecords
 											' Companies and groups are linked to the contact
 											' through a one-item ContactList. Opportunities take
 											' the contact record directly.
-											LinkParentAndChild(parentCompany(0),
+											Dim pr As Object = LinkParentAndChild(parentCompany(0),
 															   Plugin.ACTAPPL.ActFramework.Contacts.
 																   GetContactAsContactList(primaryRecord)(0))
+											If pr IsNot Nothing Then pr.Update()
 										End If
 									Case TableType.Group
 										Dim parentGroup = Plugin.ACTAPPL.ActFramework.Groups.GetGroupsByID(Nothing, parentIDs)
 										If Not parentGroup Is Nothing And parentGroup.count > 0 Then
-											LinkParentAndChild(parentGroup(0),
+											Dim pr As Object = LinkParentAndChild(parentGroup(0),
 															   Plugin.ACTAPPL.ActFramework.Contacts.
 																   GetContactAsContactList(primaryRecord)(0))
+											If pr IsNot Nothing Then pr.Update()
 										End If
 									Case TableType.Opportunity
 										Dim parentOpportunity = Plugin.ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, parentIDs)
 										If Not parentOpportunity Is Nothing And parentOpportunity.count > 0 Then
 											Dim tmpOpp = parentOpportunity(0)
-											LinkParentAndChild(parentOpportunity(0), primaryRecord)
+											Dim pr As Object = LinkParentAndChild(parentOpportunity(0), primaryRecord)
+											If pr IsNot Nothing Then pr.Update()
 										End If
 								End Select
 							End If
@@ -288,7 +292,8 @@ Partial Public Class ACTRecords
 									Case TableType.Opportunity
 										Dim parentOpportunity = Plugin.ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, parentIDs)
 										If Not parentOpportunity Is Nothing And parentOpportunity.count > 0 Then
-											LinkParentAndChild(parentOpportunity(0), primaryRecord)
+											Dim pr As Object = LinkParentAndChild(parentOpportunity(0), primaryRecord)
+											If pr IsNot Nothing Then pr.Update()
 										End If
 								End Select
 							End If
@@ -446,7 +451,7 @@ Partial Public Class ACTRecords
 						parentRecordAsRecordList = Data.GetACTParentRecords(currentResult, currentForm)
 						If parentRecordAsRecordList Is Nothing OrElse parentRecordAsRecordList.Count = 0 Then
 							'record can't be created if it has no parent
-							summary.ChildResultsWithoutParent.Add(currentResult)
+							If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then summary.ChildResultsWithoutParent.Add(currentResult)
 							Return AddRecordResult.CantImport
 						End If
 
@@ -473,7 +478,7 @@ Partial Public Class ACTRecords
 						parentRecordAsRecordList = Data.GetACTParentRecords(currentResult, currentForm)
 						If parentRecordAsRecordList Is Nothing OrElse parentRecordAsRecordList.Count = 0 Then
 							'record can't be created if it has no parent
-							summary.ChildResultsWithoutParent.Add(currentResult)
+							If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then summary.ChildResultsWithoutParent.Add(currentResult)
 							Return AddRecordResult.CantImport
 						End If
 						' A history with attachments is built from the first attachment by
@@ -509,7 +514,7 @@ Partial Public Class ACTRecords
 						parentRecordAsRecordList = Data.GetACTParentRecords(currentResult, currentForm)
 						If parentRecordAsRecordList Is Nothing OrElse parentRecordAsRecordList.Count = 0 Then
 							'record can't be created if it has no parent
-							summary.ChildResultsWithoutParent.Add(currentResult)
+							If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then summary.ChildResultsWithoutParent.Add(currentResult)
 							Return AddRecordResult.CantImport
 						End If
 
@@ -556,7 +561,7 @@ Partial Public Class ACTRecords
 						parentRecordAsRecordList = Data.GetACTParentRecords(currentResult, currentForm)
 						If parentRecordAsRecordList Is Nothing OrElse parentRecordAsRecordList.Count = 0 Then
 							'record can't be created if it has no parent
-							summary.ChildResultsWithoutParent.Add(currentResult)
+							If Not summary.ChildResultsWithoutParent.Contains(currentResult) Then summary.ChildResultsWithoutParent.Add(currentResult)
 							Return AddRecordResult.CantImport
 						End If
 
@@ -581,6 +586,8 @@ Partial Public Class ACTRecords
 						If Not recordManager Is Nothing Then primaryRecord.SetRecordManager(recordManager)
 
 				End Select
+
+				If summary.ChildResultsWithoutParent.Contains(currentResult) Then summary.ChildResultsWithoutParent.Remove(currentResult)
 
 				' CreateDate is passed as a string made by CType.
 				If Not emailSourceFolder Then
@@ -668,7 +675,7 @@ Partial Public Class ACTRecords
 		' above skips them. TreatSecondaryRecord receives the list being filled, so it can see the
 		' entries added before it.
 		If secondaryRecords Is Nothing Then secondaryRecords = New List(Of Object)
-		If importData.SecondaryImportData.Count > 0 Then
+		If importData IsNot Nothing AndAlso importData.SecondaryImportData.Count > 0 Then
 			For Each importDataLine As KeyValuePair(Of String, List(Of SingleRecordImportData)) In importData.SecondaryImportData
 				secondaryRecords.Add(TreatSecondaryRecord(importDataLine, primaryRecord, secondaryRecords, importData, importSettingsData, summary))
 			Next
