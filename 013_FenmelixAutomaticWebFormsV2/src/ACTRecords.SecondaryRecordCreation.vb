@@ -314,7 +314,7 @@ Partial Public Class ACTRecords
         ' exception, a "can't insert again" message is ignored so that a record already saved
         ' earlier does not abort the import.
         Try
-            newRecord.Update()
+            If newRecord IsNot Nothing Then newRecord.Update()
         Catch ex As Exception
             If Not ex.InnerException Is Nothing Then
                 Throw New Exception(String.Format("Error when saving basic secondary {3} record:{1}{0}{1}{2}", ex.Message, vbCrLf, _
@@ -335,7 +335,7 @@ Partial Public Class ACTRecords
 
 
         ' Only the eight types listed are counted. A single call adds at most 1 to one counter.
-        If Not summary Is Nothing Then
+        If Not summary Is Nothing AndAlso Not newRecord Is Nothing Then
             Select Case tt
                 Case TableType.CONTACT
                     summary.ContactRecordCreatedCount += 1
