@@ -61,12 +61,12 @@ Partial Public Class ACTRecords
             Dim fieldName As String = importData(i).FieldSchemaData.DisplayName
             Dim endNumber As Integer
             ' The last digit of the display name picks the product, so "Quantity2" goes to group
-            ' 1. Names without a final digit go to group 0.
-            If IsNumeric(Right(fieldName, 1)) Then
+            ' 1. Names without a final digit, or ending in 0, go to group 0.
+            If IsNumeric(Right(fieldName, 1)) AndAlso Right(fieldName, 1) <> "0" Then
                 endNumber = Right(fieldName, 1) - 1
-                If Not prdDataList.Count > endNumber Then
+                While Not prdDataList.Count > endNumber
                     prdDataList.Add(New List(Of SingleRecordImportData))
-                End If
+                End While
                 prdDataList(endNumber).Add(importData(i))
             Else
                 If prdDataList.Count = 0 Then
@@ -77,6 +77,7 @@ Partial Public Class ACTRecords
         Next
 
         For Each prdList In prdDataList
+            If prdList.Count = 0 Then Continue For
             Dim newProd As New AddProductTemplate
 
             For i = 0 To prdList.Count - 1
