@@ -91,6 +91,7 @@ Partial Public Class ACTRecords
                         Case "StartTime"
                             ' Only a value with exactly two parts is used. "9:30" gives 9h30m,
                             ' while "9:30:00" or "930" is ignored and leaves the offset at zero.
+                            If frd.Value Is Nothing Then Exit Select
                             Dim splt As String() = frd.Value.split(":")
 
                             If splt.GetUpperBound(0) = 1 Then
@@ -190,6 +191,7 @@ Partial Public Class ACTRecords
                                 End If
                             End If
                         Case "Activity Time"
+                            If frd.Value Is Nothing Then Exit Select
                             Dim splt As String() = frd.Value.split(":")
 
                             If splt.GetUpperBound(0) = 1 Then
