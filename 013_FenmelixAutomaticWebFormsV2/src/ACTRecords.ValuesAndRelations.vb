@@ -79,7 +79,7 @@ Partial Public Class ACTRecords
                 f.ColumnName <> "FIRSTNAME" AndAlso f.ColumnName <> "LASTNAME" AndAlso f.ColumnName <> "STAGE" Then
             If lstImportIssues IsNot Nothing Then _
                  lstImportIssues.Add(String.Format("Value '{0}' entered in field '{1}' could not be imported by Automatic Web Forms: {1} is read-only.",
-                                                  value.ToString, f.DisplayName))
+                                                  value, f.DisplayName))
             value = Nothing
             Exit Sub
         End If
@@ -133,7 +133,7 @@ Partial Public Class ACTRecords
                 End If
             Case Act.Framework.Database.FieldDataType.Notes
                 ' Bare line feeds from the web form become CR LF line breaks in the notes field.
-                value = CStr(value).Replace(vbLf, vbCrLf)
+                value = CStr(value).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             Case Act.Framework.Database.FieldDataType.Currency, Act.Framework.Database.FieldDataType.Float
                 If IsNumeric(value) Then
                     Dim dp As Act.Framework.MutableEntities.DecimalPrecisionAttribute = ACTFunctions.GetDecimalPrecisionAttribute(f)
