@@ -129,7 +129,7 @@ Partial Public Class ACTRecords
 
                         ElseIf importDataCol.FieldSchemaData.DisplayName = "History | Regarding" Then
                             ' An empty Regarding value keeps the attachment description set above.
-                            If importDataCol.FormResultData.Value.ToString <> String.Empty Then
+                            If importDataCol.FormResultData.Value IsNot Nothing AndAlso importDataCol.FormResultData.Value.ToString <> String.Empty Then
                                 h.Regarding = importDataCol.FormResultData.Value.ToString
                             End If
                         End If
@@ -168,10 +168,11 @@ Partial Public Class ACTRecords
         ''' failure.
         ''' </summary>
         Friend Shared Function SaveDownloadedFileToComputer(ByVal Content As Byte(), ByVal fileName As String) As Boolean
+            Dim f As IO.FileStream = Nothing
             Try
                 Dim m As IO.MemoryStream = New IO.MemoryStream(Content)
                 ' FileMode.Create overwrites an earlier temp file with the same name.
-                Dim f As IO.FileStream = New IO.FileStream(fileName, IO.FileMode.Create)
+                f = New IO.FileStream(fileName, IO.FileMode.Create)
                 m.WriteTo(f)
                 m.Close()
                 f.Close()
@@ -179,6 +180,12 @@ Partial Public Class ACTRecords
                 m = Nothing
                 Return True
             Catch ex As Exception
+                If f IsNot Nothing Then
+                    Try
+                        f.Close()
+                    Catch
+                    End Try
+                End If
                 Return False
             End Try
         End Function
