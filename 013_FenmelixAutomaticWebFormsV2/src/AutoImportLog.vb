@@ -71,15 +71,17 @@ Public Class AutoImportLog
         Dim sb As New Text.StringBuilder
 
         Try
-            Dim regKey As Microsoft.Win32.RegistryKey
-            ' CreateSubKey opens the key, or creates it if missing. A missing value appends
+            ' The machine key is opened read-only and skipped if missing. CreateSubKey opens the
+            ' user key, or creates it if missing. A missing value appends
             ' nothing. If the machine value is "X" and there is no user value, the result is "X".
             ' If both exist, they are joined with no separator.
-            regKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\ACT\" & keyName)
-            sb.Append(regKey.GetValue(valueName))
+            Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & keyName)
+                If regKey IsNot Nothing Then sb.Append(regKey.GetValue(valueName))
+            End Using
 
-            regKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & keyName)
-            sb.Append(regKey.GetValue(valueName))
+            Using regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & keyName)
+                sb.Append(regKey.GetValue(valueName))
+            End Using
         Catch ex As Exception
             'Do nothing
         End Try
