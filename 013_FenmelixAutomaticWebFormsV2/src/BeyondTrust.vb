@@ -13,11 +13,15 @@ Public Class BeyondTrust
       request.Method = "GET"
       Debug.Print("Sending: " + String.Format("https://{0}/{1}", settings.CustomUrl, resource))
       Dim myResponse As HttpWebResponse = Nothing
-      ' Request errors are only printed to debug output; the caller then gets the default of T.
+      ' Error replies are read from the exception's response; other request failures are printed to debug output and rethrown.
       Try
          myResponse = request.GetResponse()
+      Catch ex As WebException When ex.Response IsNot Nothing
+         Debug.Print(ex.Message)
+         myResponse = DirectCast(ex.Response, HttpWebResponse)
       Catch ex As Exception
          Debug.Print(ex.Message)
+         Throw
       End Try
 
       If myResponse IsNot Nothing Then
@@ -61,8 +65,12 @@ Public Class BeyondTrust
       Dim response As HttpWebResponse = Nothing
       Try
          response = request.GetResponse()
+      Catch ex As WebException When ex.Response IsNot Nothing
+         Debug.Print(ex.Message)
+         response = DirectCast(ex.Response, HttpWebResponse)
       Catch ex As Exception
          Debug.Print(ex.Message)
+         Throw
       End Try
 
       If response IsNot Nothing Then
