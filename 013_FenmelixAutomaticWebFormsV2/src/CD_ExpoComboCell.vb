@@ -152,7 +152,7 @@ Public Class ExpoComboBox
       End If
       ' Runs with skip off, so restoring the cell's value raises OnTextChanged and marks the cell
       ' dirty.
-      Me.Text = dataGridViewControl.CurrentCell.Value.ToString()
+      Me.Text = Convert.ToString(dataGridViewControl.CurrentCell.Value)
    End Sub
 
    Public ReadOnly Property RepositionEditingControlOnValueChange As Boolean Implements IDataGridViewEditingControl.RepositionEditingControlOnValueChange
