@@ -35,8 +35,8 @@ Public Class CustomerStatus
    Public Property AddonSubscriptions As List(Of AddonSubscription)
 
    ''' <summary>
-   ''' Ratio of attachment size used in the last 30 days to the quota; only above 1 is OverQuota,
-   ''' e.g. 120 of 100 gives 1.2.
+   ''' Ratio of attachment size used in the last 30 days to the quota; above 1 is OverQuota,
+   ''' e.g. 120 of 100 gives 1.2. A zero quota always reads OverQuota (infinity when used, NaN when not).
    ''' </summary>
    Public ReadOnly Property AttachmentQuotaStatus As TypeOfAttachmentStatus
       Get
@@ -47,8 +47,8 @@ Public Class CustomerStatus
          Catch ex As Exception
             Plugin.TreatConnectionIssues(ex, False)
          End Try
-         Dim ratio As Decimal = CDec(sizeUsed / Plugin.CustomerUser.AttachmentQuota)
-         If ratio > 1 Then
+         Dim ratio As Double = sizeUsed / Plugin.CustomerUser.AttachmentQuota
+         If ratio > 1 OrElse Double.IsNaN(ratio) Then
             Return TypeOfAttachmentStatus.OverQuota
          Else
             Return TypeOfAttachmentStatus.OK
