@@ -1,6 +1,7 @@
 Imports System.Net
 Imports System.Net.Http
 Imports Newtonsoft.Json
+Imports System.Text.RegularExpressions
 Public Module HttpContentExtensions
     <System.Runtime.CompilerServices.Extension>
     Public Function ReadJsonResponse(Of T)(ByVal response As WebResponse) As T
@@ -18,16 +19,18 @@ Public Module HttpContentExtensions
             ' Looks for a comma 20 to 25 characters past the marker. If one is found at offset 22,
             ' the marker plus 23 more characters, including that comma, are removed.
             For i As Integer = 20 To 25
+                If x + i >= str.Length Then Exit For
                 Dim currentPos As String = str.Substring(x + i, 1)
                 If currentPos = "," Then
                     Dim wrongPart As String = str.Substring(str.IndexOf(badStart), badStart.Length + i + 1)
                     str = str.Replace(wrongPart, "")
+                    Exit For
                 End If
             Next
         End If
         ' Every escaped double quote becomes a single quote, so deserialized strings never contain
         ' double quotes.
-        str = str.Replace("\""", "'")
+        str = Regex.Replace(str, "(?<!\\)((?:\\\\)*)\\""", "$1'")
 
         ' Debug.Print is compiled only into DEBUG builds.
         Debug.Print("RESPONSE RECEIVED:")
