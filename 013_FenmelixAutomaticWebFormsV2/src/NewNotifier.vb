@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Linq
 Imports System.Windows.Forms
 Imports DevComponents.DotNetBar
 Imports DevComponents.DotNetBar.Controls
@@ -68,8 +69,9 @@ Public Class NewNotifier
         ElseIf Me.Text = "Unregistered" Then
             ' With no dropdown items, a click opens the main window only when the label reads
             ' exactly "Unregistered".
-            Dim frm As New frmMain()
-            frm.ShowDialog()
+            Using frm As New frmMain()
+                frm.ShowDialog()
+            End Using
         End If
     End Sub
     Public Sub AddNotificationItem(rn As ResultNotification)
@@ -179,7 +181,7 @@ Public Class NewNotifier
                     Me.Text = "New Data"
                     Me.BackColor = Color.Green
                     Me.ForeColor = Color.White
-                    If CurrentSoftStatus = SoftStatus.RecommendedUpdate Then
+                    If CurrentSoftStatus = SoftStatus.RecommendedUpdate AndAlso Not mnuResultsDropdown.Items.Cast(Of ToolStripItem)().Any(Function(i) TypeOf i.Tag Is SoftStatus) Then
                         AddSoftwareUpdateItem(SoftStatus.RecommendedUpdate)
                     End If
                 Else
@@ -228,8 +230,9 @@ Public Class NewNotifier
     End Sub
 
     Private Sub mnuOpen_Click(sender As Object, e As EventArgs) Handles mnuOpen.Click
-        Dim frm As New frmMain()
-        frm.ShowDialog()
+        Using frm As New frmMain()
+            frm.ShowDialog()
+        End Using
         ' Runs only after the modal dialog closes.
         Plugin.CheckServer()
     End Sub
