@@ -41,13 +41,14 @@ Public Class frmNamingConvention
 
     Private Sub btnEditor_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEditor.Click
 
-        Dim sfrmSQL As New frmSyntaxEditor(txtNamingConvention.Text)
-        sfrmSQL.rtbSyntax.Text = txtNamingConvention.Text
-        Dim result As DialogResult = sfrmSQL.ShowDialog()
-        ' The edited text is copied back only on OK; cancelling the editor keeps the current text.
-        If result = DialogResult.OK Then
-            Me.txtNamingConvention.Text = sfrmSQL.rtbSyntax.Text
-        End If
+        Using sfrmSQL As New frmSyntaxEditor(txtNamingConvention.Text)
+            sfrmSQL.rtbSyntax.Text = txtNamingConvention.Text
+            Dim result As DialogResult = sfrmSQL.ShowDialog()
+            ' The edited text is copied back only on OK; cancelling the editor keeps the current text.
+            If result = DialogResult.OK Then
+                Me.txtNamingConvention.Text = sfrmSQL.rtbSyntax.Text
+            End If
+        End Using
 
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

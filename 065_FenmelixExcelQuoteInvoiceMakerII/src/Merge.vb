@@ -321,7 +321,7 @@ Public Class Merge
                 'if output format is pdf, ouput file with pdf option selected and excel file when not printing doesn't include the header/footer
             Case FormatOfFile.PDF
                 'save file as xlsx
-                Dim tempFile As String = filename.Replace(".PDF", template.Extension)
+                Dim tempFile As String = Me.GetIncrementedFileNameIfNecessary(filename.Replace(".PDF", template.Extension))
                 ExcelTemplate.Save(tempFile)
 
                 'open file in excel so that the headers/footers are displayed and can be output
@@ -856,7 +856,7 @@ Public Class Merge
     ''' </summary>
     Private Sub UpdateCell(ByVal cell As ExcelCell, ph As Placeholder, ByVal valueToReplacePlaceholder As Object)
         If TypeOf valueToReplacePlaceholder Is String Then
-            valueToReplacePlaceholder = valueToReplacePlaceholder.ToString.Replace(vbCrLf, vbCrLf)
+            valueToReplacePlaceholder = valueToReplacePlaceholder.ToString.Replace(vbCrLf, vbLf)
         End If
 
         If Not valueToReplacePlaceholder Is Nothing Then

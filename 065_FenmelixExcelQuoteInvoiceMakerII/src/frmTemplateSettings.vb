@@ -107,12 +107,13 @@ Public Class frmTemplateSettings
 
     Private Sub btnEditor_Click(sender As Object, e As EventArgs) Handles btnEditor.Click
 
-        Dim SyntaxEditor As New frmSyntaxEditor(txtNamingConvention.Text)
-        SyntaxEditor.rtbSyntax.Text = txtNamingConvention.Text
+        Using SyntaxEditor As New frmSyntaxEditor(txtNamingConvention.Text)
+            SyntaxEditor.rtbSyntax.Text = txtNamingConvention.Text
 
-        If SyntaxEditor.ShowDialog = Windows.Forms.DialogResult.OK Then
-            txtNamingConvention.Text = SyntaxEditor.rtbSyntax.Text
-        End If
+            If SyntaxEditor.ShowDialog = Windows.Forms.DialogResult.OK Then
+                txtNamingConvention.Text = SyntaxEditor.rtbSyntax.Text
+            End If
+        End Using
 
     End Sub
 

@@ -82,20 +82,21 @@ Module modConnectionExcel
 		StopListening()
 
 		' The timer is already stopped here, so no tick can read this value again before it is
-		' removed. Deleting it marks the return as handled. Listening restarts next, before the
-		' data is processed, so later ticks find no value and exit. This holds even while the
-		' message boxes shown during processing keep the message loop, and so this timer, running.
+		' removed. Deleting it marks the return as handled. Listening restarts only after the
+		' data is processed, so a return written while its message boxes are open waits for it.
 		Try
 			ExcelReturnKey.DeleteValue("Return")
 		Catch ex As Exception
 
 		End Try
 
-		'Restart listening
-		Listen(_expectedID, _expectedTableType)
-
 		' Process the returned data
-		TreatDataReturnedFromExcel(ReturnedValue)
+		Try
+			TreatDataReturnedFromExcel(ReturnedValue)
+		Finally
+			'Restart listening
+			Listen(_expectedID, _expectedTableType)
+		End Try
 	End Sub
 
     Friend Sub TreatDataReturnedFromExcel(ReturnedValue As String)
