@@ -78,6 +78,16 @@ Public Class MergeTests
     End Sub
 
     <Fact>
+    Public Sub APdfPerRecordLeavesTheUsersWorkbookOfTheSameNameAsItWas()
+        Dim mine = IO.Path.Combine(TemplatesHost.Documents, "Letter.xlsx")
+        IO.File.Copy(IO.Path.Combine(TemplatesHost.Templates, "Letter.xlsx"), mine)
+        Dim before = IO.File.ReadAllBytes(mine)
+        Assert.Equal({"MessageBoxForm|The 3 files have been successfully attached to the History tabs."}, TemplatesHost.Main(TemplatesHost.Merging("Letter.xlsx", 2, True, False)))
+        Assert.Equal({"Letter.PDF", "Letter.xlsx", "Letter1.PDF", "Letter2.PDF"}, IO.Directory.GetFiles(TemplatesHost.Documents).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal))
+        Assert.Equal(before, IO.File.ReadAllBytes(mine))
+    End Sub
+
+    <Fact>
     Public Sub TheAutonumberFillsItsPlaceholderIsWrittenToTheTransferFieldAndMovesOnKeepingItsWidth()
         TemplatesHost.Template("Quote.xlsx", New Dictionary(Of String, String) From {{"A1", "No [[V:AutoNumber]]"}})
         ' The autonumber's own folder (here the documents folder again) takes the document.

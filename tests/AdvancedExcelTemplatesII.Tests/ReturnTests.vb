@@ -42,6 +42,14 @@ Public Class ReturnTests
     End Sub
 
     <Fact>
+    Public Sub ARecordIDThatMatchesNoRecordIsNotCountedAsUpdated()
+        Dim data = IO.Path.Combine(TemplatesHost.Documents, "return.ini")
+        IO.File.WriteAllText(data, "[Records]" & vbLf & "Type=Contact" & vbLf & "[" & ChrisID & "]" & vbLf & "Age=51" & vbLf & "[" & Guid.NewGuid().ToString() & "]" & vbLf & "Age=52" & vbLf)
+        Dim value = String.Join("^", "1", "1", ChrisID, "False", "False", "", "", data)
+        Assert.Equal({"MessageBoxForm|1 record was updated successfully."}, ModalWindows.Answer(Sub() TemplatesHost.Call("modConnectionExcel", "TreatDataReturnedFromExcel", value, False)))
+    End Sub
+
+    <Fact>
     Public Sub AHistoryWithTheAttachedDocumentIsRecordedAndDocumentsTabsTakeNeither()
         Dim doc = IO.Path.Combine(TemplatesHost.Documents, "Sent.xlsx")
         IO.File.WriteAllText(doc, "x")
