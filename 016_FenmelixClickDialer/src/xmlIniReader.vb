@@ -109,7 +109,7 @@ Class xmlIniReader
         Dim sFullList As String = ""
 
         For Each sec As XmlNode In _xIniDoc.DocumentElement.ChildNodes
-            If sFullList.IndexOf(sec.Name) = -1 Then ' make sure we haven't already found this one
+            If Array.IndexOf(sSectionList, sec.Name) = -1 Then ' make sure we haven't already found this one
                 sFullList &= sec.Name
                 sSectionList(sSectionList.GetUpperBound(0)) = sec.Name
                 ReDim Preserve sSectionList(sSectionList.GetUpperBound(0) + 1)
@@ -150,7 +150,8 @@ Class xmlIniReader
         nodeList = _xIniDoc.SelectNodes("/Settings/" & sSection)
 
         If Not nodeList Is Nothing Then
-            For Each node In nodeList
+            For i As Integer = nodeList.Count - 1 To 0 Step -1
+                node = nodeList(i)
                 _xIniDoc.DocumentElement.RemoveChild(node)
             Next
         End If

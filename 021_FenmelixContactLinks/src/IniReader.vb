@@ -121,9 +121,7 @@ Public Class IniReader
         Dim sRet(0) As String
         sList = ""
         For Each xTmp In _xIniDoc.DocumentElement.ChildNodes
-            ' This is a substring test on the concatenated names, so a section name contained in
-            ' an earlier name is skipped.
-            If sList.IndexOf(xTmp.Name) = -1 Then
+            If Array.IndexOf(sRet, xTmp.Name) = -1 Then
                 sList = sList & xTmp.Name
                 sRet(sRet.GetUpperBound(0)) = xTmp.Name
                 ReDim Preserve sRet(sRet.GetUpperBound(0) + 1)
@@ -173,7 +171,8 @@ Public Class IniReader
         Dim xSectionList As XmlNodeList
         xSectionList = _xIniDoc.SelectNodes("/Settings/" & sSection)
         If xSectionList Is Nothing = False Then
-            For Each xTmp In xSectionList
+            For i As Integer = xSectionList.Count - 1 To 0 Step -1
+                xTmp = xSectionList(i)
                 _xIniDoc.DocumentElement.RemoveChild(xTmp)
             Next
         End If

@@ -58,9 +58,9 @@ Friend Class FormError
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Try
-            ' Line breaks become %0D and ampersands become underscores, because an ampersand in
-            ' the body would start a new mailto field.
-            Dim strProcess As String = "mailto:support@vendors.example?Subject=" & m_sSubject & "&Body=" & m_sMessage.Replace(vbCrLf, "%0D").Replace("&", "_")
+            ' The body is percent-encoded, because an ampersand in the body would start a new
+            ' mailto field.
+            Dim strProcess As String = "mailto:support@vendors.example?Subject=" & m_sSubject & "&Body=" & Uri.EscapeDataString(m_sMessage)
             Dim objProc As Process = Process.Start(strProcess)
         Catch ex As Exception
             ' No email support   

@@ -46,7 +46,7 @@ Public Class clsUpdate
         Try
             myresp = myreq.GetResponse
         Catch ex As Exception
-            If ex.Message.IndexOf("(404) Not Found.") > -1 Then
+            If TypeOf ex Is WebException AndAlso TypeOf CType(ex, WebException).Response Is HttpWebResponse AndAlso CType(CType(ex, WebException).Response, HttpWebResponse).StatusCode = HttpStatusCode.NotFound Then
                 Return UpdateStatus.NotFoundError
             Else
                 Return UpdateStatus.NotConnectedError
@@ -69,11 +69,19 @@ Public Class clsUpdate
             downloadURL = sMatch.Groups("match").Value
         End If
 
-        If NewestVersion > _curVersion Then
+        If IsNewer(NewestVersion, _curVersion) Then
             Return UpdateStatus.Obsolete
         Else
             Return UpdateStatus.UpToDate
         End If
+    End Function
+
+    Private Function IsNewer(ByVal newest As String, ByVal current As String) As Boolean
+        Try
+            Return New Version(newest) > New Version(current)
+        Catch
+            Return newest > current
+        End Try
     End Function
 
     Public ReadOnly Property GetUpdateStatus() As UpdateStatus

@@ -49,9 +49,8 @@ Friend Class FormError
 	End Sub
 
 	Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-		' Line breaks become %0D and "&" becomes "_", so the body text cannot start another
-		' mailto parameter.
-		Process.Start("mailto:support@softdev.example?Subject=" & m_sSubject & "&Body=" & m_sMessage.Replace(vbCrLf, "%0D").Replace("&", "_"))
+		' The body is percent-encoded, so its text cannot start another mailto parameter.
+		Process.Start("mailto:support@softdev.example?Subject=" & m_sSubject & "&Body=" & Uri.EscapeDataString(m_sMessage))
 	End Sub
 
 	Private Sub btnContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinue.Click

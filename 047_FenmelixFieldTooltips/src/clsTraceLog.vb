@@ -63,11 +63,15 @@ Public Class clsTraceLog
         Dim sKey As RegistryKey
 
         Try
-            sKey = Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            strInfo = sKey.GetValue(ValueName)
+            sKey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If sKey IsNot Nothing Then
+                strInfo = sKey.GetValue(ValueName)
+                sKey.Close()
+            End If
 
             sKey = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
             strInfo = strInfo & sKey.GetValue(ValueName)
+            sKey.Close()
         Catch ex As Exception
 
         End Try

@@ -274,7 +274,7 @@ Public Class clsUpdate
         Try
             response = request.GetResponse
         Catch err As Exception
-            If err.Message.IndexOf("(404) Not Found.") > -1 Then
+            If TypeOf err Is System.Net.WebException AndAlso TypeOf CType(err, System.Net.WebException).Response Is System.Net.HttpWebResponse AndAlso CType(CType(err, System.Net.WebException).Response, System.Net.HttpWebResponse).StatusCode = System.Net.HttpStatusCode.NotFound Then
                 Return UpdateStatus.NotFoundError
             Else
                 Return UpdateStatus.NotConnectedError
@@ -296,11 +296,19 @@ Public Class clsUpdate
         If Match.Success() Then
             downloadURL = Match.Groups("match").Value
         End If
-        If NewestVersion > _curVersion Then
+        If IsNewer(NewestVersion, _curVersion) Then
             Return UpdateStatus.Obsolete
         Else
             Return UpdateStatus.UpToDate
         End If
+    End Function
+
+    Private Function IsNewer(ByVal newest As String, ByVal current As String) As Boolean
+        Try
+            Return New Version(newest) > New Version(current)
+        Catch
+            Return newest > current
+        End Try
     End Function
 
     Public ReadOnly Property GetUpdateStatus() As UpdateStatus
@@ -384,7 +392,7 @@ Public Class clsTraceLog
     Sub New(ByVal ACTAPP As Act.UI.ActApplication, ByVal FileName As String, ByVal TracingOn As Boolean)
         _ACTAPP = ACTAPP
         _FileName = FileName
-        _TracingOn = True
+        _TracingOn = TracingOn
         InitializeLogFile()
     End Sub
 
@@ -425,10 +433,14 @@ Public Class clsTraceLog
     Private Function GetInfoFromACTReg(ByVal KeyName As String, ByVal ValueName As String) As String
         Try
             Dim tempkey As RegistryKey
-            tempkey = Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = tempkey.GetValue(ValueName)
+            tempkey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If tempkey IsNot Nothing Then
+                GetInfoFromACTReg = tempkey.GetValue(ValueName)
+                tempkey.Close()
+            End If
             tempkey = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
             GetInfoFromACTReg = GetInfoFromACTReg & tempkey.GetValue(ValueName)
+            tempkey.Close()
         Catch ex As Exception
         End Try
     End Function

@@ -62,8 +62,8 @@ Public Class FormError
 
 	Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
 
-		' New lines become %0D and "&" becomes "_" so the body cannot start extra mailto fields.
-		System.Diagnostics.Process.Start("mailto:support@fenmelix.com" & "?Subject=" & m_sSubject & "&Body=" & m_sMessage.Replace(ControlChars.NewLine, "%0D").Replace("&", "_"))
+		' The body is percent-encoded so it cannot start extra mailto fields.
+		System.Diagnostics.Process.Start("mailto:support@fenmelix.com" & "?Subject=" & m_sSubject & "&Body=" & Uri.EscapeDataString(m_sMessage))
 
 	End Sub
 

@@ -8,7 +8,7 @@ Friend Class TraceLog
 
     Public Sub New(ByVal FileName As String, ByVal TracingOn As Boolean)
         Me._FileName = FileName
-        Me._TracingOn = True
+        Me._TracingOn = TracingOn
         Me.InitializeLogFile(modGeneral.ThisAddon.Name, modGeneral.ThisAddon.Version)
     End Sub
     Private Sub InitializeLogFile(ByVal AppName As String, ByVal Version As String)
@@ -28,6 +28,7 @@ Friend Class TraceLog
         End Try
     End Sub
     Public Sub Close()
+        If Me._sw IsNot Nothing Then Me._sw.Close()
         Me.Finalize()
     End Sub
     Public Property TracingOn() As Boolean
@@ -56,10 +57,14 @@ Friend Class TraceLog
     Private Function GetInfoFromACTReg(ByVal KeyName As String, ByVal ValueName As String) As String
         Dim s As String = ""
         Try
-            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            s = CStr(key.GetValue(ValueName))
+            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If key IsNot Nothing Then
+                s = CStr(key.GetValue(ValueName))
+                key.Close()
+            End If
             key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
             s = s & key.GetValue(ValueName)
+            key.Close()
         Catch ex As Exception
         End Try
         Return s

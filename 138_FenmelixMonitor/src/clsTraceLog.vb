@@ -41,10 +41,14 @@ Public Class clsTraceLog
     Try
       ' The result is the LocalMachine value followed by the CurrentUser value, and a missing
       ' value adds nothing. A failure returns Nothing.
-      subkey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-      ret = CType(subkey.GetValue(ValueName), String)
+      subkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+      If subkey IsNot Nothing Then
+        ret = CType(subkey.GetValue(ValueName), String)
+        subkey.Close()
+      End If
       subkey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
       ret &= subkey.GetValue(ValueName)
+      subkey.Close()
 
     Catch ex As Exception
 

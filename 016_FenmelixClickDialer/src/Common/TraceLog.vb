@@ -25,7 +25,7 @@ Friend Class TraceLog
         If Not diAppFolder.Exists Then
             diAppFolder.Create()
         End If
-        _TracingOn = True
+        _TracingOn = TracingOn
         InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
     End Sub
 
@@ -54,6 +54,7 @@ Friend Class TraceLog
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub Close()
+        If _sw IsNot Nothing Then _sw.Close()
         Finalize()
     End Sub
 
@@ -95,10 +96,12 @@ Friend Class TraceLog
             ' Get the value from the ACT! registry key
             If ACTInstallInfoLM IsNot Nothing Then
                 AllInfo = CStr(ACTInstallInfoLM.GetValue(ValueName))
+                ACTInstallInfoLM.Close()
             End If
             Dim ACTInstallInfoCU As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
             If ACTInstallInfoCU IsNot Nothing Then
                 AllInfo = AllInfo & ACTInstallInfoCU.GetValue(ValueName)
+                ACTInstallInfoCU.Close()
             End If
         Catch ex As Exception
         End Try

@@ -38,7 +38,8 @@ Public Class Update
         Try
             response = request.GetResponse()
         Catch ex As Exception
-            If ex.Message.IndexOf("(404) Not Found.") > -1 Then
+            Dim wex As WebException = TryCast(ex, WebException)
+            If wex IsNot Nothing AndAlso TypeOf wex.Response Is HttpWebResponse AndAlso CType(wex.Response, HttpWebResponse).StatusCode = HttpStatusCode.NotFound Then
                 Return UpdateStatus.NotFoundError
             Else
                 Return UpdateStatus.NotConnectedError
@@ -63,11 +64,19 @@ Public Class Update
             downloadURL = m.Groups("match").Value
         End If
         ' determines OBSOLETE STATUS
-        If NewestVersion > _curVersion Then
+        If IsNewer(NewestVersion, _curVersion) Then
             Return UpdateStatus.Obsolete
         Else
             Return UpdateStatus.UpToDate
         End If
+    End Function
+
+    Private Function IsNewer(ByVal newest As String, ByVal current As String) As Boolean
+        Try
+            Return New Version(newest) > New Version(current)
+        Catch
+            Return newest > current
+        End Try
     End Function
 
 

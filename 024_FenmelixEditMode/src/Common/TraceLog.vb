@@ -25,7 +25,7 @@ Friend Class TraceLog
 
         End If
 
-        _TracingOn = True
+        _TracingOn = TracingOn
 
         InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
 
@@ -57,6 +57,7 @@ Friend Class TraceLog
 
     Sub Close()
 
+        If _sw IsNot Nothing Then _sw.Close()
         Finalize()
 
     End Sub
@@ -89,10 +90,14 @@ Friend Class TraceLog
         Dim sRes As String = ""
 
         Try
-            ACTReg = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            sRes = ACTReg.GetValue(ValueName)
+            ACTReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If ACTReg IsNot Nothing Then
+                sRes = ACTReg.GetValue(ValueName)
+                ACTReg.Close()
+            End If
             ACTReg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
             sRes &= ACTReg.GetValue(ValueName)
+            ACTReg.Close()
         Catch ex As Exception
         End Try
 

@@ -55,7 +55,7 @@ Public Class Update
         Try
             response = request.GetResponse
         Catch ex
-            If ex.Message.IndexOf("(404) Not Found.") > -1 Then
+            If TypeOf ex Is WebException AndAlso TypeOf CType(ex, WebException).Response Is HttpWebResponse AndAlso CType(CType(ex, WebException).Response, HttpWebResponse).StatusCode = HttpStatusCode.NotFound Then
 
                 Return UpdateStatus.NotFoundError
 
@@ -85,7 +85,7 @@ Public Class Update
             downloadURL = m.Groups("match").Value
         End If
 
-        If NewestVersion > _curVersion Then
+        If IsNewer(NewestVersion, _curVersion) Then
 
             Return UpdateStatus.Obsolete
 
@@ -96,6 +96,14 @@ Public Class Update
         End If
 
 
+    End Function
+
+    Private Function IsNewer(ByVal newest As String, ByVal current As String) As Boolean
+        Try
+            Return New Version(newest) > New Version(current)
+        Catch
+            Return newest > current
+        End Try
     End Function
 
     ReadOnly Property GetUpdateStatus() As UpdateStatus
