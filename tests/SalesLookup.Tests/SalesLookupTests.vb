@@ -211,6 +211,18 @@ Public Class SalesLookupTests
     End Sub
 
     <Fact>
+    Public Sub BrowsingForTheTemplateFolderLeavesItsWindowOpen()
+        Using m = OnReport(1)
+            Dim seen = SalesLookupHost.Menu(m, "mnuTemplateFolder", New Dictionary(Of String, Action(Of Form)) From {
+                {"frmTemplateFolder", Sub(t)
+                                          C(Of Button)(t, "btnBrowse").PerformClick()
+                                          Assert.Equal(DialogResult.None, t.DialogResult)
+                                      End Sub}})
+            Assert.Equal({"frmTemplateFolder", "DialogForm"}, seen) ' the window and its folder browser
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheAboutWindowSendsATransactionCodeToTheRegistrationPageAndRefusesAMalformedOne()
         Dim typed = Function(code As String) New Dictionary(Of String, Action(Of Form)) From {{"FormAboutReg", Sub(a)
                                                                                                                   C(Of TextBox)(a, "txtCode").Text = code
