@@ -54,6 +54,7 @@ Public Class Plugin
         Dim core = ACTFunctions.GetCoreDatabaseName(ACTAPPL)
         Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(ThisAddon.RegistryKey & "\Application")
         DatabaseNameToBeUsed = CStr(key.GetValue(core, ""))
+        key.Close()
         If DatabaseNameToBeUsed = "" Then DatabaseNameToBeUsed = core
         DataPathToBeUsed = ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.DATAPATH, AppSettingsLocation) & "\" & DatabaseNameToBeUsed & ".ini"
         curSchemes = LoadSaveSettings.LoadSettings(DataPathToBeUsed)

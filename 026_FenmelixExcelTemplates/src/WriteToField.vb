@@ -313,6 +313,9 @@ Module WriteToField
                 ' Exceptions from either event are ignored, so the stored value stands even if a
                 ' control handler fails.
                 ctx.RaiseExitEvent()
+            Catch ex As Exception
+            End Try
+            Try
                 If ValueToString <> OldValue Then ctx.RaiseChangeEvent()
             Catch ex As Exception
                 ' Do nothing

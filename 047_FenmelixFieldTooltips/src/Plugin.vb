@@ -265,7 +265,9 @@ Partial Public Class Plugin
     ''' exits silently.
     ''' </summary>
     Private Sub LaunchIt(ByVal Action As Action, ByVal View As modGetCurrentView.View)
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf Fenmelix.FieldTooltips.UnhandledException
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf Fenmelix.FieldTooltips.UnhandledException
+        RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf Fenmelix.FieldTooltips.GlobalExceptionControl
         AddHandler System.Windows.Forms.Application.ThreadException, AddressOf Fenmelix.FieldTooltips.GlobalExceptionControl
 
         Dim Registration As FormTrial

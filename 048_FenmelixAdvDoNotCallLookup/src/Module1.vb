@@ -65,7 +65,9 @@ Module Module1
     Public Sub LaunchIt(ByVal ACTAPPL As Act.UI.ActApplication)
 
         ' Initialize the global exception handlers
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
+        RemoveHandler Application.ThreadException, AddressOf GlobalExceptionControl
         AddHandler Application.ThreadException, AddressOf GlobalExceptionControl
 
         ' Set the global application object

@@ -42,7 +42,9 @@ Module Module1
     'process the loading sequence
     '**************************************************
     Public Sub LaunchIt(ByVal ACTAPPL As ActApplication)
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
+        RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf GlobalExceptionControl
         AddHandler System.Windows.Forms.Application.ThreadException, AddressOf GlobalExceptionControl
         Dim frmTrial As FormTrial
         Dim iRes As Integer

@@ -240,6 +240,8 @@ Friend Module WriteToField
             ' never reported as a failed write.
             Try
                 ctrl.RaiseExitEvent()
+            Catch ex As Exception : End Try
+            Try
                 ' OldValue is compared with the formatted text, so the change event fires only
                 ' when the displayed value really changed.
                 If ValueToString <> OldValue Then

@@ -46,7 +46,9 @@ Module Module1
 
     Public Sub LaunchIt(ByVal ACTAPPL As Act.UI.ActApplication)
 
+        RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
+        RemoveHandler Application.ThreadException, AddressOf GlobalExceptionControl
         AddHandler Application.ThreadException, AddressOf GlobalExceptionControl
         ACTAPP = ACTAPPL
 
