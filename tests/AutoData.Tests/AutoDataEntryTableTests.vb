@@ -135,6 +135,15 @@ Public Class AutoDataEntryTableTests
     End Sub
 
     <Fact>
+    Public Sub TheRowWindowOfMoreThanThirtyTargetsShowsEveryBoxOfItsThirdColumn()
+        Dim names = F.App.ActFramework.Contacts.GetContactFieldDescriptors().Select(Function(d) d.Name).Concat(F.App.ActFramework.Companies.GetCompanyFieldDescriptors().Select(Function(d) d.Name)).Take(33)
+        Using i As New ADE.frmInput(New ADE.clsScheme(ACTFunctions.TableType.Contact, "TBL_CONTACT.JOBTITLE", String.Join(ADE.Plugin.SEPARATOR, names), Nothing, True), Nothing)
+            Dim targets = ModalWindows.Find(Of GroupBox)(i, "GroupBox2")
+            Assert.Equal(33, targets.Controls.OfType(Of TextBox)().Count(Function(b) b.Bottom <= targets.Height))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AdvancedOptionsAreKeptOnlyOnOKAndSavingAfterTheWriteStoresTheRecord()
         Dim s = TitleScheme("CEO=ceo.doc")
         Dim options = Function(button As String) ModalWindows.Answer(Sub()
