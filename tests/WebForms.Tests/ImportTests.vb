@@ -2,7 +2,8 @@
 ' form's rules, duplicates (update the one match, skip, or the Duplicate Management window's
 ' choices), the group and history the imported records get, the field map's conversions, and the
 ' trial's quota (a paid account imports beyond it); a child result whose parent is not found,
-' imported under the parent the user picks; the default activity made for every result imported.
+' imported under the parent the user picks; the default activity made for every result imported;
+' a series' contact joining the company its first form made; record managers taken in turns.
 Imports Fenmelix.AutomaticWebForms.AutoForms
 Imports Act.Framework.Contacts
 
@@ -179,6 +180,42 @@ Public Class ImportTests
         Dim notes = Framework.Notes.GetNotes(Nothing, parent, Nothing, True).Cast(Of Act.Framework.Notes.Note)().ToList()
         Assert.Equal({"Call me back"}, notes.Select(Function(n) n.NoteText))
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+
+    <Fact>
+    Public Sub ASeriesContactJoinsTheCompanyItsFirstFormMade()
+        Dim user = Host.Account()
+        Dim company = Host.NewForm(user, Unique("Company step "), {WebFormsHost.Field("TBL_COMPANY.NAME", "Company")}, 2)
+        Dim person = ContactForm(user, Unique("Contact step "))
+        Host.Client.AddFormSeries(user.CustomerID, user.APIKey, New FormSeries With {.Name = Unique("Sign-up "), .APIKey = user.APIKey, .DatabaseName = company.DatabaseName, .Form1ID = company.ID, .Form2ID = person.ID})
+        Host.ImportSettings(company, Sub(d) d.DisplayLookup = False)
+        Host.ImportSettings(person, Sub(d) d.DisplayLookup = False)
+        Dim name = Unique("Acme "), last = Unique("Staff")
+        ' The series' second page is the contact form's, posted with the first page's result as its parent.
+        Dim parent = Text.RegularExpressions.Regex.Match(Host.Submit(company, name), "id=""result"">([^<]*)<").Groups(1).Value
+        Host.Post(person.ID & "&PR=" & parent, New KeyValuePair(Of String, String)("f0", "Sam"), New KeyValuePair(Of String, String)("f1", last), New KeyValuePair(Of String, String)("f2", "sam@example.com"))
+        ' Importing the first form's result imports the results of the series' next forms with it.
+        Host.Import(company)
+        Dim made = Framework.Companies.GetCompanies(Nothing).Cast(Of Act.Framework.Companies.Company)().Single(Function(c) c.Name = name)
+        Assert.Equal({last}, made.GetContacts(Nothing).Cast(Of Contact)().Select(Function(c) c.LastName))
+    End Sub
+
+    <Fact>
+    Public Sub RecordManagersAreTakenInTurnsRoundAndRound()
+        Dim user = Host.Paid(Host.Account())
+        Dim form = ContactForm(user, Unique("Turns form "))
+        Dim users = Framework.Users.ActiveUsers.Take(2).ToArray()
+        Host.ImportSettings(form, Sub(d)
+                                      d.DisplayLookup = False
+                                      d.RecordManagerSettings = New RecordManagerSettings With {.Type = RecordManagerEnum.TurnBased,
+                                          .Turns = New Turns With {.ConcatenatedUserIDs = String.Join(",", users.Select(Function(u) u.ID.ToString()))}}
+                                  End Sub)
+        Dim last = Unique("Turn")
+        For Each first In {"A", "B", "C", "D"}
+            Host.Submit(form, first, last, first & "@example.com")
+        Next
+        Host.Import(form)
+        Assert.Equal({users(0).ID, users(1).ID, users(0).ID, users(1).ID}, Contacts(last).OrderBy(Function(c) c.FirstName).Select(Function(c) c.RecordManagerID))
     End Sub
 
     <Fact>
