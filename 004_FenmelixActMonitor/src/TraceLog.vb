@@ -54,6 +54,7 @@ Friend Class TraceLog
     End Sub
 
     Public Sub Close()
+        If _sw IsNot Nothing Then _sw.Close()
         Finalize()
     End Sub
 
@@ -92,11 +93,12 @@ Friend Class TraceLog
 
         Try
             Dim BaseKey As RegistryKey
-            BaseKey = Registry.LocalMachine.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = BaseKey.GetValue(ValueName)
+            BaseKey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
+            If BaseKey IsNot Nothing Then GetInfoFromACTReg = BaseKey.GetValue(ValueName) : BaseKey.Close()
 
             BaseKey = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
             GetInfoFromACTReg = GetInfoFromACTReg & BaseKey.GetValue(ValueName)
+            BaseKey.Close()
         Catch ex As Exception
 
         End Try
