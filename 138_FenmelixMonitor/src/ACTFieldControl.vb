@@ -403,9 +403,8 @@ Public Class ACTFieldControl
 
     Dim otk As ACTFieldControl = CType(o, ACTFieldControl)
     If otk.FieldType = _ft Then
-      ' Gives -1 (CInt of True) only when field type and column name both match. Every other case
-      ' gives 0.
-      Return CInt(otk.ColumnName = ColumnName)
+      ' Orders by column name when the field types match. Every other case gives 0.
+      Return String.Compare(ColumnName, otk.ColumnName)
     End If
 
     Return 0

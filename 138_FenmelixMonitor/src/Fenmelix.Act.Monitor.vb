@@ -33,8 +33,8 @@ Public Class Plugin
     ''' entry matches. For example "contact detail" matches, but "detail" does not.
     ''' </summary>
     Dim ContactDetailTitle As String = "|contact detail|kontaktdetail|detail contactpersoon|"
-    Dim GroupDetailTitle As String = "|group detail|gruppendetail|bedrijfsdetail|"
-    Dim CompanyDetailTitle As String = "|company detail|firmendetails|groepsdetail|"
+    Dim GroupDetailTitle As String = "|group detail|gruppendetail|groepsdetail|"
+    Dim CompanyDetailTitle As String = "|company detail|firmendetails|bedrijfsdetail|"
 
     Public Sub OnLoad(ByVal App As Act.UI.ActApplication) Implements Act.UI.IPlugin.OnLoad
         Try
@@ -89,6 +89,10 @@ Public Class Plugin
         Try
             ' Clearing the timer lets AfterViewLoad create a fresh one after the next logon.
             ' Resetting the flags makes each screen type scan again.
+            If Timer IsNot Nothing Then
+                Timer.Enabled = False
+                Timer.Dispose()
+            End If
             Timer = Nothing
             bContactScanDone = False
             bCompanyScanDone = False

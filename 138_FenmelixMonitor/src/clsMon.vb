@@ -77,6 +77,7 @@ Friend Class clsMon
             End Try
             Exit Sub
         End Try
+        If View Is Nothing Then Exit Sub
         If View.Name = "ContactDetailView" Then
             c = ContactControls
             If bTracingOn Then
