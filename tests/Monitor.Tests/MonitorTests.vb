@@ -111,6 +111,18 @@ Public Class MonitorTests
     End Sub
 
     <Fact>
+    Public Sub FlashingAgainWhileAFlashRunsStillRestoresTheColours()
+        Dim box = FieldControl(App, "Contact", "LASTNAME")
+        Dim before = box.BackColor
+        Dim field = AM.LayoutFieldManager.GetControl("TBL_CONTACT", "LASTNAME")
+        field.FlashControl(Color.Red, Color.White)
+        field.FlashControl(Color.Blue, Color.Yellow)
+        Assert.Equal(Color.Blue, box.BackColor)
+        Pump(3500)
+        Assert.Equal(before, box.BackColor)
+    End Sub
+
+    <Fact>
     Public Sub OpeningAndClosingTheLayoutDesignerIsSeenAndTheLayoutRescanned()
         ' Add-ons create either library's designer monitor; 005 starts its own at logon.
         Dim seen As New List(Of String)
