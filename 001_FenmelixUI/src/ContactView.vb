@@ -96,12 +96,11 @@ Public Class clsContactView
                     Next
                 End If
             Next
-
-            ' Drops the empty slot at the end. With 2 user tabs the array reaches 3 slots and is
-            ' cut back to 2. With none it becomes an empty array. If no contact view was found,
-            ' this step is skipped and UsersTab returns one slot holding Nothing.
-            ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
         End If
+
+        ' Drops the empty slot at the end. With 2 user tabs the array reaches 3 slots and is
+        ' cut back to 2. With none, or when no contact view was found, it becomes an empty array.
+        ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
     End Sub
 
     REM ******** PROPERTIES ********

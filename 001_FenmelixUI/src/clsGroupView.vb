@@ -86,9 +86,9 @@ Public Class clsGroupView
 					Next j
 				End If
 			Next i
-			' With no custom tabs this leaves a zero-length array, not Nothing.
-			ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
 		End If
+		' With no custom tabs this leaves a zero-length array, not Nothing.
+		ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
 
 	End Sub
 

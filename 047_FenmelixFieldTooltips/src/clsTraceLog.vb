@@ -17,7 +17,7 @@ Public Class clsTraceLog
         _ACTAPP = ACTAPP
         _FileName = FileName
         _TracingOn = TracingOn
-        InitializeLogFile()
+        If TracingOn Then InitializeLogFile()
     End Sub
 
     Private Sub InitializeLogFile()
@@ -64,14 +64,10 @@ Public Class clsTraceLog
 
         Try
             sKey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-            If sKey IsNot Nothing Then
-                strInfo = sKey.GetValue(ValueName)
-                sKey.Close()
-            End If
+            If Not sKey Is Nothing Then strInfo = sKey.GetValue(ValueName) : sKey.Close()
 
-            sKey = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            strInfo = strInfo & sKey.GetValue(ValueName)
-            sKey.Close()
+            sKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+            If Not sKey Is Nothing Then strInfo = strInfo & sKey.GetValue(ValueName) : sKey.Close()
         Catch ex As Exception
 
         End Try

@@ -393,7 +393,7 @@ Public Class clsTraceLog
         _ACTAPP = ACTAPP
         _FileName = FileName
         _TracingOn = TracingOn
-        InitializeLogFile()
+        If TracingOn Then InitializeLogFile()
     End Sub
 
     Private Sub InitializeLogFile()
@@ -434,13 +434,9 @@ Public Class clsTraceLog
         Try
             Dim tempkey As RegistryKey
             tempkey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-            If tempkey IsNot Nothing Then
-                GetInfoFromACTReg = tempkey.GetValue(ValueName)
-                tempkey.Close()
-            End If
-            tempkey = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = GetInfoFromACTReg & tempkey.GetValue(ValueName)
-            tempkey.Close()
+            If Not tempkey Is Nothing Then GetInfoFromACTReg = tempkey.GetValue(ValueName) : tempkey.Close()
+            tempkey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+            If Not tempkey Is Nothing Then GetInfoFromACTReg = GetInfoFromACTReg & tempkey.GetValue(ValueName) : tempkey.Close()
         Catch ex As Exception
         End Try
     End Function

@@ -94,12 +94,11 @@ Public Class CompanyDetailsView
 
             Next
 
-            ' This drops the spare slot, so with no user tabs the array ends empty (upper bound
-            ' -1). When no detail view is found, this trim is skipped and the array keeps one
-            ' Nothing entry.
-            ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
-
         End If
+
+        ' This drops the spare slot, so with no user tabs, or when no detail view is found, the
+        ' array ends empty (upper bound -1).
+        ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
 
     End Sub
 

@@ -118,11 +118,11 @@ Public Class ContactDetailsView
                     Next
                 End If
             Next
-            ' Drops the spare trailing slot. With two user tabs the bound goes 0→1→2 and is
-            ' trimmed back to 1. With none it becomes -1, an empty array. If no detail view
-            ' was found this step never runs, and UsersTab keeps a single Nothing element.
-            ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
         End If
+        ' Drops the spare trailing slot. With two user tabs the bound goes 0→1→2 and is
+        ' trimmed back to 1. With none, or when no detail view was found, it becomes -1, an
+        ' empty array.
+        ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
     End Sub
 
     Public ReadOnly Property View() As Object

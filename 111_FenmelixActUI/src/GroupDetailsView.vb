@@ -68,10 +68,10 @@ Public Class GroupDetailsView
                     End If
                 End With
             Next
-            ' Drops the trailing empty slot. With two custom tabs the array goes 1, 2, 3 long and
-            ' ends at 2; with none it ends empty.
-            ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
         End If
+        ' Drops the trailing empty slot. With two custom tabs the array goes 1, 2, 3 long and
+        ' ends at 2; with none it ends empty.
+        ReDim Preserve _userTabs(_userTabs.GetUpperBound(0) - 1)
     End Sub
     Private _ACTAPP As ActApplication
     Private _View As Object

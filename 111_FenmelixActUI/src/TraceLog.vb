@@ -9,7 +9,7 @@ Friend Class TraceLog
     Public Sub New(ByVal FileName As String, ByVal TracingOn As Boolean)
         Me._FileName = FileName
         Me._TracingOn = TracingOn
-        Me.InitializeLogFile(modGeneral.ThisAddon.Name, modGeneral.ThisAddon.Version)
+        If TracingOn Then Me.InitializeLogFile(modGeneral.ThisAddon.Name, modGeneral.ThisAddon.Version)
     End Sub
     Private Sub InitializeLogFile(ByVal AppName As String, ByVal Version As String)
         Try
@@ -58,13 +58,9 @@ Friend Class TraceLog
         Dim s As String = ""
         Try
             Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-            If key IsNot Nothing Then
-                s = CStr(key.GetValue(ValueName))
-                key.Close()
-            End If
-            key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            s = s & key.GetValue(ValueName)
-            key.Close()
+            If key IsNot Nothing Then s = CStr(key.GetValue(ValueName)) : key.Close()
+            key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+            If key IsNot Nothing Then s = s & key.GetValue(ValueName) : key.Close()
         Catch ex As Exception
         End Try
         Return s

@@ -42,13 +42,9 @@ Public Class clsTraceLog
       ' The result is the LocalMachine value followed by the CurrentUser value, and a missing
       ' value adds nothing. A failure returns Nothing.
       subkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-      If subkey IsNot Nothing Then
-        ret = CType(subkey.GetValue(ValueName), String)
-        subkey.Close()
-      End If
-      subkey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-      ret &= subkey.GetValue(ValueName)
-      subkey.Close()
+      If Not subkey Is Nothing Then ret = CType(subkey.GetValue(ValueName), String) : subkey.Close()
+      subkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+      If Not subkey Is Nothing Then ret &= subkey.GetValue(ValueName) : subkey.Close()
 
     Catch ex As Exception
 

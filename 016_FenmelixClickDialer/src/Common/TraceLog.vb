@@ -26,7 +26,7 @@ Friend Class TraceLog
             diAppFolder.Create()
         End If
         _TracingOn = TracingOn
-        InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
+        If TracingOn Then InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
     End Sub
 
     Private Sub InitializeLogFile(ByVal AppName As String, ByVal Version As String)

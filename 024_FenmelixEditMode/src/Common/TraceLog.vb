@@ -27,7 +27,7 @@ Friend Class TraceLog
 
         _TracingOn = TracingOn
 
-        InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
+        If TracingOn Then InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
 
     End Sub
 
@@ -91,13 +91,9 @@ Friend Class TraceLog
 
         Try
             ACTReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-            If ACTReg IsNot Nothing Then
-                sRes = ACTReg.GetValue(ValueName)
-                ACTReg.Close()
-            End If
-            ACTReg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            sRes &= ACTReg.GetValue(ValueName)
-            ACTReg.Close()
+            If ACTReg IsNot Nothing Then sRes = ACTReg.GetValue(ValueName) : ACTReg.Close()
+            ACTReg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+            If ACTReg IsNot Nothing Then sRes &= ACTReg.GetValue(ValueName) : ACTReg.Close()
         Catch ex As Exception
         End Try
 
