@@ -110,4 +110,13 @@ Public Class ViewWrapperTests
         Assert.Contains("Found", IO.File.ReadAllText(Application.StartupPath & "\Plugins\Fenmelix\UI.Trace.log"))
         Assert.Contains("AppName: Fenmelix.ACT.UI", IO.File.ReadAllText(Application.StartupPath & "\Plugins\Fenmelix\Fenmelix.UI.Trace.log"))
     End Sub
+
+    <Fact>
+    Public Sub ATraceLogMadeWithTracingOffWritesNoFile()
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "Fenmelix.UI.TracingOff.log")
+        IO.File.Delete(path)
+        Dim log As New Fenmelix.UI.clsTraceLog(path, "Fenmelix.ACT.UI", "2.1.0", False)
+        log.Write("a line")
+        Assert.False(IO.File.Exists(path))
+    End Sub
 End Class
