@@ -85,11 +85,12 @@ Public Class ThreadOpenExcel
             Catch ex As Exception
                 ' This test matches the English text of the invocation error. A message in
                 ' another language takes the Else branch.
-                If ex.Message.ToLower.Contains("thrown by the target of the invocation") Then
+                If ex.Message.ToLower.Contains("thrown by the target of an invocation") Then
                     MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & ex.Message & vbCr & Plugin.ThisAddon.DataFolder & "\" & Plugin.ADDIN_XLA & vbCrLf & vbCrLf & "This error can occur as well if you're using EXCEL 64-bit. The add-on is only compatible with EXCEL 32-bit. If this is the case, either install Excel 32-bit or upgrade to Excel Quote-Invoice Maker II.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & ex.Message & vbCr & Plugin.ThisAddon.DataFolder & "\" & Plugin.ADDIN_XLA, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
+                CloseExcel()
                 Return
             End Try
 
@@ -112,6 +113,7 @@ Public Class ThreadOpenExcel
 
             Catch ex As Exception
                 MessageBox.Show("The template " & _File & " cannot be opened." & vbCrLf & ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                CloseExcel()
                 Return
             End Try
 
@@ -136,6 +138,7 @@ Public Class ThreadOpenExcel
                 End If
             Catch ex As Exception
                 MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & ex.Message & vbCr & Plugin.ThisAddon.DataFolder & "\" & Plugin.ADDIN_XLA, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                CloseExcel()
                 Return
             End Try
 

@@ -107,6 +107,7 @@ Public Class ThreadScanTemplate
             End Try
         Catch ex As Exception
             MessageBox.Show("The Excel Template Add-In cannot be opened. Make sure it is not already open." & vbCr & ex.Message & vbCr & Plugin.ThisAddon.DataFolder & "\" & Plugin.ADDIN_XLA, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            CloseExcel()
             Return
         End Try
 

@@ -306,7 +306,7 @@ Module modNamingConventionTreatment
 				If pos <> -1 Then
 					pos += UserFct(i).Length
 					If Syntax.Length > pos Then
-						If Syntax.Substring(pos, 1) = "(" Then FctList.Add((pos - UserFct(i).Length), UserFct(i))
+						If Syntax.Substring(pos, 1) = "(" AndAlso Not (UserFct(i) = "Trim" AndAlso pos > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(pos - 5, 1)))) Then FctList.Add((pos - UserFct(i).Length), UserFct(i))
 					Else
 						' A match ending exactly at the end of the text returns Nothing for
 						' the whole list, so no function in the rule is applied.

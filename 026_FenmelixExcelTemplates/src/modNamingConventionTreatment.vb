@@ -116,11 +116,12 @@ Module modNamingConventionTreatment
                     ' Arguments run from the "(" to the first ")" after it and are separated by
                     ' ";". For example, "Left(Smith;2)" gives Params "Smith;2".
                     Params = GetAllArgs(Convention, iPos + sFn.Length)
+                    If Params Is Nothing Then Continue For
                     Dim arr() As String = Params.Split(";")
                     ReplaceWith = CStr(GetValue(sFn, arr))
                     ' The cut is name + "(" + Params + ")". For "Left(Smith;2)" at 0 that is 4 + 7
                     ' + 2 = 13 characters, replaced by "Sm".
-                    Convention = Convention.Replace(Convention.Substring(iPos, sFn.Length + Params.Length + 2), ReplaceWith)
+                    Convention = Convention.Remove(iPos, sFn.Length + Params.Length + 2).Insert(iPos, ReplaceWith)
                 Next
             End If
         End If
@@ -194,7 +195,7 @@ Module modNamingConventionTreatment
                     ' Moving past the match lets the next IndexOf find the next occurrence. The
                     ' loop ends when none is left.
                     iPos += fns(i).Length
-                    If iPos < Syntax.Length AndAlso Syntax.Substring(iPos, 1) = "(" Then
+                    If iPos < Syntax.Length AndAlso Syntax.Substring(iPos, 1) = "(" AndAlso Not (fns(i) = "Trim" AndAlso iPos > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(iPos - 5, 1)))) Then
                         GetFunctions.Add(iPos - fns(i).Length, fns(i))
                     End If
                 End If

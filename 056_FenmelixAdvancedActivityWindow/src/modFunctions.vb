@@ -41,6 +41,7 @@ Module modFunctions
                 Dim arg() As String
                 ' iStartPos + buf.Length is the index of the opening "(".
                 AllArgs = modFunctions.GetAllArgs(Syntax, iStartPos + buf.Length)
+                If AllArgs Is Nothing Then Continue For
 
                 arg = AllArgs.Split(";"c)
 
@@ -145,7 +146,7 @@ Module modFunctions
                     'We have to test if after the function there is an opening parenthesis
                     'Otherwise we take it that is is not really a function because
                     'users often give a name to their activities which shows a word like a function, etc.
-                    If Occur < Syntax.Length AndAlso Syntax.Substring(Occur, 1) = "(" Then
+                    If Occur < Syntax.Length AndAlso Syntax.Substring(Occur, 1) = "(" AndAlso Not (aFunctions(IntCount) = "Trim" AndAlso Occur > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(Occur - 5, 1)))) Then
                         ' Keyed by start position, so the list is ordered left to right for
                         ' TreatFunctions.
                         lstReturn.Add(Occur - aFunctions(IntCount).Length, aFunctions(IntCount))

@@ -1053,7 +1053,7 @@ Public Class Merge
                     ' A "name(" at the very end of the string has nothing after it, and the
                     ' whole search returns Nothing.
                     If Syntax.Length > iCnt Then
-                        Fcts.Add(iCnt - sFunction.Length, sFunction)
+                        If Not (sFunction = "Trim" AndAlso iCnt > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(iCnt - 5, 1)))) Then Fcts.Add(iCnt - sFunction.Length, sFunction)
                     Else
                         'An error occured in the Syntax string
                         Return Nothing

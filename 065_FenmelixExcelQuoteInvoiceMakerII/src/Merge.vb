@@ -1071,7 +1071,7 @@ Public Class Merge
                 If iPos <> -1 Then
                     iPos += sFn.Length
                     If Syntax.Length > iPos Then
-                        slFuncList.Add(iPos - sFn.Length, sFn)
+                        If Not (sFn = "Trim" AndAlso iPos > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(iPos - 5, 1)))) Then slFuncList.Add(iPos - sFn.Length, sFn)
                     Else
                         Return Nothing
                     End If

@@ -59,6 +59,7 @@ Module modAutonumberFunctions
                     sFn = arrFunctions.GetByIndex(i)
                     ' Arguments end at the first ")", so an argument cannot hold a parenthesis.
                     Dim sAllArg As String = GetAllArgs(Syntax, CInt(iStart + sFn.Length))
+                    If sAllArg Is Nothing Then Continue For
                     Dim arrArg As String() = sAllArg.Split(";"c)
                     Dim sFunctionValue As String = GetValue(Record, sFn, arrArg)
                     ' The replaced span is the name, the arguments and both parentheses; text
@@ -136,7 +137,7 @@ Module modAutonumberFunctions
                 If iStartPos <> -1 Then
                     ' Moving past the name lets the loop find every later occurrence.
                     iStartPos += arrFunctionsList(iCurPos).Length
-                    If Syntax.Substring(iStartPos, 1) = "(" Then
+                    If Syntax.Substring(iStartPos, 1) = "(" AndAlso Not (arrFunctionsList(iCurPos) = "Trim" AndAlso iStartPos > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(iStartPos - 5, 1)))) Then
                         arrFunctions.Add(iStartPos - arrFunctionsList(iCurPos).Length, arrFunctionsList(iCurPos))
                     End If
                 End If

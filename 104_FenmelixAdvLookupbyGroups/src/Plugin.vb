@@ -133,6 +133,7 @@ Public Class Plugin
         'Remove handlers
         RemoveHandler ACTAPPL.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
         RemoveHandler ACTAPPL.ViewLoaded, AddressOf ACTAPP_ViewLoaded
+        RemoveHandler ACTAPPL.UIClosing, AddressOf ACTAPP_UIClosing
 
         ' The next logon calls InitializationAfterLogon again for the new user.
         ThisAddon.Registration.ResetUser()

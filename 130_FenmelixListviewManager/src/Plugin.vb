@@ -347,6 +347,7 @@ Friend Class Plugin
         ' subscription per logon.
         RemoveHandler ACTAPPL.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
         RemoveHandler ACTAPPL.ViewLoaded, AddressOf ACTAPP_ViewLoaded
+        RemoveHandler ACTAPPL.UIClosing, AddressOf ACTAPP_UIClosing
         ThisAddon.Registration.ResetUser()
         FilterArenaControl = Nothing
         For i = 0 To 3
