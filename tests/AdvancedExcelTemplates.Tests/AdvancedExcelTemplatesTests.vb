@@ -116,6 +116,13 @@ Public Class AdvancedExcelTemplatesTests
     End Sub
 
     <Fact>
+    Public Sub ANamingConventionMayRepeatACallUseLtrimOrRtrimAndLeaveACallUnclosed()
+        IO.File.WriteAllLines(IO.Path.Combine(H.Templates, "NamingConvention.txt"), {"[NamingConvention]", "Contact=Rtrim([AutoNumber] )Ltrim( x) Left([TemplateName];3)-Left([TemplateName];3) (1) Ucase(draft"})
+        Dim naming = GetType(FormMain).Assembly.GetType("Fenmelix.AdvancedExcelTemplates.modNamingConventionTreatment")
+        Assert.Equal("Q-1x Inv-Inv (1) Ucase(draft", naming.GetMethod("GetNewNameBasedOnNamingConvention").Invoke(Nothing, {Chris, IO.Path.Combine(H.Templates, "Invoice.ECT"), Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, "Q-1"}))
+    End Sub
+
+    <Fact>
     Public Sub EveryRecordOfTheCurrentListIsMergedInTurnAsExcelHandsEachBack()
         Dim template = H.Template("Mailing.ECT", {"[[C:Contact]]"})
         Dim names As New List(Of String)
