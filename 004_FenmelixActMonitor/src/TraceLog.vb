@@ -15,7 +15,7 @@ Friend Class TraceLog
         _TracingOn = TracingOn
 
         ' When we create the log file, put db info at the top.
-        InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
+        If TracingOn Then InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
 
     End Sub
 
@@ -96,9 +96,8 @@ Friend Class TraceLog
             BaseKey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
             If BaseKey IsNot Nothing Then GetInfoFromACTReg = BaseKey.GetValue(ValueName) : BaseKey.Close()
 
-            BaseKey = Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            GetInfoFromACTReg = GetInfoFromACTReg & BaseKey.GetValue(ValueName)
-            BaseKey.Close()
+            BaseKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+            If BaseKey IsNot Nothing Then GetInfoFromACTReg = GetInfoFromACTReg & BaseKey.GetValue(ValueName) : BaseKey.Close()
         Catch ex As Exception
 
         End Try

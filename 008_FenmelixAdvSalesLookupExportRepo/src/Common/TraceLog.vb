@@ -18,7 +18,7 @@ Friend Class TraceLog
         End If
 
         _TracingOn = TracingOn
-        InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
+        If TracingOn Then InitializeLogFile(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version)
     End Sub
 
     Private Sub InitializeLogFile(ByVal AppName As String, ByVal Version As String)
@@ -79,9 +79,8 @@ Friend Class TraceLog
                 RegKey.Close()
             End If
             ' Read current user Registry
-            RegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\ACT\" & KeyName)
-            s &= RegKey.GetValue(ValueName)
-            RegKey.Close()
+            RegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+            If RegKey IsNot Nothing Then s &= RegKey.GetValue(ValueName) : RegKey.Close()
         Catch ex As Exception
 
         End Try
