@@ -810,7 +810,7 @@ Public Class Merge
                 If lPos <> -1 Then
                     lPos += fn.Length
                     If Syntax.Length > lPos Then
-                        GetFunctions.Add(lPos - fn.Length, fn)
+                        If Not (fn = "Trim" AndAlso lPos > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(lPos - 5, 1)))) Then GetFunctions.Add(lPos - fn.Length, fn)
                     Else
                         ' Returning Nothing here means a function name ends exactly at the end of
                         ' the string.
