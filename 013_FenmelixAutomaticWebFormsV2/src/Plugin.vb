@@ -317,8 +317,9 @@ Public Class Plugin
     ''' <param name="Text"></param>
     ''' <remarks></remarks>
     Public Sub ShowInterface(ByVal Text As String)
-        Dim frmM As New frmMain
-        frmM.ShowDialog()
+        Using frmM As New frmMain
+            frmM.ShowDialog()
+        End Using
         ' Runs after the dialog closes, so any settings changed there show up in the notifications
         ' at once.
         CheckServer()
