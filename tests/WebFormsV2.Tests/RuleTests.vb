@@ -1,7 +1,8 @@
 ' 013's rules on the web-forms service's stand-in: the unattended automatic import left to paid
-' accounts (written to its log), the GDPR block once an account's time to declare has passed, and
-' the BeyondTrust settings refused once its add-on subscription has expired, the import settings'
-' duplicate-check fields offering only the fields not yet chosen.
+' accounts (written to its log; the one match updated, results without one created), the GDPR
+' block once an account's time to declare has passed, and the BeyondTrust settings refused once
+' its add-on subscription has expired, the import settings' duplicate-check fields offering only
+' the fields not yet chosen.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
 <Collection("WebFormsV2")>
@@ -32,6 +33,29 @@ Public Class RuleTests
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
         Dim log = CStr(CObj(WebFormsV2Host.Member("Plugin", "ThisAddon")).DataFolder) & "\AutomaticImportsLog_" & Now.ToString("dd") & ".txt"
         Assert.Contains("Automatic V2", IO.File.ReadAllText(log))
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticImportUpdatingTheOneMatchCreatesTheResultsWithoutAMatch()
+        Dim user = Host.Paid(Host.Account())
+        Dim form = Host.NewForm(user, "One match automatic " & Guid.NewGuid().ToString("N").Substring(0, 6), {WebFormsV2Host.Field("TBL_CONTACT.FIRSTNAME", "Contact | First Name"), WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name")})
+        Host.ImportSettings(form, Sub(d)
+                                      d.IsAutomatic = True
+                                      d.DuplicateCheckFields = "Contact | Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.UpdateIfOneMatch
+                                  End Sub)
+        Dim match = "Match" & Guid.NewGuid().ToString("N").Substring(0, 6), fresh = "Fresh" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim old = Act.UI.ActApplication.Instance.ActFramework.Contacts.CreateContact()
+        old.Fields("TBL_CONTACT.LASTNAME", True) = match
+        old.Update()
+        Host.Submit(form, "New", match)
+        Host.Submit(form, "Ann", fresh)
+        Host.CheckServer()
+        Assert.Equal("New", Contacts(match).Single().FirstName)
+        Assert.Equal("Ann", Contacts(fresh).Single().FirstName)
+        Dim log = IO.File.ReadAllText(CStr(CObj(WebFormsV2Host.Member("Plugin", "ThisAddon")).DataFolder) & "\AutomaticImportsLog_" & Now.ToString("dd") & ".txt")
+        Assert.Contains("|" & form.Name & ") : 1 contact records created.", log)
+        Assert.Contains("|" & form.Name & ") : 1 records updated.", log)
     End Sub
 
     <Fact>
