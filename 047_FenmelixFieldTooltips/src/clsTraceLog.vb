@@ -44,6 +44,7 @@ Public Class clsTraceLog
         End Get
         Set(ByVal Value As Boolean)
             _TracingOn = Value
+            If Value AndAlso _sw Is Nothing Then InitializeLogFile()
         End Set
     End Property
 
@@ -64,10 +65,18 @@ Public Class clsTraceLog
 
         Try
             sKey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-            If Not sKey Is Nothing Then strInfo = sKey.GetValue(ValueName) : sKey.Close()
+            If sKey IsNot Nothing Then
+                strInfo = sKey.GetValue(ValueName)
+                sKey.Close()
+            End If
 
-            sKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-            If Not sKey Is Nothing Then strInfo = strInfo & sKey.GetValue(ValueName) : sKey.Close()
+            If strInfo = "" Then
+                sKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+                If sKey IsNot Nothing Then
+                    strInfo = sKey.GetValue(ValueName)
+                    sKey.Close()
+                End If
+            End If
         Catch ex As Exception
 
         End Try

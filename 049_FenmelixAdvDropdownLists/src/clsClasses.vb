@@ -419,6 +419,7 @@ Public Class clsTraceLog
         End Get
         Set(ByVal Value As Boolean)
             _TracingOn = Value
+            If Value AndAlso _sw Is Nothing Then InitializeLogFile()
         End Set
     End Property
     Public Sub Write(ByVal Text As String)
@@ -434,9 +435,17 @@ Public Class clsTraceLog
         Try
             Dim tempkey As RegistryKey
             tempkey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-            If Not tempkey Is Nothing Then GetInfoFromACTReg = tempkey.GetValue(ValueName) : tempkey.Close()
-            tempkey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-            If Not tempkey Is Nothing Then GetInfoFromACTReg = GetInfoFromACTReg & tempkey.GetValue(ValueName) : tempkey.Close()
+            If tempkey IsNot Nothing Then
+                GetInfoFromACTReg = tempkey.GetValue(ValueName)
+                tempkey.Close()
+            End If
+            If GetInfoFromACTReg = "" Then
+                tempkey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+                If tempkey IsNot Nothing Then
+                    GetInfoFromACTReg = tempkey.GetValue(ValueName)
+                    tempkey.Close()
+                End If
+            End If
         Catch ex As Exception
         End Try
     End Function

@@ -308,7 +308,7 @@ Public Class IniFile
             GetPrivateProfileSectionNames(SectionsBuff, MAX_ENTRY, Filename)
 
             'split the buffer into the section names
-            Dim st As String() = System.Text.Encoding.ASCII.GetString(SectionsBuff).Trim(Chr(0)).Split(Chr(0))
+            Dim st As String() = System.Text.Encoding.Default.GetString(SectionsBuff).Trim(Chr(0)).Split(Chr(0))
 
             'return the list of sections
             sections.AddRange(st)

@@ -39,12 +39,19 @@ Public Class clsTraceLog
     Dim subkey As Microsoft.Win32.RegistryKey
     Dim ret As String
     Try
-      ' The result is the LocalMachine value followed by the CurrentUser value, and a missing
-      ' value adds nothing. A failure returns Nothing.
+      ' The result is the LocalMachine value, else the CurrentUser value. A failure returns Nothing.
       subkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-      If Not subkey Is Nothing Then ret = CType(subkey.GetValue(ValueName), String) : subkey.Close()
-      subkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-      If Not subkey Is Nothing Then ret &= subkey.GetValue(ValueName) : subkey.Close()
+      If subkey IsNot Nothing Then
+        ret = CType(subkey.GetValue(ValueName), String)
+        subkey.Close()
+      End If
+      If ret = "" Then
+        subkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+        If subkey IsNot Nothing Then
+          ret = CType(subkey.GetValue(ValueName), String)
+          subkey.Close()
+        End If
+      End If
 
     Catch ex As Exception
 
