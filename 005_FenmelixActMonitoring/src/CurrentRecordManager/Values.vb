@@ -139,7 +139,9 @@ Namespace CurrentRecordManager
                         ' value still stands.
                         Try
                             ACFC.RaiseExitEvent()
-
+                        Catch ex As Exception
+                        End Try
+                        Try
                             If CStr(FormattedValue) <> CStr(FieldManager.FormatValueForWritingToField(Field, OldValue)) Then
                                 'Raise the change event if necessary
                                 ACFC.RaiseChangeEvent()
