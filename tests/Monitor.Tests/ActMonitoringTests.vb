@@ -89,6 +89,49 @@ Public Class ActMonitoringTests
         Values.SetFieldValue(title, current, False, True)
     End Sub
 
+    <Fact>
+    Public Sub AFailingExitHandlerLeavesTheChangeEventToTheOthers()
+        Dim seen As New List(Of String)
+        Dim monitor As New FieldMonitor("Monitor.Tests")
+        Dim failing As FieldMonitor.ExitEventEventHandler = Sub(ac) Throw New InvalidOperationException("listener failed")
+        AddHandler monitor.ExitEvent, failing
+        AddHandler monitor.ChangeEvent, Sub(ac) seen.Add("change " & ac.Name)
+        Dim title = ContactField("JOBTITLE")
+        Dim current = CStr(Values.GetFieldValue(title, Nothing, Nothing))
+        Try
+            Values.SetFieldValue(title, "Owner", False, False)
+            Assert.Equal({"change TBL_CONTACT.JOBTITLE"}, seen)
+        Finally
+            RemoveHandler monitor.ExitEvent, failing
+            Values.SetFieldValue(title, current, False, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WithEachViewInItsOwnWindowClosingTheDesignerRescansAViewAlreadyScanned()
+        ' A database whose user opens each view in its own window (StartUp/IsMDI).
+        Dim pad = IO.Path.Combine(MonitorHost.Folder, "ActDemoMdi.pad")
+        IO.File.WriteAllText(pad, IO.File.ReadAllText(IO.Path.Combine(MonitorHost.Folder, "ActDemo.pad")).Replace("<Table Name=""TBL_PREFERENCE"">", "<Table Name=""TBL_PREFERENCE""><Row ID=""75000000-0000-4000-8000-0000000000ff"" NAME=""StartUp/IsMDI"" VALUE=""true"" />"))
+        Dim rescans = 0
+        AddHandler New FieldMonitor("Monitor.Tests").LayoutScanCompleted, Sub(vt) rescans += 1
+        Try
+            App.LogOff()
+            App.LogOn(pad, "Chris Huffman", "")
+            App.ShowDetailView("Contact")
+            Pump(1200)
+            rescans = 0
+            Dim designer As New ActHost.LayoutDesigner(App.DetailViews("Contact"))
+            designer.Show(App.DetailViews("Contact").LayoutName)
+            Pump(1500)
+            designer.Close()
+            Pump(1500)
+            Assert.Equal(1, rescans)
+        Finally
+            Fixture.LogOnAgain()
+            IO.File.Delete(pad)
+        End Try
+    End Sub
+
     ''' <summary>The lines of the monitoring trace log that name a scan.</summary>
     Private Shared Function ScanLines() As Integer
         Dim log = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Fenmelix", "MonitoringTrace.log")
