@@ -25,10 +25,11 @@ Public Class CalculationEditor
 			Return Nothing
 		End Try
 		' The current value is passed so the dialog can preselect it.
-		Dim frmCalcEdit As New frmSelect(ctl.LayoutType, CStr(value))
-		If frmCalcEdit.ShowDialog() = DialogResult.OK Then
-			Return frmCalcEdit.ReturnedValue
-		End If
+		Using frmCalcEdit As New frmSelect(ctl.LayoutType, CStr(value))
+			If frmCalcEdit.ShowDialog() = DialogResult.OK Then
+				Return frmCalcEdit.ReturnedValue
+			End If
+		End Using
 		Return Nothing
 	End Function
 End Class

@@ -107,6 +107,7 @@ Public Class ControlDesigner
             button.Scheme = oForm.ReturnedValue
             RaiseComponentChanged(Nothing, Nothing, Nothing)
         End If
+        oForm.Dispose()
 
     End Sub
 

@@ -92,7 +92,7 @@ Partial Public Class AutoDataEntryTableButtonCtl
     End Property
 
     Private _Tooltip As String
-    <Description("Tooltip text to appear when hovering the button."), Category("Appearance"), Editor(GetType(ADEEditor), GetType(System.Drawing.Design.UITypeEditor))> _
+    <Description("Tooltip text to appear when hovering the button."), Category("Appearance")> _
     Public Property TooltipText() As String
         Get
             Return Me._Tooltip

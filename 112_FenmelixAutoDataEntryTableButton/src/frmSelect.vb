@@ -41,6 +41,7 @@ Public Class frmSelect
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        If cbo.SelectedItem Is Nothing Then Exit Sub
         ' The item's display name, not the item, is what is stored on the button.
         ReturnedValue = cbo.SelectedItem.ReferenceFieldDisplayName
         ' btnOK has no DialogResult of its own, so setting it here closes the form.

@@ -70,6 +70,7 @@ Public Class ControlDesigner
             ' must be told of the change here, or it may not mark the layout modified or save it.
             Me.RaiseComponentChanged(Nothing, Nothing, Nothing)
         End If
+        frm.Dispose()
     End Sub
 End Class
 
