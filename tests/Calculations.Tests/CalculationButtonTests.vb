@@ -132,4 +132,31 @@ Public Class CalculationButtonTests
         Assert.Equal("[Twice]", CObj(designer.Control).Calculation)
         designer.Surface.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub OKWithNoCalculationPickedKeepsThePickerOpenAndTheStoredName()
+        Dim designer As New LayoutDesigner(Button.GetType(), F.App.DetailViews("Contact"))
+        CObj(designer.Control).Calculation = "Gone"
+        Dim open As Boolean
+        ModalWindows.Answer(Sub() designer.RunVerb("Select calculations..."), New Answers From {
+            {"frmSelect", Sub(s)
+                              ModalWindows.Find(Of Button)(s, "btnOK").PerformClick()
+                              open = s.Visible
+                          End Sub}})
+        Assert.True(open)
+        Assert.Equal("Gone", CObj(designer.Control).Calculation)
+        designer.Surface.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TheTooltipIsTypedTextNotTheCalculationPicker()
+        Dim designer As New LayoutDesigner(Button.GetType(), F.App.DetailViews("Contact"))
+        Try
+            Dim properties = ComponentModel.TypeDescriptor.GetProperties(designer.Control)
+            Assert.IsType(Of Fenmelix.AutomaticFieldCalculations.Button.CalculationEditor)(properties("Calculation").GetEditor(GetType(Drawing.Design.UITypeEditor)))
+            Assert.IsNotType(Of Fenmelix.AutomaticFieldCalculations.Button.CalculationEditor)(properties("TooltipText").GetEditor(GetType(Drawing.Design.UITypeEditor)))
+        Finally
+            designer.Surface.Dispose()
+        End Try
+    End Sub
 End Class
