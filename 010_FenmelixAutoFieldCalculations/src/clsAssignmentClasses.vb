@@ -725,8 +725,10 @@ Friend Class CalculationFile
             Select Case value
                 Case CalculationFile.ScopeType.ForAllDBs
                     ChangeValue("DB", "Path", String.Empty)
+                    fiDatabase = Nothing
                 Case CalculationFile.ScopeType.ForThisDB
                     ChangeValue("DB", "Path", ACTAPPL.PADFileToOpen)
+                    fiDatabase = New ACTExpo.FileInfoExt(ACTAPPL.PADFileToOpen)
             End Select
         End Set
     End Property

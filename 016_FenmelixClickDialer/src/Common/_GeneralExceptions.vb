@@ -9,6 +9,7 @@ Friend Module _GeneralExceptions
             Dim frm As FormError
             frm = New FormError(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version, "Unhandled Exception" & Chr(13) & ex.ToString)
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
 
@@ -19,6 +20,7 @@ Friend Module _GeneralExceptions
             Dim frm As FormError
             frm = New FormError(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version, "Global Exception" & Chr(13) & ex.ToString)
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
 
@@ -26,6 +28,7 @@ Friend Module _GeneralExceptions
         Dim frm As FormError
         frm = New FormError(Message)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
 End Module

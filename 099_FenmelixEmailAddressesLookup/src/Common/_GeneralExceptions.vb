@@ -11,6 +11,7 @@ Friend Module _GeneralExceptions
     If InStr(message.ToString, "Fenmelix", CompareMethod.Text) > 0 Then
       Dim form As New ActExpo.Forms.FormError(Plugin.ThisAddon, "Unhandled Exception" & ControlChars.Cr & message.ToString)
       form.ShowDialog()
+      form.Dispose()
     End If
   End Sub
 
@@ -19,12 +20,14 @@ Friend Module _GeneralExceptions
     If InStr(message.ToString, "Fenmelix", CompareMethod.Text) > 0 Then
       Dim form As New ActExpo.Forms.FormError(Plugin.ThisAddon, "Global Exception" & ControlChars.Cr & message.ToString)
       form.ShowDialog()
+      form.Dispose()
     End If
   End Sub
 
   Public Sub ShowError(ByVal Message As String)
     Dim form As New ActExpo.Forms.FormError(Plugin.ThisAddon, Message)
     form.ShowDialog()
+    form.Dispose()
   End Sub
 
 
