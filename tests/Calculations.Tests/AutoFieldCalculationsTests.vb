@@ -109,6 +109,27 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub ASemicolonInAFieldValueIsWrittenAsASemicolon()
+        H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", "[TBL_CONTACT.JOBTITLE]"))
+        TypeTitle("Sales; Europe")
+        Assert.Equal("Sales; Europe", F.Value("CUST_DOCUMENT"))
+    End Sub
+
+    <Fact>
+    Public Sub AnAutoNumberOfEightDigitsIsWrittenAndItsCounterMovesOnByOne()
+        Dim counter = IO.Path.Combine(AFC.Plugin.DataPath, "Counter.txt")
+        IO.File.WriteAllText(counter, "12345678" & vbCrLf)
+        Try
+            H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", "AutoNumber(""" & counter & """)"))
+            TypeTitle("Numbered")
+            Assert.Equal("12345678", F.Value("CUST_DOCUMENT"))
+            Assert.Equal("12345679", IO.File.ReadAllLines(counter)(0))
+        Finally
+            IO.File.Delete(counter)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheAssignmentReportListsEachAssignmentOfThisAndAllDatabases()
         H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", """x"""))
         H.Run(Sub() H.Invoke("modManagementOfFieldChanges", "GenerateReport"))
