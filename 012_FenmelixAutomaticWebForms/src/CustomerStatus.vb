@@ -44,10 +44,10 @@ Public Class CustomerStatus
             End Try
             ' Each read calls the service again. If the call throws and TreatConnectionIssues
             ' returns, s is still 0 and the result is OK. The division is in Double: 600 against a
-            ' quota of 500 gives 1.2, OverQuota; exactly 500 gives 1, still OK. A zero quota gives
-            ' Infinity or NaN, on which CDec throws.
-            Dim quotaPercent As Decimal = CDec(s / Plugin.CustomerUser.AttachmentQuota)
-            If quotaPercent > 1 Then
+            ' quota of 500 gives 1.2, OverQuota; exactly 500 gives 1, still OK. A zero quota reads
+            ' OverQuota (Infinity when used, NaN when not).
+            Dim quotaPercent As Double = s / Plugin.CustomerUser.AttachmentQuota
+            If quotaPercent > 1 OrElse Double.IsNaN(quotaPercent) Then
                 Return TypeOfAttachmentStatus.OverQuota
             End If
             Return TypeOfAttachmentStatus.OK

@@ -228,8 +228,9 @@ Public Class Plugin
     ' This functions launch the interface of the plugin
     Public Sub ShowInterface(ByVal Text As String)
 
-        Dim f As frmMain = New frmMain
-        f.ShowDialog()
+        Using f As New frmMain
+            f.ShowDialog()
+        End Using
 
         ' Refreshes the notifier after the main window closes, since imports may have changed the
         ' pending counts.
