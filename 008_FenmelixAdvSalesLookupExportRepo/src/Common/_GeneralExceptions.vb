@@ -12,6 +12,7 @@ Namespace Common
             If InStr(oException.ToString, "Fenmelix", CompareMethod.Text) > 0 Then
                 Dim frmError As New FormError(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version, "Unhandled Exception" & vbCr & oException.ToString)
                 frmError.ShowDialog()
+                frmError.Dispose()
             End If
         End Sub
         ''' <summary>
@@ -23,6 +24,7 @@ Namespace Common
             If InStr(oException.ToString, "Fenmelix", CompareMethod.Text) > 0 Then
                 Dim frmError As New FormError(Plugin.ThisAddon.Name, Plugin.ThisAddon.Version, "Global Exception" & vbCr & oException.ToString)
                 frmError.ShowDialog()
+                frmError.Dispose()
             End If
         End Sub
 
@@ -30,6 +32,7 @@ Namespace Common
         Public Sub ShowError(ByVal Message As String)
             Dim frmError As New FormError(Message)
             frmError.ShowDialog()
+            frmError.Dispose()
         End Sub
     End Module
 End Namespace
