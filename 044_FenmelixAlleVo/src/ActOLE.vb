@@ -52,9 +52,13 @@ Public Class ActOLE
         ' Any state other than Open causes the connection to be discarded and reopened. The
         ' recursion ends because _Connection is now Nothing.
         If (_Connection.State <> ConnectionState.Open) Then
+            Dim oldConnection As OleDbConnection = _Connection
             CloseConnection()
             _Connection = Nothing
-            Return OpenConnection()
+            Dim state As ConnectionState = OpenConnection()
+            ' A command bound to the old connection is moved to the new one.
+            If _Command IsNot Nothing AndAlso _Command.Connection Is oldConnection Then _Command.Connection = _Connection
+            Return state
         End If
         Return ConnectionState.Open
     End Function

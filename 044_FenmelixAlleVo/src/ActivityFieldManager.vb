@@ -105,11 +105,9 @@ Public Class ActivityFieldDescriptor
         End If
     End Function
 
-    Public ReadOnly Property ToString As String
-        Get
-            Return DisplayName
-        End Get
-    End Property
+    Public Overrides Function ToString() As String
+        Return DisplayName
+    End Function
 End Class
 
 Public Class ActivityFieldManager2

@@ -97,6 +97,7 @@ Public Class ApplicationSettings
 
         If Key IsNot Nothing Then
             Key.DeleteValue(Pref.Name, False)
+            Key.Close()
             Return True
         Else
             Return False
@@ -110,7 +111,7 @@ Public Class ApplicationSettings
         If Not Pref Is Nothing Then
 
             Dim Key As RegistryKey = Nothing
-            Try : Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_RegistryKey, False) : Returned = Key.GetValue(Pref.Name, "") : Catch ex As Exception : End Try
+            Try : Key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(_RegistryKey, False) : Returned = Key.GetValue(Pref.Name, "") : Key.Close() : Catch ex As Exception : End Try
             If Returned <> String.Empty Then
                 From = Location.CurrentUser
                 Return Returned
@@ -119,6 +120,7 @@ Public Class ApplicationSettings
             Try
                 Key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(_RegistryKey, False)
                 Returned = Key.GetValue(Pref.Name, "")
+                Key.Close()
                 If Returned <> String.Empty Then
                     From = Location.LocalMachine
                     Return Returned
@@ -150,6 +152,7 @@ Public Class ApplicationSettings
 
             If Key IsNot Nothing Then
                 Returned = Key.GetValue(Pref.Name, Pref.DefaultValue)
+                Key.Close()
             Else
                 Returned = Pref.DefaultValue
             End If
@@ -189,6 +192,7 @@ Public Class ApplicationSettings
                     key.SetValue(Pref.Name, "")
                 End If
             End If
+            key.Close()
             Return True
         Else
             Return False

@@ -96,6 +96,7 @@ Partial Public Class Layouts
                 'no control on top Then search children
                 If topControl.Controls(i).Controls.Count > 0 Then
                     SearchContainerForControl(Of t)(topControl.Controls(i), name, Output)
+                    If Output IsNot Nothing Then Exit For
                 End If
             Else
                 'control found, exit loop

@@ -30,9 +30,9 @@ Partial Public Class ListViewWithScrollEvent
 
     Public Function HIWORD(ByVal dw As Int32) As Int32
         If ((dw And &H80000000) <> 0) Then
-            Return dw \ &HFFFF - 1
+            Return dw >> 16
         Else
-            Return dw \ &HFFFF
+            Return dw \ &H10000
         End If
     End Function
 

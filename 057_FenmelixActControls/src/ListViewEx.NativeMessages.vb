@@ -47,8 +47,8 @@ Partial Public Class ListViewEx
   ''' straight from the WM_NOTIFY lParam.
   ''' </summary>
   Private Structure NMHDR
-    Friend hWndFrom As Integer
-    Friend idfrom As Integer
+    Friend hWndFrom As IntPtr
+    Friend idfrom As IntPtr
     Friend code As Integer
   End Structure
 

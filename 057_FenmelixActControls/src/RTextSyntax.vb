@@ -157,6 +157,7 @@ Partial Public Class RTextSyntax
     ' Guard against nested recolouring while the selection and colours are changed below. The flag
     ' is cleared only at the end of this method.
     If mbInChange = True Then Exit Sub
+    MyBase.OnTextChanged(e)
     mbInChange = CBool("True")
 
 
@@ -197,7 +198,7 @@ Partial Public Class RTextSyntax
 
 
     If InStr(lAnchor + 1, strTextFragment, Microsoft.VisualBasic.vbLf) > 0 Then
-      lAnchor = InStr(Me.SelectionStart + 1, strTextFragment, Microsoft.VisualBasic.vbLf)
+      lAnchor = InStr(lAnchor + 1, strTextFragment, Microsoft.VisualBasic.vbLf)
     Else
       ' Len - 1 leaves out the line feed appended above.
       lAnchor = Len(strTextFragment) - 1
@@ -241,6 +242,7 @@ Partial Public Class RTextSyntax
     ' OnTextChanged uses mlPrevSelStart as one end of the edited span, so both positions are
     ' updated on every selection change.
     mlCurSelStart = Me.SelectionStart
+    MyBase.OnSelectionChanged(e)
   End Sub
 
   Protected Overloads Overrides Function _

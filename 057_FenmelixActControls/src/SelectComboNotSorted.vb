@@ -47,7 +47,7 @@ Public Class SelectComboNotSorted
             exError = New ApplicationException(sErrMsg)
             exError.Source = sErrMsg
         End If
-        If Me.Size.Width < iMinControlHeight Then
+        If Me.Size.Height < iMinControlHeight Then
             exError = New ApplicationException(sErrMsg)
             exError.Source = sErrMsg
         End If

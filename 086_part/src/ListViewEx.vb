@@ -28,8 +28,8 @@ Public Class ListViewEx
 	End Enum
 
 	Private Structure NMHDR
-		Friend hWndFrom As Integer
-		Friend idfrom As Integer
+		Friend hWndFrom As IntPtr
+		Friend idfrom As IntPtr
 		Friend code As Integer
 	End Structure
 

@@ -64,14 +64,13 @@ Public Class RTextSyntax
     'When the text property has changed then the text in the 
     'rich textbox needs to be evaluated
     Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-        ' The base handler is not called, so TextChanged subscribers of this control are not
-        ' notified.
         Dim sLine As String
         Dim lSelEnd, lSelLen, lLinePos As Long
         Dim lStartPos, lLineStart, lNextCrLf As Integer
 
         'Don't update if we're already in a screen update
         If mbInChange Then Exit Sub
+        MyBase.OnTextChanged(e)
 
         mbInChange = True
 
@@ -114,9 +113,9 @@ Public Class RTextSyntax
 
         'Get end point
         If InStr(CInt(lLinePos + 1), sLine, vbLf) > 0 Then
-            ' This is the 1-based position of the next line break at or after the caret. The
-            ' parsed segment runs up to and includes it.
-            lNextCrLf = InStr(Me.SelectionStart + 1, sLine, vbLf)
+            ' This is the 1-based position of the next line break after the later of the two
+            ' positions. The parsed segment runs up to and includes it.
+            lNextCrLf = InStr(CInt(lLinePos + 1), sLine, vbLf)
         Else
             lNextCrLf = Len(sLine) - 1
         End If
@@ -143,10 +142,10 @@ Public Class RTextSyntax
     'set the prev cursor position to the pos at the last selection change.
     Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
         ' This holds the caret position from before the latest selection change, and OnTextChanged
-        ' uses it. The base handler is not called, so SelectionChanged subscribers are not
-        ' notified.
+        ' uses it.
         mlPrevSelStart = mlCurSelStart
         mlCurSelStart = Me.SelectionStart
+        MyBase.OnSelectionChanged(e)
     End Sub
 
 

@@ -49,7 +49,7 @@ Public Class SelectComboNotSorted
          Dim appErrorMin As New ApplicationException(strError)
          appErrorMin.Source = strError
       End If
-      If Me.Size.Width < iMinControlHeight Then
+      If Me.Size.Height < iMinControlHeight Then
          Dim strError As String = "Attempted to make SelectCombo control too small"
          Dim appErrorMin As New ApplicationException(strError)
          appErrorMin.Source = strError

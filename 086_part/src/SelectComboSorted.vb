@@ -32,7 +32,7 @@ Public Class SelectComboSorted
             excp.Source = cResizeError
         End If
 
-        If Me.Size.Width < iMinControlHeight Then
+        If Me.Size.Height < iMinControlHeight Then
             Dim excp As New ApplicationException(cResizeError)
             excp.Source = cResizeError
         End If

@@ -119,7 +119,7 @@ Friend Module OLE
             Catch ex As Exception
                 Debug.Print(ex.Message)
                 Try
-                    drow.Close()
+                    If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
                 Catch
                 End Try
@@ -246,7 +246,7 @@ Friend Module OLE
             Catch ex As Exception
                 Debug.Print(ex.Message)
                 Try
-                    drow.Close()
+                    If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
                 Catch
                 End Try
@@ -367,7 +367,7 @@ Friend Module OLE
                 End If
             Catch ex As Exception
                 Try
-                    drow.Close()
+                    If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
                 Catch
                 End Try
@@ -492,7 +492,7 @@ Friend Module OLE
                 End If
             Catch ex As Exception
                 Try
-                    drow.Close()
+                    If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
                 Catch
                 End Try
@@ -608,7 +608,7 @@ Friend Module OLE
                 Debug.Print(CStr(i))
             Catch ex As Exception
                 Try
-                    drow.Close()
+                    If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
                 Catch
                 End Try

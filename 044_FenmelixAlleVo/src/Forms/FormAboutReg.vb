@@ -347,6 +347,7 @@ Public Class FormAboutReg
         InfoForm.Information += entry.ToString & ControlChars.NewLine & entry.Location
 
         InfoForm.ShowDialog()
+        InfoForm.Dispose()
 
     End Sub
 

@@ -354,6 +354,7 @@ Public Class FormAboutReg
         InfoForm.Information += entry.ToString & ControlChars.NewLine & entry.Location
 
         InfoForm.ShowDialog()
+        InfoForm.Dispose()
 
     End Sub
 
