@@ -183,6 +183,39 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub AButtonAddedAgainKeepsItsPlaceAndACommandOfItsOwnTagRemovesOnlyItsButtons()
+        Dim part = Start()
+        Host.App.ShowDetailView("Company")
+        Dim tool As New Command(Host.App, part.Addon, "Expo Tool", "ExpoTool", Nothing, Sub(text) part.Runs += 1)
+        tool.ShouldShowToolbarButton(ACTFunctions.ViewType.CompanyDetails) = True
+        Dim bar = Find(Of DevComponents.DotNetBar.Bar)(Host.App, "Company Detail Toolbar")
+        Dim tags = Function() Enumerable.Range(0, bar.Items.Count).Select(Function(i) CStr(bar.Items(i).Tag)).ToArray()
+        tool.AddToolbarButton(ACTFunctions.ViewType.CompanyDetails)
+        part.Command.AddToolbarButton(ACTFunctions.ViewType.CompanyDetails)
+        tool.AddToolbarButton(ACTFunctions.ViewType.CompanyDetails)
+        Assert.Equal({"ExpoTool", "Fenmelix901"}, tags())
+        tool.RemoveToolbarButtonsAndMenuItemFromAllViews()
+        Assert.Equal({"Fenmelix901"}, tags())
+    End Sub
+
+    <Fact>
+    Public Sub LogonWithAWrongPasswordLogsOnWithTheOneTypedInItsWindow()
+        Dim fm As Act.Framework.ActFramework = Nothing
+        Dim loggedOn As Boolean
+        Try
+            Dim seen = Answer(Sub() loggedOn = FrameworkLogon.Logon(fm, IO.Path.Combine(HostFixture.Folder, "ActDemo.pad"), "Chris Huffman", "wrong"), Sub(f)
+                                                                                                                                                  Find(Of TextBox)(f, "txtPassword").Text = ""
+                                                                                                                                                  Click(f, "btnOK")
+                                                                                                                                              End Sub)
+            Assert.Equal({"FormLogon|Log on to ActDemo"}, seen)
+            Assert.True(loggedOn)
+        Finally
+            fm.LogOff()
+            Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ErrorDialogShowsExceptionsNamingFenmelixWithTheUpdateOffer()
         Using server = ExpoServer.Start()
             server.Published("0") = {"99.0.0.0", "http://localhost/download"}

@@ -45,9 +45,10 @@ Public Class ActControlsTests
     End Sub
 
     Private Shared Function Send(ByVal list As ListViewEx, ByVal msg As Integer, Optional ByVal code As Integer = 0) As IntPtr
-        Dim header = Marshal.AllocHGlobal(12)
+        ' The notification header: two pointer-sized fields, then the code.
+        Dim header = Marshal.AllocHGlobal(2 * IntPtr.Size + 4)
         Try
-            Marshal.WriteInt32(header, 8, code)
+            Marshal.WriteInt32(header, 2 * IntPtr.Size, code)
             Dim args As Object() = {Message.Create(list.Handle, msg, IntPtr.Zero, header)}
             GetType(ListViewEx).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, args)
             Return CType(args(0), Message).Result
