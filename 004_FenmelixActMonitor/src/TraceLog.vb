@@ -85,7 +85,7 @@ Friend Class TraceLog
     End Sub
 
     ''' <summary>
-    ''' Joins the machine-wide value and then the per-user value; a missing value adds nothing.
+    ''' Returns the machine-wide value, else the per-user value.
     ''' On any failure the result is whatever was collected so far, or an empty string.
     ''' </summary>
     Private Function GetInfoFromACTReg(ByVal KeyName As String, ByVal ValueName As String) As String
@@ -96,8 +96,8 @@ Friend Class TraceLog
             BaseKey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
             If BaseKey IsNot Nothing Then GetInfoFromACTReg = BaseKey.GetValue(ValueName) : BaseKey.Close()
 
-            BaseKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-            If BaseKey IsNot Nothing Then GetInfoFromACTReg = GetInfoFromACTReg & BaseKey.GetValue(ValueName) : BaseKey.Close()
+            If GetInfoFromACTReg = "" Then BaseKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName) Else BaseKey = Nothing
+            If BaseKey IsNot Nothing Then GetInfoFromACTReg = BaseKey.GetValue(ValueName) : BaseKey.Close()
         Catch ex As Exception
 
         End Try

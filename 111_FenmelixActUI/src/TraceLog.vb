@@ -50,17 +50,16 @@ Friend Class TraceLog
         End If
     End Sub
     ''' <summary>
-    ''' Returns the LocalMachine value followed by the CurrentUser value, for example "C:\ACT"
-    ''' &amp; "" gives "C:\ACT". On an exception it returns whatever was gathered so far, or ""
-    ''' at the start.
+    ''' Returns the LocalMachine value, else the CurrentUser value. On an exception it returns
+    ''' whatever was gathered so far, or "" at the start.
     ''' </summary>
     Private Function GetInfoFromACTReg(ByVal KeyName As String, ByVal ValueName As String) As String
         Dim s As String = ""
         Try
             Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
             If key IsNot Nothing Then s = CStr(key.GetValue(ValueName)) : key.Close()
-            key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-            If key IsNot Nothing Then s = s & key.GetValue(ValueName) : key.Close()
+            If s = "" Then key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName) Else key = Nothing
+            If key IsNot Nothing Then s = key.GetValue(ValueName) : key.Close()
         Catch ex As Exception
         End Try
         Return s

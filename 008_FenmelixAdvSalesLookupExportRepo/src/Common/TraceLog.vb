@@ -79,8 +79,8 @@ Friend Class TraceLog
                 RegKey.Close()
             End If
             ' Read current user Registry
-            RegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-            If RegKey IsNot Nothing Then s &= RegKey.GetValue(ValueName) : RegKey.Close()
+            If s = "" Then RegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName) Else RegKey = Nothing
+            If RegKey IsNot Nothing Then s = RegKey.GetValue(ValueName) : RegKey.Close()
         Catch ex As Exception
 
         End Try

@@ -98,9 +98,9 @@ Friend Class TraceLog
                 AllInfo = CStr(ACTInstallInfoLM.GetValue(ValueName))
                 ACTInstallInfoLM.Close()
             End If
-            Dim ACTInstallInfoCU As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
+            Dim ACTInstallInfoCU As RegistryKey = If(AllInfo = "", Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName), Nothing)
             If ACTInstallInfoCU IsNot Nothing Then
-                AllInfo = AllInfo & ACTInstallInfoCU.GetValue(ValueName)
+                AllInfo = ACTInstallInfoCU.GetValue(ValueName)
                 ACTInstallInfoCU.Close()
             End If
         Catch ex As Exception

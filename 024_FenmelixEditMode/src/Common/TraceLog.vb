@@ -92,8 +92,8 @@ Friend Class TraceLog
         Try
             ACTReg = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
             If ACTReg IsNot Nothing Then sRes = ACTReg.GetValue(ValueName) : ACTReg.Close()
-            ACTReg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-            If ACTReg IsNot Nothing Then sRes &= ACTReg.GetValue(ValueName) : ACTReg.Close()
+            If sRes = "" Then ACTReg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName) Else ACTReg = Nothing
+            If ACTReg IsNot Nothing Then sRes = ACTReg.GetValue(ValueName) : ACTReg.Close()
         Catch ex As Exception
         End Try
 

@@ -78,9 +78,9 @@ Namespace ACTExpo.Files
             Dim AllInfo As String = ""
             Try
                 Dim ACTInstallInfoLM As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\ACT\" & KeyName)
-                If ACTInstallInfoLM IsNot Nothing Then AllInfo = CStr(ACTInstallInfoLM.GetValue(ValueName))
-                Dim ACTInstallInfoCU As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName)
-                If ACTInstallInfoCU IsNot Nothing Then AllInfo = AllInfo & CStr(ACTInstallInfoCU.GetValue(ValueName))
+                If ACTInstallInfoLM IsNot Nothing Then AllInfo = CStr(ACTInstallInfoLM.GetValue(ValueName)) : ACTInstallInfoLM.Close()
+                Dim ACTInstallInfoCU As RegistryKey = If(AllInfo = "", Registry.CurrentUser.OpenSubKey("Software\ACT\" & KeyName), Nothing)
+                If ACTInstallInfoCU IsNot Nothing Then AllInfo = CStr(ACTInstallInfoCU.GetValue(ValueName)) : ACTInstallInfoCU.Close()
             Catch ex As Exception
             End Try
             Return AllInfo

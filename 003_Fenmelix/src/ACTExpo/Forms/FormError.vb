@@ -65,8 +65,8 @@ Namespace ACTExpo.Forms
 
 
         Private Sub LinkLabel2_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-            ' CRLF becomes %0D and "&" becomes "_" so the body does not break the mailto query.
-            System.Diagnostics.Process.Start("mailto:support@vendor.example?Subject=" & m_sSubject & "&Body=" & m_sMessage.Replace(vbCrLf, "%0D").Replace("&", "_"))
+            ' The body is percent-encoded so it does not break the mailto query.
+            System.Diagnostics.Process.Start("mailto:support@vendor.example?Subject=" & m_sSubject & "&Body=" & Uri.EscapeDataString(m_sMessage))
         End Sub
 
         Private Sub btnContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinue.Click
