@@ -139,6 +139,7 @@ Partial Public Class ACTRecords
         dm.ShowDialog()
         tmpDecision = dm.ReturnedResult
         ACTRecord = dm.ReturnedRecord
+        dm.Dispose()
 
         If tmpDecision = DuplicateTreatmentResult.NoDecision Then
 

@@ -213,10 +213,11 @@ Module PostImportTreatment
                     at2 = at2.AddMinutes(at.Time.Minute)
                 End If
                 Dim scheduledActivities As List(Of Act.Framework.Activities.ActivityTemplate) = Nothing
-                ' Scheduling errors are swallowed. They show up below as a partial or zero count.
+                ' A scheduling error shows up below as a partial or zero count, with its message.
                 Try
                     scheduledActivities = ActivitySeriesManager.Schedule(ActivitySeries, at2, ActivityScheduledForUser, ContactList)
                 Catch ex As Exception
+                    ErrMessage = ex.Message
                 End Try
 
                 '**************************************
@@ -231,7 +232,7 @@ Module PostImportTreatment
                     End If
                     ' For example, "1 activity created out of 3 in the series". A count of 0 also
                     ' uses the singular.
-                    ErrMessage = String.Format("{0} activit{1} created out of {2} in the series", count, IIf(count > 1, "ies", "y"), ActivitySeries.Items.Count)
+                    ErrMessage = String.Format("{0} activit{1} created out of {2} in the series", count, IIf(count > 1, "ies", "y"), ActivitySeries.Items.Count) & IIf(ErrMessage <> String.Empty, ": " & ErrMessage, "")
                     Return False
                 End If
 
@@ -372,8 +373,7 @@ Module PostImportTreatment
         ' time pattern of the current culture.
         h.Details = String.Format("IP Address: {1}{0}UTC Time: {2}", vbCrLf, result.IP, result.CreateDate.ToString("g"))
         Try
-            ' A failed save is swallowed and the caller gets no indication. The same holds for
-            ' every history written in this module.
+            ' A failed save is swallowed and the caller gets no indication.
             h.Update()
         Catch ex As Exception
         End Try
@@ -400,6 +400,7 @@ Module PostImportTreatment
         Try
             h.Update()
         Catch ex As Exception
+            MessageBox.Show(String.Format("Unable to save the opt-in history.{0}Cause: {1}", vbCrLf, ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -427,6 +428,7 @@ Module PostImportTreatment
         Try
             h.Update()
         Catch ex As Exception
+            MessageBox.Show(String.Format("Unable to save the double opt-in history.{0}Cause: {1}", vbCrLf, ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -464,6 +466,7 @@ Module PostImportTreatment
         Try
             h.Update()
         Catch ex As Exception
+            MessageBox.Show(String.Format("Unable to save the consent history.{0}Cause: {1}", vbCrLf, ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -501,6 +504,7 @@ Module PostImportTreatment
             Try
                 h.Update()
             Catch ex As Exception
+                MessageBox.Show(String.Format("Unable to save the double opt-in history.{0}Cause: {1}", vbCrLf, ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub

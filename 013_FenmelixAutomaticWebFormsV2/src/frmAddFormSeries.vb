@@ -121,8 +121,10 @@ Public Class frmAddFormSeries
             ' Checking Private unchecks Public, since both radio buttons share one group box.
             rbPrivateAccess.Checked = _currentFormSeries.IsPrivateAccess
 
-            chkLastFormLoop.Checked = _currentFormSeries.Settings.isLastFormLoop
-            txtLastFormLoopText.Text = _currentFormSeries.Settings.LinkLastFormLoopText
+            If _currentFormSeries.Settings IsNot Nothing Then
+                chkLastFormLoop.Checked = _currentFormSeries.Settings.isLastFormLoop
+                txtLastFormLoopText.Text = _currentFormSeries.Settings.LinkLastFormLoopText
+            End If
         End If
 
         ' Sets the header texts and buttons for the first page, which the designer leaves as
@@ -605,8 +607,8 @@ Public Class frmAddFormSeries
         ' The second argument selects the form 1/form 2 pair. The form 1/form 3 button passes 1.
         Dim rel As New frmRelationship(currentRelation, 0)
         If rel.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' When both texts are empty, no relation is kept and the change flag is left as it
-            ' was.
+            ' When both texts are empty, no relation is kept and the change flag is set so the
+            ' saved relation is removed.
             If rel.relationParentToChild <> String.Empty OrElse rel.relationChildToParent <> String.Empty Then
                 If newRelation1to2 Is Nothing Then
                     newRelation1to2 = New ParentChildRelation
@@ -616,6 +618,7 @@ Public Class frmAddFormSeries
                 relation1to2Changed = True
             Else
                 newRelation1to2 = Nothing
+                relation1to2Changed = True
             End If
         End If
     End Sub
@@ -641,6 +644,7 @@ Public Class frmAddFormSeries
                 relation1to3Changed = True
             Else
                 newRelation2to3 = Nothing
+                relation1to3Changed = True
             End If
         End If
     End Sub

@@ -57,17 +57,17 @@ Public Class frmAttachmentFileTypes
         If Me._curFileTypes <> String.Empty Then
             Dim PartiallyClear As String = Me._curFileTypes.ToUpper()
             ' Each test reads the original list, while removals build up in PartiallyClear. So
-            ' "BMP,PDF,TXT" ticks BMP and PDF and leaves ",,TXT", which becomes "TXT" after the
+            ' "BMP,PDF,TXT" ticks BMP and PDF and leaves ",,TXT,,", which becomes "TXT" after the
             ' commas are turned into spaces and the result is trimmed.
-            If Me._curFileTypes.ToUpper().Contains(BMP) Then Me.liBMP.Checked = True : PartiallyClear = PartiallyClear.Replace(BMP, "")
-            If Me._curFileTypes.ToUpper().Contains(JPEG) Then Me.liJPEG.Checked = True : PartiallyClear = PartiallyClear.Replace(JPEG, "")
-            If Me._curFileTypes.ToUpper().Contains(GIF) Then Me.liGIF.Checked = True : PartiallyClear = PartiallyClear.Replace(GIF, "")
-            If Me._curFileTypes.ToUpper().Contains(PNG) Then Me.liPNG.Checked = True : PartiallyClear = PartiallyClear.Replace(PNG, "")
-            If Me._curFileTypes.ToUpper().Contains(DOC) Then Me.liDOC.Checked = True : PartiallyClear = PartiallyClear.Replace(DOC, "")
-            If Me._curFileTypes.ToUpper().Contains(PPT) Then Me.liPPT.Checked = True : PartiallyClear = PartiallyClear.Replace(PPT, "")
-            If Me._curFileTypes.ToUpper().Contains(XLS) Then Me.liXLS.Checked = True : PartiallyClear = PartiallyClear.Replace(XLS, "")
-            If Me._curFileTypes.ToUpper().Contains(PDF) Then Me.liPDF.Checked = True : PartiallyClear = PartiallyClear.Replace(PDF, "")
-            If Me._curFileTypes.ToUpper().Contains(ZIP) Then Me.liZIP.Checked = True : PartiallyClear = PartiallyClear.Replace(ZIP, "")
+            If HasGroup(Me._curFileTypes.ToUpper(), BMP) Then Me.liBMP.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, BMP)
+            If HasGroup(Me._curFileTypes.ToUpper(), JPEG) Then Me.liJPEG.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, JPEG)
+            If HasGroup(Me._curFileTypes.ToUpper(), GIF) Then Me.liGIF.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, GIF)
+            If HasGroup(Me._curFileTypes.ToUpper(), PNG) Then Me.liPNG.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, PNG)
+            If HasGroup(Me._curFileTypes.ToUpper(), DOC) Then Me.liDOC.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, DOC)
+            If HasGroup(Me._curFileTypes.ToUpper(), PPT) Then Me.liPPT.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, PPT)
+            If HasGroup(Me._curFileTypes.ToUpper(), XLS) Then Me.liXLS.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, XLS)
+            If HasGroup(Me._curFileTypes.ToUpper(), PDF) Then Me.liPDF.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, PDF)
+            If HasGroup(Me._curFileTypes.ToUpper(), ZIP) Then Me.liZIP.Checked = True : PartiallyClear = RemoveGroup(PartiallyClear, ZIP)
 
             PartiallyClear = PartiallyClear.Replace(",", " ")
             PartiallyClear = Trim(PartiallyClear)
@@ -111,6 +111,14 @@ Public Class frmAttachmentFileTypes
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
+
+    Private Function HasGroup(ByVal types As String, ByVal group As String) As Boolean
+        Return ("," & types & ",").Contains("," & group & ",")
+    End Function
+
+    Private Function RemoveGroup(ByVal types As String, ByVal group As String) As String
+        Return ("," & types & ",").Replace("," & group & ",", ",")
+    End Function
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel

@@ -124,6 +124,7 @@ Public Class frmCredentials
       End If
 
       Dim newCredential As AutoForms.Credential = Nothing
+      If ReturnedCredentials.CredentialList Is Nothing Then ReturnedCredentials.CredentialList = New List(Of AutoForms.Credential)
       Dim frm As New frmAddEditCredential(Nothing, ReturnedCredentials.CredentialList)
       If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
          ReturnedCredentials.CredentialList.Add(frm.ReturnedCredential)
@@ -186,7 +187,7 @@ Public Class frmCredentials
 
    Private Sub LoadCredentials(ByVal credentialToSelect As AutoForms.Credential)
       lvw.Items.Clear()
-      If ReturnedCredentials IsNot Nothing Then
+      If ReturnedCredentials IsNot Nothing AndAlso ReturnedCredentials.CredentialList IsNot Nothing Then
          For Each credential As AutoForms.Credential In ReturnedCredentials.CredentialList
             ' Nothing entries are skipped so they never show as rows.
             If credential Is Nothing Then Continue For

@@ -145,6 +145,8 @@ Public Class frmDetailsAndMergeOptions
                     Catch ex As Exception
 
                     End Try
+                Else
+                    lvi.SubItems.Add("")
                 End If
                 ' Skips the second name field entirely; its value is already part of the full
                 ' name.
@@ -470,11 +472,12 @@ Public Class frmDetailsAndMergeOptions
                     If descInfo.ACTFieldType = Act.Framework.Database.FieldDataType.Phone Then
                         ACTRecords.SetPhoneFieldValue(descInfo, _record, valueToImport)
                     Else
-                        ' A value that cannot be set is skipped, and the remaining rows are still
-                        ' applied.
+                        ' A value that cannot be set is skipped and noted, and the remaining rows
+                        ' are still applied.
                         Try
                             descInfo.SetValue(_record, valueToImport)
                         Catch ex As Exception
+                            Notes.Add(String.Format("Value '{0}' entered in field '{1}' could not be imported by Automatic Web Forms: {2}", valueToImport, descInfo.DisplayName, ex.Message))
                         End Try
                     End If
                 End If

@@ -371,6 +371,7 @@ Public Class frmDuplicateManagement
                                 Me.Close()
                         End Select
                     End If
+                    frmDetails_Merge.Dispose()
 
                 End If
             End If

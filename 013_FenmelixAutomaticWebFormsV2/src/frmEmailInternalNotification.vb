@@ -43,11 +43,19 @@ Public Class frmEmailInternalNotification
     End Sub
 
     Private Sub cboForms_SelectedIndexChanged_1(ByVal sender As Object, ByVal e As EventArgs) Handles cboForms.SelectedIndexChanged
+        If cboForms.SelectedItem Is curForm Then Exit Sub
         If bDirty Then
             If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                 Save()
+                If bDirty Then
+                    cboForms.SelectedItem = curForm
+                    Exit Sub
+                End If
+                ' Saving here only stores the previous form's settings; the dialog stays open.
+                Me.DialogResult = DialogResult.None
             End If
         End If
+        curForm = DirectCast(cboForms.SelectedItem, AutoForms.AutoFormV2)
 
         Try
             emNotification = Plugin.ServiceClient.GetEmailNotification(DirectCast(cboForms.SelectedItem, AutoForms.AutoFormV2).ID, Plugin.CustomerUser.APIKey)
@@ -74,6 +82,7 @@ Public Class frmEmailInternalNotification
     End Sub
 
     Private Sub Save()
+        If curForm Is Nothing Then Return
         ' Built only from the current control values.
         emNotification = New AutoForms.EmailNotification()
 
@@ -87,15 +96,16 @@ Public Class frmEmailInternalNotification
         Dim success As Boolean
 
         Try
-            success = Plugin.ServiceClient.SetEmailNotification(DirectCast(cboForms.SelectedItem, AutoForms.AutoFormV2).ID, Plugin.CustomerUser.APIKey, emNotification)
+            success = Plugin.ServiceClient.SetEmailNotification(curForm.ID, Plugin.CustomerUser.APIKey, emNotification)
         Catch ex As Exception
             Plugin.TreatConnectionIssues(ex, False)
         End Try
 
         If success Then
+            bDirty = False
             MessageBox.Show("Your e-mail notification settings have been successfully updated on service.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            ' Setting DialogResult closes a modal dialog, so it closes only on success. This also
-            ' happens when Save runs from a form switch.
+            ' Setting DialogResult closes a modal dialog, so it closes only on success. A save
+            ' made on a form switch puts it back, so the dialog stays open.
             Me.DialogResult = DialogResult.OK
         Else
             MessageBox.Show("Unable to update your e-mail notification settings on service.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -13,6 +13,7 @@ Public Class frmEmailToSubmitter
     Private emailSettingsData As AutoForms.EmailToSubmitterData
     Private bDirty As Boolean
     Private bLoading As Boolean = True
+    Private bReverting As Boolean
 #End Region
 
 #Region "Public variable"
@@ -141,12 +142,20 @@ Public Class frmEmailToSubmitter
     ''' <remarks>No Remark</remarks>
     Private Sub cboForms_SelectedIndexChanged_1(sender As Object, e As EventArgs) Handles cboForms.SelectedIndexChanged
 
+        If bReverting Then Exit Sub
         If bDirty Then
             'Ask to save since the user changed form selection.
             If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                 ' This runs before currentForm is switched to the new selection, so the changes
                 ' are saved against the previously selected form.
                 Save(False)
+                If bDirty Then
+                    ' The save did not go through, so the previous form and its edits stay.
+                    bReverting = True
+                    cboForms.SelectedItem = currentForm
+                    bReverting = False
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -253,6 +262,8 @@ Public Class frmEmailToSubmitter
                 'We need to finish update's on the server (to remove the e-mail notifcation for this form).
             Else
                 'Do nothing, since all settings were previously blank (not set for this form), we still don't want any data saved.
+                bDirty = False
+                If close Then DialogResult = DialogResult.OK
                 Exit Sub
             End If
         End If
@@ -268,6 +279,7 @@ Public Class frmEmailToSubmitter
                     Plugin.TreatConnectionIssues(exp, False)
                 End Try
                 If result Then
+                    bDirty = False
                     MessageBox.Show("Your e-mail to subscriber settings have been successfully updated on forms-host.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ' Saving on a form switch passes False, so the window stays open.
                     If close Then
@@ -304,6 +316,7 @@ Public Class frmEmailToSubmitter
             cboEmailField.Enabled = chkEmailActive.Checked
             txtFrom.Enabled = chkEmailActive.Checked
         End If
+        bDirty = True
     End Sub
 #End Region
 

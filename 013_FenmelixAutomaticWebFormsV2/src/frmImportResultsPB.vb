@@ -28,8 +28,8 @@ Public Class frmImportResultsPB
     Private WithEvents LoadingTimer As Timer
     Private Sub frmAddContactsToAct_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        ' Turns off the cross-thread check so DoWork can set lbProgress.Text from the worker
-        ' thread without an exception.
+        ' Turns off the cross-thread check so the import that DoWork runs can reach windows from
+        ' the worker thread without an exception.
         Control.CheckForIllegalCrossThreadCalls = False
         lbProgress.Text = "Opening Import Session..."
         ImportCount = _results.Count
@@ -76,6 +76,7 @@ Public Class frmImportResultsPB
                 If Not _isValidation Then
                     Dim addRecordResult As ACTRecords.AddRecordResult
                     Dim NewRecord As Object = Nothing, NewRecordLink As Object = Nothing
+                    Dim addFailed As Boolean = False
 
                     ' If AddRecord fails, only the latest message is kept and NewRecord is
                     ' cleared. The result is then neither registered nor treated, and the loop
@@ -84,12 +85,13 @@ Public Class frmImportResultsPB
                         addRecordResult = ACTRecords.AddRecord(result, _currentForm, importSettings.Data, importSummary, NewRecord, NewRecordLink, lstSubContactIDs, False, False)
                     Catch ex As Exception
                         ErrorMessage = ex.Message
+                        addFailed = True
                         NewRecord = Nothing
                     End Try
 
                     ' A record skipped because no match existed is still registered as imported,
                     ' and it is counted for the final message.
-                    If addRecordResult = ACTRecords.AddRecordResult.PermanentlySkippedBecauseNoDuplicateFound Then
+                    If Not addFailed AndAlso addRecordResult = ACTRecords.AddRecordResult.PermanentlySkippedBecauseNoDuplicateFound Then
                         IfNoDuplicateFoundDoNotCreateRecordCount += 1
                         Try
                             Plugin.ServiceClient.RegisterSuccessfulResultImport(_importSession.ID, result.ID)
@@ -132,7 +134,7 @@ Public Class frmImportResultsPB
                             BackgroundWorker1.ReportProgress(100 * (i + 1) / (ImportCount))
                             ' The count comes from importSummary, not from i, so it can differ
                             ' from the progress bar.
-                            lbProgress.Text = String.Format("{0} record{1} updated out of {2}.", importSummary.ResultsTreatedCount, IIf(importSummary.ResultsTreatedCount > 1, "s", ""), ImportCount)
+                            Me.Invoke(New MethodInvoker(Sub() lbProgress.Text = String.Format("{0} record{1} updated out of {2}.", importSummary.ResultsTreatedCount, IIf(importSummary.ResultsTreatedCount > 1, "s", ""), ImportCount)))
 
                         End If
 
@@ -193,7 +195,7 @@ Public Class frmImportResultsPB
                         importSummary.lstValidationResultsNotImportedBecauseMissingRecord.Add(result)
                     End If
                     BackgroundWorker1.ReportProgress(100 * (i + 1) / (ImportCount))
-                    lbProgress.Text = String.Format("{0} record{1} treated out of {2}.", importSummary.ResultsTreatedCount, IIf(importSummary.ResultsTreatedCount > 1, "s", ""), ImportCount)
+                    Me.Invoke(New MethodInvoker(Sub() lbProgress.Text = String.Format("{0} record{1} treated out of {2}.", importSummary.ResultsTreatedCount, IIf(importSummary.ResultsTreatedCount > 1, "s", ""), ImportCount)))
 
                 End If
 
@@ -218,6 +220,7 @@ Public Class frmImportResultsPB
         ' afterwards.
         Me.btnCancel.Text = "Close"
         Me.Cursor = Cursors.Default
+        If e.Error IsNot Nothing Then ErrorMessage = e.Error.Message
 
         ' Any caught error hides the skipped-records message and returns Cancel. Setting
         ' DialogResult closes a form shown with ShowDialog.

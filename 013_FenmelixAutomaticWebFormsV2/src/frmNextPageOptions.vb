@@ -44,6 +44,7 @@ Public Class frmNextPageOptions
         Me.Width = Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.NEXTPAGE_WIDTH, ACTExpo.ApplicationSettings.Location.User)
         Me.Height = Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.NEXTPAGE_HEIGHT, ACTExpo.ApplicationSettings.Location.User)
         lvw.Columns(0).Width = Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.NEXTPAGE_COL0, ACTExpo.ApplicationSettings.Location.User)
+        frmNextPageOptions_Resize(Me, System.EventArgs.Empty)
 
     End Sub
 
@@ -161,16 +162,19 @@ Public Class frmNextPageOptions
     Private Sub lvw_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lvw.MouseUp
         Dim J As Integer
         Dim iWidth As Integer
-        ' This sums the widths of the columns left of the editable one. With cColumnWithCombo = 1
-        ' and column 0 at 157, a click at X < 157 hits the value column.
+        ' This sums the widths of the columns left of the editable one, from the row's left edge,
+        ' which a horizontal scroll moves. With cColumnWithCombo = 1, column 0 at 157 and no
+        ' scroll, a click at X < 157 hits the value column.
         For J = 0 To cColumnWithCombo - 1
             iWidth = iWidth + lvw.Columns(J).Width
         Next
+        If lvw.GetItemAt(e.X, e.Y) IsNot Nothing Then iWidth = iWidth + lvw.GetItemAt(e.X, e.Y).Bounds.X
         If e.X < iWidth Then
             lvItem = lvw.GetItemAt(e.X, e.Y)
             If Not lvItem Is Nothing AndAlso lvItem.Tag Is Nothing Then
-                Dim frm As New frmAddPostValue(lvItem)
-                frm.ShowDialog()
+                Using frm As New frmAddPostValue(lvItem)
+                    frm.ShowDialog()
+                End Using
             End If
         Else
             lvItem = lvw.GetItemAt(e.X, e.Y)
@@ -189,7 +193,7 @@ Public Class frmNextPageOptions
                         boxBounds.X = 0
                     Else
                         boxBounds.Width = lvw.Columns(cColumnWithCombo).Width + boxBounds.Left
-                        boxBounds.X = iLeft
+                        boxBounds.X = 0
                     End If
                 Else  ' Left part of the box is within the form's client area.
                     If iLeft + lvw.Columns(cColumnWithCombo).Width > lvw.Width Then
@@ -257,16 +261,17 @@ Public Class frmNextPageOptions
     End Sub
 
     Private Sub mnuAddVariable_Click(sender As Object, e As System.EventArgs) Handles mnuAddVariable.Click
-        Dim frm As New frmAddPostValue()
-        If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            Dim I As New ListViewItem(Trim(frm.txtValue.Text))
-            I.SubItems.Add(Trim(frm.txtVariable.Text))
-            lvw.Items.Add(I)
-            I.EnsureVisible()
-            lvw.SelectedItems.Clear()
-            I.Selected = True
-            lvw.Focus()
-        End If
+        Using frm As New frmAddPostValue()
+            If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                Dim I As New ListViewItem(Trim(frm.txtValue.Text))
+                I.SubItems.Add(Trim(frm.txtVariable.Text))
+                lvw.Items.Add(I)
+                I.EnsureVisible()
+                lvw.SelectedItems.Clear()
+                I.Selected = True
+                lvw.Focus()
+            End If
+        End Using
 
     End Sub
 

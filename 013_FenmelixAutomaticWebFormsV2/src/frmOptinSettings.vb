@@ -60,12 +60,17 @@ Public Class frmOptinSettings
 
     Private Sub cboForms_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboForms.SelectedIndexChanged
 
+        If cboForms.SelectedItem Is currentForm Then Exit Sub
         ' This runs before currentForm is replaced, so Save(False) writes the settings of the
         ' previously selected form.
         If bDirty Then
             Dim A As Windows.Forms.DialogResult = Windows.Forms.MessageBox.Show("Do you want to save your changes?", ThisAddon.Name, Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question, Windows.Forms.MessageBoxDefaultButton.Button1)
             If A = Windows.Forms.DialogResult.Yes Then
                 Save(False)
+                If bDirty Then
+                    cboForms.SelectedItem = currentForm
+                    Exit Sub
+                End If
             End If
 
         End If
@@ -80,6 +85,7 @@ Public Class frmOptinSettings
                 btnHTMLThankYou.Tag = currentForm.DoubleOptinSettings.Data.ThankYouMessage
             Else
                 btnEdit.Tag = Nothing
+                rbRegular.Checked = True
             End If
         Else
             btnEdit.Tag = Nothing
@@ -92,6 +98,8 @@ Public Class frmOptinSettings
         bDirty = False
     End Sub
     Private Sub Save(ByVal close As Boolean)
+
+        If currentForm Is Nothing Then Return
 
         If rbDouble.Checked Then
             If btnEdit.Tag Is Nothing Then
@@ -127,6 +135,7 @@ Public Class frmOptinSettings
         ' If the call threw, response is still False, so the failure message follows
         ' TreatConnectionIssues.
         If response = True Then
+            bDirty = False
             Windows.Forms.MessageBox.Show("Your opt-in settings have been successfully updated on AutomaticWebForms.com server!", ThisAddon.Name, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
             'update local object:
             currentForm.DoubleOptinSettings = ServiceClient.GetDoubleOptInSettings(currentForm.ID, Plugin.CustomerUser.APIKey)

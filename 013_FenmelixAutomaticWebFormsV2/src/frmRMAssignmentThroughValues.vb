@@ -23,6 +23,8 @@ Public Class frmRMAssignmentThroughValues
     ''' handlers.
     ''' </summary>
     Dim lvItem As ListViewItem
+    Dim sOldText As String
+    Dim oOldTag As Object
 
     Friend ReturnedPairs As List(Of ParameterNameValuePair)
     ''' <summary>
@@ -231,7 +233,9 @@ Public Class frmRMAssignmentThroughValues
     Private Sub cboFloating_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboFloating.KeyPress
         Select Case e.KeyChar
             Case Chr(Keys.Escape)   'Escape
-                cboFloating.Text = lvItem.SubItems(cColumnWithCombo).Text
+                cboFloating.Text = sOldText
+                lvItem.SubItems(cColumnWithCombo).Text = sOldText
+                lvItem.Tag = oOldTag
                 cboFloating.Visible = False
             ' The selection has already been written to the row by SelectedIndexChanged, so Enter
             ' only hides the combo.
@@ -245,11 +249,15 @@ Public Class frmRMAssignmentThroughValues
         For iX = 0 To cColumnWithCombo - 1
             cLeft += lvw.Columns(iX).Width
         Next
-        ' Clicks in the first column do not open the editor. With the designer widths, cLeft is
-        ' 161.
+        Dim hitItem As ListViewItem = lvw.GetItemAt(e.X, e.Y)
+        If hitItem IsNot Nothing Then cLeft += hitItem.Bounds.X
+        ' Clicks in the first column do not open the editor. With the designer widths and no
+        ' scrolling, cLeft is 161.
         If e.X < cLeft Then Exit Sub
-        Me.lvItem = lvw.GetItemAt(e.X, e.Y)
+        Me.lvItem = hitItem
         If lvItem IsNot Nothing Then
+            sOldText = lvItem.SubItems(cColumnWithCombo).Text
+            oOldTag = lvItem.Tag
             Dim rec As Rectangle = Me.lvItem.Bounds
             Dim comboRec As New Rectangle(cLeft, rec.Y, lvw.Columns(cColumnWithCombo).Width, rec.Height)
             ' This clips the editor to the visible part of the column when the listview is
@@ -261,7 +269,7 @@ Public Class frmRMAssignmentThroughValues
                     comboRec.X = 0  'Move to the start of the listview
                 Else
                     comboRec.Width = lvw.Columns(cColumnWithCombo).Width + comboRec.Left
-                    comboRec.X = cLeft
+                    comboRec.X = 0
                 End If
             ElseIf (cLeft + lvw.Columns(cColumnWithCombo).Width) > lvw.Width Then  'Column remains in the listview but is partially visible
                 comboRec.Width = lvw.Columns(cColumnWithCombo).Width + (lvw.Width - cLeft - lvw.Columns(cColumnWithCombo).Width)

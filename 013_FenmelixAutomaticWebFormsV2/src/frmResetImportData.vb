@@ -104,10 +104,11 @@ Public Class frmResetImportData
                         ' have been added".
                         MessageBox.Show(String.Format("{0} form result{1} been added to the list of form results to be imported.", frm.lstResultsToBeImportedAgain.Count, IIf(frm.lstResultsToBeImportedAgain.Count > 1, "s have", " has")), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
-                        MessageBox.Show(String.Format("Error trying to add the {0} form results{1} to the list of form results to be imported.", frm.lstResultsToBeImportedAgain.Count, IIf(frm.lstResultsToBeImportedAgain.Count > 1, "s", "")), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        MessageBox.Show(String.Format("Error trying to add the {0} form result{1} to the list of form results to be imported.", frm.lstResultsToBeImportedAgain.Count, IIf(frm.lstResultsToBeImportedAgain.Count > 1, "s", "")), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End If
             End If
+            frm.Dispose()
 
         ElseIf dg.SelectedRows(0).Cells("Imported").Value = 1 Then
             'No results found: the session's records were reimported later.
@@ -145,8 +146,8 @@ Public Class frmResetImportData
                 CutoffDate = DateTime.UtcNow.Date.AddDays(-90)
         End Select
 
-        ' Without a service client the grid keeps what it showed before.
-        If Plugin.ServiceClient IsNot Nothing Then
+        ' Without a service client or a form the grid keeps what it showed before.
+        If Plugin.ServiceClient IsNot Nothing AndAlso Me._curForm IsNot Nothing Then
             Dim sessions As List(Of ImportSession) = Plugin.ServiceClient.GetImportSessions(Me._curForm.ID, CutoffDate)
 
             ' An empty list still shows the grid, with no rows; only Nothing shows the no-data

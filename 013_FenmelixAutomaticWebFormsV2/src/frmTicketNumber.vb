@@ -12,6 +12,7 @@ Public Class frmTicketNumber
     Dim currentForm As AutoFormV2
     Dim bLoading As Boolean = True
     Dim bDirty As Boolean
+    Dim prevItem As Object
 
     Public Sub New(form As frmMain)
 
@@ -45,9 +46,14 @@ Public Class frmTicketNumber
     ''' </summary>
     Private Sub cboForms_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboForms.SelectedIndexChanged
 
+        If cboForms.SelectedItem Is prevItem Then Exit Sub
         If bDirty Then
             If MessageBox.Show("Do you want to save your changes?", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                 Save(False)
+                If bDirty Then
+                    cboForms.SelectedItem = prevItem
+                    Exit Sub
+                End If
             End If
         End If
 
@@ -83,9 +89,13 @@ Public Class frmTicketNumber
             txtNextNumber.Text = currentForm.TicketNumberSettings.NextNumber
             If currentForm.TicketNumberSettings.Data IsNot Nothing Then
                 txtSyntax.Text = currentForm.TicketNumberSettings.Data.Syntax
+            Else
+                txtSyntax.Text = "[#]"
             End If
             If currentForm.TicketNumberSettings.Data IsNot Nothing AndAlso currentForm.TicketNumberSettings.Data.TargetField IsNot Nothing Then
                 cboTargetField.Populate2(Plugin.ACTAPPL, currentForm.TicketNumberSettings.Data.TargetField.RealName)
+            Else
+                cboTargetField.Populate2(Plugin.ACTAPPL)
             End If
         Else
             chkTicketNumber.Checked = False
@@ -99,6 +109,7 @@ Public Class frmTicketNumber
         ' Filling the text boxes and calling Populate2 raise the change handlers that set bDirty,
         ' so it is cleared only after all of them have run.
         bDirty = False
+        prevItem = cboForms.SelectedItem
 
     End Sub
 
@@ -159,6 +170,7 @@ Public Class frmTicketNumber
         End If
 
         If Plugin.ServiceClient.SetTicketNumberSettings(currentForm.ID, Plugin.CustomerUser.APIKey, ticketSettings) Then
+            bDirty = False
             MessageBox.Show("Your ticket number settings have been successfully updated on ticketing.example server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             ' Setting DialogResult closes a modal dialog. After a failure, the dialog stays open.
@@ -198,6 +210,7 @@ Public Class frmTicketNumber
         cboTargetField.Enabled = chkTicketNumber.Checked
         txtNextNumber.Enabled = chkTicketNumber.Checked
         txtSyntax.Enabled = chkTicketNumber.Checked
+        bDirty = True
     End Sub
 
 End Class

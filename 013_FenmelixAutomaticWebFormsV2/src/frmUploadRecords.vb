@@ -15,7 +15,6 @@ Public Class frmUploadRecords
 	Private fPropagatedURL As DBFieldDescriptor
 
 	Private Sub frmUploadRecordsForValidation_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-		Control.CheckForIllegalCrossThreadCalls = False
 		lbFormName.Text = $"Form: {_curForm.Name}"
 	End Sub
 
@@ -36,6 +35,7 @@ Public Class frmUploadRecords
 	Private bStop As Boolean
 
 	Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
+		If BackgroundWorker1.IsBusy Then Exit Sub
 		' The URL field comes from the import settings first, and then from the server's
 		' validation settings.
 		fURL = Validation.GetURLValidationField(_curForm, _fis)
@@ -234,6 +234,7 @@ Public Class frmUploadRecords
             For i As Integer = lowRange To highRange
                 ' Assumes the service returns results in the same order as the batch sent, so
                 ' result i - lowRange belongs to record i.
+                If i - lowRange >= lstVRInfo.Count Then Exit For
                 Dim vr As ValidationRecordInfo = lstVRInfo.Item(i - lowRange)
 
                 Dim record = curLookup(i)
@@ -253,9 +254,7 @@ Public Class frmUploadRecords
                     End If
                 End If
 
-                pb.Value = i + 1
-                ' i > 0 means at least two fields have been updated, so the plural is used.
-                lbStatus.Text = $"{i + 1} URL Validation field{CType(If(i > 0, "s", ""), String)} updated out of {curLookup.count}"
+                Me.Invoke(New System.Action(Of Integer)(AddressOf ShowProgress), i)
 
                 ' Cancel is checked after each record, so the current record finishes before the
                 ' loop exits.
@@ -266,7 +265,18 @@ Public Class frmUploadRecords
         End If
     End Sub
 
+	Private Sub ShowProgress(ByVal i As Integer)
+		pb.Value = i + 1
+		' i > 0 means at least two fields have been updated, so the plural is used.
+		lbStatus.Text = $"{i + 1} URL Validation field{CType(If(i > 0, "s", ""), String)} updated out of {curLookup.count}"
+	End Sub
+
 	Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+		If e.Error IsNot Nothing Then
+			Me.Cursor = Cursors.Default
+			MessageBox.Show($"Unable to upload the records! {e.Error.Message}", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+			Exit Sub
+		End If
 		PageIndex += 1
 		' The next page starts at PageIndex * 30. With 75 records, PageIndex 3 starts at 90, which
 		' is past index 74, so the dialog closes.

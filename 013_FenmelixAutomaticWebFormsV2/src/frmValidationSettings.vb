@@ -87,6 +87,7 @@ Public Class frmValidationSettings
     End Sub
 
     Private Sub Save(close As Boolean)
+        If currentForm Is Nothing Then Return
         Dim ValidationSettings As New ValidationSettings
         ValidationSettings.FormID = currentForm.ID
 

@@ -10,6 +10,8 @@ Public Class frmWorkflow
 
     Private cColumnWithCombo As Integer = 1
     Private lvItem As ListViewItem
+    Private sOldText As String
+    Private oOldTag As Object
     Friend ReturnedDetails As WorkFlowDetails
 
     Private bLoaded As Boolean
@@ -140,7 +142,9 @@ Public Class frmWorkflow
         Select Case e.KeyChar
             Case Microsoft.VisualBasic.ChrW(Keys.Escape)
                 ' Escape puts back the row's text; Enter keeps whatever was chosen.
-                Me.cboFloating.Text = lvItem.SubItems(cColumnWithCombo).Text
+                Me.cboFloating.Text = sOldText
+                lvItem.SubItems(cColumnWithCombo).Text = sOldText
+                lvItem.Tag = oOldTag
                 Me.cboFloating.Visible = False
             Case Microsoft.VisualBasic.ChrW(Keys.Enter)
                 Me.cboFloating.Visible = False
@@ -155,6 +159,7 @@ Public Class frmWorkflow
         For i = 0 To cColumnWithCombo - 1
             iX = iX + lvw.Columns(i).Width
         Next i
+        If lvw.GetItemAt(e.X, e.Y) IsNot Nothing Then iX = iX + lvw.GetItemAt(e.X, e.Y).Bounds.X
         If e.X < iX Then Exit Sub
 
         Dim rLV As Rectangle
@@ -162,6 +167,8 @@ Public Class frmWorkflow
 
         lvItem = lvw.GetItemAt(e.X, e.Y)
         If Not lvItem Is Nothing Then
+            sOldText = lvItem.SubItems(cColumnWithCombo).Text
+            oOldTag = lvItem.Tag
             rLV = lvItem.Bounds
             rText = New Rectangle(iX, rLV.Y, lvw.Columns(cColumnWithCombo).Width, rLV.Height)
             'need to know left
@@ -176,7 +183,7 @@ Public Class frmWorkflow
                     rText.X = 0
                 Else
                     rText.Width = lvw.Columns(cColumnWithCombo).Width + rText.Left
-                    rText.X = iX
+                    rText.X = 0
                 End If
             Else
                 If iX + lvw.Columns(cColumnWithCombo).Width > lvw.Width Then
@@ -237,7 +244,7 @@ Public Class frmWorkflow
                     ' Saved pairs match list values by exact text, and the first match wins. A
                     ' value with no pair keeps a Nothing Tag and is skipped on save.
                     If cfv.FieldValue = str Then
-                        If cfv.PageIndex < Me.cboFloating.Items.Count Then
+                        If cfv.PageIndex + 1 < Me.cboFloating.Items.Count Then
                             lvi.Tag = cfv.PageIndex
                             If cboFloating.Items(cfv.PageIndex + 1) IsNot Nothing AndAlso TypeOf cboFloating.Items(cfv.PageIndex + 1) Is pp Then
                                 lvi.SubItems(1).Text = TryCast(cboFloating.Items(cfv.PageIndex + 1), pp).DisplayName
