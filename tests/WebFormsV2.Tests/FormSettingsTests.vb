@@ -204,6 +204,21 @@ Public Class FormSettingsTests
     End Sub
 
     <Fact>
+    Public Sub InternalNotificationSavedOnAFormSwitchGoesToTheFormLeft()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user)
+        Dim other = Host.NewForm(user, "Other V2", {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name")})
+        FromMenu("mnuInternalEmail", New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"MessageBoxForm", Steps(Sub(m) m.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")?.PerformClick())},
+            {"frmEmailInternalNotification", Steps(Sub(f)
+                                                       WebFormsV2Host.Find(Of TextBox)(f, "txtEmail").Text = "office@example.com"
+                                                       WebFormsV2Host.SelectForm(f, "Other V2")
+                                                   End Sub)}})
+        Assert.Equal("office@example.com", Host.Client.GetEmailNotification(form.ID, user.APIKey)?.Email)
+        Assert.Null(Host.Client.GetEmailNotification(other.ID, user.APIKey))
+    End Sub
+
+    <Fact>
     Public Sub TicketNumberIsSavedOnTheForm()
         Dim user = Host.Paid(Host.Account(), "B")
         Dim form = ContactForm(user)
