@@ -16,7 +16,11 @@ Public Class RecordFieldManager
 
                 End Try
             Case FieldDataType.Integer
-                If IsNumeric(NewValue) Then Return CInt(NewValue)
+                Try
+                    If IsNumeric(NewValue) Then Return CInt(NewValue)
+                Catch ex As OverflowException
+                    Return Nothing
+                End Try
             Case FieldDataType.Currency, FieldDataType.Numeric
                 If IsNumeric(NewValue) Then Return CDec(NewValue)
             Case FieldDataType.DateTime, FieldDataType.Date, FieldDataType.Time, FieldDataType.MonthYear
