@@ -12,13 +12,13 @@ Public Class OppStatusMonitor
         If ACTFunctions.GetCurrentViewType(Plugin.ACTAPPL) = ACTFunctions.ViewType.OpportunityListView Then
             InitializeControls(e.View)
         Else
-            ' The radios are Nothing if none were found before, and the exception that follows is
-            ' ignored.
+            ' The radios are Nothing if none were found before; each one is checked before its
+            ' handler is removed.
             Try
-                RemoveHandler InactiveRadio.Click, AddressOf Radio_Click
-                RemoveHandler LostRadio.Click, AddressOf Radio_Click
-                RemoveHandler WonRadio.Click, AddressOf Radio_Click
-                RemoveHandler OpenRadio.Click, AddressOf Radio_Click
+                If InactiveRadio IsNot Nothing Then RemoveHandler InactiveRadio.Click, AddressOf Radio_Click
+                If LostRadio IsNot Nothing Then RemoveHandler LostRadio.Click, AddressOf Radio_Click
+                If WonRadio IsNot Nothing Then RemoveHandler WonRadio.Click, AddressOf Radio_Click
+                If OpenRadio IsNot Nothing Then RemoveHandler OpenRadio.Click, AddressOf Radio_Click
                 InactiveRadio = Nothing
                 LostRadio = Nothing
                 WonRadio = Nothing
