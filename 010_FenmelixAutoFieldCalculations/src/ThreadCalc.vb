@@ -98,23 +98,10 @@ Friend Class ThreadCalc
                                                            S = afcFiles.GetUpperBound(0),
                                                            DoNotRaiseEvent)
                         Catch ex As Exception
-                            ' Only the first error prompts. Yes sets the cancel flag, and the
-                            ' loop stops after this record's remaining calculations. No makes
-                            ' later errors silent.
-                            If Not Errored Then
-                                If afcFiles.GetUpperBound(0) = 0 Then
-                                    If Plugin.MessageboxShow(ex.Message & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to stop running the calculation for the current lookup?", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-                                        Plugin.OperationCancelled = True
-                                    Else
-                                        Errored = True
-                                    End If
-                                Else
-                                    If Plugin.MessageboxShow(ex.Message & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to stop running the calculation series for the current lookup?" & ControlChars.CrLf & "in calculation '" & afcFiles(S).DisplayName & "'", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-                                        Plugin.OperationCancelled = True
-                                    Else
-                                        Errored = True
-                                    End If
-                                End If
+                            If afcFiles.GetUpperBound(0) = 0 Then
+                                AskToStop(ex, "Do you wish to stop running the calculation for the current lookup?", Errored)
+                            Else
+                                AskToStop(ex, "Do you wish to stop running the calculation series for the current lookup?" & ControlChars.CrLf & "in calculation '" & afcFiles(S).DisplayName & "'", Errored)
                             End If
                         End Try
 
@@ -122,13 +109,7 @@ Friend Class ThreadCalc
                     Next
                 End If
             Catch ex As Exception
-                If Not Errored Then
-                    If Plugin.MessageboxShow(ex.Message & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to stop running the calculation for the current lookup?", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-                        Plugin.OperationCancelled = True
-                    Else
-                        Errored = True
-                    End If
-                End If
+                AskToStop(ex, "Do you wish to stop running the calculation for the current lookup?", Errored)
             End Try
             ' With c = 4, the bar shows 50 after the second record. An empty list never
             ' reaches this division.
@@ -139,13 +120,7 @@ Friend Class ThreadCalc
             Try
                 RecordList(i).Update()
             Catch ex As Exception
-                If Not Errored Then
-                    If Plugin.MessageboxShow(ex.Message & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to stop running the calculation for the current lookup?", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-                        Plugin.OperationCancelled = True
-                    Else
-                        Errored = True
-                    End If
-                End If
+                AskToStop(ex, "Do you wish to stop running the calculation for the current lookup?", Errored)
             End Try
 
             If Plugin.OperationCancelled Then Exit For
@@ -156,5 +131,18 @@ Friend Class ThreadCalc
         Catch ex As Exception
         End Try
         frm.ProcessCalculations(frmProgressBar.TargetType.CurrentRecord)
+    End Sub
+
+    ''' <summary>
+    ''' Only the first error prompts. Yes sets the cancel flag, and the loop stops after the
+    ''' current record; No makes later errors silent.
+    ''' </summary>
+    Private Sub AskToStop(ByVal ex As Exception, ByVal Question As String, ByRef Errored As Boolean)
+        If Errored Then Return
+        If Plugin.MessageboxShow(ex.Message & ControlChars.CrLf & ControlChars.CrLf & Question, MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
+            Plugin.OperationCancelled = True
+        Else
+            Errored = True
+        End If
     End Sub
 End Class

@@ -142,44 +142,37 @@ Friend Class frmCalc
                 Case Common.CurrentView.ViewType.ContactDetail
                     Plugin.cCurrentContact = Plugin.ACTAPPL.ApplicationState.CurrentContact ' Get current record
                     Process_Calcs(Plugin.cCurrentContact, _iTarget, _File, True)   ' Process calculations
-                    ' Reads _iTarget rather than the constructor value, because Process_Calcs may
-                    ' have replaced NA or PromptMe.
-                    If _iTarget = Target.CurrentRecord Then                 ' close the window
-                        Me.Close()
-                    Else
-                        Me.ProgressBar1.Value = 100
-                        Me.lblMessage.Text = Me.Total & " contacts processed out of " & Me.Total
-                        Me.btnClose.Text = "Close"
-                        Me.Cursor = Cursors.Default
-                    End If
+                    CloseOrShowDone()
 
                 Case Common.CurrentView.ViewType.GroupDetail
                     Plugin.cCurrentGroup = Plugin.ACTAPPL.ApplicationState.CurrentGroup   ' Get current record
                     Process_Calcs(Plugin.cCurrentGroup, _iTarget, _File, True)     ' Process calculations
-                    If _iTarget = Target.CurrentRecord Then                 ' close the window
-                        Me.Close()
-                    Else
-                        Me.ProgressBar1.Value = 100
-                        Me.lblMessage.Text = Me.Total & " contacts processed out of " & Me.Total
-                        Me.btnClose.Text = "Close"
-                        Me.Cursor = Cursors.Default
-                    End If
+                    CloseOrShowDone()
 
                 Case Common.CurrentView.ViewType.CompanyDetail
                     Plugin.cCurrentCompany = Plugin.ACTAPPL.ApplicationState.CurrentCompany
                     Process_Calcs(Plugin.cCurrentCompany, _iTarget, _File, True)
-                    If _iTarget = Target.CurrentRecord Then
-                        Me.Close()
-                    Else
-                        Me.ProgressBar1.Value = 100
-                        Me.lblMessage.Text = Me.Total & " contacts processed out of " & Me.Total
-                        Me.btnClose.Text = "Close"
-                        Me.Cursor = Cursors.Default
-                    End If
+                    CloseOrShowDone()
 
             End Select
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' The current record alone closes the window; a list leaves it open with the count done.
+    ''' Reads _iTarget rather than the constructor value, because Process_Calcs may have
+    ''' replaced NA or PromptMe.
+    ''' </summary>
+    Private Sub CloseOrShowDone()
+        If _iTarget = Target.CurrentRecord Then
+            Me.Close()
+        Else
+            Me.ProgressBar1.Value = 100
+            Me.lblMessage.Text = Me.Total & " contacts processed out of " & Me.Total
+            Me.btnClose.Text = "Close"
+            Me.Cursor = Cursors.Default
+        End If
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
@@ -259,11 +252,7 @@ Friend Class frmCalc
 
                 ' Record.ID must not be Nothing; the thread defers its updates for this record
                 ' until the end. Only a contact record can match a contact in the list.
-                If TypeOf Record Is Act.Framework.Contacts.Contact Then
-                    LaunchCalcContactThread(cl, Record.ID.ToString)
-                Else
-                    LaunchCalcContactThread(cl, String.Empty)
-                End If
+                LaunchCalcContactThread(cl, If(TypeOf Record Is Act.Framework.Contacts.Contact, Record.ID.ToString, String.Empty))
         End Select
 
     End Sub
