@@ -64,19 +64,12 @@ Public Class Update
             downloadURL = m.Groups("match").Value
         End If
         ' determines OBSOLETE STATUS
-        If IsNewer(NewestVersion, _curVersion) Then
+        Dim newest As Version = Nothing, current As Version = Nothing
+        If If(Version.TryParse(NewestVersion, newest) AndAlso Version.TryParse(_curVersion, current), newest > current, NewestVersion > _curVersion) Then
             Return UpdateStatus.Obsolete
         Else
             Return UpdateStatus.UpToDate
         End If
-    End Function
-
-    Private Function IsNewer(ByVal newest As String, ByVal current As String) As Boolean
-        Try
-            Return New Version(newest) > New Version(current)
-        Catch
-            Return newest > current
-        End Try
     End Function
 
 

@@ -85,7 +85,8 @@ Public Class Update
             downloadURL = m.Groups("match").Value
         End If
 
-        If IsNewer(NewestVersion, _curVersion) Then
+        Dim newest As Version = Nothing, current As Version = Nothing
+        If If(Version.TryParse(NewestVersion, newest) AndAlso Version.TryParse(_curVersion, current), newest > current, NewestVersion > _curVersion) Then
 
             Return UpdateStatus.Obsolete
 
@@ -96,14 +97,6 @@ Public Class Update
         End If
 
 
-    End Function
-
-    Private Function IsNewer(ByVal newest As String, ByVal current As String) As Boolean
-        Try
-            Return New Version(newest) > New Version(current)
-        Catch
-            Return newest > current
-        End Try
     End Function
 
     ReadOnly Property GetUpdateStatus() As UpdateStatus
