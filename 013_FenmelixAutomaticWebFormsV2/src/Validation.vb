@@ -29,7 +29,7 @@ Public Class Validation
                     Catch ex As Exception
 
                     End Try
-                Case ACTExpo.ACTFunctions.TableType.MeetingAndCall
+                Case ACTExpo.ACTFunctions.TableType.Group
                     Try
                         fldValidation = Plugin.ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor(fis.Data.ValidationURLField, FieldNameType.DBFieldName)
                     Catch ex As Exception
