@@ -166,8 +166,9 @@ Partial Public Class frmAddEditFormBasicDetails
 
             ' A form with a style gets a modal warning before the dialog finishes loading.
             If _currentForm.StyleID <> String.Empty Then
-                Dim frm As New frmWarningChanges
-                frm.ShowDialog()
+                Using frm As New frmWarningChanges
+                    frm.ShowDialog()
+                End Using
             End If
 
         End If
