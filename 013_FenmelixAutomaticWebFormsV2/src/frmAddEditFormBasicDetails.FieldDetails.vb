@@ -162,7 +162,7 @@ Partial Class frmAddEditFormBasicDetails
                     FieldItem.DisplayName = String.Format("Activity{0}{1}", " | ", Plugin.ACTIVITY_ALARM)
                     FieldItem.FieldType = AutoForms.TypeOfField.DropdownLimitedToList_Text
                     ' Fixed list, because these items have no ACT pick list to read from.
-                    FieldItem.DropdownItems = "No alam~0 minutes~5 minutes~10 minutes~15 minutes~30 minutes~1 hour~1 day~5 days~30days"
+                    FieldItem.DropdownItems = "No alarm~0 minutes~5 minutes~10 minutes~15 minutes~30 minutes~1 hour~1 day~5 days~30 days"
                     Me.GetGridParameters(FieldItem, i)
                     Me.tempFormItems.Add(FieldItem)
 
@@ -443,8 +443,8 @@ Partial Class frmAddEditFormBasicDetails
             Next
         End If
 
-        'Sort the items unless this is a text pick list.
-        If Not realPL.Type = PickListType.Text Then
+        'Sort the item values unless this is a text pick list. Descriptions are handled above.
+        If Not showDescriptions AndAlso Not realPL.Type = PickListType.Text Then
             l.Sort()
         End If
 
