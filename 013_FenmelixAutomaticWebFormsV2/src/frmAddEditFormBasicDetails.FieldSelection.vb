@@ -429,7 +429,7 @@ Partial Public Class frmAddEditFormBasicDetails
 
                 For counter As Integer = 0 To cboHiddenFields.Items.Count - 1
 
-                    If Not TypeOf cboHiddenFields.Items(counter) Is Act.Framework.ComponentModel.DBFieldDescriptor OrElse
+                    If Not TypeOf cboHiddenFields.Items(counter) Is MultiTableField OrElse
                     (TypeOf cboHiddenFields.Items(counter) Is MultiTableField AndAlso
                     Not displayNamesAlreadyAdded.Contains(DirectCast(cboHiddenFields.Items(counter), MultiTableField).DisplayName)) Then
 
@@ -513,6 +513,7 @@ Partial Public Class frmAddEditFormBasicDetails
             ' DropDown style lets the user type a default value that is not in the picklist.
             cbo.DropDownStyle = ComboBoxStyle.DropDown
 
+            RemoveHandler cbo.Validating, AddressOf cboDefaultValue_Validating
             AddHandler cbo.Validating, AddressOf cboDefaultValue_Validating
 
         End If
