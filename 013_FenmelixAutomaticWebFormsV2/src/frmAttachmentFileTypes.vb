@@ -73,7 +73,7 @@ Public Class frmAttachmentFileTypes
             PartiallyClear = Trim(PartiallyClear)
 
             If PartiallyClear <> String.Empty Then
-                Dim Parts As String() = Split(PartiallyClear, " ")
+                Dim Parts As String() = PartiallyClear.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                 Dim Dudes As New List(Of String)
                 For Each Part In Parts : Dudes.Add(Trim(Part)) : Next
 
