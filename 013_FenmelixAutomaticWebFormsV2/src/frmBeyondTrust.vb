@@ -172,7 +172,7 @@ Public Class frmBeyondTrust
             ' is chosen, the Imported and Abandoned fields become required.
             If Not (cboImportRepRepresentativeField.SelectedItem Is Nothing OrElse TypeOf (cboImportRepRepresentativeField.SelectedItem) Is String) OrElse IsAnswerFieldSelected() Then
 
-                If cboImportRepImportedField.SelectedItem Is Nothing Then
+                If cboImportRepImportedField.SelectedItem Is Nothing OrElse TypeOf (cboImportRepImportedField.SelectedItem) Is String Then
                     MessageBox.Show("You need to select an 'Imported' field!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     cboImportRepImportedField.Focus()
                     Me.TabControl1.SelectedTab = Me.TabPage3
@@ -180,7 +180,7 @@ Public Class frmBeyondTrust
                     ' needs fixing.
                     Return
 
-                ElseIf cboImportRepAbandonedField.SelectedItem Is Nothing Then
+                ElseIf cboImportRepAbandonedField.SelectedItem Is Nothing OrElse TypeOf (cboImportRepAbandonedField.SelectedItem) Is String Then
                     MessageBox.Show("You need to select an 'Abandoned' field!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     cboImportRepAbandonedField.Focus()
                     Me.TabControl1.SelectedTab = Me.TabPage3
