@@ -249,6 +249,8 @@ Public Class frmConvertFromV1
             End If
         Catch ex As Exception
             MessageBox.Show(String.Format("Error saving the new form: {0}", ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' A form the service added is still returned, so the main window lists it.
+            If newForm Is Nothing OrElse newForm.ID = String.Empty Then Return Nothing
         End Try
 
         Return newForm
