@@ -127,8 +127,8 @@ Public Class frmDetailsAndMergeOptions
                         ' UpdateRecord writes the whole name in one field.
                         If d.name = FIRSTNAME_REALFIELDNAME OrElse d.name = LASTNAME_REALFIELDNAME Then
                             If fullNameAdded = False Then
-                                d = ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor(FULLNAME_REALFIELDNAME, True)
                                 Dim fullname As String = GetFullContactNameToImport(_afr.FieldSchema.Data, resultData)
+                                d = ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor(FULLNAME_REALFIELDNAME, True)
                                 lvi.SubItems.Add(fullname)
                                 lvi.SubItems(1).Text = "Contact"
                                 ' After this, resultData(i) holds the composed name. UpdateRecord
@@ -283,7 +283,7 @@ Public Class frmDetailsAndMergeOptions
                                 Case TableType.Opportunity
                                     relationData = New ListViewItem("")
                                     relationData.SubItems.Add("Associated Groups")
-                                    relationData.SubItems.Add(String.Format("{0}", groups(0).Name))
+                                    relationData.SubItems.Add(String.Format("+{0}", groups(0).Name))
                                     Dim groupList As Act.Framework.Groups.GroupList = CType(_record, Act.Framework.Opportunities.Opportunity).GetGroups(Nothing)
                                     If groupList.Count = 0 Then
                                         relationData.SubItems.Add("None")
@@ -396,14 +396,16 @@ Public Class frmDetailsAndMergeOptions
 
         For i As Integer = 0 To schemaData.Count - 1
             If schemaData(i).DisplayName = FIRSTNAME_PREFIX Then
-                ' Value.ToString throws when a matched field has no value. Inside frmMerge_Load
-                ' that exception is caught by the surrounding Try, so no full name is set.
-                prefix = resultData(i).Value.ToString
+                ' A prefix or suffix with no value gives an empty string. For first and last
+                ' names, Value.ToString throws when a matched field has no value. Inside
+                ' frmMerge_Load that exception is caught by the surrounding Try, so no full name
+                ' is set.
+                prefix = Convert.ToString(resultData(i).Value)
                 If prefix <> String.Empty Then
                     prefix = String.Format("{0} ", prefix)
                 End If
             ElseIf schemaData(i).DisplayName = LASTNAME_SUFFIX Then
-                suffix = resultData(i).Value.ToString
+                suffix = Convert.ToString(resultData(i).Value)
                 If suffix <> String.Empty Then
                     suffix = String.Format(" {0}", suffix)
                 End If
