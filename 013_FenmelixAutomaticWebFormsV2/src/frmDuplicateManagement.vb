@@ -339,6 +339,7 @@ Public Class frmDuplicateManagement
         btnCompare.Enabled = lvwDuplicates.SelectedItems.Count = 1
         mnuUpdateWithResult.Enabled = lvwDuplicates.SelectedItems.Count = 1
         btnUpdateWithResult.Enabled = lvwDuplicates.SelectedItems.Count = 1
+        lvwDuplicates_MouseDown(Nothing, Nothing)
     End Sub
 
     ''' <summary>
