@@ -178,14 +178,27 @@ Public Class frmEditLayout
 	''' for the span. Cancelling keeps the user in the cell.
 	''' </summary>
 	Private Sub dg_CellValidating(sender As System.Object, e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dg.CellValidating
+		Dim value As Integer
 		If e.ColumnIndex = dg.Columns("ColumnSpan").Index Then
-			If CInt(e.FormattedValue) > 12 Then
+			If Not Integer.TryParse(Convert.ToString(e.FormattedValue), value) Then
+				MessageBox.Show("The span value must be a whole number!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+				e.Cancel = True
+			ElseIf value > 12 Then
 				MessageBox.Show("The span value cannot exceed 12!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+				e.Cancel = True
+			ElseIf value < 1 Then
+				MessageBox.Show("The span value must be at least 1!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 				e.Cancel = True
 			End If
 		ElseIf e.ColumnIndex = dg.Columns("ColumnOffset").Index Then
-			If CInt(e.FormattedValue) > 11 Then
+			If Not Integer.TryParse(Convert.ToString(e.FormattedValue), value) Then
+				MessageBox.Show("The offset value must be a whole number!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+				e.Cancel = True
+			ElseIf value > 11 Then
 				MessageBox.Show("The offset value cannot exceed 11!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+				e.Cancel = True
+			ElseIf value < 0 Then
+				MessageBox.Show("The offset value cannot be negative!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 				e.Cancel = True
 			End If
 		End If
