@@ -378,7 +378,7 @@ Partial Public Class frmImportSettings
             cboLeadTimes.Items.Add(alarmTime)
             alarmTime = New Act.UI.AlarmTime(CType(7200, Act.Framework.Activities.SchedulingPrefsTime), "5 days")
             cboLeadTimes.Items.Add(alarmTime)
-            alarmTime = New Act.UI.AlarmTime(CType(42000, Act.Framework.Activities.SchedulingPrefsTime), "30 days")
+            alarmTime = New Act.UI.AlarmTime(CType(43200, Act.Framework.Activities.SchedulingPrefsTime), "30 days")
             cboLeadTimes.Items.Add(alarmTime)
             cboLeadTimes.SelectedIndex = 0
 
@@ -479,7 +479,8 @@ Partial Public Class frmImportSettings
                             cboActivityMinutes.Text = Format(atDefault.Time.Minute, "00")
                         End If
                         For Each atFor As Act.UI.AlarmTime In cboLeadTimes.Items
-                            If atFor.Minutes = atDefault.LeadMinutes Then
+                            ' Settings saved before 30 days was 43200 minutes hold 42000 for it.
+                            If atFor.Minutes = atDefault.LeadMinutes OrElse (atFor.Minutes = 43200 AndAlso atDefault.LeadMinutes = 42000) Then
                                 cboLeadTimes.SelectedItem = atFor
                                 Exit For
                             End If
