@@ -63,7 +63,7 @@ Public Class frmMultipleDatabases
             Return
         End If
         Dim orichk As AutoForms.AutoFormV2 = lstForms.SelectedItem
-        Dim fr As New frmChangeDatabaseName
+        Using fr As New frmChangeDatabaseName
         For Each it As String In cboDatabases.Items
             fr.cboDatabaseNames.Items.Add(it)
         Next
@@ -88,6 +88,7 @@ Public Class frmMultipleDatabases
                 End If
             End If
         End If
+        End Using
     End Sub
 
     Private Sub lstForms_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles lstForms.MouseDoubleClick
