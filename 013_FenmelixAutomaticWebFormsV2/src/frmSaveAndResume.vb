@@ -146,9 +146,10 @@ Public Class frmSaveAndResume
     End Sub
 
     Private Sub btnHTMLExplanation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHTMLExplanation.Click
-        Dim dlg As New frmHTMLEditor(txtExplanations.Text, "Edit Save Explanations")
-        If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            txtExplanations.Text = dlg.ReturnedText
-        End If
+        Using dlg As New frmHTMLEditor(txtExplanations.Text, "Edit Save Explanations")
+            If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                txtExplanations.Text = dlg.ReturnedText
+            End If
+        End Using
     End Sub
 End Class
