@@ -41,14 +41,15 @@ Public Class frmStripeMultipleProductList
 #Region "Form Code"
 
     ''' <summary>
-    ''' The dictionary is left as Nothing when it cannot be built from the incoming list.
-    ''' GetProductId checks for that case, so the grid then opens with empty price IDs.
+    ''' The dictionary starts empty when it cannot be built from the incoming list.
+    ''' GetProductId then finds no entries, so the grid opens with empty price IDs.
     ''' </summary>
     Private Sub frmStripeMultipleProductsSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             dic = New StripeProductDictionary(_currentProductList)
         Catch ex As Exception
-            ' Ignore
+            ' Start from an empty dictionary
+            dic = New StripeProductDictionary(New List(Of StripeProduct))
         End Try
         PopulateComboBoxes()
     End Sub
@@ -84,6 +85,8 @@ Public Class frmStripeMultipleProductList
             Dim result As DialogResult = MessageBox.Show("You've made changes to this field settings. Do you want to save them? If you click No, changes will be lost.", Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             If result = System.Windows.Forms.DialogResult.Yes Then
                 Save(currentField)
+            Else
+                isDirty = False
             End If
         End If
         currentField = CType(cboProductsFields.SelectedItem, FieldDetailsAndSchema)
