@@ -74,10 +74,10 @@ Public Class frmStyleOptions
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         'remember check states 
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_GENERAL_ON, chkGeneral.Checked, ApplicationSettings.Location.Either)
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_COLORS_ON, chkColors.Checked, ApplicationSettings.Location.Either)
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_FONTS_ON, chkFonts.Checked, ApplicationSettings.Location.Either)
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_ROUNDCORNERS_ON, chkRoundCorners.Checked, ApplicationSettings.Location.Either)
+        If chkGeneral.Enabled Then Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_GENERAL_ON, chkGeneral.Checked, ApplicationSettings.Location.Either)
+        If chkColors.Enabled Then Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_COLORS_ON, chkColors.Checked, ApplicationSettings.Location.Either)
+        If chkFonts.Enabled Then Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_FONTS_ON, chkFonts.Checked, ApplicationSettings.Location.Either)
+        If chkRoundCorners.Enabled Then Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_ROUNDCORNERS_ON, chkRoundCorners.Checked, ApplicationSettings.Location.Either)
 
         ' Sections are added in enum order, and callers read this list once the dialog returns OK.
         If chkGeneral.Checked Then
