@@ -23,7 +23,8 @@ Public Class frmfacebookPixels
         Try
             trackingData = Plugin.ServiceClient.GetFormTrackingData(_currentForm.ID, Plugin.CustomerUser.APIKey)
         Catch ex As Exception
-
+            MessageBox.Show("Unable to load the tracking data from the AutomaticWebForms.com server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            btnOK.Enabled = False
         End Try
 
         If trackingData IsNot Nothing AndAlso trackingData.FacebookPixel IsNot Nothing Then
@@ -57,7 +58,7 @@ Public Class frmfacebookPixels
         details.MainPage = txtPixelMainPage.Text
         details.ThankYouPage = txtPixelThankYou.Text
 
-        ' trackingData is still Nothing when the load found no record or the load call threw, so
+        ' trackingData is still Nothing when the load found no record or an earlier add failed, so
         ' an add is sent instead of an update.
         If trackingData Is Nothing Then
             trackingData = New TrackingData
@@ -70,6 +71,7 @@ Public Class frmfacebookPixels
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
                 MessageBox.Show("Unable to save your changes on the AutomaticWebForms.com server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                trackingData = Nothing
             End If
         Else
             ' Only the pixel part is replaced. Other tracking data loaded at open is sent back
