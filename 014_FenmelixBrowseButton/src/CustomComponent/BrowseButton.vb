@@ -71,7 +71,7 @@ Namespace CustomComponent
       If CurrentStatus = Status.NotChecked Then CurrentStatus = GetStatus()
       If CurrentStatus = Status.OK Then
         ' With no record or no current row, no dialog opens and nothing is written.
-        If Manager.Count > 0 And Manager.Position > -1 Then
+        If Not Manager Is Nothing AndAlso (Manager.Count > 0 And Manager.Position > -1) Then
           Select Case LayoutType
             Case LayoutType.Contact
               Dim c As Contact = CType(Manager.Current, Contact)
