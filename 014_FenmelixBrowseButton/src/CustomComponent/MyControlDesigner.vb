@@ -63,6 +63,7 @@ Public Class MyControlDesigner
             Dim frmLayout As New frmChooseLayoutType
             frmLayout.ShowDialog()
             tcEx.LayoutType = frmLayout.Returned
+            frmLayout.Dispose()
         End If
 
 
@@ -92,6 +93,7 @@ Public Class MyControlDesigner
                     tcLst.GroupFieldDescriptor = CType(oField.ReturnedField, GroupFieldDescriptor)
             End Select
         End If
+        oField.Dispose()
 
         ' Runs whether or not a field was chosen, so the framework instance opened above is always
         ' logged off unless an exception occurs first.
@@ -111,6 +113,7 @@ Public Class MyControlDesigner
     End Property
     Private Sub PickFolder(ByVal sender As Object, ByVal e As EventArgs)
         Dim tcEx As BrowseButton = CType(Me.Control, BrowseButton)
+        If FolderBrowserDialog1 IsNot Nothing Then FolderBrowserDialog1.Dispose()
         FolderBrowserDialog1 = New FolderBrowserDialog
 
         If Not (tcEx.DefaultFolder = "") Then
