@@ -290,6 +290,7 @@ Public Class ButtonCheckBox : Inherits ToggleButton
             Me.Controls.Remove(Me.Panel1)
             Me.Controls.Remove(Me.rbOnReel)
             Me.Controls.Remove(Me.rbOffReel)
+            If Me.Panel1 Is Nothing = False Then Me.Panel1.Dispose()
         Catch
 
         End Try
