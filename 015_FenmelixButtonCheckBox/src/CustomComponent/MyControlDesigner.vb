@@ -87,6 +87,7 @@ Namespace CustomComponent
                 Dim frm As New frmChooseLayoutType
                 frm.ShowDialog()
                 myControl.LayoutType = frm.Returned
+                frm.Dispose()
             End If
             frmF = New FrmFields(myControl.LayoutType)
             If sDatabasePath = "" Then
@@ -111,6 +112,7 @@ Namespace CustomComponent
 
             End If
 
+            frmF.Dispose()
             ACTFM.LogOff()
             ACTFM = Nothing
         End Sub
