@@ -304,6 +304,7 @@ Friend Class Command
     Public Property ShouldShowIcon(ByVal view As CurrentView.ViewType) As Boolean
         Get
             Key = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application\Integrate")
+            Try
             Select Case view
                 Case CurrentView.ViewType.Calendar
                     Return Key.GetValue("ToolbarCalendar", "0") = "-1"
@@ -328,6 +329,9 @@ Friend Class Command
                 Case Else
                     Return False
             End Select
+            Finally
+                Key.Close()
+            End Try
 
         End Get
         Set(ByVal value As Boolean)
