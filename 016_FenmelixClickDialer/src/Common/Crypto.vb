@@ -12,39 +12,45 @@ Friend Class Crypto
 
   Public Sub EncryptFile(ByVal PlainFilePath As String, ByVal EncryptedFilePath As String)
     Dim ITransform As ICryptoTransform = mProvider.CreateEncryptor()
-    Dim Writer As CryptoStream
+    Dim Writer As CryptoStream = Nothing
     Dim b As Byte
     Dim Reader As New BinaryReader(File.OpenRead(PlainFilePath))
-    Dim OutFile As FileStream = File.OpenWrite(EncryptedFilePath)
-    Writer = New CryptoStream(OutFile, ITransform, CryptoStreamMode.Write)
     Try
+      Dim OutFile As FileStream = File.Create(EncryptedFilePath)
+      Writer = New CryptoStream(OutFile, ITransform, CryptoStreamMode.Write)
       While True
         b = Reader.ReadByte()
         Writer.WriteByte(b)
       End While
-    Catch
+    Catch ex As EndOfStreamException
       Writer.FlushFinalBlock()
       Writer.Flush()
+    Finally
+      Reader.Close()
+      If Writer IsNot Nothing Then Writer.Close()
     End Try
-    Writer.Close()
-    Reader.Close()
   End Sub
 
   Public Sub DecryptFile(ByVal EncryptedFilePath As String, ByVal DecryptedFilePath As String)
     Dim ITransform As ICryptoTransform = mProvider.CreateDecryptor()
     Dim Reader As New BinaryReader(New CryptoStream(File.OpenRead(EncryptedFilePath), ITransform, CryptoStreamMode.Read))
-    Dim Writer As New BinaryWriter(File.OpenWrite(DecryptedFilePath))
+    Dim Writer As BinaryWriter = Nothing
     Dim b As Byte
     Try
+      Writer = New BinaryWriter(File.Create(DecryptedFilePath))
       While True
         b = Reader.ReadByte()
         Writer.Write(b)
       End While
-    Catch
+    Catch ex As EndOfStreamException
       Writer.Flush()
+    Finally
+      Try
+        If Writer IsNot Nothing Then Writer.Close()
+      Finally
+        Reader.Close()
+      End Try
     End Try
-    Writer.Close()
-    Reader.Close()
 
   End Sub
 
