@@ -11,6 +11,8 @@ Public Class Scan
     ''' </summary>
     Public Shared Function ControlsByName(ByVal Name As String, ByVal topControl As Control) As List(Of Object)
         Dim FoundControls As New List(Of Object)
+        ' A pattern that Found refuses throws here, not in the per-child search, which ignores errors.
+        Found(Name, String.Empty)
         FieldCtrlsByName(Name, topControl, FoundControls)
         If FoundControls.Count = 0 Then
             Return Nothing
