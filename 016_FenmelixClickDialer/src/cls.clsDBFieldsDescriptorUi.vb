@@ -38,7 +38,7 @@ Public Class clsDBFieldDescriptorEx
 
   Public ReadOnly Property DisplayName() As String
     Get
-      Dim sRet As String
+      Dim sRet As String = _FieldDesc.DisplayName
       Select Case _FieldDesc.DisplayName
         'Displayname == RecordManager
         Case "RecordManager"
