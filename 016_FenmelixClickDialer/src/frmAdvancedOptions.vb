@@ -22,17 +22,19 @@ Public Class frmAdvancedOptions
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If chkAllUsers.Checked Then
             newAppSettingsLocation = ApplicationSettings.Location.CurrentMachine
-            ' Deleting the per-user gap doubles as an access check. If it fails, the preferences
-            ' stay with the current user and nothing else is removed.
-            If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.BUTTON_GAP, _
-                                                                      ApplicationSettings.Location.CurrentUser) Then
-                ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.CurrentUser, Plugin.ThisAddon, _
+            ' Writing the stored gap to All Users doubles as an access check. If it fails, the preferences
+            ' stay with the current user and nothing is removed.
+            If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.BUTTON_GAP, _
+                                                                   Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.BUTTON_GAP, ApplicationSettings.Location.CurrentMachine), _
+                                                                   ApplicationSettings.Location.CurrentMachine) Then
+                ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.CurrentMachine, Plugin.ThisAddon, _
                                                                    "Can't change the preferences from Current User to All Users.")
                 newAppSettingsLocation = ApplicationSettings.Location.CurrentUser
             Else
                 newAppSettingsLocation = ApplicationSettings.Location.CurrentMachine
-                ' The move to All Users succeeded, so the remaining per-user copies are removed as
-                ' well.
+                ' The move to All Users succeeded, so the per-user copies are removed.
+                Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.BUTTON_GAP, _
+                                                                   ApplicationSettings.Location.CurrentUser)
                 Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.LAYOUTSCAN_DELAY, _
                                                                    ApplicationSettings.Location.CurrentUser)
                 Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.HISTORYWINDOW_DELAY, _
