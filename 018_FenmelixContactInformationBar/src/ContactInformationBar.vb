@@ -148,6 +148,7 @@ Public Class ContactInformationBar : Implements IContactFieldBoundControl, IUpda
     ''' separator, About.
     ''' </summary>
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New ContextMenu
         mnuSep = New MenuItem
         mnuAbout = New MenuItem
@@ -289,6 +290,8 @@ Public Class ContactInformationBar : Implements IContactFieldBoundControl, IUpda
             ' ones. On the first build these fields are still Nothing.
             Me.Controls.Remove(InfoBar1)
             Me.Controls.Remove(gbBottom)
+            If InfoBar1 IsNot Nothing Then InfoBar1.Dispose()
+            If gbBottom IsNot Nothing Then gbBottom.Dispose()
         Catch ex As Exception
 
         End Try
