@@ -60,6 +60,7 @@ Namespace CustomComponent
         End Sub
 
         Private Sub SelectField(ByVal sender As Object, ByVal E As EventArgs)
+            RemoveHandler Me.Control.HandleCreated, AddressOf SelectField
             Dim control As IContactFieldBoundControl = Me.Control
             Dim frm As New FrmFields
             ' Database data is loaded only when the path is still empty, which this code treats as
