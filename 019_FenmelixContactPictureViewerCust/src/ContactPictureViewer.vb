@@ -31,6 +31,7 @@ Partial Public Class ContactPictureViewer
 
     Private sDecimal As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
     Private bSkip As Boolean
+    Private m_Shown As Image
 
     Private Enum Status
         NotChecked
@@ -228,7 +229,7 @@ Partial Public Class ContactPictureViewer
                         vImages = Nothing
                         LoadImage(-1)
                         UpdateButtons()
-                        UpdateField()
+                        If String.IsNullOrEmpty(sData) Then UpdateField()
                     End If
                 End If
             End If
@@ -273,6 +274,7 @@ Partial Public Class ContactPictureViewer
 
             Catch ex As Exception
                 ' An Error as occured
+                MsgBox(ex.Message)
             End Try
         End If
     End Sub
@@ -281,6 +283,7 @@ Partial Public Class ContactPictureViewer
 
     Private Function GetControlIndex() As String
         Dim sIndex As String = Replace(Me.Name, "New PictureViewer", "")
+        Return sIndex
     End Function
 
     Private Sub RemoveAllControls()
@@ -501,6 +504,11 @@ Partial Public Class ContactPictureViewer
             'Ignore this error
         End Try
 
+        If m_Shown IsNot Nothing Then
+            m_Shown.Dispose()
+            m_Shown = Nothing
+        End If
+
         img = New ScaleImage()
         Me.img.BackColor = Me.BackgroundColor
         Me.img.Location = New System.Drawing.Point(0, 0)
@@ -513,7 +521,10 @@ Partial Public Class ContactPictureViewer
             If vImages(Index).FullPath IsNot Nothing Then
                 Dim fI As New System.IO.FileInfo(vImages(Index).FullPath)
                 If fI.Exists = True Then
-                    Dim b As Image = Image.FromFile(vImages(Index).FullPath)
+                    Dim src As Image = Image.FromFile(vImages(Index).FullPath)
+                    Dim b As Image = New Bitmap(src)
+                    src.Dispose()
+                    m_Shown = b
                     If vImages(Index).Rotation <> 0 Then b.RotateFlip(vImages(Index).Rotation)
                     img.a = b
                     Me.img.Cursor = Cursors.Hand
@@ -597,7 +608,7 @@ Partial Public Class ContactPictureViewer
         dlgOpen = New OpenFileDialog
         With dlgOpen
             .CheckFileExists = True
-            .Filter = "All Image Files (*.bmp,*.gif,*.jpg,*.png,*.ico,*.emf,*.wmf)|*.bmp;*.gif;*.jpg;*.png;*.ico;*.emf;*.wmf)"
+            .Filter = "All Image Files (*.bmp,*.gif,*.jpg,*.png,*.ico,*.emf,*.wmf)|*.bmp;*.gif;*.jpg;*.png;*.ico;*.emf;*.wmf"
             .Multiselect = True
             .Title = "Select the picture(s) to add to your picture viewer"
             .ValidateNames = True
@@ -735,6 +746,7 @@ Partial Public Class ContactPictureViewer
 #End Region
 
     Private Sub img_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles img.Click
+        If ImageCount = 0 Then Exit Sub
         Dim c As clsImage = vImages(currentPosition - 1)
         Dim iI As New System.IO.FileInfo(c.FullPath)
 
@@ -755,9 +767,11 @@ Partial Public Class ContactPictureViewer
                 End If
                 Dim frmV As New frmView(oImage, sC, screen, GetControlIndex)
                 frmV.ShowDialog()
+                oImage.Dispose()
 
             Else
                 ' External program for viewing and printing
+                oImage.Dispose()
                 Try
                     System.Diagnostics.Process.Start(iI.FullName)
                 Catch ex As Exception
@@ -821,6 +835,7 @@ Partial Public Class ContactPictureViewer
     End Sub
 
     Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If ImageCount = 0 Then Exit Sub
         If Not txtTitle.Text = vImages(currentPosition - 1).Title Then
             vImages(currentPosition - 1).Title = txtTitle.Text
             UpdateField()
