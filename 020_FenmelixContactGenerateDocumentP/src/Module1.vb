@@ -61,6 +61,7 @@ Module Module1
         ' The status is looked up once and cached for later calls.
         If CurrentStatus = CheckStatus.Status.NotChecked Then CurrentStatus = CheckStatus.GetStatus
 
+        ReDim Lists(0)
         Dim ctrlCurrentView As Control = CType(ACTAPP.CurrentView, Control)
         If Not ctrlCurrentView Is Nothing Then
             ScanContainer(ctrlCurrentView)
@@ -70,6 +71,7 @@ Module Module1
         ' given.
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         cTemplatesPath = Key.GetValue("TemplatesPath")
+        Key.Close()
 
         'Load the lists
         LoadLists()
@@ -124,6 +126,7 @@ Module Module1
             End With
 
             'Build the context menu
+            If Not ContextMenu1 Is Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New ContextMenu
             mnuRun = New MenuItem()
             mnuSep = New MenuItem()
@@ -152,6 +155,7 @@ Module Module1
         Dim i As Int32
         Dim j As Int32
         Dim Template As Template
+        If Lists(0) Is Nothing Then Exit Sub
         For j = 0 To Lists.GetUpperBound(0)
             Lists(j).Items.Clear()
             For i = 0 To Lists(j).Templates.Count - 1
