@@ -29,6 +29,8 @@ Public Class Plugin
     ''' View and layout events are only hooked once a user has logged on.
     ''' </summary>
     Public Sub ACTAPP_AfterLogon(ByVal Sender As Object, ByVal e As System.EventArgs)
+        RemoveHandler ACTAPP.ViewLoaded, AddressOf AfterViewLoad
+        RemoveHandler ACTAPP.ApplicationState.LayoutLoaded, AddressOf OnLayoutLoaded
         AddHandler ACTAPP.ViewLoaded, AddressOf AfterViewLoad
         AddHandler ACTAPP.ApplicationState.LayoutLoaded, AddressOf OnLayoutLoaded
     End Sub
