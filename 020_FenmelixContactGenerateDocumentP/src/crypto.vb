@@ -23,7 +23,7 @@ Public Class Crypto
 
         ' Open the plaintext and create the encrypted files.
         Dim plain_reader As New BinaryReader(File.OpenRead(PlainFilePath))
-        Dim encrypted_stream As FileStream = File.OpenWrite(EncryptedFilePath)
+        Dim encrypted_stream As FileStream = File.Create(EncryptedFilePath)
 
         ' Create the encryption stream.
         Dim encrypted_writer As New CryptoStream( _
@@ -35,7 +35,7 @@ Public Class Crypto
                 nextByte = plain_reader.ReadByte
                 encrypted_writer.WriteByte(nextByte)
             Loop
-        Catch
+        Catch ex As EndOfStreamException
             encrypted_writer.FlushFinalBlock()
             encrypted_writer.Flush()
         End Try
@@ -53,14 +53,14 @@ Public Class Crypto
             CryptoStreamMode.Read)
         Dim decrypted_reader As New BinaryReader(decrypted_stream)
         Dim plain_writer As New BinaryWriter( _
-            File.OpenWrite(DecryptedFilePath))
+            File.Create(DecryptedFilePath))
 
         Try
             Do While True
                 nextByte = decrypted_reader.ReadByte
                 plain_writer.Write(nextByte)
             Loop
-        Catch
+        Catch ex As EndOfStreamException
             plain_writer.Flush()
         End Try
 
