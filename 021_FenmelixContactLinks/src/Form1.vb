@@ -57,6 +57,10 @@ Partial Public Class Form1
 
         Dim List As CompanyList = ACTAPP.ActFramework.Companies.GetCompaniesByID(Nothing, CompaniesID)
 
+        If List Is Nothing OrElse List.Count = 0 Then
+            Return
+        End If
+
         ACTAPP.UICompanyManager.ShowCompany(List(0))
 
     End Sub
