@@ -56,5 +56,9 @@ Public Class FormIntegrate
 
     End Sub
 
+    Private Sub FormIntegrate_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If KEY IsNot Nothing Then KEY.Close()
+    End Sub
+
 
 End Class
