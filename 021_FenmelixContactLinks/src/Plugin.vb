@@ -115,14 +115,17 @@ Public Class Plugin
 
 
         Catch ex As Exception
-
+            Dim f As New FormError(ex.ToString)
+            f.ShowDialog()
         End Try
 
     End Sub
     Public Sub ACTAPP_AfterLogon(ByVal Sender As Object, ByVal e As System.EventArgs)
         'Add Event Handler to the ViewLoaded event, used when Contact Detail is displayed
+        RemoveHandler ACTAPP.ViewLoaded, AddressOf AfterViewLoad
         AddHandler ACTAPP.ViewLoaded, AddressOf AfterViewLoad
 
+        RemoveHandler ACTAPP.ApplicationState.LayoutLoaded, AddressOf OnLayoutLoaded
         AddHandler ACTAPP.ApplicationState.LayoutLoaded, AddressOf OnLayoutLoaded
     End Sub
     Private Sub AfterViewLoad(ByVal Sender As Object, ByVal e As Act.UI.ViewEventArgs)
@@ -132,7 +135,8 @@ Public Class Plugin
                 LaunchIt(ACTAPP)
             End If
         Catch ex As Exception
-
+            Dim f As New FormError(ex.ToString)
+            f.ShowDialog()
         End Try
     End Sub
     Public Sub ACTAPP_BeforeDatabaseLock(ByVal obj As Object, ByVal LockInfo As Act.Framework.Database.DatabaseLockInformation)
@@ -144,6 +148,7 @@ Public Class Plugin
             ' Passing False means a missing "Current" subkey raises no error. CreateSubKey opens
             ' the app key, or creates it if absent, so the parent always exists here.
             Key.DeleteSubKey("Current", False)
+            Key.Close()
 
 
 
