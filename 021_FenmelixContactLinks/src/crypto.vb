@@ -20,7 +20,7 @@ Public Class Crypto
         ' Cree le transformateur a utiliser
         Dim ce As ICryptoTransform = mProvider.CreateEncryptor
         Dim InputStream As New BinaryReader(File.OpenRead(PlainFilePath))
-        Dim OutputStream As FileStream = File.OpenWrite(EncryptedFilePath)
+        Dim OutputStream As FileStream = File.Create(EncryptedFilePath)
 
         ' Cree le stream de sortie
         Dim CryptoStreamData As New CryptoStream(OutputStream, _
@@ -75,7 +75,7 @@ Public Class Crypto
         Dim bin As Byte = 0
 
         Dim InputStream As New BinaryReader(CryptoStreamData)
-        Dim OutputStream As New BinaryWriter(File.OpenWrite(DecryptedFilePath))
+        Dim OutputStream As New BinaryWriter(File.Create(DecryptedFilePath))
 
         ' si une exception "survient", on sort de la boucle (code casse volontairement)
         Try
