@@ -52,6 +52,7 @@ Partial Public Class frmContacts
 
         lvwColumnSorter.SortColumn = CInt(Key.GetValue("ContactSortColumn" & m_ControlIndex, 0))
         lvwColumnSorter.Order = CType(Key.GetValue("ContactSortOrder" & m_ControlIndex, SortOrder.Ascending), System.Windows.Forms.SortOrder)
+        Key.Close()
         lvwContacts.Sort()
 
         lvwContacts.Sort()
@@ -135,6 +136,7 @@ Partial Public Class frmContacts
         ' Saved as an Integer so CType on load can turn it back into a SortOrder.
         Key.SetValue("ContactSortOrder" & m_ControlIndex, CInt(lvwColumnSorter.Order))
         Key.SetValue("ContactSortColumn" & m_ControlIndex, lvwColumnSorter.SortColumn)
+        Key.Close()
     End Sub
 
     Private Sub PopulateListview(ByVal AlreadyIn As String, ByVal lvw As System.Windows.Forms.ListView)
@@ -151,15 +153,15 @@ Partial Public Class frmContacts
             For Each s In AlreadyIn.Split("|"c)
                 Dim sArray() As String
                 sArray = s.Split(vbTab.ToCharArray())
-                ' A record with fewer than four fields raises here and ends the whole loop, so
-                ' it and every later record are dropped while earlier rows stay.
+                ' A record with fewer than four fields raises here and is skipped, so later
+                ' records are still listed.
                 Try
                     ContactCodeId = sArray(0)
                     Company = sArray(1)
                     Relationship = sArray(2)
                     Contact = sArray(3)
                 Catch ex As Exception
-                    Exit For
+                    Continue For
                 End Try
                 Dim lvwItem As New System.Windows.Forms.ListViewItem(ContactCodeId)
                 If Not Company Is Nothing Then
