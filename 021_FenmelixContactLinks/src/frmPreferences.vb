@@ -46,6 +46,7 @@ Public Class frmPreferences
         ReturnedLocation = m_sOriginalLocation
 
         Key = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Application")
+        Key.Close()
     End Sub
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
@@ -80,6 +81,7 @@ Public Class frmPreferences
                     DialogResult = Windows.Forms.DialogResult.OK
                 Else
                     MessageBox.Show("This directory does not exist!", "Invalid Directory Specified", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
                 End If
 
             End If
