@@ -79,6 +79,7 @@ Public Class frmRelations
                 Reader.SetKeyValue(clsRelationshipFile.cSection, clsRelationshipFile.cFolderKey, frmPref.ReturnedLocation, False)
             End If
         End If
+        frmPref.Dispose()
     End Sub
 
 End Class
