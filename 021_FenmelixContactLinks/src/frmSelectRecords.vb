@@ -62,9 +62,10 @@ Public Class frmSelectRecords
             End If
         Else
             ' If logon fails, Load stops, so the relationship list, lvwIn and the saved widths are
-            ' not loaded, but the dialog still opens.
+            ' not loaded, and the form is closed from Activated through bClose.
             If LogonFM(Plugin.fACTdbFile, Plugin.sDatabasePath, Plugin.sCurrentUserName, Plugin.sPassword) = False Then
                 MessageBox.Show("Unable to logon to your database. Please try again later with the correct password!", Plugin.cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                bClose = True
                 Exit Sub
             End If
         End If
@@ -78,6 +79,7 @@ Public Class frmSelectRecords
         lvwIn.Columns(3).Width = CType(Key.GetValue("WidthIn3" & m_ControlIndex, 108), Integer)
         lvwOut.Columns(1).Width = CType(Key.GetValue("WidthOut1" & m_ControlIndex, 95), Integer)
         lvwOut.Columns(2).Width = CType(Key.GetValue("WidthOut2" & m_ControlIndex, 108), Integer)
+        Key.Close()
 
         lvwOut.Sorting = SortOrder.Ascending
         ' Sorting starts on column 1 (Name), because column 0 is the zero-width ID column.
@@ -128,8 +130,8 @@ Public Class frmSelectRecords
                         sCompany = ACTContacts(0).Company
                     Catch ex As Exception
                         ' A malformed entry, a missing second field or a failed contact lookup
-                        ' ends the whole loop, so no later entries are loaded.
-                        Exit For
+                        ' skips only that entry, so later entries are still loaded.
+                        Continue For
                     End Try
 
                     Item = New ListViewItem(sSplitted(0))
@@ -275,6 +277,7 @@ Public Class frmSelectRecords
         Key.SetValue("WidthIn1" & m_ControlIndex, lvwIn.Columns(1).Width)
         Key.SetValue("WidthIn2" & m_ControlIndex, lvwIn.Columns(2).Width)
         Key.SetValue("WidthIn3" & m_ControlIndex, lvwIn.Columns(3).Width)
+        Key.Close()
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
@@ -288,9 +291,11 @@ Public Class frmSelectRecords
         Select Case CType(cboFrom.SelectedIndex, ListType)
             Case ListType.CurrentLookup
                 cboList.Enabled = False
+                cboList.Items.Clear()
                 PopulatelvwOutwCurrentLookup()
             Case ListType.AllContacts
                 cboList.Enabled = False
+                cboList.Items.Clear()
                 PopulatelvwOutwAll()
             Case ListType.Groups, ListType.Companies
                 cboList.Enabled = True
@@ -397,9 +402,11 @@ Public Class frmSelectRecords
                 MoveItemOut(lvwIn.SelectedItems(0), True)
             Next
         End If
-        ' For any source other than Current Lookup, lvwOut is rebuilt from the cboList source.
-        ' After Current Lookup, the moved-back rows are kept as they are.
-        If Not cboFrom.SelectedIndex = 0 Then
+        ' For All Contacts, Groups and Companies, lvwOut is rebuilt from the chosen source.
+        ' Otherwise, the moved-back rows are kept as they are.
+        If cboFrom.SelectedIndex = 1 Then
+            PopulatelvwOutwAll()
+        ElseIf cboFrom.SelectedIndex > 1 Then
             PopulatelvwOutFromList()
         End If
         lvwOut.ResumeLayout()
@@ -437,7 +444,9 @@ Public Class frmSelectRecords
         ' The list is cleared before the rebuild so that no returned contact is filtered out of
         ' lvwOut.
         m_AlreadyIn = ""
-        If Not cboFrom.SelectedIndex = 0 Then
+        If cboFrom.SelectedIndex = 1 Then
+            PopulatelvwOutwAll()
+        ElseIf cboFrom.SelectedIndex > 1 Then
             PopulatelvwOutFromList()
         End If
         lvwIn.ResumeLayout()
