@@ -27,6 +27,7 @@ Friend Class Plugin
     Public Shared clientSecret As String = "YOUR_APP_SECRET"
     Friend Shared AppSettingsLocation As ApplicationSettings.Location
     Private _contextMenuWithSeparator As Object
+    Private _attachmentCreated As Boolean
     ''' <summary>
     ''' This is reloaded from the database's settings file after each logon.
     ''' </summary>
@@ -250,10 +251,9 @@ Friend Class Plugin
                     Catch ex As Exception
                     End Try
                 End If
-                ' True is returned whenever the upload dialog answered Yes. AttachDropboxShortcut
-                ' reports its own failures and returns nothing, so a caller cannot tell whether
-                ' the attachment was created.
-                returnValue = True
+                ' True is returned only when the upload dialog answered Yes and
+                ' AttachDropboxShortcut created the attachment. It reports its own failures.
+                returnValue = _attachmentCreated
             Else
                 MessageBox.Show("The file was added to Dropbox but we were unable to create the shortcut file to access it.", thisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
@@ -267,6 +267,7 @@ Friend Class Plugin
             ' reopens the registry key and may show the login form again, so callers that test
             ' CurrentClient and then use it can prompt twice if the first attempt failed.
             If _currentClient Is Nothing Then
+                If Key IsNot Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey(thisAddon.RegistryKey)
                 userToken = Key.GetValue("UserToken")
                 userSecret = Key.GetValue("UserSecret")
@@ -308,6 +309,7 @@ Friend Class Plugin
         Dim attachment As Act.Framework.SupplementalFiles.Attachment = Nothing
         Dim newAttachmentFileName As String
         Dim theUploadedFile As New FileInfo(uploadedFileName)
+        _attachmentCreated = False
         ' The uploaded file is used only for its name, but it must still exist locally or no
         ' attachment is created.
         If theUploadedFile.Exists Then
@@ -346,6 +348,7 @@ Friend Class Plugin
                 history.HistoryType = New Act.Framework.Histories.HistoryType(Act.Framework.Histories.SystemHistoryType.LibraryDocument)
 
                 history.Update()
+                _attachmentCreated = True
             Catch ex As Exception
                 MessageBox.Show("Unable to create the attachment!" & vbCrLf & "Error returned by Act!:" & ex.Message, thisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -448,6 +451,10 @@ Friend Class Plugin
                                 ' the remote file.
                                 If menuItemRegularRemove IsNot Nothing Then
                                     menuItemRegularRemove.Visible = False
+                                End If
+                            Else
+                                If menuItemRegularRemove IsNot Nothing Then
+                                    menuItemRegularRemove.Visible = True
                                 End If
                             End If
                         End If
@@ -652,12 +659,14 @@ Friend Class Plugin
                     If TypeOf ex Is Exceptions.DropboxException Then
                         ' A DropboxException with status code "0" is treated as no connection. The
                         ' whole removal is then abandoned, including the local one. Any other
-                        ' exception is swallowed, and the local attachment is still removed.
+                        ' exception is shown, and the removal is also abandoned.
                         If CType(ex, Exceptions.DropboxException).StatusCode = "0" Then
                             DisplayNotConnectedMessage()
                             Exit Sub
                         End If
                     End If
+                    MessageBox.Show("Unable to delete the document from Dropbox." & vbCrLf & ex.Message, thisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
                 End Try
             End If
             DeleteAttachment(dropboxFileAttachment.ActFileAttachment)
