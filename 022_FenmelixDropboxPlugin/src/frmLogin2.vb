@@ -12,6 +12,8 @@ Public Class frmLogin2
         ' Detaching here keeps any later tick from polling or showing a message once the window is
         ' closing, including via the title bar.
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
+        tmr.Enabled = False
+        tmr.Dispose()
     End Sub
 
     Private Sub frmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -20,7 +22,7 @@ Public Class frmLogin2
             _newClient = New DropNet.DropNetClient(Plugin.clientID, Plugin.clientSecret, DropNet.DropNetClient.AuthenticationMethod.OAuth1)
 
             Dim tokens = _newClient.GetToken()
-            If Not tokens Is Nothing And Not tokens.Token Is Nothing Then
+            If Not tokens Is Nothing AndAlso Not tokens.Token Is Nothing Then
                 tmr.Interval = 1000
                 AddHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
                 'get authorized url
@@ -61,6 +63,7 @@ Public Class frmLogin2
             Plugin.userSecret = userLogin.Secret
 
             'save settings
+            If Plugin.Key IsNot Nothing Then Plugin.Key.Close()
             Plugin.Key = Registry.CurrentUser.CreateSubKey(Plugin.thisAddon.RegistryKey)
             Plugin.Key.SetValue("UserToken", Plugin.userToken)
             Plugin.Key.SetValue("UserSecret", Plugin.userSecret)
