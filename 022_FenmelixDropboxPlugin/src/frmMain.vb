@@ -107,7 +107,11 @@ Public Class frmMain
                 Plugin.Initialize_DefaultUploadFolder()
                 Me.Cursor = Cursors.WaitCursor
                 lbContacting.Visible = True
-                Call LoadingPath(Plugin.DefaultUploadFolderPath)
+                If Not Plugin.DefaultUploadFolderPath = String.Empty AndAlso Not Plugin.DefaultUploadFolderPath = "/" Then
+                    Call LoadingPath(Plugin.DefaultUploadFolderPath)
+                Else
+                    txtDefaultRemoteFolderPath.Text = "Dropbox Root"
+                End If
                 folderPath = Plugin.DefaultUploadFolderPath
                 lbContacting.Visible = False
                 Me.Cursor = Cursors.Default
