@@ -72,7 +72,8 @@ Public Class frmRemoteFileProperties
             Dim datest As DateTime = DateTime.Parse(CStr(currentFile.ModifiedDate), Nothing, DateTimeStyles.RoundtripKind)
             lbUpdated.Text = String.Format("{0} {1}", datest.ToShortDateString, datest.ToShortTimeString)
             ' Removes "/Name" from the path, e.g. "/Docs/a.txt" with Name "a.txt" gives "/Docs".
-            lbFolder.Text = IIf(_URLFile.RemotePath = "/", "Root", _URLFile.RemotePath.Replace(String.Format("/{0}", currentFile.Name), ""))
+            Dim folder As String = _URLFile.RemotePath.Replace(String.Format("/{0}", currentFile.Name), "")
+            lbFolder.Text = IIf(_URLFile.RemotePath = "/" OrElse folder = "", "Root", folder)
         Else
             ' File was not found - set some info anyway
             txtName.Text = "File Not Found in Dropbox."
@@ -89,7 +90,7 @@ Public Class frmRemoteFileProperties
         lbFileSize.Visible = True
         lbFolder.Visible = True
         LinkLabel1.Visible = True
-        btnCopyLink.Visible = currentFile IsNot Nothing AndAlso Not currentFile.Name Is Nothing
+        btnCopyLink.Visible = currentFile IsNot Nothing AndAlso Not currentFile.Is_Deleted AndAlso Not currentFile.Name Is Nothing
         lbUpdated.Visible = True
 
         Me.Cursor = Cursors.Default
