@@ -77,6 +77,7 @@ Namespace CustomComponent
                 Dim myForm As New frmChooseLayoutType
                 myForm.ShowDialog()
                 Eboard1.LayoutType = myForm.Returned
+                myForm.Dispose()
             End If
 
             ' The field list is built for the same layout type that the Select Case below uses for
@@ -102,6 +103,7 @@ Namespace CustomComponent
                         myControl.GroupFieldDescriptor = CType(MyField.ReturnedField, GroupFieldDescriptor)
                 End Select
             End If
+            MyField.Dispose()
             ACTFM.LogOff()
             ACTFM = Nothing
         End Sub
