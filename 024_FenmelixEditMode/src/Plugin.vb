@@ -72,6 +72,10 @@ Class Plugin
             ' and continue only if the trial prompt returns Yes.
             ThisAddon.IsCurrentlyRegistered = ThisAddon.RegistrationInfo.Registered
 
+            RemoveHandler ACTAPPL.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
+            RemoveHandler ACTAPPL.CurrentContactChanged, AddressOf ACTAPP_RecordChanged
+            RemoveHandler ACTAPPL.CurrentCompanyChanged, AddressOf ACTAPP_RecordChanged
+            RemoveHandler ACTAPPL.CurrentGroupChanged, AddressOf ACTAPP_RecordChanged
             AddHandler ACTAPPL.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
             AddHandler ACTAPPL.CurrentContactChanged, AddressOf ACTAPP_RecordChanged
             AddHandler ACTAPPL.CurrentCompanyChanged, AddressOf ACTAPP_RecordChanged
@@ -142,12 +146,12 @@ Class Plugin
     End Sub
     'Si algo se repinta bloqueamos los campos
     Private Sub Timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer.Tick
-        ' The rescan always uses Disable, whatever bEnabled holds, so any repaint of the detail
-        ' panel ends in locked mode.
+        ' The rescan always locks, whatever bEnabled holds, so any repaint of the detail panel
+        ' ends in locked mode; from unlock mode it goes through Lock, which swaps the icons too.
         bRun = False
         'Bloqueo en modo lock
         Timer.Enabled = False
-        LayoutScan.Scan(AddressOf Disable)
+        If bEnabled Then Lock(Nothing) Else LayoutScan.Scan(AddressOf Disable)
     End Sub
 
     Public Sub ShowInterface(ByVal text As String)
@@ -271,6 +275,7 @@ Class Plugin
                     ' again if something re-enables them while locked.
                     If ctrl.Name = "" Then
                         ctrl.Enabled = False
+                        RemoveHandler ctrl.EnabledChanged, AddressOf test
                         AddHandler ctrl.EnabledChanged, AddressOf test
                     End If
                 End If
@@ -336,8 +341,8 @@ Class Plugin
                     End With
                 End If
             ElseIf TypeOf ctrl Is Button Then
-                ' Only this named button is re-enabled and unhooked from test.
-                If ctrl.Name = "ButtonDetailGoWebPage" Then
+                ' This named button and the unnamed buttons are re-enabled and unhooked from test.
+                If ctrl.Name = "ButtonDetailGoWebPage" OrElse ctrl.Name = "" Then
                     ctrl.Enabled = True
                     RemoveHandler ctrl.EnabledChanged, AddressOf test
                 End If
