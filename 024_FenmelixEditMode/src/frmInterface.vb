@@ -51,6 +51,8 @@ Public Class frmInterface
                     Try
                         Process.Start(cu.DownloadURL)
                     Catch exc As Exception
+                        MessageBox.Show("Unable to open the download page. Please try again later.", "Check for update", _
+                                        MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
                 End If
         End Select
