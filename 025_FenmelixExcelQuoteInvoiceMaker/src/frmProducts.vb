@@ -92,7 +92,9 @@ Friend Class frmProducts
             Me.lvwProducts.Sort()
             Me.lvwProducts.ListViewItemSorter = Nothing
         End If
-        Me.lvwProducts.Items.Item(SelectedIndex).Selected = True
+        If SelectedIndex < Me.lvwProducts.Items.Count Then
+            Me.lvwProducts.Items.Item(SelectedIndex).Selected = True
+        End If
 
     End Sub
 
@@ -208,7 +210,15 @@ Friend Class frmProducts
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
             Dim returnVal As Integer = -1
-            returnVal = String.Compare(CType(x, ListViewItem).SubItems(col).Text, CType(y, ListViewItem).SubItems(col).Text)
+            Dim xText As String = CType(x, ListViewItem).SubItems(col).Text
+            Dim yText As String = CType(y, ListViewItem).SubItems(col).Text
+            Dim xNum As Integer
+            Dim yNum As Integer
+            If Integer.TryParse(xText, xNum) AndAlso Integer.TryParse(yText, yNum) Then
+                returnVal = xNum.CompareTo(yNum)
+            Else
+                returnVal = String.Compare(xText, yText)
+            End If
 
             Return returnVal
         End Function
