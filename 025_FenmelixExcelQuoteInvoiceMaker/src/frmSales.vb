@@ -178,6 +178,9 @@ Friend Class frmSales
                 Case ACTFunctions.TableType.Company
                     Select Case cboShowFor.SelectedIndex
                         Case ShowForType.All
+                            Dim aCompanyFilter() As Act.Framework.IFilterCriteria = GetFilter()
+                            aList = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByCompany(CType(curRecord.ID, Guid), Sort, aCompanyFilter)
+                            aList2 = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByCompanyContacts(curRecord, Sort, aCompanyFilter)
                         Case ShowForType.Record
                             aList = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByCompany(CType(curRecord.ID, Guid), Sort, GetFilter())
                         Case ShowForType.RecordContacts
@@ -187,18 +190,19 @@ Friend Class frmSales
                 Case ACTFunctions.TableType.Group
                     Select Case cboShowFor.SelectedIndex
                         Case ShowForType.All
-                            aList = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByGroup(CType(curRecord.ID, Guid), Sort, GetFilter())
-                            aList2 = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByGroupContacts(curRecord, Sort, GetFilter())
+                            Dim aGroupFilter() As Act.Framework.IFilterCriteria = GetFilter()
+                            aList = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByGroup(CType(curRecord.ID, Guid), Sort, aGroupFilter)
+                            aList2 = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByGroupContacts(curRecord, Sort, aGroupFilter)
                         Case ShowForType.Record
                             aList = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByGroup(CType(curRecord.ID, Guid), Sort, GetFilter())
                         Case ShowForType.RecordContacts
                             aList = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByGroupContacts(curRecord, Sort, GetFilter())
                     End Select
             End Select
-            ' The group's own opportunities and its contacts' opportunities are shown together by
-            ' collecting the IDs of both lists and fetching them again as one list. That combined
-            ' fetch has no sort criteria. When the contacts list is empty, aList keeps only the
-            ' group's own opportunities.
+            ' The company's or group's own opportunities and its contacts' opportunities are shown
+            ' together by collecting the IDs of both lists and fetching them again as one list. That
+            ' combined fetch has no sort criteria. When the contacts list is empty, aList keeps only
+            ' the record's own opportunities.
             If Not aList2 Is Nothing Then
                 If aList2.Count > 0 Then
                     Dim GUIDs() As Guid
@@ -416,6 +420,8 @@ Friend Class frmSales
                                     Dim image As System.Drawing.Bitmap = System.Drawing.Image.FromStream(ms)
                                     Dim picturefile As String = IO.Path.GetTempFileName
                                     image.Save(picturefile)
+                                    image.Dispose()
+                                    ms.Dispose()
                                     sWriter.WriteLine(modExcel.sProductFields(i) & "=file://" & picturefile)
                                 Else
                                     ' Keys always start with "Product", and the prefix is added
@@ -569,11 +575,11 @@ Friend Class frmSales
                 ' In January the previous month is December of last year. The end is the first of
                 ' the current month; in March, for example, the range is February 1 to March 1.
                 If i = 0 Then
-                    Dates(0) = Date.Parse("12/01/" & DatePart(DateInterval.Year, Now) - 1 & " 0:00:00")
+                    Dates(0) = Date.Parse("12/01/" & DatePart(DateInterval.Year, Now) - 1 & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
                 Else
-                    Dates(0) = Date.Parse(i & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
+                    Dates(0) = Date.Parse(i & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
                 End If
-                Dates(1) = Date.Parse(i + 1 & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
+                Dates(1) = Date.Parse(i + 1 & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
             Case 8 'Last Quarter
                 Dim iQuarter As Integer
                 ' In the first quarter this gives 0, which GetFirstDayOfQuarter maps to October of
@@ -589,7 +595,7 @@ Friend Class frmSales
             Case 10 'Current Month
                 Dim i As Integer
                 i = DatePart(DateInterval.Month, Now)
-                Dates(0) = Date.Parse(i & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
+                Dates(0) = Date.Parse(i & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
                 Dates(1) = DateAdd(DateInterval.Month, 1, Dates(0))
             Case 11 'Current Quarter
                 Dim iQuarter As Integer
@@ -606,7 +612,7 @@ Friend Class frmSales
                 i = DatePart(DateInterval.Month, Now) + 1
                 ' December's next month wraps to January of next year.
                 If i <> 13 Then
-                    Dates(0) = Date.Parse(i & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
+                    Dates(0) = Date.Parse(i & "/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
                 Else
                     Dates(0) = Date.Parse("01/01/" & DatePart(DateInterval.Year, Now) + 1 & " 0:00:00")
                 End If
@@ -638,15 +644,15 @@ Friend Class frmSales
     Private Function GetFirstDayOfQuarter(ByVal Quarter As Integer) As Date
         Select Case Quarter
             Case 0
-                Return Date.Parse("10/01/" & DatePart(DateInterval.Year, Now) - 1 & " 0:00:00")
+                Return Date.Parse("10/01/" & DatePart(DateInterval.Year, Now) - 1 & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
             Case 1
                 Return Date.Parse("01/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
             Case 2
-                Return Date.Parse("04/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
+                Return Date.Parse("04/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
             Case 3
-                Return Date.Parse("07/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
+                Return Date.Parse("07/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
             Case 4
-                Return Date.Parse("10/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00")
+                Return Date.Parse("10/01/" & DatePart(DateInterval.Year, Now) & " 0:00:00", System.Globalization.CultureInfo.InvariantCulture)
             Case 5
                 Return Date.Parse("01/01/" & DatePart(DateInterval.Year, Now) + 1 & " 0:00:00")
         End Select
@@ -764,7 +770,7 @@ Friend Class frmSales
     End Sub
 
     Private Sub cboShowFor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboShowFor.SelectedIndexChanged
-        RefreshList()
+        If Not bLoading Then RefreshList()
     End Sub
 
 End Class
