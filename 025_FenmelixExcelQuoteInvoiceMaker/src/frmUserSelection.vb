@@ -60,9 +60,9 @@ Friend Class frmUserSelection
 
         If sSelectedNames <> ALL_USERS Then
             For iCurr = 0 To LbACTUsers1.Items.Count - 1
-                ' Both sides get a trailing comma so the last name in the list matches like the
-                ' others, e.g. "Ann,Bob," contains "Bob,".
-                If InStr(sSelectedNames + ",", LbACTUsers1.GetItemText(LbACTUsers1.Items(iCurr)) + ",") > 0 Then
+                ' Both sides get a leading and trailing comma so the first and last names in the
+                ' list match like the others, e.g. ",Ann,Bob," contains ",Bob,".
+                If InStr("," + sSelectedNames + ",", "," + LbACTUsers1.GetItemText(LbACTUsers1.Items(iCurr)) + ",") > 0 Then
                     LbACTUsers1.SetSelected(iCurr, True)
                 End If
             Next
@@ -125,7 +125,9 @@ Friend Class frmUserSelection
     '---------------------------------------------------------------------------------------
     Private Sub LbACTUsers1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LbACTUsers1.SelectedIndexChanged
         ' Picking a name switches the mode to selected users, which also keeps the list enabled.
-        rbSelected.Checked = True
+        If LbACTUsers1.SelectedItems.Count > 0 Then
+            rbSelected.Checked = True
+        End If
 
     End Sub
 End Class
