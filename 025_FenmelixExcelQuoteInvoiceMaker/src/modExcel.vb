@@ -688,10 +688,9 @@ Partial Module modExcel
         If fFileInfo.Exists Then
             ' Returns "" when all 30000 numbered names already exist.
             For n = 1 To 30000
-                ' The counter goes after the whole base name, extension included, so "Quote
-                ' 12.xlsm" becomes "Quote 12.xlsm1"; after the caller strips ".xlsm" that reads
-                ' "Quote 121".
-                fFileInfo = New IO.FileInfo(DefaultDocumentLocation & "\" & BaseName & CStr(n))
+                ' The counter goes before the extension, so "Quote 12.xlsm" becomes
+                ' "Quote 121.xlsm"; after the caller strips ".xlsm" that reads "Quote 121".
+                fFileInfo = New IO.FileInfo(DefaultDocumentLocation & "\" & IO.Path.GetFileNameWithoutExtension(BaseName) & CStr(n) & IO.Path.GetExtension(BaseName))
                 If Not fFileInfo.Exists Then
                     GetFinalDocumentFullXLSPath = fFileInfo.FullName
                     Exit For
