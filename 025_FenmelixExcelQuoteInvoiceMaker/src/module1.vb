@@ -79,11 +79,11 @@ Module Module1
 
         Dim products As New List(Of OpportunityProduct)
         Dim myComboBox As New ComboBox
-        ' A sorted ComboBox orders items by their displayed CreateDate text, compared as strings;
+        ' Items are added in CreateDate order and the unsorted ComboBox keeps that order;
         ' the box is never shown.
-        myComboBox.Sorted = True
+        myComboBox.Sorted = False
         myComboBox.DisplayMember = "CreateDate"
-        For Each product As OpportunityProduct In productList
+        For Each product As OpportunityProduct In productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate)
             myComboBox.Items.Add(product)
         Next
         For i As Integer = 0 To (myComboBox.Items.Count - 1)
