@@ -48,4 +48,12 @@ Public Class FormIntegrate
 
     End Sub
 
+    Private Sub FormIntegrate_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not Key Is Nothing Then
+            Key.Close()
+            Key = Nothing
+        End If
+
+    End Sub
+
 End Class
