@@ -109,11 +109,12 @@ Public Class ByteArrayMessage
     Public Sub New(ByVal File As String)
         Me.New()
 
-        Dim MyBinary As FileStream = System.IO.File.OpenRead(File)
+        Using MyBinary As FileStream = System.IO.File.OpenRead(File)
         Dim MyDataBuffer(CType(MyBinary.Length() - 1, Integer)) As Byte
         MyBinary.Read(MyDataBuffer, 0, CInt(MyBinary.Length))
 
         LValue = MyDataBuffer
+        End Using
 
     End Sub
 
