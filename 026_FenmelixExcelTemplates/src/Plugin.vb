@@ -68,7 +68,8 @@ Public Class Plugin
             AddHandler ACTAPP.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
             AddHandler ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
         Catch ex As Exception
-
+            Dim frmError As New FormError(ex.ToString)
+            frmError.ShowDialog()
         End Try
 
     End Sub
@@ -89,6 +90,8 @@ Public Class Plugin
 
     Public Sub ACTAPP_BeforeLogoff(ByVal Sender As System.Object, ByVal e As System.EventArgs)
         Try
+            RemoveHandler ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
+            RemoveHandler ACTAPP.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
             RemoveMenuItem("act-ui://com.act/application/menu/tools/" & cAppName)
             modConnectionExcel.StopListening()
         Catch ex As Exception
@@ -217,6 +220,8 @@ Public Class Plugin
 #End Region
 
     Public Shared Sub LaunchIt(ByVal ACTAPPL As Act.UI.ActApplication, ByVal UnattendedPath As String)
+        RemoveHandler System.AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
+        RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf GlobalExceptionControl
         AddHandler System.AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledException
         AddHandler System.Windows.Forms.Application.ThreadException, AddressOf GlobalExceptionControl
 
