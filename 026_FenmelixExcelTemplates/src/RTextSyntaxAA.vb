@@ -15,7 +15,7 @@ Public Class RTextSyntaxAA
 
 #Const cWinApi = True
 #If cWinApi Then
-    Public Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Long) As Long
+    Public Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Integer) As Integer
 #End If
 
     'Different colour for various syntax 
@@ -72,6 +72,8 @@ Public Class RTextSyntaxAA
         Dim lTextLength As Long
         Dim lSelLength As Long
 
+        MyBase.OnTextChanged(e)
+
         If mbInChange Then Exit Sub
 
         'Prevent reentrant 
@@ -113,11 +115,11 @@ Public Class RTextSyntaxAA
             lStart = 0
         End If
 
-        'Find the next CrLf from the current selection start 
+        'Find the next CrLf from the end of the range 
         If InStr(lEnd + 1, sText, vbLf) > 0 Then
             ' InStr returns a 1-based position, which used as an exclusive 0-based end includes
             ' the line break itself.
-            lEnd = InStr(Me.SelectionStart + 1, sText, vbLf)
+            lEnd = InStr(lEnd + 1, sText, vbLf)
         Else
             ' With no later break, the range ends at the end of the control text and leaves out
             ' the appended vbLf.
@@ -149,6 +151,7 @@ Public Class RTextSyntaxAA
     ''' Holds the last two caret positions, which OnTextChanged scans between.
     ''' </summary>
     Protected Overrides Sub OnSelectionChanged(ByVal e As System.EventArgs)
+        MyBase.OnSelectionChanged(e)
         'When the selection changes update the selection start 
         mlPrevSelStart = mlCurSelStart
         mlCurSelStart = Me.SelectionStart
@@ -310,8 +313,8 @@ Public Class RTextSyntaxAA
         lSelLen = Me.SelectionLength
 
         'Re-draw everything 
-        mlPrevSelStart = 0
         Me.SelectionStart = Me.Text.Length
+        mlPrevSelStart = 0
         OnTextChanged(EventArgs.Empty)
 
         'Restore the original selection 
