@@ -42,14 +42,16 @@ Module WriteToField
                 If IsDate(NewValue) Then
 
                     ' The field receives the full Date, while the layout control and the return
-                    ' value get only the short date text, so any time part is not shown.
+                    ' value get the short date text for a Date field or the short time text for a
+                    ' Time field.
                     Dim dTmp As Date = CDate(NewValue)
+                    Dim sFmt As String = If(Field.ACTFieldType = FieldDataType.Time, "t", "d")
 
                     Try
-                        SetFieldValue(Record, Field, dTmp, dTmp.ToString("d"), OldValue)
-                        WriteDataToField = dTmp.ToString("d")
+                        SetFieldValue(Record, Field, dTmp, dTmp.ToString(sFmt), OldValue)
+                        WriteDataToField = dTmp.ToString(sFmt)
                     Catch ex As Exception
-                        DisplayErrorMessage(Field, dTmp.ToString("d"), ex.Message)
+                        DisplayErrorMessage(Field, dTmp.ToString(sFmt), ex.Message)
                     End Try
 
                 Else
