@@ -12,7 +12,7 @@ Public Class frmEditor
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
-        Key.CreateSubKey(Plugin.cAppKey & "\Application")
+        Key = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Editor")
         ' Falls back to 558 x 117 when no size has been saved.
         Width = CInt(Key.GetValue("EditorWidth", 558))
         Height = CInt(Key.GetValue("EditorHeight", 117))
@@ -310,7 +310,6 @@ Public Class frmEditor
     End Sub
 
     Private Sub frmEditor_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
-        Key.CreateSubKey(Plugin.cAppKey & "\Application")
         Key.SetValue("EditorWidth", CObj(Width))
         Key.SetValue("EditorHeight", CObj(Height))
     End Sub
