@@ -21,6 +21,7 @@ Public Class frmPreferences
 			rbHistory.Checked = False
 			rbDocument.Checked = True
 		End If
+		Key.Close()
 	End Sub
 
 	Private Sub btnBrowseDocument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseDocument.Click
@@ -61,6 +62,7 @@ Public Class frmPreferences
 		Else
 			MessageBox.Show("The Default Document folder does not exist!", Plugin.cAppName)
 			txtDefaultDocumentLocation.Focus()
+			Key.Close()
 			Exit Sub
 		End If
 
@@ -69,6 +71,7 @@ Public Class frmPreferences
 		Else
 			MessageBox.Show("The Default Template folder does not exist!", Plugin.cAppName)
 			txtDefaultTemplateFolder.Focus()
+			Key.Close()
 			Exit Sub
 		End If
 
@@ -81,11 +84,13 @@ Public Class frmPreferences
 			Key.SetValue("AttachToTab", "0")
 		End If
 
+		Key.Close()
 		'Excel
 		Key = Registry.CurrentUser.CreateSubKey(cSettingsPathForExcel)
 		' The Excel key gets both folders only after both checks have passed.
 		Key.SetValue("DefaultDocumentLocation", txtDefaultDocumentLocation.Text)
 		Key.SetValue("DefaultTemplateLocation", txtDefaultTemplateFolder.Text)
+		Key.Close()
 
 		' btnOK has no DialogResult of its own, so the dialog stays open whenever a folder check
 		' fails.
