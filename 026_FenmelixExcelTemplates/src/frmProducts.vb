@@ -53,7 +53,7 @@ Public Class frmProducts
             ' The sorter is set only for this one Sort and then cleared. While a sorter is set,
             ' added items are kept sorted, which would undo the order built by MoveUp and
             ' MoveDown.
-            lvwProducts.ListViewItemSorter = New ListViewItemComparer(0)
+            lvwProducts.ListViewItemSorter = New ListViewIndexComparer()
             lvwProducts.Sort()
             lvwProducts.ListViewItemSorter = Nothing
         End If
@@ -66,7 +66,6 @@ Public Class frmProducts
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim i As Integer
-        Me.DialogResult = DialogResult.OK
         If lvwProducts.SelectedItems.Count = 0 Then
             MessageBox.Show("Please select at least one product!", Plugin.cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
@@ -81,6 +80,7 @@ Public Class frmProducts
                 End If
             Next i
 
+            Me.DialogResult = DialogResult.OK
             Me.Close()
         End If
     End Sub
@@ -304,6 +304,14 @@ Public Class frmProducts
             ' index.
             retVal = String.Compare(CType(x, ListViewItem).SubItems(col).Text, CType(y, ListViewItem).SubItems(col).Text)
             Return retVal
+        End Function
+    End Class
+
+    'Orders items by the hidden product index in the first column, as numbers.
+    Private Class ListViewIndexComparer
+        Implements IComparer
+        Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
+            Return CInt(CType(x, ListViewItem).Text).CompareTo(CInt(CType(y, ListViewItem).Text))
         End Function
     End Class
 
