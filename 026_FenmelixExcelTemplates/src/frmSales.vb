@@ -307,8 +307,10 @@ Public Class frmSales
 
           End Select
         Else
-          ' Only one product linked to opportunity
-          WriteProductData(Opp, Opp.Products(0))
+          ' One product, or none, linked to opportunity
+          If Opp.Products.GetLength(0) > 0 Then
+            WriteProductData(Opp, Opp.Products(0))
+          End If
           DialogResult = Windows.Forms.DialogResult.OK
         End If
       Next
@@ -317,9 +319,11 @@ Public Class frmSales
 #Region " Catch section "
 
     Catch ex As Exception
-      ' The exception is only kept in eX1 and is not rethrown. The Finally block runs and the form
-      ' closes as it does after success.
+      ' The exception is kept in eX1 and reported. The Finally block runs and the form closes
+      ' with Cancel.
       eX1 = ex
+      MessageBox.Show("Unable to write the opportunity data!" & Chr(13) & ex.Message, Plugin.cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+      DialogResult = Windows.Forms.DialogResult.Cancel
 
 #Region " Finally section "
 
@@ -339,7 +343,7 @@ Public Class frmSales
       Key = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Application")
       Key.SetValue("Dates", cboDates.SelectedIndex)
       ' CInt(True) is -1 in Visual Basic. Math.Abs stores 1 for checked and 0 for unchecked.
-      Key.SetValue("Active", Math.Abs(CInt(chkOpen.Checked)))
+      Key.SetValue("Open", Math.Abs(CInt(chkOpen.Checked)))
       Key.SetValue("Won", Math.Abs(CInt(chkWon.Checked)))
       Key.SetValue("Lost", Math.Abs(CInt(chkLost.Checked)))
       Key.SetValue("Inactive", Math.Abs(CInt(chkInactive.Checked)))
@@ -703,17 +707,15 @@ Public Class frmSales
       Case 7
         inum = DatePart(DateInterval.Month, Now) - 1
         If inum = 0 Then
-          ' These month/day/year strings are parsed with the current culture, so they only read as
-          ' month first where that culture orders dates that way.
-          dtarr(0) = Date.Parse("12/01/" & CStr(DatePart(DateInterval.Year, Now) - 1) & " 0:00:00")
+          ' The dates are built from year, month and day, so the regional date order does not
+          ' matter.
+          dtarr(0) = New Date(DatePart(DateInterval.Year, Now) - 1, 12, 1)
         Else
-          dtarr(0) = Date.Parse(CStr(inum) & "/01/" & CStr(DatePart( _
-            DateInterval.Year, Now)) & " 0:00:00")
+          dtarr(0) = New Date(DatePart(DateInterval.Year, Now), inum, 1)
         End If
         ' This is the end of last month. In month 1, inum is 0, so the range runs from December 1
         ' of the previous year to January 1 of the current year.
-        dtarr(1) = Date.Parse(CStr(inum + 1) & "/01/" & CStr(DatePart( _
-          DateInterval.Year, Now)) & " 0:00:00")
+        dtarr(1) = New Date(DatePart(DateInterval.Year, Now), inum + 1, 1)
 
         ' Item 8 = All opportunities thats last quarter 
       Case 8
@@ -730,8 +732,7 @@ Public Class frmSales
         ' Item 10 = All opportunities this month 
       Case 10
         inum = DatePart(DateInterval.Month, Now)
-        dtarr(0) = Date.Parse(CStr(inum) & "/01/" & CStr(DatePart( _
-            DateInterval.Year, Now)) & " 0:00:00")
+        dtarr(0) = New Date(DatePart(DateInterval.Year, Now), inum, 1)
         dtarr(1) = DateAdd(DateInterval.Month, 1, dtarr(0))
 
         ' Item 11 = All opportunities this quarter 
@@ -751,8 +752,7 @@ Public Class frmSales
         inum = DatePart(DateInterval.Month, Date.Now) + 1
         ' In month 12, inum becomes 13, so the start rolls over to January of the next year.
         If inum <> 13 Then
-          dtarr(0) = Date.Parse(CStr(inum) & "/01/" & CStr(DatePart( _
-            DateInterval.Year, Now)) & " 0:00:00")
+          dtarr(0) = New Date(DatePart(DateInterval.Year, Now), inum, 1)
         Else
           dtarr(0) = Date.Parse("01/01/" & CStr(DatePart(DateInterval.Year, Now) + 1) _
             & " 0:00:00")
@@ -794,9 +794,7 @@ Public Class frmSales
       ' "last quarter" in quarter 1 gives Oct 1 of the previous year, and "next quarter" in
       ' quarter 4 gives Jan 1 of the next year.
       Case 0
-        Return Date.Parse( _
-            "10/01/" & CStr(DatePart(DateInterval.Year, Now) - 1) _
-              & " 0:00:00")
+        Return New Date(DatePart(DateInterval.Year, Now) - 1, 10, 1)
 
       Case 1
         Return Date.Parse( _
@@ -804,19 +802,13 @@ Public Class frmSales
               & " 0:00:00")
 
       Case 2
-        Return Date.Parse( _
-            "04/01/" & CStr(DatePart(DateInterval.Year, Now)) _
-              & " 0:00:00")
+        Return New Date(DatePart(DateInterval.Year, Now), 4, 1)
 
       Case 3
-        Return Date.Parse( _
-            "07/01/" & CStr(DatePart(DateInterval.Year, Now)) _
-              & " 0:00:00")
+        Return New Date(DatePart(DateInterval.Year, Now), 7, 1)
 
       Case 4
-        Return Date.Parse( _
-            "10/01/" & CStr(DatePart(DateInterval.Year, Now)) _
-              & " 0:00:00")
+        Return New Date(DatePart(DateInterval.Year, Now), 10, 1)
 
       Case 5
         Return Date.Parse( _
