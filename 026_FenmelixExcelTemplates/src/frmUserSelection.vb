@@ -10,9 +10,9 @@ Public Class frmUserSelection
         If sSelectedNames <> cAllUsers Then
             Dim i As Integer
             For i = 0 To LbACTUsers1.Items.Count - 1
-                ' The trailing comma on both sides means a name only matches where a comma follows
-                ' it, so "Bob" does not match "Bobby,Ann".
-                If InStr(sSelectedNames & ",", LbACTUsers1.GetItemText(LbACTUsers1.Items(i)) & ",") > 0 Then
+                ' The commas around both sides mean a name only matches as a whole entry between
+                ' commas, so "Bob" does not match "Bobby,Ann" and "Ann" does not match "Joann".
+                If InStr("," & sSelectedNames & ",", "," & LbACTUsers1.GetItemText(LbACTUsers1.Items(i)) & ",") > 0 Then
                     LbACTUsers1.SetSelected(i, True)
                 End If
             Next i
@@ -58,7 +58,7 @@ Public Class frmUserSelection
 
     Private Sub LbACTUsers1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LbACTUsers1.SelectedIndexChanged
         ' Picking a user in the list switches to "Selected users" mode.
-        rbSelected.Checked = True
+        If LbACTUsers1.SelectedItems.Count > 0 Then rbSelected.Checked = True
     End Sub
 
 End Class
