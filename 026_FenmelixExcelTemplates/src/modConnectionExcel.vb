@@ -28,6 +28,7 @@ Module modConnectionExcel
     Dim WithEvents Timer As New System.Windows.Forms.Timer
     Dim bToHistoryTab As Boolean
     Dim bError As Boolean
+    Dim bBusy As Boolean
 
     Public Sub Listen()
         ' Polls the registry once a second for signals left by the templates.
@@ -40,12 +41,17 @@ Module modConnectionExcel
     End Sub
 
     Private Sub Timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer.Tick
+        ' A tick raised while a signal is still being handled is skipped; the signal stays in
+        ' the registry for a later tick.
+        If bBusy Then Exit Sub
+        bBusy = True
+        Dim tempKey As RegistryKey = Nothing
         Try
             ' CreateSubKey opens the key or creates it, so the first poll works before any
             ' template has written to it.
-            Key = Registry.CurrentUser.CreateSubKey("Software\VB and VBA Program Settings\Temp\Temp")
+            tempKey = Registry.CurrentUser.CreateSubKey("Software\VB and VBA Program Settings\Temp\Temp")
 
-            Dim x As String = Key.GetValue("Return1")
+            Dim x As String = tempKey.GetValue("Return1")
             ' A missing value comes back as Nothing, which VB compares equal to "", so an
             ' absent signal is skipped.
             If x <> "" Then
@@ -53,16 +59,16 @@ Module modConnectionExcel
                     ' The value is removed before it is handled so the next tick does not act
                     ' on the same signal again. If removal fails, the signal is handled again
                     ' on the next tick.
-                    Key.DeleteValue("Return1")
+                    tempKey.DeleteValue("Return1")
                 Catch ex As Exception
                 End Try
                 TreatIt(x)
             End If
 
-            x = Key.GetValue("Return2")
+            x = tempKey.GetValue("Return2")
             If x <> "" Then
                 Try
-                    Key.DeleteValue("Return2")
+                    tempKey.DeleteValue("Return2")
                 Catch ex As Exception
                 End Try
                 TreatIt(x)
@@ -78,6 +84,9 @@ Module modConnectionExcel
                 ' The log is dropped after each write, so the next write opens a new one.
                 Plugin.Log = Nothing
             End If
+        Finally
+            If tempKey IsNot Nothing Then tempKey.Close()
+            bBusy = False
         End Try
     End Sub
 
@@ -92,10 +101,12 @@ Module modConnectionExcel
         ' the string must carry four.
         If info.IndexOf("^") <> -1 Then
             Dim parts() As String = info.Split("^"c)
-            Key = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Preferences")
+            Dim prefKey As RegistryKey = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Preferences")
+            Dim attachTo As Object = prefKey.GetValue("AttachToTab", "0")
+            prefKey.Close()
             ' A missing AttachToTab value counts as "0", which means attach on the History
             ' tab.
-            If Key.GetValue("AttachToTab", "0") = "0" Then
+            If attachTo = "0" Then
                 bToHistoryTab = True
                 Plugin.Log.Write("Preferences: Attachment to History")
             Else
@@ -188,11 +199,13 @@ Module modConnectionExcel
                 Dim stAttName As String = fiFile.FullName.Replace(fiFile.DirectoryName, "").Replace("//", "").Replace("\", "")
                 Dim hisAtt As Framework.SupplementalFiles.Attachment = Plugin.ACTAPP.ActFramework.SupplementalFileManager.CreateAttachment(Framework.SupplementalFiles.AttachmentMate.FilePath, FileToAttach, stAttName, False)
                 Dim hisContact As Framework.Contacts.Contact = Plugin.ACTAPP.ApplicationState.CurrentContact
-                Key = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Preferences")
+                Dim prefKey As RegistryKey = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Preferences")
+                Dim attachTo As Object = prefKey.GetValue("AttachToTab", "0")
+                prefKey.Close()
                 Dim hisHType As Framework.Histories.HistoryType
                 ' Same preference as in TreatIt. "0" files the attachment under the e-mail
                 ' attachment type, anything else under the library type.
-                If Key.GetValue("AttachToTab", "0") = "0" Then
+                If attachTo = "0" Then
                     hisHType = New Framework.Histories.HistoryType(Framework.Histories.SystemHistoryType.FileAttachmentEmailMessages)
                 Else
                     hisHType = New Framework.Histories.HistoryType(Framework.Histories.SystemHistoryType.FileAttachmentLibrary)
