@@ -13,6 +13,9 @@ Partial Class InformationBar
     Private Sub InitializeComponent()
         Me.lblLayout.Visible = False
 
+        If Me.InfoBar1 IsNot Nothing AndAlso Me.InfoBar1.lblImage.ImageList Is Nothing AndAlso Me.InfoBar1.lblImage.Image IsNot Nothing Then
+            Me.InfoBar1.lblImage.Image.Dispose()
+        End If
         Try
             Me.Hide()
             Me.RemoveAllControls()
@@ -55,7 +58,9 @@ Partial Class InformationBar
             Else
                 Dim finfo As New System.IO.FileInfo(Me.CustomIcon)
                 If finfo.Exists Then
-                    Me.InfoBar1.lblImage.Image = Image.FromFile(Me.CustomIcon)
+                    Using img As Image = Image.FromFile(Me.CustomIcon)
+                        Me.InfoBar1.lblImage.Image = New Bitmap(img)
+                    End Using
                 Else
                     Me.InfoBar1.lblImage.ImageIndex = CInt(Me.Icon)
                 End If
