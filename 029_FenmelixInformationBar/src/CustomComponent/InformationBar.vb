@@ -192,6 +192,7 @@ Public Class InformationBar
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         ' A new menu and new items are built on every mouse-down, so the handlers are attached to
         ' fresh items each time.
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New System.Windows.Forms.ContextMenu
         mnuSep = New System.Windows.Forms.MenuItem
         mnuAbout = New System.Windows.Forms.MenuItem
