@@ -41,6 +41,7 @@ Module Module1
 
         ' CreateSubKey opens or creates the key, so it exists even on a first run. An empty key
         ' yields an empty array and -1.
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         vValues = Key.GetValueNames
 
@@ -60,6 +61,7 @@ Module Module1
 
         Dim vValues() As String
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         vValues = Key.GetValueNames
 
@@ -76,6 +78,7 @@ Module Module1
         Dim sDBPath As String
         Dim i As Integer
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
 
         sCurrentUserName = Crypto.DecryptString(Key.GetValue("UserN"))
@@ -87,6 +90,7 @@ Module Module1
 
         If sDBPath <> "" Then
 
+            If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
             fACTdbFile = New FileInfoExt(sDBPath)
 
@@ -98,6 +102,7 @@ Module Module1
                 i = GetDatabaseIndex(sDatabasePath)
 
                 If i <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & i)
                     ' The password is stored under a value named after the current user.
                     sPassword = Crypto.DecryptString(Key.GetValue(sCurrentUserName))
@@ -110,6 +115,7 @@ Module Module1
                 i = GetDatabaseIndex(fACTdbFile.Fullname)
 
                 If i <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & i)
                     sDatabasePath = Key.GetValue("TruePath")
                     sPassword = Crypto.DecryptString(Key.GetValue(sCurrentUserName))
