@@ -76,8 +76,8 @@ Public Class CriteriaItem
     End Select
 
     Dim curOperator As OperatorEnum
-    ' Only the operators listed here are rebuilt. Any other name leaves curOperator at the enum's
-    ' zero value.
+    ' Operators not listed here are matched by name. A name that matches no member leaves
+    ' curOperator at the enum's zero value.
     Select Case [Operator]
       Case OperatorEnum.IsSubsetOf.ToString()
         curOperator = OperatorEnum.IsSubsetOf
@@ -123,6 +123,10 @@ Public Class CriteriaItem
         curOperator = OperatorEnum.EndsWith
       Case OperatorEnum.IsEmpty.ToString()
         curOperator = OperatorEnum.IsEmpty
+      Case Else
+        If [Operator] IsNot Nothing AndAlso [Enum].IsDefined(GetType(OperatorEnum), [Operator]) Then
+          curOperator = CType([Enum].Parse(GetType(OperatorEnum), [Operator]), OperatorEnum)
+        End If
     End Select
 
     Dim curValue = Nothing
