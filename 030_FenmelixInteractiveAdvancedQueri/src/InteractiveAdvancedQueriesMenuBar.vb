@@ -5,6 +5,7 @@ Imports DevComponents.DotNetBar
 ''' </summary>
 Public Class InteractiveAdvancedQueriesMenuBar
     Private Shared curButton As ButtonItem
+    Private Shared lastContextMenu As ContextMenuStrip
     ''' <summary>
     ''' Set when a bookmark must wait for its list view to load; CurrentViewChanged runs it and
     ''' clears it.
@@ -262,7 +263,9 @@ Public Class InteractiveAdvancedQueriesMenuBar
         'Used to show a contextual menu on RightClick on a Favorite button
 
         If DirectCast(curButton, BaseItem).Tag IsNot Nothing And TypeOf (DirectCast(curButton, BaseItem).Tag) Is Bookmark Then
+            If lastContextMenu IsNot Nothing Then lastContextMenu.Dispose()
             Dim mnuContainer As New ContextMenuStrip
+            lastContextMenu = mnuContainer
             Dim sep As New ToolStripSeparator
             Dim mnuEdit As New ToolStripMenuItem("Edit Query...", Nothing, AddressOf mnuEditQuery_Click)
             Dim mnuBkUnfav As New ToolStripMenuItem("Edit Bookmark...", Nothing, AddressOf mnuEditBookmark_Click)
@@ -280,6 +283,7 @@ Public Class InteractiveAdvancedQueriesMenuBar
 
     Private Shared Sub mnuDeleteBookmark_Click()
         Plugin.BookmarkList.Remove(DirectCast(DirectCast(curButton, BaseItem).Tag, Bookmark))
+        Plugin.BookmarkList.Save()
         LoadBar()
     End Sub
 
@@ -307,6 +311,7 @@ Public Class InteractiveAdvancedQueriesMenuBar
 
             LoadBar()
         End If
+        frm.Dispose()
     End Sub
 
     Private Shared Sub mnuArrange_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -321,6 +326,7 @@ Public Class InteractiveAdvancedQueriesMenuBar
 
             LoadBar()
         End If
+        frm.Dispose()
     End Sub
 
     Private Shared Sub mnuEditQuery_Click()
