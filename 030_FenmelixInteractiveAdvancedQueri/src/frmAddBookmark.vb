@@ -84,8 +84,8 @@ Public Class frmAddBookmark
 
     If curDialog.ShowDialog() = DialogResult.OK Then
       Dim curQueryFile As IO.FileInfo = New IO.FileInfo(curDialog.FileName)
-      ' Only a file picked from the starting folder is shown by its short name.
-      If curQueryFile.DirectoryName = curDialog.InitialDirectory Then
+      ' Only a file picked from the workgroup Queries folder is shown by its short name.
+      If curQueryFile.DirectoryName = ACTAPPL.ActFramework.SupplementalFileManager.Workgroup.GetTypePath(Act.Framework.SupplementalFiles.SupplementalType.Queries, True) Then
         txtPath.Text = curQueryFile.Name
       Else
         txtPath.Text = curDialog.FileName
