@@ -53,9 +53,9 @@ Public Class frmPreferences
                 Plugin.iniFile.SetKeyValue("Settings", "ShowMenu", IIf(chkNoMenu.Checked, "True", "False"))
                 Plugin.iniFile.SetKeyValue("Settings", "UseRegularExtensions", IIf(chkRegularExtensions.Checked, "True", "False"))
                 Plugin.iniFile.SetKeyValue("Settings", "RememberValues", IIf(chkRememberValues.Checked, "True", "False"))
-            End If
 
-            DialogResult = System.Windows.Forms.DialogResult.OK
+                DialogResult = System.Windows.Forms.DialogResult.OK
+            End If
         End If
 
     End Sub
