@@ -145,7 +145,7 @@ Public Class frmPromptForValues
                                     ' The blank first item gives empty Text, which btnOK_Click
                                     ' turns into a skipped criterion.
                                     CType(ctrl, Windows.Forms.ComboBox).Items.Add("")
-                                    For j As Integer = 1 To 32
+                                    For j As Integer = 1 To 31
                                         CType(ctrl, Windows.Forms.ComboBox).Items.Add(j)
                                     Next
                                     ctrl.Width = 40
@@ -467,6 +467,11 @@ Public Class frmPromptForValues
 
                         ctrl.Width = 200
                         CType(ctrl, TextBox).BorderStyle = BorderStyle.FixedSingle
+                    Else
+                        ctrl = New Windows.Forms.TextBox
+
+                        ctrl.Width = 200
+                        CType(ctrl, TextBox).BorderStyle = BorderStyle.FixedSingle
                     End If
                 End If
 
@@ -597,6 +602,8 @@ Public Class frmPromptForValues
                             sv.Value = stringValue
                         End If
 
+                    Else
+                        sv.Value = stringValue
                     End If
                 End If
             ElseIf TypeOf pair.Value.Control Is doublecheckboxes Then
@@ -644,7 +651,13 @@ Public Class frmPromptForValues
     ''' </summary>
     Private Sub DateComboBox_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
         'block all key other than numerals
-        If e.KeyValue < 48 OrElse e.KeyValue > 57 Then e.Handled = True
+        If e.KeyValue < 48 OrElse e.KeyValue > 57 Then
+            e.Handled = True
+            ' A key that types a letter, a space or a sign is kept out of the box; Backspace, Delete,
+            ' the arrows, the number pad's digits and Ctrl shortcuts still work.
+            e.SuppressKeyPress = Not e.Control AndAlso (e.KeyCode = Keys.Space OrElse (e.KeyCode >= Keys.A AndAlso e.KeyCode <= Keys.Z) OrElse
+                (e.KeyCode >= Keys.Multiply AndAlso e.KeyCode <= Keys.Divide) OrElse (e.KeyCode >= Keys.Oem1 AndAlso e.KeyCode <= Keys.Oem102))
+        End If
 
     End Sub
 
