@@ -62,12 +62,13 @@ Public Class ExportAPI
     Try
       Rep = WS.GetResponse
     Catch ex As Exception
-      ' Only a timeout is rethrown, with a readable message.
+      ' A timeout is rethrown with a readable message; other errors are rethrown as they are.
       If TypeOf ex Is Net.WebException Then
         If CType(ex, Net.WebException).Status = Net.WebExceptionStatus.Timeout Then
           Throw New Exception("Connection to MailChimp Server timed out.")
         End If
       End If
+      Throw
     End Try
 
     '--save temp results 
@@ -85,6 +86,7 @@ Public Class ExportAPI
     tw.Close()
 
     Rep.Close()
+    IO.File.Delete(TempFileName)
 
 
     '--Return
@@ -121,6 +123,7 @@ Public Class ExportAPI
           Throw New Exception("Connection to MailChimp Server timed out.")
         End If
       End If
+      Throw
     End Try
 
     '--save temp results 
@@ -165,7 +168,7 @@ Public Class ExportAPI
     Dim Url As String = GetBaseURLForListFunction(APIKEY) & "&id=" & ID & "&segment[match]=all&segment[conditions][0][field]=interests-XXX&segment[conditions][0][op]=all&segment[conditions][0][value]=YYY"
 
     '-replace
-    Url = Url.Replace("XXX", Group.GroupingID).Replace("YYY", Group.Name)
+    Url = Url.Replace("XXX", Group.GroupingID).Replace("YYY", Uri.EscapeDataString(Group.Name))
 
     WS = Net.HttpWebRequest.Create(Url)
 
@@ -178,6 +181,7 @@ Public Class ExportAPI
           Throw New Exception("Connection to MailChimp Server timed out.")
         End If
       End If
+      Throw
     End Try
 
     '--save temp results 
@@ -232,6 +236,7 @@ Public Class ExportAPI
           Throw New Exception("Connection to MailChimp Server timed out.")
         End If
       End If
+      Throw
     End Try
 
     '--save temp results 
@@ -285,6 +290,7 @@ Public Class ExportAPI
 
       Loop
       sr.Close()
+      IO.File.Delete(TempFileName)
     End If
 
     Return l
