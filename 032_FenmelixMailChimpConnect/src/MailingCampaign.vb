@@ -172,6 +172,10 @@ Public Class MailingCampaign
             Dim method As New PerceptiveMCAPI.Methods.campaignOpenedAIM(input)
             Dim output As PerceptiveMCAPI.Types.campaignOpenedAIMOutput = method.Execute()
 
+            If output.api_ErrorMessages.Count <> 0 Then
+                Throw New MailChimpException(output.api_ErrorMessages)
+            End If
+
             Dim d As Dictionary(Of String, Object) = DeserializeSingleObjectJSON(output.api_Response)
 
             Dim members As Object = d.Item("data")
