@@ -125,6 +125,7 @@ Public Class MailingList
                 cl = cl_lookup.GetContacts(Act.UI.ActApplication.Instance.ApplicationState.CurrentContactList.SortCriteria)
             End If
         Catch ex As Exception
+            _Log.Write(ex.Message)
         End Try
         Return cl
     End Function
@@ -158,6 +159,7 @@ Public Class MailingList
                 cl = cl_lookup.GetContacts(Act.UI.ActApplication.Instance.ApplicationState.CurrentContactList.SortCriteria)
             End If
         Catch ex As Exception
+            _Log.Write(ex.Message)
         End Try
         Return cl
     End Function
@@ -297,11 +299,10 @@ Public Class MailingList
                     batch.Add(mc.ToDictionary)
                 Next
 
-                ' The groupings go in as one extra batch entry after the members, so the batch
-                ' holds lst.Count + 1 entries. Unlike the single-contact method, a Nothing group
+                ' The groupings are added to every member entry, so the batch holds lst.Count
+                ' entries. Unlike the single-contact method, a Nothing group
                 ' is not skipped here and throws.
                 If lstMailingGroups IsNot Nothing Then
-                    Dim members As New Dictionary(Of String, Object)
                     Dim lstGroupings As New List(Of interestGroupings)
                     For Each mg As MailingGroup In lstMailingGroups
                         Dim ig As New interestGroupings
@@ -311,8 +312,9 @@ Public Class MailingList
                         ig.groups.Add(ig.name)
                         lstGroupings.Add(ig)
                     Next
-                    members.Add("Groupings", lstGroupings)
-                    batch.Add(members)
+                    For Each member As Dictionary(Of String, Object) In batch
+                        member("Groupings") = lstGroupings
+                    Next
                 End If
 
 
@@ -325,9 +327,9 @@ Public Class MailingList
 
                 ' The counts are set before the error checks, so callers get the server's counts
                 ' even when this returns False.
-                AddCount = results("add_count")
-                UpdateCount = results("update_count")
-                RejectedCount = results("error_count")
+                If results.ContainsKey("add_count") Then AddCount = results("add_count")
+                If results.ContainsKey("update_count") Then UpdateCount = results("update_count")
+                If results.ContainsKey("error_count") Then RejectedCount = results("error_count")
 
                 If output.api_ErrorMessages.Count > 0 Then
                     LogErrors(_Log, output.api_ErrorMessages)
@@ -379,9 +381,9 @@ Public Class MailingList
                 Dim results As Dictionary(Of String, Object) = DeserializeSingleObjectJSON(output.api_Response)
 
 
-                AddCount = results("add_count")
-                UpdateCount = results("update_count")
-                RejectedCount = results("error_count")
+                If results.ContainsKey("add_count") Then AddCount = results("add_count")
+                If results.ContainsKey("update_count") Then UpdateCount = results("update_count")
+                If results.ContainsKey("error_count") Then RejectedCount = results("error_count")
 
                 If output.api_ErrorMessages.Count > 0 Then
                     LogErrors(_Log, output.api_ErrorMessages)
@@ -439,6 +441,8 @@ Public Class MailingList
 
                 End If
             Catch ex As Exception
+                _Log.Write(ex.Message)
+                Throw
             End Try
         Next
 
@@ -628,10 +632,10 @@ Public Class MailingList
 
     Public ReadOnly Property Groups() As List(Of MailingGroup)
         Get
-            ' The empty list is stored before the fetch. If the fetch throws, later reads return
-            ' the empty or partial list and never retry.
+            ' The list is stored only after a fetch without errors, so a failed fetch is tried
+            ' again on the next read.
             If _lstGroups Is Nothing Then
-                _lstGroups = New List(Of MailingGroup)
+                Dim lstGroups As New List(Of MailingGroup)
                 Dim goptions As New PerceptiveMCAPI.Types.listInterestGroupingsInput
 
                 InitializeInput(goptions, Me.API_KEY)
@@ -648,9 +652,14 @@ Public Class MailingList
                     For i = 0 To groupItems.GetUpperBound(0)
                         Dim group As Dictionary(Of String, Object) = groupItems(i)
                         Dim mg As New MailingGroup(ig.Item("id"), GroupingName, group("name"), group)
-                        _lstGroups.Add(mg)
+                        lstGroups.Add(mg)
                     Next
                 Next
+                If goutput.api_ErrorMessages.Count > 0 Then
+                    LogErrors(_Log, goutput.api_ErrorMessages)
+                    Return lstGroups
+                End If
+                _lstGroups = lstGroups
             End If
             Return _lstGroups
         End Get
@@ -666,9 +675,10 @@ Public Class MailingList
 
     Public ReadOnly Property Campaigns() As List(Of MailingCampaign)
         Get
-            ' The campaigns are fetched once and cached, with no refresh.
+            ' The campaigns are fetched once and cached, with no refresh; a fetch that throws is
+            ' not cached, so the next read tries again.
             If _lstCampaigns Is Nothing Then
-                _lstCampaigns = New List(Of MailingCampaign)
+                Dim lstCampaigns As New List(Of MailingCampaign)
 
                 Dim campaigninput As New PerceptiveMCAPI.Types.campaignsInput
                 InitializeInput(campaigninput, Me.API_KEY)
@@ -690,8 +700,9 @@ Public Class MailingList
 
                     End Try
                     mc.Status = result("status")
-                    _lstCampaigns.Add(mc)
+                    lstCampaigns.Add(mc)
                 Next
+                _lstCampaigns = lstCampaigns
             End If
 
             Return _lstCampaigns
