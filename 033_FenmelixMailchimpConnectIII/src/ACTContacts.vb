@@ -25,7 +25,7 @@ Public Class ACTContacts
         contactIds = ActDatabase.GetContactIdsByEmails(emailList, emailField, operationStatus, reporting)
         ' Any status other than NotCancelled returns an empty list before the database is touched.
         ' The caller must pass NotCancelled in, because the lookup only writes the status on
-        ' cancel.
+        ' cancel or error.
         If operationStatus <> ProgressReporting.OperationStatusEnum.NotCancelled Then
             Return updatedContactGuids
         End If
@@ -49,7 +49,10 @@ Public Class ACTContacts
                 End While
             End If
         Catch ex As Exception
-            'Do nthing
+            ' Without the list of contacts that would change, the update is not run.
+            operationStatus = ProgressReporting.OperationStatusEnum.AbortedDueToError
+            updatedContactGuids.Clear()
+            Return updatedContactGuids
         Finally
             Try
                 If Not sqlReader Is Nothing Then
