@@ -137,13 +137,14 @@ Public Class ActDatabase
             selectCmd.Parameters.Clear()
             For j As Integer = 0 To batch(i).Count - 1
                 Dim paramName As String = "@email" & j.ToString()
-                ' The address is compared with LIKE, so % or _ in an email act as wildcards.
+                ' The address is compared with LIKE; its [, % and _ are escaped, so they match only themselves.
                 EmailWhereConditionList.Add(String.Format("gp1.ADDRESS LIKE {0}", paramName))
                 ' Single quotes are removed, so an address containing ' is looked up without it.
-                selectCmd.Parameters.AddWithValue(paramName, batch(i)(j).Replace("'", ""))
+                selectCmd.Parameters.AddWithValue(paramName, batch(i)(j).Replace("'", "").Replace("[", "[[]").Replace("%", "[%]").Replace("_", "[_]"))
             Next
             selectCmd.CommandText = queryStartString & String.Format("{0})", String.Join(" Or ", EmailWhereConditionList.ToArray))
-            ' A failing batch adds no ids and the loop moves on to the next batch.
+            ' A failing batch ends the lookup with AbortedDueToError, so a partial list is not taken
+            ' as complete.
             Try
                 sqlReader = selectCmd.ExecuteReader()
 
@@ -155,7 +156,8 @@ Public Class ActDatabase
 
                 'Make sure to use this pattern to access the data
             Catch ex As Exception
-                ' Do nothing
+                operationStatus = ProgressReporting.OperationStatusEnum.AbortedDueToError
+                Exit For
             Finally
                 ' sqlReader is Nothing when ExecuteReader threw on the first batch; the inner Try
                 ' absorbs that.
@@ -174,6 +176,7 @@ Public Class ActDatabase
             End If
         Next
 
+        activeconn.CloseConexion()
         Return contactIds.ToArray()
 
     End Function
@@ -239,11 +242,14 @@ Public Class ActDatabase
                 End Try
             End Try
             If Not reporting Is Nothing Then
-                ' The return value is ignored, so a cancel does not stop this loop.
-                reporting.Reporting(i, batch.Count, Nothing)
+                ' A cancel stops this loop.
+                If reporting.Reporting(i, batch.Count) = ProgressReporting.OperationStatusEnum.CancelledByUser Then
+                    Exit For
+                End If
             End If
 
         Next
+        activeconn.CloseConexion()
 
         For Each dict As KeyValuePair(Of String, List(Of Guid)) In contactEmails
             Dim mcMember As Models.Member = Nothing
@@ -320,6 +326,7 @@ Public Class ActDatabase
             Catch ex As Exception
             End Try
         End Try
+        activeconn.CloseConexion()
 
         Return reverseContactIds.ToArray()
     End Function
