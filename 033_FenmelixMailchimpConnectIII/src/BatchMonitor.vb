@@ -13,6 +13,7 @@ Public Class BatchMonitor
   Public Event ServerChecked(sender As Object, e As BatchEventArgs)
   Dim _mgr As Mailchimp.Net.MailChimpManager
   Dim _form As System.Windows.Forms.Form
+  Dim _polling As Boolean
   Public Sub New(name As String, mgr As Mailchimp.Net.MailChimpManager, dataFolder As String)
     Me.Name = name
     Id = Guid.NewGuid()
@@ -55,6 +56,8 @@ Public Class BatchMonitor
   ''' </summary>
   Public Property seconds As Integer
   Private Async Sub timer_tick(sender As Object, e As EventArgs)
+    If _polling Then Exit Sub
+    _polling = True
     Try
       seconds += 5
     Catch ex As Exception
@@ -75,7 +78,7 @@ Public Class BatchMonitor
         CompletedBatches.Add(b)
         ' Items now holds only unfinished batches, so zero means every batch is done; disabling
         ' the timer stops further ticks.
-        If Items.Count = 0 OrElse CompletedBatches.Count = Items.Count Then 'completed all batches
+        If Items.Count = 0 Then 'completed all batches
           CType(sender, System.Windows.Forms.Timer).Enabled = False
           RaiseEvent OperationCompleted(sender, New BatchEventArgs With {.Batch = b, .Monitor = Me, .Form = _form, .Seconds = seconds})
         Else
@@ -89,6 +92,7 @@ Public Class BatchMonitor
         RaiseEvent ServerChecked(sender, New BatchEventArgs With {.Batch = b, .Monitor = Me, .Form = _form, .Seconds = seconds})
       End If
     Next
+    _polling = False
   End Sub
 End Class
 
