@@ -21,7 +21,9 @@ Public Class FormWithStatusBar
         ' For example, a Value of 25 out of a Maximum of 100 on a 300 pixel bar fills 75 pixels.
         Dim percent As Single = CSng(FormProgressBar.ProgressBar.Value) / CSng(FormProgressBar.ProgressBar.Maximum)
         Dim rect As RectangleF = New RectangleF(2, 2, percent * FormProgressBar.ProgressBar.Width, FormProgressBar.ProgressBar.Height - 4)
-        e.Graphics.FillRectangle(New SolidBrush(FormProgressBar.ForeColor), rect)
+        Using brush As New SolidBrush(FormProgressBar.ForeColor)
+            e.Graphics.FillRectangle(brush, rect)
+        End Using
         ControlPaint.DrawBorder3D(e.Graphics, FormProgressBar.ProgressBar.ClientRectangle, Border3DStyle.SunkenOuter)
     End Sub
 
@@ -78,9 +80,9 @@ Public Class FormWithStatusBar
     Private Sub ToggleStatusStrip(Show As Boolean)
         ' Resets any colour that DisplayNonProgressMessage set.
         FormStatusLabel.ForeColor = Color.Black
-        ' Acts only when the visibility actually changes, so repeated starts or stops raise no
-        ' duplicate events.
-        If Show And Not FormStatusStrip.Visible Then
+        ' Acts only when the visibility or the cancel button actually changes, so repeated starts
+        ' or stops raise no duplicate events.
+        If Show And (Not FormStatusStrip.Visible Or Not FormCancelButton.Available) Then
             FormStatusStrip.Visible = True
             FormCancelButton.Visible = True
             Cursor = Cursors.WaitCursor
@@ -106,8 +108,8 @@ Public Class FormWithStatusBar
     ' Miscellaneous methods
 #Region "Misc"
     ''' <summary>
-    ''' Shows the strip with no wait cursor and no StatusStripShown. A later start then finds the
-    ''' strip already visible and changes neither.
+    ''' Shows the strip with no wait cursor and no StatusStripShown. A later start still shows the
+    ''' cancel button, sets the wait cursor and raises StatusStripShown.
     ''' </summary>
     Public Sub DisplayNonProgressMessage(message As String, foreColor As Color)
         FormStatusStrip.Visible = True
