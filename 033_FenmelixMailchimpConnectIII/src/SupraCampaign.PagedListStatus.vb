@@ -134,7 +134,7 @@ Public Class CampaignStatus
         ElseIf status = CampaignStatusEnum.sent Then
             Me.IsSent = True
             ' A sent campaign must carry a send time, because .Value throws when it is empty.
-            Dim datetime As Date = Me.SendSettings.SendTime.Value
+            Dim datetime As Date = Me.SendSettings.SendTime.Value.ToLocalTime
             ' This counts calendar-day boundaries crossed, not 24-hour spans. For example, a
             ' campaign sent at 23:00 yesterday and checked at 01:00 today gives 1.
             Me.SentSince = CInt(DateDiff(DateInterval.Day,
