@@ -132,6 +132,9 @@ Public Class SupraInterest : Inherits SupraEntity(Of Interest)
 
         Catch ex As Exception
             apiException = ex
+            Me.LastExceptions.Add(ex)
+            output.Status = ProgressReporting.OperationStatusEnum.AbortedDueToError
+            Return output
 
         End Try
 
