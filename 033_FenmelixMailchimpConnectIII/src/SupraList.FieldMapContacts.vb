@@ -264,6 +264,9 @@ Partial Public Class SupraList
         Dim ex As Exception = Nothing
 
         Dim fields As IEnumerable(Of MergeField) = Manager.MergeFields.GetAll(Entity.Id, ex, Nothing)
+        If ex IsNot Nothing Then
+            Throw New Exception($"Could not get the merge fields for list {Entity.Id}: {ex.Message}", ex)
+        End If
         ' EMAIL is added before the list's merge fields and marked required. An unmapped email
         ' therefore fails validation.
         AddEmailField(rtn)
@@ -318,6 +321,7 @@ Partial Public Class SupraList
             ' The failure is reported through LastExceptions and operationStatus for the caller to
             ' check.
             operationStatus = ProgressReporting.OperationStatusEnum.AbortedDueToError
+            Return rtn
         End Try
         Dim firstName As String = Nothing
         Dim lastName As String = Nothing
