@@ -58,10 +58,10 @@ Partial Public Class SupraList
         Dim emailsProcessed As New List(Of String)
         Dim existingMemberEmails As New List(Of String)
         existingMemberEmails = GetEmails(Nothing, operationStatus, reporting)
-        ' An empty audience yields an empty result, not every contact. Matching is case-sensitive:
-        ' contact addresses are lowercased, while member addresses are used as the service returns
-        ' them.
-        If operationStatus = ProgressReporting.OperationStatusEnum.NotCancelled AndAlso existingMemberEmails.Count > 0 Then
+        existingMemberEmails = existingMemberEmails.ConvertAll(Function(e) If(e Is Nothing, e, e.ToLower))
+        ' An empty audience yields every contact with an address. Matching ignores case:
+        ' contact addresses and member addresses are both lowercased.
+        If operationStatus = ProgressReporting.OperationStatusEnum.NotCancelled Then
             For Each c In contacts
                 Dim email As String = GetActContactEmail(c)
                 If Not email Is Nothing Then
