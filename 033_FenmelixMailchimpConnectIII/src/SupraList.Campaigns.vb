@@ -40,7 +40,7 @@ Partial Public Class SupraList
 
         If filter = SupraCampaign.FilterEnum.SentOnly Then campRequest.Status = CampaignStatusEnum.Sent
 
-        listCampaigns = Manager.Campaigns.GetAll(ex, campRequest, totalItems).ToList
+        listCampaigns = Manager.Campaigns.GetAll(ex, campRequest, totalItems)?.ToList
         If listCampaigns Is Nothing AndAlso ex IsNot Nothing Then
             LastExceptions.Add(ex)
             operationStatus = ProgressReporting.OperationStatusEnum.AbortedDueToError
@@ -63,7 +63,7 @@ Partial Public Class SupraList
 
                     campRequest.Offset = page * limit
 
-                    Dim pageCamps As List(Of Campaign) = Manager.Campaigns.GetAll(ex, campRequest, Nothing).ToList
+                    Dim pageCamps As List(Of Campaign) = Manager.Campaigns.GetAll(ex, campRequest, Nothing)?.ToList
                     If pageCamps Is Nothing AndAlso ex IsNot Nothing Then
                         LastExceptions.Add(ex)
                         operationStatus = ProgressReporting.OperationStatusEnum.AbortedDueToError
@@ -142,7 +142,7 @@ Partial Public Class SupraList
         ' 200.
         Dim campRequest As CampaignRequest = GetCampaignRequest(PageIndex, limit, filter, sort)
 
-        listCampaigns = Manager.Campaigns.GetAll(ex, campRequest, result.TotalItems).ToList
+        listCampaigns = Manager.Campaigns.GetAll(ex, campRequest, result.TotalItems)?.ToList
 
         If listCampaigns Is Nothing AndAlso ex IsNot Nothing Then
             LastExceptions.Add(ex)
