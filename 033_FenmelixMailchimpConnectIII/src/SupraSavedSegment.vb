@@ -197,7 +197,8 @@ Public Class SupraSavedSegment
         Try
             emlresp = Await GetEmailsAsync(includeUnsubscribedCleaned, reporting)
         Catch ex
-
+            Me.LastExceptions.Add(ex)
+            emlresp = New AsyncResponse(Of List(Of String)) With {.Status = ProgressReporting.OperationStatusEnum.AbortedDueToError}
         End Try
 
 
