@@ -152,7 +152,7 @@ Public Class SupraTag
         Dim segmentMemberList As IEnumerable(Of Member) = Me.SupraList.Manager.ListSegments.GetAllMembers(Me.SupraList.Entity.Id, Me.Entity.Id, e, request, total)
 
         If Not segmentMemberList Is Nothing Then
-            total = segmentMemberList.Count
+            If total < 0 Then total = segmentMemberList.Count
         Else
             If Not e Is Nothing Then
                 Me.LastExceptions.Add(e)
@@ -355,6 +355,8 @@ Public Class SupraTag
         Try
             getEmailsResult = Await Me.GetEmailsAsync(includeCleanedUnsubscribed, reporting)
         Catch ex
+            Me.LastExceptions.Add(ex)
+            getEmailsResult = New AsyncResponse(Of List(Of String)) With {.Status = ProgressReporting.OperationStatusEnum.AbortedDueToError}
         End Try
         getListIdResult.Status = getEmailsResult.Status
         If getEmailsResult.Status = ProgressReporting.OperationStatusEnum.NotCancelled Then
