@@ -13,6 +13,7 @@ Public Class frmChangeLengthOfCampaignNameField
         Else
             ' As the dialog text says, the length change is made with the database locked.
             ACTAPPL.ActFramework.Database.LockDatabase(Act.Framework.DatabaseLockReason.User)
+            Try
             Dim mcResults As CustomEntityDescriptor = MCResultsCustomEntity
             Dim entityFields = ACTAPPL.ActFramework.Fields.GetFields(mcResults)
             For Each oField As FieldDescriptor In entityFields
@@ -24,13 +25,20 @@ Public Class frmChangeLengthOfCampaignNameField
                     Catch ex As Exception
                         MessageBox.Show("Unable to apply the fix. Cause: " & vbNewLine & ex.Message, ThisAddon.Name, MessageBoxButtons.OK)
                     Finally
-                        ' This runs whether or not the save succeeded, so the lock is released and
-                        ' the dialog closes with OK either way.
-                        ACTAPPL.ActFramework.Database.UnlockDatabase()
+                        ' This runs whether or not the save succeeded, so the dialog closes with
+                        ' OK either way.
                         Me.DialogResult = Windows.Forms.DialogResult.OK
                     End Try
                 End If
             Next
+            If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
+                MessageBox.Show("Unable to apply the fix. Cause: " & vbNewLine & "The CAMPAIGN_NAME field was not found.", ThisAddon.Name, MessageBoxButtons.OK)
+            End If
+            Catch ex As Exception
+                MessageBox.Show("Unable to apply the fix. Cause: " & vbNewLine & ex.Message, ThisAddon.Name, MessageBoxButtons.OK)
+            Finally
+                ACTAPPL.ActFramework.Database.UnlockDatabase()
+            End Try
         End If
     End Sub
 
