@@ -63,9 +63,11 @@ Public Class frmExport
             MessageBox.Show("You need to select a MailChimp list to export your contacts to!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             cboMailingLists.Focus()
         ElseIf rbCurrentContact.Checked OrElse (rbCurrentLookup.Checked And (curGroup Is Nothing)) Then
+            If BackgroundWorker1.IsBusy Then Exit Sub
             ' The Tag is set only when a run starts, so the status-strip Cancel asks the worker to
             ' cancel only after that.
             ToolStripSplitButton1.Tag = BackgroundWorker1
+            BackgroundWorker1.WorkerSupportsCancellation = True
             BackgroundWorker1.RunWorkerAsync()
             ToggleToolStripInfo(True)
         Else
@@ -89,6 +91,7 @@ Public Class frmExport
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim bEMAIL As Boolean
+        ErrorFieldMap = False
         LoadFieldMap(curList)
         ' Setting ErrorFieldMap makes RunWorkerCompleted skip every result message, because the
         ' user has already seen this error.
@@ -106,6 +109,7 @@ Public Class frmExport
         Next
         If Not bEMAIL Then
             MessageBox.Show("Before you can export contacts, you need to at least map the MailChimp Email field to a field of your ACT! database under Options>Field Maps.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ErrorFieldMap = True
         Else
             ' The counters are cleared before each run, so the messages reflect only this export.
             AddCount = 0 : UpdateCount = 0
@@ -142,7 +146,7 @@ Public Class frmExport
 
         Else
             ' This list is assigned only by a lookup run.
-            If lstMailingContacts IsNot Nothing Then
+            If rbCurrentLookup.Checked AndAlso lstMailingContacts IsNot Nothing Then
                 If lstMailingContacts.Count = 0 Then
                     MessageBox.Show("The contacts in this lookup don't have any e-mail addresses!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
