@@ -52,8 +52,8 @@ Public Class frmImportCampaignResultsPB
 
     Private Sub frmUpdateCampaignMembers_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Turning off the cross-thread check lets DoWork set lbProgress.Text and show message
-        ' boxes from the worker thread without raising an InvalidOperationException.
+        ' The cross-thread check is turned off. DoWork passes its progress text through
+        ' ReportProgress, so lbProgress.Text is only set on the UI thread.
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
 
         ' Get ACT! email field
@@ -145,12 +145,12 @@ Public Class frmImportCampaignResultsPB
 
     ''' <summary>
     ''' Runs on the worker thread in four passes: sent, hard bounced, soft bounced, opened. Only
-    ''' the first three create result records. A cancel request ends only the loop of the
-    ''' current pass, so the later passes still start.
+    ''' the first three create result records. A cancel request ends the import after the
+    ''' current member, so the later passes do not start.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
-        Me.lbProgress.Text = "Communicating with MailChimp Server"
+        Me.BackgroundWorker1.ReportProgress(0, "Communicating with MailChimp Server")
 
         ' Get the sent campaign members
         Dim mcmList As List(Of MailingCampaignMember) = Me._curCampaign.GetCampaignMembers(MailingCampaignMember.StatusType.Sent)
@@ -332,10 +332,13 @@ Public Class frmImportCampaignResultsPB
                 ' The plural "s" is added only when more than one member has been handled.
                 If idx + 1 > 1 Then p = "s" Else p = ""
 
-                Me.lbProgress.Text = String.Format("{0} email{1} sent treated out of {2}.", idx + 1, p, mcmList.Count)
+                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count, String.Format("{0} email{1} sent treated out of {2}.", idx + 1, p, mcmList.Count))
 
                 ' Cancellation is checked only after a whole member has been handled.
-                If Me.BackgroundWorker1.CancellationPending Then Exit For
+                If Me.BackgroundWorker1.CancellationPending Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             Next
         End If
 
@@ -365,8 +368,11 @@ Public Class frmImportCampaignResultsPB
                                 ' Unlike the sent pass, the record is linked to every contact
                                 ' matched for this member, not just cont.
                                 mcr.SetContacts(cl)
+                                If bHistoryHard Then
+                                    Me.CreateHistory(Me._curCampaign, cont, MailingCampaignMember.StatusType.HardBounced, False)
+                                    mcr.HistoryHardCreated = True
+                                End If
                                 mcr.Update()
-                                If bHistoryHard Then Me.CreateHistory(Me._curCampaign, cont, MailingCampaignMember.StatusType.HardBounced, False)
                             Else                        '' exists
                                 ' For records that already exist, only a missing hard-bounce
                                 ' history is added. Their status fields are left as they are.
@@ -391,9 +397,12 @@ Public Class frmImportCampaignResultsPB
                 Dim p As String
                 If idx + 1 > 1 Then p = "s" Else p = ""
 
-                Me.lbProgress.Text = String.Format("{0} email{1} hard bounced treated out of {2}.", idx + 1, p, mcmList.Count)
+                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count, String.Format("{0} email{1} hard bounced treated out of {2}.", idx + 1, p, mcmList.Count))
 
-                If Me.BackgroundWorker1.CancellationPending Then Exit For
+                If Me.BackgroundWorker1.CancellationPending Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             Next
         End If
 
@@ -450,9 +459,12 @@ Public Class frmImportCampaignResultsPB
                 Dim p As String
                 If idx + 1 > 1 Then p = "s" Else p = ""
 
-                Me.lbProgress.Text = String.Format("{0} email{1} soft bounced treated out of {2}.", idx + 1, p, mcmList.Count)
+                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count, String.Format("{0} email{1} soft bounced treated out of {2}.", idx + 1, p, mcmList.Count))
 
-                If Me.BackgroundWorker1.CancellationPending Then Exit For
+                If Me.BackgroundWorker1.CancellationPending Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             Next
         End If
 
@@ -495,9 +507,12 @@ Public Class frmImportCampaignResultsPB
                 Dim p As String
                 If idx + 1 > 1 Then p = "s" Else p = ""
 
-                Me.lbProgress.Text = String.Format("{0} email{1} opened treated out of {2}.", idx + 1, p, mcmList.Count)
+                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count, String.Format("{0} email{1} opened treated out of {2}.", idx + 1, p, mcmList.Count))
 
-                If Me.BackgroundWorker1.CancellationPending Then Exit For
+                If Me.BackgroundWorker1.CancellationPending Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             Next
         End If
 
@@ -554,11 +569,12 @@ Public Class frmImportCampaignResultsPB
         hist.CreateUserID = ACTAPPL.ActFramework.CurrentUser.ID
 
         Try
-            ' Save errors are ignored here, so callers cannot tell whether the history was
-            ' written.
+            ' Save errors are logged and passed on, so callers set no created flag when the
+            ' history was not written.
             hist.Update()
         Catch ex As Exception
-
+            TraceLog.Write(String.Format("Error CreateHistory: {0}", ex.Message))
+            Throw
         End Try
 
     End Sub
@@ -569,6 +585,7 @@ Public Class frmImportCampaignResultsPB
         ' Runs on the UI thread. The value is always within the bar's default range of 0 to
         ' 100.
         Me.ProgressBar1.Value = e.ProgressPercentage
+        If Not e.UserState Is Nothing Then Me.lbProgress.Text = CStr(e.UserState)
 
     End Sub
 
@@ -576,11 +593,16 @@ Public Class frmImportCampaignResultsPB
 
         ' Setting DialogResult closes the modal dialog, but the messages below are still
         ' shown.
-        If Me.CancelledError Then
+        If Me.CancelledError OrElse Not e.Error Is Nothing Then
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
 
-        If Me.EmailNotFound > 0 Then
+        If Not e.Error Is Nothing Then
+            Me.lbProgress.Text = "Campaign results import failed."
+            System.Windows.Forms.MessageBox.Show(e.Error.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ElseIf e.Cancelled Then
+            Me.lbProgress.Text = "Campaign results import cancelled."
+        ElseIf Me.EmailNotFound > 0 Then
             Me.lbProgress.Text = "Campaign results imported successfully for the contacts already in ACT!"
             System.Windows.Forms.MessageBox.Show(String.Format("{0} e-mail{1} could not be found in ACT! {2}{2}You should import the contacts from your MailChimp list first (Actions>Imports Contacts From a MailChimp List) then reimport the campaign results again.", Me.EmailNotFound, IIf(Me.EmailNotFound > 1, "s", ""), vbCrLf), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
