@@ -19,8 +19,8 @@ Public Class frmLookupContacts
     Private lstContacts As List(Of String)
 
     ''' <summary>
-    ''' Controls are read and written later from the worker thread, which depends on the
-    ''' cross-thread check being turned off here.
+    ''' The global cross-thread check is turned off here; the worker thread itself reads and
+    ''' writes no controls.
     ''' </summary>
     Private Sub frmCreateLookup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -75,7 +75,9 @@ Public Class frmLookupContacts
         ' The Tag holds the worker so the status-strip Cancel handler can reach it through sender.
         ToolStripSplitButton1.Tag = BackgroundWorker1
         ' RunWorkerAsync throws if the worker is still busy.
-        BackgroundWorker1.RunWorkerAsync()
+        If BackgroundWorker1.IsBusy Then Exit Sub
+        BackgroundWorker1.WorkerSupportsCancellation = True
+        BackgroundWorker1.RunWorkerAsync(cboMailingGroups.SelectedItem)
         Me.Cursor = Cursors.WaitCursor
         ToolStripStatusLabel1.Text = "Communicating with MailChimp Server. Please wait..."
         ToolStripSplitButton1.Visible = True
@@ -102,8 +104,8 @@ Public Class frmLookupContacts
 
         ' Only a real group passes this test; the blank entry or no selection takes the whole
         ' list.
-        If TypeOf cboMailingGroups.SelectedItem Is MailingGroup Then
-            lstContacts = curList.GetGroupEmails(cboMailingGroups.Items(cboMailingGroups.SelectedIndex))
+        If TypeOf e.Argument Is MailingGroup Then
+            lstContacts = curList.GetGroupEmails(e.Argument)
         Else
             ' no group selected, get all emails from this list
             lstContacts = curList.GetEmails
@@ -112,9 +114,7 @@ Public Class frmLookupContacts
         ' load maps
         LoadFieldMap(curList)
 
-        ToolStripStatusLabel1.Text = ""
-        ToolStripSplitButton1.Visible = False
-        Me.Cursor = Cursors.Default
+        e.Cancel = BackgroundWorker1.CancellationPending
 
     End Sub
 
@@ -122,6 +122,16 @@ Public Class frmLookupContacts
     ''' Runs on the UI thread after DoWork; a list with no field map stops here.
     ''' </summary>
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+
+        ToolStripStatusLabel1.Text = ""
+        ToolStripSplitButton1.Visible = False
+        Me.Cursor = Cursors.Default
+
+        If e.Cancelled Then Exit Sub
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         If curList.FieldMap Is Nothing OrElse curList.FieldMap.Count = 0 Then
             MessageBox.Show("Before you can lookup contacts, you need to at least map the MailChimp Email field to a field of your ACT! database under Options>Field Maps.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -312,7 +322,7 @@ Public Class frmLookupContacts
                         ACTAPPL.UIContactManager.ShowDetailView()
                     End If
 
-                    Dim cl As IContactSource = ACTAPPL.ActFramework.Lookups.LookupContacts(newList)
+                    Dim cl As IContactSource = ACTAPPL.ActFramework.Lookups.LookupContacts(currentLists)
 
                     ACTAPPL.ApplicationState.SetCurrentContactList(currentLists, cl)
 
