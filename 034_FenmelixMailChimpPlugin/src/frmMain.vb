@@ -47,9 +47,11 @@ Public Class frmMain
     End Sub
 
     Private Sub LoadDataFromServer()
+        If BackgroundWorker1.IsBusy Then Exit Sub
         ' DoWork adds to these counters with +=, so they must be reset here or a reload after
         ' Preferences would add the new totals to the old ones.
         Status = "" : GroupCount = 0 : CampaignCount = 0
+        BackgroundWorker1.WorkerSupportsCancellation = True
         ' RunWorkerCompleted is dispatched through the UI message loop, so it runs while the
         ' splash dialog below is pumping messages; setting the splash DialogResult there is what
         ' closes it.
@@ -147,6 +149,7 @@ Public Class frmMain
                 If ex2.MainError() = MailChimpException.ErrorType.ConnectionError Then Status = "No Connection"
                 If ex2.MainError() = MailChimpException.ErrorType.InvalidAPIKEY Then Status = "Invalid API"
             End If
+            If Status = "" Then Status = "Load Error"
         End Try
     End Sub
 
@@ -159,6 +162,9 @@ Public Class frmMain
             ToolStripStatusLabel1.Text = "API Key is invalid."
             ToolStripStatusLabel1.ForeColor = Color.Red
             MessageBox.Show("Your API Key was not recognized by MailChimp server. Please make sure your enter a valid API Key under Options>Preferences", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        ElseIf Status = "Load Error" Then
+            ToolStripStatusLabel1.Text = "Unable to load data from MailChimp server."
+            ToolStripStatusLabel1.ForeColor = Color.Red
         Else
             ToolStripStatusLabel1.Text = "API Key validated by MailChimp server."
             ToolStripStatusLabel1.ForeColor = Color.DarkGreen
