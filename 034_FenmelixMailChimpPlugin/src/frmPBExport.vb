@@ -72,8 +72,7 @@ Public Class frmPBExport
             ' Percentage after contact i+1, e.g. 3 of 8 gives 100*3/8 = 37.5, rounded by CInt to
             ' 38; the last contact always gives 100. With an empty list the loop never runs, so
             ' there is no division by zero.
-            BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / iCount))
-            lbProgress.Text = String.Format("{0} contact{2} treated out of {1}.", i + 1, iCount, IIf(i + 1 > 1, "s", ""))
+            BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / iCount), String.Format("{0} contact{2} treated out of {1}.", i + 1, iCount, IIf(i + 1 > 1, "s", "")))
 
             ' Cancellation is checked only after a contact is sent, so the current contact always
             ' finishes first; RunWorkerCompleted still runs afterwards.
@@ -83,10 +82,16 @@ Public Class frmPBExport
 
     Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
         ProgressBar1.Value = e.ProgressPercentage
+        lbProgress.Text = CStr(e.UserState)
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        Plugin.TraceLog.Write("Export process completed.")
+        If e.Error IsNot Nothing Then
+            Plugin.TraceLog.Write("Export process failed: " & e.Error.Message)
+            MessageBox.Show("Errors occured while importing into MailChimp! Not all records were imported into MailChimp." & Chr(13) & Chr(10) & e.Error.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Else
+            Plugin.TraceLog.Write("Export process completed.")
+        End If
 
         If Not bDone Then MessageBox.Show("Errors occured while importing into MailChimp! Not all records were imported into MailChimp." & Chr(13) & Chr(10) & "Please check the log file for more details (under the Options menu).", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -102,7 +107,13 @@ Public Class frmPBExport
         ' The caption doubles as state: "Close" is set only in RunWorkerCompleted, so both strings
         ' must match there.
         If btnCancel.Text = "Cancel" Then
-            BackgroundWorker1.CancelAsync()
+            If BackgroundWorker1.IsBusy Then
+                BackgroundWorker1.CancelAsync()
+            Else
+                ' The export has not started yet: stop the timer so it never starts.
+                LoadingTimer.Enabled = False
+                btnCancel.Text = "Close"
+            End If
         ElseIf btnCancel.Text = "Close" Then
             ' Setting DialogResult closes the form when it is shown modally.
             DialogResult = Windows.Forms.DialogResult.OK
