@@ -126,6 +126,7 @@ Public Class frmChangeSentTo
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        If bwEvaluateImpact.IsBusy OrElse bwExportContacts.IsBusy Then Return
 
         ' Check if all data is entered
         If rbStaticSegment.Checked = True AndAlso currentStaticSegment Is Nothing Then
@@ -264,6 +265,7 @@ Public Class frmChangeSentTo
 #End Region
 
     Private Sub btnImpact_Click(sender As Object, e As EventArgs) Handles btnImpact.Click
+        If bwEvaluateImpact.IsBusy OrElse bwExportContacts.IsBusy Then Return
         If rbActGroup.Checked Then
             If currentActGroup Is Nothing Then
                 MessageBox.Show("Please select a group!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Stop)
@@ -276,6 +278,7 @@ Public Class frmChangeSentTo
             End If
         End If
         statusForm.Toggle(True)
+        forcedEvaluation = False
         bwEvaluateImpact.RunWorkerAsync()
     End Sub
 
@@ -286,6 +289,12 @@ Public Class frmChangeSentTo
     Private Sub bwEvaluateImpact_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwEvaluateImpact.RunWorkerCompleted
 
         statusForm.Toggle(False)
+
+        If e.Error IsNot Nothing Then
+            toBeAddedList = Nothing
+            MessageBox.Show("Unable to evaluate the impact: " & e.Error.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Return
+        End If
 
         ' Started by the impact button: report only, never export.
         If Not forcedEvaluation Then
@@ -320,13 +329,14 @@ Public Class frmChangeSentTo
 
         Dim listToBeExported As ContactList = Nothing
         If rbCurrentLookup.Checked Then
-            listToBeExported = currentList.GetContactList()
+            listToBeExported = ACTAPPL.ApplicationState.CurrentContactList
         ElseIf rbActGroup.Checked Then
             listToBeExported = currentActGroup.GetContacts(Nothing)
         End If
         toBeAddedList = New List(Of Contact)
+        Dim existingContacts As ContactList = currentList.GetContactList()
         For Each c As Contact In listToBeExported
-            If Not listToBeExported.Contains(c) Then
+            If Not existingContacts.Contains(c) Then
                 ' Only contacts with a non-empty value in the list's email field count as
                 ' additions.
                 If currentList.EmailField.GetValue(c) IsNot Nothing AndAlso currentList.EmailField.GetValue(c).ToString <> String.Empty Then
@@ -342,6 +352,7 @@ Public Class frmChangeSentTo
         ' Add all contacts
         Dim newSegmentName As String
         Dim nowFormatted As String
+        segmentAssigned = False
 
         ' New contacts are subscribed to the list first, so they are list members before the
         ' segment step below adds them.
@@ -383,8 +394,8 @@ Public Class frmChangeSentTo
             ' group that has an email, not only the new ones.
             Dim toBeAddedList As ContactList = Nothing
             If rbCurrentLookup.Checked Then
-                ' The segment is filled from the application's current contact list, which is not
-                ' the same source the evaluation used.
+                ' The segment is filled from the application's current contact list, the same
+                ' source the evaluation used.
                 toBeAddedList = ACTAPPL.ApplicationState.CurrentContactList
             ElseIf rbActGroup.Checked Then
                 toBeAddedList = currentActGroup.GetContacts(Nothing)
@@ -413,8 +424,12 @@ Public Class frmChangeSentTo
     End Sub
 
     Private Sub bwExportContacts_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwExportContacts.RunWorkerCompleted
-        ' Nothing set the DialogResult on success here, so the dialog stays open after a
-        ' successful export.
+        ' A successful export is reported and closes the dialog with OK.
+        statusForm.Toggle(False)
+        If e.Error IsNot Nothing Then
+            MessageBox.Show("Unable to export the contacts: " & e.Error.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Return
+        End If
         If newSegment Is Nothing Then
             Dim msg As String = "Unable to create the segment for the current lookup!"
             LogAndDisplayError(currentList.LastExceptions, msg)
@@ -422,6 +437,9 @@ Public Class frmChangeSentTo
             Dim msg As String = String.Format("Unable to assign the '{0}' segment to the '{1}' campaign.", newSegment.Name, currentCampaign.Name)
             LogAndDisplayError(currentCampaign.LastExceptions, msg)
             DialogResult = Windows.Forms.DialogResult.Cancel
+        Else
+            MessageBox.Show("The target of the campaign has been modified successfully.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
 
