@@ -133,9 +133,8 @@ Public Class frmCompare
 
 #Region "FORM PROPERTIES"
     Private Sub frmCompare_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' The combo boxes are filled inside bwLoadItems_DoWork, which runs on a thread-pool
-        ' thread. With cross-thread checks on, that access throws InvalidOperationException under
-        ' the debugger. The switch is Shared, so it applies to every control in the process, not
+        ' The combo boxes are filled from bwLoadItems_DoWork through Invoke, on the UI thread.
+        ' The switch is Shared, so it applies to every control in the process, not
         ' just this form.
         Control.CheckForIllegalCrossThreadCalls = False
 
@@ -158,6 +157,7 @@ Public Class frmCompare
         ' Without mailingListsList the combo stays empty, and P0toP1 stops on "You need to select
         ' a list!".
         If mailingListsList Is Nothing Then
+            statusForm.Toggle(False)
             Exit Sub
         End If
 
@@ -204,6 +204,7 @@ Public Class frmCompare
     ''' bwLoadItems_RunWorkerCompleted.
     ''' </summary>
     Private Sub P0toP1()
+        If bwLoadItems.IsBusy Then Exit Sub
         'LIST VALIDATION
         Dim fieldMapError As String = Nothing
         If currentList Is Nothing Then
@@ -343,13 +344,15 @@ Public Class frmCompare
     ''' Items, so the same segments and groups are added to several combos.
     ''' </summary>
     Private Sub bwLoadItems_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwLoadItems.DoWork
-        PopulateActGroupCombo(cboActGroups)
-        PopulateStaticSegmentCombo(cboStaticSegments)
-        PopulateStaticSegmentCombo(cboSegmentsPR2)
-        PopulateStaticSegmentCombo(cboSegmentsPR3)
-        PopulateSavedSegmentCombo(cboSavedSegments)
-        PopulateMailingGroupCombo(cboMailingGroups)
-        PopulateMailingGroupCombo(cboMailingGroupsPR2)
+        Me.Invoke(New MethodInvoker(Sub()
+                                        PopulateActGroupCombo(cboActGroups)
+                                        PopulateStaticSegmentCombo(cboStaticSegments)
+                                        PopulateStaticSegmentCombo(cboSegmentsPR2)
+                                        PopulateStaticSegmentCombo(cboSegmentsPR3)
+                                        PopulateSavedSegmentCombo(cboSavedSegments)
+                                        PopulateMailingGroupCombo(cboMailingGroups)
+                                        PopulateMailingGroupCombo(cboMailingGroupsPR2)
+                                    End Sub))
     End Sub
     Private Sub PopulateActGroupCombo(ByVal cbo As ComboBox)
         cbo.DataSource = Fenmelix.ACTExpo.ACTFunctions.GetGroupsSortedByName(Nothing)
@@ -390,6 +393,11 @@ Public Class frmCompare
     ''' </summary>
     Private Sub bwLoadItems_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadItems.RunWorkerCompleted
         statusForm.Toggle(False)
+        If e.Error IsNot Nothing Then
+            TraceLog.Write(e.Error.ToString)
+            MessageBox.Show(String.Format("Unable to load the items of the '{0}' list.", currentList.Name), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         btnPrevious.Enabled = True
         TabControl1.SelectedTab = P1
 
@@ -710,6 +718,16 @@ Public Class frmCompare
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                 End If
             ElseIf rbExportPR2.Checked Then
+                If chkMailingGroupPR2.Checked AndAlso currentMailingGroupPR2 Is Nothing Then
+                    MessageBox.Show("You need to select a MailChimp group!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    cboMailingGroupsPR2.Focus()
+                    Exit Sub
+                End If
+                If chkSegmentPR2.Checked AndAlso currentSegmentPR2 Is Nothing Then
+                    MessageBox.Show("You need to select a segment!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    cboSegmentsPR2.Focus()
+                    Exit Sub
+                End If
                 ' The default button is No, so pressing Enter cancels the export.
                 If MessageBox.Show(String.Format("{0} contact{1} will be added to your MailChimp List. Are you sure you want to continue?", emailList.Count, IIf(emailList.Count > 1, "s", "")), ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                     Exit Sub
@@ -756,10 +774,10 @@ Public Class frmCompare
                             End If
                         Else
                             ' A Nothing segment result still reports the list export first, then
-                            ' the segment failure from currentList.LastExceptions.
+                            ' the segment failure from currentSegmentPR2.LastExceptions.
                             DisplayExportSuccessResults(result, actContactList, currentList)
                             Dim temp As String = String.Format("Exported contacts could not be added to the '{0}' segment.", currentSegmentPR2.Name)
-                            LogAndDisplayError(currentList.LastExceptions, temp)
+                            LogAndDisplayError(currentSegmentPR2.LastExceptions, temp)
                         End If
                     Else
                         DisplayExportSuccessResults(result, actContactList, currentList)
@@ -870,6 +888,11 @@ Public Class frmCompare
                 End If
 
             ElseIf rbCopyPR3.Checked Then
+                If currentSegmentPR3 Is Nothing Then
+                    MessageBox.Show("You need to select a segment!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    cboSegmentsPR3.Focus()
+                    Exit Sub
+                End If
                 If MessageBox.Show(String.Format("{0} subscriber{1} will be copied to the '{2}' static segment. Are you sure you want to continue?", emailList.Count, IIf(emailList.Count > 1, "s", ""), currentSegmentPR3.Name), ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
@@ -889,7 +912,7 @@ Public Class frmCompare
                         ' {4} is the segment name, taken from the fifth argument, so the argument
                         ' order must stay as it is.
                         Dim temp As String = String.Format("{0} subscriber{1} were copied successfully  to the '{4}' segment but {2} subscriber{3} could not be copied!", result.successCount, GetPlural(result.successCount), result.Errors.Count, GetPlural(result.Errors.Count), currentSegmentPR3.Name)
-                        LogAndDisplayError(currentList.LastExceptions, temp)
+                        LogAndDisplayError(currentSegmentPR3.LastExceptions, temp)
                     End If
                 Else
                     'TECHNICAL FAILURE
