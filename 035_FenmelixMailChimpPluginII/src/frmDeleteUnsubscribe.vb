@@ -64,6 +64,7 @@ Public Class frmDeleteUnsubscribe
     End Sub
 
     Private Sub btnOK_Click(sender As Object, e As System.EventArgs) Handles btnOK.Click
+        If Me.BackgroundWorker1.IsBusy Then Exit Sub
         If currentList Is Nothing Then
             MessageBox.Show("You need to select a list first!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             cboMailingLists.Focus()
@@ -109,6 +110,10 @@ Public Class frmDeleteUnsubscribe
 
         ElseIf rbCurrentLookup.Checked = True Then
             'Unsubscribe or Delete all contacts in the current lookup
+            If currentList.EmailField Is Nothing Then
+                MessageBox.Show("Unable to retrieve the ACT! Email field. Check your field mapping for this list under Options>Field Mapping.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End If
             If MessageBox.Show(String.Format("Are you sure you want to {0} these {1} contacts from the '{2}' list?", _
                                              _operation.ToString.ToLower, _
                                              ACTAPPL.ApplicationState.CurrentContactList.Count, _
@@ -127,7 +132,10 @@ Public Class frmDeleteUnsubscribe
         CType(sender, Timer).Enabled = False
         ' Without lists the combo stays empty, currentList stays Nothing, and OK refuses to
         ' proceed.
-        If mailingListsList Is Nothing Then Exit Sub
+        If mailingListsList Is Nothing Then
+            statusForm.Toggle(False)
+            Exit Sub
+        End If
         cboMailingLists.Items.AddRange(mailingListsList.ToArray)
         cboMailingLists.DisplayMember = "Name"
 
@@ -184,6 +192,18 @@ Public Class frmDeleteUnsubscribe
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         statusForm.Toggle(False)
 
+        If Not e.Error Is Nothing Then
+            Try
+                TraceLog.Write(String.Format("Unable to {0} from {1}: {2}", _operation.ToString.ToLower, currentList.Name, e.Error.ToString))
+            Catch ex As Exception
+
+            End Try
+            DisplayFailureMessageOpenLog(String.Format("The {0} operation failed!", _operation.ToString.ToLower))
+            ' The dialog stays open; the next OK reads its addresses again.
+            emailList = Nothing
+            Exit Sub
+        End If
+
         If Not result Is Nothing Then
             'successfully ran job through Mailchimp.
 
@@ -222,7 +242,7 @@ Public Class frmDeleteUnsubscribe
                 If result.SuccessCount > 0 Then
                     Dim msg As String = Nothing
                     Try
-                        msg = String.Format("{0} subscriber{1} {2}d successfully. {3} subscriber{4} could not be {2}d.", result.SuccessCount, IIf(result.SuccessCount > 1, "s were", " was"), _operation.ToString.ToLower, result.ErrorCount, IIf(result.ErrorCount > 1, "s were", " was"))
+                        msg = String.Format("{0} subscriber{1} {2}d successfully. {3} subscriber{4} could not be {2}d.", result.SuccessCount, IIf(result.SuccessCount > 1, "s were", " was"), _operation.ToString.ToLower, result.ErrorCount, IIf(result.ErrorCount > 1, "s", ""))
                     Catch ex As Exception
 
                     End Try
@@ -243,7 +263,7 @@ Public Class frmDeleteUnsubscribe
             End If
         End If
 
-        ' The dialog closes with OK whatever the outcome, once the messages have been shown.
+        ' Unless the request threw, the dialog closes with OK once the messages have been shown.
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
