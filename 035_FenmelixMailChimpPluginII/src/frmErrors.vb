@@ -55,7 +55,7 @@ Public Class frmErrors
         ' Pages hold 100 errors: startIndex 200 shows errors 200 to 299, clipped to Count - 1.
         ' With 250 errors, endIndex becomes 249 and Next is disabled.
         Dim endIndex = startIndex + 99
-        If endIndex > Me.errors.Count - 1 Then
+        If endIndex >= Me.errors.Count - 1 Then
             endIndex = Me.errors.Count - 1
             Me.btnNext.Enabled = False
         Else
