@@ -254,8 +254,13 @@ Public Class frmExportWizard
                         End If
                     End If
                 End If
-                MessageBox.Show("The contact was successfully added to the list.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Me.DialogResult = DialogResult.OK
+                If bDone Then
+                    MessageBox.Show("The contact was successfully added to the list.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Me.DialogResult = DialogResult.OK
+                Else
+                    MessageBox.Show("The contact was added to the list but not to the segment. An error occurred. Please see the log file.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Me.DialogResult = DialogResult.Cancel
+                End If
             Else
                 If currentList.LastExceptions.Count > 0 Then
                     Plugin.TraceLog.Write(String.Format("Unable to add '{0}' to the '{1}' list: {2}", currentMailingContact.Email, currentList.Name, currentList.LastExceptions.Item(0).Message))
@@ -281,6 +286,8 @@ Public Class frmExportWizard
             'Each List item is a List without more than 100 mailingcontacts. It represents a batch of parallel exporting requests
             'Each time we add code to a MailingCOntact list in the batchlist, we check if it has reach 100 contacts
             'if not, we don't create a new MailinContact list
+            exportBatchLists.Clear()
+            mailingContactList.Clear()
             AddListToExportBatchLists()
             For Each oContact As Act.Framework.Contacts.Contact In contactList
                 If exportBatchLists.Item(exportBatchLists.Count - 1).Count = 100 Then
@@ -320,6 +327,7 @@ Public Class frmExportWizard
                         Plugin.LogAndDisplayError(currentList.LastExceptions, "Error exporting contacts")
                     End If
                 End If
+                frmPBExportX.Dispose()
             End If
 
             'Finish the operation
@@ -358,7 +366,7 @@ Public Class frmExportWizard
                     End If
                     Exit Sub
                 End If
-            ElseIf mailingContactList.Count < Plugin.ACTAPPL.ApplicationState.CurrentContactList.Count Then
+            ElseIf mailingContactList.Count < contactList.Count Then
                 'Used for displaying the number of contacts not having fields
                 If rbCurrentLookup.Checked Then
                     ' nb is the number of contacts skipped for lack of an email. For example, a
@@ -519,11 +527,12 @@ Public Class frmExportWizard
                 Else
                     MessageBox.Show(String.Format("Please check your field map under Options>Field Maps. It is not valid.{0}{1}", vbCrLf, sMessage), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
-                ' This flag is never cleared in this form.
+                ' This flag is cleared when a list passes this check.
                 ErrorFieldMap = True
                 Exit Sub
             End If
         End If
+        ErrorFieldMap = False
         TabControl1.SelectedTab = P2
         btnPrevious.Enabled = True
     End Sub
@@ -595,6 +604,12 @@ Public Class frmExportWizard
     ''' </summary>
     Private Sub bgEvaluateImpact_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgEvaluateImpact.RunWorkerCompleted
         btnExport.Enabled = True
+        If e.Error IsNot Nothing Then
+            statusForm.Toggle(False)
+            Plugin.TraceLog.Write(String.Format("Unable to get the subscribers emails of the selected list: {0}", e.Error.Message))
+            MessageBox.Show("Unable to get the subscribers emails of the selected list.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         If toBeAddedList Is Nothing Then
             statusForm.Toggle(False)
             Dim msg As String = "Unable to get the subscribers emails of the selected list."
@@ -632,6 +647,7 @@ Public Class frmExportWizard
         End If
 
         statusForm.Toggle(True)
+        btnExport.Enabled = False
         ' RunWorkerAsync throws an InvalidOperationException if the worker is still busy.
         bgEvaluateImpact.RunWorkerAsync()
     End Sub
