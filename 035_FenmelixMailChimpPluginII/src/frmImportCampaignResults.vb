@@ -113,8 +113,9 @@ Public Class frmImportCampaignResults
             Plugin.DBSpecificDataFile.SetKeyValue(currentCampaign.Id, "HistoryOpen", CStr(-chkHistoryOpen.Checked))
         End If
         ' The dialog stays open after the import so another campaign can be imported.
-        Dim dlg As New frmImportCampaignResultsPB(currentCampaign)
-        dlg.ShowDialog()
+        Using dlg As New frmImportCampaignResultsPB(currentCampaign)
+            dlg.ShowDialog()
+        End Using
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
