@@ -187,6 +187,9 @@ Public Class frmImportSubscriberWizard
 
         End If
 
+        ' loading ends with Load, whether or not a remembered list was found
+        loading = False
+
     End Sub
 
     Private Sub cboMailingLists_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMailingLists.SelectedIndexChanged
@@ -576,6 +579,9 @@ Public Class frmImportSubscriberWizard
 
         Else
             ' there are contacts to import or update
+            If blah.Count = 0 Then
+                ToggleToolStripInfo(False)
+            End If
             frmNextStep = New frmImportSubscribersPB(currentList, blah, actGroup, ActC, chkAddExisting.Checked, chkUpdateExistingContacts.Checked)
 
         End If
@@ -611,6 +617,7 @@ Public Class frmImportSubscriberWizard
             If frmNextStep.ShowDialog() = DialogResult.OK Then
                 DialogResult = DialogResult.OK
             End If
+            frmNextStep.Dispose()
         End If
 
     End Sub
@@ -648,7 +655,7 @@ Public Class frmImportSubscriberWizard
 
     Private Sub cboGroups_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboGroups.SelectedIndexChanged
 
-        ' loading is True from construction until Load restores a remembered list. Only when it is
+        ' loading is True from construction until Load finishes. Only when it is
         ' False does picking a group (not the clearing by a typed new-group name) switch to the
         ' existing-group option and clear the new-group name.
         If Not loading AndAlso cboGroups.SelectedIndex <> -1 Then
@@ -888,6 +895,8 @@ Public Class frmImportSubscriberWizard
 
     Private Sub btnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImport.Click
 
+        btnImport.Enabled = False
+
         ToggleToolStripInfo(True)
 
         ' The Cancel button reaches the worker through its Tag.
@@ -895,7 +904,7 @@ Public Class frmImportSubscriberWizard
         ToolStripSplitButton1.Tag = BackgroundWorker1
 
         ' RunWorkerAsync throws InvalidOperationException while the worker is busy. btnImport is
-        ' disabled from DoWork and re-enabled only in RunWorkerCompleted.
+        ' disabled here and re-enabled only in RunWorkerCompleted.
         BackgroundWorker1.RunWorkerAsync()
 
     End Sub
