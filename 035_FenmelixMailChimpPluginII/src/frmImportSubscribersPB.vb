@@ -116,8 +116,7 @@ Public Class frmImportSubscribersPB
 
                 ' i is zero-based, so i + 1 items are done. For example, the 3rd of 8 gives
                 ' CInt(37.5) = 38, and the last item always gives 100.
-                BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / _emailsToBeAddedToAct.Count))
-                lbProgress.Text = String.Format("{0} contacts imported out of {1}.", successfullImportCount, _emailsToBeAddedToAct.Count)
+                BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / _emailsToBeAddedToAct.Count), String.Format("{0} contacts imported out of {1}.", successfullImportCount, _emailsToBeAddedToAct.Count))
 
                 ' Checked only after the current contact is done. Exiting here skips the group
                 ' append and the flag passes, and addedToGroupCount stays -1.
@@ -173,8 +172,7 @@ Public Class frmImportSubscribersPB
                 End If
                 ' This pass reports its own 0 to 100 range, so the bar starts again after the
                 ' import pass.
-                BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / _existingContactList.Count))
-                lbProgress.Text = String.Format("Contact updates: {0} contacts checked out of {1}.", i + 1, _existingContactList.Count)
+                BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / _existingContactList.Count), String.Format("Contact updates: {0} contacts checked out of {1}.", i + 1, _existingContactList.Count))
 
                 ' Exiting here skips the unsubscribed and cleaned flag passes.
                 If BackgroundWorker1.CancellationPending = True Then
@@ -209,11 +207,27 @@ Public Class frmImportSubscribersPB
 
     Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
         ProgressBar1.Value = e.ProgressPercentage
+        If TypeOf e.UserState Is String Then
+            lbProgress.Text = DirectCast(e.UserState, String)
+        End If
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, _
      ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
      Handles BackgroundWorker1.RunWorkerCompleted
+
+        If e.Error IsNot Nothing Then
+            TraceLog.Write(String.Format("The import stopped on an error: {0}", e.Error.Message))
+            If errorList IsNot Nothing Then
+                For Each errorMessage As String In errorList
+                    TraceLog.Write(errorMessage)
+                Next
+            End If
+            MessageBox.Show("The import stopped on an error. Please check the log file for more details (under the Options menu).", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            btnCancel.Text = "Close"
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         'If nothing was imported and nothing was added to a group, we stop there
         If (successfullImportCount = 0) AndAlso ((Not _addExistingContacts) OrElse (_existingContactList Is Nothing) OrElse (_existingContactList.Count = 0)) Then
