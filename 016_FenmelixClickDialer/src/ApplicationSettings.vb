@@ -90,8 +90,9 @@ Public Class ApplicationSettings
     ''' <summary>The current user's value, else the machine's, else the default.</summary>
     Public Function GetSettingFromAllLocations(ByVal Pref As RegistrySetting, ByVal loc As Location) As String
         For Each l In {Location.CurrentUser, Location.CurrentMachine}
-            Dim RKey As RegistryKey = Root(l).OpenSubKey(_RegistryKey)
-            If RKey IsNot Nothing AndAlso RKey.GetValue(Pref.Name) IsNot Nothing Then Return CStr(RKey.GetValue(Pref.Name))
+            Using RKey As RegistryKey = Root(l).OpenSubKey(_RegistryKey)
+                If RKey IsNot Nothing AndAlso RKey.GetValue(Pref.Name) IsNot Nothing Then Return CStr(RKey.GetValue(Pref.Name))
+            End Using
         Next
         Return CStr(Pref.DefaultValue)
     End Function
