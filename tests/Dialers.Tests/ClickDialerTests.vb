@@ -78,4 +78,11 @@ Public Class ClickDialerTests
         Assert.Null(stored.GetValue("LayoutScanDelay"))
         Assert.Equal(Host.PhoneBox().Right + 8, Host.DialButtons().Single().Left)
     End Sub
+
+    <Fact>
+    Public Sub FieldClassShowsTheFieldsOwnNameWhereItsTableHasNoOther()
+        ' 008's field lists show this name; a product's Name is renamed only for product lines.
+        Dim field = Host.App.ActFramework.Products.GetFieldDescriptor("TBL_PRODUCT.NAME")
+        Assert.Equal("Name", New Fenmelix.ClickDialer.clsDBFieldDescriptorEx(field).DisplayName)
+    End Sub
 End Class
