@@ -27,6 +27,7 @@ Public Class clsRelationshipFile
             ' The old registry value "Relations{Index}" is read only while the file is missing.
             ' Once it has been copied into the file, the registry is no longer consulted.
             Dim sTest As String = Module1.Key.GetValue("Relations" & Index, "")
+            Module1.Key.Close()
             If (sTest <> String.Empty) Then
                 SetRelationsString(sTest)
             End If
