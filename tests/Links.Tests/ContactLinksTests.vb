@@ -99,11 +99,31 @@ Public Class ContactLinksTests
     End Sub
 
     <Fact>
-    Public Sub BrowseKeepsTheEntriesBeforeAMalformedOneAndWritesThemBack()
+    Public Sub BrowseSkipsAMalformedEntryAndWritesTheOthersBack()
         Show(Allison, LinksFixture.Entry(Brian, "Supplier") & "|not-an-id" & vbTab & "x|" & LinksFixture.Entry(Chris, "Boss"))
         Click(F.Button.btnDummyBrowse, "frmSelectRecords", Sub(w)
-                                                               Assert.Equal({"Dunn, Brian"}, Dialogs.Find(Of ListView)(w, "lvwIn").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
+                                                               Assert.Equal({"Dunn, Brian", "Huffman, Chris"}, Dialogs.Find(Of ListView)(w, "lvwIn").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
                                                                Dialogs.Find(Of Button)(w, "btnOK").PerformClick()
+                                                           End Sub)
+        Assert.Equal(LinksFixture.Entry(Brian, "Supplier") & "|" & LinksFixture.Entry(Chris, "Boss"), Links(Allison))
+    End Sub
+
+    <Fact>
+    Public Sub AfterAGroupAllContactsAndRemoveListAllContacts()
+        Show(Allison, LinksFixture.Entry(Brian, "Supplier"))
+        Click(F.Button.btnDummyBrowse, "frmSelectRecords", Sub(w)
+                                                               Dim cboFrom = Dialogs.Find(Of ComboBox)(w, "cboFrom"), lvwIn = Dialogs.Find(Of ListView)(w, "lvwIn")
+                                                               Dim Out = Function() Dialogs.Find(Of ListView)(w, "lvwOut").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).OrderBy(Function(s) s).ToArray()
+                                                               cboFrom.SelectedIndex = 2
+                                                               Dialogs.Find(Of ComboBox)(w, "cboList").SelectedIndex = 3
+                                                               cboFrom.SelectedIndex = 1
+                                                               Assert.Equal({"Huffman, Chris", "Mikola, Allison"}, Out())
+                                                               lvwIn.Items(0).Selected = True
+                                                               Dialogs.Raise(lvwIn, "OnClick", EventArgs.Empty)
+                                                               Dialogs.Find(Of Button)(w, "btnRemove").PerformClick()
+                                                               Assert.Equal(1, cboFrom.SelectedIndex)
+                                                               Assert.Equal({"Dunn, Brian", "Huffman, Chris", "Mikola, Allison"}, Out())
+                                                               Dialogs.Find(Of Button)(w, "btnCancel").PerformClick()
                                                            End Sub)
         Assert.Equal(LinksFixture.Entry(Brian, "Supplier"), Links(Allison))
     End Sub
@@ -158,6 +178,19 @@ Public Class ContactLinksTests
                                                                Assert.Equal({"Supplier", "Partner"}, Dialogs.Find(Of ComboBox)(w, "cboFloating").Items.Cast(Of String)().ToArray())
                                                            End Sub)
         Assert.Equal("Supplier" & vbTab & "Partner", IO.File.ReadAllText(file).TrimEnd())
+    End Sub
+
+    <Fact>
+    Public Sub TheFolderOptionStaysOpenOnAFolderThatDoesNotExist()
+        Show(Allison, Nothing)
+        Dim yesThenOK As New Dictionary(Of String, Action(Of Form)) From {{"MessageBoxForm", Sub(m) m.Controls.OfType(Of Button)().First(Function(b) {"Yes", "OK"}.Contains(b.Text.Replace("&", ""))).PerformClick()}}
+        Dim folder As Action(Of Form) = Sub(p)
+                                            Dialogs.Find(Of TextBox)(p, "txtLocation").Text = IO.Path.Combine(F.PluginFolder, "missing")
+                                            Assert.Equal({"MessageBoxForm", "MessageBoxForm"}, Dialogs.Answer(Sub() Dialogs.Find(Of Button)(p, "btnOK").PerformClick(), yesThenOK))
+                                            Assert.True(p.Visible)
+                                        End Sub
+        Dim relations As Action(Of Form) = Sub(r) Dialogs.Answer(Sub() Dialogs.Find(Of Button)(r, "Button1").PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"frmPreferences", folder}})
+        Click(F.Button.btnDummyBrowse, "frmSelectRecords", Sub(w) Dialogs.Answer(Sub() Dialogs.Find(Of Button)(w, "btnRelation").PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"frmRelations", relations}}))
     End Sub
     <Fact>
     Public Sub OnceTheTrialIsOverGoShowsTheTrialWindowAndDoesNothing()
