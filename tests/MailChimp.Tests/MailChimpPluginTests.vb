@@ -130,6 +130,15 @@ Public Class MailChimpPluginTests
         Assert.Equal(chris, Host.Histories("chris@example.com").Where(Function(h) h.Contains("Spring News")))
     End Sub
 
+    <Fact>
+    Public Sub ReimportAddsNoSecondHardBounceHistory()
+        Dim autumn = Account.AddCampaign(Account.List(MailChimpHost.Newsletter), "Autumn News", True)
+        autumn.Activity.Add(New MailChimpService.McActivity With {.Email = "allison@example.com", .Action = "bounce", .Type = "hard"})
+        ImportResults("Autumn News")
+        ImportResults("Autumn News")
+        Assert.Equal({"E-mail Not Sent|MailChimp Campaign: Autumn News - Status: hard bounce"}, Host.Histories("allison@example.com").Where(Function(h) h.Contains("Autumn News")))
+    End Sub
+
     ''' <summary>Exports through the export window: the list, the group ("" for none), the current contact
     ''' or the lookup, updating existing members or not.</summary>
     Private Function Export(ByVal group As String, ByVal lookup As Boolean, ByVal update As Boolean) As List(Of String)
