@@ -150,6 +150,18 @@ Public Class InteractiveAdvancedQueriesTests
     End Sub
 
     <Fact>
+    Public Sub ValueAskedForAFieldOfNoRecordTypeIsTypedInABoxAndLooksUp()
+        ' Title contains Manager And Relationship is not equal to [asked]: no contact has one.
+        Dim path = QueriesHost.Query("Relation.QRI", QueriesHost.Item("TBL_CONTACT", "JOBTITLE", "contains", "Manager"),
+                                     QueriesHost.Item("TBL_CONTACT_CONTACT", "RELATIONSHIP", "IsNotEqualTo", Nothing))
+        Plugin.BookmarkList.Add(New Bookmark With {.DisplayName = "Relation", .File = path})
+        InteractiveAdvancedQueriesMenuBar.LoadBar()
+        Fixture.App.ShowListView("Contact")
+        Ask(Sub() MenuItem("Relation").RaiseClick(), "Partner")
+        Assert.Equal({"Allison Mikola"}, Contacts())
+    End Sub
+
+    <Fact>
     Public Sub YesNoValueAskedLooksUpTheRecordsTickedYesOrNoAndIsRemembered()
         Dim path = QueriesHost.Query("Customer.QRI", QueriesHost.Item("TBL_CONTACT", "CUSTOMER", "IsEqualTo", Nothing))
         Plugin.BookmarkList.Add(New Bookmark With {.DisplayName = "Customer", .File = path})
@@ -202,6 +214,12 @@ Public Class InteractiveAdvancedQueriesTests
                                     rows = CType(f.Controls.OfType(Of DataGridView)().Single(), DataGridView)
                                     Assert.True(CBool(rows.Rows(0).Cells(5).Value))
                                 End Sub, Sub() RightClick("AskTitle", "mnuEditQuery_Click"))
+    End Sub
+
+    <Fact>
+    Public Sub BookmarkDeletedStaysDeletedInTheSavedList()
+        RightClick("Services", "mnuDeleteBookmark_Click")
+        Assert.DoesNotContain(BookmarkList.Load(), Function(b) b.DisplayName = "Services")
     End Sub
 
     <Fact>
@@ -288,11 +306,11 @@ Public Class InteractiveAdvancedQueriesTests
         Dim column = Fixture.App.ActFramework.Lookups.GetCriteriaColumn("TBL_CONTACT", "JOBTITLE", True)
         Dim back = New CriteriaItem(New Criteria(LogicalOperator.Or, 2, 1, column, OperatorEnum.IsGreaterThan, New Plugin.PromptForValue(3))).ToACTCriteria()
         Assert.Equal({"JOBTITLE", "Or", "IsGreaterThan", "2", "1", "3"}, {back.Column.Column.Name, back.LogicalOperator.ToString(), back.Operator.ToString(), CStr(back.LeftParentheses), CStr(back.RightParentheses), CStr(CType(back.Value, Plugin.PromptForValue).Index)})
-        ' A plain value is kept as text; a comparison it does not list is read as the first one.
+        ' A plain value is kept as text; a comparison it does not list is read by its name.
         Dim item = New CriteriaItem(New Criteria(LogicalOperator.And, 0, 0, column, OperatorEnum.IsEqualTo, "Buyer"))
         Assert.Equal({"string", "Buyer"}, {item.Values(0).Type, item.Values(0).DataItem})
         item.Operator = "srHasPattern"
-        Assert.Equal(CType(0, OperatorEnum), item.ToACTCriteria().Operator)
+        Assert.Equal(OperatorEnum.srHasPattern, item.ToACTCriteria().Operator)
     End Sub
 
     <Fact>
