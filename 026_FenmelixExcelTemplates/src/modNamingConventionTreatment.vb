@@ -316,7 +316,7 @@ Module modNamingConventionTreatment
         Select Case Field
 
             Case "TBL_OPPORTUNITY.ACTUALCLOSEDATE"
-                If opp.ActualCloseDate.ToString = "1/1/0001 12:00:00 AM" = False Then
+                If (opp.ActualCloseDate = Date.MinValue) = False Then
                     GetOppFieldValue = CStr(opp.ActualCloseDate)
                 Else
                     GetOppFieldValue = ""
@@ -333,9 +333,10 @@ Module modNamingConventionTreatment
             Case "TBL_OPPORTUNITY.DETAILS"
                 ' Details is stored as RTF. The RichTextBox turns it into plain text, and line
                 ' feeds are removed so the name stays on one line.
-                Dim rtb As New System.Windows.Forms.RichTextBox()
-                rtb.Rtf = opp.Details
-                GetOppFieldValue = rtb.Text.Replace(Chr(10), "")
+                Using rtb As New System.Windows.Forms.RichTextBox()
+                    rtb.Rtf = opp.Details
+                    GetOppFieldValue = rtb.Text.Replace(Chr(10), "")
+                End Using
 
             Case "TBL_OPPORTUNITY.EDITDATE"
                 GetOppFieldValue = CStr(opp.EditDate)
