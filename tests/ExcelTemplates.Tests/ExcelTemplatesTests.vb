@@ -364,4 +364,80 @@ Public Class ExcelTemplatesTests
         End Try
         Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Memo_ Demo Corp_.XLS")}, Excel.Application.Runs)
     End Sub
+
+    <Fact>
+    Public Sub QuoteOfAnOpportunityWithoutProductsOrCloseDateIsMadeUnderDayFirstDates()
+        Dim opps = F.App.ActFramework.Opportunities.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)()
+        Dim opp = opps.Single(Function(o) o.Name = "Demo Corp renewal")
+        Dim line = opp.Products(0)
+        opps.Single(Function(o) o.Name = "Key account expansion").UpdateProducts({line}, Nothing)
+        H.Preferences("[TBL_OPPORTUNITY.ACTUALCLOSEDATE][TemplateName]")
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Dim template = H.Template("Offer", "[[C:Company]]", "[[P:ProductName.Row]]")
+            F.Main(Sub(m) Dialogs.Run("frmSales", Sub(s) Dialogs.Find(Of Button)(s, "btnOK").PerformClick(), Sub() Generate(m, template)), qim:=True)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+            opp.UpdateProducts({line}, Nothing)
+        End Try
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Offer.XLS")}, Excel.Application.Runs)
+        Assert.DoesNotContain("[Product1]", IO.File.ReadAllLines(Temp("data.fld")))
+    End Sub
+
+    <Fact>
+    Public Sub ProductListKeepsTheOpportunitysOrderAndOKWantsAProductChosen()
+        Dim opp = F.App.ActFramework.Opportunities.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)().Single(Function(o) o.Name = "Demo Corp renewal")
+        Dim lines = Enumerable.Range(1, 10).Select(Function(n)
+                                                       Dim l = F.App.ActFramework.Products.OpportunityProductManager.CreateCustomEntity()
+                                                       l.Name = "Line " & n : l.Quantity = 1
+                                                       Return l
+                                                   End Function).ToArray()
+        opp.UpdateProducts(lines, Nothing)
+        Dim listed As New List(Of String)
+        Try
+            Dim template = H.Template("Order list", "[[P:ProductName.Row]]")
+            F.Main(Sub(m) Dialogs.Run("frmProducts", Sub(p)
+                                                         For Each i As ListViewItem In Dialogs.Find(Of ListView)(p, "lvwProducts").Items
+                                                             listed.Add(i.SubItems(1).Text)
+                                                             i.Selected = False
+                                                         Next
+                                                         ' Its warning is closed by the runner that answered the question before it.
+                                                         Dialogs.Find(Of Button)(p, "btnOK").PerformClick()
+                                                     End Sub,
+                                      Sub() Dialogs.Run("MessageBoxForm", Sub(b) b.Controls.OfType(Of Button)().Single(Function(x) x.Text.Replace("&", "") = "Yes").PerformClick(),
+                                                        Sub() Dialogs.Run("frmSales", Sub(s) Dialogs.Find(Of Button)(s, "btnOK").PerformClick(), Sub() Generate(m, template)))), qim:=True)
+        Finally
+            opp.UpdateProducts(Nothing, lines)
+        End Try
+        Assert.Equal({"Support plan"}.Concat(Enumerable.Range(1, 10).Select(Function(n) "Line " & n)), listed)
+        ' OK without a product leaves the picker open, and closing it then cancels the quote.
+        Assert.Empty(Excel.Application.Runs)
+    End Sub
+
+    <Fact>
+    Public Sub QuoteWindowKeepsItsStatusChoiceAndAllUsersAfterSomeWerePicked()
+        Dim template = H.Template("Filters", "[[P:ProductName.Row]]")
+        Dim all As Boolean
+        Try
+            F.Main(Sub(m) Dialogs.Run("frmSales", Sub(s)
+                                                      Dialogs.Find(Of CheckBox)(s, "chkOpen").Checked = False
+                                                      Dialogs.Run("frmUserSelection", Sub(u)
+                                                                                          Dialogs.Find(Of ListBox)(u, "LbACTUsers1").SetSelected(0, True)
+                                                                                          Dialogs.Find(Of RadioButton)(u, "rbAll").PerformClick()
+                                                                                          all = Dialogs.Find(Of RadioButton)(u, "rbAll").Checked
+                                                                                          Dialogs.Find(Of Button)(u, "btnOK").PerformClick()
+                                                                                      End Sub, Sub() Dialogs.Find(Of Button)(s, "btnUsers").PerformClick())
+                                                      Dialogs.Run("MessageBoxForm", Sub(b) b.Close(), Sub() Dialogs.Find(Of Button)(s, "btnOK").PerformClick())
+                                                  End Sub, Sub() Generate(m, template)), qim:=True)
+            Assert.True(all)
+            Using k = Registry.CurrentUser.OpenSubKey(H.AppKey & "\Application")
+                Assert.Equal({CObj(0), "All_Users"}, {k.GetValue("Open"), k.GetValue("Users")})
+            End Using
+        Finally
+            Using k = Registry.CurrentUser.CreateSubKey(H.AppKey & "\Application")
+                k.DeleteValue("Open", False) : k.DeleteValue("Users", False)
+            End Using
+        End Try
+    End Sub
 End Class
