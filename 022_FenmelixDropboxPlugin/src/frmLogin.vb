@@ -18,7 +18,7 @@ Public Class frmLogin
             _newClient = New DropNet.DropNetClient(Plugin.clientID, Plugin.clientSecret, DropNet.DropNetClient.AuthenticationMethod.OAuth1)
 
             Dim tokens = _newClient.GetToken()
-            If Not tokens Is Nothing And Not tokens.Token Is Nothing Then
+            If Not tokens Is Nothing AndAlso Not tokens.Token Is Nothing Then
                 ' Polls for the access token once a second (1000 ms) while the user authorizes in
                 ' the browser.
                 tmr.Interval = 1000
@@ -53,6 +53,7 @@ Public Class frmLogin
             Plugin.userSecret = userLogin.Secret
 
             'save settings
+            If Plugin.Key IsNot Nothing Then Plugin.Key.Close()
             Plugin.Key = Registry.CurrentUser.CreateSubKey(Plugin.thisAddon.RegistryKey)
             Plugin.Key.SetValue("UserToken", Plugin.userToken)
             Plugin.Key.SetValue("UserSecret", Plugin.userSecret)
@@ -66,6 +67,8 @@ Public Class frmLogin
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
+        tmr.Enabled = False
+        tmr.Dispose()
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
@@ -73,6 +76,8 @@ Public Class frmLogin
         ' Polling is detached first so a tick cannot also save the token; this button makes one
         ' final attempt and closes either way.
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
+        tmr.Enabled = False
+        tmr.Dispose()
         Dim userLogin As DropNet.Models.UserLogin = Nothing
         Try
             userLogin = _newClient.GetAccessToken()
@@ -86,6 +91,7 @@ Public Class frmLogin
             Plugin.userSecret = userLogin.Secret
 
             'save settings
+            If Plugin.Key IsNot Nothing Then Plugin.Key.Close()
             Plugin.Key = Registry.CurrentUser.CreateSubKey(Plugin.thisAddon.RegistryKey)
             Plugin.Key.SetValue("UserToken", Plugin.userToken)
             Plugin.Key.SetValue("UserSecret", Plugin.userSecret)
