@@ -160,7 +160,7 @@ Public Class DropboxPluginTests
                                             folder = StorageHost.Find(Of Label)(f, "lbFolder").Text
                                             f.Close()
                                         End Sub}})
-        Assert.Equal({"plan.txt", "5 bytes", ""}, {name, size, folder})
+        Assert.Equal({"plan.txt", "5 bytes", "Root"}, {name, size, folder})
     End Sub
 
     <Fact>
@@ -200,6 +200,16 @@ Public Class DropboxPluginTests
         IO.File.Delete(doc.Attachment.FileName)
         menu = Host.Popup(Host.DocumentsGrid(), "a.txt")
         Assert.False(MenuItem(menu, "DropboxConversion").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub HostRemoveComesBackForAnotherShortcutAfterADropboxOne()
+        UploadShortcut("kept.txt", "k")
+        Host.AttachToContact(StorageHost.LocalFile("site.url", "[InternetShortcut]" & vbCrLf & "URL=http://example.invalid/s" & vbCrLf))
+        Host.Popup(Host.DocumentsGrid(), "kept.txt")
+        Dim menu = Host.Popup(Host.DocumentsGrid(), "site.url")
+        Assert.False(MenuItem(menu, "DropboxRemove").Visible)
+        Assert.True(menu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "&Remove").Visible)
     End Sub
 
     <Fact>
