@@ -102,6 +102,7 @@ Public Class frmLookupSubscribers
 	End Sub
 
 	Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+		If BackgroundWorker1.IsBusy Then Return
 		If currentList Is Nothing Then
 			MessageBox.Show("You need to select a list!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			cboMailingLists.Focus()

@@ -66,6 +66,7 @@ Public Class frmLookupUnsubscribed
     End Sub
 
     Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
+        If Me.BackgroundWorker1.IsBusy Then Exit Sub
 
         'If a list isn't sekected
         If currentList Is Nothing Then

@@ -689,6 +689,7 @@ Public Class frmNewCampaignWizard
     End Sub
 
     Private Sub GetCampaigns()
+        If bwGetCampaigns.IsBusy Then Exit Sub
         statusForm.Toggle(True)
         bwGetCampaigns.RunWorkerAsync()
     End Sub
@@ -731,6 +732,11 @@ Public Class frmNewCampaignWizard
     Private Sub bwEvaluateImpact_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwEvaluateImpact.RunWorkerCompleted
         statusForm.Toggle(False)
         btnGo.Enabled = True
+        If e.Error IsNot Nothing Then
+            toBeAddedList = Nothing
+            MessageBox.Show("Unable to evaluate the impact: " & e.Error.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Exit Sub
+        End If
         ' Nothing here means GetContactsNotSubscribed returned no result.
         If toBeAddedList Is Nothing Then
             Dim msg As String = "Unable to get the subscribers emails of the selected list."
@@ -779,6 +785,7 @@ Public Class frmNewCampaignWizard
     ''' completion handler reads newSegment and segmentAssigned to report the outcome.
     ''' </summary>
     Private Sub bwExportContacts_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwExportContacts.DoWork
+        segmentAssigned = False
         If CreateCampaign() Then
             'if the lookup is not empty then add the contacts
             If toBeAddedList.Count > 0 Then
@@ -854,6 +861,11 @@ Public Class frmNewCampaignWizard
     ''' Runs on the UI thread after the export worker ends.
     ''' </summary>
     Private Sub bwExportContacts_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwExportContacts.RunWorkerCompleted
+        statusForm.Toggle(False)
+        If e.Error IsNot Nothing Then
+            MessageBox.Show("Unable to export the contacts: " & e.Error.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Exit Sub
+        End If
         If newSegment Is Nothing Then
             Dim msg As String = "Unable to create the segment for the current lookup!"
             Plugin.LogAndDisplayError(currentList.LastExceptions, msg)
@@ -916,6 +928,7 @@ Public Class frmNewCampaignWizard
     ''' and continue in their completion handlers.
     ''' </summary>
     Private Sub btnGo_Click(sender As Object, e As EventArgs) Handles btnGo.Click
+        If bwEvaluateImpact.IsBusy OrElse bwExportContacts.IsBusy Then Exit Sub
         If rbAll.Checked Then
             'all contacts 
             If CreateCampaign() Then
@@ -1000,6 +1013,7 @@ Public Class frmNewCampaignWizard
 #Region "Actions"
 
     Private Sub btnImpact_Click(sender As Object, e As EventArgs) Handles btnImpact.Click
+        If bwEvaluateImpact.IsBusy OrElse bwExportContacts.IsBusy Then Exit Sub
         If rbActGroup.Checked Then
             If currentActGroup Is Nothing Then
                 MessageBox.Show("Please select a group!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1012,6 +1026,7 @@ Public Class frmNewCampaignWizard
             End If
         End If
         statusForm.Toggle(True)
+        forcedEvaluation = False
         bwEvaluateImpact.RunWorkerAsync()
     End Sub
 

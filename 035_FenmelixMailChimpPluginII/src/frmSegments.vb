@@ -52,7 +52,10 @@ Public Class frmSegments
     Private Sub LoadingTimer_Tick(sender As Object, e As EventArgs)
         ' The timer is disabled first, so the 500 ms tick runs only once after the form loads.
         DirectCast(sender, Timer).Enabled = False
-        If Plugin.mailingListsList Is Nothing Then Return
+        If Plugin.mailingListsList Is Nothing Then
+            statusForm.Toggle(False)
+            Return
+        End If
 
         cboLists.Items.AddRange(Plugin.mailingListsList.ToArray)
         cboLists.DisplayMember = "Name"
@@ -189,6 +192,7 @@ Public Class frmSegments
         Dim frm As frmNewSegmentName = New frmNewSegmentName(currentList, frmNewSegmentName.ActionEnum.NewSegment, Nothing)
 
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then RefreshGrid(True, frm.newSegment.Id)
+        frm.Dispose()
 
     End Sub
 
@@ -196,6 +200,7 @@ Public Class frmSegments
         If currentList Is Nothing OrElse currentSegment Is Nothing Then Return
         Dim frm As frmNewSegmentName = New frmNewSegmentName(currentList, frmNewSegmentName.ActionEnum.Rename, currentSegment)
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then RefreshGrid(True, currentSegment.Id)
+        frm.Dispose()
     End Sub
 
     Private Sub mnuReplaceMembers_Click(sender As Object, e As EventArgs) Handles mnuReplaceMembers.Click
@@ -207,6 +212,7 @@ Public Class frmSegments
             currentSegment.RefreshMemberCount()
             RefreshGrid(False)
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub mnuUpdateMembers_Click(sender As Object, e As EventArgs) Handles mnuUpdateMembers.Click
@@ -216,6 +222,7 @@ Public Class frmSegments
             currentSegment.RefreshMemberCount()
             RefreshGrid(False)
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub mnuClearMembers_Click(sender As Object, e As EventArgs) Handles mnuClearMembers.Click

@@ -45,6 +45,7 @@ Public Class frmUpdateSegment
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        If Me.BackgroundWorker1.IsBusy Then Exit Sub
         ' Without an email field the contacts cannot be matched to list members, so stop before
         ' any list or segment call.
         If Me._list.EmailField Is Nothing Then
