@@ -176,6 +176,25 @@ Public Class MailChimpPluginIITests
     End Sub
 
     <Fact>
+    Public Sub ExportAfterAListWithoutFieldMapStillReportsAndCloses()
+        Host.Lookup("chris@example.com")
+        Dim opened = Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuExport"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmExportWizard", Sub(x)
+                                    MailChimpIIHost.Choose(x, "cboMailingLists", "Customers")
+                                    MailChimpIIHost.Press(x, "btnNext")
+                                    MailChimpIIHost.Choose(x, "cboMailingLists", "Newsletter")
+                                    MailChimpIIHost.Press(x, "btnNext", "rbCurrentLookup", "btnNext", "btnNext", "rbUpdate", "btnExport")
+                                    MailChimpIIHost.WaitFor(Function() x.DialogResult = DialogResult.OK)
+                                End Sub},
+            {"frmPBExport", Sub(p)
+                                MailChimpIIHost.WaitFor(Function() Find(p, "btnCancel").Text = "Close")
+                                MailChimpIIHost.Press(p, "btnCancel")
+                            End Sub}})
+        Assert.Contains(opened, Function(o) o.StartsWith("MessageBoxForm|Please check your field map under Options>Field Maps. It is not valid."))
+        Assert.Contains("MessageBoxForm|The current lookup was exported successfully to MailChimp!" & vbCrLf & " 0 contact created" & vbCrLf & " 1 contact updated.", opened)
+    End Sub
+
+    <Fact>
     Public Sub UpdateOfUnsubscribedAndCleanedFlagsGoesThroughTheDatabase()
         Host.DataFile.SetKeyValue(MailChimpIIHost.Newsletter, "UnsubscribedYN", "TBL_CONTACT.CUSTOMER")
         Host.DataFile.SetKeyValue(MailChimpIIHost.Newsletter, "CleanedYN", "TBL_CONTACT.CUSTOMER")
@@ -391,6 +410,28 @@ Public Class MailChimpPluginIITests
         Assert.Equal("Fall News|interests-101 all Events", autumn.Title & "|" & CStr(condition("field")) & " " & CStr(condition("op")) & " " & CStr(condition("value")))
         Assert.Equal({"chris@example.com"}, Host.CurrentEmails())
     End Sub
+    <Fact>
+    Public Sub CampaignRetargetedToTheLookupSubscribesItsNewContactsThenCloses()
+        Dim winter = Host.Account.AddCampaign(News, "Winter Lookup", False)
+        Host.Lookup("chris@example.com", "brian@example.org")
+        Dim opened = Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuManageCampaigns"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmCampaigns", Sub(c)
+                                 MailChimpIIHost.Choose(c, "cboLists", "Newsletter")
+                                 Dim grid = CType(Find(c, "grid"), DataGridView)
+                                 grid.ClearSelection()
+                                 grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(CType(r.DataBoundItem, DataRowView)("CampaignName")) = "Winter Lookup").Selected = True
+                                 CType(c.GetType().GetProperty("mnuSentTo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(c), ToolStripMenuItem).PerformClick()
+                             End Sub},
+            {"frmChangeSentTo", Sub(s)
+                                    MailChimpIIHost.Press(s, "rbCurrentLookup", "btnOK")
+                                    MailChimpIIHost.WaitFor(Function() s.DialogResult = DialogResult.OK)
+                                End Sub}}, yes:=True)
+        Assert.Contains("MessageBoxForm|Exporting the current lookup to MailChimp will add 1 subscriber to your list. Do you want to continue?", opened)
+        Assert.Contains("MessageBoxForm|The target of the campaign has been modified successfully.", opened)
+        Dim segment = News.Segments.Single(Function(x) x.Id = CInt(winter.SegmentOptions("conditions")(0)("value")))
+        Assert.Equal({"brian@example.org", "chris@example.com"}, segment.Emails.OrderBy(Function(m) m))
+        Assert.Equal("subscribed", News.Member("brian@example.org").Status)
+    End Sub
     ''' <summary>Compares the current lookup with Newsletter's Events group: the comparison's radio, then
     ''' the action's radio, its choices and button on its page.</summary>
     Private Function Compare(ByVal kind As String, ByVal action As String, ByVal button As String, Optional ByVal choices As Action(Of Form) = Nothing) As List(Of String)
@@ -430,6 +471,18 @@ Public Class MailChimpPluginIITests
         Dim brian = News.Member("brian@example.org")
         Assert.Equal("subscribed|True|False", brian.Status & "|" & brian.InGroup(101, "Products") & "|" & News.Member("allison@example.com").InGroup(101, "Products"))
         Assert.Equal({"brian@example.org", "chris@example.com"}, News.Segments.Single(Function(x) x.Name = "VIP").Emails.OrderBy(Function(m) m))
+    End Sub
+
+    <Fact>
+    Public Sub CompareExportToATickedSegmentNoneChosenExportsNothing()
+        Host.Lookup("allison@example.com", "brian@example.org")
+        Dim opened = Compare("rbInAct", "rbExportPR2", "btnActionPR2", Sub(c)
+                                                                          CType(Find(c, "chkMailingGroupPR2"), CheckBox).Checked = False
+                                                                          CType(Find(c, "cboSegmentsPR2"), ComboBox).SelectedIndex = -1
+                                                                          MailChimpIIHost.Press(c, "chkSegmentPR2")
+                                                                      End Sub)
+        Assert.Contains("MessageBoxForm|You need to select a segment!", opened)
+        Assert.Equal("unsubscribed", News.Member("brian@example.org").Status)
     End Sub
 
     <Fact>
