@@ -373,9 +373,9 @@ Module PostImportTreatment
         ' time pattern of the current culture.
         h.Details = String.Format("IP Address: {1}{0}UTC Time: {2}", vbCrLf, result.IP, result.CreateDate.ToString("g"))
         Try
-            ' A failed save is swallowed and the caller gets no indication.
             h.Update()
         Catch ex As Exception
+            MessageBox.Show(String.Format("Unable to save the history after import.{0}Cause: {1}", vbCrLf, ex.Message), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -219,9 +219,9 @@ Public Class frmCredentials
    End Sub
 
    Private Sub lvw_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvw.MouseDown
-      If e.Button = MouseButtons.Left Then
-         ' Only left presses are recorded, so the context menu acts on the last item pressed with
-         ' the left button. A press on empty space leaves Nothing, and the menu then does nothing.
+      If e.Button = MouseButtons.Left OrElse e.Button = MouseButtons.Right Then
+         ' Left and right presses are recorded, so the context menu acts on the item it was opened
+         ' on. A press on empty space leaves Nothing, and the menu then does nothing.
          MouseDownListItem = lvw.GetItemAt(e.X, e.Y)
       End If
    End Sub

@@ -75,6 +75,8 @@ Public Class frmEmailInternalNotification
         Else
             txtEmail.Text = ""
             rbSendWithoutData.Checked = True
+            rbText.Checked = True
+            chkUseLabels.Checked = False
         End If
         ' Cleared after the controls are filled, because the assignments above fire the change
         ' handlers that set bDirty.
@@ -117,7 +119,7 @@ Public Class frmEmailInternalNotification
         If Not bLoading Then bDirty = True
     End Sub
 
-    Private Sub rbSendWithoutData_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbSendWithoutData.CheckedChanged
+    Private Sub rbSendWithoutData_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rbSendWithoutData.CheckedChanged, rbHtml.CheckedChanged
         If Not bLoading Then bDirty = True
     End Sub
 
@@ -131,5 +133,6 @@ Public Class frmEmailInternalNotification
         If chkUseLabels.Checked AndAlso Not rbSendWithData.Checked Then
             rbSendWithData.Checked = True
         End If
+        If Not bLoading Then bDirty = True
     End Sub
 End Class

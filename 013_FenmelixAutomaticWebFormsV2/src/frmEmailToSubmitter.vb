@@ -327,21 +327,23 @@ Public Class frmEmailToSubmitter
 
         ' The restricted placeholders are passed only for the invite; the last argument is True
         ' only for the submitter e-mail.
-        Dim f As New frmEmailEditor(txtBody.Text, currentForm, frmEmailEditor.EmailPart.Message, CType(IIf(Me._emailType = EmailType.DoubleOptinInviteEmail, restrictedFields, Nothing), List(Of String)), Me._emailType <> EmailType.DoubleOptinInviteEmail)
-        If f.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' The editor text uses bare Lf, so it is widened to CrLf here; otherwise the "~"
-            ' encoding on save would miss those line breaks.
-            txtBody.Text = f.txtSyntax.Text.Replace(ControlChars.Lf, ControlChars.NewLine)
-            bDirty = True
-        End If
+        Using f As New frmEmailEditor(txtBody.Text, currentForm, frmEmailEditor.EmailPart.Message, CType(IIf(Me._emailType = EmailType.DoubleOptinInviteEmail, restrictedFields, Nothing), List(Of String)), Me._emailType <> EmailType.DoubleOptinInviteEmail)
+            If f.ShowDialog = Windows.Forms.DialogResult.OK Then
+                ' The editor text uses bare Lf, so it is widened to CrLf here; otherwise the "~"
+                ' encoding on save would miss those line breaks.
+                txtBody.Text = f.txtSyntax.Text.Replace(ControlChars.Lf, ControlChars.NewLine)
+                bDirty = True
+            End If
+        End Using
     End Sub
 
     Private Sub btnEditSubject_Click(sender As Object, e As EventArgs) Handles btnEditSubject.Click
-        Dim f As New frmEmailEditor(txtSubject.Text, currentForm, frmEmailEditor.EmailPart.Subject, Nothing, Me._emailType <> EmailType.DoubleOptinInviteEmail)
-        If f.ShowDialog = Windows.Forms.DialogResult.OK Then
-            txtSubject.Text = f.txtSyntax.Text
-            bDirty = True
-        End If
+        Using f As New frmEmailEditor(txtSubject.Text, currentForm, frmEmailEditor.EmailPart.Subject, Nothing, Me._emailType <> EmailType.DoubleOptinInviteEmail)
+            If f.ShowDialog = Windows.Forms.DialogResult.OK Then
+                txtSubject.Text = f.txtSyntax.Text
+                bDirty = True
+            End If
+        End Using
     End Sub
 #End Region
 
@@ -350,7 +352,7 @@ Public Class frmEmailToSubmitter
         bDirty = True
     End Sub
 
-    Private Sub txtFrom_TextChanged(sender As Object, e As EventArgs) Handles txtFrom.TextChanged
+    Private Sub txtFrom_TextChanged(sender As Object, e As EventArgs) Handles txtFrom.TextChanged, txtCC.TextChanged, txtBCC.TextChanged
         bDirty = True
     End Sub
 
@@ -424,9 +426,11 @@ Public Class frmEmailToSubmitter
     End Sub
 
     Private Sub frmEmailToSubmitter_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        'Save this form size
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EMAILTOSUBMITTER_WINDOW_WIDTH, CStr(Me.Width), Fenmelix.ACTExpo.ApplicationSettings.Location.Roaming)
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EMAILTOSUBMITTER_WINDOW_HEIGHT, CStr(Me.Height), Fenmelix.ACTExpo.ApplicationSettings.Location.Roaming)
+        'Save this form size; the invite window neither reads it nor keeps it.
+        If Me._emailType = EmailType.EmailToSubmitter Then
+            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EMAILTOSUBMITTER_WINDOW_WIDTH, CStr(Me.Width), Fenmelix.ACTExpo.ApplicationSettings.Location.Roaming)
+            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EMAILTOSUBMITTER_WINDOW_HEIGHT, CStr(Me.Height), Fenmelix.ACTExpo.ApplicationSettings.Location.Roaming)
+        End If
     End Sub
 
     ''' <summary>

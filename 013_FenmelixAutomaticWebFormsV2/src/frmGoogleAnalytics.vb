@@ -32,6 +32,8 @@ Public Class frmGoogleAnalytics
         Try
             trackingData = Plugin.ServiceClient.GetFormTrackingData(_currentForm.ID, Plugin.CustomerUser.APIKey)
         Catch ex As Exception
+            MessageBox.Show("Unable to load the tracking data from the AutomaticWebForms.com server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            btnOK.Enabled = False
         End Try
         If trackingData IsNot Nothing AndAlso trackingData.GoogleAnalytics IsNot Nothing Then
             txtGoogleAnalytics.Text = trackingData.GoogleAnalytics.Replace(vbLf, ControlChars.NewLine)
@@ -50,6 +52,8 @@ Public Class frmGoogleAnalytics
         If trackingData Is Nothing Then
             trackingData = New TrackingData With {.GoogleAnalytics = txtGoogleAnalytics.Text}
             saved = Plugin.ServiceClient.AddFormTrackingData(_currentForm.ID, Plugin.CustomerUser.APIKey, trackingData)
+            ' A failed add leaves no record, so the next OK adds again.
+            If Not saved Then trackingData = Nothing
         Else
             trackingData.GoogleAnalytics = txtGoogleAnalytics.Text
             saved = Plugin.ServiceClient.UpdateFormTrackingData(_currentForm.ID, Plugin.CustomerUser.APIKey, trackingData)

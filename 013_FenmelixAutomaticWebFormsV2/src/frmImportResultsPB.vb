@@ -33,6 +33,8 @@ Public Class frmImportResultsPB
         Control.CheckForIllegalCrossThreadCalls = False
         lbProgress.Text = "Opening Import Session..."
         ImportCount = _results.Count
+        ' Set here, not when the work starts, so Cancel pressed before then does not throw.
+        BackgroundWorker1.WorkerSupportsCancellation = True
         ' Load runs before the form is shown, so the work starts from a 500 ms timer instead. This
         ' lets the window appear before the import begins.
         LoadingTimer = New Timer
@@ -49,7 +51,6 @@ Public Class frmImportResultsPB
         ' is already busy.
         CType(sender, Timer).Enabled = False
         Me.Cursor = Cursors.WaitCursor
-        BackgroundWorker1.WorkerSupportsCancellation = True
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.RunWorkerAsync()
 
@@ -232,7 +233,7 @@ Public Class frmImportResultsPB
             If IfNoDuplicateFoundDoNotCreateRecordCount > 0 Then
                 MessageBox.Show(String.Format("{0} record{1} were skipped because no existing record was found in the Act! database.",
                                   IfNoDuplicateFoundDoNotCreateRecordCount,
-                                  IIf(IfNoDuplicateFoundDoNotCreateRecordCount > 0, "s", "")),
+                                  IIf(IfNoDuplicateFoundDoNotCreateRecordCount > 1, "s", "")),
                                                   Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             Me.DialogResult = Windows.Forms.DialogResult.OK

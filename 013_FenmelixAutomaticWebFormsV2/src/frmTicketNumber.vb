@@ -60,6 +60,7 @@ Public Class frmTicketNumber
         currentForm = Plugin.ServiceClient.GetFormV2(CType(cboForms.SelectedItem, AutoFormV2).ID, Plugin.CustomerUser.APIKey)
 
         cboTargetField.Items.Clear()
+        cboTargetField.SecondaryTables.Clear()
         ' This must be set before the loop, which compares each field's table against it.
         cboTargetField.MainTypeOfField = CInt(currentForm.EntityTypeID)
 

@@ -180,6 +180,8 @@ Public Class frmUploadRecords
 					pb.Visible = True
 					pb.Maximum = curLookup.Count
 					BackgroundWorker1.RunWorkerAsync()
+				Else
+					Me.Cursor = Cursors.Default
 				End If
 			End If
 		End If
@@ -277,6 +279,8 @@ Public Class frmUploadRecords
 			MessageBox.Show($"Unable to upload the records! {e.Error.Message}", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Exit Sub
 		End If
+		' Cancel closed the dialog; the pages left are not sent.
+		If bStop Then Exit Sub
 		PageIndex += 1
 		' The next page starts at PageIndex * 30. With 75 records, PageIndex 3 starts at 90, which
 		' is past index 74, so the dialog closes.
