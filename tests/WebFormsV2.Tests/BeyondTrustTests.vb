@@ -85,13 +85,16 @@ Public Class BeyondTrustTests
                                    Choose(f, "cboFieldSessionId", "BT Session ID")
                                    Choose(f, "cboFieldSessionDate", "BT Session Date")
                                    Choose(f, "cboImportRepRepresentativeField", "BT Representative")
-                                   Choose(f, "cboImportRepImportedField", "BT Imported")
+                                   ' A representative field without its Imported field is refused first.
+                                   Choose(f, "cboImportRepImportedField", "")
                                    Choose(f, "cboImportRepAbandonedField", "BT Abandoned")
+                                   WebFormsV2Host.Find(Of Button)(f, "btnOK").PerformClick()
+                                   Choose(f, "cboImportRepImportedField", "BT Imported")
                                    Choose(f, "cboRepSurveyAnswerField1", "BT Resolved")
                                    WebFormsV2Host.Find(Of Button)(f, "btnOK").PerformClick()
                                    Return True
                                End Function}})
-        Assert.Equal({"MessageBoxForm|Your BeyondTrust settings have been added successfully to AutomaticWebForms.com.", "frmBeyondTrust", "frmMain"}, opened)
+        Assert.Equal({"MessageBoxForm|You need to select an 'Imported' field!", "MessageBoxForm|Your BeyondTrust settings have been added successfully to AutomaticWebForms.com.", "frmBeyondTrust", "frmMain"}, opened)
         Dim saved = Host.Client.GetBeyondTrustSettings(form.ID, user.APIKey)
         Assert.Equal("support.example.com", saved.CustomUrl)
         Assert.Equal({"TBL_OPPORTUNITY.BT_SESSIONID", "TBL_OPPORTUNITY.BT_SESSIONDATE", "TBL_OPPORTUNITY.BT_REPRESENTATIVE", "TBL_OPPORTUNITY.BT_IMPORTED", "TBL_OPPORTUNITY.BT_ABANDONED"},

@@ -219,6 +219,25 @@ Public Class FormSettingsTests
     End Sub
 
     <Fact>
+    Public Sub InternalNotificationKeepsALabelsChangeAndGivesAFormWithoutOneNoneOfTheFormerSettings()
+        Dim user = Host.Account()
+        Dim form = ContactForm(user)
+        Dim other = Host.NewForm(user, "Other V2", {WebFormsV2Host.Field("TBL_CONTACT.LASTNAME", "Contact | Last Name")})
+        Host.Client.SetEmailNotification(form.ID, user.APIKey, New EmailNotification With {.Email = "office@example.com", .WithData = True, .Html = True, .UseLabelsInsteadOfFieldNames = True})
+        ' Leaving the form after unchecking its labels box asks to save it (answered Yes).
+        FromMenu("mnuInternalEmail", New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmEmailInternalNotification", Steps(Sub(f)
+                                                       WebFormsV2Host.Find(Of CheckBox)(f, "chkUseLabels").Checked = False
+                                                       WebFormsV2Host.SelectForm(f, "Other V2")
+                                                       WebFormsV2Host.Find(Of TextBox)(f, "txtEmail").Text = "sales@example.com"
+                                                       Click(f, "btnOK")
+                                                   End Sub)}})
+        Assert.False(Host.Client.GetEmailNotification(form.ID, user.APIKey).UseLabelsInsteadOfFieldNames)
+        Dim saved = Host.Client.GetEmailNotification(other.ID, user.APIKey)
+        Assert.Equal({"sales@example.com", "False", "False"}, {saved.Email, CStr(saved.Html), CStr(saved.UseLabelsInsteadOfFieldNames)})
+    End Sub
+
+    <Fact>
     Public Sub TicketNumberIsSavedOnTheForm()
         Dim user = Host.Paid(Host.Account(), "B")
         Dim form = ContactForm(user)

@@ -249,4 +249,19 @@ Public Class StyleTests
         Assert.Equal({"MessageBoxForm|The span value cannot exceed 12!", "frmEditLayout", "frmMain"}, opened)
         Assert.Null(Saved().FieldDetailsAndSchemas(0).LayoutData)
     End Sub
+
+    <Fact>
+    Public Sub LayoutRefusesASpanOfZero()
+        Dim opened = Edit("Zero span V2", "mnuEditLayout", New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmEditLayout", Function(f)
+                                  Dim dg = WebFormsV2Host.Find(Of DataGridView)(f, "dg")
+                                  dg.CurrentCell = dg(dg.Columns("ColumnSpan").Index, 0)
+                                  dg.BeginEdit(True)
+                                  dg.EditingControl.Text = "0"
+                                  dg.EndEdit()
+                                  Return Click(f, "btnOK")
+                              End Function}})
+        Assert.Equal({"MessageBoxForm|The span value must be at least 1!", "frmEditLayout", "frmMain"}, opened)
+        Assert.Null(Saved().FieldDetailsAndSchemas(0).LayoutData)
+    End Sub
 End Class
