@@ -16,6 +16,7 @@ Friend Class TraceLog
         If Not di.Exists Then
 
             di.Create()
+            Directory.CreateDirectory(Plugin.ThisAddon.DataFolder)
 
         Else
 
