@@ -43,6 +43,32 @@ Public Class EditModeTests
     End Sub
 
     <Fact>
+    Public Sub ARepaintWhileUnlockedLocksAgainWithTheUnlockIcon()
+        F.DoubleClickLayout()
+        Assert.Contains("Switch to lock mode", Icons())
+        F.App.CurrentView.Controls.Find("PanelDetail", True)(0).Invalidate()
+        EditModeHost.Pump(1500)
+        Assert.True(Locked("JOBTITLE"))
+        Assert.Contains("Switch to unlock mode", Icons())
+        Assert.DoesNotContain("Switch to lock mode", Icons())
+    End Sub
+
+    <Fact>
+    Public Sub UnlockEnablesTheUnnamedButtonsTheLockDisabled()
+        Dim panel = F.App.CurrentView.Controls.Find("PanelDetail", True)(0), button As New Button
+        panel.Controls.Add(button)
+        Try
+            F.EditMode.Lock("")
+            EditModeHost.Pump(1200)
+            Assert.False(button.Enabled)
+            F.DoubleClickLayout()
+            Assert.True(button.Enabled)
+        Finally
+            panel.Controls.Remove(button)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnUnlockFromTheToolbarOutlastsItsTrialWindowAndTypingReachesTheFieldMonitor()
         Dim changed As New List(Of String)
         Dim monitor As New Fenmelix.Monitor.TriggerMonitor("EditMode.Tests")
