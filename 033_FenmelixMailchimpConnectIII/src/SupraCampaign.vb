@@ -618,6 +618,7 @@ Public Class SupraCampaign
             Catch ex As Exception
             End Try
         End Try
+        connection.CloseConexion()
         Return result
     End Function
 
@@ -704,6 +705,7 @@ Public Class SupraCampaign
         Catch ex As Exception
 
         End Try
+        connection.CloseConexion()
     End Sub
 
     Public Property LastImportUTCDate(ByVal mgr As MCSettingManager) As Nullable(Of DateTime)
