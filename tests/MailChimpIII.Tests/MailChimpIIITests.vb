@@ -323,4 +323,51 @@ Public Class MailChimpIIITests
             IO.Directory.Delete(folder, True)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ContactsNotSubscribedIgnoreTheAddressCaseAndAreAllOfAnEmptyAudience()
+        Host.Settings.DatabaseDataFile.SetKeyValue("f6e5d4c3b2", "EMAIL", "TBL_CONTACT.EMAIL")
+        Dim customers = Host.List("Customers")
+        Dim contacts = Host.App.ActFramework.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact)().Where(Function(c) {"chris@example.com", "allison@example.com", "brian@example.org"}.Contains(c.ValidEmailAddress)).ToList()
+        Dim notSubscribed = Function() MailChimpIIIHost.Wait(customers.GetContactsNotSubscribedAsync(contacts)).OutputObject.Select(Function(c) customers.GetActContactEmail(c)).OrderBy(Function(e) e)
+        Host.Account.List("f6e5d4c3b2").Members.Single().Email = "Chris@Example.com"
+        Assert.Equal({"allison@example.com", "brian@example.org"}, notSubscribed())
+        Host.Account.List("f6e5d4c3b2").Members.Clear()
+        Assert.Equal({"allison@example.com", "brian@example.org", "chris@example.com"}, notSubscribed())
+    End Sub
+
+    <Fact>
+    Public Sub BatchMonitorCompletesOnlyWhenEveryBatchHasFinished()
+        Dim l = Host.List("Newsletter")
+        Dim finished = MailChimpIIIHost.Wait(l.Get_ArchiveMembers_BatchMonitorItemAsync(New List(Of String) From {"evan@example.net"})).OutputObject
+        Dim raised As String = Nothing
+        Dim previous = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Try
+            Dim monitor As New BatchMonitor("Members", l.Manager, IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar)
+            monitor.Items.AddRange({finished, New BatchMonitorItem("0000000000", 1)})
+            AddHandler monitor.OperationCompleted, Sub(s, e) raised = "completed"
+            AddHandler monitor.OperationPartiallyCompleted, Sub(s, e) raised = "partially completed"
+            MailChimpIIIHost.WaitFor(Function() raised IsNot Nothing)
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(previous)
+        End Try
+        Assert.Equal("partially completed", raised)
+    End Sub
+
+    <Fact>
+    Public Sub TagCountsAllItsMembers()
+        Dim tag = MailChimpIIIHost.Wait(Host.List("Newsletter").AddTagAsync("Counted"))
+        tag.AddMembers(New List(Of String) From {"chris@example.com", "evan@example.net"})
+        Assert.Equal(2, tag.GetMemberCount())
+    End Sub
+
+    <Fact>
+    Public Sub CampaignsOfARefusedKeyEndAbortedWithTheError()
+        Dim l = Host.List("Newsletter")
+        l.Manager = New MailChimpManager("0123456789abcdef0123456789abcdef-us5")
+        Dim campaigns = MailChimpIIIHost.Wait(l.GetCampaignsAsync(SupraCampaign.FilterEnum.All, SupraCampaign.SortEnum.ByName, Nothing))
+        Assert.Equal(ProgressReporting.OperationStatusEnum.AbortedDueToError, campaigns.Status)
+        Assert.Single(l.LastExceptions)
+    End Sub
 End Class
