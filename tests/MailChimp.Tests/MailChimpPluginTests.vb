@@ -66,6 +66,15 @@ Public Class MailChimpPluginTests
     End Sub
 
     <Fact>
+    Public Sub LookupOfAGroupWhoseNameHoldsAnAmpersand()
+        Dim news = Account.List(MailChimpHost.Newsletter)
+        news.Groupings(0).Groups.Add("Shows & Talks")
+        news.Member("chris@example.com").Interests(101).Add("Shows & Talks")
+        LookupSubscribers("Shows & Talks")
+        Assert.Equal({"chris@example.com"}, Host.CurrentEmails())
+    End Sub
+
+    <Fact>
     Public Sub LookupOfTheUnsubscribedAndCleanedEmails()
         Host.Main(Sub(f) MailChimpHost.Click(f, "mnuLookupUnsubscribed"), New Dictionary(Of String, Action(Of Form)) From {
             {"frmLookupUnsubscribed", Sub(l)
@@ -172,6 +181,17 @@ Public Class MailChimpPluginTests
         Export("Events", True, True)
         Assert.True(news.Member("chris@example.com").InGroup(101, "Events"))
         Assert.True(news.Member("brian@example.org").InGroup(101, "Events"))
+    End Sub
+
+    <Fact>
+    Public Sub BatchSubscribeWithAGroupPutsEveryMemberInIt()
+        Host.Main(Sub(f) Exit Sub)
+        Dim list = CType(Host.Member("lstMailingLists"), IEnumerable).Cast(Of Fenmelix.MailChimpConnect.MailingList)().Single(Function(l) l.ID = MailChimpHost.Newsletter)
+        Dim members = {"chris@example.com", "brian@example.org"}.Select(Function(m) New Fenmelix.MailChimpConnect.MailingContact(New Dictionary(Of String, Object) From {{"EMAIL", m}})).ToList()
+        Dim added, updated, rejected As Integer
+        Assert.True(list.AddMailingContacts(members, list.Groups.Where(Function(g) g.Name = "Events").ToList(), True, added, updated, rejected))
+        Dim news = Account.List(MailChimpHost.Newsletter)
+        Assert.Equal("1|1|0|True|True", String.Join("|", added, updated, rejected, news.Member("chris@example.com").InGroup(101, "Events"), news.Member("brian@example.org").InGroup(101, "Events")))
     End Sub
 
     <Fact>
