@@ -242,11 +242,60 @@ Public Class QuoteInvoiceMakerTests
     End Sub
 
     <Fact>
+    Public Sub TheSalesWindowsMonthRangesStartOnTheFirstOfTheMonthOnADayFirstSystem()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Dim first = New Date(Now.Year, Now.Month, 1)
+        Using f = CType(Activator.CreateInstance(GetType(FormMain).Assembly.GetType("Fenmelix.ExcelQuoteInvoiceMaker.frmSales"), Fenmelix.ACTExpo.ACTFunctions.TableType.Contact), Form)
+            f.Show()
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+                ' Last, current and next month.
+                For Each range In {7, 10, 13}
+                    Find(Of ComboBox)(f, "cboDates").SelectedIndex = range
+                    Dim dates = CType(f.GetType().GetMethod("GetDates").Invoke(f, Nothing), Date())
+                    Assert.Equal({first.AddMonths((range - 10) \ 3), first.AddMonths((range - 10) \ 3 + 1)}, dates)
+                Next
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AllUsersCanBeChosenAgainOverTheSavedUsers()
+        Dim t = GetType(FormMain).Assembly.GetType("Fenmelix.ExcelQuoteInvoiceMaker.frmUserSelection")
+        Using f = CType(Activator.CreateInstance(t), Form)
+            t.GetField("sSelectedNames").SetValue(f, "Chris Huffman")
+            f.Show()
+            Click(Find(Of RadioButton)(f, "rbAll"))
+            Find(Of System.Windows.Forms.Button)(f, "btnOK").PerformClick()
+            Assert.Equal("All_Users", t.GetField("ReturnedValue").GetValue(f))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheNamingConventionNamesTheDocumentFromTheRecordsFieldsAndTheAutonumber()
         IO.File.WriteAllText(IO.Path.Combine(QuoteMakerHost.Templates, "NamingConvention.txt"), "[NamingConvention]" & vbLf & "Contact=Ucase([Contact.Contact]) [AutoNumber]" & vbLf)
         QuoteMakerHost.Template("Quote.XCT", "[[C:Contact]]")
         Merge("Quote.XCT", "Quotes")
         Assert.Equal(IO.Path.Combine(QuoteMakerHost.Documents, "CHRIS HUFFMAN Q-0099"), QuoteMakerHost.ExcelSettings.GetValue("NameToSave"))
+    End Sub
+
+    <Fact>
+    Public Sub ADocumentNameTakenInTheDocumentFolderGetsTheNextFreeNumber()
+        QuoteMakerHost.Template("Quote.XCT", "[[C:Contact]]")
+        Dim taken = {IO.Path.Combine(QuoteMakerHost.Documents, "Quote.xlsm"), IO.Path.Combine(QuoteMakerHost.Documents, "Quote1.xlsm")}
+        Try
+            For Each doc In taken
+                IO.File.WriteAllText(doc, "x")
+            Next
+            Merge("Quote.XCT", "Quotes")
+        Finally
+            For Each doc In taken
+                IO.File.Delete(doc)
+            Next
+        End Try
+        Assert.Equal(IO.Path.Combine(QuoteMakerHost.Documents, "Quote2"), QuoteMakerHost.ExcelSettings.GetValue("NameToSave"))
     End Sub
 
     <Fact>
