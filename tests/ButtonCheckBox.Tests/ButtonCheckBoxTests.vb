@@ -70,6 +70,15 @@ Public Class ButtonCheckBoxTests
     End Sub
 
     <Fact>
+    Public Sub ARecordChangeDisposesTheButtonsItReplaces()
+        Dim c = Launched
+        Fixture.App.ApplicationState.CurrentContact = Contact(0)
+        Dim old = Reel(c, "rbOn")
+        Fixture.App.ApplicationState.CurrentContact = Contact(1)
+        Assert.True(old.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub EmptyFieldShowsOffAndSavesNo()
         Dim c = Launched
         Customer.SetValue(Contact(2), Nothing)
