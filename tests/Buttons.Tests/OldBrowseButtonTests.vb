@@ -63,6 +63,17 @@ Public Class OldBrowseButtonTests
     End Sub
 
     <Fact>
+    Public Sub WithNoListConnectedTheClickOpensNothingAndWritesNothing()
+        Document.SetValue(Contact(1), "b.pdf")
+        Fixture.App.ApplicationState.CurrentContact = Contact(1)
+        ' The layout type left Unknown (its chooser closed) connects the button to no list.
+        Dim button As New BrowseButton With {.ContactFieldDescriptor = Document, .DefaultFolder = Folder}
+        Fixture.App.DetailViews("Contact").PlaceLayoutControl(button)
+        Assert.Empty(ClickChoosing(button, IO.Path.Combine(Folder, "offer.pdf")))
+        Assert.Equal("b.pdf", Document.GetValue(Contact(1)))
+    End Sub
+
+    <Fact>
     Public Sub OnACompanyLayoutItShowsAndWritesTheCurrentCompanysField()
         Fixture.App.ShowDetailView("Company")
         Dim industry = Fixture.App.ActFramework.Companies.GetCompanyFieldDescriptor("TBL_COMPANY.INDUSTRY", True)
