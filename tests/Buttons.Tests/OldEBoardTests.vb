@@ -78,4 +78,26 @@ Public Class OldEBoardTests
             designer.Surface.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub CancelledInTheDesignerItBindsNoFieldAndReleasesBothDialogs()
+        Dim designer As LayoutDesigner = Nothing
+        Dim dialogs As New List(Of Form)
+        Dim seen = Shown(Sub() designer = New LayoutDesigner(GetType(EBoard)), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmChooseLayoutType", Sub(f)
+                                        dialogs.Add(f)
+                                        Find(Of Button)(f, "btnOK").PerformClick()
+                                    End Sub},
+            {"FrmFields", Sub(f)
+                              dialogs.Add(f)
+                              Find(Of Button)(f, "btnClose").PerformClick()
+                          End Sub}})
+        Try
+            Assert.Equal({"frmChooseLayoutType", "FrmFields"}, seen)
+            Assert.Null(CType(designer.Control, EBoard).ContactFieldDescriptor)
+            Assert.All(dialogs, Sub(f) Assert.True(f.IsDisposed, f.Name))
+        Finally
+            designer.Surface.Dispose()
+        End Try
+    End Sub
 End Class
