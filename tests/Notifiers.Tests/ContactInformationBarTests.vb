@@ -41,6 +41,14 @@ Public Class ContactInformationBarTests
     End Sub
 
     <Fact>
+    Public Sub TheNextContactDisposesTheBarItReplaces()
+        Show(0)
+        Dim old = Launched.Controls.OfType(Of InfoBar)().Single()
+        Show(1)
+        Assert.True(old.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub CloseHidesTheBarUntilTheNextContact()
         Show(0)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Find(Of LinkLabel)(Launched, "cmdExit"), {EventArgs.Empty})
@@ -76,5 +84,16 @@ Public Class ContactInformationBarTests
         Finally
             d.Surface.Dispose()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub DesignerAsksTheFieldOnceWhenTheBarsWindowIsRecreated()
+        Dim d As LayoutDesigner = Nothing
+        Dim seen = Answer(Sub()
+                              d = New LayoutDesigner(GetType(ContactInformationBar))
+                              GetType(Control).GetMethod("RecreateHandle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.Control, Nothing)
+                          End Sub)
+        d.Surface.Dispose()
+        Assert.Equal({"FrmFields"}, seen)
     End Sub
 End Class
