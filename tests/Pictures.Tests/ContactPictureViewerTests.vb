@@ -77,6 +77,26 @@ Public Class ContactPictureViewerTests
     End Sub
 
     <Fact>
+    Public Sub ShowingAContactKeepsOtherTextInItsField()
+        Contacts(0).Fields("Pictures") = "Met at the fair"
+        Dim placed As Object = PlaceLike(Launched, Fixture.App.DetailViews("Contact"), "ContactFieldDescriptor")
+        Try
+            Assert.Equal("Met at the fair", Field)
+        Finally
+            placed.Parent.Controls.Remove(placed)
+            placed.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyAlbumTakesAClickAndATitle()
+        Fixture.App.ApplicationState.CurrentContact = Contacts(1)
+        Click(Launched.img)
+        Launched.txtTitle.Text = "Front"
+        Assert.Equal("", CStr(Contacts(1).Fields("Pictures")))
+    End Sub
+
+    <Fact>
     Public Sub HelpOffersTheManualAndAbout()
         Dim said As String = Nothing
         Run("MessageBoxForm", Sub(f) said = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)), Sub() Menu(Launched, "mnuManual").PerformClick())
