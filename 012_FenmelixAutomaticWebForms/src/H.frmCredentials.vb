@@ -255,12 +255,12 @@ Public Class frmCredentials
     End Sub
 
     ''' <summary>
-    ''' Only left clicks are recorded, so the context menu acts on the item last left-clicked.
+    ''' Left and right clicks are recorded, so the context menu acts on the item it was opened on.
     ''' GetItemAt returns Nothing over empty space, which makes Edit and Delete in the menu do
     ''' nothing.
     ''' </summary>
     Private Sub lvw_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lvw.MouseDown
-        If e.Button = System.Windows.Forms.MouseButtons.Left Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left OrElse e.Button = System.Windows.Forms.MouseButtons.Right Then
             MouseDownListItem = lvw.GetItemAt(e.X, e.Y)
         End If
     End Sub

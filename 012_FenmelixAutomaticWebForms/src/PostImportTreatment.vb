@@ -343,10 +343,9 @@ Module PostImportTreatment
     History.CreateUserID = Plugin.ACTAPPL.ActFramework.CurrentUser.ID
 
     Try
-      ' Save failures are swallowed; the import continues without this history.
       History.Update()
     Catch ex As Exception
-
+      MessageBox.Show(String.Format("Unable to save the history after import.{0}Cause: {1}", vbNewLine, ex.Message), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
 
   End Sub

@@ -345,6 +345,7 @@ Public Class frmDuplicateManagement
         btnCompare.Enabled = lvwDuplicates.SelectedItems.Count = 1
         mnuUpdateWithResult.Enabled = lvwDuplicates.SelectedItems.Count = 1
         btnUpdateWithResult.Enabled = lvwDuplicates.SelectedItems.Count = 1
+        lvwDuplicates_MouseDown(Nothing, Nothing)
     End Sub
 
     Private Sub btnCompare_Click(sender As System.Object, e As System.EventArgs) Handles btnCompare.Click

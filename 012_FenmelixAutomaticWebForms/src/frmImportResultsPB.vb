@@ -35,6 +35,7 @@ Public Class frmImportResultsPB
         Control.CheckForIllegalCrossThreadCalls = False
         Me.lbProgress.Text = "Opening Import Session..."
         ImportCount = _results.Count
+        BackgroundWorker1.WorkerSupportsCancellation = True
         LoadingTimer = New Timer
         LoadingTimer.Interval = 500
         LoadingTimer.Enabled = True
@@ -50,7 +51,6 @@ Public Class frmImportResultsPB
         ' the form loads.
         CType(sender, Timer).Enabled = False
         Me.Cursor = Cursors.WaitCursor
-        BackgroundWorker1.WorkerSupportsCancellation = True
         BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.RunWorkerAsync()
     End Sub

@@ -55,15 +55,15 @@ Public Class frmStyleOptions
     End Sub
 
     ''' <summary>
-    ''' All five choices are saved, disabled ones as unchecked.
+    ''' Only the enabled choices are saved; a disabled one keeps its remembered setting.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         'Saving settings
-        ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_GENERAL_ON, chkGeneral.Checked)
-        ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_COLORS_ON, chkColors.Checked)
-        ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_FONTS_ON, chkFonts.Checked)
-        ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_BORDERS_ON, chkFields.Checked)
-        ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_CALLOUTS_ON, chkCallouts.Checked)
+        If chkGeneral.Enabled Then ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_GENERAL_ON, chkGeneral.Checked)
+        If chkColors.Enabled Then ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_COLORS_ON, chkColors.Checked)
+        If chkFonts.Enabled Then ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_FONTS_ON, chkFonts.Checked)
+        If chkFields.Enabled Then ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_BORDERS_ON, chkFields.Checked)
+        If chkCallouts.Enabled Then ThisAddon.ApplicationSettings.SetSetting(AppSettings.LASTIMPORT_CALLOUTS_ON, chkCallouts.Checked)
 
         'getting selected options and setting DialogResult
         If chkGeneral.Checked Then ReturnedSections.Add(Sections.GeneralInfo)
