@@ -10,6 +10,7 @@ Friend Class TraceLog
         Dim di As New System.IO.DirectoryInfo(Windows.UserApplicationFolder & "\Fenmelix")
         If Not di.Exists Then
             di.Create()
+            System.IO.Directory.CreateDirectory(Plugin.ThisAddon.DataFolder)
         Else
             di = New System.IO.DirectoryInfo(Plugin.ThisAddon.DataFolder)
             If Not di.Exists Then
