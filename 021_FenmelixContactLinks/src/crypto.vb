@@ -30,7 +30,7 @@ Public Class Crypto
         ' Variable pour contenir un octet du fichier televerse
         Dim bin As Byte = 0
 
-        ' si une exception "survient", on sort de la boucle (code casse volontairement)
+        ' a la fin du fichier, ReadByte leve EndOfStreamException et on sort de la boucle
         Try
             Do
                 ' Lecture d'un octet du fichier
@@ -41,7 +41,7 @@ Public Class Crypto
 
             Loop
 
-        Catch
+        Catch ex As EndOfStreamException
             ' Bail, on a fini .. si on est ici, c'est qu'on a lu plus
             ' que la taille du fichier :)
 
@@ -77,7 +77,7 @@ Public Class Crypto
         Dim InputStream As New BinaryReader(CryptoStreamData)
         Dim OutputStream As New BinaryWriter(File.Create(DecryptedFilePath))
 
-        ' si une exception "survient", on sort de la boucle (code casse volontairement)
+        ' a la fin du fichier, ReadByte leve EndOfStreamException et on sort de la boucle
         Try
             Do
                 ' Lecture d'un octet du fichier
@@ -87,7 +87,7 @@ Public Class Crypto
                 OutputStream.Write(bin)
 
             Loop
-        Catch
+        Catch ex As EndOfStreamException
             ' Bail, on a fini .. si on est ici, c'est qu'on a lu plus
             ' que la taille du fichier :)
 
