@@ -44,16 +44,15 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' ComboBox.Sorted compares the display strings, so the order follows the CreateDate text, not
-    ''' a date comparison.
+    ''' Products are added in CreateDate order and the unsorted ComboBox keeps that order.
     ''' </summary>
     Friend Function GetSortedListOfOppProducts(productList As CustomEntityList(Of OpportunityProduct)) As List(Of OpportunityProduct)
 
         Dim returnList As New List(Of OpportunityProduct)
         Dim combo = New ComboBox()
-        combo.Sorted = True
+        combo.Sorted = False
         combo.DisplayMember = "CreateDate"
-        For Each prod As OpportunityProduct In productList
+        For Each prod As OpportunityProduct In productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate)
             combo.Items.Add(prod)
         Next
 

@@ -219,7 +219,7 @@ Friend Class frmProducts
 		Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
 			Dim i As Integer = -1
 
-            i = String.Compare(CType(x, ListViewItem).SubItems(col).Text, CType(y, ListViewItem).SubItems(col).Text)
+            i = CInt(CType(x, ListViewItem).SubItems(col).Text).CompareTo(CInt(CType(y, ListViewItem).SubItems(col).Text))
 
             Return i
 		End Function

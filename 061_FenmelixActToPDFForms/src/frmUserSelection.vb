@@ -61,6 +61,6 @@ Friend Class frmUserSelection
 
     Private Sub LbACTUsers1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LbACTUsers1.SelectedIndexChanged
         ' Picking any name switches the mode to selected users.
-        rbSelected.Checked = True
+        If LbACTUsers1.SelectedItems.Count > 0 Then rbSelected.Checked = True
     End Sub
 End Class
