@@ -36,13 +36,12 @@ Public Module Module1
 
     Friend Function GetSortedListOfOppProducts(ByVal productList As Act.Framework.CustomEntities.CustomEntityList(Of Act.Framework.Opportunities.OpportunityProduct)) As Generic.List(Of Act.Framework.Opportunities.OpportunityProduct)
         Dim lst As New Generic.List(Of Act.Framework.Opportunities.OpportunityProduct)
-        ' The ComboBox is used only as a sorter, so the order follows the CreateDate text shown
-        ' for each product, compared as strings.
+        ' Products are added in CreateDate order and the unsorted ComboBox keeps that order.
         Dim cbo As New ComboBox
-        cbo.Sorted = True
+        cbo.Sorted = False
         cbo.DisplayMember = "CreateDate"
         Dim p As Act.Framework.Opportunities.OpportunityProduct
-        For Each p In productList
+        For Each p In productList.Cast(Of Act.Framework.Opportunities.OpportunityProduct)().OrderBy(Function(x) x.CreateDate)
             cbo.Items.Add(p)
         Next
         For i = 0 To cbo.Items.Count - 1
