@@ -445,8 +445,8 @@ Public Class RTextSyntax
         'Get the cursor pos
         lSelStart = MyBase.SelectionStart
         lSelLen = MyBase.SelectionLength
-        mlPrevSelStart = 0
         MyBase.SelectionStart = MyBase.Text.Length
+        mlPrevSelStart = 0
         OnTextChanged(EventArgs.Empty)
         MyBase.SelectionStart = lSelStart
         MyBase.SelectionLength = lSelLen
