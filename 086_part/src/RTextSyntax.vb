@@ -48,7 +48,7 @@ Public Class RTextSyntax
     Const DELIMITER = chr(9) + " ,()[]-+*%/='~!&|\?:;"
 
     'Used to suspend redrawing while the text is highlighted
-    Public Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Long) As Long
+    Public Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Integer) As Integer
 
     'Used for tracking the cursor position
     Private mlPrevSelStart As Long
@@ -355,8 +355,8 @@ Public Class RTextSyntax
         ' A previous position of 0 with the caret at the end makes OnTextChanged parse everything.
         ' For a 10-character text that is 11 characters from index 0, including the appended line
         ' feed.
-        mlPrevSelStart = 0
         Me.SelectionStart = Me.Text.Length
+        mlPrevSelStart = 0
         OnTextChanged(EventArgs.Empty)
         Me.SelectionStart = lSelEnd
         Me.SelectionLength = lSelLen
