@@ -105,7 +105,7 @@ Partial Public Class RTextSyntax
   '*** it is supposed to speed up the process of recoloring
   '*** it doesn't do much, but we'll leave it in place
   Public Declare Function LockWindowUpdate Lib "user32" _
-  (ByVal hwndLock As Long) As Long
+  (ByVal hwndLock As Integer) As Integer
 
   Private mbInChange As Boolean
 
@@ -456,8 +456,8 @@ Partial Public Class RTextSyntax
     lSelStart = Me.SelectionStart
     lSelLength = Me.SelectionLength
 
-    mlPrevSelStart = 0
     Me.SelectionStart = Me.Text.Length
+    mlPrevSelStart = 0
     OnTextChanged(EventArgs.Empty)
 
     Me.SelectionStart = CInt(lSelStart)
