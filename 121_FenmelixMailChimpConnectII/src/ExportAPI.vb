@@ -57,7 +57,7 @@ Public Class ExportAPI
 
 		Dim resp As WebResponse = Nothing
 
-		' A timeout is rethrown with a readable message.
+		' A timeout is rethrown with a readable message; other errors are rethrown as they are.
 		Try
 			resp = wr.GetResponse()
 		Catch e As Exception
@@ -67,6 +67,7 @@ Public Class ExportAPI
 				End If
 
 			End If
+			Throw
 		End Try
 
 		Dim reader As New StreamReader(resp.GetResponseStream())
@@ -158,6 +159,7 @@ Public Class ExportAPI
 				End If
 
 			End If
+			Throw
 		End Try
 
 		Dim reader As New StreamReader(resp.GetResponseStream())
@@ -184,6 +186,7 @@ Public Class ExportAPI
 				End If
 
 			End If
+			Throw
 		End Try
 
 		Dim reader As New StreamReader(resp.GetResponseStream())
@@ -209,6 +212,7 @@ Public Class ExportAPI
 				End If
 
 			End If
+			Throw
 		End Try
 
 		Dim reader As New StreamReader(resp.GetResponseStream())
@@ -223,8 +227,8 @@ Public Class ExportAPI
 	Private Shared Function GetFullListDataByGroup([group] As MailingGroup, listId As String, APIKEY As String) As String
 		Dim data As String = Nothing
 		' Selects members whose interest grouping {0} (GroupingID) includes the value {1} (the
-		' group Name); the name goes into the URL as it is.
-		Dim url As String = String.Format(GetBaseURLForListFunction(APIKEY) & "&id=" & listId & "&segment[match]=all" & "&segment[conditions][0][field]=interests-{0}" & "&segment[conditions][0][op]=all" & "&segment[conditions][0][value]={1}", [group].GroupingID, [group].Name)
+		' group Name, URL-encoded).
+		Dim url As String = String.Format(GetBaseURLForListFunction(APIKEY) & "&id=" & listId & "&segment[match]=all" & "&segment[conditions][0][field]=interests-{0}" & "&segment[conditions][0][op]=all" & "&segment[conditions][0][value]={1}", [group].GroupingID, Uri.EscapeDataString([group].Name))
 		Dim wr As HttpWebRequest = CType(WebRequest.Create(url), HttpWebRequest)
 		Dim resp As WebResponse = Nothing
 		Try
@@ -235,6 +239,7 @@ Public Class ExportAPI
 					Throw New Exception("Connection to MailChimp Server timed out.")
 				End If
 			End If
+			Throw
 		End Try
 		Dim reader As New StreamReader(resp.GetResponseStream())
 		data = reader.ReadToEnd()
@@ -258,6 +263,7 @@ Public Class ExportAPI
 				End If
 
 			End If
+			Throw
 		End Try
 
 		Dim reader As New StreamReader(resp.GetResponseStream())
@@ -284,6 +290,7 @@ Public Class ExportAPI
 				End If
 
 			End If
+			Throw
 		End Try
 
 		Dim reader As New StreamReader(resp.GetResponseStream())
