@@ -36,7 +36,9 @@ Public Class FormWithStatusBar
         Dim rect As New RectangleF(2.0F, 2.0F, width, Me.FormProgressBar.ProgressBar.Height - 4)
 
         ' Draw the rectangle to the screen
-        e.Graphics.FillRectangle(New SolidBrush(FormProgressBar.ForeColor), rect)
+        Using brush As New SolidBrush(FormProgressBar.ForeColor)
+            e.Graphics.FillRectangle(brush, rect)
+        End Using
 
         ' Draw a border around the control
         ControlPaint.DrawBorder3D(e.Graphics, Me.FormProgressBar.ProgressBar.ClientRectangle, Border3DStyle.SunkenOuter)
@@ -78,12 +80,12 @@ Public Class FormWithStatusBar
     End Sub
 
     ''' <summary>
-    ''' Acts only on a real visibility change, so the shown and hidden events fire once per
-    ''' transition.
+    ''' Acts only on a real change of the strip's visibility or of the cancel button, so the shown
+    ''' and hidden events fire once per transition.
     ''' </summary>
     Private Sub ToggleStatusStrip(ByVal Show As Boolean)
         Me.FormStatusLabel.ForeColor = Color.Black
-        If Show AndAlso Not Me.FormStatusStrip.Visible Then
+        If Show AndAlso (Not Me.FormStatusStrip.Visible OrElse Not Me.FormCancelButton.Available) Then
             Me.FormStatusStrip.Visible = True
             Me.FormCancelButton.Visible = True
             Me.Cursor = Cursors.WaitCursor
@@ -109,8 +111,8 @@ Public Class FormWithStatusBar
     End Sub
 
     ''' <summary>
-    ''' This shows the strip directly, so a later ReportingStarted finds it visible and skips the
-    ''' wait cursor and StatusStripShown.
+    ''' This shows the strip directly, with no wait cursor and no StatusStripShown; a later
+    ''' ReportingStarted still shows the cancel button, sets the wait cursor and raises StatusStripShown.
     ''' </summary>
     Public Sub DisplayNonProgressMessage(message As String, foreColor As Color)
 
