@@ -57,6 +57,14 @@ Public Class MailChimpPluginIITests
     End Sub
 
     <Fact>
+    Public Sub LookupOfAGroupWhoseNameHoldsAnAmpersand()
+        News.Groupings(0).Groups.Add("Shows & Talks")
+        News.Member("chris@example.com").Interests(101).Add("Shows & Talks")
+        LookupSubscribers("rbGroup", "cboGroups", "Shows & Talks")
+        Assert.Equal({"chris@example.com"}, Host.CurrentEmails())
+    End Sub
+
+    <Fact>
     Public Sub LookupOfTheUnsubscribedAndCleanedContacts()
         Dim opened = Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuLookupUnsubscribed"), New Dictionary(Of String, Action(Of Form)) From {
             {"frmLookupUnsubscribed", Sub(l)
