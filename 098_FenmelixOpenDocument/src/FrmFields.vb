@@ -36,8 +36,10 @@ Public Class FrmFields
             logon = New FormLogon("", "", "")
             If logon.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                 bClose = True
+                logon.Dispose()
                 Exit Sub
             End If
+            logon.Dispose()
         Else
             If Not LogonFM(fACTdbFile, sDatabasePath, sCurrentUserName, sPassword) Then
 
@@ -121,6 +123,7 @@ Public Class FrmFields
 
 
             End If
+            logon.Dispose()
 
 
         End Try

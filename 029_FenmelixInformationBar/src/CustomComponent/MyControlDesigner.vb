@@ -29,6 +29,7 @@ Namespace CustomComponent
                 Dim chooser As New frmChooseLayoutType
                 chooser.ShowDialog()
                 bar.LayoutType = chooser.Returned
+                chooser.Dispose()
             End If
             If sDatabasePath = "" Then Initialize_DBData()
             Dim fields As New FrmFields(bar.LayoutType)
@@ -42,6 +43,7 @@ Namespace CustomComponent
                         CType(bar, IGroupFieldBoundControl).GroupFieldDescriptor = fields.ReturnedField
                 End Select
             End If
+            fields.Dispose()
         End Sub
 
         Private Function GetTypeOfLayout() As LayoutType

@@ -73,6 +73,7 @@ Namespace CustomComponent
                 frm_Choose = New frmChooseLayoutType
                 frm_Choose.ShowDialog()
                 LayoutCTRLD.LayoutType = frm_Choose.Returned
+                frm_Choose.Dispose()
             End If
 
             frm = New FrmFields(LayoutCTRLD.LayoutType)
@@ -96,6 +97,7 @@ Namespace CustomComponent
                         C_LayoutCTRLD.GroupFieldDescriptor = frm.ReturnedField
                 End Select
             End If
+            frm.Dispose()
             ACTFM.LogOff()
             ACTFM = Nothing
         End Sub

@@ -113,6 +113,7 @@ Namespace CustomComponent
                 Dim frmCLT As New frmChooseLayoutType
                 frmCLT.ShowDialog()
                 pfViewer.LayoutType = frmCLT.Returned
+                frmCLT.Dispose()
             End If
 
             frm = New FrmFields(CType(pfViewer.LayoutType, LayoutType))
@@ -137,6 +138,7 @@ Namespace CustomComponent
                 End Select
                 SelectPictureFields()
             End If
+            frm.Dispose()
             ' Runs whether the dialog was accepted or cancelled.
             ACTFM.LogOff()
             ACTFM = Nothing
@@ -190,6 +192,7 @@ Namespace CustomComponent
 
                     End Try
                 End If
+                frm.Dispose()
                 ' Runs even when the dialog is cancelled.
                 RaiseComponentChanged(Nothing, Nothing, Nothing)
             End If

@@ -49,6 +49,7 @@ Public Class MyControlDesigner
             frm.ShowDialog()
             ' Whatever the dialog returns is kept, so the type can still be Unknown after this.
             ody.LayoutType = frm.Returned
+            frm.Dispose()
 
         End If
 
@@ -78,6 +79,7 @@ Public Class MyControlDesigner
                 Case Else
                 End Select
         End If
+        df.Dispose()
 
     End Sub
 

@@ -387,6 +387,7 @@ Public Class ControlDesigner
             Form = New Fenmelix.AlleVo.FormChooseLayoutType()
             Form.ShowDialog()
             ltype = Form.Returned
+            Form.Dispose()
         End If
 
         frmFields = New Fenmelix.AlleVo.FormFields(Act.UI.ActApplication.Instance, ltype, 0, "Select a field", "Select the field containing the path of the file to be opened:")
@@ -396,6 +397,7 @@ Public Class ControlDesigner
             ctrl = CType(Me.Control, Act.Framework.ComponentModel.IMutableEntityFieldBoundControl)
             ctrl.FieldDescriptor = frmFields.ReturnedField
         End If
+        frmFields.Dispose()
 
 
     End Sub
@@ -411,6 +413,7 @@ Public Class ControlDesigner
 
     Private Sub PickFolder(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim ctrl As OpenDocument = CType(Me.Control, OpenDocument)
+        If FolderBrowserDialog1 IsNot Nothing Then FolderBrowserDialog1.Dispose()
         FolderBrowserDialog1 = New FolderBrowserDialog()
         If ctrl.DefaultFolder <> "" Then
             Dim DirInfo As New DirectoryInfo(ctrl.DefaultFolder)

@@ -73,6 +73,7 @@ Public Class MyControlDesigner : Inherits LayoutControlDesigner
                 End If
             End If
         End If
+        frm.Dispose()
     End Sub
 
 End Class

@@ -81,6 +81,7 @@ Public Class MyControlDesigner
                 End If
             End If
         End If
+        f.Dispose()
     End Sub
 End Class
 End Namespace

@@ -84,6 +84,7 @@ Public Class MyControlDesigner
             Dim myDialog As New FormChooseLayoutType
             myDialog.ShowDialog()
             tableType = myDialog.Returned
+            myDialog.Dispose()
         End If
 
         Dim myfFieldDialog As New FormFields(Act.UI.ActApplication.Instance, tableType, FormFields.FieldTypes.Picture)
@@ -93,6 +94,7 @@ Public Class MyControlDesigner
             Dim returnedField As IMutableEntityFieldBoundControl = Me.Control
             returnedField.FieldDescriptor = myfFieldDialog.ReturnedField
         End If
+        myfFieldDialog.Dispose()
     End Sub
 
 End Class

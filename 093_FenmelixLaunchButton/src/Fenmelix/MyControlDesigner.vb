@@ -63,6 +63,7 @@ Public Class MyControlDesigner
         Dim f As System.IO.FileInfo
         'show a file selector dialog 
         'and setup our Pickfile button properties.
+        If OpenFileDialog1 IsNot Nothing Then OpenFileDialog1.Dispose()
         OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         ' The dialog is preselected only with a file that still exists. A stale path opens the
         ' dialog at its default location.
@@ -85,6 +86,7 @@ Public Class MyControlDesigner
         Dim ctrl As LaunchButton = Control
         'show a folder selector dialog 
         'and setup our folder button properties.
+        If FolderBrowserDialog1 IsNot Nothing Then FolderBrowserDialog1.Dispose()
         FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog
         ' Only an existing folder is preselected.
         If Not ctrl.Folder = String.Empty Then

@@ -145,6 +145,7 @@ Namespace Component
             ' Launches the file dialog
             Dim myLaunch As LaunchButton = Control
             ' A new dialog is created on each use, so no state carries over from an earlier pick.
+            If OpenFileDialog1 IsNot Nothing Then OpenFileDialog1.Dispose()
             OpenFileDialog1 = New OpenFileDialog
             ' An unset File is Nothing, and VB compares Nothing as equal to String.Empty, so that
             ' case skips the preselection. A stale path that no longer exists is also not
@@ -169,6 +170,7 @@ Namespace Component
         Private Sub PickFolder(ByVal sender As Object, ByVal e As EventArgs)
             ' Launches the folder dialog
             Dim myLaunch As LaunchButton = Control
+            If FolderBrowserDialog1 IsNot Nothing Then FolderBrowserDialog1.Dispose()
             FolderBrowserDialog1 = New FolderBrowserDialog
             ' The same rules as the file picker apply: only an existing folder is preselected.
             If myLaunch.Folder <> String.Empty Then

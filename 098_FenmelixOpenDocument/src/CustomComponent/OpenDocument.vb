@@ -87,6 +87,7 @@ Public Class MyControlDesigner
             frmLType = New frmChooseLayoutType()
             frmLType.ShowDialog()
             myControl.LayoutType = frmLType.Returned
+            frmLType.Dispose()
         End If
 
         frmF = New FrmFields(myControl.LayoutType)
@@ -111,6 +112,7 @@ Public Class MyControlDesigner
             End Select
 
         End If
+        frmF.Dispose()
 
         ACTFM.LogOff()
         ACTFM = Nothing

@@ -91,6 +91,7 @@ Namespace CustomComponent
                 ' The dialog's Returned value is stored as it is. If it is Unknown, no Case below
                 ' matches and no field is set.
                 c.LayoutType = f.Returned
+                f.Dispose()
             End If
             Dim Fields As New FrmFields(c.LayoutType)
             ' Database data is loaded here only while sDatabasePath is empty.
@@ -111,6 +112,7 @@ Namespace CustomComponent
                         d.GroupFieldDescriptor = CType(Fields.ReturnedField, ACT.Framework.Groups.GroupFieldDescriptor)
                 End Select
             End If
+            Fields.Dispose()
 
             ACTFM.LogOff()
             ACTFM = Nothing
