@@ -418,6 +418,7 @@ Namespace CustomComponent
 
                 Me.Controls.Remove(Me.rbOnReel)
                 Me.Controls.Remove(Me.rbOffReel)
+                If Me.Panel1 Is Nothing = False Then Me.Panel1.Dispose()
             Catch
 
             End Try
