@@ -153,7 +153,7 @@ Public Class GroupOpenDocument
             Dim sFileName As String
 
             ' Position is -1 when no group is current.
-            If Manager.Count > 0 And Manager.Position > -1 Then
+            If Not Manager Is Nothing AndAlso (Manager.Count > 0 And Manager.Position > -1) Then
                 Dim g As Group
                 g = CType(Manager.Current, Group)
                 If Not g Is Nothing Then
