@@ -145,6 +145,7 @@ Public Class ContactGenerateDocument
 
 #Region "Menu"
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
         mnuSep = New System.Windows.Forms.MenuItem
         mnuAbout = New System.Windows.Forms.MenuItem

@@ -299,6 +299,7 @@ Namespace CustomComponent
     ''' items each time.
     ''' </summary>
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
+      If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
       ContextMenu1 = New System.Windows.Forms.ContextMenu
       Me.mnuSep = New System.Windows.Forms.MenuItem
       Me.mnuAbout = New System.Windows.Forms.MenuItem

@@ -309,6 +309,7 @@ Namespace CustomComponent
         Private Sub ShowContextMenu(ByVal Sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
             If e.Button = MouseButtons.Left Then
             Else
+                If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
                 Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
                 Me.mnuSep1 = New System.Windows.Forms.MenuItem
                 Me.mnuHelp = New System.Windows.Forms.MenuItem

@@ -72,6 +72,7 @@ Public Class Tab
     ''' control.
     ''' </summary>
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu()
         Me.mnuSep = New System.Windows.Forms.MenuItem
         Me.mnuAbout = New System.Windows.Forms.MenuItem

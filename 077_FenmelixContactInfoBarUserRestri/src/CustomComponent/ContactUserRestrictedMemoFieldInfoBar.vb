@@ -303,6 +303,7 @@ Public Class ContactUserRestrictedMemoFieldInfoBar
         Else
             If isAdministrator = False Then Exit Sub
 
+            If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
             Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
             Me.mnuSep = New System.Windows.Forms.MenuItem
             Me.mnuSelectUser = New System.Windows.Forms.MenuItem

@@ -228,6 +228,7 @@ Public Class GroupOpenDocument
     ''' one item.
     ''' </summary>
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New System.Windows.Forms.ContextMenu
         mnuSep = New System.Windows.Forms.MenuItem
         mnuAbout = New System.Windows.Forms.MenuItem

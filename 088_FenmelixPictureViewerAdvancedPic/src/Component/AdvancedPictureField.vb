@@ -397,6 +397,7 @@ Namespace Component
 
             ' The menu is built anew on each right-click, so its enabled states reflect the
             ' picture and the clipboard at that moment.
+            If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
             Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
             Me.mnuSep = New System.Windows.Forms.MenuItem
             Me.mnuAbout = New System.Windows.Forms.MenuItem

@@ -117,6 +117,7 @@ Public Class LaunchButton
     ''' A new menu and new handlers are created on every right-click.
     ''' </summary>
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
         Me.mnuSep = New System.Windows.Forms.MenuItem
         Me.mnuAbout = New System.Windows.Forms.MenuItem

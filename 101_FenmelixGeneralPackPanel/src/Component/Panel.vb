@@ -210,6 +210,7 @@ Namespace Component
         Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
             ' The menu and its items are built again on every right-click.
+            If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New System.Windows.Forms.ContextMenu
             mnuSep = New System.Windows.Forms.MenuItem
             mnuAbout = New System.Windows.Forms.MenuItem

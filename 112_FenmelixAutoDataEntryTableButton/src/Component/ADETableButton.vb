@@ -70,6 +70,7 @@ Public Class ADETableButton
     ''' The menu is rebuilt on every right-click, so its caption shows the scheme at that moment.
     ''' </summary>
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
         Me.mnuEditScheme = New System.Windows.Forms.MenuItem
 

@@ -286,6 +286,7 @@ Public Class LaunchQueryButton
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         ' A new menu and new items are built on every right-click. Index values match the AddRange
         ' order, and the "-" text makes mnuSep a separator.
+        If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
         Me.mnuSep = New System.Windows.Forms.MenuItem
         Me.mnuAbout = New System.Windows.Forms.MenuItem

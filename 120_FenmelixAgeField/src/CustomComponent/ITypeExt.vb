@@ -458,6 +458,7 @@ Namespace CustomComponent
         ''' </summary>
         Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
 
+            If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
             Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
             Me.mnuSep = New System.Windows.Forms.MenuItem
             Me.mnuAbout = New System.Windows.Forms.MenuItem

@@ -186,6 +186,7 @@ Public Class HelpButton
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         ' The menu and its items are rebuilt on every right-click, so the handlers are attached to
         ' fresh items each time.
+        If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
         Me.mnuSep = New System.Windows.Forms.MenuItem
         Me.mnuAbout = New System.Windows.Forms.MenuItem

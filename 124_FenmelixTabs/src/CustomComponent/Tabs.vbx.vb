@@ -103,6 +103,7 @@ Namespace CustomComponent
         Friend WithEvents mnuManual As System.Windows.Forms.MenuItem
         Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
         Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+            If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New System.Windows.Forms.ContextMenu()
             mnuSep = New System.Windows.Forms.MenuItem()
             mnuAbout = New System.Windows.Forms.MenuItem()

@@ -135,6 +135,7 @@ Public Class CopyToClipboardButton
     ''' </summary>
     Private Sub ShowMenu(sender As Object, e As MouseEventArgs)
 
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New System.Windows.Forms.ContextMenu()
         mnuSep = New System.Windows.Forms.MenuItem()
         mnuAbout = New System.Windows.Forms.MenuItem()

@@ -233,6 +233,7 @@ Namespace Component
         ''' </summary>
         Private Sub ShowMenu(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
+            If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New System.Windows.Forms.ContextMenu()
 
             mnuSep = New System.Windows.Forms.MenuItem()

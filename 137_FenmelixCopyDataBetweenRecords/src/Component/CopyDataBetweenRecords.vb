@@ -1001,6 +1001,7 @@ Namespace Component
         ''' </summary>
         Private Sub CopyDataBetweenRecords_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
             If e.Button = Windows.Forms.MouseButtons.Right Then
+                If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
                 ContextMenu1 = New System.Windows.Forms.ContextMenu
                 Me.mnuClear = New System.Windows.Forms.MenuItem
                 Me.mnuUpdate = New System.Windows.Forms.MenuItem
