@@ -345,6 +345,8 @@ Public Class InformationBar
 
             Me.Controls.Remove(Me.InfoBar1)
             Me.Controls.Remove(Me.gbBottom)
+            If Me.InfoBar1 IsNot Nothing Then Me.InfoBar1.Dispose()
+            If Me.gbBottom IsNot Nothing Then Me.gbBottom.Dispose()
         Catch ex As Exception
 
         End Try
