@@ -29,7 +29,6 @@ Namespace CustomComponent
         Public Overrides Sub OnSetComponentDefaults()
             MyBase.OnSetComponentDefaults()
             ' The picker opens after the defaults are set, once the control's handle exists.
-            ' HandleCreated fires again if the handle is recreated, and that reopens the picker.
             AddHandler Control.HandleCreated, AddressOf SelectField
         End Sub
 
@@ -63,6 +62,7 @@ Namespace CustomComponent
         End Sub
 
         Private Sub SelectField(ByVal sender As Object, ByVal E As EventArgs)
+            RemoveHandler Control.HandleCreated, AddressOf SelectField
             Dim cBinder As IGroupFieldBoundControl = CType(Control, IGroupFieldBoundControl)
             Dim FieldChoice As New FrmFields
             ' Database data is loaded only while sDatabasePath is still empty.

@@ -40,6 +40,7 @@ Public Class MyControlDesigner : Inherits LayoutControlDesigner
     End Sub
 
     Private Sub SelectField(ByVal sender As Object, ByVal E As EventArgs)
+        RemoveHandler Me.Control.HandleCreated, AddressOf SelectField
 
         Dim bfc As IContactFieldBoundControl = CType(Me.Control, IContactFieldBoundControl)
         Dim frm As New FrmFields

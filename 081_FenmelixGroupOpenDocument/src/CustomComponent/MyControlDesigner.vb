@@ -36,6 +36,7 @@ Public Class MyControlDesigner
     ''' it.
     ''' </summary>
     Private Sub SelectField(ByVal sender As Object, ByVal E As EventArgs)
+        RemoveHandler Me.Control.HandleCreated, AddressOf SelectField
         Dim BoundControl As IGroupFieldBoundControl = CType(Me.Control, IGroupFieldBoundControl)
         Dim f As New FrmFields
         ' The dialog needs the database data, so it is loaded on first use.

@@ -19,7 +19,6 @@ Namespace CustomComponent
         '====================================================================================
         Public Overrides Sub OnSetComponentDefaults()
             MyBase.OnSetComponentDefaults()
-            ' The handler is never removed, so it runs on every HandleCreated of the control.
             AddHandler Me.Control.HandleCreated, AddressOf SelectField
         End Sub
 
@@ -63,6 +62,7 @@ Namespace CustomComponent
         'Job: Handles the binding of the control with fields, and buttons tags
         '====================================================================================
         Private Sub SelectField(ByVal sender As Object, ByVal E As EventArgs)
+            RemoveHandler Me.Control.HandleCreated, AddressOf SelectField
             Dim BoundControl As Act.Framework.ComponentModel.IContactFieldBoundControl = _
                                              CType(Me.Control, Act.Framework.ComponentModel.IContactFieldBoundControl)
 

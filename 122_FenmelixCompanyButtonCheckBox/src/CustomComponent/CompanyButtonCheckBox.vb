@@ -99,6 +99,7 @@ Namespace CustomComponent
         ''' and selects both in the property grid.
         ''' </summary>
         Private Sub SelectField(ByVal sender As Object, ByVal E As EventArgs)
+            RemoveHandler Control.HandleCreated, AddressOf SelectField
             Dim oCompanyFieldBoundControl As ICompanyFieldBoundControl
             Dim CompanyPickerForm As CompanyFieldDescriptorPickerForm
 

@@ -39,6 +39,7 @@ Public Class MyControlDesigner
 	End Sub
 
 	Private Sub SelectField(ByVal sender As Object, ByVal E As System.EventArgs)
+		RemoveHandler Control.HandleCreated, AddressOf SelectField
 		Dim MyControl As Act.Framework.ComponentModel.ICompanyFieldBoundControl = DirectCast(Control, Act.Framework.ComponentModel.ICompanyFieldBoundControl)
 		Dim frmField As New FrmFields
 
