@@ -6,6 +6,9 @@ Partial Class ContactInformationBar
 
     Private Sub InitializeComponent()
         Me.lblLayout.Visible = False
+        If InfoBar1 IsNot Nothing AndAlso InfoBar1.lblImage.ImageList Is Nothing AndAlso InfoBar1.lblImage.Image IsNot Nothing Then
+            InfoBar1.lblImage.Image.Dispose()
+        End If
         Try
             Me.Hide()
             RemoveAllControls()
@@ -41,7 +44,9 @@ Partial Class ContactInformationBar
             Else
                 Dim impFi As New System.IO.FileInfo(CustomIcon)
                 If impFi.Exists Then
-                    InfoBar1.lblImage.Image = Image.FromFile(CustomIcon)
+                    Using img As Image = Image.FromFile(CustomIcon)
+                        InfoBar1.lblImage.Image = New Bitmap(img)
+                    End Using
                 Else
                     InfoBar1.lblImage.ImageIndex = CInt(Icon)
                 End If
