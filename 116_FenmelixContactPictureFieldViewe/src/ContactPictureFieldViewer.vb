@@ -383,10 +383,9 @@ Public Class ContactPictureFieldViewer
     End Sub
 
     Private Function GetControlIndex() As String
-        Dim returnVal As String
         Dim tmp As String = Replace(Me.Name, "New PictureFieldViewer", "")
 
-        Return returnVal
+        Return tmp
     End Function
 
     Private Function GetValueImage(ByVal Field As ContactFieldDescriptor) As Drawing.Image

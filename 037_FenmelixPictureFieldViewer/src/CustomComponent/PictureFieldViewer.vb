@@ -479,6 +479,7 @@ Namespace CustomComponent
         Private Function GetControlIndex() As String
             Dim sTemp As String
             sTemp = Replace(Name, "New PictureFieldViewer", "")
+            Return sTemp
         End Function
 
         Private Function GetValueImage(ByVal Field As DBFieldDescriptor) As System.Drawing.Image

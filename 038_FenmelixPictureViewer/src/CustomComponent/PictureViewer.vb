@@ -50,6 +50,7 @@ Namespace CustomComponent
     Private CurrentStatus As Status
     Private sDecimal As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
     Private bSkip As Boolean
+    Private m_Shown As Image
 
 #End Region
 
@@ -397,12 +398,11 @@ Namespace CustomComponent
                     End If
                 Else
                     ' Any field value without the marker, including empty, counts as no pictures.
-                    ' UpdateField then writes "" back, so other text stored in this field is
-                    ' cleared when the record is shown.
+                    ' Other text stored in this field is left as it is.
                     vImages = Nothing
                     LoadImage(-1)
                     UpdateButtons()
-                    UpdateField()
+                    If String.IsNullOrEmpty(val) Then UpdateField()
                 End If
             End If
         End If
@@ -475,9 +475,8 @@ Namespace CustomComponent
     End Sub
 
     Private Function GetControlIndex() As String
-        Dim Idx As String
         Dim s As String = Replace(Me.Name, "New PictureViewer", "")
-        Return Idx
+        Return s
     End Function
 
     Private Sub RemoveAllControls()
@@ -752,6 +751,11 @@ Namespace CustomComponent
         Catch ex As Exception
         End Try
 
+        If m_Shown IsNot Nothing Then
+            m_Shown.Dispose()
+            m_Shown = Nothing
+        End If
+
         img = New ScaleImage
         img.BackColor = BackgroundColor
         img.Location = New System.Drawing.Point(0, 0)
@@ -769,7 +773,10 @@ Namespace CustomComponent
                     ' A missing file shows its full path instead of a picture. The label still
                     ' opens the context menu on a right click.
                     If F.Exists Then
-                        img1 = Image.FromFile(vImages(Index).FullPath)
+                        Dim src As Image = Image.FromFile(vImages(Index).FullPath)
+                        img1 = New Bitmap(src)
+                        src.Dispose()
+                        m_Shown = img1
                         ' Rotation is applied to the loaded copy only; the file on disk is not
                         ' changed.
                         If vImages(Index).Rotation <> System.Drawing.RotateFlipType.RotateNoneFlipNone Then img1.RotateFlip(vImages(Index).Rotation)
@@ -1047,7 +1054,9 @@ Namespace CustomComponent
                 End If
                 frmView = New frmView(ImgTest, vWin, ImgSize, GetControlIndex)
                 frmView.ShowDialog()
+                ImgTest.Dispose()
             Else
+                ImgTest.Dispose()
                 Try
                     System.Diagnostics.Process.Start(F.FullName)
                 Catch ex As Exception
@@ -1122,6 +1131,7 @@ Namespace CustomComponent
     ''' Every edit of the title writes the whole field to the record again.
     ''' </summary>
     Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If ImageCount = 0 Then Exit Sub
         If txtTitle.Text <> vImages(currentPosition - 1).Title Then
             vImages(currentPosition - 1).Title = txtTitle.Text
             UpdateField()

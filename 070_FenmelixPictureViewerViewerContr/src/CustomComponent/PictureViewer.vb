@@ -29,6 +29,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
     Private _Field As DBFieldDescriptor
 
     Private m_curPos As Integer
+    Private m_Shown As Image
 
     Dim Key As RegistryKey
 
@@ -207,12 +208,10 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
                 End If
             End If
         Else
-            ' Any value without the "^^" prefix clears the list, and UpdateField then writes an
-            ' empty string back to the record, so the earlier content of the field is replaced.
+            ' Any value without the "^^" prefix clears the list; other text in the field is kept.
             vImages = Nothing
             LoadImage(-1)
             UpdateButtons()
-            UpdateField()
         End If
     End Sub
 
@@ -501,6 +500,11 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
         Catch ex As Exception
         End Try
 
+        If m_Shown IsNot Nothing Then
+            m_Shown.Dispose()
+            m_Shown = Nothing
+        End If
+
         Me.img = New ScaleImage
         Me.img.BackColor = BackgroundColor
         Me.img.Location = New System.Drawing.Point(0, 0)
@@ -535,7 +539,10 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
                     Else
                         tFile = New System.IO.FileInfo(vImages(Index).FullPath)
                         If tFile.Exists = True Then
-                            Dim tmpImage As Image = Image.FromFile(vImages(Index).FullPath)
+                            Dim src As Image = Image.FromFile(vImages(Index).FullPath)
+                            Dim tmpImage As Image = New Bitmap(src)
+                            src.Dispose()
+                            m_Shown = tmpImage
 
                             If vImages(Index).Rotation <> 0 Then
                                 tmpImage.RotateFlip(vImages(Index).Rotation)
@@ -635,7 +642,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
         dlgOpen = New OpenFileDialog
         With dlgOpen
             .CheckFileExists = True
-            .Filter = "All Image Files (*.bmp,*.gif,*.jpg,*.png,*.ico,*.emf,*.wmf)|*.bmp;*.gif;*.jpg;*.png;*.ico;*.emf;*.wmf)"
+            .Filter = "All Image Files (*.bmp,*.gif,*.jpg,*.png,*.ico,*.emf,*.wmf)|*.bmp;*.gif;*.jpg;*.png;*.ico;*.emf;*.wmf"
             .Multiselect = True
             .Title = "Select the picture(s) to add to your picture viewer"
             .ValidateNames = True
