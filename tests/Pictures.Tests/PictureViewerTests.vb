@@ -135,9 +135,9 @@ Public Class PictureViewerTests
     End Sub
 
     <Fact>
-    Public Sub TextWithoutThePictureMarkIsNoListAndIsCleared()
+    Public Sub TextWithoutThePictureMarkIsNoListAndStays()
         Show("C:.png" & vbTab & "x" & vbTab & "0")
-        Assert.Equal("", Field)
+        Assert.Equal("C:.png" & vbTab & "x" & vbTab & "0", Field)
         Assert.Equal("", Launched.lblScroller.Text)
     End Sub
 
