@@ -47,6 +47,7 @@ Public Module Module1
     ''' </summary>
     Public Sub Initialize_DBData()
         Dim ActDir As String, DBindex As Integer
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         sCurrentUserName = Crypto.DecryptString(CType(Key.GetValue("UserN"), String))
         If Not sCurrentUserName Is Nothing Then
@@ -68,6 +69,7 @@ Public Module Module1
                 sDatabasePath = fACTdbFile.Fullname
                 DBindex = CType(GetDatabaseIndex(sDatabasePath), Integer)
                 If DBindex <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs" & "\DB" & CStr(DBindex))
                     ' The password is stored under DB<index> in a value named after the current
                     ' user.
@@ -79,6 +81,7 @@ Public Module Module1
                 Bug = True
                 DBindex = CType(GetDatabaseIndex(fACTdbFile.Fullname), Integer)
                 If DBindex <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs" & "\DB" & CStr(DBindex))
                     sDatabasePath = CType(Key.GetValue("TruePath"), String)
                     sPassword = Crypto.DecryptString(CType(Key.GetValue(sCurrentUserName), String))

@@ -32,6 +32,7 @@ Module Module1
         Dim sKeys As String()
         Dim i As Integer
 
+        If Not Key Is Nothing Then Key.Close()
         ' CreateSubKey opens the key or creates it, so the lookup works on first run; an empty key
         ' yields no names and -1.
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
@@ -50,6 +51,7 @@ Module Module1
     Public Function GetNextIndex() As Integer
         Dim sKeys As String()
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         sKeys = Key.GetValueNames()
         ' The next index is the current value count, so an empty key gives -1 + 1 = 0 and a key
@@ -64,6 +66,7 @@ Module Module1
     Public Sub Initialize_DBData()
         Dim sTps As String
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         sCurrentUserName = Crypto.DecryptString(CStr(Key.GetValue("UserN")))
         ' If the decrypted name contains Chr(195), the plain "User" value is used instead.
@@ -82,6 +85,7 @@ Module Module1
                 sDatabasePath = fACTdbFile.Fullname
                 Dim i As Integer = CInt(GetDatabaseIndex(sDatabasePath))
                 If i <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(i))
                     ' Passwords are stored under DB<index>, one value per user name.
                     sPassword = Crypto.DecryptString(CStr(Key.GetValue(sCurrentUserName)))
@@ -92,6 +96,7 @@ Module Module1
                 Bug = True
                 Dim i As Integer = CInt(GetDatabaseIndex(fACTdbFile.Fullname))
                 If i <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(i))
                     sDatabasePath = CStr(Key.GetValue("TruePath"))
                     sPassword = Crypto.DecryptString(CStr(Key.GetValue(sCurrentUserName)))

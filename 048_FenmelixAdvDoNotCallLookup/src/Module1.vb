@@ -74,6 +74,7 @@ Module Module1
         ACTAPP = ACTAPPL
 
         ' Check if the program is already launched and if it is, close the instance and the program
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
         ' The flag counts as set only when it equals "1"; a missing value reads as "0" and lets
         ' the launch go ahead.
@@ -82,6 +83,7 @@ Module Module1
             ' New instance
 
             ' Logon the ACT!FM (only once)
+            If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
             ' String.Replace is case-sensitive, so only an upper-case ".ADF" extension is swapped
             ' for ".PAD".
@@ -98,6 +100,7 @@ Module Module1
                 sDatabasePath = fACTdbFile.Fullname
                 iIndex = GetDatabaseIndex(sDatabasePath)
                 If Not iIndex = -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(iIndex))
                     ' Each database entry stores one encrypted password per logon user, with the
                     ' user name as the registry value name.
@@ -112,6 +115,7 @@ Module Module1
                 ' If no entry is found, sDatabasePath and sPassWord keep their previous values, so
                 ' the logon may fail and fall through to the logon dialog.
                 If Not iIndex = -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(iIndex))
                     sDatabasePath = Key.GetValue("TruePath")
                     sPassWord = Crypto.DecryptString(Key.GetValue(ExpReg.Username))
@@ -159,6 +163,7 @@ Module Module1
             End If
 
             ' Get the preferences
+            If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Preferences")
             ' A missing value gives False. A stored string such as "True" is converted implicitly
             ' because Option Strict is Off.

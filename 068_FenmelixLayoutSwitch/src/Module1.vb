@@ -50,6 +50,7 @@ Module Module1
         Dim iRes As Integer
 
         ACTAPP = ACTAPPL
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
         ' This is a per-user registry flag, so it blocks a second launch for as long as the flag
         ' is "1", whichever session set it.

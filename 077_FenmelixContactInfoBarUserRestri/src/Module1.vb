@@ -31,6 +31,7 @@ Module Module1
         Dim Valuesnames() As String
         Dim i As Integer
 
+        If Not Key Is Nothing Then Key.Close()
         'REM Plugin Specific
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         'REM End
@@ -58,6 +59,7 @@ Module Module1
     Public Function GetNextIndex() As Integer
 
 
+        If Not Key Is Nothing Then Key.Close()
         'REM Plugin Specific
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         'REM End
@@ -70,6 +72,7 @@ Module Module1
     ''' GetDatabaseIndex and GetNextIndex. Reopen Key before using it after any such call.
     ''' </summary>
     Public Sub Initialize_DBData()
+        If Not Key Is Nothing Then Key.Close()
         'REM Plugin Specific
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         'REM End
@@ -107,6 +110,7 @@ Module Module1
 
                 If index <> -1 Then
 
+                    If Not Key Is Nothing Then Key.Close()
                     'REM Plugin Specific
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(index))
                     'REM End
@@ -121,6 +125,7 @@ Module Module1
                 index = CInt(GetDatabaseIndex(fACTdbFile.Fullname))
 
                 If index <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     'REM Plugin Specific
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & index)
                     'REM End
@@ -152,6 +157,7 @@ Module Module1
 
                 DBName = New FileInfoExt(LogonForm.ReturnedDB)
 
+                If Not Key Is Nothing Then Key.Close()
                 'REM Plugin Specific
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
                 'REM End
@@ -178,6 +184,7 @@ Module Module1
                     Key.SetValue(CStr(Index), DBPath)
                 End If
 
+                If Not Key Is Nothing Then Key.Close()
                 'REM Plugin Specific
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(Index))
                 'REM End

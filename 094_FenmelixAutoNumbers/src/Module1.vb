@@ -66,6 +66,7 @@ Module Module1
         sDBName = fACTdbFile.CoreFileName
 
         'Data path
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
         ' With no DataPath value stored, the INI file is looked for in the plugin folder under the
         ' application startup path.

@@ -152,6 +152,7 @@ Module Module1
         Dim Index As Integer
         'This function retrieves everything we need to know about where we can find
         'the database, the user name and password...
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         sCurrentUserName = Crypto.DecryptString(Key.GetValue("UserN"))
         'Identify if there is an alpha-character in the username if so use the original one
@@ -169,6 +170,7 @@ Module Module1
                 sDatabasePath = fACTdbFile.Fullname
                 Index = GetDatabaseIndex(sDatabasePath)
                 If Index <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(Index))
                     sPassword = Crypto.DecryptString(Key.GetValue(sCurrentUserName))
                 End If
@@ -187,6 +189,7 @@ Module Module1
                     End If
                 End If
                 If Index <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(Index))
                     sDatabasePath = Key.GetValue("TruePath")
                     sPassword = Crypto.DecryptString(Key.GetValue(sCurrentUserName))
@@ -210,6 +213,7 @@ Module Module1
             If login.ShowDialog() = DialogResult.OK Then
                 DBName = New FileInfoExt(login.ReturnedDB)
                 Dim i As Integer
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
                 If Bug Then
                     i = GetDatabaseIndex(sDBName)
@@ -222,6 +226,7 @@ Module Module1
                     Key.SetValue(CStr(i), DBPath)
                 End If
 
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(i))
                 ' The password is keyed by User, the name passed in.
                 Key.SetValue(User, Crypto.EncryptString(login.ReturnedPassword))

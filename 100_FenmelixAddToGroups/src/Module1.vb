@@ -54,6 +54,7 @@ Module Module1
 
         ' Get a FileInfo object for the current PAD file
         '-------------------------------------------------------------------
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Try
             ' String.Replace is case-sensitive. "C:\DB\Sales.ADF" becomes "C:\DB\Sales.PAD", but a
@@ -88,6 +89,7 @@ Module Module1
 
                 ' Get the password
                 '-------------------------------------------------------------------
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\" & "DB" & CStr(Index))
                 ' Registry layout: under DBs, values named by index hold database paths. Subkey
                 ' DB<index> holds one encrypted password per login name plus a "TruePath" value.
@@ -102,6 +104,7 @@ Module Module1
             Index = CType(GetDatabaseIndex(fACTdbFile.Fullname), Integer)
 
             If Index <> -1 Then
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\" & "DB" & CStr(Index))
                 sDatabasePath = CStr(Key.GetValue("TruePath"))
                 sPassWord = Crypto.DecryptString(CStr(Key.GetValue(sCurrentUserName)))
@@ -114,6 +117,7 @@ Module Module1
             Exit Sub
         End If
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
 
         ' Check whether an instance of the application is already running
@@ -185,6 +189,7 @@ Module Module1
             End If
 
             DBName = New FileInfoExt(frmLogon.ReturnedDB)
+            If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
 
             Dim DBIndex As Integer
@@ -201,6 +206,7 @@ Module Module1
                 Key.SetValue(CStr(DBIndex), DBPath)
             End If
 
+            If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\" & "DB" & CStr(DBIndex))
             Key.SetValue(User, Crypto.EncryptString(frmLogon.ReturnedPassword))
             Key.SetValue("TruePath", frmLogon.ReturnedDB)
@@ -218,6 +224,7 @@ Module Module1
         ' the HKCU registry key HKCU:\Software\Fenmelix\DBs for the value that represents
         ' the path of the database.
         '-----------------------------------------------------------------------------------
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim Item() As String = Key.GetValueNames
         Dim i As Integer
@@ -233,6 +240,7 @@ Module Module1
     End Function
     Private Function GetNextIndex() As Integer
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim Item() As String = Key.GetValueNames
         ' The result equals the number of values: three values give 2 + 1 = 3, and an empty key

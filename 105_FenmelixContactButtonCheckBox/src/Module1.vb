@@ -56,6 +56,7 @@ Public Module Module1
     ''' </summary>
     Function GetDatabaseIndex(ByVal Path As String) As Object
         Dim i As Integer
+        If Not Key Is Nothing Then Key.Close()
         ' CreateSubKey opens the key, or creates it when it is missing, so Key is never Nothing
         ' here.
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
@@ -74,6 +75,7 @@ Public Module Module1
     ''' the first index handed out is 0.
     ''' </summary>
     Function GetNextIndex() As Integer
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim sValueNames() As String = Key.GetValueNames()
         Return sValueNames.GetUpperBound(0) + 1
@@ -85,6 +87,7 @@ Public Module Module1
     Sub Initialize_DBData()
         Dim sDBPath As String
         Dim I As Integer
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         sCurrentUserName = Crypto.DecryptString(CStr(Key.GetValue("UserN")))
         If sCurrentUserName.IndexOf(Chr(195)) > -1 Then
@@ -100,6 +103,7 @@ Public Module Module1
                 sDatabasePath = fACTdbFile.Fullname
                 I = CInt(GetDatabaseIndex(sDatabasePath))
                 If I <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(I))
                     sPassword = Crypto.DecryptString(CStr(Key.GetValue(sCurrentUserName)))
                 End If
@@ -107,6 +111,7 @@ Public Module Module1
                 Bug = True
                 I = CInt(GetDatabaseIndex(fACTdbFile.Fullname))
                 If I <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(I))
                     sDatabasePath = CStr(Key.GetValue("TruePath"))
                     sPassword = Crypto.DecryptString(CStr(Key.GetValue(sCurrentUserName)))
@@ -130,6 +135,7 @@ Public Module Module1
             If FrmLogon.ShowDialog() = DialogResult.OK Then
                 DBName = New FileInfoExt(FrmLogon.ReturnedDB)
                 Dim I As Integer
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
                 If Bug = True Then
                     I = CInt(GetDatabaseIndex(OldDBName))
@@ -147,6 +153,7 @@ Public Module Module1
                 End If
                 ' The subkey number matches the value name written above, which ties the path to
                 ' its credentials.
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & I)
                 Key.SetValue(User, Crypto.EncryptString(FrmLogon.ReturnedPassword))
                 Key.SetValue("TruePath", FrmLogon.ReturnedDB)

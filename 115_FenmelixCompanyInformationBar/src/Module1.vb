@@ -44,6 +44,7 @@ Module Module1
     Public Function GetDatabaseIndex(ByVal Path As String)
         Dim i As Integer
         Dim sKeys As String()
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         sKeys = Key.GetValueNames
         If Not sKeys Is Nothing Then
@@ -62,6 +63,7 @@ Module Module1
     ''' stored the next index is 3.
     ''' </summary>
     Public Function GetNextIndex() As Integer
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim sKeys As String() = Key.GetValueNames
         Return sKeys.GetUpperBound(0) + 1
@@ -75,6 +77,7 @@ Module Module1
         Dim sTempPath As String
         Dim tINDEX As Integer
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         sCurrentUserName = Crypto.DecryptString(CType(Key.GetValue("UserN"), String))
         ' A decrypted name containing Chr(195) is treated as unreadable, and the plain User value
@@ -92,6 +95,7 @@ Module Module1
                 sDatabasePath = fACTdbFile.Fullname
                 tINDEX = GetDatabaseIndex(sDatabasePath)
                 If tINDEX <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(tINDEX))
                     ' Passwords are stored per user, with the user name as the value name.
                     sPassword = Crypto.DecryptString(CStr(Key.GetValue(sCurrentUserName)))
@@ -102,6 +106,7 @@ Module Module1
                 Module1.Bug = True
                 tINDEX = GetDatabaseIndex(fACTdbFile.Fullname)
                 If tINDEX <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(tINDEX))
                     sDatabasePath = CStr(Key.GetValue("TruePath"))
                     sPassword = Crypto.DecryptString(CStr(Key.GetValue(sCurrentUserName)))
@@ -123,6 +128,7 @@ Module Module1
             Dim frmLog As New FormLogon(DBName.CoreFileName, DBPath, sCurrentUserName)
             If frmLog.ShowDialog = Windows.Forms.DialogResult.OK Then 'Password bon + Bouton OK
                 DBName = New FileInfoExt(frmLog.ReturnedDB)
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
                 'Si bug du nom sur ACT modifié par l'utilisateur, on change les données de la DB
                 If Module1.Bug Then
@@ -137,6 +143,7 @@ Module Module1
                     If tINDEX = -1 Then tINDEX = GetNextIndex()
                     Key.SetValue(CStr(tINDEX), DBPath)
                 End If
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(tINDEX))
                 ' Saved under User, not sCurrentUserName, so Initialize_DBData finds it only when
                 ' the two match.

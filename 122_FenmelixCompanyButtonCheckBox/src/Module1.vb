@@ -23,6 +23,7 @@ Module Module1
     Public Function GetDatabaseIndex(ByVal Path As String)
         Dim DBIndex As Integer
         Dim Temp() As String
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Temp = Key.GetValueNames
         If Temp Is Nothing = False Then
@@ -40,6 +41,7 @@ Module Module1
 
     Public Function GetNextIndex() As Integer
         Dim MyArray() As String
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         MyArray = Key.GetValueNames
         ' An empty key gives an upper bound of -1, so the first index is 0.
@@ -49,6 +51,7 @@ Module Module1
     Public Sub Initialize_DBData()
         Dim Index As Integer
         Dim DatabasePath As String
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey + "\Current")
         sCurrentUserName = Crypto.DecryptString(CType(Key.GetValue("UserN"), String))
         ' If the decrypted name contains Chr(195), the plain User value is used instead.
@@ -62,6 +65,7 @@ Module Module1
                 sDatabasePath = fACTdbFile.Fullname
                 Index = GetDatabaseIndex(sDatabasePath)
                 If Index <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & Index)
                     sPassword = Crypto.DecryptString(CType(Key.GetValue(sCurrentUserName), String))
                 End If
@@ -71,6 +75,7 @@ Module Module1
                 Bug = True
                 Index = GetDatabaseIndex(fACTdbFile.Fullname)
                 If Index <> -1 Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & Index)
                     sDatabasePath = CType(Key.GetValue("TruePath"), String)
                     sPassword = Crypto.DecryptString(CType(Key.GetValue(sCurrentUserName), String))
@@ -89,6 +94,7 @@ Module Module1
             Dim form As New FormLogon(DBName.CoreFileName, DBPath, sCurrentUserName)
             If (form.ShowDialog = DialogResult.OK) Then
                 DBName = New FileInfoExt(form.ReturnedDB)
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
                 Dim Index As Integer
                 If Bug = True Then
@@ -104,6 +110,7 @@ Module Module1
                     If Index = -1 Then Index = GetNextIndex()
                     Key.SetValue(Index, DBPath)
                 End If
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & Index)
                 Key.SetValue(User, Crypto.EncryptString(form.ReturnedPassword))
                 Key.SetValue("TruePath", form.ReturnedDB)

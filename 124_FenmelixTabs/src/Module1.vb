@@ -25,6 +25,7 @@ Module Module1
     ''' Path, or -1. Callers open the subkey "DB" plus this position.
     ''' </summary>
     Public Function GetDatabaseIndex(ByVal Path As String)
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim i As Integer
         Dim vNames() As String = Key.GetValueNames
@@ -38,6 +39,7 @@ Module Module1
         Return (-1)
     End Function
     Public Function GetNextIndex() As Integer
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim vNames() As String = Key.GetValueNames
         ' With no values the upper bound is -1, so this returns 0; with three values it returns 3.
@@ -47,6 +49,7 @@ Module Module1
         Dim i As Integer
         Dim DBPath As String
 
+        If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
         sCurrentUserName = Crypto.DecryptString(Key.GetValue("UserN"))
         If Not (sCurrentUserName Is Nothing) Then
@@ -70,6 +73,7 @@ Module Module1
                 i = GetDatabaseIndex(sDatabasePath)
                 ' If the path is not listed, sPassword keeps whatever value it held before.
                 If Not (i = -1) Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(i))
                     ' The password is stored in a value named after the current user.
                     sPassword = Crypto.DecryptString(Key.GetValue(sCurrentUserName))
@@ -80,6 +84,7 @@ Module Module1
                 Bug = True
                 i = GetDatabaseIndex(fACTdbFile.Fullname)
                 If Not (i = -1) Then
+                    If Not Key Is Nothing Then Key.Close()
                     Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(i))
                     sDatabasePath = Key.GetValue("TruePath")
                     sPassword = Crypto.DecryptString(Key.GetValue(sCurrentUserName))
