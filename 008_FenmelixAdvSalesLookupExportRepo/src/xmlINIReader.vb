@@ -109,15 +109,10 @@ Class xmlIniReader
 
     Public Function GetSections(Optional ByVal sFile As String = "") As String()
         Dim sSections(0) As String
-        Dim sSection As String
         Dim xN As XmlNode
-
-
-        sSection = ""
 
         For Each xN In _xIniDoc.DocumentElement.ChildNodes
             If Array.IndexOf(sSections, xN.Name) = -1 Then
-                sSection = sSection & xN.Name
                 sSections(sSections.GetUpperBound(0)) = xN.Name
                 ReDim Preserve sSections(sSections.GetUpperBound(0) + 1)
             End If

@@ -280,7 +280,7 @@ Public Class frmDuplicateManagement
     End Sub
 
     Private Sub mnuIdentify_Click(sender As System.Object, e As System.EventArgs) Handles mnuIdentify.Click
-        ' Set or unset is decided by the caption text, which MouseDown keeps in line with the
+        ' Set or unset is decided by the caption text, which MouseDown and a selection change keep in line with the
         ' selection. Any change to these literal captions must be made in every place they appear.
         If btnReplacement.Text = "Set as Replacement" Then
             If lvwDuplicates.SelectedItems.Count = 1 Then

@@ -266,7 +266,7 @@ Public Class frmDuplicateManagement
     End Sub
 
     ''' <summary>
-    ''' Acts as set or unset depending on the button caption, which MouseDown keeps in step with the
+    ''' Acts as set or unset depending on the button caption, which MouseDown and a selection change keep in step with the
     ''' selection. The literal here must match the captions assigned elsewhere.
     ''' </summary>
     Private Sub mnuIdentify_Click(sender As Object, e As EventArgs) Handles mnuIdentify.Click

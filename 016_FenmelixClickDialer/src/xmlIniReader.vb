@@ -106,11 +106,9 @@ Class xmlIniReader
 
     Public Function GetSections(Optional ByVal sFile As String = "") As String()
         Dim sSectionList(0) As String
-        Dim sFullList As String = ""
 
         For Each sec As XmlNode In _xIniDoc.DocumentElement.ChildNodes
             If Array.IndexOf(sSectionList, sec.Name) = -1 Then ' make sure we haven't already found this one
-                sFullList &= sec.Name
                 sSectionList(sSectionList.GetUpperBound(0)) = sec.Name
                 ReDim Preserve sSectionList(sSectionList.GetUpperBound(0) + 1)
             End If

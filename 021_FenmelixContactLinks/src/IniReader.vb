@@ -116,13 +116,10 @@ Public Class IniReader
 
     'Return an array of section names
     Public Function GetSections(Optional ByVal sFile As String = "") As String()
-        Dim sList As String
         Dim xTmp As XmlNode
         Dim sRet(0) As String
-        sList = ""
         For Each xTmp In _xIniDoc.DocumentElement.ChildNodes
             If Array.IndexOf(sRet, xTmp.Name) = -1 Then
-                sList = sList & xTmp.Name
                 sRet(sRet.GetUpperBound(0)) = xTmp.Name
                 ReDim Preserve sRet(sRet.GetUpperBound(0) + 1)
             End If

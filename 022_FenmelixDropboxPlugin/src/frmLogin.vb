@@ -67,7 +67,6 @@ Public Class frmLogin
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
-        tmr.Enabled = False
         tmr.Dispose()
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
@@ -76,7 +75,6 @@ Public Class frmLogin
         ' Polling is detached first so a tick cannot also save the token; this button makes one
         ' final attempt and closes either way.
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
-        tmr.Enabled = False
         tmr.Dispose()
         Dim userLogin As DropNet.Models.UserLogin = Nothing
         Try

@@ -12,7 +12,6 @@ Public Class frmLogin2
         ' Detaching here keeps any later tick from polling or showing a message once the window is
         ' closing, including via the title bar.
         RemoveHandler tmr.Tick, New EventHandler(AddressOf tmr_tick)
-        tmr.Enabled = False
         tmr.Dispose()
     End Sub
 

@@ -77,19 +77,8 @@ Module Module1
 
     Function GetSortedListOfOppProducts(productList As Act.Framework.CustomEntities.CustomEntityList(Of OpportunityProduct)) As List(Of OpportunityProduct)
 
-        Dim products As New List(Of OpportunityProduct)
-        Dim myComboBox As New ComboBox
-        ' Items are added in CreateDate order and the unsorted ComboBox keeps that order;
-        ' the box is never shown.
-        myComboBox.Sorted = False
-        myComboBox.DisplayMember = "CreateDate"
-        For Each product As OpportunityProduct In productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate)
-            myComboBox.Items.Add(product)
-        Next
-        For i As Integer = 0 To (myComboBox.Items.Count - 1)
-            products.Add(CType(myComboBox.Items.Item(i), OpportunityProduct))
-
-        Next
+        ' Products are returned in CreateDate order.
+        Dim products As List(Of OpportunityProduct) = productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate).ToList()
         Return products
 
     End Function

@@ -53,7 +53,7 @@ Public Class frmProducts
             ' The sorter is set only for this one Sort and then cleared. While a sorter is set,
             ' added items are kept sorted, which would undo the order built by MoveUp and
             ' MoveDown.
-            lvwProducts.ListViewItemSorter = New ListViewIndexComparer()
+            lvwProducts.ListViewItemSorter = New ListViewItemComparer(0)
             lvwProducts.Sort()
             lvwProducts.ListViewItemSorter = Nothing
         End If
@@ -300,18 +300,10 @@ Public Class frmProducts
         End Sub
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
             Dim retVal As Integer = -1
-            ' Compares the chosen column's text as strings. The default column 0 is the hidden
+            ' Compares the chosen column's text as numbers. It is used only for column 0, the hidden
             ' index.
-            retVal = String.Compare(CType(x, ListViewItem).SubItems(col).Text, CType(y, ListViewItem).SubItems(col).Text)
+            retVal = CInt(CType(x, ListViewItem).SubItems(col).Text).CompareTo(CInt(CType(y, ListViewItem).SubItems(col).Text))
             Return retVal
-        End Function
-    End Class
-
-    'Orders items by the hidden product index in the first column, as numbers.
-    Private Class ListViewIndexComparer
-        Implements IComparer
-        Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-            Return CInt(CType(x, ListViewItem).Text).CompareTo(CInt(CType(y, ListViewItem).Text))
         End Function
     End Class
 

@@ -460,19 +460,12 @@ Public Class frmPromptForValues
 
                 Else
                     'no dbField
-                    If ACTTable = ACTFunctions.TableType.ProductTable OrElse criteriaPair.Value.Column.Column.Name.StartsWith("ANY_") Then
-                        ' No Tag and no dbField are set, so btnOK_Click neither parses this box as
-                        ' a number nor remembers its text.
-                        ctrl = New Windows.Forms.TextBox
+                    ' No Tag and no dbField are set, so btnOK_Click neither parses this box as
+                    ' a number nor remembers its text.
+                    ctrl = New Windows.Forms.TextBox
 
-                        ctrl.Width = 200
-                        CType(ctrl, TextBox).BorderStyle = BorderStyle.FixedSingle
-                    Else
-                        ctrl = New Windows.Forms.TextBox
-
-                        ctrl.Width = 200
-                        CType(ctrl, TextBox).BorderStyle = BorderStyle.FixedSingle
-                    End If
+                    ctrl.Width = 200
+                    CType(ctrl, TextBox).BorderStyle = BorderStyle.FixedSingle
                 End If
 
                 'Add label and control

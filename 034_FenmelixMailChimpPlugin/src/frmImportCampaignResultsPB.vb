@@ -326,7 +326,6 @@ Public Class frmImportCampaignResultsPB
                 End If
 
                 '-- Campaign Members treated
-                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count)
 
                 Dim p As String
                 ' The plural "s" is added only when more than one member has been handled.
@@ -392,8 +391,6 @@ Public Class frmImportCampaignResultsPB
                     End If
                 End If
 
-                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count)
-
                 Dim p As String
                 If idx + 1 > 1 Then p = "s" Else p = ""
 
@@ -454,8 +451,6 @@ Public Class frmImportCampaignResultsPB
                     End If
                 End If
 
-                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count)
-
                 Dim p As String
                 If idx + 1 > 1 Then p = "s" Else p = ""
 
@@ -501,8 +496,6 @@ Public Class frmImportCampaignResultsPB
                         Next
                     End If
                 End If
-
-                Me.BackgroundWorker1.ReportProgress(100 * (idx + 1) / mcmList.Count)
 
                 Dim p As String
                 If idx + 1 > 1 Then p = "s" Else p = ""
@@ -585,7 +578,7 @@ Public Class frmImportCampaignResultsPB
         ' Runs on the UI thread. The value is always within the bar's default range of 0 to
         ' 100.
         Me.ProgressBar1.Value = e.ProgressPercentage
-        If Not e.UserState Is Nothing Then Me.lbProgress.Text = CStr(e.UserState)
+        Me.lbProgress.Text = CStr(e.UserState)
 
     End Sub
 

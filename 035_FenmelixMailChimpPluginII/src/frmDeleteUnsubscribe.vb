@@ -70,14 +70,14 @@ Public Class frmDeleteUnsubscribe
             cboMailingLists.Focus()
             Exit Sub
         End If
+        If currentList.EmailField Is Nothing Then
+            MessageBox.Show("Unable to retrieve the ACT! Email field. Check your field mapping for this list under Options>Field Mapping.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         If rbCurrentContact.Checked = True Then
             'Unsubscribe or Delete the record in the current contact.
             Dim email As String = Nothing
-            If currentList.EmailField Is Nothing Then
-                MessageBox.Show("Unable to retrieve the ACT! Email field. Check your field mapping for this list under Options>Field Mapping.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Exit Sub
-            End If
             Try
                 ' A failed read is swallowed and leaves email as Nothing. In VB, Nothing compares
                 ' equal to String.Empty, so the next check catches both a missing and a blank
@@ -110,10 +110,6 @@ Public Class frmDeleteUnsubscribe
 
         ElseIf rbCurrentLookup.Checked = True Then
             'Unsubscribe or Delete all contacts in the current lookup
-            If currentList.EmailField Is Nothing Then
-                MessageBox.Show("Unable to retrieve the ACT! Email field. Check your field mapping for this list under Options>Field Mapping.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Exit Sub
-            End If
             If MessageBox.Show(String.Format("Are you sure you want to {0} these {1} contacts from the '{2}' list?", _
                                              _operation.ToString.ToLower, _
                                              ACTAPPL.ApplicationState.CurrentContactList.Count, _

@@ -575,8 +575,7 @@ Public Class frmExportWizard
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub bgEvaluateImpact_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgEvaluateImpact.DoWork
-        ' Runs on the worker thread. The button is re-enabled in RunWorkerCompleted.
-        btnExport.Enabled = False
+        ' Runs on the worker thread. The click disabled the button; RunWorkerCompleted enables it again.
         EvaluateImpact()
     End Sub
 

@@ -325,8 +325,6 @@ Public Class frmImportSubscriberWizard
 
         frmNextStep = Nothing
 
-        btnImport.Enabled = False
-
         If rbAll.Checked Then
             ' no need for restriction
             emailsInMailChimp = currentList.GetEmails()

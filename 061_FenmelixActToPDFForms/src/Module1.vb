@@ -44,21 +44,11 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' Products are added in CreateDate order and the unsorted ComboBox keeps that order.
+    ''' Products are returned in CreateDate order.
     ''' </summary>
     Friend Function GetSortedListOfOppProducts(productList As CustomEntityList(Of OpportunityProduct)) As List(Of OpportunityProduct)
 
-        Dim returnList As New List(Of OpportunityProduct)
-        Dim combo = New ComboBox()
-        combo.Sorted = False
-        combo.DisplayMember = "CreateDate"
-        For Each prod As OpportunityProduct In productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate)
-            combo.Items.Add(prod)
-        Next
-
-        For ind As Integer = 0 To combo.Items.Count - 1
-            returnList.Add(combo.Items(ind))
-        Next
+        Dim returnList As List(Of OpportunityProduct) = productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate).ToList()
 
         Return returnList
     End Function

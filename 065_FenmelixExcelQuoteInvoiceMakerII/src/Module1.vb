@@ -35,18 +35,8 @@ Public Module Module1
     End Function
 
     Friend Function GetSortedListOfOppProducts(ByVal productList As Act.Framework.CustomEntities.CustomEntityList(Of Act.Framework.Opportunities.OpportunityProduct)) As Generic.List(Of Act.Framework.Opportunities.OpportunityProduct)
-        Dim lst As New Generic.List(Of Act.Framework.Opportunities.OpportunityProduct)
-        ' Products are added in CreateDate order and the unsorted ComboBox keeps that order.
-        Dim cbo As New ComboBox
-        cbo.Sorted = False
-        cbo.DisplayMember = "CreateDate"
-        Dim p As Act.Framework.Opportunities.OpportunityProduct
-        For Each p In productList.Cast(Of Act.Framework.Opportunities.OpportunityProduct)().OrderBy(Function(x) x.CreateDate)
-            cbo.Items.Add(p)
-        Next
-        For i = 0 To cbo.Items.Count - 1
-            lst.Add(cbo.Items.Item(i))
-        Next
+        ' Products are returned in CreateDate order.
+        Dim lst As Generic.List(Of Act.Framework.Opportunities.OpportunityProduct) = productList.Cast(Of Act.Framework.Opportunities.OpportunityProduct)().OrderBy(Function(x) x.CreateDate).ToList()
         Return lst
     End Function
 

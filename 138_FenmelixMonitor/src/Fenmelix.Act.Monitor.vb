@@ -90,7 +90,6 @@ Public Class Plugin
             ' Clearing the timer lets AfterViewLoad create a fresh one after the next logon.
             ' Resetting the flags makes each screen type scan again.
             If Timer IsNot Nothing Then
-                Timer.Enabled = False
                 Timer.Dispose()
             End If
             Timer = Nothing
