@@ -68,9 +68,6 @@ Public Class frmLookupSubscribers
 		Me.cboMailingLists.Items.AddRange(mailingListsList.ToArray)
 		Me.cboMailingLists.DisplayMember = "Name"
 		Me.cboMailingLists.Sorted = True
-		'Try to preselect the list, but only if there's only ONE list
-		If cboMailingLists.Items.Count = 1 Then cboMailingLists.SelectedIndex = 0
-
 		Dim ref As String = ThisAddon.ApplicationSettings.GetSetting(AppSettings.WINDOWLOOKUPCONTACT_LISTID)
 		If ref <> String.Empty Then
 			For Each item As MailChimpConnectII.MailingList In cboMailingLists.Items
@@ -86,6 +83,8 @@ Public Class frmLookupSubscribers
 				End If
 			Next
 		End If
+		'Try to preselect the list, but only if there's only ONE list
+		If cboMailingLists.Items.Count = 1 AndAlso cboMailingLists.SelectedIndex = -1 Then cboMailingLists.SelectedIndex = 0
 		chkReverse.Checked = ThisAddon.ApplicationSettings.GetSetting(AppSettings.WINDOWLOOKUPCONTACT_REVERSE)
 	End Sub
 
@@ -216,6 +215,10 @@ Public Class frmLookupSubscribers
 		Else
 			listToConvertInemails = currentStaticSegment.GetEmails
 		End If
+		If listToConvertInemails.Count = 0 Then
+			contactListNotInMC = Nothing
+			Exit Sub
+		End If
 
 		'/// Prepare the Criteria and ContactLookup
 		Dim criteriaCol As Act.Framework.Lookups.CriteriaColumn = ACTAPPL.ActFramework.Lookups.GetCriteriaColumn(currentList.EmailField)
@@ -278,7 +281,17 @@ Public Class frmLookupSubscribers
 			ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
 			Handles BackgroundWorker1.RunWorkerCompleted
 		Dim finalContacts As ContactList = Nothing
+		If e.Error IsNot Nothing Then
+			statusForm.Toggle(False)
+			MessageBox.Show(e.Error.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+			Exit Sub
+		End If
 		If chkReverse.Checked Then
+			If contactListNotInMC Is Nothing Then
+				statusForm.Toggle(False)
+				MessageBox.Show("The selection does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+				Exit Sub
+			End If
 			'/// Refine your reverse look up
 			finalContacts = GetReverseFinalContactList(contactListNotInMC)
 		Else
