@@ -124,31 +124,32 @@ Public Class frmLookupUnsubscribed
         '   in the case when Unsubscribed is checked
         '   and the there no unsubscribed contacts in the currently Selected list
         If chkUnsubscribed.Checked = True Then
-            ' If a fetch fails, that set stays Nothing and is skipped below, so the other set is
-            ' still looked up.
-            Try
-                unsubscribedEmailList = currentList.GetUnsubscribedEmails
-            Catch ex As Exception
-            End Try
+            ' A fetch keeps its error in LastExceptions; it is thrown on to RunWorkerCompleted,
+            ' which reports it.
+            unsubscribedEmailList = currentList.GetUnsubscribedEmails
+            If currentList.LastExceptions.Count > 0 Then Throw currentList.LastExceptions(0)
         End If
         If chkCleaned.Checked = True Then
-            Try
-                cleanedEmailList = currentList.GetCleanedEmails
-            Catch ex As Exception
-
-            End Try
+            cleanedEmailList = currentList.GetCleanedEmails
+            If currentList.LastExceptions.Count > 0 Then Throw currentList.LastExceptions(0)
         End If
 
-        ' Both sets are simply appended, so an address that is both unsubscribed and cleaned
-        ' appears twice.
+        ' Both sets are appended, then repeated addresses are removed, ignoring case.
         If Not unsubscribedEmailList Is Nothing Then unsubscribed_cleanedEmailList.AddRange(unsubscribedEmailList.ToArray)
         If Not cleanedEmailList Is Nothing Then unsubscribed_cleanedEmailList.AddRange(cleanedEmailList.ToArray)
+        unsubscribed_cleanedEmailList = unsubscribed_cleanedEmailList.Distinct(StringComparer.OrdinalIgnoreCase).ToList()
 
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 
-        statusForm.Toggle(True)
+        Me.Cursor = Cursors.Default
+        statusForm.Toggle(False)
+
+        If Not e.Error Is Nothing Then
+            MessageBox.Show(String.Format("The e-mail addresses could not be retrieved from MailChimp.{0}{1}", vbCrLf, e.Error.Message), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
 
         '-- If we have at least 1 unsubscribed or/and cleaned address then
         If Not Me.unsubscribed_cleanedEmailList Is Nothing AndAlso Not currentList.EmailField Is Nothing Then
@@ -169,8 +170,7 @@ Public Class frmLookupUnsubscribed
                 Dim lookup As ContactLookup = Plugin.ACTAPPL.ActFramework.Lookups.LookupContactsReplace(criteriaList.ToArray, True, True)
                 Dim foundContacts As ContactList = lookup.GetContacts(Nothing)
 
-                '---- Check if we have less contacts than emailAddresses
-                If unsubscribed_cleanedEmailList.Count > foundContacts.Count Then
+                '---- Check which addresses have no matching contact
                     '-- Build a list of the current contacts emails
                     Dim contactEmailsList As New List(Of String)
                     Dim email As String
@@ -189,7 +189,6 @@ Public Class frmLookupUnsubscribed
                             Plugin.TraceLog.Write(String.Format("No corresponding contact found for the unsubscribed/cleaned '{0}' email", eml))
                         End If
                     Next
-                End If
 
                 statusForm.Toggle(False)
 
@@ -202,9 +201,9 @@ Public Class frmLookupUnsubscribed
                     Plugin.ACTAPPL.UIContactManager.ShowListView()
 
                     If unsubscribed_cleanedEmailListForLog.Count > 0 Then
-                        ' The missing count is total addresses minus contacts found. For example,
-                        ' 5 addresses and 3 contacts give "5 e-mails of which 2 were not found".
-                        MessageBox.Show(String.Format("The lookup has been created. Please note that MailChimp returned a total of {0} e-mail{1} of which {2} {3} not found in this ACT! database. See the log under Options>Open File Log for the list of emails not found in Act!", Me.unsubscribed_cleanedEmailList.Count, IIf(Me.unsubscribed_cleanedEmailList.Count > 1, "s", ""), Me.unsubscribed_cleanedEmailList.Count - foundContacts.Count, IIf(Me.unsubscribed_cleanedEmailList.Count - foundContacts.Count > 1, "were", "was")), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        ' The missing count is the number of addresses with no matching contact. For
+                        ' example, 5 addresses with 2 unmatched give "5 e-mails of which 2 were not found".
+                        MessageBox.Show(String.Format("The lookup has been created. Please note that MailChimp returned a total of {0} e-mail{1} of which {2} {3} not found in this ACT! database. See the log under Options>Open File Log for the list of emails not found in Act!", Me.unsubscribed_cleanedEmailList.Count, IIf(Me.unsubscribed_cleanedEmailList.Count > 1, "s", ""), unsubscribed_cleanedEmailListForLog.Count, IIf(unsubscribed_cleanedEmailListForLog.Count > 1, "were", "was")), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     End If
                     ' Only this path closes the dialog with OK. Every other outcome leaves the
                     ' form open for another try.
@@ -222,6 +221,8 @@ Public Class frmLookupUnsubscribed
                 statusForm.Toggle(False)
                 MessageBox.Show("No record was found on MailChimp Servers meeting the lookup criteria!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+        Else
+            MessageBox.Show("Before you can lookup contacts, you need to at least map the MailChimp Email field to a field of your ACT! database under Options>Field Maps.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
