@@ -179,7 +179,7 @@ Public Class frmMain
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
         ' The lists call reports failures through this output argument. Anything it throws is
-        ' swallowed below, so the messages shown come only from X.
+        ' stored in X below, so the messages shown come only from X.
         Dim X As System.Exception = Nothing
 
         Try
@@ -192,11 +192,21 @@ Public Class frmMain
 
         Catch ex As Exception
 
+            X = ex
+            mailingListsList = Nothing
+
         End Try
 
-        ' mailingListsList is not local to this form and keeps the last successful result. These
-        ' label changes run on the worker thread; that works only because cross-thread checks are
-        ' turned off at load.
+        e.Result = X
+
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+
+        Dim X As System.Exception = TryCast(e.Result, System.Exception)
+
+        ' mailingListsList is not local to this form and is cleared when the call throws. These
+        ' label changes run on the UI thread.
         If mailingListsList IsNot Nothing Then
 
             lbCampaign.Visible = False
@@ -224,10 +234,6 @@ Public Class frmMain
             End If
 
         End If
-
-    End Sub
-
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 
         ' Status is compared by exact text. Any other value, including the empty string set before
         ' each run, shows the validated message.
