@@ -45,8 +45,8 @@ Public Class frmPBExport
         LoadingTimer.Interval = 500
         LoadingTimer.Enabled = True
         AddHandler LoadingTimer.Tick, AddressOf LoadingTimer_Tick
-        ' Turned off so DoWork can set ProgressBar1 and lbProgress straight from the worker
-        ' thread.
+        ' Turned off; DoWork reports progress through ReportProgress and ProgressChanged
+        ' updates ProgressBar1 and lbProgress on the UI thread.
         CheckForIllegalCrossThreadCalls = False
     End Sub
 
@@ -67,10 +67,14 @@ Public Class frmPBExport
         ' directly.
         totalContactsCount = (_exportBatchLists.Count - 1) * 100 + _exportBatchLists.Item(_exportBatchLists.Count - 1).Count
         totalContactTreated = 0
-        ' Any exception ends the loop without a message, and RunWorkerCompleted still runs with
-        ' the counts gathered so far.
+        ' Any exception ends the loop; it is logged and the export is reported as not fully
+        ' done, and RunWorkerCompleted still runs with the counts gathered so far.
         Try
             For i As Integer = 0 To _exportBatchLists.Count - 1
+                If BackgroundWorker1.CancellationPending Then
+                    e.Cancel = True
+                    Exit For
+                End If
                 ' Determine the list of contacts to be processed
                 Dim list = _exportBatchLists.Item(i)
                 If list.Count > 0 Then
@@ -79,9 +83,18 @@ Public Class frmPBExport
                     ' Check that we have not had a fatal error
                     If Result IsNot Nothing Then
                         ' Update the result properties
-                        done = (Result.ErrorCount = 0)
-                        ' Counts add up across batches, but done holds only the outcome of the
-                        ' last batch that returned a result.
+                        done = (rejectedCount + Result.ErrorCount = 0)
+                        ' Counts add up across batches, and done is true only while no batch
+                        ' so far has rejected a contact.
+                        If Result.ErrorCount > 0 Then
+                            bDone = False
+                            If Result.Errors IsNot Nothing Then
+                                For Each err As ListError In Result.Errors
+                                    Plugin.TraceLog.Write(String.Format("Unable to add '{0}': {1}:{2}",
+                                                                 err.Email.Email, err.ErrorCode, err.ErrorMessage))
+                                Next
+                            End If
+                        End If
                         addCount += Result.AddCount
                         rejectedCount += Result.ErrorCount
                         updateCount += Result.UpdateCount
@@ -108,19 +121,25 @@ Public Class frmPBExport
 
                 ' Update the progressbar
                 totalContactTreated += list.Count
-                ' VB "/" gives a Double that is rounded into Value, e.g. 150 of 240 is 62.5, which
-                ' becomes 62. It stays within 0 to 100 only while the batch sizes fit the
-                ' 100-per-batch count above.
-                ProgressBar1.Value = 100 * totalContactTreated / totalContactsCount
-                lbProgress.Text = String.Format("{0} contact{1} treated out of {2}.",
+                ' VB "/" gives a Double that CInt rounds, e.g. 150 of 240 is 62.5, which
+                ' becomes 62. ProgressChanged keeps it within the bar's range.
+                BackgroundWorker1.ReportProgress(CInt(100 * totalContactTreated / totalContactsCount),
+                                                 String.Format("{0} contact{1} treated out of {2}.",
                                                 totalContactTreated,
                                                 IIf(totalContactTreated > 1, "s", ""),
-                                                totalContactsCount)
+                                                totalContactsCount))
             Next i
 
         Catch ex As Exception
-
+            Plugin.TraceLog.Write("Export stopped: " & ex.Message)
+            done = False
+            bDone = False
         End Try
+    End Sub
+
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
+        ProgressBar1.Value = Math.Max(ProgressBar1.Minimum, Math.Min(ProgressBar1.Maximum, e.ProgressPercentage))
+        lbProgress.Text = CStr(e.UserState)
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
