@@ -69,6 +69,7 @@ Public Class frmPreferences
             MessageBox.Show("The Data folder does not exist!", Plugin.ThisAddon.Name)
             txtDataFolder.Focus()
         Else
+            Dim previousDataPath = Plugin.DataPath
             Plugin.DataPath = txtDataFolder.Text
 
             'Initialize the various data files if necessary
@@ -113,7 +114,9 @@ Public Class frmPreferences
                                     txtAPIKey.Focus()
 
                                     ' Retry leaves the dialog open and saves nothing more.
-                                    ' Plugin.DataPath was already assigned above.
+                                    ' Plugin.DataPath is put back to its previous value.
+                                    Plugin.DataPath = previousDataPath
+                                    Plugin.InitializeDataFiles()
                                     Exit Sub
                                 Else
                                     ' The admin flags, data path and tracing below are still
