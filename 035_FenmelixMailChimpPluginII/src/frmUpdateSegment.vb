@@ -65,7 +65,7 @@ Public Class frmUpdateSegment
         'Launch process for real
         statusForm.Toggle(True)
         ' RunWorkerCompleted sets DialogResult to OK however DoWork ends, including when a No
-        ' answer or an error stops it early.
+        ' answer or a reported error stops it early.
         Me.BackgroundWorker1.RunWorkerAsync()
     End Sub
 
@@ -133,13 +133,13 @@ Public Class frmUpdateSegment
                         ' A partial removal counts as a failure and stops before any member is
                         ' added.
                         If intCount <> emailsInSegmentNotInLookup.Count Then
-                            Me.Cursor = Windows.Forms.Cursors.Default
+                            Me.Invoke(New MethodInvoker(AddressOf ResetCursor))
                             Dim msg As String = String.Format("Unable to remove all the Subscribers from the '{0}' segment. ", Me._segment.Name)
                             LogAndDisplayError(Me._segment.LastExceptions, msg)
                             Exit Sub
                         End If
                     Else
-                        Me.Cursor = Windows.Forms.Cursors.Default
+                        Me.Invoke(New MethodInvoker(AddressOf ResetCursor))
                         Dim msg As String = String.Format("Unable to remove all the Subscribers from the '{0}' segment. ", Me._segment.Name)
                         LogAndDisplayError(Me._segment.LastExceptions, msg)
                         Exit Sub
@@ -153,10 +153,10 @@ Public Class frmUpdateSegment
             emailList.AddRange(emailsAdded.ToArray)
             Dim contactsToAdd As List(Of String) = GetEmailsNotInSegment(segmentEmails, emailList)
             If contactsToAdd.Count > 0 Then
-                Me.Cursor = Windows.Forms.Cursors.Default
+                Me.Invoke(New MethodInvoker(AddressOf ResetCursor))
                 Dim result As MailChimpConnectII.Lists.StaticSegmentMembersAddResult = Me._segment.AddMailingContacts(contactsToAdd)
                 If result IsNot Nothing Then
-                    Me.statusForm.Toggle(False)
+                    Me.Invoke(New MethodInvoker(AddressOf HideStatus))
                     Me._segment.RefreshMemberCount()
                     ' Full success means every address sent was accepted. MemberCount is refreshed
                     ' first so the message shows the count after the change.
@@ -169,14 +169,14 @@ Public Class frmUpdateSegment
                         DisplayFailureMessageOpenLog(msg)
                     End If
                 Else
-                    Me.statusForm.Toggle(False)
+                    Me.Invoke(New MethodInvoker(AddressOf HideStatus))
                     Dim msg As String = String.Format("Unable to add the Subscribers to the '{0}' segment. ", Me._segment.Name)
                     LogAndDisplayError(Me._segment.LastExceptions, msg)
                     Exit Sub
                 End If
             Else 'No need to call MailChimp, nothing to replace
                 ' Every address is already in the segment, so the add call is skipped.
-                Me.statusForm.Toggle(False) 'Hide cancel button
+                Me.Invoke(New MethodInvoker(AddressOf HideStatus)) 'Hide cancel button
                 Me._segment.RefreshMemberCount()
                 MessageBox.Show(String.Format("The segment was successfully {2}. It now contains {0} subscriber{1}.", Me._segment.MemberCount, IIf(Me._segment.MemberCount > 1, "s", ""), IIf(Me._action = ActionEnum.Replace, "replaced", "updated")), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
@@ -184,7 +184,21 @@ Public Class frmUpdateSegment
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            TraceLog.Write(String.Format("Unable to update the '{0}' segment: {1}", Me._segment.Name, e.Error.Message))
+            MessageBox.Show(String.Format("Unable to update the '{0}' segment. Please see the log file under Options>Open Log File for more details.", Me._segment.Name), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            Exit Sub
+        End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
+    End Sub
+
+    Private Sub ResetCursor()
+        Me.Cursor = Windows.Forms.Cursors.Default
+    End Sub
+
+    Private Sub HideStatus()
+        Me.statusForm.Toggle(False)
     End Sub
 
     ''' <summary>
@@ -247,7 +261,7 @@ Public Class frmUpdateSegment
                     If contactError.ErrorCode = 250 Then errorCount += 1
                     TraceLog.Write(String.Format("Unable to add {0} to '{1}': {2}-{3}", contactError.Email.Email, Me._list.Name, contactError.ErrorCode, contactError.ErrorMessage))
                 Next
-                Me.Cursor = Cursors.Default
+                Me.Invoke(New MethodInvoker(AddressOf ResetCursor))
                 If errorCount > 0 Then
                     If errorCount = result.ErrorCount Then
                         If MessageBox.Show(String.Format("{0} contact{1} could not be added to the list. {2}Cause: missing data in fields that are mandatory in your MailChimp list. Please see the log file under Options>Open Log File for more details.{2}{2}Do you want to continue and update the segment?", result.ErrorCount, If(result.ErrorCount > 1, "s", ""), Chr(13) & Chr(10)), ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = vbNo Then
