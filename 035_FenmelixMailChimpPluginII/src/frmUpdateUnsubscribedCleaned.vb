@@ -56,12 +56,13 @@ Public Class frmUpdateUnsubscribedCleaned
             Dim newlyUnsubscribed As List(Of Guid)
             Try
                 newlyUnsubscribed = currentList.FlagUnsubscribedActContacts(Nothing)
+                If currentList.LastExceptions.Count > 0 Then Throw currentList.LastExceptions(0)
                 ' The count is taken before logging, so if logging throws, the summary still
                 ' reports this count.
                 newUnsubscribedFlagged = newlyUnsubscribed.Count
                 WriteToLog(newlyUnsubscribed, "List of new contacts flagged as unsubscribed:")
             Catch ex As Exception
-
+                MessageBox.Show("Flagging unsubscribed contacts failed: " & ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         Else
             MessageBox.Show("Please go to Options > Field Maps... and set a field as Unsubscribed field.", Plugin.ThisAddon.Name, MessageBoxButtons.OK)
@@ -70,10 +71,11 @@ Public Class frmUpdateUnsubscribedCleaned
         If currentList.FieldMap.CleanedField IsNot Nothing Then
             Try
                 Dim newlyCleaned As List(Of Guid) = currentList.FlagCleanedActContacts(Nothing)
+                If currentList.LastExceptions.Count > 0 Then Throw currentList.LastExceptions(0)
                 newCleanedFlagged = newlyCleaned.Count
                 WriteToLog(newlyCleaned, "List of new contacts flagged as cleaned:")
             Catch ex As Exception
-
+                MessageBox.Show("Flagging cleaned contacts failed: " & ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         Else
             MessageBox.Show("Please go to Options > Field Maps... and set a field as Cleaned field.", Plugin.ThisAddon.Name, MessageBoxButtons.OK)
