@@ -57,12 +57,13 @@ Namespace CustomComponent
         ''' a field was picked.
         ''' </summary>
         Private Sub SelectField()
-            Dim frm As FrmFields
-            Dim frm_Choose As frmChooseLayoutType
+            Dim frm As FrmFields = Nothing
+            Dim frm_Choose As frmChooseLayoutType = Nothing
 
             'LOAD ACTFM
             ACTFM = New ActFramework
             '------------------------------------------------------------------------------
+            Try
 
             Dim LayoutCTRLD As Notifier = Control
 
@@ -73,7 +74,6 @@ Namespace CustomComponent
                 frm_Choose = New frmChooseLayoutType
                 frm_Choose.ShowDialog()
                 LayoutCTRLD.LayoutType = frm_Choose.Returned
-                frm_Choose.Dispose()
             End If
 
             frm = New FrmFields(LayoutCTRLD.LayoutType)
@@ -97,9 +97,12 @@ Namespace CustomComponent
                         C_LayoutCTRLD.GroupFieldDescriptor = frm.ReturnedField
                 End Select
             End If
-            frm.Dispose()
-            ACTFM.LogOff()
-            ACTFM = Nothing
+            Finally
+                If frm_Choose IsNot Nothing Then frm_Choose.Dispose()
+                If frm IsNot Nothing Then frm.Dispose()
+                ACTFM.LogOff()
+                ACTFM = Nothing
+            End Try
         End Sub
 
         Private Function GetTypeOfLayout() As LayoutType
