@@ -503,6 +503,7 @@ Public Class NotifierControl
                   ' use, so fs is not closed here.
                   Return Bitmap.FromStream(fs)
                 Catch e
+                  If Not fs Is Nothing Then fs.Close()
                   ' A file that cannot be opened or decoded leaves the Select, and the function
                   ' returns Nothing. The caller then shows no image instead of getting an
                   ' exception.
@@ -542,6 +543,7 @@ Public Class NotifierControl
         Dim fs As FileStream
         Dim fi As FileInfo
         Dim e As Exception
+        If CustomImageCondition = "" Then Exit Function
         fi = New FileInfo(CustomImageCondition)
         If fi.Exists Then
             Try
@@ -549,6 +551,7 @@ Public Class NotifierControl
                 ' The stream stays open for the same reason as in GetImage.
                 Return Bitmap.FromStream(fs)
             Catch e
+                If Not fs Is Nothing Then fs.Close()
                 ' Leaving here returns Nothing, like a missing file does.
                 Exit Function
             End Try
