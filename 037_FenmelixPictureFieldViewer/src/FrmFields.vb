@@ -36,6 +36,7 @@ Public Class FrmFields
 
         'open the registry
         Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(cAppKey & "\Logon")
+        Key.Close()
 
         ' An empty sDatabasePath means no database is known yet, so a blank logon prompt is shown
         ' instead of trying the stored credentials.
@@ -110,6 +111,8 @@ Public Class FrmFields
                     Key.SetValue(CStr(InternalIndex), DBPath)
                 End If
 
+                Key.Close()
+
                 ' Credentials live in one subkey per index, e.g. index 3 gives DBs\DB3. The value
                 ' name is the User passed in, not the name typed in the prompt.
                 Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(InternalIndex))
@@ -117,6 +120,7 @@ Public Class FrmFields
 
                 'Write the current Path
                 Key.SetValue("TruePath", LogonForm.ReturnedDB)
+                Key.Close()
             End If
         End Try
 
