@@ -53,6 +53,7 @@ Public Class FrmPictureFields
         Else
             If Not LogonFM(fACTdbFile, sDatabasePath, sCurrentUserName, sPassword) Then
                 MessageBox.Show("Unable to logon to your database. Please try again later with the correct password!", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                bClose = True
                 Exit Sub
             End If
         End If
