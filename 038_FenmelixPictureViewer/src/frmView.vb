@@ -34,6 +34,7 @@ Public Class frmView
             Me.Left = CInt(Key.GetValue("ViewerLeft" & m_Index, 100))
             Me.Top = CInt(Key.GetValue("ViewerTop" & m_Index, 100))
         End If
+        Key.Close()
         Me.ScaleImage1.a = m_img
     End Sub
 
@@ -47,6 +48,7 @@ Public Class frmView
         Key.SetValue("ViewerHeight" & m_Index, Me.Height)
         Key.SetValue("ViewerTop" & m_Index, Me.Top)
         Key.SetValue("ViewerLeft" & m_Index, Me.Left)
+        Key.Close()
     End Sub
 
 End Class
