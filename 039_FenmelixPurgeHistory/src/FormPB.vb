@@ -89,9 +89,9 @@ Public Class FormPB
 			Dim d As New DeleteNoteRecordForGroupDel(AddressOf DeleteNoteRecordForGroup)
 			ACTAPPL.Invoke(d, New Object() {g, n})
 		Else
-			' The same rule is keyed on ContactCount here: a count of 1 deletes the whole
-			' note, otherwise the note is only unlinked from this group.
-			If n.ContactCount = 1 Then
+			' A note linked to this group alone deletes the whole note, otherwise the note
+			' is only unlinked from this group.
+			If n.ContactCount = 0 AndAlso n.GroupCount = 1 AndAlso n.CompanyCount = 0 Then
 				ACTAPPL.ActFramework.Notes.DeleteNote(n)		'No need to DeleteNoteForGroup because the note memo is in the Contact table. Deleting the note deletes the memo. No need to update contact.
 			Else
 				ACTAPPL.ActFramework.Notes.DeleteNoteForGroup(g, n)
@@ -105,9 +105,9 @@ Public Class FormPB
 			Dim d As New DeleteNoteRecordForCompanyDel(AddressOf DeleteNoteRecordForCompany)
 			ACTAPPL.Invoke(d, New Object() {cpy, n})
 		Else
-			' The same rule applies: a count of 1 deletes the note, otherwise only this
+			' A note linked to this company alone is deleted, otherwise only this
 			' company's link is removed.
-			If n.ContactCount = 1 Then
+			If n.ContactCount = 0 AndAlso n.CompanyCount = 1 AndAlso n.GroupCount = 0 Then
 				ACTAPPL.ActFramework.Notes.DeleteNote(n)		'No need to DeleteNoteForCompany because the note memo is in the Contact table. Deleting the note deletes the memo. No need to update contact.
 			Else
 				ACTAPPL.ActFramework.Notes.DeleteNoteForCompany(cpy, n)

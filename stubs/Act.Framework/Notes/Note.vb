@@ -122,6 +122,18 @@ Namespace Act.Framework.Notes
             End Get
         End Property
 
+        Public ReadOnly Property GroupCount As Integer
+            Get
+                Return Links("GROUPID").Count
+            End Get
+        End Property
+
+        Public ReadOnly Property CompanyCount As Integer
+            Get
+                Return Links("COMPANYID").Count
+            End Get
+        End Property
+
         ''' <summary>The opportunities the note is linked to; setting it links the note to those only.</summary>
         Public Property OpportunityList As Opportunities.OpportunityList
             Get
