@@ -57,8 +57,8 @@ Public Class ThreadPurge
     Private CountNotDeleteRecord As Integer
 
     ''' <summary>
-    ''' The log writer is created in Start and closed only at the end of PurgeContact, PurgeGroup or
-    ''' PurgeCompany.
+    ''' The log writer is created in Start and closed at the end of PurgeContact, PurgeGroup or
+    ''' PurgeCompany, and again when Start ends.
     ''' </summary>
     Private fs As StreamWriter
 
@@ -94,12 +94,15 @@ Public Class ThreadPurge
     ''' </summary>
     Private Sub Start()
 
-        ' VB Format on a Date uses .NET custom date formats, where hh is the 12-hour clock. A run
-        ' at 14:05:09 and one at 02:05:09 on the same day both get the time part 020509.
-        Plugin.LogFile = Plugin.ThisAddon.DataFolder & "\Log_" & Format(Now, "yyyy-MM-dd hhmmss") & ".txt"
+        ' VB Format on a Date uses .NET custom date formats, where HH is the 24-hour clock. A run
+        ' at 14:05:09 gets the time part 140509 and one at 02:05:09 gets 020509.
+        Plugin.LogFile = Plugin.ThisAddon.DataFolder & "\Log_" & Format(Now, "yyyy-MM-dd HHmmss") & ".txt"
         ' True opens the file in append mode, so a name clash adds to the existing log instead of
-        ' replacing it. The file stays open until the end of whichever Purge method runs.
+        ' replacing it. The file stays open until the end of whichever Purge method runs, or
+        ' until Start ends.
         fs = New StreamWriter(Plugin.LogFile, True)
+
+        Try
 
         ' The record type comes from the active view. Any other view writes no parameters and runs
         ' no purge.
@@ -118,6 +121,9 @@ Public Class ThreadPurge
                 PurgeCompany()
 
         End Select
+        Finally
+            fs.Close()
+        End Try
 
     End Sub
 
@@ -436,7 +442,13 @@ Public Class ThreadPurge
         Dim y As HistoryList
         Dim i As Integer
 
-        y = Plugin.ACTAPPL.ActFramework.Histories.GetHistories(hSort, Contact, GetHistoryFilter)
+        Try
+            y = Plugin.ACTAPPL.ActFramework.Histories.GetHistories(hSort, Contact, GetHistoryFilter)
+        Catch ex As Exception
+            CountNotDeleteRecord = CountNotDeleteRecord + 1
+            fs.WriteLine("Unable to delete history records for '" & Contact.ToString & "'. " & ex.Message)
+            Exit Sub
+        End Try
 
         For i = 0 To y.Count - 1
             Try
@@ -484,7 +496,13 @@ Public Class ThreadPurge
         Dim i As Integer
         Dim sTemp As String
 
-        y = Plugin.ACTAPPL.ActFramework.Histories.GetHistories(hSort, Contact, GetHistoryFilter)
+        Try
+            y = Plugin.ACTAPPL.ActFramework.Histories.GetHistories(hSort, Contact, GetHistoryFilter)
+        Catch ex As Exception
+            CountNotDeleteRecord = CountNotDeleteRecord + 1
+            fs.WriteLine("Unable to delete history records for '" & Contact.ToString & "'. " & ex.Message)
+            Exit Sub
+        End Try
         sTemp = Regarding.ToUpper
 
         ' The search text "<blank>" in any letter case is a keyword for an empty subject, not
@@ -1128,7 +1146,7 @@ Public Class ThreadPurge
 
                 Case Plugin.Lookup.All
 
-                    Plugin.ACTAPPL.UILookupManager.LookupAllContacts()
+                    Plugin.ACTAPPL.UILookupManager.LookupAllCompanies()
                     g2 = Plugin.ACTAPPL.ApplicationState.CurrentCompanyList
                     n = g2.Count
                     fs.WriteLine("All records processed: " & g2.Count & " company records processed.")
@@ -1197,7 +1215,7 @@ Public Class ThreadPurge
 
                 Case Plugin.Lookup.All
 
-                    Plugin.ACTAPPL.UILookupManager.LookupAllContacts()
+                    Plugin.ACTAPPL.UILookupManager.LookupAllCompanies()
                     g1 = Plugin.ACTAPPL.ApplicationState.CurrentCompanyList
                     n = g1.Count
                     fs.WriteLine("All records processed: " & g1.Count & " company records processed.")
