@@ -508,7 +508,7 @@ Public Class ThreadReport
                         CountContactNotes += 1
                     Else
                         rtfTextbox.Rtf = lNotes(i).NoteText
-                        If lNotes(i).NoteText = "" Then
+                        If rtfTextbox.Text = "" Then
                             CountContactNotes += 1
                         End If
                     End If
@@ -598,6 +598,7 @@ Public Class ThreadReport
 
                         Next iNotesCounter
                     Case Plugin.Lookup.All
+                        Plugin.ACTAPPL.UILookupManager.LookupAllGroups()
                         Dim gList As GroupList = _
                             Plugin.ACTAPPL.ApplicationState.CurrentGroupList
                         iTotal = gList.Count
@@ -768,11 +769,18 @@ Public Class ThreadReport
                 hSort, Group, AggregationType.Includes, Filter, False)
         Dim i As Integer
         For i = 0 To lHistories.Count - 1
-            rtfTextbox.Rtf = lHistories(i).Regarding
-            If InStr(rtfTextbox.Text, Regarding, _
-                 CompareMethod.Text) = 1 Then
-                CountGroupHistories += 1
-            End If
+            Try
+                rtfTextbox.Rtf = lHistories(i).Regarding
+                If InStr(rtfTextbox.Text, Regarding, _
+                     CompareMethod.Text) = 1 Then
+                    CountGroupHistories += 1
+                End If
+            Catch ex As Exception
+                If InStr(lHistories(i).Regarding, Regarding, _
+                         CompareMethod.Text) = 1 Then
+                    CountGroupHistories += 1
+                End If
+            End Try
         Next i
     End Function
 
@@ -800,11 +808,18 @@ Public Class ThreadReport
                 Next i
             Case Else
                 For i = 0 To lHistories.Count - 1
-                    rtfTextbox.Rtf = lHistories(i).Regarding
-                    If InStr(rtfTextbox.Text, Regarding, _
-                         CompareMethod.Text) > 0 Then
-                        CountGroupHistories += 1
-                    End If
+                    Try
+                        rtfTextbox.Rtf = lHistories(i).Regarding
+                        If InStr(rtfTextbox.Text, Regarding, _
+                             CompareMethod.Text) > 0 Then
+                            CountGroupHistories += 1
+                        End If
+                    Catch ex As Exception
+                        If InStr(lHistories(i).Regarding, Regarding, _
+                                 CompareMethod.Text) > 0 Then
+                            CountGroupHistories += 1
+                        End If
+                    End Try
                 Next i
         End Select
 
@@ -1135,11 +1150,18 @@ Public Class ThreadReport
                 hSort, Company, AggregationType.Includes, Filter, False)
         Dim i As Integer
         For i = 0 To lHistories.Count - 1
-            rtfTextbox.Rtf = lHistories(i).Regarding
-            If InStr(rtfTextbox.Text, Regarding, _
-                 CompareMethod.Text) = 1 Then
-                CountCompanyHistories += 1
-            End If
+            Try
+                rtfTextbox.Rtf = lHistories(i).Regarding
+                If InStr(rtfTextbox.Text, Regarding, _
+                     CompareMethod.Text) = 1 Then
+                    CountCompanyHistories += 1
+                End If
+            Catch ex As Exception
+                If InStr(lHistories(i).Regarding, Regarding, _
+                         CompareMethod.Text) = 1 Then
+                    CountCompanyHistories += 1
+                End If
+            End Try
         Next i
     End Function
     ''' <summary>
