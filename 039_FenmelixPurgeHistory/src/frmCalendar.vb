@@ -17,6 +17,8 @@ Public Class frmCalendar
     Public datFromDate As Date
     Public datToDate As Date
 
+    Private blnCalendarsSet As Boolean
+
     Private Sub Calendar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         txtFrom.Text = datFromDate.ToShortDateString
@@ -68,12 +70,20 @@ Public Class frmCalendar
 
     ''' <summary>
     ''' Activated fires each time the form regains focus, so both calendars, and through DateChanged
-    ''' both text boxes, are reset to the stored dates every time.
+    ''' both text boxes, are set to the stored dates only on the first activation after each showing.
     ''' </summary>
     Private Sub frmCalendar_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
+        If blnCalendarsSet Then Exit Sub
+        blnCalendarsSet = True
         MonthCalendar1.SelectionStart = datFromDate
         MonthCalendar2.SelectionStart = datToDate
+
+    End Sub
+
+    Private Sub frmCalendar_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+
+        blnCalendarsSet = False
 
     End Sub
 
