@@ -287,7 +287,11 @@ Partial Friend Class Plugin
                         ' them.
                         curPhoneType = phType
                         ' A new monitor is created on every click, and its handler is removed
-                        ' only when an edit-history window opens.
+                        ' when an edit-history window opens or when a later click replaces it.
+                        If WinMonitor IsNot Nothing Then
+                            RemoveHandler WinMonitor.WindowOpen, AddressOf WinMonitor_WindowOpen
+                            WinMonitor.Dispose()
+                        End If
                         WinMonitor = New ActWinMonitoring.OpenWindowsMonitor
                         AddHandler WinMonitor.WindowOpen, AddressOf WinMonitor_WindowOpen
 
@@ -636,6 +640,11 @@ Partial Friend Class Plugin
 
             For Each oldButton As Object In lst
                 CType(oldButton.Parent, System.Windows.Forms.Control).Controls.Remove(oldButton)
+                Dim oldBut As Button = TryCast(oldButton, Button)
+                If oldBut IsNot Nothing Then
+                    If oldBut.BackgroundImage IsNot Nothing Then oldBut.BackgroundImage.Dispose()
+                    oldBut.Dispose()
+                End If
             Next
         End If
 
