@@ -99,6 +99,7 @@ Public Class ControlDesigner
             c.AutoNumber = frmSct.ReturnedValue
             MyBase.RaiseComponentChanged(Nothing, Nothing, Nothing)
         End If
+        frmSct.Dispose()
     End Sub
 
 End Class
