@@ -46,7 +46,7 @@ Public Class ExcelQuoteInvoiceMakerButton
     Public Sub New()
         MyBase.New()
 
-        ' The click handler is wired only outside design mode, so clicking the button in the
+        ' The click handler does nothing in design mode, so clicking the button in the
         ' layout designer does not run a template.
         If Not Me.DesignMode Then
 
@@ -61,7 +61,7 @@ Public Class ExcelQuoteInvoiceMakerButton
     ''' every click.
     ''' </summary>
     Public Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Plugin IsNot Nothing Then
+        If Not Me.DesignMode AndAlso Plugin IsNot Nothing Then
             Dim plug As Object = Nothing
             Dim ex As Exception
 
