@@ -77,7 +77,8 @@ Namespace ACTMonitoringConnection
 
             Try
                 assembly = System.Reflection.Assembly.LoadFrom(DLLPath)
-            Catch
+            Catch ex As Exception
+                Throw New ArgumentException("Can't load assembly " & DLLPath, ex)
             End Try
 
             ' throwOnError is False and ignoreCase is True, so a wrong name ends in the
@@ -158,6 +159,8 @@ Namespace ACTMonitoringConnection
                     If (DesignerMonitorOpenDelegate IsNot Nothing) Then
                         DesignerMonitorOpenEvent.RemoveEventHandler(DesignerMonitor, DesignerMonitorOpenDelegate)
                     End If
+                End If
+                If DesignerMonitorCloseEvent Is Nothing = False Then
                     If (DesignerMonitorCloseDelegate IsNot Nothing) Then
                         DesignerMonitorCloseEvent.RemoveEventHandler(DesignerMonitor, DesignerMonitorCloseDelegate)
                     End If
@@ -178,7 +181,8 @@ Namespace ACTMonitoringConnection
 
             Try
                 assembly = System.Reflection.Assembly.LoadFrom(DLLPath)
-            Catch
+            Catch ex As Exception
+                Throw New ArgumentException("Can't load assembly " & DLLPath, ex)
             End Try
 
             Dim type As Type = assembly.GetType(MonitoringTypeName, False, True)
@@ -233,7 +237,8 @@ Namespace ACTMonitoringConnection
 
             Try
                 assembly = System.Reflection.Assembly.LoadFrom(DLLPath)
-            Catch
+            Catch ex As Exception
+                Throw New ArgumentException("Can't load assembly " & DLLPath, ex)
             End Try
 
             Dim type As Type = assembly.GetType(ClassName, False, True)
@@ -271,7 +276,8 @@ Namespace ACTMonitoringConnection
 
             Try
                 assembly = System.Reflection.Assembly.LoadFrom(DLLPath)
-            Catch
+            Catch ex As Exception
+                Throw New ArgumentException("Can't load assembly " & DLLPath, ex)
             End Try
 
             Dim type As Type = assembly.GetType(ClassName, False, True)
