@@ -15,7 +15,7 @@ Public Class AssociatedContacts
                                 " FROM CONTACT_CONTACT " & _
                                 "WHERE (CONTACT_CONTACT.CONTACTID1 = '" & c.ID.ToString & "') OR (CONTACT_CONTACT.CONTACTID2 = '" & c.ID.ToString & "')"
 
-            dr = AC.Command.ExecuteReader
+            dr = AC.Command.ExecuteReader(CommandBehavior.CloseConnection)
             If dr.HasRows Then
                 Dim ContactID() As Guid = Nothing
                 Do While dr.Read
@@ -30,6 +30,7 @@ Public Class AssociatedContacts
                 rValue = ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, ContactID)
 
             End If
+            dr.Close()
 
 
         End If
@@ -56,7 +57,7 @@ Public Class AssociatedContacts
                                 " FROM CONTACT_CONTACT " & _
                                 "WHERE (CONTACT_CONTACT.CONTACTID1 = '" & c.ID.ToString & "') OR (CONTACT_CONTACT.CONTACTID2 = '" & c.ID.ToString & "')"
 
-            dr = AC.Command.ExecuteReader
+            dr = AC.Command.ExecuteReader(CommandBehavior.CloseConnection)
             If dr.HasRows Then
                 Dim ContactID() As Guid = Nothing
                 Do While dr.Read
@@ -64,15 +65,16 @@ Public Class AssociatedContacts
                     Dim ID2 As String = dr(1).ToString
                     If ID1 <> c.ID.ToString Then
                         AddID(ContactID, ID1)
-                        dictID_RelationShip.Add(ID1, dr(2).ToString)
+                        dictID_RelationShip(ID1) = dr(2).ToString
                     ElseIf ID2 <> c.ID.ToString Then
                         AddID(ContactID, ID2)
-                        dictID_RelationShip.Add(ID2, dr(3).ToString)
+                        dictID_RelationShip(ID2) = dr(3).ToString
                     End If
                 Loop
                 rValue = ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, ContactID)
 
             End If
+            dr.Close()
 
 
         End If
