@@ -251,7 +251,7 @@ Namespace Controls
                         ' Wraps each name in pipes, for example {"City", "State"} gives
                         ' "|City||State|". Lookup then searches for "|" & DisplayName & "|", so
                         ' partial names do not match.
-                        sTmp.AppendFormat("{0}" & DisplayNamesOfFieldsToExclude(i) & "{0}", "|")
+                        sTmp.Append("|").Append(DisplayNamesOfFieldsToExclude(i)).Append("|")
                     End If
                 Next
             End If
