@@ -20,22 +20,25 @@ Public Class Crypto
         Dim iTransform As ICryptoTransform = mProvider.CreateEncryptor()
 
         Dim iInStream As New BinaryReader(File.OpenRead(PlainFilePath))
-        Dim iOutsStream As FileStream = File.OpenWrite(EncryptedFilePath)
-        Dim ioStream As New CryptoStream(iOutsStream, iTransform, CryptoStreamMode.Write)
-
         Try
-            While (True)
-                Dim iByte As Byte = iInStream.ReadByte
+            Dim iOutsStream As FileStream = File.Create(EncryptedFilePath)
+            Dim ioStream As New CryptoStream(iOutsStream, iTransform, CryptoStreamMode.Write)
 
-                ioStream.WriteByte(iByte)
-            End While
-        Catch
-            ioStream.FlushFinalBlock()
-            ioStream.Flush()
+            Try
+                While (True)
+                    Dim iByte As Byte = iInStream.ReadByte
+
+                    ioStream.WriteByte(iByte)
+                End While
+            Catch ex As EndOfStreamException
+                ioStream.FlushFinalBlock()
+                ioStream.Flush()
+            End Try
+
+            ioStream.Close()
+        Finally
+            iInStream.Close()
         End Try
-
-        ioStream.Close()
-        iInStream.Close()
 
     End Sub
 
@@ -46,13 +49,13 @@ Public Class Crypto
         Dim ioStream As New CryptoStream(iOutsStream, iTransform, CryptoStreamMode.Read)
         Dim iInStream As New BinaryReader(ioStream)
 
-        Dim iWriter As New BinaryWriter(File.OpenWrite(DecryptedFilePath))
+        Dim iWriter As New BinaryWriter(File.Create(DecryptedFilePath))
         Try
             While (True)
                 Dim iByte As Byte = iInStream.ReadByte
                 iWriter.Write(iByte)
             End While
-        Catch ex As Exception
+        Catch ex As EndOfStreamException
             iWriter.Flush()
         End Try
         iWriter.Close()
