@@ -87,6 +87,7 @@ Namespace CustomComponent
                             LabeledField = CType(host.CreateComponent(Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
                         Catch
                         End Try
+                        If LabeledField Is Nothing Then Exit Sub
                         If (CType(changer, System.ComponentModel.Design.IComponentChangeService)) IsNot Nothing Then
                             ' The changing/changed pair around the edits tells the designer the
                             ' label was modified.
@@ -260,6 +261,7 @@ Namespace CustomComponent
         Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
             ' The menu and its items are rebuilt on every right-click. Handlers attach to fresh
             ' items, so clicks don't accumulate handlers.
+            If Not ContextMenu1 Is Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New ContextMenu
             mnuSep = New MenuItem
             mnuAbout = New MenuItem
@@ -351,7 +353,7 @@ Namespace CustomComponent
 
             'If it is Ok then display a precise ICON
             If CurrentStatus = Status.OK Then
-                If Not c Is Nothing Then
+                If Not c Is Nothing And Not Me.Field Is Nothing Then
 
                     'Use the display field to display the associated icon.
                     OldValue = CStr(Me.Field.GetValue(c))
