@@ -50,7 +50,7 @@ Public Class NotifierControl
 	''' </summary>
 	<DescriptionAttribute("The image that will be displayed on the face of the control."), _
 	CategoryAttribute("Appearance"), _
-	EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+	EditorAttribute("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
 	Public Property Image() As System.Drawing.Image
 		Get
 			Return PictureBox1.Image
@@ -188,8 +188,7 @@ Public Class NotifierControl
 	''' matters when this is set to Custom.
 	''' </summary>
 	<DescriptionAttribute("The image that will be displayed if condition1 is met."), _
-	CategoryAttribute("Conditions"), _
-EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+	CategoryAttribute("Conditions")> _
 	Public Property ImageCondition1Met() As NotifierIcon
 		Get
 			Return m_IconMet1
@@ -200,8 +199,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition2 is met."), _
-		CategoryAttribute("Conditions"), _
-		EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+		CategoryAttribute("Conditions")> _
 		Public Property ImageCondition2Met() As NotifierIcon
 		Get
 			Return m_IconMet2
@@ -212,8 +210,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition3 is met."), _
-		CategoryAttribute("Conditions"), _
-		EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+		CategoryAttribute("Conditions")> _
 		Public Property ImageCondition3Met() As NotifierIcon
 		Get
 			Return m_IconMet3
@@ -224,8 +221,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition4 is met."), _
-		CategoryAttribute("Conditions"), _
-		EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+		CategoryAttribute("Conditions")> _
 		Public Property ImageCondition4Met() As NotifierIcon
 		Get
 			Return m_IconMet4
@@ -236,8 +232,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition5 is met."), _
-			CategoryAttribute("Conditions"), _
-			EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+			CategoryAttribute("Conditions")> _
 			  Public Property ImageCondition5Met() As NotifierIcon
 		Get
 			Return m_IconMet5
@@ -248,8 +243,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition6 is met."), _
-		CategoryAttribute("Conditions"), _
-		EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+		CategoryAttribute("Conditions")> _
 		Public Property ImageCondition6Met() As NotifierIcon
 		Get
 			Return m_IconMet6
@@ -260,8 +254,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition7 is met."), _
-			CategoryAttribute("Conditions"), _
-			EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+			CategoryAttribute("Conditions")> _
 			Public Property ImageCondition7Met() As NotifierIcon
 		Get
 			Return m_IconMet7
@@ -272,8 +265,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition8 is met."), _
-			CategoryAttribute("Conditions"), _
-			EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+			CategoryAttribute("Conditions")> _
 			Public Property ImageCondition8Met() As NotifierIcon
 		Get
 			Return m_IconMet8
@@ -284,8 +276,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition9 is met."), _
-		CategoryAttribute("Conditions"), _
-		EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+		CategoryAttribute("Conditions")> _
 		Public Property ImageCondition9Met() As NotifierIcon
 		Get
 			Return m_IconMet9
@@ -296,8 +287,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	End Property
 
 	<DescriptionAttribute("The image that will be displayed if condition10 is met."), _
-		CategoryAttribute("Conditions"), _
-		EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+		CategoryAttribute("Conditions")> _
 	 Public Property ImageCondition10Met() As NotifierIcon
 		Get
 			Return m_IconMet10
@@ -311,8 +301,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 	''' This is the fallback icon. It pairs with CustomImageNone, which is Index 0 in GetImage.
 	''' </summary>
 	<DescriptionAttribute("The image that will be displayed if no condition is met."), _
-	CategoryAttribute("Conditions"), _
-			EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+	CategoryAttribute("Conditions")> _
 	Public Property ImageNoConditionMet() As NotifierIcon
 		Get
 			Return m_IconNotMet
@@ -554,8 +543,8 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 
 	''' <summary>
 	''' Returns the built-in or custom image for one icon choice. Index says which custom path
-	''' to read when NotifierIcon is Custom: 0 is CustomImageNone and 1 to 3 are
-	''' CustomImageCondition1 to 3. Any other Index, and None, give Nothing. The caller must
+	''' to read when NotifierIcon is Custom: 0 is CustomImageNone and 1 to 10 are
+	''' CustomImageCondition1 to 10. Any other Index, and None, give Nothing. The caller must
 	''' pass the Index that belongs to the property the icon came from.
 	''' </summary>
 	Friend Function GetImage(ByVal NotifierIcon As NotifierIcon, ByVal Index As Integer) As System.Drawing.Image
@@ -572,7 +561,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 
 
 		Dim img As System.Drawing.Image = Nothing
-		Dim fs As FileStream
+		Dim fs As FileStream = Nothing
 
 		' Built-in icons map in threes: Red, Green and Warning are index 0, 1 and 2 in each
 		' list. Red16 = 1 reads imgList16.Images(0), and Red32 = 4 reads imgList32.Images(0).
@@ -603,7 +592,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 									' long as the image is used, so fs is not closed here.
 									img = System.Drawing.Image.FromStream(fs)
 								Catch ex As Exception
-
+									If fs IsNot Nothing Then fs.Close()
 								End Try
 							End If
 						End If
@@ -616,7 +605,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 									fs = New FileStream(CustomImageCondition1, FileMode.Open, FileAccess.Read)
 									img = System.Drawing.Image.FromStream(fs)
 								Catch ex As Exception
-
+									If fs IsNot Nothing Then fs.Close()
 								End Try
 							End If
 						End If
@@ -629,7 +618,7 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 									fs = New FileStream(CustomImageCondition2, FileMode.Open, FileAccess.Read)
 									img = System.Drawing.Image.FromStream(fs)
 								Catch ex As Exception
-
+									If fs IsNot Nothing Then fs.Close()
 								End Try
 							End If
 						End If
@@ -642,10 +631,18 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 									fs = New FileStream(CustomImageCondition3, FileMode.Open, FileAccess.Read)
 									img = System.Drawing.Image.FromStream(fs)
 								Catch ex As Exception
-
+									If fs IsNot Nothing Then fs.Close()
 								End Try
 							End If
 						End If
+
+					Case 4 : img = LoadCustomImage(CustomImageCondition4)
+					Case 5 : img = LoadCustomImage(CustomImageCondition5)
+					Case 6 : img = LoadCustomImage(CustomImageCondition6)
+					Case 7 : img = LoadCustomImage(CustomImageCondition7)
+					Case 8 : img = LoadCustomImage(CustomImageCondition8)
+					Case 9 : img = LoadCustomImage(CustomImageCondition9)
+					Case 10 : img = LoadCustomImage(CustomImageCondition10)
 
 				End Select
 
@@ -653,5 +650,21 @@ EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", Get
 		' Nothing means no image: icon None, an unknown Index, or a custom file that is
 		' missing or unreadable.
 		GetImage = img
+	End Function
+
+	''' <summary>
+	''' Loads a custom image file the same way as the cases above. Returns Nothing for an
+	''' empty, missing or unreadable path.
+	''' </summary>
+	Private Function LoadCustomImage(ByVal path As String) As System.Drawing.Image
+		If path = "" OrElse Not IO.File.Exists(path) Then Return Nothing
+		Dim fs As FileStream = Nothing
+		Try
+			fs = New FileStream(path, FileMode.Open, FileAccess.Read)
+			Return System.Drawing.Image.FromStream(fs)
+		Catch ex As Exception
+			If fs IsNot Nothing Then fs.Close()
+			Return Nothing
+		End Try
 	End Function
 End Class
