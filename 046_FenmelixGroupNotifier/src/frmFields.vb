@@ -19,11 +19,12 @@ Public Class FrmFields
     Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(cAppKey & "\Logon")
     Dim g As GroupFieldDescriptor
     If sDatabasePath = "" Then
-      Dim f As New FormLogon("", "", "")
-      If f.ShowDialog = Windows.Forms.DialogResult.Cancel Then
-        bClose = True
-        Return
-      End If
+      Using f As New FormLogon("", "", "")
+        If f.ShowDialog = Windows.Forms.DialogResult.Cancel Then
+          bClose = True
+          Return
+        End If
+      End Using
     Else
       ' After a failed logon the form stays open with an empty list.
       If Not LogonFM(fACTdbFile, sDatabasePath, sCurrentUserName, sPassword) Then
@@ -53,7 +54,8 @@ Public Class FrmFields
 
   ''' <summary>
   ''' Calls in this form reach this copy, not Module1.LogonFM, and it writes the form's own Key
-  ''' field. The two bodies match, so keep them in step.
+  ''' field. The two bodies match, but this copy also closes its keys and disposes the logon
+  ''' dialog.
   ''' </summary>
   Private Function LogonFM(ByVal DBName As FileInfoExt, _
                             ByVal DBPath As String, _
@@ -64,9 +66,10 @@ Public Class FrmFields
     Try
       ACTFM.LogOn(DBPath, User, Password)
     Catch ex As System.Exception
-      Dim f As New FormLogon(DBName.CoreFileName, DBPath, sCurrentUserName)
+      Using f As New FormLogon(DBName.CoreFileName, DBPath, sCurrentUserName)
       If f.ShowDialog = Windows.Forms.DialogResult.OK Then
         DBName = New FileInfoExt(f.ReturnedDB)
+        If Key IsNot Nothing Then Key.Close()
         Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim DBIndex As Integer
         If Bug Then
@@ -79,16 +82,22 @@ Public Class FrmFields
           If DBIndex = -1 Then DBIndex = GetNextIndex()
           Key.SetValue(CStr(DBIndex), DBPath)
         End If
+        Key.Close()
         Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & DBIndex)
         Key.SetValue(User, Crypto.EncryptString(f.ReturnedPassword))
         Key.SetValue("TruePath", f.ReturnedDB)
       End If
+      End Using
     End Try
     Return ACTFM.IsLoggedOn
   End Function
 
   Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
     Me.Close()
+  End Sub
+
+  Private Sub FrmFields_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    If Key IsNot Nothing Then Key.Close()
   End Sub
 
   Private bClose As Boolean = False
