@@ -92,15 +92,26 @@ Public Class LayoutScan
     Private Sub ScanAndHideLabelsWithTT(ByVal Ctrl As Control)
         Dim objChildCtrl As Control
 
-        For Each objChildCtrl In Ctrl.Controls
+        For i As Integer = Ctrl.Controls.Count - 1 To 0 Step -1
+            objChildCtrl = Ctrl.Controls(i)
             If objChildCtrl.Controls.Count = 0 Then
 
                 ' See if control is a Label
-                If TypeOf objChildCtrl Is clsLabelWithTT Then objChildCtrl.Visible = False
+                If TypeOf objChildCtrl Is clsLabelWithTT Then RemoveLabelWithTT(CType(objChildCtrl, clsLabelWithTT))
             Else
                 ScanAndHideLabelsWithTT(objChildCtrl)
             End If
-        Next objChildCtrl
+        Next i
+    End Sub
+
+    Private Sub RemoveLabelWithTT(ByVal Label As clsLabelWithTT)
+        Label.Visible = False
+        RemoveHandler Label.MouseHover, AddressOf LayoutScan.MouseHover
+        RemoveHandler Label.Click, AddressOf LayoutScan.Clicked
+        ToolTip1.SetToolTip(Label, Nothing)
+        If Not Label.Parent Is Nothing Then Label.Parent.Controls.Remove(Label)
+        If Not Label.Image Is Nothing Then Label.Image.Dispose()
+        Label.Dispose()
     End Sub
 #End Region
 
