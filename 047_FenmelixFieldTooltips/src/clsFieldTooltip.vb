@@ -87,6 +87,17 @@ Public Class FieldTooltipManager
 
     ' Adds a tooltip
     Public Sub AddTooltip(ByVal Tooltip As FieldTooltip)
+        If _ht Is Nothing Then
+            CreateHash()
+        End If
+        If Not Tooltip Is Nothing AndAlso Not Tooltip.Name Is Nothing AndAlso Not _tooltips Is Nothing AndAlso _ht.ContainsKey(Tooltip.Name) Then
+            Dim idx As Integer = Array.IndexOf(_tooltips, _ht(Tooltip.Name))
+            If idx >= 0 Then
+                _tooltips(idx) = Tooltip
+                _ht(Tooltip.Name) = Tooltip
+                Exit Sub
+            End If
+        End If
         If _tooltips Is Nothing Then
             ReDim _tooltips(0)
         Else
@@ -163,14 +174,20 @@ Public Class FieldTooltipManager
     ' Deserializes the object and returns the tooltip manager
     Public Shared Function Load(ByVal File As String) As FieldTooltipManager
         Dim fsm As New FieldTooltipManager
+        Dim fs As FileStream = Nothing
         Try
 
-            Dim fs As New FileStream(File, FileMode.Open)
+            fs = New FileStream(File, FileMode.Open)
             Dim x As New XmlSerializer(GetType(FieldTooltipManager))
             fsm = CType(x.Deserialize(fs), FieldTooltipManager)  ' deserializes from the file and sets the return value.
             fs.Close()
 
         Catch ex As Exception
+            If System.IO.File.Exists(File) Then Throw
+        Finally
+            If Not fs Is Nothing Then
+                fs.Close()
+            End If
         End Try
 
         Return fsm
@@ -179,8 +196,9 @@ Public Class FieldTooltipManager
     ' Serializes the object and returns true or false
     Public Shared Function Save(ByVal Mgr As FieldTooltipManager, ByVal File As String) As Boolean
 
+        Dim fs As FileStream = Nothing
         Try
-            Dim fs As New FileStream(File, FileMode.Create)
+            fs = New FileStream(File, FileMode.Create)
             Dim x As New XmlSerializer(GetType(FieldTooltipManager))
             If Not fs Is Nothing Then
                 x.Serialize(fs, Mgr)
@@ -191,6 +209,10 @@ Public Class FieldTooltipManager
             End If
         Catch ex As Exception
             Return False
+        Finally
+            If Not fs Is Nothing Then
+                fs.Close()
+            End If
         End Try
     End Function
 
