@@ -77,10 +77,11 @@ Imports System.IO
         Dim oPref As New clsPreferences
 
         Try
-            Dim FileStream As New System.IO.FileStream(File, System.IO.FileMode.Open)
-            Dim Serializer As New System.Xml.Serialization.XmlSerializer(GetType(clsPreferences))
-            oPref = Serializer.Deserialize(FileStream)
-            FileStream.Close()
+            Using FileStream As New System.IO.FileStream(File, System.IO.FileMode.Open)
+                Dim Serializer As New System.Xml.Serialization.XmlSerializer(GetType(clsPreferences))
+                oPref = Serializer.Deserialize(FileStream)
+                FileStream.Close()
+            End Using
         Catch ex As Exception
         End Try
 
@@ -110,10 +111,11 @@ Imports System.IO
                 End If
 
                 If CurrentDBPrefs.DataFileLocation(Plugin.CurrentView) <> String.Empty Then
-                    Dim FileStream As New System.IO.FileStream(PrefFileLocation, System.IO.FileMode.Create)
-                    Dim Serializer As New System.Xml.Serialization.XmlSerializer(GetType(clsPreferences))
-                    Serializer.Serialize(FileStream, Pref)
-                    FileStream.Close()
+                    Using FileStream As New System.IO.FileStream(PrefFileLocation, System.IO.FileMode.Create)
+                        Dim Serializer As New System.Xml.Serialization.XmlSerializer(GetType(clsPreferences))
+                        Serializer.Serialize(FileStream, Pref)
+                        FileStream.Close()
+                    End Using
                     Return True
                 End If
             End If
