@@ -23,7 +23,8 @@ Partial Public Class frmPreferences
         ' Initialize the form
         InitializeComponent()
 
-        ' Give the window an icon
+        ' Give the window a title and an icon
+        Me.Text = FormTitle
         Me.Icon = FormIcon
         _LabelColl = LabelColl
         AddHandler btnOK.Click, AddressOf btnOK_Click
