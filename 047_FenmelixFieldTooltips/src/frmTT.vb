@@ -33,14 +33,15 @@ Public Class frmTT
         Me.Top = CInt(Key.GetValue("TTTop", 500))
         Me.Width = CInt(Key.GetValue("TTWidth", 220))
         Me.Height = CInt(Key.GetValue("TTHeight", 150))
+        Key.Close()
 
         If Not _FieldTooltip Is Nothing Then
+            txtTooltip.Text = _FieldTooltip.Text
             If _FieldTooltip.Text <> String.Empty Then
                 txtTooltip.Text = _FieldTooltip.Text.Replace(FieldTooltip.cEmpty, "")
             End If
         End If
 
-        txtTooltip.Text = _FieldTooltip.Text
         ' Nothing is selected and the caret goes to the end, so typing appends to the note.
         txtTooltip.SelectionLength = 0
         If txtTooltip.Text <> String.Empty Then
@@ -54,17 +55,20 @@ Public Class frmTT
     ''' </summary>
     Private Sub frmTT_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         ' Keep text in local copy
-        _FieldTooltip.TooltipText = txtTooltip.Text.Replace(vbCrLf, FieldTooltip.cPlaceHolderForReturn)
+        If Not _FieldTooltip Is Nothing Then
+            _FieldTooltip.TooltipText = txtTooltip.Text.Replace(vbCrLf, FieldTooltip.cPlaceHolderForReturn)
+        End If
 
         Key = Registry.CurrentUser.CreateSubKey(Plugin.cAppKey & "\Application")
         Key.SetValue("TTleft", Me.Left)
         Key.SetValue("TTTop", Me.Top)
         Key.SetValue("TTWidth", Me.Width)
         Key.SetValue("TTHeight", Me.Height)
+        Key.Close()
 
         ' Saves only when the text changed. An empty note is stored as the cEmpty marker. Save
         ' uses the preferences for CurrentView, which LaunchIt sets.
-        If _Label.Tooltip <> _FieldTooltip.Text Then
+        If Not _FieldTooltip Is Nothing AndAlso _Label.Tooltip <> _FieldTooltip.Text Then
             _Label.Tooltip = _FieldTooltip.Text
             If _Label.Tooltip = String.Empty Then
                 _Label.Tooltip = FieldTooltip.cEmpty
