@@ -54,7 +54,7 @@ Public Class ThreadScan
             ' end are skipped.
             If bCancel Then Exit Sub
             If Not RecordList Is Nothing Then
-                frm.DisplayFinalLookup(RecordList)
+                frm.Invoke(New Action(Of Object)(AddressOf frm.DisplayFinalLookup), RecordList)
             Else
                 MessageBox.Show("No records were found that meet the specified criteria!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
@@ -81,8 +81,8 @@ Public Class ThreadScan
                 ' 0..2, trimmed to 0..1.
                 If NIDS.GetUpperBound(0) > 0 Then
                     ReDim Preserve NIDS(NIDS.GetUpperBound(0) - 1)
-                    RecordList = Plugin.ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, NIDS)
-                    frm.DisplayFinalLookup(RecordList)
+                    RecordList = RecordsByID(NIDS)
+                    frm.Invoke(New Action(Of Object)(AddressOf frm.DisplayFinalLookup), RecordList)
                 Else
                     MessageBox.Show("No records were found that meet the specified criteria!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
@@ -114,13 +114,17 @@ Public Class ThreadScan
 
                 ' Drops the trailing empty slot.
                 ReDim Preserve NIDS(NIDS.GetUpperBound(0) - 1)
-                RecordList = Plugin.ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, NIDS)
-                frm.DisplayFinalLookup(RecordList)
+                RecordList = RecordsByID(NIDS)
+                frm.Invoke(New Action(Of Object)(AddressOf frm.DisplayFinalLookup), RecordList)
             Else
                 MessageBox.Show("No records were found that meet the specified criteria!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End If
 
+        frm.Invoke(New MethodInvoker(AddressOf ShowDone))
+    End Sub
+
+    Private Sub ShowDone()
         frm.Cursor = Cursors.Default
         frm.btnClose.Text = "Close"
         frm.btnClose.Visible = True
@@ -162,12 +166,11 @@ Public Class ThreadScan
                     End If
                 Next
 
-                ' Percentage of records done. 3 of 8 gives 37.5, which CInt rounds to 38.
-                frm.ProgressBar1.Value = CInt(100 * (i + 1) / nTotalRecordCount)
-                frm.lbMessage.Text = CStr(i + 1) & " records processed out of " & CStr(nTotalRecordCount)
-                frm.lbCount.Text = CStr(Count) & " phone numbers scanned"
-                ' Cancel is checked once per record, after its fields are scanned.
+                ' Cancel is checked once per record, after its fields are scanned, and before the
+                ' progress is shown on the window that Cancel closes.
                 If bCancel Then Return Nothing
+                ' Percentage of records done. 3 of 8 gives 37.5, which CInt rounds to 38.
+                frm.Invoke(New ShowProgressHandler(AddressOf ShowProgress), i, nTotalRecordCount)
             Next
         Else
             For i = 0 To nTotalRecordCount - 1    ' rows
@@ -196,10 +199,8 @@ Public Class ThreadScan
                     Values.Add(CurrentRecordList(i).ID)    ' gather record IDS
                 End If
 
-                frm.ProgressBar1.Value = CInt(100 * (i + 1) / nTotalRecordCount)
-                frm.lbMessage.Text = CStr(i + 1) & " records processed out of " & CStr(nTotalRecordCount)
-                frm.lbCount.Text = CStr(Count) & " phone numbers scanned"
                 If bCancel Then Return Nothing
+                frm.Invoke(New ShowProgressHandler(AddressOf ShowProgress), i, nTotalRecordCount)
             Next
         End If
 
@@ -224,6 +225,25 @@ Public Class ThreadScan
         Return Nothing
     End Function
 
+    Private Delegate Sub ShowProgressHandler(ByVal i As Integer, ByVal nTotalRecordCount As Integer)
+
+    Private Sub ShowProgress(ByVal i As Integer, ByVal nTotalRecordCount As Integer)
+        frm.ProgressBar1.Value = CInt(100 * (i + 1) / nTotalRecordCount)
+        frm.lbMessage.Text = CStr(i + 1) & " records processed out of " & CStr(nTotalRecordCount)
+        frm.lbCount.Text = CStr(Count) & " phone numbers scanned"
+    End Sub
+
+    Private Function RecordsByID(ByVal IDs() As Guid) As Object
+        Select Case _curTable
+            Case ACTExpo.ACTFunctions.TableType.COMPANY
+                Return Plugin.ACTAPPL.ActFramework.Companies.GetCompaniesByID(Nothing, IDs)
+            Case ACTExpo.ACTFunctions.TableType.GROUP
+                Return Plugin.ACTAPPL.ActFramework.Groups.GetGroupsByID(Nothing, IDs)
+            Case Else
+                Return Plugin.ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, IDs)
+        End Select
+    End Function
+
 #Region " Look Up functions"
 
     ''' <summary>
@@ -239,12 +259,11 @@ Public Class ThreadScan
         Dim bSorted As Boolean
 
         For i = 0 To Files.Count - 1
+            Last = 0
             Reader = New StreamReader(Files.Item(i).Fullname)
             ' Header line; the next ReadLine is the first entry.
             LastLine = Reader.ReadLine()
-            If LastLine.IndexOf(Plugin.UNSORTED) = -1 Then
-                bSorted = True
-            End If
+            bSorted = (LastLine.IndexOf(Plugin.UNSORTED) = -1)
             LastLine = Reader.ReadLine()
 
             If bSorted = True Then
