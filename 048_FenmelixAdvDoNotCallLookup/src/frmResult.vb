@@ -56,7 +56,7 @@ Public Class frmResult
                 Me.picBackground.BackColor = Color.Green
 
                 Me.picOK.Visible = True
-                Me.picNo.Visible = Me.Visible
+                Me.picNo.Visible = False
 
             Case True
                 Me.lblNumber.BackColor = Color.Red
