@@ -247,7 +247,7 @@ Public Class frmWizard
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LOOKUP(_curTable), CStr(CInt(enumApply)), Plugin.AppSettingsLocation)
         'Files
         For i = 0 To lstFiles.Items.Count - 1
-            ' Every listbox item must be a FileInfoExt, including items bound through DataSource.
+            ' Every listbox item must be a FileInfoExt.
             listFiles.Add(CType(lstFiles.Items.Item(i), FileInfoExt))
         Next
         ' This is the format frmWizard_Load splits: full names joined by SEPARATOR.
@@ -373,7 +373,10 @@ Public Class frmWizard
 
     Private Sub btnDefaultFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultFiles.Click
         ' This replaces the selected files with the defaults instead of adding to them.
-        Me.lstFiles.DataSource = GetDefaultFiles()
+        Dim DefaultFiles As List(Of ACTExpo.FileInfoExt) = GetDefaultFiles()
+        If DefaultFiles Is Nothing Then Exit Sub
+        Me.lstFiles.Items.Clear()
+        Me.lstFiles.Items.AddRange(DefaultFiles.ToArray())
     End Sub
 
     Private Sub btnDefaultFields_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultFields.Click
