@@ -18,6 +18,7 @@ Module modLogon
                 DBName = New FileInfoExt(Frm.ReturnedDB)
 
                 ' write to registry
+                If Not Key Is Nothing Then Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
 
                 Dim Index As Integer
@@ -40,6 +41,7 @@ Module modLogon
 
                 End If
 
+                Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(Index))
                 Key.SetValue(User, Crypto.EncryptString(Frm.ReturnedPassword))
                 Key.SetValue("TruePath", Frm.ReturnedDB)
@@ -56,17 +58,18 @@ Module modLogon
     Public Function GetDatabaseIndex(ByVal Path As String)
 
         Dim i As Integer
-        Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
-        Dim DBlist() As String = Key.GetValueNames
-        If Not DBlist Is Nothing Then
-            For i = 0 To DBlist.GetUpperBound(0)
-                ' The result is the value's position in GetValueNames order, not its name. The
-                ' comparison is exact, so the path must match character for character.
-                If Key.GetValue(DBlist(i)) = Path Then
-                    Return i
-                End If
-            Next
-        End If
+        Using DBsKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
+            Dim DBlist() As String = DBsKey.GetValueNames
+            If Not DBlist Is Nothing Then
+                For i = 0 To DBlist.GetUpperBound(0)
+                    ' The result is the value's position in GetValueNames order, not its name. The
+                    ' comparison is exact, so the path must match character for character.
+                    If DBsKey.GetValue(DBlist(i)) = Path Then
+                        Return i
+                    End If
+                Next
+            End If
+        End Using
 
         Return -1
 
@@ -74,11 +77,12 @@ Module modLogon
 
     Private Function GetNextIndex() As Integer
 
-        Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
-        Dim DBlist() As String = Key.GetValueNames
-        ' An empty key gives an upper bound of -1, so the first index is 0. With 3 values the next
-        ' index is 3.
-        Return DBlist.GetUpperBound(0) + 1
+        Using DBsKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
+            Dim DBlist() As String = DBsKey.GetValueNames
+            ' An empty key gives an upper bound of -1, so the first index is 0. With 3 values the next
+            ' index is 3.
+            Return DBlist.GetUpperBound(0) + 1
+        End Using
 
     End Function
 
