@@ -18,6 +18,7 @@ Public Class frmSyncOptions
     Handles MyBase.Load
         ' CreateSubKey opens the key, or creates it on first use. A missing value leaves the box
         ' empty.
+        If modStart.Key IsNot Nothing Then modStart.Key.Close()
         modStart.Key = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application")
         Me.txtMasterDB.Text = CStr(modStart.Key.GetValue(Plugin.sActualDBName))
     End Sub
@@ -27,6 +28,7 @@ Public Class frmSyncOptions
     ByVal e As System.EventArgs) _
     Handles btnOK.Click
         '-----Save the settings in the registry-----
+        If modStart.Key IsNot Nothing Then modStart.Key.Close()
         modStart.Key = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application")
         If Me.txtMasterDB.Text <> String.Empty Then
             ' Everything from the first dot onward is dropped, e.g. "ACT8demo.pad" becomes
