@@ -412,8 +412,8 @@ Partial Public Class NoteStore
           oprot.WriteListBegin(New TList(TType.String, Success.Count))
           For Each _iter61 As String In Success
               oprot.WriteString(_iter61)
-              oprot.WriteListEnd()
           Next
+          oprot.WriteListEnd()
           Call oprot.WriteFieldEnd()
         End If
       ElseIf __isset.userException Then
