@@ -126,16 +126,15 @@ Public Class ToggleButton
         Select Case Style
             Case StyleType.Horizontal 'The 2 rdio buttons are side by side
                 rbOn.Location = New Point(0, 0)
-                ' CInt rounds halves to the nearest even number. For a width of 41, each half is
-                ' 20, so the two buttons span 40 pixels. For a width of 43, each half is 22, so
-                ' rbOff starts at 22 and ends at 44.
-                rbOn.Size = New Size(CInt(Width / 2), Height)
-                rbOff.Location = New Point(CInt(Width / 2), 0)
-                rbOff.Size = New Size(CInt(Width / 2), Height)
+                ' rbOn takes the lower half of the width and rbOff takes the rest, so for an odd
+                ' width such as 43 the buttons are 21 and 22 pixels and span the whole control.
+                rbOn.Size = New Size(Width \ 2, Height)
+                rbOff.Location = New Point(Width \ 2, 0)
+                rbOff.Size = New Size(Width - Width \ 2, Height)
             Case StyleType.Vertical 'The 2 rdio buttons are above each other.
                 rbOn.Location = New Point(0, 0)
-                ' At the minimum height of 20, each button gets 10 pixels. An odd height follows
-                ' the same rounding as the horizontal case, for example 21 gives two halves of 10.
+                ' At the minimum height of 20, each button gets 10 pixels. An odd height
+                ' is rounded with CInt, for example 21 gives two halves of 10.
                 rbOn.Size = New Size(Width, CInt(Height / 2))
                 rbOff.Location = New Point(0, CInt(Height / 2))
                 rbOff.Size = New Size(Width, CInt(Height / 2))
@@ -150,7 +149,7 @@ Public Class ToggleButton
     ''' <remarks>This value can also be set at design time
     '''          in the property grid
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The back color of button1 when on."), _
     Category("Button1")> _
     Public Property Button1BackColorOn() As System.Drawing.Color
@@ -173,7 +172,7 @@ Public Class ToggleButton
     ''' <remarks>This value can also be set at design time
     '''          in the property grid
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The back color of button1 when off."), _
     Category("Button1")> _
     Public Property Button1BackColorOff() As System.Drawing.Color
@@ -191,7 +190,7 @@ Public Class ToggleButton
     ''' <value>A color</value>
     ''' <returns>The back color of button 2 when it's selected</returns>
     ''' <remarks>This value can also be set at design time</remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The back color of button2 when on."), _
     Category("Button2")> _
     Public Property Button2BackColorOn() As System.Drawing.Color
@@ -211,7 +210,7 @@ Public Class ToggleButton
     ''' <remarks>This value can also be set at design time
     '''          in the property grid
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The back color of button2 when off."), _
     Category("Button2")> _
     Public Property Button2BackColorOff() As System.Drawing.Color
@@ -306,7 +305,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          Applies to the main button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The forecolor used to display the text of button1 when on."), _
     Category("Button1")> _
     Public Property Button1ForeColorOn() As System.Drawing.Color
@@ -329,7 +328,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          Applies to the main button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The forecolor used to display the text of button1 when off."), _
     Category("Button1")> _
     Public Property Button1ForeColorOff() As System.Drawing.Color
@@ -350,7 +349,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          Applies to the second button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The forecolor used to display the text of button2 when on."), _
     Category("Button2")> _
     Public Property Button2ForeColorOn() As System.Drawing.Color
@@ -371,7 +370,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          Applies to the second button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The forecolor used to display the text of button2 when off."), _
     Category("Button2")> _
     Public Property Button2ForeColorOff() As System.Drawing.Color
@@ -456,9 +455,9 @@ Public Class ToggleButton
                     ' This placement uses the current size as it stands, without the minimum-size
                     ' clamp. It divides the space the same way as the Resize handler.
                     rbOn.Location = New Point(0, 0)
-                    rbOn.Size = New Size(CInt(Width / 2), Height)
-                    rbOff.Location = New Point(CInt(Width / 2), 0)
-                    rbOff.Size = New Size(CInt(Width / 2), Height)
+                    rbOn.Size = New Size(Width \ 2, Height)
+                    rbOff.Location = New Point(Width \ 2, 0)
+                    rbOff.Size = New Size(Width - Width \ 2, Height)
                 Case StyleType.Vertical 'The 2 rdio buttons are above each other.
                     rbOn.Location = New Point(0, 0)
                     rbOn.Size = New Size(Width, CInt(Height / 2))
