@@ -148,7 +148,7 @@ Public Class IDField : Inherits TextBox : Implements Act.Framework.ComponentMode
                 End Try
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -240,6 +240,7 @@ Public Class IDField : Inherits TextBox : Implements Act.Framework.ComponentMode
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         ' The menu is rebuilt on every right click, so the update item reflects the current
         ' authorization.
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New ContextMenu
         mnuSep = New MenuItem
         mnuUpdateLookup = New MenuItem
@@ -287,8 +288,9 @@ Public Class IDField : Inherits TextBox : Implements Act.Framework.ComponentMode
 
     Private Sub UpdateCurrentLookup(ByVal sender As Object, ByVal e As EventArgs)
         ' The batch dialog works on the table type of the view currently shown.
-        Dim dialog As New frmProgressBar(Me, mini.GetTableTypeFromView(Act.UI.ActApplication.Instance))
-        dialog.ShowDialog()
+        Using dialog As New frmProgressBar(Me, mini.GetTableTypeFromView(Act.UI.ActApplication.Instance))
+            dialog.ShowDialog()
+        End Using
     End Sub
 
     Private Sub OnlineHelp(ByVal sender As Object, ByVal e As EventArgs)
