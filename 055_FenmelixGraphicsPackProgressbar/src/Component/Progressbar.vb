@@ -99,6 +99,7 @@ Namespace Component
                         MessageBox.Show("Unable to connect with Fenmelix.ACTMonitoring.DLL!" & vbCrLf & vbCrLf & "Check that it is in the ACT! plugin folder!", ThisAddon.Name)
                     End Try
 
+                    RemoveHandler BarRightClick, AddressOf RightClick
                     AddHandler BarRightClick, AddressOf RightClick
                     ' Handlers on the previous manager are detached first, so repeated Connected
                     ' events do not stack handlers.
@@ -274,9 +275,9 @@ Namespace Component
 #End Region
 #Region "Changemonitor"
 
-    Dim eventInfo As System.Reflection.EventInfo
+    Shared eventInfo As System.Reflection.EventInfo
     Private info As System.Reflection.ConstructorInfo
-    Private targetObject As Object
+    Private Shared targetObject As Object
 
     ''' <summary>
     ''' Loads the monitoring library from the Plugins folder under the application directory. The
@@ -305,7 +306,6 @@ Namespace Component
         args(0) = "Advanced Layout Tools - Notifier"
 
         'creeren InstanceExample
-        Dim targetObject As Object
         targetObject = Activator.CreateInstance(MonitorType, args)
 
         'laden van event
@@ -342,7 +342,7 @@ Namespace Component
             ' run deze funtie per data control
 
             'If they select a regular field
-            If MyProgressbar.FieldDescriptor.Name = ac.FieldDescriptor.Name Then
+            If Not MyProgressbar.FieldDescriptor Is Nothing AndAlso MyProgressbar.FieldDescriptor.Name = ac.FieldDescriptor.Name Then
                 MyProgressbar.SetBarValue(ac.Value)
             ElseIf Not MyProgressbar.MaximumValueFieldDescriptor Is Nothing Then
                 If MyProgressbar.MaximumValueFieldDescriptor.Name = ac.FieldDescriptor.Name Then
@@ -394,12 +394,16 @@ Namespace Component
     End Property
 
     ''' <summary>
-    ''' Removes the monitor hook when the control is disposed. Any failure is ignored.
+    ''' Takes the bar out of the list; the last bar to go removes the monitor hook, which the next
+    ''' bar connected makes again. Any failure is ignored.
     ''' </summary>
     Private Sub Notifier_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        ProgressBars.Remove(Me)
+        If ProgressBars.Count > 0 OrElse d Is Nothing Then Exit Sub
         ' delete changemonitor hook
         Try
             eventInfo.RemoveEventHandler(targetObject, d)
+            d = Nothing
         Catch
 
 
