@@ -80,9 +80,7 @@ Public Class frmInterface
         If chkMyRecord.Checked Then
             iniSettings.SetKeyValue("Settings", "SkipMyRecord", "1")
         Else
-            If (rbLocationDoNotUpdate.Checked = True) Then
-                iniSettings.SetKeyValue("Settings", "SkipMyRecord", "0")
-            End If
+            iniSettings.SetKeyValue("Settings", "SkipMyRecord", "0")
         End If
 
         iniSettings.SetKeyValue("Settings", "DetailsBehavior", CStr(DetailsBehavior))
