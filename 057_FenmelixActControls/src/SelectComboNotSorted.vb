@@ -333,7 +333,7 @@ Public Class SelectComboNotSorted
         iIndex = Me.lstTarget.SelectedIndex
 
         ' save selected member
-        lstTarget.Items.Remove(oItem)
+        lstTarget.Items.RemoveAt(iIndex)
         ' Down is only enabled when the item is not last, so iIndex + 1 is at most the shrunken
         ' count. With 3 items at index 1, removal leaves 2 and the insert at 2 appends.
         lstTarget.Items.Insert(iIndex + 1, oItem)
@@ -350,7 +350,7 @@ Public Class SelectComboNotSorted
         iIndex = Me.lstTarget.SelectedIndex
 
         ' save selected member
-        lstTarget.Items.Remove(oItem)
+        lstTarget.Items.RemoveAt(iIndex)
         ' Up is only enabled when iIndex is above 0, so iIndex - 1 is never negative.
         lstTarget.Items.Insert(iIndex - 1, oItem)
         lstTarget.SelectedIndex = iIndex - 1
