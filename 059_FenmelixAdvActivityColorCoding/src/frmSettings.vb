@@ -122,17 +122,18 @@ Public Class frmSettings
             If dicColors.ContainsKey(lvi.Text) Then
                 If dicColors(lvi.Text).ToArgb <> lvi.ForeColor.ToArgb Then Return True
             Else
-                If lvi.ForeColor = System.Drawing.Color.Black Then Return True
+                If lvi.ForeColor.ToArgb <> System.Drawing.Color.Black.ToArgb Then Return True
             End If
         Next
         Return False
     End Function
     Private Sub SaveColors()
-        ' Add throws if two items share the same text, such as two users with one display name.
+        ' Items that share the same text, such as two users with one display name, keep the last
+        ' color listed.
         dicColors.Clear()
 
         For Each lvi As ListViewItem In ListView1.Items
-            dicColors.Add(lvi.Text, lvi.ForeColor)
+            dicColors(lvi.Text) = lvi.ForeColor
         Next
 
         ' The section is cleared before rewriting, so inactive activity types, Browse-role users
