@@ -515,6 +515,7 @@ Public Class NotifierControl
                                     img = Image.FromStream(fs)
 
                                 Catch ex As Exception
+                                    If Not fs Is Nothing Then fs.Close()
 
                                 End Try
                             End If
@@ -530,6 +531,7 @@ Public Class NotifierControl
                                     img = Image.FromStream(fs)
 
                                 Catch ex As Exception
+                                    If Not fs Is Nothing Then fs.Close()
 
                                 End Try
                             End If
@@ -546,6 +548,7 @@ Public Class NotifierControl
                                     img = Image.FromStream(fs)
 
                                 Catch ex As Exception
+                                    If Not fs Is Nothing Then fs.Close()
 
                                 End Try
                             End If
@@ -562,13 +565,42 @@ Public Class NotifierControl
                                     img = Image.FromStream(fs)
 
                                 Catch ex As Exception
-
+                                    If Not fs Is Nothing Then fs.Close()
                                 End Try
                             End If
                         End If
+
+                    Case 4
+                        img = LoadCustomImage(Me.CustomImageCondition4)
+                    Case 5
+                        img = LoadCustomImage(Me.CustomImageCondition5)
+                    Case 6
+                        img = LoadCustomImage(Me.CustomImageCondition6)
+                    Case 7
+                        img = LoadCustomImage(Me.CustomImageCondition7)
+                    Case 8
+                        img = LoadCustomImage(Me.CustomImageCondition8)
+                    Case 9
+                        img = LoadCustomImage(Me.CustomImageCondition9)
+                    Case 10
+                        img = LoadCustomImage(Me.CustomImageCondition10)
                 End Select
         End Select
 
+        Return img
+    End Function
+
+    Private Function LoadCustomImage(ByVal Path As String) As Image
+        Dim img As Image = Nothing
+        If Path <> "" AndAlso New IO.FileInfo(Path).Exists Then
+            Dim fs As System.IO.FileStream = Nothing
+            Try
+                fs = New System.IO.FileStream(Path, IO.FileMode.Open, IO.FileAccess.Read)
+                img = Image.FromStream(fs)
+            Catch ex As Exception
+                If Not fs Is Nothing Then fs.Close()
+            End Try
+        End If
         Return img
     End Function
 
