@@ -43,8 +43,8 @@ Module AppSettings
                                                                                                                                                    New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("SalesColumn4", "0"), _
                                                                                                                                                    New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("SalesColumn5", "0")}
 
-    Friend PRODUCTS_WINDOW_WITH As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("SalesWindowWidth", "750")
-    Friend PRODUCTS_WINDOW_HEIGHT As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("SalesWindowHeight", "313")
+    Friend PRODUCTS_WINDOW_WITH As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("ProductsWindowWidth", "750")
+    Friend PRODUCTS_WINDOW_HEIGHT As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("ProductsWindowHeight", "313")
     ''' <summary>
     ''' There are five entries, keyed ProductsColumn0 to ProductsColumn4, and the index equals the
     ''' key suffix.
