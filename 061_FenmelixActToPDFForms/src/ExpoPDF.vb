@@ -40,9 +40,17 @@ Public Class ExpoPDF
             Return _settings
         End Get
         Set(ByVal value As Settings)
-            ' The lists are only appended to. Assigning Settings again adds the same fields a
-            ' second time.
+            ' The lists are cleared and then filled again from the new settings.
             _settings = value
+
+            Me.ContactMergeFields.Clear()
+            Me.CompanyMergeFields.Clear()
+            Me.GroupMergeFields.Clear()
+            Me.OpportunityMergeFields.Clear()
+            Me.ProductMergeFields.Clear()
+            Me.VariablePlaceholders.Clear()
+            Me.MyContactMergeFields.Clear()
+            Me.MyCompanyMergeFields.Clear()
 
             'When we load the settings, we need to refresh the fields
             ParseMergeFieldList()
