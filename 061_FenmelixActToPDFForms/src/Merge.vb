@@ -179,8 +179,10 @@ Public Class Merge
                 pdf_copy = New ExpoPDF(fi_copy.FullName, pdf.Settings.FilePath)
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+
+        If pdf_copy Is Nothing Then Return False
 
         For Each field As MergeField In pdf_copy.Settings.FieldDictionary.Fields
             ' Fields that have no entry in the data dictionary keep whatever the template
@@ -579,7 +581,7 @@ Public Class Merge
         If groups.Count = 1 Then
             returnedGroup = groups(0)
         ElseIf groups.Count > 1 Then
-            Dim selectRecordForm = New frmRecords(groups, ACTFunctions.TableType.Company, ACTFunctions.TableType.Opportunity)
+            Dim selectRecordForm = New frmRecords(groups, ACTFunctions.TableType.Group, ACTFunctions.TableType.Contact)
 
             If selectRecordForm.ShowDialog() = DialogResult.OK Then
                 returnedGroup = selectRecordForm.ReturnedRecord
@@ -603,7 +605,7 @@ Public Class Merge
         If groups.Count = 1 Then
             returnedGroup = groups(0)
         ElseIf groups.Count > 1 Then
-            Dim selectRecordForm = New frmRecords(groups, ACTFunctions.TableType.Company, ACTFunctions.TableType.Opportunity)
+            Dim selectRecordForm = New frmRecords(groups, ACTFunctions.TableType.Group, ACTFunctions.TableType.Opportunity)
 
             If selectRecordForm.ShowDialog() = DialogResult.OK Then
                 returnedGroup = selectRecordForm.ReturnedRecord
@@ -836,9 +838,11 @@ Public Class Merge
 
                 Case Framework.Database.FieldDataType.ImageData
                     Dim OleImage As Bitmap = CType(field, PropertyDescriptor).GetValue(Record)
-                    Dim tempFile As String = Fenmelix.ACTExpo.Windows.Windows.GetTempFileName(".bmp")
-                    OleImage.Save(tempFile)
-                    returnValue = "file://" & tempFile
+                    If OleImage IsNot Nothing Then
+                        Dim tempFile As String = Fenmelix.ACTExpo.Windows.Windows.GetTempFileName(".bmp")
+                        OleImage.Save(tempFile)
+                        returnValue = "file://" & tempFile
+                    End If
 
                 Case Else
                     returnValue = CType(field, PropertyDescriptor).GetValue(Record)
