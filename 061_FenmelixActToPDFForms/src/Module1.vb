@@ -151,13 +151,15 @@ Module Module1
                                 If value IsNot Nothing Then
                                     If TypeOf (value) Is Byte() Then
                                         Dim bytes As Byte() = CType(value, Byte())
-                                        Dim ms As New MemoryStream(bytes, False)
-                                        Dim bmp = CType(Image.FromStream(ms), Bitmap)
+                                        Using ms As New MemoryStream(bytes, False)
+                                            Using bmp = CType(Image.FromStream(ms), Bitmap)
 
-                                        Dim tempFile = CStr(Fenmelix.ACTExpo.Windows.Windows.GetTempFileName(".bmp"))
-                                        bmp.Save(tempFile)
+                                                Dim tempFile = CStr(Fenmelix.ACTExpo.Windows.Windows.GetTempFileName(".bmp"))
+                                                bmp.Save(tempFile)
 
-                                        merge.dictionaryMergeField_Data.Add(ph, "file://" & tempFile)
+                                                merge.dictionaryMergeField_Data.Add(ph, "file://" & tempFile)
+                                            End Using
+                                        End Using
                                     Else
                                         merge.dictionaryMergeField_Data.Add(ph, value)
                                     End If
