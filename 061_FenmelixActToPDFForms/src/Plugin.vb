@@ -118,6 +118,7 @@ Class Plugin
     If Not ThisAddon.Registration.HasUserClearedAccess() Then Return
     Dim frmMain As New frmMain
     frmMain.ShowDialog()
+    frmMain.Dispose()
   End Sub
 
   ''' <summary>
