@@ -126,7 +126,7 @@ Public Class frmCustomRecords
                 Me.aList = SubEntityManager.GetCustomSubEntities(_merge.Contact)
 
         End Select
-        PopulateListview()
+        If Me.aList IsNot Nothing Then PopulateListview()
 
     End Sub
 
@@ -276,11 +276,13 @@ Public Class frmCustomRecords
                             End If
                             If Not val Is Nothing Then
                                 If TypeOf val Is Byte() Then
-                                    Dim ms As MemoryStream = New MemoryStream(val, False)
-                                    Dim issue As Bitmap = Bitmap.FromStream(ms)
-                                    Dim fileName As String = ACTExpo.Windows.Windows.GetTempFileName(".bmp")
-                                    issue.Save(fileName)
-                                    merge.dictionaryMergeField_Data.Add(MF, "file://" + fileName)
+                                    Using ms As MemoryStream = New MemoryStream(val, False)
+                                        Using issue As Bitmap = Bitmap.FromStream(ms)
+                                            Dim fileName As String = ACTExpo.Windows.Windows.GetTempFileName(".bmp")
+                                            issue.Save(fileName)
+                                            merge.dictionaryMergeField_Data.Add(MF, "file://" + fileName)
+                                        End Using
+                                    End Using
                                 Else
                                     merge.dictionaryMergeField_Data.Add(MF, val)
                                 End If
@@ -300,12 +302,13 @@ Public Class frmCustomRecords
 
     Private Sub mnuChangeColumns_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeColumns.Click
 
-        Dim frm As New frmCustomFieldTitles(Me._ct)
+        Using frm As New frmCustomFieldTitles(Me._ct)
 
-        ' Titles and rows are rebuilt only when the field dialog returns OK.
-        If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Me.LoadColumnTitles()
-        End If
+            ' Titles and rows are rebuilt only when the field dialog returns OK.
+            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Me.LoadColumnTitles()
+            End If
+        End Using
 
     End Sub
 
