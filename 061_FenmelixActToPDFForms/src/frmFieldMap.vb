@@ -153,12 +153,17 @@ Public Class frmFieldMap
         Try
             pdfDoc.Save(_documentPath)
         Catch ex As Exception
-            ' Only the file-in-use error stops here, and any other save error goes on to the open
-            ' step.
+            ' The file-in-use error gets its own message, any other save error is shown as is, and
+            ' both stop before the open step.
             If ex.Message.StartsWith("The process cannot access the file") Then
                 MessageBox.Show("Looks like the file is already open. Please close it and try again!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
+            Else
+                MessageBox.Show(ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End If
+        Finally
+            pdfDoc.Close(True)
         End Try
 
         ' Open the file

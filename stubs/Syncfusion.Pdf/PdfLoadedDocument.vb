@@ -26,5 +26,10 @@ Namespace Syncfusion.Pdf.Parsing
         Public Sub Save(ByVal file As String)
             Document.Save(file)
         End Sub
+
+        ''' <summary>Lets go of the file read.</summary>
+        Public Sub Close(ByVal completely As Boolean)
+            Document.Dispose()
+        End Sub
     End Class
 End Namespace
