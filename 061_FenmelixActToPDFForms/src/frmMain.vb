@@ -294,7 +294,14 @@ Public Class frmMain
 
     Private Sub SetNewSelectedTemplate(template As String)
         ' This replaces the loaded PDF and reselects its default AutoNumber in the list.
-        currentExpoPDF = New ExpoPDF(template)
+        Try
+            currentExpoPDF = New ExpoPDF(template)
+        Catch ex As Exception
+            currentExpoPDF = Nothing
+            errorMessageLoadingSelectedPDFAtStartup = ex.Message
+            Me.ActivateFileMenuItems()
+            Exit Sub
+        End Try
         Populate_AutoNumberList(Me.cboAutoNumber, currentExpoPDF.Settings.SavedSettings.DefaultAutoNumber)
         Me.ActivateFileMenuItems()
     End Sub
@@ -327,14 +334,18 @@ Public Class frmMain
 
         'Save file
         Dim f As New FileInfo(Me.currentExpoPDF.FilePath)
-        Dim nFilename As String = f.FullName.Replace(f.Extension, String.Format("_fieldnames{0}", f.Extension))
+        Dim nFilename As String = Path.Combine(f.DirectoryName, Path.GetFileNameWithoutExtension(f.Name) & String.Format("_fieldnames{0}", f.Extension))
         Try
             doc.Save(nFilename)
         Catch ex As Exception
             If ex.Message.StartsWith("The process cannot access the file") Then
                 MessageBox.Show("Looks like the file is already open. Please close it and try again!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Exit Sub
+            Else
+                MessageBox.Show(ex.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
+            Exit Sub
+        Finally
+            doc.Close(True)
         End Try
 
         Try
