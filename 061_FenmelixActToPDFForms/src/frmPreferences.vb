@@ -67,6 +67,8 @@ Public Class frmPreferences
                 'delete registry setting in current user - Can't use SetSetting cause settings are gathered by GetSettingFromAllSettings
                 Me.newAppSettingsLocation = ApplicationSettings.Location.AllUsers
                 Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DEFAULTFORM_FOLDER, ApplicationSettings.Location.CurrentUser)
+                Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.FORCE_CURRENCY, ApplicationSettings.Location.CurrentUser)
+                Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.FREQUENT_DOCUMENTS, ApplicationSettings.Location.CurrentUser)
             End If
         Else
             Me.newAppSettingsLocation = ApplicationSettings.Location.CurrentUser
@@ -89,7 +91,7 @@ Public Class frmPreferences
         ' The shared location changes only after the folder write has succeeded.
         Plugin.AppSettingsLocation = Me.newAppSettingsLocation
         'Dans tous les cas enregistrer où sont enregistre les paramètres
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.SETTINGS_ALLUSERS, Me.chkAllUsers.Checked, ApplicationSettings.Location.CurrentUser)
+        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.SETTINGS_ALLUSERS, Me.newAppSettingsLocation = ApplicationSettings.Location.AllUsers, ApplicationSettings.Location.CurrentUser)
 
         ' Setting DialogResult closes the modal dialog. The early returns above leave it open.
         Me.DialogResult = DialogResult.OK
