@@ -271,6 +271,7 @@ Public Class Groupbox
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         ' The menu and its items are rebuilt on every right-click.
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New ContextMenu
 
         mnuSep = New MenuItem
@@ -292,7 +293,7 @@ Public Class Groupbox
         AddHandler mnuOnlineHelp.Click, AddressOf OnlineHelp
         AddHandler mnuAbout.Click, AddressOf Register
 
-        ContextMenu1.Show(Me, New Point(e.X, e.Y))
+        ContextMenu1.Show(DirectCast(sender, Control), New Point(e.X, e.Y))
 
     End Sub
 
