@@ -138,6 +138,7 @@ Public Module Module1
                 Next
             End If
 
+            sw.Close()
         End If
 
     End Sub
@@ -151,7 +152,7 @@ Public Module Module1
             For i = 0 To fields.GetUpperBound(0)
                 'strip out line feeds
                 Dim key As String = fields(i).DisplayName.Replace(vbCrLf, "")
-                If Not dct.ContainsKey(fields(i).DisplayName) Then
+                If Not dct.ContainsKey(key) Then
                     dct.Add(key, fields(i).Name)
                 End If
             Next
@@ -226,11 +227,13 @@ Public Module Module1
                                     ' Byte arrays are treated as images, saved as a temporary
                                     ' bitmap, and referenced by a file URI.
                                     If TypeOf val Is Byte() Then
-                                        Dim m As New MemoryStream(CType(val, Byte()), False)
-                                        Dim imageFromStream As Bitmap = System.Drawing.Image.FromStream(m)
-                                        Dim tmpImgLocation = CStr(Fenmelix.ACTExpo.Windows.Windows.GetTempFileName(".bmp"))
-                                        imageFromStream.Save(tmpImgLocation)
-                                        merge.dictionaryPlaceholdersData.Add(ph, "file://" & tmpImgLocation)
+                                        Using m As New MemoryStream(CType(val, Byte()), False)
+                                            Using imageFromStream As Bitmap = System.Drawing.Image.FromStream(m)
+                                                Dim tmpImgLocation = CStr(Fenmelix.ACTExpo.Windows.Windows.GetTempFileName(".bmp"))
+                                                imageFromStream.Save(tmpImgLocation)
+                                                merge.dictionaryPlaceholdersData.Add(ph, "file://" & tmpImgLocation)
+                                            End Using
+                                        End Using
                                     Else
                                         merge.dictionaryPlaceholdersData.Add(ph, val)
                                     End If
