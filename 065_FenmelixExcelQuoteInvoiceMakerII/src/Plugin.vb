@@ -78,8 +78,8 @@ Friend Class Plugin
     End Sub
 
     Private Sub ACTAPP_AfterLogon(ByVal Sender As Object, ByVal e As EventArgs)
-        ' Any exception stops the remaining setup without a message, and every member assigned
-        ' after the failing step stays unset.
+        ' Any exception stops the remaining setup and is shown to the user, and every member
+        ' assigned after the failing step stays unset.
         Try
             ThisAddon.Registration.InitializationAfterLogon()
             ' The resource name is the assembly's simple name plus ".Icon.ico". A FullName of
@@ -118,7 +118,6 @@ Friend Class Plugin
             AddHandler ACTAPPL.UIClosing, AddressOf ACTAPP_UIClosing
             AddHandler ACTAPPL.OnActivePanelChange, AddressOf ACTAPP_ActivePanelChanged
             Log = New TraceLog(ACTAPPL, ThisAddon, "Trace.Log", True)
-            InitializeIconsAndRightClickMenus()
             Productfields = ProductFieldsManager.AllFieldsByDisplayName(ACTAPPL)
             Dim fiSpecial As New FileInfo(Path.Combine(ThisAddon.DataFolder, "DBSpecific.txt"))
             ' The marker file switches the template folder to a per-database setting. For a
@@ -128,6 +127,7 @@ Friend Class Plugin
             If IsTemplateFolderDatabaseSpecific Then
                 AppSettings.TEMPLATE_FOLDER = New StringSetting(String.Format("DefaultTemplateLocation_{0}", ACTFunctions.GetCoreDatabaseName(ACTAPPL)), Path.Combine(ThisAddon.DataFolder, "Templates"))
             End If
+            InitializeIconsAndRightClickMenus()
             ' This must run after the override above so the template settings file is read from
             ' the database-specific folder when one applies.
             TemplateSettingsFile = New OldIniFile(Path.Combine( _
@@ -135,7 +135,8 @@ Friend Class Plugin
             TEMPLATESETTINGS_FILE))
             Dim fi As New FileInfo(Path.Combine(ThisAddon.DataFolder(), "jetequip.txt"))
             SpecialVersionForJetequip = fi.Exists
-        Catch
+        Catch ex As Exception
+            GlobalError.ShowError(ThisAddon, ex)
         End Try
     End Sub
 
@@ -155,6 +156,7 @@ Friend Class Plugin
         RemoveHandler ACTAPPL.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
         RemoveHandler ACTAPPL.ViewLoaded, AddressOf ACTAPP_ViewLoaded
         RemoveHandler ACTAPPL.UIClosing, AddressOf ACTAPP_UIClosing
+        RemoveHandler ACTAPPL.OnActivePanelChange, AddressOf ACTAPP_ActivePanelChanged
         ThisAddon.Registration.ResetUser()
     End Sub
 
