@@ -66,8 +66,8 @@ Public Class ReturnedData
         ' The string must split into at least eight parts, or the reads at indexes 0 to 7 below
         ' throw.
         Dim aPartsToConvert() As String = Split(stringValue, "^")
-        vReturnedData.ReturnType = CType(aPartsToConvert(0), ReturnedData.TypeOfReturn)
-        vReturnedData.MainSourceRecordType = CType(aPartsToConvert(1), ReturnedData.TypeOfMainSourceRecord)
+        vReturnedData.ReturnType = CType([Enum].Parse(GetType(ReturnedData.TypeOfReturn), aPartsToConvert(0)), ReturnedData.TypeOfReturn)
+        vReturnedData.MainSourceRecordType = CType([Enum].Parse(GetType(ReturnedData.TypeOfMainSourceRecord), aPartsToConvert(1)), ReturnedData.TypeOfMainSourceRecord)
         vReturnedData.MainRecordID = aPartsToConvert(2)
 
         '   If the main record ID is not found then use the current record.  
