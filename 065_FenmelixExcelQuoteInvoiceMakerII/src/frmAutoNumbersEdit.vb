@@ -188,6 +188,13 @@ Class frmAutoNumbersEdit
         If Not cboTargetField.SelectedItem Is Nothing AndAlso TypeOf cboTargetField.SelectedItem Is DBFieldDescriptor Then
             oTmp.TargetContactField = CType(cboTargetField.SelectedItem, DBFieldDescriptor).Name
         End If
+        If rbIncrementBy1.Checked Then
+            oTmp.Increment = 1
+        ElseIf rbIncrementRandom.Checked Then
+            oTmp.Increment = 0
+        Else
+            oTmp.Increment = Convert.ToInt32(udIncrement.Value)
+        End If
         Return oTmp
     End Function
 
