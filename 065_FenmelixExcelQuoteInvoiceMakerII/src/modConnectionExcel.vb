@@ -622,7 +622,11 @@ Module modConnectionExcel
                     Dim ids As New List(Of Guid)
 
                     For Each id As String In oppIDs
-                        ids.Add(New Guid(id))
+                        Try
+                            ids.Add(New Guid(id))
+                        Catch ex As Exception
+                            Log.Write(String.Format("Invalid opportunity ID skipped: {0}", id))
+                        End Try
                     Next
 
                     Dim opportunities As Act.Framework.Opportunities.OpportunityList = ACTAPPL.ActFramework.Opportunities.GetOpportunitiesByID(Nothing, ids.ToArray)
