@@ -295,8 +295,9 @@ Public Class DetailsView
             For i = 0 To Types.GetUpperBound(0)
                 Lists(i) = GetList(Types(i))
             Next
+            If Types.GetUpperBound(0) > 0 Then Lists(0) = If(Lists(0) Is Nothing, New List(Of FieldControl), New List(Of FieldControl)(Lists(0)))
             For i = 1 To Types.GetUpperBound(0)
-                ' Later lists are appended in place into the first kind's list, which is the one
+                ' Later lists are appended into a copy of the first kind's list, which is the one
                 ' returned. Kinds yielding Nothing are skipped.
                 If Not Lists(i) Is Nothing Then Lists(0).AddRange(Lists(i))
             Next
