@@ -12,7 +12,7 @@ Public Class Export
 	''' <summary>
 	''' Returns True only when failedCount is zero at the end, and failedCount is never reset
 	''' here, so a caller passing a nonzero count always gets False. An activity whose notebook
-	''' cannot be created is skipped without being counted.
+	''' cannot be created is skipped and counted as failed.
 	''' </summary>
 	Friend Shared Function ExportActivities(activityList As List(Of Activities.Activity), ByRef failedCount As Integer) As Boolean
 		Dim listNotebooks As List(Of Notebook) = Plugin.NoteStore.listNotebooks(Plugin.AuthToken)
@@ -35,6 +35,8 @@ Public Class Export
 					listNotebooks.Add(destinationNotebook)
 				Catch ex As Exception
 					' Unable to create destination notebook
+					failedCount += 1
+					Plugin.Log.Write("Unable to create notebook " & notebookName & ". Cause: " & ex.Message)
 				End Try
 			End If
 			If destinationNotebook IsNot Nothing Then
@@ -103,15 +105,18 @@ Public Class Export
 	''' </summary>
 	Friend Shared Function ExistsDuplicateNote(title As String, notebook As Notebook, ByRef existingNote As Note) As Boolean
 		Dim nbFilter As New NoteFilter()
-		nbFilter.Words = String.Format("intitle:{0}", title)
+		nbFilter.Words = String.Format("intitle:""{0}""", title)
 		nbFilter.NotebookGuid = notebook.Guid
 		Dim spec As New NotesMetadataResultSpec()
+		spec.IncludeTitle = True
 		Dim notesMetadataResult As NotesMetadataList = Plugin.NoteStore.findNotesMetadata(Plugin.AuthToken, nbFilter, 0, 200, spec)
-		If notesMetadataResult.Notes.Count > 0 Then
-			' The first match of the title search is used, and its title is not compared
-			' exactly with the given one.
-			existingNote = Plugin.NoteStore.getNote(Plugin.AuthToken, notesMetadataResult.Notes(0).Guid, True, True, True, True)
-		End If
+		' The first match of the title search whose title equals the given one exactly is used.
+		For Each metadata As NoteMetadata In notesMetadataResult.Notes
+			If String.Equals(metadata.Title, title) Then
+				existingNote = Plugin.NoteStore.getNote(Plugin.AuthToken, metadata.Guid, True, True, True, True)
+				Exit For
+			End If
+		Next
 		Return Not (existingNote Is Nothing)
 	End Function
 
@@ -187,12 +192,12 @@ Public Class Export
 
 #Region "Common methods"
 	Friend Shared Sub CreateNoteContent(ByRef note As Note, content As String)
-		' Ampersands are escaped after the line breaks are inserted, which is harmless because
-		' "<br />" contains none. Only LF becomes a break, so a CR is kept. If content is
+		' Ampersands and angle brackets are escaped before the line breaks are inserted, so
+		' "<br />" stays markup. Only LF becomes a break, so a CR is kept. If content is
 		' empty, Content is left unchanged.
 		If content <> String.Empty Then
-			' Convert new lines and encode '&' for Evernote
-			note.Content = "<?xml version=""1.0"" encoding=""UTF-8""?><!DOCTYPE en-note SYSTEM ""http://xml.evernote.com/pub/enml2.dtd""><en-note>" & content.Replace(vbLf, "<br />").Replace("&", "&amp;") & "</en-note>"
+			' Convert new lines and encode '&', '<' and '>' for Evernote
+			note.Content = "<?xml version=""1.0"" encoding=""UTF-8""?><!DOCTYPE en-note SYSTEM ""http://xml.evernote.com/pub/enml2.dtd""><en-note>" & content.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;").Replace(vbLf, "<br />") & "</en-note>"
 		End If
 	End Sub
 
@@ -218,7 +223,7 @@ Public Class Export
 		' On calcule la longueur du texte, puis pour chaque lettre en partant de la fin du texte
 		' on continue jusqu'à trouver le premier caractère utile. Puis ensuite on concatène le texte
 		' utile avec deux Vbcrlf.
-		Dim usefullTextEndPos As Integer
+		Dim usefullTextEndPos As Integer = -1
 		' Trailing CR and LF are dropped before exactly two CRLFs are added. For example,
 		' "abc" & vbCrLf gives "abc" & vbCrLf & vbCrLf.
 		For i As Integer = text.Length - 1 To 0 Step -1

@@ -2,7 +2,8 @@
 ' add-ons make (notebooks, notes with their content, tags and resources, searches, create, update,
 ' delete, expunge a notebook) on what it has been sent, kept in memory. A search's words are those the
 ' add-ons write: plain words (in the title or the text), "intitle:", "tag:", and "any:" before them for
-' one match instead of all. The calls no add-on makes are not offered.
+' one match instead of all; words in double quotes count as one. The calls no add-on makes are not
+' offered.
 Imports System.Text.RegularExpressions
 Imports Fenmelix.EvernoteConnect.Thrift
 Imports Fenmelix.EvernoteConnect.Thrift.Protocol
@@ -186,7 +187,7 @@ Namespace EvernoteServices
         ''' <summary>The active notes the filter finds, in its order.</summary>
         Public Function Search(ByVal filter As NoteFilter) As List(Of Note)
             Dim found = Notes.Where(Function(n) n.Active AndAlso (filter.NotebookGuid Is Nothing OrElse n.NotebookGuid = filter.NotebookGuid))
-            Dim terms = If(filter.Words, "").Split({" "c}, StringSplitOptions.RemoveEmptyEntries).ToList()
+            Dim terms = Regex.Matches(If(filter.Words, ""), "[^\s""]*""[^""]*""?|\S+").Cast(Of Match)().Select(Function(m) m.Value.Replace("""", "")).ToList()
             Dim any = terms.Count > 0 AndAlso terms(0) = "any:"
             If any Then terms.RemoveAt(0)
             If terms.Count > 0 Then found = found.Where(Function(n) If(any, terms.Any(Function(t) Matches(n, t)), terms.All(Function(t) Matches(n, t))))
