@@ -87,9 +87,8 @@ Public Class ImportedNote
         If note.Resources IsNot Nothing AndAlso note.Resources.Count > 0 Then
             For Each res As Fenmelix.EvernoteConnect.Evernote.EDAM.Type.Resource In note.Resources
                 Dim fl As New ImportedFile(res)
-                ' A resource with no attributes is also sent to ParseRecordIdentifierFile instead
-                ' of Files.
-                If res.Attributes IsNot Nothing AndAlso _
+                ' A resource with no attributes is listed in Files like any other attachment.
+                If res.Attributes Is Nothing OrElse _
                    res.Attributes.FileName <> RecordIdentifierFileName Then
                     Me.Files.Add(fl)
                 Else
@@ -206,7 +205,9 @@ Public Class ImportedNote
     End Function
 
     Private Sub ParseRecordIdentifierFile(ByVal file As ImportedFile)
-        Dim js As String = System.Text.Encoding.UTF8.GetString(file.GetContent)
+        Dim content As Byte() = file.GetContent
+        If content Is Nothing Then Return
+        Dim js As String = System.Text.Encoding.UTF8.GetString(content)
 
         Dim ser As JavaScriptSerializer = New JavaScriptSerializer
 
@@ -262,10 +263,12 @@ Public Class ImportedNote
             If Me.DatabaseName.ToLower = ACTFunctions.GetCoreDatabaseName(Plugin.ACTAPPL).ToLower Then Return True
             ' Also matches the master database name that frmSyncOptions stored for the current
             ' database, compared case-insensitively.
-            Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\" & "Application")
+            Using rk As RegistryKey = Registry.CurrentUser.OpenSubKey(Plugin.ThisAddon.RegistryKey & "\" & "Application")
+                If rk Is Nothing Then Return False
 
-            Dim origDBName As String = CStr(rk.GetValue(ACTFunctions.GetCoreDatabaseName(Plugin.ACTAPPL)))
-            Return origDBName IsNot Nothing AndAlso Me.DatabaseName.ToLower = origDBName.ToLower
+                Dim origDBName As String = CStr(rk.GetValue(ACTFunctions.GetCoreDatabaseName(Plugin.ACTAPPL)))
+                Return origDBName IsNot Nothing AndAlso Me.DatabaseName.ToLower = origDBName.ToLower
+            End Using
         End Get
     End Property
 

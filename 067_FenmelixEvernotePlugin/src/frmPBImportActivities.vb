@@ -107,7 +107,8 @@ Public Class frmPBImportActivities
                                 Catch ex As Exception
                                 End Try
                             End If
-                            If note.Files.Count > 0 Then
+                            ' A file with no attributes has no name to save it under, so it is left out.
+                            If note.Files.Count > 0 AndAlso note.Files.Item(0).Resource.Attributes IsNot Nothing Then
                                 'There should be just one file but just in case:
                                 Dim importedFile As ImportedFile = note.Files.Item(0)
                                 ' GetFileName keeps only the name part, so the temporary file is
