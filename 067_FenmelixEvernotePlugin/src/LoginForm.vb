@@ -62,21 +62,25 @@ Public Class LoginForm
         request.ContentType = "application/x-www-form-urlencoded"
 
         ' An error status makes GetResponse throw a WebException instead of returning.
-        Dim response As HttpWebResponse = request.GetResponse()
+        Dim responseFromServer As String = ""
+        Try
+            Using response As HttpWebResponse = request.GetResponse()
 
-        'Get the response stream.
-        Dim dataStream As Stream = response.GetResponseStream()
+                'Get the response stream.
+                Using dataStream As Stream = response.GetResponseStream()
 
-        'Open the stream using a StreamReader for easy access.
-        Dim reader As New StreamReader(dataStream)
+                    'Open the stream using a StreamReader for easy access.
+                    Using reader As New StreamReader(dataStream)
 
-        'Read the content.
-        Dim responseFromServer As String = reader.ReadToEnd()
-
-        'Clean up the streams.
-        reader.Close()
-        dataStream.Close()
-        response.Close()
+                        'Read the content. The streams are cleaned up when each Using block ends.
+                        responseFromServer = reader.ReadToEnd()
+                    End Using
+                End Using
+            End Using
+        Catch ex As WebException
+            MsgBox(ex.Message)
+            Return
+        End Try
 
         ' Empty values make the check below skip navigation when either field is missing.
         requestToken.Key = ""
