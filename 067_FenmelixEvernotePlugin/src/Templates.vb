@@ -97,7 +97,7 @@ Public Class ActivityTemplate
       If fields IsNot Nothing Then
         For Each fld As ActivityFieldDescriptor In fields
           Dim value As Object = fld.GetValue(record)
-          If value.ToString <> String.Empty Then
+          If value IsNot Nothing AndAlso value.ToString <> String.Empty Then
             s = s.Replace("[" & fld.DisplayName & "]", value.ToString)
           Else
             s = s.Replace("[" & fld.DisplayName & "]", "")
