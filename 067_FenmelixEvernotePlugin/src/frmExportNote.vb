@@ -86,7 +86,7 @@ Public Class frmExportNote
         Dim isDuplicate As Boolean
 
         ' Append the return markers
-        Me.txtContent.AppendText(String.Format("{2}{2}{0}{2}{2}{2}{1}", "[BeginReturnNote]", "[EndReturnNote]", vbLf))
+        Dim noteText As String = Me.txtContent.Text & String.Format("{2}{2}{0}{2}{2}{2}{1}", "[BeginReturnNote]", "[EndReturnNote]", vbLf)
 
         Dim newNote As New Note
 
@@ -108,7 +108,7 @@ Public Class frmExportNote
         End If
 
         ' Create note content
-        Export.CreateNoteContent(newNote, Me.txtContent.Text)
+        Export.CreateNoteContent(newNote, noteText)
 
         ' Add reference to the file path
         Export.AddRecordFile(newNote, ACTExpo.ACTFunctions.GetCurrentRecord(Plugin.ACTAPPL))
@@ -192,6 +192,7 @@ Public Class frmExportNote
                 Me.txtTags.Tag = Nothing
             End If
         End If
+        tagForm.Dispose()
     End Sub
 
 End Class
