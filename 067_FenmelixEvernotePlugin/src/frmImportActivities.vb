@@ -186,6 +186,7 @@ Public Class frmImportActivities
                     Next
                 End If
             End If
+            frm.Dispose()
             ' Reported separately, so this message can follow any of the summaries above.
             If notebookDeleteFailed > 0 Then
                 MessageBox.Show(String.Format("Unable to delete {0} empty notebook{1}. See the log file for more details.", _
