@@ -78,12 +78,11 @@ Public Class frmNoteProperties
     End Sub
 
     Private Sub txtSearchTag_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFilterTags.TextChanged
-        ' When the box shows the hint, filtering is skipped so the hint text is never used as a
-        ' search string. Clearing the hint sets the text to empty, which matches every tag and
-        ' restores the full list.
-        If txtFilterTags.Text = filigraneFilter Then Exit Sub
+        ' When the box shows the hint, an empty search string is used so the hint text is never
+        ' used as a search string. An empty text matches every tag and restores the full list.
         If tagList IsNot Nothing Then
             Dim searchString As String = txtFilterTags.Text.ToLower
+            If txtFilterTags.Text = filigraneFilter Then searchString = ""
             SelectComboSorted1.ClearSourceList()
             For Each tag As Tag In tagList
                 If tag.Name.ToLower.Contains(searchString) Then
@@ -112,6 +111,7 @@ Public Class frmNoteProperties
         If e.KeyCode = Keys.Enter Then
             ' Stops Enter from reaching the textbox and the form after the tag is added.
             e.SuppressKeyPress = True
+            If txtAddTag.Text.Trim = "" OrElse txtAddTag.Text = filigraneAdd Then Exit Sub
             Dim newTag As New Tag
             ' Tags typed here carry only a Name, unlike those from Plugin.GetTags.
             newTag.Name = txtAddTag.Text
