@@ -121,6 +121,10 @@ Public Class frmPBImportActivities
                                     history.Attachment = attachment
                                     history.Update()
                                 End If
+                                Try
+                                    If IO.File.Exists(tmpFilePath) Then IO.File.Delete(tmpFilePath)
+                                Catch ex As Exception
+                                End Try
                             End If
                             successCount += 1
                         Else
@@ -140,11 +144,11 @@ Public Class frmPBImportActivities
             End If
             i += 1
             ' IIf gives "1 activity" and "2 activities".
-            Label1.Text = String.Format("{0} activit{1} treated out of {2}", i, IIf(i > 1, "ies", "y"), _activityNotebook.NoteList.Notes.Count)
+            Dim progressText As String = String.Format("{0} activit{1} treated out of {2}", i, IIf(i > 1, "ies", "y"), _activityNotebook.NoteList.Notes.Count)
             ' The denominator counts every note in the notebook, including those skipped at load,
             ' so 3 treated out of 12 gives Int(25) = 25 and the bar may stop short of 100 until
             ' completion sets it.
-            ProgressBar1.Value = Int((i / _activityNotebook.NoteList.Notes.Count) * 100)
+            BackgroundWorker1.ReportProgress(CInt(Int((i / _activityNotebook.NoteList.Notes.Count) * 100)), progressText)
 
             ' Cancellation is checked only after a note is fully processed, so the current note
             ' always finishes; RunWorkerCompleted still runs and cleans up notebooks for the notes
@@ -186,9 +190,18 @@ Public Class frmPBImportActivities
                 End If
             Next
         End If
+        If e.Error IsNot Nothing Then
+            failedCount += 1
+            Plugin.Log.Write(String.Format("Import stopped before all notes were processed. Cause: {0}", e.Error.Message))
+        End If
         ProgressBar1.Value = 100
         btnCancel.Text = "Close"
         Me.DialogResult = Windows.Forms.DialogResult.OK
+    End Sub
+
+    Private Sub BackgroundWorker1_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
+        Label1.Text = CStr(e.UserState)
+        ProgressBar1.Value = e.ProgressPercentage
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
