@@ -117,6 +117,7 @@ Public Class frmPreferences
             Templates(tt).Title = Edit.txtTitle.Text
             Templates(tt).Content = Edit.txtContent.Text
         End If
+        Edit.Dispose()
     End Sub
 
     Private Sub btnContactTemplate_Click(sender As System.Object, e As System.EventArgs) Handles btnContactTemplate.Click
@@ -141,6 +142,7 @@ Public Class frmPreferences
 
     Private Sub txtDataFolder_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles txtDataFolder.KeyDown
         e.Handled = True
+        e.SuppressKeyPress = True
     End Sub
 
 End Class
