@@ -164,12 +164,11 @@ Public Class frmSelectANote
             'AUTOSEARCH
             Me.btnSearch_Click(Nothing, Nothing)
 
-            ' The search runs before the space is added. The space is then appended by hand and
-            ' the caret moved to the end.
+            ' The search runs before the space is added. The space is then inserted by hand at
+            ' the caret, replacing any selected text.
             e.SuppressKeyPress = True
 
-            Me.txtSearchNote.Text += " "
-            Me.txtSearchNote.SelectionStart = Me.txtSearchNote.Text.Length
+            Me.txtSearchNote.SelectedText = " "
         ElseIf e.KeyCode = Keys.Back Then
             ' KeyDown fires before the character is removed, so a length of 1 means the box is
             ' about to become empty.
@@ -197,6 +196,8 @@ Public Class frmSelectANote
             Dim notebook As Notebook = Me.cboNotebooks.SelectedItem
             filter.NotebookGuid = notebook.Guid
 
+            DisplayNotes(filter)
+        ElseIf Me.cboNotebooks.SelectedItem IsNot Nothing Then
             DisplayNotes(filter)
         End If
     End Sub
