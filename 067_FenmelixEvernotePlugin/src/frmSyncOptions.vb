@@ -27,6 +27,7 @@ Public Class frmSyncOptions
         Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey(_Addon.RegistryKey & "\" & "Application")
 
         Me.txtMasterDB.Text = CStr(rk.GetValue(ACTFunctions.GetCoreDatabaseName(_ACTAPPL)))
+        rk.Close()
 
         Me.lbRevert.Visible = Me.txtMasterDB.Text <> String.Empty
     End Sub
@@ -47,6 +48,7 @@ Public Class frmSyncOptions
             ' error.
             rk.DeleteValue(ACTFunctions.GetCoreDatabaseName(_ACTAPPL), False)
         End If
+        rk.Close()
 
         Me.DialogResult = DialogResult.OK
 
