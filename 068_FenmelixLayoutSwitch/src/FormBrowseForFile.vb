@@ -123,6 +123,7 @@ Public Class FormBrowseForFile
                     ' are not checked.
                     Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.TIMER_ON, ACTExpo.ApplicationSettings.Location.Registry)
                     Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DELAY, ACTExpo.ApplicationSettings.Location.Registry)
+                    Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DELAY_STARTUP, ACTExpo.ApplicationSettings.Location.Registry)
                 End If
             Else
                 newAppSettingsLocation = ACTExpo.ApplicationSettings.Location.Registry
@@ -144,10 +145,10 @@ Public Class FormBrowseForFile
 
                 ' DELAY
                 If IsNumeric(txtDelay.Text) Then
-                    ' Non-numeric, zero or negative text is skipped and the stored value stays.
+                    ' Non-numeric, zero, negative or too large text is skipped and the stored value stays.
                     ' For example, "250" is saved and applied as TimerDelay 250, while "0" changes
                     ' nothing.
-                    If CInt(txtDelay.Text) > 0 Then
+                    If CDbl(txtDelay.Text) > 0 AndAlso CDbl(txtDelay.Text) <= Integer.MaxValue AndAlso CInt(txtDelay.Text) > 0 Then
                         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DELAY, txtDelay.Text, newAppSettingsLocation)
                         Plugin.TimerDelay = CInt(txtDelay.Text)
                     End If
@@ -155,7 +156,7 @@ Public Class FormBrowseForFile
 
                 ' DELAY_STARTUP
                 If IsNumeric(txtDelayStartup.Text) Then
-                    If CInt(txtDelayStartup.Text) > 0 Then
+                    If CDbl(txtDelayStartup.Text) > 0 AndAlso CDbl(txtDelayStartup.Text) <= Integer.MaxValue AndAlso CInt(txtDelayStartup.Text) > 0 Then
                         ' The startup delay is only stored; unlike DELAY, it is not applied to
                         ' Plugin here.
                         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DELAY_STARTUP, txtDelayStartup.Text, newAppSettingsLocation)
