@@ -67,6 +67,8 @@ Public Class Plugin
         Try
             ' This also revokes the command, so a later logon can register the same urn again.
             RemoveMenuItem("act-ui://com.act/application/menu/tools/" & cAppName)
+            RemoveHandler ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
+            RemoveHandler ACTAPP.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
 
             ' frmMain stays Nothing until LaunchIt has created it, so the error from hiding the
             ' tray icon is ignored here instead of being shown as a dialog at every logoff.
@@ -151,6 +153,7 @@ Public Class Plugin
             AppButton = New CommandBarButton(cAppName, cAppName, Nothing, urn, MenuIcon)
 
             'load order is ContactDetail, ContactList, CompanyDetail, CompanyList, GroupList, GroupDetail, CalendarList, OppList, TaskList
+            If Key IsNot Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\" & cAppName & "\Application\Integrate")
 
             'LOAD ContactDetail Toolbar
@@ -236,7 +239,7 @@ Public Class Plugin
             MenuControl = ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn)
             ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(GetParentControlURN(urn)).RemoveSubItem(MenuControl)
 
-            cAct = {"Contact Detail Toolbar", "Company Detail Toolbar", "Group Detail Toolbar", "Contact List Toolbar", "Opportunity List Toolbar", "Calendar Toolbar"}
+            cAct = {"Contact Detail Toolbar", "Company Detail Toolbar", "Group Detail Toolbar", "Contact List Toolbar", "Opportunity List Toolbar", "CalendarToolbar", "Company List Toolbar", "Group List Toolbar", "Task List Toolbar"}
             'loop thru to remove from each Toolbar
             For i = 0 To cAct.GetUpperBound(0)
                 'if button doesn't exist in the toolbar, the error is ignored
