@@ -96,6 +96,9 @@ Public MustInherit Class CustomTableAction
             End If
             exists = Me.ExistsTable
         Catch ex As Exception
+            errorMessage = ex.Message
+            log.Write(ex.Message)
+            exists = True
         Finally
             ' Runs on every path, including an error from the delete.
             ActFM.Database.UnlockDatabase()
