@@ -63,14 +63,19 @@ Public Class ControlDesigner
             form = New Fenmelix.ACTExpo.FormChooseLayoutType
             form.ShowDialog()
             layout_type = form.Returned
+            form.Dispose()
         End If
         formField = New Fenmelix.AlleVo.FormFields(Act.UI.ActApplication.Instance, layout_type, Fenmelix.AlleVo.FormFields.FieldTypes.BlobField, "Select a field", "Field that will hold the internal information for the Field Viewer:")
         ' On Cancel the control stays unbound. Either cast throws if the control or the chosen
         ' field is not of the expected type.
-        If formField.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            ctlBoundToField = CType(Me.Control, Act.Framework.ComponentModel.IMutableEntityFieldBoundControl)
-            ctlBoundToField.FieldDescriptor = CType(formField.ReturnedField, Act.Framework.MutableEntities.MutableEntityFieldDescriptor)
-        End If
+        Try
+            If formField.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                ctlBoundToField = CType(Me.Control, Act.Framework.ComponentModel.IMutableEntityFieldBoundControl)
+                ctlBoundToField.FieldDescriptor = CType(formField.ReturnedField, Act.Framework.MutableEntities.MutableEntityFieldDescriptor)
+            End If
+        Finally
+            formField.Dispose()
+        End Try
     End Sub
 End Class
 End Namespace
