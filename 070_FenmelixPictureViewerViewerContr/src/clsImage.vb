@@ -126,8 +126,9 @@ Public Class clsImage
             ' size.
             Try
 
-                Dim l = New Bitmap(m_fullpath)
-                Return l.Size
+                Using l = New Bitmap(m_fullpath)
+                    Return l.Size
+                End Using
 
             Catch ex As Exception
 
