@@ -13,6 +13,7 @@ Public Class frmImageFromWeb
             If img Is Nothing Then
                 MessageBox.Show(Err, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
+                img.Dispose()
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
         End If
