@@ -23,7 +23,7 @@ Public Class frmView
     Private Sub frmView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim w, h, l, t As Integer
         Key = Registry.CurrentUser.CreateSubKey(ThisAddon.RegistryKey & "\Application")
-        If Key.GetValue("ViewerWidth", 0) = 0 Then
+        If m_Index = "" OrElse Key.GetValue("ViewerWidth", 0) = 0 Then
             ' Defaults are the image size plus 10 pixels and position 100,100. Keys carry the
             ' Index suffix, so each slot keeps its own bounds, written back on close.
             w = CInt(Key.GetValue("ViewerWidth" & m_Index, m_img.Width + 10))
@@ -35,6 +35,7 @@ Public Class frmView
             t = CInt(Key.GetValue("ViewerTop" & m_Index, 100))
             Me.Top = t
         End If
+        Key.Close()
 
         ScaleImage1.DisplayedImage = m_img
     End Sub
@@ -47,6 +48,7 @@ Public Class frmView
         Key.SetValue("ViewerHeight" & m_Index, Me.Height)
         Key.SetValue("ViewerTop" & m_Index, Me.Top)
         Key.SetValue("ViewerLeft" & m_Index, Me.Left)
+        Key.Close()
     End Sub
 
 End Class
