@@ -67,7 +67,7 @@ Public Class ExpoPDF
 
         'A new expopdf without settings file. Assume it has the default name next
         'to the original
-        Me.Settings = New Settings(Me.PdfLoadedDocument, fi.FullName.Replace(fi.Extension, ".dat"))
+        Me.Settings = New Settings(Me.PdfLoadedDocument, Path.Combine(fi.DirectoryName, fi.Name.Replace(fi.Extension, ".dat")))
     End Sub
 
     Public Sub New(filePath As String, settingFilePath As String)

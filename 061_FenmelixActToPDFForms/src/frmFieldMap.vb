@@ -148,7 +148,7 @@ Public Class frmFieldMap
         Dim _documentPath As String = fi.FullName
         ' For example, "report.pdf" becomes "report_fieldnames.pdf", so the source file is left
         ' unchanged.
-        _documentPath = _documentPath.Replace(fi.Extension, String.Format("_fieldnames{0}", fi.Extension))
+        _documentPath = System.IO.Path.Combine(fi.DirectoryName, System.IO.Path.GetFileNameWithoutExtension(fi.Name) & String.Format("_fieldnames{0}", fi.Extension))
 
         Try
             pdfDoc.Save(_documentPath)
