@@ -93,6 +93,15 @@ Public Class ActToPDFFormsTests
     End Sub
 
     <Fact>
+    Public Sub AContactWithoutAPictureLeavesThePictureFieldEmptyAndTheFormIsFilled()
+        Dim template = PdfHost.Form("Photo")
+        PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "C:TBL_CONTACT.PHOTO"}, {"Company", "C:TBL_CONTACT.COMPANYNAME"}})
+        Assert.Equal({Attached}, Run(template, False))
+        Dim values = PdfHost.Values(IO.Path.Combine(PdfHost.Documents, "Photo.pdf"))
+        Assert.Equal({Nothing, "Demo Corp"}, {values("Name"), values("Company")})
+    End Sub
+
+    <Fact>
     Public Sub TheAutoNumberFillsItsFieldAndTheNameAndItsNextNumberKeepsItsWidthAReplacementNumberUsesNone()
         Dim template = PdfHost.Form("Invoice")
         PdfHost.Autonumbers("[Invoices]" & vbLf & "Syntax=INV-[#]" & vbLf & "Next=0042" & vbLf)
@@ -128,6 +137,10 @@ Public Class ActToPDFFormsTests
         Dim template = PdfHost.Form("Company")
         PdfHost.Map(template, New Dictionary(Of String, String) From {{"Name", "Y:TBL_COMPANY.NAME"}})
         Assert.Equal({"This PDF Form cannot be run from this view because none of its fields is mapped to a Contact field!"}, Run(template, False))
+        ' A file that is no PDF is refused with its load error, and no form loaded before is filled in its place.
+        Dim broken = IO.Path.Combine(PdfHost.Forms, "Broken.pdf")
+        IO.File.WriteAllText(broken, "no pdf")
+        Assert.StartsWith("Unable to get the selected PDF form.", Run(broken, False).Single())
         Assert.Empty(IO.Directory.GetFiles(PdfHost.Documents))
     End Sub
 
