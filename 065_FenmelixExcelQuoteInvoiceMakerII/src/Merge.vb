@@ -498,18 +498,18 @@ Public Class Merge
                 ' Set other source records. 
                 'The order of this code is vital as lower record sets find the link
                 ' using higher record sets.
-                If template.ContactPlaceholders.Count > 0 Then Me.Contact = Me.GetContactFromOpportunity(Me.Opportunities.Item(0))
+                If template.ContactPlaceholders.Count > 0 AndAlso Me.Opportunities.Count > 0 Then Me.Contact = Me.GetContactFromOpportunity(Me.Opportunities.Item(0))
                 If template.CompanyPlaceholders.Count > 0 Then
                     If Not Me.Contact Is Nothing Then
                         Me.Company = GetCompanyFromContact(Me.Contact)
-                    Else
+                    ElseIf Me.Opportunities.Count > 0 Then
                         Me.Company = GetCompanyFromOpportunity(Me.Opportunities.Item(0))
                     End If
                 End If
                 If template.GroupPlaceholders.Count > 0 Then
                     If Not Me.Contact Is Nothing Then
                         Me.Group = GetGroupFromContact(Me.Contact)
-                    Else
+                    ElseIf Me.Opportunities.Count > 0 Then
                         Me.Group = GetGroupFromOpportunity(Me.Opportunities.Item(0))
                     End If
                 End If
@@ -614,7 +614,7 @@ Public Class Merge
         If myGroups.Count = 1 Then
             foundGroup = myGroups.Item(0)
         ElseIf myGroups.Count > 1 Then
-            Dim frmGroup As New frmRecords(myGroups, ACTFunctions.TableType.Company, ACTFunctions.TableType.Opportunity)
+            Dim frmGroup As New frmRecords(myGroups, ACTFunctions.TableType.Group, ACTFunctions.TableType.Contact)
             If frmGroup.ShowDialog = DialogResult.OK Then
                 foundGroup = DirectCast(frmGroup.ReturnedRecord, Act.Framework.Groups.Group)
             End If
@@ -631,7 +631,7 @@ Public Class Merge
         If myGroups.Count = 1 Then
             foundGroup = myGroups.Item(0)
         ElseIf myGroups.Count > 1 Then
-            Dim frmGroup As New frmRecords(myGroups, ACTFunctions.TableType.Company, ACTFunctions.TableType.Opportunity)
+            Dim frmGroup As New frmRecords(myGroups, ACTFunctions.TableType.Group, ACTFunctions.TableType.Opportunity)
             If frmGroup.ShowDialog = DialogResult.OK Then
                 foundGroup = DirectCast(frmGroup.ReturnedRecord, Act.Framework.Groups.Group)
             End If
