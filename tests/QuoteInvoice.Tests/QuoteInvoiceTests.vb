@@ -71,6 +71,19 @@ Public Class QuoteInvoiceTests
     End Sub
 
     <Fact>
+    Public Sub OnTheOpportunityListWithNoneSelectedTheMergeGoesOnWithoutItsContact()
+        Fixture.App.ShowListView("Opportunity")
+        Try
+            Fixture.App.ListViews("Opportunity").Grid.ClearSelection()
+            QuoteHost.Template("NoOpp.xlsx", New Dictionary(Of String, String) From {{"A1", "Quote for [[C:Contact]]x"}})
+            Assert.Equal("The file has been successfully attached to the History tab.", QuoteHost.Merge("NoOpp.xlsx", Nothing, False, False).Last())
+            Assert.Equal({"Quote for x"}, QuoteHost.Cells(IO.Path.Combine(QuoteHost.Documents, "NoOpp.xlsx")))
+        Finally
+            Fixture.App.ShowDetailView("Contact")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub APdfIsWrittenFromTheWorkbookResavedByExcelAndAttached()
         QuoteHost.Template("Pdf.xlsx", New Dictionary(Of String, String) From {{"A1", "Quote for [[C:Contact]]"}})
         Assert.Equal({"The file has been successfully attached to the History tab."}, QuoteHost.Merge("Pdf.xlsx", Nothing, True, False))
@@ -221,10 +234,12 @@ Public Class QuoteInvoiceTests
             Find(Of TextBox)(f, "txtName").Text = "Invoices"
             Find(Of TextBox)(f, "txtSyntax").Text = "INV-[#]"
             Find(Of TextBox)(f, "txtNextNumber").Text = "7"
+            Find(Of RadioButton)(f, "rbIncrementByStep").Checked = True
+            Find(Of NumericUpDown)(f, "udIncrement").Value = 5
             Find(Of Button)(f, "btnOK").PerformClick()
         End Using
         Dim added = AutonumberManager.GetAutonumbers().Single(Function(a) a.Name = "Invoices")
-        Assert.Equal({"INV-[#]", "7"}, {added.Syntax, added.NextNumber})
+        Assert.Equal({"INV-[#]", "7", "5"}, {added.Syntax, added.NextNumber, CStr(added.Increment)})
     End Sub
 
     <Fact>
