@@ -89,8 +89,11 @@ Partial Public Class Plugin
     Public Sub ACTAPP_AfterLogon(ByVal Sender As Object, ByVal e As System.EventArgs)
         Try
             AddMenuItem("act-ui://com.act/application/menu/tools/" & cAppName, cAppName, New Act.UI.CommandHandler(AddressOf MenuClicked))
+            RemoveHandler Plugin.ACTAPP.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
             AddHandler Plugin.ACTAPP.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
+            RemoveHandler Plugin.ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
             AddHandler Plugin.ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
+            RemoveHandler Plugin.ACTAPP.ViewLoaded, AddressOf AfterViewLoad
             AddHandler Plugin.ACTAPP.ViewLoaded, AddressOf AfterViewLoad
             bInitialized = {False, False, False}
             ' The preferences are read again below: the first scan takes this database's from them.
@@ -99,7 +102,7 @@ Partial Public Class Plugin
             Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
 
             ' TracingOn defaults to False when the registry value is missing.
-            Plugin.Log = New clsTraceLog(Plugin.ACTAPP, cAppPath & "Trace.log", CBool(Key.GetValue("TracingOn", False)))
+            Plugin.Log = New clsTraceLog(Plugin.ACTAPP, cAppPath & "\Trace.log", CBool(Key.GetValue("TracingOn", False)))
 
             Try
                 fACTdbFile = New FileInfoExt(Plugin.ACTAPP.PADFileToOpen)
@@ -182,7 +185,7 @@ Partial Public Class Plugin
 
     Function MenuItemExists(ByVal urn As String) As Boolean
         Try
-            MenuItemExists = (ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn) Is Nothing)
+            MenuItemExists = Not (ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection(urn) Is Nothing)
         Catch ex As Exception
             Dim err As New FormError(ex.ToString)
             err.ShowDialog()
