@@ -67,6 +67,27 @@ Public Class FieldTooltipsTests
     End Sub
 
     <Fact>
+    Public Sub ViewLoadsKeepOneToolsItemAndOneLabelPerTooltip()
+        SetTooltips(True, "Title")
+        App.ShowDetailView("Contact")
+        Pump(100)
+        Dim tools = App.Explorer.CommandBarCollection("Connected Menus").ControlCollection("act-ui://com.act/application/menu/tools")
+        Assert.Single(tools.SubItems.Where(Function(c) c.Urn = Command))
+        Assert.Single(App.DetailViews("Contact").PanelDetail.Controls.OfType(Of clsLabelWithTT)().Where(Function(l) l.Text = "Title"))
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreadableTooltipFileIsNotReadAsAnEmptyOne()
+        Dim file = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(file, "<TooltipManager><Tooltips>")
+        Try
+            Assert.ThrowsAny(Of Exception)(Function() FieldTooltipManager.Load(file))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ClickingATooltipLabelEditsItsText()
         SetTooltips(True, "E-mail")
         Dim label = TooltipLabel("E-mail")
