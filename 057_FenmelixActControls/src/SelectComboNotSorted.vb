@@ -110,7 +110,7 @@ Public Class SelectComboNotSorted
         ' Removing an item also drops it from SelectedItems. Walking from the end keeps the lower
         ' indices pointing at the same items.
         For x = (lstSource.SelectedItems.Count - 1) To 0 Step -1
-            lstSource.Items.Remove(lstSource.SelectedItems(x))
+            lstSource.Items.RemoveAt(lstSource.SelectedIndices(x))
         Next
         lstSource.EndUpdate()
 
@@ -171,7 +171,7 @@ Public Class SelectComboNotSorted
             ' this will process the array backwards, hopefully after removing the
             ' items the original idices will be valid for them
             lstSource.SelectedIndex = lstSource.Items.Add(lstTarget.SelectedItems(x))
-            lstTarget.Items.Remove(lstTarget.SelectedItems(x))
+            lstTarget.Items.RemoveAt(lstTarget.SelectedIndices(x))
         Next
         lstTarget.EndUpdate()
 
