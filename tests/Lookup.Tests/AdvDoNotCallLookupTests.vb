@@ -187,6 +187,33 @@ Public Class AdvDoNotCallLookupTests
     End Sub
 
     <Fact>
+    Public Sub WizardReadsAnUnsortedListAfterASortedOneAndCountsEachListsNumbersOnce()
+        ' The sorted list is left where a number falls outside its range; the unsorted one after it, never.
+        Dim lists = {List("State.txt", Today.ToShortDateString(), "+14805550100", "+14805550101", "+9999"),
+                     List("Raw.txt", "Raw" & "-Unsorted", "+19995550000", "+14805550102")}
+        Addon.ApplicationSettings.SetSetting(New ApplicationSettings.StringSetting("Files1", ""), String.Join(";", lists), ApplicationSettings.Location.CurrentUser)
+        Using fixture As New HostFixture()
+            Dim scanned As String = Nothing
+            Main(fixture, Sub(f)
+                              Dialogs.Find(Of RadioButton)(f, "rbLookup").Checked = True
+                              Dialogs.Run("frmWizard", Sub(w)
+                                                           Dialogs.Find(Of RadioButton)(w, "rbLookupIn").Checked = True
+                                                           Dialogs.Find(Of RadioButton)(w, "rbApply0").Checked = True
+                                                           Dialogs.Find(Of Button)(w, "btnNext").PerformClick()
+                                                           Dialogs.Run("frmProgressBar", Sub(p)
+                                                                                             scanned = Dialogs.Find(Of Label)(p, "lbCount").Text
+                                                                                             Dialogs.Find(Of Button)(p, "btnClose").PerformClick()
+                                                                                         End Sub,
+                                                                       Sub() Dialogs.Find(Of Button)(w, "btnNext").PerformClick(), Function(p) Dialogs.Find(Of Button)(p, "btnClose").Text = "Close")
+                                                       End Sub, Sub() Dialogs.Find(Of Button)(f, "btnOK").PerformClick())
+                          End Sub)
+            Assert.Equal("Allison Mikola,Chris Huffman", String.Join(",", fixture.App.ApplicationState.CurrentContactList.Cast(Of Act.Framework.Contacts.Contact)().Select(Function(c) c.FullName).OrderBy(Function(n) n)))
+            ' Brian's number is read through both lists (3 + 2), Allison's through the sorted one (3).
+            Assert.Equal("8 phone numbers scanned", scanned)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IntegratePutsTheCommandOnTheChosenViewsToolbar()
         Using fixture As New HostFixture()
             Main(fixture, Sub(f) Dialogs.Run("FormIntegrate", Sub(i)
