@@ -342,12 +342,12 @@ Public Class frmNewCampaignWizard
     ''' </summary>
     Private Sub P0toP1()
         Dim msg As String = Nothing
-        btnNext.Enabled = False
         If currentList Is Nothing Then
             MessageBox.Show("You need to select a list!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             cboLists.Focus()
         Else
             If currentList.ValidateFieldMap(msg) Then
+                btnNext.Enabled = False
                 GetCampaigns()
             Else
                 If currentList.FieldMap Is Nothing Then
@@ -782,7 +782,8 @@ Public Class frmNewCampaignWizard
     ''' <summary>
     ''' Runs on a worker thread. It creates or reuses the campaign, subscribes the contacts not yet
     ''' on the list, then creates a static segment, fills it and assigns the campaign to it. The
-    ''' completion handler reads newSegment and segmentAssigned to report the outcome.
+    ''' completion handler reads newSegment and segmentAssigned to report the outcome, or the
+    ''' message in e.Result when not every contact could be subscribed.
     ''' </summary>
     Private Sub bwExportContacts_DoWork(sender As Object, e As DoWorkEventArgs) Handles bwExportContacts.DoWork
         segmentAssigned = False
@@ -800,6 +801,8 @@ Public Class frmNewCampaignWizard
                 Next
                 Dim result As BatchSubscribeResult = currentList.AddMailingContacts(batch, False)
                 If Not result.AddCount = batch.Count Then
+                    e.Result = String.Format("Only {0} of the {1} contacts could be subscribed to the '{2}' list.", result.AddCount, batch.Count, currentList.Name)
+                    Exit Sub
                 End If
             End If
 
@@ -862,8 +865,13 @@ Public Class frmNewCampaignWizard
     ''' </summary>
     Private Sub bwExportContacts_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bwExportContacts.RunWorkerCompleted
         statusForm.Toggle(False)
+        btnGo.Enabled = True
         If e.Error IsNot Nothing Then
             MessageBox.Show("Unable to export the contacts: " & e.Error.Message, Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Exit Sub
+        End If
+        If e.Result IsNot Nothing Then
+            Plugin.LogAndDisplayError(currentList.LastExceptions, CStr(e.Result))
             Exit Sub
         End If
         If newSegment Is Nothing Then

@@ -82,6 +82,7 @@ Public Class frmSegments
 
     Private Sub cboLists_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboLists.SelectedIndexChanged
         currentList = DirectCast(cboLists.SelectedItem, MailChimpConnectII.MailingList)
+        currentSegment = Nothing
         PopulateGrid()
     End Sub
 
@@ -95,7 +96,7 @@ Public Class frmSegments
     Public Sub PopulateGrid(Optional currentSelectedId As String = Nothing)
         statusForm.Toggle(True)
 
-        If grid.Rows.Count = 1 Then currentSelectedId = CStr(DirectCast(grid.SelectedRows(0).DataBoundItem, DataRowView).Item("Id"))
+        If grid.Rows.Count = 1 AndAlso currentSelectedId = String.Empty AndAlso grid.SelectedRows.Count > 0 Then currentSelectedId = CStr(DirectCast(grid.SelectedRows(0).DataBoundItem, DataRowView).Item("Id"))
 
         Dim myList As List(Of MailChimpConnectII.MailingStaticSegment) = currentList.StaticSegments
         Dim myDT As DataTable = Nothing
@@ -114,7 +115,7 @@ Public Class frmSegments
             grid.AutoGenerateColumns = False 'Turn off automatic creation of columns
             bs = New BindingSource()
             bs.DataSource = myDT
-            ' currentSort holds only a column name, so BindingSource sorts it ascending.
+            ' currentSort holds a column name, followed by " DESC" when sorted descending.
             bs.Sort = currentSort
             grid.DataSource = bs
         End If
@@ -261,7 +262,7 @@ Public Class frmSegments
     End Sub
 
     Private Sub grid_Sorted(sender As Object, e As EventArgs) Handles grid.Sorted
-        currentSort = grid.SortedColumn.DataPropertyName
+        currentSort = grid.SortedColumn.DataPropertyName & If(grid.SortOrder = SortOrder.Descending, " DESC", "")
     End Sub
 
     Private Sub grid_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles grid.CellFormatting
