@@ -215,6 +215,18 @@ Public Class MailChimpPluginIITests
         Assert.Contains("MessageBoxForm|0 new contacts were flagged as unsubscribed." & vbCrLf & "0 new contacts were flagged as cleaned.", opened)
     End Sub
 
+    <Fact>
+    Public Sub UpdateOfUnsubscribedFlagsReportsAFailedFetch()
+        Host.DataFile.SetKeyValue(MailChimpIIHost.Newsletter, "UnsubscribedYN", "TBL_CONTACT.CUSTOMER")
+        Dim opened = Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuUpdateUnsubscribedCleaned"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmUpdateUnsubscribedCleaned", Sub(u)
+                                                 MailChimpIIHost.Choose(u, "cboMailingLists", "Newsletter")
+                                                 Host.Account.Lists.Remove(News)
+                                                 MailChimpIIHost.Press(u, "btnOK")
+                                             End Sub}})
+        Assert.Contains(opened, Function(o) o.StartsWith("MessageBoxForm|Flagging unsubscribed contacts failed: "))
+    End Sub
+
     ''' <summary>Unsubscribes or deletes the current contact or lookup from Newsletter.</summary>
     Private Function Remove(ByVal menu As String, ByVal radio As String) As List(Of String)
         Return Host.Main(Sub(f) MailChimpIIHost.Click(f, menu), New Dictionary(Of String, Action(Of Form)) From {
