@@ -224,19 +224,15 @@ Public Class LoginForm
                     Return
                 End Try
 
-                'Get the response stream.
-                Dim dataStream As Stream = response.GetResponseStream()
+                Dim responseFromServer As String
+                Using response
+                    'Get the response stream and open it using a StreamReader for easy access.
+                    Using dataStream As Stream = response.GetResponseStream(), reader As New StreamReader(dataStream)
 
-                'Open the stream using a StreamReader for easy access.
-                Dim reader As New StreamReader(dataStream)
-
-                'Read the content.
-                Dim responseFromServer As String = reader.ReadToEnd()
-
-                'Clean up the streams.
-                reader.Close()
-                dataStream.Close()
-                response.Close()
+                        'Read the content. The streams are cleaned up when each Using block ends.
+                        responseFromServer = reader.ReadToEnd()
+                    End Using
+                End Using
 
                 '#MAGIC: SUCCESS!!! This is the Access token ot use for API calls
                 Dim authToken As String = ""

@@ -282,6 +282,10 @@ Friend Module Plugin
                 Else
                     AttachDocument(target, path, name)
                 End If
+                Try
+                    IO.File.Delete(path)
+                Catch ex As Exception
+                End Try
             Next
             If f.returnedDelete Then NoteStore.deleteNote(AuthToken, note.Guid)
         End Using

@@ -52,6 +52,7 @@ Public Class frmMain
         If f.ShowDialog() = Windows.Forms.DialogResult.OK Then
             LoadTemplates()
         End If
+        f.Dispose()
 
     End Sub
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
@@ -70,6 +71,7 @@ Public Class frmMain
     Private Sub mnuSyncEnvironment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSyncEnvironment.Click
         Dim f As New frmSyncOptions(ACTAPPL, ThisAddon)
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
@@ -93,6 +95,7 @@ Public Class frmMain
 
         Dim f As New Fenmelix.ACTExpo.Forms.FormIntegrate(ThisAddon, AddonCommandInterface, Icon, ThisAddon.RegistryKey)
         f.ShowDialog()
+        f.Dispose()
 
     End Sub
 End Class
