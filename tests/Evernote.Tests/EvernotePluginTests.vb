@@ -252,6 +252,8 @@ Public Class EvernotePluginTests
                                        CType(w, frmSyncOptions).btnOK.PerformClick()
                                    End Sub}})
             Assert.Equal({"frmMain", "frmSyncOptions"}, opened)
+            ' Under Mono a key held open misses what is written once another handle to it is closed.
+            key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Plugin.ThisAddon.RegistryKey & "\Application")
             Assert.Equal("Master", key.GetValue("ActDemo"))
             Assert.True(fromMaster.IsForCurrentDatabase)
         Finally
@@ -264,6 +266,23 @@ Public Class EvernotePluginTests
         Dim contact = F.App.ApplicationState.CurrentContact
         Assert.Equal("Chris Huffman" & vbCrLf & "Tel: +1 (480) 555-0101", Template.GetData("[Contact]" & vbLf & "[Web Site]" & vbLf & "Tel: [Phone]", contact))
         Assert.Equal("Renewal call" & vbCrLf & "[Unknown]", Fenmelix.EvernotePlugin.ActivityTemplate.GetData("[Regarding]" & vbLf & "[Unknown]", Activity("Renewal call")))
+    End Sub
+
+    <Fact>
+    Public Sub AnExportedNoteKeepsMarkupAsTextTakesAnEmptySummaryAndOverwritesOnlyTheVerySameTitle()
+        Plugin.LoginEvernote()
+        Dim note As New Note With {.Title = "Call Chris back"}
+        Export.CreateNoteContent(note, "Price < 100 & rising" & vbLf)
+        note = F.Server.NoteStore.createNote("token", note)
+        Assert.Contains("<en-note>Price &lt; 100 &amp; rising<br /></en-note>", note.Content)
+        Dim found As Note = Nothing
+        Assert.False(Export.ExistsDuplicateNote("Call Chris", New Notebook With {.Guid = note.NotebookGuid}, found))
+        Try
+            Plugin.Templates(TableType.Contact).Content = ""
+            Assert.Equal(vbCrLf & vbCrLf, Export.GetRecordSummary(F.App.ApplicationState.CurrentContact))
+        Finally
+            Plugin.LoadTemplates()
+        End Try
     End Sub
 
     <Fact>
