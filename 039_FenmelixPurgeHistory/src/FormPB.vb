@@ -73,9 +73,9 @@ Public Class FormPB
 			Dim d As New DeleteNoteRecordForContactDel(AddressOf DeleteNoteRecordForContact)
 			ACTAPPL.Invoke(d, New Object() {c, n})
 		Else
-			' A note linked to one contact is deleted outright. A note shared with others is
-			' only unlinked from this contact, so the others keep it.
-			If n.ContactCount = 1 Then
+			' A note linked to this contact alone is deleted outright. A note shared with others
+			' (contacts, groups or companies) is only unlinked from this contact, so they keep it.
+			If n.ContactCount = 1 AndAlso n.GroupCount = 0 AndAlso n.CompanyCount = 0 Then
 				ACTAPPL.ActFramework.Notes.DeleteNote(n)		'No need to DeleteNoteForContact because the note memo is in the Contact table. Deleting the note deletes the memo. No need to update contact.
 			Else
 				ACTAPPL.ActFramework.Notes.DeleteNoteForContact(c, n)

@@ -801,10 +801,16 @@ Public Class ThreadReport
         Select Case Regarding.ToUpper
             Case "<BLANK>"
                 For i = 0 To lHistories.Count - 1
-                    rtfTextbox.Rtf = lHistories(i).Regarding
-                    If rtfTextbox.Text = "" Then
-                        CountGroupHistories += 1
-                    End If
+                    Try
+                        rtfTextbox.Rtf = lHistories(i).Regarding
+                        If rtfTextbox.Text = "" Then
+                            CountGroupHistories += 1
+                        End If
+                    Catch ex As Exception
+                        If lHistories(i).Regarding = "" Then
+                            CountGroupHistories += 1
+                        End If
+                    End Try
                 Next i
             Case Else
                 For i = 0 To lHistories.Count - 1
@@ -1181,18 +1187,31 @@ Public Class ThreadReport
         Select Case Regarding.ToUpper
             Case "<BLANK>"
                 For i = 0 To lHistories.Count - 1
-                    rtfTextbox.Rtf = lHistories(i).Regarding
-                    If rtfTextbox.Text = "" Then
-                        CountCompanyHistories += 1
-                    End If
+                    Try
+                        rtfTextbox.Rtf = lHistories(i).Regarding
+                        If rtfTextbox.Text = "" Then
+                            CountCompanyHistories += 1
+                        End If
+                    Catch ex As Exception
+                        If lHistories(i).Regarding = "" Then
+                            CountCompanyHistories += 1
+                        End If
+                    End Try
                 Next i
             Case Else
                 For i = 0 To lHistories.Count - 1
-                    rtfTextbox.Rtf = lHistories(i).Regarding
-                    If InStr(rtfTextbox.Text, Regarding, _
-                         CompareMethod.Text) > 0 Then
-                        CountCompanyHistories += 1
-                    End If
+                    Try
+                        rtfTextbox.Rtf = lHistories(i).Regarding
+                        If InStr(rtfTextbox.Text, Regarding, _
+                             CompareMethod.Text) > 0 Then
+                            CountCompanyHistories += 1
+                        End If
+                    Catch ex As Exception
+                        If InStr(lHistories(i).Regarding, Regarding, _
+                                 CompareMethod.Text) > 0 Then
+                            CountCompanyHistories += 1
+                        End If
+                    End Try
                 Next i
         End Select
 
