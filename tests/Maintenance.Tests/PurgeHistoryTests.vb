@@ -78,6 +78,42 @@ Public Class PurgeHistoryTests
     End Sub
 
     <Fact>
+    Public Sub AGroupsNoteSharedWithAContactIsOnlyUnlinkedFromTheGroup()
+        Dim c = F.Contact(1), g = F.App.ActFramework.Groups.GetGroups(Nothing)(0)
+        Dim note = F.App.ActFramework.Notes.InsertNote(g, "Group and contact note")
+        note.ContactList = F.App.ActFramework.Contacts.GetContactsByID(Nothing, {c.ID})
+        F.App.ShowDetailView("Group") : F.App.ApplicationState.CurrentGroup = g
+        Try
+            Criteria(Plugin.RecordType.Notes, "", True)
+            Purge("btnTry")
+        Finally
+            F.App.ShowDetailView("Contact")
+        End Try
+        Assert.Empty(F.App.ActFramework.Notes.GetNotes(Nothing, g, Nothing, True))
+        Assert.Contains("Group and contact note", F.App.ActFramework.Notes.GetNotes(Nothing, c, Nothing, True).Select(Function(n) n.NoteText))
+    End Sub
+
+    <Fact>
+    Public Sub AllRecordsInCompanyViewPurgesEveryCompanyNotTheCurrentLookup()
+        Dim companies = F.App.ActFramework.Companies.GetCompanies(Nothing)
+        Dim h = F.App.ActFramework.Histories.CreateHistory()
+        h.CompanyList = F.App.ActFramework.Companies.GetCompaniesByID(Nothing, {companies(1).ID})
+        h.HistoryType = F.App.ActFramework.Histories.GetHistoryType("Call Completed")
+        h.Regarding = "Every company purge" : h.StartTime = #11/11/2026# : h.EndTime = h.StartTime
+        h.ManageUserID = F.App.ActFramework.CurrentUser.ID : h.Update()
+        F.App.ShowDetailView("Company")
+        F.App.ApplicationState.CurrentCompanyList = F.App.ActFramework.Companies.GetCompaniesByID(Nothing, {companies(0).ID})
+        Try
+            Criteria(Plugin.RecordType.History, "Every company purge", True)
+            Plugin.iLookup = Plugin.Lookup.All
+            Purge("btnTry")
+        Finally
+            F.App.ShowDetailView("Contact")
+        End Try
+        Assert.Empty(F.App.ActFramework.Histories.GetHistories(Nothing, companies(1), Nothing, True))
+    End Sub
+
+    <Fact>
     Public Sub NothingIsPurgedOnceTheTrialIsOver()
         Dim c = F.Contact(1)
         F.AddHistory(c, "Call Completed", "Expired trial", #11/9/2026#)
