@@ -131,6 +131,7 @@ Public Class UniversalDialerTests
 
     <Fact>
     Public Sub PreferencesAreStoredAndMoveTheButtons()
+        Dim old = Host.DialButtons().Single()
         Dialogs.Answer(Sub() Preferences().PerformClick(), New Dictionary(Of String, Action(Of Form)) From {
             {"frmPreferences", Sub(f)
                                    Dialogs.Find(Of TextBox)(f, "ButtonConfig.ButtonGap").Text = "9"
@@ -145,6 +146,8 @@ Public Class UniversalDialerTests
         Assert.Equal("/dial [#]", DataFile.GetKeyValue("SoftPhone1Config", "Args"))
         Assert.Equal("1", DataFile.GetKeyValue("General", "CreateHistory"))
         Assert.Equal(Host.PhoneBox().Right + 9, Host.DialButtons().Single().Left)
+        ' The button it replaces is released, not left to pile up with each rescan.
+        Assert.True(old.IsDisposed)
         Dim shown As String = Nothing
         Dialogs.Answer(Sub() Preferences().PerformClick(), New Dictionary(Of String, Action(Of Form)) From {
             {"frmPreferences", Sub(f) shown = Dialogs.Find(Of TextBox)(f, "ButtonConfig.ButtonGap").Text}})
