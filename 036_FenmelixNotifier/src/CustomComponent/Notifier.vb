@@ -313,7 +313,7 @@ Public Class Notifier
                     If ConditionIsMet(Condition1, OldValue) Then
                         If Not (ImageCondition1Met = NotifierControl.NotifierIcon.None) Then
                             Image = GetImage(ImageCondition1Met, 1)
-                            Size = Image.Size
+                            If Image IsNot Nothing Then Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -322,7 +322,7 @@ Public Class Notifier
                         If ConditionIsMet(Condition2, OldValue) Then
                             If Not (ImageCondition2Met = NotifierControl.NotifierIcon.None) Then
                                 Image = GetImage(ImageCondition2Met, 2)
-                                Size = Image.Size
+                                If Image IsNot Nothing Then Size = Image.Size
                             Else
                                 Image = Nothing
                             End If
@@ -330,7 +330,7 @@ Public Class Notifier
                             If ConditionIsMet(Condition3, OldValue) Then
                                 If Not (ImageCondition3Met = NotifierControl.NotifierIcon.None) Then
                                     Image = GetImage(ImageCondition3Met, 3)
-                                    Size = Image.Size
+                                    If Image IsNot Nothing Then Size = Image.Size
                                 Else
                                     Image = Nothing
                                 End If
@@ -338,7 +338,7 @@ Public Class Notifier
                                 If ConditionIsMet(Condition4, OldValue) Then
                                     If Not (ImageCondition4Met = NotifierControl.NotifierIcon.None) Then
                                         Image = GetImage(ImageCondition4Met, 4)
-                                        Size = Image.Size
+                                        If Image IsNot Nothing Then Size = Image.Size
                                     Else
                                         Image = Nothing
                                     End If
@@ -346,7 +346,7 @@ Public Class Notifier
                                     If ConditionIsMet(Condition5, OldValue) Then
                                         If Not (ImageCondition5Met = NotifierControl.NotifierIcon.None) Then
                                             Image = GetImage(ImageCondition5Met, 5)
-                                            Size = Image.Size
+                                            If Image IsNot Nothing Then Size = Image.Size
                                         Else
                                             Image = Nothing
                                         End If
@@ -354,7 +354,7 @@ Public Class Notifier
                                         If ConditionIsMet(Condition6, OldValue) Then
                                             If Not (ImageCondition6Met = NotifierControl.NotifierIcon.None) Then
                                                 Image = GetImage(ImageCondition6Met, 6)
-                                                Size = Image.Size
+                                                If Image IsNot Nothing Then Size = Image.Size
                                             Else
                                                 Image = Nothing
                                             End If
@@ -362,7 +362,7 @@ Public Class Notifier
                                             If ConditionIsMet(Condition7, OldValue) Then
                                                 If Not (ImageCondition7Met = NotifierControl.NotifierIcon.None) Then
                                                     Image = GetImage(ImageCondition7Met, 7)
-                                                    Size = Image.Size
+                                                    If Image IsNot Nothing Then Size = Image.Size
                                                 Else
                                                     Image = Nothing
                                                 End If
@@ -370,7 +370,7 @@ Public Class Notifier
                                                 If ConditionIsMet(Condition8, OldValue) Then
                                                     If Not (ImageCondition8Met = NotifierControl.NotifierIcon.None) Then
                                                         Image = GetImage(ImageCondition8Met, 8)
-                                                        Size = Image.Size
+                                                        If Image IsNot Nothing Then Size = Image.Size
                                                     Else
                                                         Image = Nothing
                                                     End If
@@ -378,7 +378,7 @@ Public Class Notifier
                                                     If ConditionIsMet(Condition9, OldValue) Then
                                                         If Not (ImageCondition9Met = NotifierControl.NotifierIcon.None) Then
                                                             Image = GetImage(ImageCondition9Met, 9)
-                                                            Size = Image.Size
+                                                            If Image IsNot Nothing Then Size = Image.Size
                                                         Else
                                                             Image = Nothing
                                                         End If
@@ -386,7 +386,7 @@ Public Class Notifier
                                                         If ConditionIsMet(Condition10, OldValue) Then
                                                             If Not (ImageCondition10Met = NotifierControl.NotifierIcon.None) Then
                                                                 Image = GetImage(ImageCondition10Met, 10)
-                                                                Size = Image.Size
+                                                                If Image IsNot Nothing Then Size = Image.Size
                                                             Else
                                                                 Image = Nothing
                                                             End If
@@ -395,7 +395,7 @@ Public Class Notifier
                                                             ' match. Index 0 marks this case for GetImage.
                                                             If Not (ImageNoConditionMet = NotifierControl.NotifierIcon.None) Then
                                                                 Image = GetImage(ImageNoConditionMet, 0)
-                                                                Size = Image.Size
+                                                                If Image IsNot Nothing Then Size = Image.Size
                                                             Else
                                                                 Image = Nothing
                                                             End If
