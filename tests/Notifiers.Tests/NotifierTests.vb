@@ -160,4 +160,22 @@ Public Class NotifierTests
             age.SetValue(chris, Nothing) : born.SetValue(chris, #5/14/1970#) : Field("Title").SetValue(chris, "President")
         End Try
     End Sub
+
+    ''' <summary>A Custom icon whose file is unset, or is no image, shows no icon and leaves the file free.</summary>
+    <Fact>
+    Public Sub ACustomIconUnsetOrUnreadableShowsNoneAndLeavesTheFileFree()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "notifier-icon.png")
+        IO.File.WriteAllText(file, "not an image")
+        Dim unset = Place("ID/Status", "=Customer", NotifierControl.NotifierIcon.Custom)
+        Dim bad = Place("ID/Status", "=Customer", NotifierControl.NotifierIcon.Custom)
+        bad.CustomImageCondition1 = file
+        Try
+            Show(0)
+            Assert.Equal(0, Shown(unset))
+            Assert.Equal(0, Shown(bad))
+            IO.File.Open(file, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None).Dispose()
+        Finally
+            Remove(unset) : Remove(bad) : IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
