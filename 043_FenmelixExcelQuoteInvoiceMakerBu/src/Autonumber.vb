@@ -19,11 +19,11 @@ Public Class AutoNumberEditor
             MsgBox("Unable to get the button's instance)")
             Return Nothing
         End Try
-        Dim frm As New frmSelect(MyButtonComponent.LayoutType, value)
-
-        If frm.ShowDialog() = DialogResult.OK Then
-            Return frm.ReturnedValue
-        End If
+        Using frm As New frmSelect(MyButtonComponent.LayoutType, value)
+            If frm.ShowDialog() = DialogResult.OK Then
+                Return frm.ReturnedValue
+            End If
+        End Using
 
         ' On Cancel the original value is returned, leaving the property unchanged.
         Return value
