@@ -37,8 +37,15 @@ Public Class ExcelQuoteInvoiceMakerButtonTests
     End Sub
 
     <Fact>
-    Public Sub AClickWithoutThePlugInDoesNothingAndAPlugInWithoutTheButtonIsSaid()
+    Public Sub AClickWithoutThePlugInOrInTheDesignerDoesNothingAndAPlugInWithoutTheButtonIsSaid()
         Assert.Empty(ExcelHost.ClickWithPlugIn(Button, Nothing))
         Assert.Equal({"MessageBoxForm|Unable to create an instance of the button!"}, ExcelHost.ClickWithPlugIn(Button, "Fenmelix.ExcelQuoteInvoiceMaker.DLL"))
+        ' In the layout designer a click runs nothing.
+        Dim d As New LayoutDesigner(Button.GetType(), Fixture.App.DetailViews("Contact"))
+        Try
+            Assert.Empty(ExcelHost.ClickWithPlugIn(d.Control, "Fenmelix.ExcelQuoteInvoiceMaker.DLL"))
+        Finally
+            d.Surface.Dispose()
+        End Try
     End Sub
 End Class
