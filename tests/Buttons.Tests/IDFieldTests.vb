@@ -57,6 +57,26 @@ Public Class IDFieldTests
     End Sub
 
     <Fact>
+    Public Sub AFieldTooShortForTheIDIsToldOfWhenTheIDIsWritten()
+        Dim phone = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.BUSINESS_PHONE", True)
+        Dim was = phone.GetValue(Contacts(1))
+        Fixture.App.ApplicationState.CurrentContact = Contacts(0)
+        WaitFor(Function() CStr(RecordID.GetValue(Contacts(0))) = Contacts(0).ID.ToString())
+        Try
+            ' A record's ID (36 characters) can't go into a phone field (32): the save fails, and says so.
+            CObj(IDField).FieldDescriptor = phone
+            Dim told = Shown(Sub()
+                                 Fixture.App.ApplicationState.CurrentContact = Contacts(1)
+                                 WaitFor(Function() False, 1)
+                             End Sub)
+            Assert.Equal({"MessageBoxForm|The field Phone holds at most 32 characters."}, told)
+        Finally
+            CObj(IDField).FieldDescriptor = RecordID
+            phone.SetValue(Contacts(1), was)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UpdateCurrentLookupFillsTheEmptyIDFieldsOfEveryListedRecord()
         Fixture.App.ApplicationState.CurrentContact = Contacts(0)
         WaitFor(Function() CStr(RecordID.GetValue(Contacts(0))) = Contacts(0).ID.ToString())
