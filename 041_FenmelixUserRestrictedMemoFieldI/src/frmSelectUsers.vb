@@ -92,6 +92,7 @@ Public Class frmSelectUsers
 				Dim index As Integer
 				DBName = New FileInfoExt(fLOGON.ReturnedDB)
 
+				If Not Key Is Nothing Then Key.Close()
 				Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
 				If Bug Then
 					' The missing path is registered so the next Initialize_DBData finds this
@@ -110,6 +111,7 @@ Public Class frmSelectUsers
 					Key.SetValue(CStr(index), DBPath)
 				End If
 
+				If Not Key Is Nothing Then Key.Close()
 				Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(index))
 				Key.SetValue(User, Crypto.EncryptString(fLOGON.ReturnedPassword))
 				Key.SetValue("TruePath", fLOGON.ReturnedDB)
