@@ -146,14 +146,17 @@ Public Class UserRestrictedMemoTests
     End Sub
 
     <Fact>
-    Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheField()
+    Public Sub PlacedInTheDesignerItAsksTheLayoutTypeAndTheFieldAndReleasesBothWindows()
         Dim d As LayoutDesigner = Nothing
+        Dim shown As New List(Of Form)
         Dim seen = Answer(Sub() d = New LayoutDesigner(GetType(UserRestrictedMemoFieldInfoBar)),
                           [When]("frmChooseLayoutType", Sub(f)
+                                                            shown.Add(f)
                                                             Find(Of RadioButton)(f, "rbGroup").Checked = True
                                                             Find(Of Button)(f, "btnOK").PerformClick()
                                                         End Sub),
                           [When]("FrmFields", Sub(f)
+                                                  shown.Add(f)
                                                   Dim list = Find(Of ListBox)(f, "ListBox1")
                                                   list.SelectedItem = list.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Description")
                                                   Find(Of Button)(f, "btnOK").PerformClick()
@@ -161,6 +164,7 @@ Public Class UserRestrictedMemoTests
         Try
             Assert.Equal({"frmChooseLayoutType", "FrmFields"}, seen)
             Assert.Equal("Description", CType(d.Control, UserRestrictedMemoFieldInfoBar).GroupFieldDescriptor.DisplayName)
+            Assert.All(shown, Sub(f) Assert.True(f.IsDisposed))
         Finally
             d.Surface.Dispose()
         End Try
