@@ -23,6 +23,7 @@ Friend Module Module1
   ''' Path, or -1 when none matches. CreateSubKey also creates the key when it is missing.
   ''' </summary>
   Function GetDatabaseIndex(ByVal Path As String)
+    If Key IsNot Nothing Then Key.Close()
     Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
     Dim [String] As String()
     Dim I As Integer
@@ -41,6 +42,7 @@ Friend Module Module1
   ''' Returns one past the last value position: 0 for an empty key, 3 when three paths are stored.
   ''' </summary>
   Function GetNextIndex() As Integer
+    If Key IsNot Nothing Then Key.Close()
     Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
     Dim [String] As String()
     Dim I As Integer

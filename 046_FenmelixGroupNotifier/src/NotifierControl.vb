@@ -452,8 +452,7 @@ Public Class NotifierControl
 
 #Region "Behaviors"
 	<DescriptionAttribute("Indicates whether the bound field is permanently monitored to adjust the notifier image."), _
-			CategoryAttribute("Behavior"), _
-			EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+			CategoryAttribute("Behavior")> _
 	Public Property DoNotMonitorField() As Boolean
 		Get
 			Return m_Monitor

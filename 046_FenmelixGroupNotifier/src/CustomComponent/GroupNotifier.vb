@@ -64,7 +64,7 @@ Namespace CustomComponent
         Private Sub SelectField(ByVal sender As Object, ByVal E As EventArgs)
             RemoveHandler Control.HandleCreated, AddressOf SelectField
             Dim cBinder As IGroupFieldBoundControl = CType(Control, IGroupFieldBoundControl)
-            Dim FieldChoice As New FrmFields
+            Using FieldChoice As New FrmFields
             ' Database data is loaded only while sDatabasePath is still empty.
             If sDatabasePath = "" Then Call Initialize_DBData()
             If FieldChoice.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -120,6 +120,7 @@ Namespace CustomComponent
 
 
             End If
+            End Using
         End Sub
     End Class
 
