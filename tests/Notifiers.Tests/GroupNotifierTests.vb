@@ -29,6 +29,19 @@ Public Class GroupNotifierTests
         Assert.Equal(0, Shown(2))
     End Sub
 
+    ''' <summary>One placed with no field bound (the picker cancelled) shows nothing as the group changes.</summary>
+    <Fact>
+    Public Sub OneWithNoFieldShowsNothingAsTheGroupChanges()
+        Dim unbound As New GroupNotifier
+        Fixture.App.DetailViews("Group").PlaceLayoutControl(unbound)
+        Try
+            Assert.Equal(32, Shown(1))
+            Assert.Null(unbound.Image)
+        Finally
+            unbound.Parent.Controls.Remove(unbound) : unbound.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PollsTheFieldAndRedrawsWhenItChanges()
         Dim category = Fixture.App.ActFramework.Groups.GetGroupFieldDescriptor("TBL_GROUP.CATEGORY", True)
