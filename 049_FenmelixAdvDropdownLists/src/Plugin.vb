@@ -50,6 +50,7 @@ Friend Class Plugin
     ''' <summary>The list files of the master database when one is set in the sync options, else of this one.</summary>
     Public Shared Sub LoadAllLists()
         sActualDBName = IO.Path.GetFileNameWithoutExtension(ACTAPPL.PADFileToOpen)
+        If modStart.Key IsNot Nothing Then modStart.Key.Close()
         modStart.Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(ThisAddon.RegistryKey & "\Application")
         Dim db = CStr(modStart.Key.GetValue(sActualDBName, ""))
         If db = "" Then db = sActualDBName

@@ -97,6 +97,7 @@ Friend Module modGroupTrealList
         If Not (slistnames Is Nothing) Then
             Dim pos As RECT
             GetWindowRect(parentForm.Handle, pos)
+            If Not dd Is Nothing Then dd.Dispose()
             dd = New frmDD(mvField, parentForm, slists, pos.Left, pos.Top + parentForm.Height, parentForm.Width)
             dd.TopMost = True
             dd.Show()

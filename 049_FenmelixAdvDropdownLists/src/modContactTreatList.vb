@@ -190,6 +190,7 @@ Module modContactTreatList
                 ' below it at the same width: a parent at (300, 200), 21 high and 150 wide, gives
                 ' a list at (300, 221), 150 wide.
                 Dim ret As Integer = GetWindowRect(ctrl.Handle, r)
+                If Not dd Is Nothing Then dd.Dispose()
                 dd = New frmDD(fld, ctrl, lstDD, r.Left, r.Top + ctrl.Height, ctrl.Width)
                 dd.TopMost = True
                 dd.Show()
