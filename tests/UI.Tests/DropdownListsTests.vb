@@ -30,9 +30,13 @@ Public Class DropdownListsTests
         plugin.GetField("gv").SetValue(Nothing, Nothing)
     End Sub
 
+    Private Shared Sub Click(ByVal button As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>Clicks a drop-down button and returns the values its window shows; picks one when asked.</summary>
     Private Shared Function ClickAndPick(ByVal button As Control, Optional ByVal pick As String = Nothing) As String()
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+        Click(button)
         Dim dd = Application.OpenForms.Cast(Of Form)().Last(Function(f) f.GetType().Name = "frmDD")
         ' Just under the field's box, as wide.
         Assert.Equal(New Rectangle(button.Parent.PointToScreen(New Point(0, button.Parent.Height)), New Size(button.Parent.Width, dd.Height)), dd.Bounds)
@@ -79,7 +83,13 @@ Public Class DropdownListsTests
                    New clsStaticList("Industries", "Retail;Farming"))
         Using f As New HostFixture()
             f.App.ShowDetailView("Company")
-            Assert.Equal({"Farming", "Retail"}, ClickAndPick(Box(f.App, "Company", "INDUSTRY").Controls(0).Controls("ExpoADL")))
+            Dim button = Box(f.App, "Company", "INDUSTRY").Controls(0).Controls("ExpoADL")
+            Assert.Equal({"Farming", "Retail"}, ClickAndPick(button))
+            ' Shown, hidden by a second click, shown again: the hidden list is let go, not left open.
+            Click(button) : Click(button) : Click(button)
+            Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "frmDD").ToArray()
+            Assert.Single(open)
+            open(0).Close()
         End Using
         WriteLists("ActDemo", "Group", New clsList With {.TargetField = "TBL_GROUP.NAME", .ReferenceField = "TBL_GROUP.CREATED", .DefaultList = "Names", .IsActivated = True},
                    New clsStaticList("Names", "Team"))
