@@ -91,6 +91,12 @@ Public Class AdvancedActivityWindowTests
                                         Find(Of Button)(w, "btnOK").PerformClick()
                                     End Sub, Sub() F.App.RunCommand(SettingsUrn))
         Assert.Equal({"1", "Call [Contact]", "1", "0", "1"}, {"DetailsOn", "DetailsSyntax", "LocationBehavior", "DetailsBehavior", "SkipMyRecord"}.Select(Function(k) Ini.GetKeyValue("Settings", k, "")))
+        ' Unchecking the skip box is saved also while Location is set to update.
+        Dialogs.Run("frmInterface", Sub(w)
+                                        Find(Of CheckBox)(w, "chkMyRecord").Checked = False
+                                        Find(Of Button)(w, "btnOK").PerformClick()
+                                    End Sub, Sub() F.App.RunCommand(SettingsUrn))
+        Assert.Equal("0", Ini.GetKeyValue("Settings", "SkipMyRecord", ""))
     End Sub
 
     <Fact>
