@@ -85,7 +85,7 @@ Namespace Component
 
                     'Remove any stored ProgressBars
                     For Each SavedControl As Progressbar In ProgressBars
-                        If SavedControl.FieldDescriptor.Name = FieldDescriptor.Name Then
+                        If SavedControl.FieldDescriptor?.Name = FieldDescriptor?.Name Then
                             ProgressBars.Remove(SavedControl)
                             Exit For
                         End If
