@@ -95,6 +95,24 @@ Public Class ProgressbarTests
     End Sub
 
     <Fact>
+    Public Sub ABarLeftWithoutAFieldKeepsTheBarsPlacedAfterItFollowingTheirFields()
+        Dim unbound As New Fenmelix.GraphicsPack.Progressbar.Component.Progressbar
+        Dim second As New Fenmelix.GraphicsPack.Progressbar.Component.Progressbar With {.FieldDescriptor = Field("CUST_RECORD_ID")}
+        Fixture.App.DetailViews("Contact").PlaceLayoutControl(unbound)
+        Fixture.App.DetailViews("Contact").PlaceLayoutControl(second)
+        Try
+            Show(0)
+            Answering(Sub() Fenmelix.ActMonitoring.CurrentRecordManager.Values.SetFieldValue(Field("CUST_RECORD_ID"), "33", False, False),
+                      New Dictionary(Of String, Action(Of Form)) From {{"FormTrial", Sub(f) Find(Of Button)(f, "btnTry").PerformClick()}})
+            Assert.Equal(33, second.Value)
+        Finally
+            For Each b In {unbound, second}
+                b.Parent.Controls.Remove(b) : b.Dispose()
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ATypedValueAsksForTheTrialOnceHoweverOftenTheLayoutConnects()
         Show(0)
         Dim list = Fixture.App.DetailViews("Contact").ListComponent
