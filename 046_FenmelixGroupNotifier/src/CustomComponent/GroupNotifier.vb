@@ -362,7 +362,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition1, OldValue) Then
                         If ImageCondition1Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition1Met, 1)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -371,7 +371,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition2, OldValue) Then
                         If ImageCondition2Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition2Met, 2)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -380,7 +380,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition3, OldValue) Then
                         If ImageCondition3Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition3Met, 3)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -389,7 +389,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition4, OldValue) Then
                         If ImageCondition4Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition4Met, 4)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -398,7 +398,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition5, OldValue) Then
                         If ImageCondition5Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition5Met, 5)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -407,7 +407,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition6, OldValue) Then
                         If ImageCondition6Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition6Met, 6)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -416,7 +416,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition7, OldValue) Then
                         If ImageCondition7Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition7Met, 7)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -425,7 +425,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition8, OldValue) Then
                         If ImageCondition8Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition8Met, 8)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -434,7 +434,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition9, OldValue) Then
                         If ImageCondition9Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition9Met, 9)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -443,7 +443,7 @@ Namespace CustomComponent
                     If ConditionIsMet(Condition10, OldValue) Then
                         If ImageCondition10Met <> NotifierIcon.None Then
                             Image = GetImage(ImageCondition10Met, 10)
-                            Me.Size = Image.Size
+                            If Image IsNot Nothing Then Me.Size = Image.Size
                         Else
                             Image = Nothing
                         End If
@@ -453,7 +453,7 @@ Namespace CustomComponent
                     'If there is not state recognized, default case.
                     If ImageNoConditionMet <> NotifierIcon.None Then
                         Image = GetImage(ImageNoConditionMet, 0)
-                        Me.Size = Image.Size
+                        If Image IsNot Nothing Then Me.Size = Image.Size
                     Else
                         Image = Nothing
                     End If

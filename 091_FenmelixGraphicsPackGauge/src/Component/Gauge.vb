@@ -42,7 +42,7 @@ Namespace Component
                         ' Keeps one registered gauge per field name. Exit For right after Remove
                         ' leaves the loop before the enumerator sees the modified list.
                         For Each g As Gauge In Gauges
-                            If g.FieldDescriptor.Name = Me.FieldDescriptor.Name Then
+                            If g.FieldDescriptor?.Name = Me.FieldDescriptor?.Name Then
                                 Gauges.Remove(g)
                                 Exit For
                             End If
@@ -300,7 +300,7 @@ Namespace Component
         ''' </summary>
         Public Shared Sub FieldMonitorChangeEvent(ByVal ac As Object)
             For Each g As Gauge In Gauges
-                If g.FieldDescriptor.Name = ac.FieldDescriptor.Name Then
+                If Not g.FieldDescriptor Is Nothing AndAlso g.FieldDescriptor.Name = ac.FieldDescriptor.Name Then
                     ' Without cleared access the whole notification is dropped, including any
                     ' remaining gauges.
                     If Not ThisAddon.Registration.HasUserClearedAccess Then Exit Sub

@@ -246,7 +246,7 @@ ToolboxItemFilter("Standard"), ToolboxBitmap("Plugins\Fenmelix\Advanced Layout T
         If CurrentStatus = Status.NotChecked Then CurrentStatus = GetStatus()
         ' When the status is NotOK, the picture stays as OnConnected cleared it.
         If CurrentStatus = Status.OK Then
-            If c IsNot Nothing Then
+            If c IsNot Nothing AndAlso Field IsNot Nothing Then
 
                 ' Remembered so that the timer refreshes only when the value changes.
                 OldValue = CStr(Field.GetValue(c))
@@ -259,77 +259,77 @@ ToolboxItemFilter("Standard"), ToolboxBitmap("Plugins\Fenmelix\Advanced Layout T
                         Image = GetImage(ImageCondition1Met, 1)
                         ' The control takes the image's size. Setting the icon to None clears the
                         ' image but leaves the size unchanged.
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition2, OldValue) Then
                     If ImageCondition2Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition2Met, 2)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition3, OldValue) Then
                     If ImageCondition3Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition3Met, 3)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition4, OldValue) Then
                     If ImageCondition4Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition4Met, 4)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition5, OldValue) Then
                     If ImageCondition5Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition5Met, 5)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition6, OldValue) Then
                     If ImageCondition6Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition6Met, 6)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition7, OldValue) Then
                     If ImageCondition7Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition7Met, 7)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition8, OldValue) Then
                     If ImageCondition8Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition8Met, 8)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition9, OldValue) Then
                     If ImageCondition9Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition9Met, 9)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 ElseIf ConditionIsMet(Condition10, OldValue) Then
                     If ImageCondition10Met <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageCondition10Met, 10)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
                 Else
                     If ImageNoConditionMet <> NotifierControl.NotifierIcon.None Then
                         Image = GetImage(ImageNoConditionMet, 0)
-                        Size = Image.Size
+                        If Image IsNot Nothing Then Size = Image.Size
                     Else
                         Image = Nothing
                     End If
