@@ -41,6 +41,7 @@ Friend Class Plugin
         If placed IsNot Nothing Then
             For Each old As Control In placed
                 old.Parent.Controls.Remove(old)
+                old.Dispose()
             Next
         End If
         Dim phones = SearchLayout.FieldControlsByType("Act.Framework.ComponentModel.PhoneNumberEditor", ACTAPPL.CurrentView)

@@ -92,7 +92,7 @@ Public Class SelectComboNotSorted
       ' Walk backwards: each removal shrinks SelectedItems, so counting down keeps index i
       ' pointing at an item that is still selected.
       For i = lstSource.SelectedItems.Count - 1 To 0 Step -1
-         lstSource.Items.Remove(lstSource.SelectedItems(i))
+         lstSource.Items.RemoveAt(lstSource.SelectedIndices(i))
       Next
       lstSource.EndUpdate()
       UpdateButtonAppearance()
@@ -134,7 +134,7 @@ Public Class SelectComboNotSorted
          ' a different entry. lstSource is sorted, so the index returned by Add is where the item
          ' was placed, not the end of the list.
          lstSource.SelectedIndex = lstSource.Items.Add(lstTarget.SelectedItems(i))
-         lstTarget.Items.Remove(lstTarget.SelectedItems(i))
+         lstTarget.Items.RemoveAt(lstTarget.SelectedIndices(i))
       Next
       lstTarget.EndUpdate()
       UpdateButtonAppearance()
@@ -277,7 +277,7 @@ Public Class SelectComboNotSorted
 
       ' After Remove the list is one shorter. Because the item was not last, inserting at iIndex +
       ' 1 is still within range.
-      lstTarget.Items.Remove(oItem)
+      lstTarget.Items.RemoveAt(iIndex)
       lstTarget.Items.Insert(iIndex + 1, oItem)
       lstTarget.SelectedIndex = iIndex + 1
    End Sub
@@ -289,7 +289,7 @@ Public Class SelectComboNotSorted
       oItem = lstTarget.SelectedItem
       iIndex = lstTarget.SelectedIndex
 
-      lstTarget.Items.Remove(oItem)
+      lstTarget.Items.RemoveAt(iIndex)
       lstTarget.Items.Insert(iIndex - 1, oItem)
       lstTarget.SelectedIndex = iIndex - 1
    End Sub

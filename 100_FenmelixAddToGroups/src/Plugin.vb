@@ -54,9 +54,11 @@ Public Class Plugin
 
             ' Menu Item
             AddMenuItem("act-ui://com.act/application/menu/tools/" & cAppName, cAppName, AddressOf MenuClicked)
+            RemoveHandler ACTAPP.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
             AddHandler ACTAPP.ActFramework.Database.BeforeDatabaseLock, AddressOf ACTAPP_BeforeDatabaseLock
 
             ' Set up change handler so the menu item is added again when the view changes...
+            RemoveHandler ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
             AddHandler ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
 
 

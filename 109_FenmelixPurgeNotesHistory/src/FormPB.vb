@@ -99,9 +99,9 @@ Public Class FormPB
         Else
             ' Do the work
             If TypeOf Record Is Act.Framework.Contacts.Contact Then
-                ' A note linked only to this contact is deleted outright; a shared note is only
-                ' unlinked from this contact.
-                If n.ContactCount = 1 Then
+                ' A note linked only to this contact is deleted outright; a note shared with others
+                ' (contacts, groups or companies) is only unlinked from this contact.
+                If n.ContactCount = 1 AndAlso n.GroupCount = 0 AndAlso n.CompanyCount = 0 Then
                     Plugin.ACTAPPL.ActFramework.Notes.DeleteNote(n)
                 Else
                     Plugin.ACTAPPL.ActFramework.Notes.DeleteNoteForContact(DirectCast(Record, Act.Framework.Contacts.Contact), n)

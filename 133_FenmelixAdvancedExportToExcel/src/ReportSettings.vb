@@ -58,9 +58,9 @@ Public Class ReportSettings
 	''' </summary>
 	Shared Function GetExcelFilePath(reportPath As String) As String
 		Dim fi As New IO.FileInfo(reportPath)
-		Dim newFi = New IO.FileInfo(fi.FullName.Replace(fi.Extension, ".xlsx"))
+		Dim newFi = New IO.FileInfo(IO.Path.ChangeExtension(fi.FullName, ".xlsx"))
 		If newFi.Exists Then Return newFi.FullName
-		newFi = New IO.FileInfo(fi.FullName.Replace(fi.Extension, ".xlsm"))
+		newFi = New IO.FileInfo(IO.Path.ChangeExtension(fi.FullName, ".xlsm"))
 		If newFi.Exists Then Return newFi.FullName
 		Return Nothing
 	End Function

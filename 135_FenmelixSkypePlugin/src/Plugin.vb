@@ -151,6 +151,7 @@ Class Plugin
             For Each ctrl In Dial
                 Dim M As System.Windows.Forms.Control = ctrl.Parent
                 M.Controls.Remove(ctrl)
+                ctrl.Dispose()
             Next
         End If
         Dim PhoneControls As List(Of ACTExpo.FieldControl) = ACTExpo.SearchLayout.FieldControlsByType("Act.Framework.ComponentModel.PhoneNumberEditor", ACTAPPL.CurrentView)

@@ -186,7 +186,11 @@ Namespace Component
             End If
 
             ' The monitor is created and hooked before ShowLookup so the opening of the lookup
-            ' window is observed.
+            ' window is observed. One a former click left running is released first.
+            If WinMonitor IsNot Nothing Then
+                RemoveHandler WinMonitor.WindowOpen, AddressOf WinMonitor_WindowOpen
+                WinMonitor.Dispose()
+            End If
             WinMonitor = New OpenWindowsMonitor
             AddHandler WinMonitor.WindowOpen, AddressOf WinMonitor_WindowOpen
             If Not Me.FieldDescriptor Is Nothing Then

@@ -387,7 +387,7 @@ Namespace ACTExpo.Controls
                     ' compares equal to "" in Visual Basic.
                     If DisplayNamesOfFieldsToExclude(i) <> "" Then
                         'Add this exclusion to our big build
-                        sAllInOne.AppendFormat("{0}" & DisplayNamesOfFieldsToExclude(i) & "{0}", "|")
+                        sAllInOne.Append("|").Append(DisplayNamesOfFieldsToExclude(i)).Append("|")
                     End If
                 Next
             End If
@@ -464,7 +464,7 @@ Namespace ACTExpo.Controls
                 For i = 0 To DisplayNamesOfFieldsToExclude.GetUpperBound(0)
                     If DisplayNamesOfFieldsToExclude(i) <> "" Then
                         'Add this exclusion to our big build
-                        sAllInOne.AppendFormat("{0}" & DisplayNamesOfFieldsToExclude(i) & "{0}", "|")
+                        sAllInOne.Append("|").Append(DisplayNamesOfFieldsToExclude(i)).Append("|")
                     End If
                 Next
             End If

@@ -107,7 +107,7 @@ Public Class SelectComboNotSorted
         ' Go from the end: each Remove drops an item from SelectedItems, so counting up would skip
         ' entries or run past the shrunken collection.
         For zCount = lstSource.SelectedItems.Count - 1 To 0 Step -1
-            lstSource.Items.Remove(lstSource.SelectedItems(zCount))
+            lstSource.Items.RemoveAt(lstSource.SelectedIndices(zCount))
         Next
         lstSource.EndUpdate()
 
@@ -171,7 +171,7 @@ Public Class SelectComboNotSorted
             ' In MultiExtended mode setting SelectedIndex adds to the selection, so every item
             ' moved back ends up selected.
             lstSource.SelectedIndex = lstSource.Items.Add(lstTarget.SelectedItems(zCount))
-            lstTarget.Items.Remove(lstTarget.SelectedItems(zCount))
+            lstTarget.Items.RemoveAt(lstTarget.SelectedIndices(zCount))
         Next
         lstTarget.EndUpdate()
 
@@ -333,7 +333,7 @@ Public Class SelectComboNotSorted
         ' neighbour. For example, index 2 moves to index 3.
         Dim zObject As Object = lstTarget.SelectedItem
         Dim iIndex As Integer = lstTarget.SelectedIndex
-        lstTarget.Items.Remove(zObject)
+        lstTarget.Items.RemoveAt(iIndex)
         lstTarget.Items.Insert(iIndex + 1, zObject)
         lstTarget.SelectedIndex = iIndex + 1
     End Sub
@@ -341,7 +341,7 @@ Public Class SelectComboNotSorted
     Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUp.Click
         Dim zObject As Object = lstTarget.SelectedItem
         Dim iIndex As Integer = lstTarget.SelectedIndex
-        lstTarget.Items.Remove(zObject)
+        lstTarget.Items.RemoveAt(iIndex)
         ' Up is enabled only when the index is above 0, so iIndex - 1 is never negative.
         lstTarget.Items.Insert(iIndex - 1, zObject)
         lstTarget.SelectedIndex = iIndex - 1
