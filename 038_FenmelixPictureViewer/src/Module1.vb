@@ -62,6 +62,7 @@ Public Module Module1
         ActDir = CType(Key.GetValue("DBPath"), String)
         ' A missing or empty DBPath leaves sDatabasePath and sPassword unchanged.
         If ActDir <> "" Then
+            Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
             fACTdbFile = New FileInfoExt(ActDir)
             If fACTdbFile.Exists Then

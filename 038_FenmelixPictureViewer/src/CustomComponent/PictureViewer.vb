@@ -489,6 +489,9 @@ Namespace CustomComponent
             Me.Controls.Remove(lblScroller)
             Me.Controls.Remove(txtTitle)
             Me.Controls.Remove(lblMissing)
+            For Each old As Control In New Control() {img, btnFirst, btnBackward, btnForward, btnLast, lblScroller, txtTitle, lblMissing}
+                If Not old Is Nothing Then old.Dispose()
+            Next
         Catch ex As Exception
         End Try
     End Sub
@@ -743,11 +746,16 @@ Namespace CustomComponent
 
         End Try
 
+        ' The lock is released in the Finally below, also when a picture fails to load.
+        Try
         Try
             Me.Controls.Remove(img)
             Me.Controls.Remove(lblScroller)
             Me.Controls.Remove(txtTitle)
             Me.Controls.Remove(lblMissing)
+            For Each old As Control In New Control() {img, lblScroller, txtTitle, lblMissing}
+                If Not old Is Nothing Then old.Dispose()
+            Next
         Catch ex As Exception
         End Try
 
@@ -848,7 +856,9 @@ Namespace CustomComponent
         lblScroller.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Controls.Add(lblScroller)
         img.Focus()
-        LockWindowUpdate(0)
+        Finally
+            LockWindowUpdate(0)
+        End Try
     End Sub
 
     ''' <summary>
@@ -941,6 +951,8 @@ Namespace CustomComponent
         Else
             vImages = Nothing
             Me.img.a = Nothing
+            currentPosition = 0
+            Me.LoadImage(-1)
         End If
         UpdateField()
     End Sub
@@ -1118,22 +1130,23 @@ Namespace CustomComponent
     ''' </summary>
     Private Sub CopyImage(ByVal sender As Object, ByVal e As EventArgs)
         Dim img1 As Drawing.Image
-        If Not vImages(currentPosition - 1) Is Nothing Then
+        ' A missing file, which the panel names instead of showing, copies nothing.
+        If Not vImages(currentPosition - 1) Is Nothing AndAlso System.IO.File.Exists(vImages(currentPosition - 1).FullPath) Then
             img1 = Drawing.Image.FromFile(vImages(currentPosition - 1).FullPath)
             If vImages(currentPosition - 1).Rotation <> Drawing.RotateFlipType.RotateNoneFlipNone Then img1.RotateFlip(vImages(currentPosition - 1).Rotation)
+            Clipboard.SetDataObject(img1)
         End If
-
-        Clipboard.SetDataObject(img1)
 
     End Sub
 
     ''' <summary>
-    ''' Every edit of the title writes the whole field to the record again.
+    ''' Every edit of the title writes the whole field to the record again, without "|" and tabs,
+    ''' the field's separators.
     ''' </summary>
     Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If ImageCount = 0 Then Exit Sub
         If txtTitle.Text <> vImages(currentPosition - 1).Title Then
-            vImages(currentPosition - 1).Title = txtTitle.Text
+            vImages(currentPosition - 1).Title = txtTitle.Text.Replace("|", "").Replace(vbTab, "")
             UpdateField()
         End If
     End Sub
