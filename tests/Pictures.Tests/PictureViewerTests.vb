@@ -74,6 +74,15 @@ Public Class PictureViewerTests
     End Sub
 
     <Fact>
+    Public Sub RemovingTheOnlyPictureEmptiesCounterAndTitle()
+        Show("^^" & A & vbTab & "Front" & vbTab & "0")
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes, Sub() Menu(Launched, "mnuRemove").PerformClick())
+        Assert.Equal("", Field)
+        Assert.Equal("", Launched.lblScroller.Text)
+        Assert.Equal("", Launched.txtTitle.Text)
+    End Sub
+
+    <Fact>
     Public Sub RotateIsKeptInTheFieldAndCopyRuns()
         Menu(Launched, "mnu90R").PerformClick()
         Assert.StartsWith("^^" & A & vbTab & "Front" & vbTab & "1|", Field)
@@ -111,6 +120,9 @@ Public Class PictureViewerTests
     Public Sub EditedTitleIsWrittenToTheField()
         Launched.txtTitle.Text = "Entrance"
         Assert.StartsWith("^^" & A & vbTab & "Entrance" & vbTab & "0|", Field)
+        ' The field's separators are left out of a title, so the list keeps its two pictures.
+        Launched.txtTitle.Text = "In|out" & vbTab & "side"
+        Assert.Equal("^^" & A & vbTab & "Inoutside" & vbTab & "0|" & B & vbTab & "Back" & vbTab & "0", Field)
     End Sub
 
     <Fact>
@@ -132,6 +144,8 @@ Public Class PictureViewerTests
         Show("^^" & gone & vbTab & vbTab & "0")
         Assert.Equal("Unable to locate file: " & gone, Launched.lblMissing.Text)
         Assert.Equal("1 of 1", Launched.lblScroller.Text)
+        ' Copy has no file to put on the clipboard and leaves it as it is.
+        Menu(Launched, "mnuCopy").PerformClick()
     End Sub
 
     <Fact>
