@@ -133,11 +133,11 @@ Public Class ToggleButton
                 rbOff.Size = New Size(Width - Width \ 2, Height)
             Case StyleType.Vertical 'The 2 rdio buttons are above each other.
                 rbOn.Location = New Point(0, 0)
-                ' At the minimum height of 20, each button gets 10 pixels. An odd height
-                ' is rounded with CInt, for example 21 gives two halves of 10.
-                rbOn.Size = New Size(Width, CInt(Height / 2))
-                rbOff.Location = New Point(0, CInt(Height / 2))
-                rbOff.Size = New Size(Width, CInt(Height / 2))
+                ' At the minimum height of 20, each button gets 10 pixels. For an odd height
+                ' rbOn takes the lower half and rbOff the rest, as in the horizontal case.
+                rbOn.Size = New Size(Width, Height \ 2)
+                rbOff.Location = New Point(0, Height \ 2)
+                rbOff.Size = New Size(Width, Height - Height \ 2)
         End Select
     End Sub
 
@@ -234,7 +234,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          Both buttons will be affected
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Windows.Forms.Design.ContentAlignmentEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The text alignement of both buttons"), _
     Category("Appearance")> _
     Public Property ButtonsTextAlignment() As System.Drawing.ContentAlignment
@@ -258,7 +258,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          Applies to the first button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The font used to display the text of the button which is on."), _
     Category("Appearance")> _
     Public Property FontWhenOn() As System.Drawing.Font
@@ -282,7 +282,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          Applies to the second button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The font used to display the text of the button which is off."), _
     Category("Appearance")> _
     Public Property FontWhenOff() As System.Drawing.Font
@@ -392,7 +392,7 @@ Public Class ToggleButton
     ''' <remarks>This value can also be set at design time
     '''          in the property grid for the main button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The background image for button1."), _
     Category("Button1")> _
      Public Property Button1BackgroundImage() As System.Drawing.Image
@@ -415,7 +415,7 @@ Public Class ToggleButton
     ''' <remarks>This value can also be set at design time
     '''          in the property grid for the sub button
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
+    <Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), _
     Description("The background image for button2."), _
     Category("Button2")> _
      Public Property Button2BackgroundImage() As System.Drawing.Image
@@ -439,8 +439,7 @@ Public Class ToggleButton
     '''          in the property grid
     '''          The layout will be applied to the childs
     ''' </remarks>
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), _
-    Description("The style used to display the buttons (Button2 next to Button1 or Button2 belwo Button1"), _
+    <Description("The style used to display the buttons (Button2 next to Button1 or Button2 belwo Button1"), _
     Category("Appearance")> _
     Public Property Style() As StyleType
         Get
@@ -460,9 +459,9 @@ Public Class ToggleButton
                     rbOff.Size = New Size(Width - Width \ 2, Height)
                 Case StyleType.Vertical 'The 2 rdio buttons are above each other.
                     rbOn.Location = New Point(0, 0)
-                    rbOn.Size = New Size(Width, CInt(Height / 2))
-                    rbOff.Location = New Point(0, CInt(Height / 2))
-                    rbOff.Size = New Size(Width, CInt(Height / 2))
+                    rbOn.Size = New Size(Width, Height \ 2)
+                    rbOff.Location = New Point(0, Height \ 2)
+                    rbOff.Size = New Size(Width, Height - Height \ 2)
             End Select
         End Set
     End Property
