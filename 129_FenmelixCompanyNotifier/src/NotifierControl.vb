@@ -584,6 +584,7 @@ Public Class NotifierControl
                   s = New FileStream(CustomImageNone, FileMode.Open, FileAccess.Read)
                   GetImage = System.Drawing.Image.FromStream(s)
                 Catch ex As Exception
+                  If Not s Is Nothing Then s.Close()
 
                 End Try
               End If
@@ -597,6 +598,7 @@ Public Class NotifierControl
                   s = New FileStream(CustomImageCondition1, FileMode.Open, FileAccess.Read)
                   GetImage = System.Drawing.Image.FromStream(s)
                 Catch ex As Exception
+                  If Not s Is Nothing Then s.Close()
 
                 End Try
               End If
@@ -610,6 +612,7 @@ Public Class NotifierControl
                   s = New FileStream(CustomImageCondition2, FileMode.Open, FileAccess.Read)
                   GetImage = System.Drawing.Image.FromStream(s)
                 Catch ex As Exception
+                  If Not s Is Nothing Then s.Close()
 
                 End Try
               End If
@@ -623,13 +626,41 @@ Public Class NotifierControl
                   s = New FileStream(CustomImageCondition3, FileMode.Open, FileAccess.Read)
                   GetImage = System.Drawing.Image.FromStream(s)
                 Catch ex As Exception
+                  If Not s Is Nothing Then s.Close()
 
                 End Try
               End If
             End If
+          Case 4
+            GetImage = LoadCustomImage(CustomImageCondition4)
+          Case 5
+            GetImage = LoadCustomImage(CustomImageCondition5)
+          Case 6
+            GetImage = LoadCustomImage(CustomImageCondition6)
+          Case 7
+            GetImage = LoadCustomImage(CustomImageCondition7)
+          Case 8
+            GetImage = LoadCustomImage(CustomImageCondition8)
+          Case 9
+            GetImage = LoadCustomImage(CustomImageCondition9)
+          Case 10
+            GetImage = LoadCustomImage(CustomImageCondition10)
         End Select
 
     End Select
+  End Function
+
+  Private Function LoadCustomImage(ByVal Path As String) As System.Drawing.Image
+    Dim s As FileStream = Nothing
+    If Path <> "" AndAlso New FileInfo(Path).Exists Then
+      Try
+        s = New FileStream(Path, FileMode.Open, FileAccess.Read)
+        Return System.Drawing.Image.FromStream(s)
+      Catch ex As Exception
+        If Not s Is Nothing Then s.Close()
+      End Try
+    End If
+    Return Nothing
   End Function
 
 
