@@ -29,10 +29,11 @@ Public Class ActAppUITests
         Dim texts = cv.TextFieldList.Count
         Assert.True(texts > 1)
         Assert.Equal({"CompanyCheckBox"}, Names(cv.CheckboxFieldList))
-        ' Several kinds: the text controls, then the check boxes; a kind with none adds nothing.
+        ' Several kinds: the text controls, then the check boxes; a kind with none adds nothing, first too.
         Dim both = cv({FieldControl.Type.SingleControl, FieldControl.Type.PictureControl, FieldControl.Type.CheckboxControl})
         Assert.Equal(texts + 1, both.Count)
         Assert.Equal("CompanyCheckBox", Names(both).Last())
+        Assert.Equal({"CompanyCheckBox"}, Names(cv({FieldControl.Type.PictureControl, FieldControl.Type.CheckboxControl})))
         Assert.Same(SearchLayout.ControlByType("Act.Shared.Windows.Forms.ActFlexGrid", cv.TabControl.TabPages("contactsTab")), cv.ContactsTab.TheGrid)
         F.App.ShowDetailView("Contact")
         Dim ctv As New ContactDetailsView(F.App.CurrentView)
