@@ -42,6 +42,20 @@ Public Module Dialogs
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Presses the right button on the target as the mouse does and returns the owner's menu
+    ''' (ContextMenu1); the menu runs its own loop while shown, which another thread ends.</summary>
+    Public Function RightClick(ByVal owner As Control, ByVal target As Control) As ContextMenu
+        Dim menu = owner.GetType().GetProperty("ContextMenu1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using closer As New Threading.Timer(Sub()
+                                                Dim shown = CType(menu.GetValue(owner), ContextMenu)
+                                                Dim tracker = If(shown Is Nothing, Nothing, GetType(Menu).GetProperty("Tracker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shown))
+                                                tracker?.GetType().GetMethod("Deactivate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(tracker, Nothing)
+                                            End Sub, Nothing, 300, 300)
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+        End Using
+        Return CType(menu.GetValue(owner), ContextMenu)
+    End Function
+
     ''' <summary>Calls a private method of a control, as its menu command does.</summary>
     Public Sub Invoke(ByVal c As Object, ByVal method As String)
         c.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {Nothing, EventArgs.Empty})

@@ -108,4 +108,16 @@ Public Class PackControlsTests
         Assert.Equal("", memo.Text)
         Assert.Equal("", CStr(group.Fields("Description")))
     End Sub
+
+    <Fact>
+    Public Sub GroupboxRightClickOnTheResetButtonShowsTheMenuThereAndFreesTheLastMenu()
+        Dim box = Fixture.LayoutControl("Fenmelix.GeneralPack.Groupbox.Component.Groupbox")
+        CObj(box).ShowResetButton = True
+        Dim reset = box.Controls.OfType(Of Button)().Single(Function(b) b.Text = "X")
+        Dim first = RightClick(box, reset)
+        Assert.Same(reset, first.SourceControl)
+        Assert.Equal({"Online help", "-", "About..."}, first.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text))
+        Assert.Same(box, RightClick(box, box).SourceControl)
+        Assert.Empty(first.MenuItems) ' freed with its items
+    End Sub
 End Class
