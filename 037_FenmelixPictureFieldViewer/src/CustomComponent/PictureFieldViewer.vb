@@ -169,7 +169,7 @@ Namespace CustomComponent
 
         Private Sub ContactChanged(ByVal sender As Object, ByVal e As System.EventArgs)
             ' vImages must be rebuilt before UpdateControl, because UpdateControl writes the
-            ' stored titles and rotations into these fresh objects by field name.
+            ' stored titles, rotations and order into these fresh objects by field name.
             vImages = GetImages
             ' Every record change discards and recreates the child controls. InitializeComponent
             ' recreates the buttons, and LoadImage recreates the picture, title and counter.
@@ -234,6 +234,10 @@ Namespace CustomComponent
                             Dim iColumn As Integer
                             Dim sName As String
                             Dim iTempIndex As Integer
+                            Dim iRotation As Integer
+                            Dim iNext As Integer = 0
+                            Dim iShift As Integer
+                            Dim tMove As clsImage
 
                             For iColumn = 0 To sImages.GetUpperBound(0)
 
@@ -246,11 +250,20 @@ Namespace CustomComponent
                                 iTempIndex = GetImageIndexByFieldName(sName)
 
                                 If iTempIndex > -1 Then
-                                    vImages(iTempIndex).Title = sImage(Param.Title)
-                                    ' The rotation text must parse as an integer. Otherwise CInt
-                                    ' throws, the caller's Try swallows it, and the entries after
-                                    ' this one are not applied.
-                                    vImages(iTempIndex).Rotation = CType(CInt(sImage(Param.Rotation)), System.Drawing.RotateFlipType)
+                                    If sImage.Length > Param.Title Then vImages(iTempIndex).Title = sImage(Param.Title)
+                                    ' A missing rotation, or one that is not an integer, leaves
+                                    ' the picture unrotated.
+                                    If sImage.Length > Param.Rotation AndAlso Integer.TryParse(sImage(Param.Rotation), iRotation) Then vImages(iTempIndex).Rotation = CType(iRotation, System.Drawing.RotateFlipType)
+                                    ' Entries are stored in display order, so the image moves to
+                                    ' the next slot and the others keep their relative order.
+                                    If iTempIndex >= iNext Then
+                                        tMove = vImages(iTempIndex)
+                                        For iShift = iTempIndex To iNext + 1 Step -1
+                                            vImages(iShift) = vImages(iShift - 1)
+                                        Next
+                                        vImages(iNext) = tMove
+                                        iNext += 1
+                                    End If
                                 Else
                                     ' The DB has been changed, the field no longer exist, the index
                                     ' needs to be modified.
@@ -544,6 +557,10 @@ Namespace CustomComponent
                 Me.Controls.Remove(Me.lblScroller)
                 Me.Controls.Remove(Me.txtTitle)
                 Me.Controls.Remove(Me.lblMissing)
+                Me.btnFirst.Dispose()
+                Me.btnBackward.Dispose()
+                Me.btnForward.Dispose()
+                Me.btnLast.Dispose()
             Catch ex As Exception
 
             End Try
@@ -669,8 +686,8 @@ Namespace CustomComponent
 
         ''' <summary>
         ''' This builds one clsImage per picture field that holds a picture, in PictureFields order,
-        ''' with no title and no rotation. UpdateControl later applies the stored titles and
-        ''' rotations by field name.
+        ''' with no title and no rotation. UpdateControl later applies the stored titles,
+        ''' rotations and order by field name.
         ''' </summary>
         Private ReadOnly Property GetImages() As clsImage()
             Get
@@ -915,6 +932,12 @@ Namespace CustomComponent
             Catch ex As Exception
 
             End Try
+
+            ' The removed controls and the previous rotated clone are no longer shown.
+            If Not Me.img Is Nothing Then Me.img.Dispose()
+            If Not Me.lblScroller Is Nothing Then Me.lblScroller.Dispose()
+            If Not Me.txtTitle Is Nothing Then Me.txtTitle.Dispose()
+            If Not currentImage Is Nothing Then currentImage.Dispose()
 
             img = New ScaleImage
             img.BackColor = BackgroundColor
@@ -1175,7 +1198,7 @@ Namespace CustomComponent
         End Function
 
         Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-            If Not vImages Is Nothing Then
+            If Not vImages Is Nothing AndAlso currentPosition > 0 AndAlso currentPosition <= vImages.Length Then
                 ' The comparison skips the write when the text equals the stored title, so
                 ' unchanged titles never cause a record update.
                 If txtTitle.Text <> vImages(currentPosition - 1).Title Then
