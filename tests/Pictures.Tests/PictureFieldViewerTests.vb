@@ -57,6 +57,14 @@ Public Class PictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub TypingATitleOnAContactWithoutPicturesWritesNothing()
+        Dim before = Contacts(1).Fields("Picture Titles")
+        Fixture.App.ApplicationState.CurrentContact = Contacts(1)
+        Launched.txtTitle.Text = "Portrait"
+        Assert.Equal(before, Contacts(1).Fields("Picture Titles"))
+    End Sub
+
+    <Fact>
     Public Sub SortReordersThePictures()
         Run("frmSort", Sub(f)
                            Find(Of ListBox)(f, "lstImages").SelectedIndex = 1
@@ -64,6 +72,8 @@ Public Class PictureFieldViewerTests
                            Find(Of Button)(f, "btnOK").PerformClick()
                        End Sub, Sub() Menu(Launched, "mnuSort").PerformClick())
         Assert.StartsWith("^^TBL_CONTACT.SIGNATURE", Titles)
+        Show(Titles)
+        Assert.Equal("Signature", Launched.txtTitle.Text)
     End Sub
 
     <Fact>
