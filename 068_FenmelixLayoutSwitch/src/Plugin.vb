@@ -49,6 +49,7 @@ Public Class Plugin
             ' first, so repeated view changes do not stack duplicate menu entries.
             AddHandler ACTAPP.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
 
+            If Key IsNot Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\" & cAppName & "\Application")
             ' The default is 0 when the value is absent, and any non-zero value opens the main
             ' form straight after logon.
