@@ -116,6 +116,8 @@ Public Class LayoutSwitchTests
             answers.Add("FormBrowseForFile", Sub(w)
                                                  Assert.Equal(first, Dialogs.Find(Of TextBox)(w, "txtLocation").Text)
                                                  Dialogs.Find(Of TextBox)(w, "txtLocation").Text = other
+                                                 ' A delay past the integer range is skipped; the rest is saved.
+                                                 Dialogs.Find(Of TextBox)(w, "txtDelay").Text = "99999999999"
                                                  Dialogs.Find(Of Button)(w, "btnOK").PerformClick()
                                              End Sub)
             Dim asked = Dialogs.Answer(Sub() main.Menu.MenuItems(0).MenuItems(0).PerformClick(), answers)
@@ -123,6 +125,21 @@ Public Class LayoutSwitchTests
             Assert.Equal(other, Registry.CurrentUser.OpenSubKey(AppKey & "\IniFile").GetValue("ActDemo"))
         Finally
             main.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheCommandHasOneButtonOnEachToolbarChosenWhateverTheViewChanges()
+        Dim integrate = Registry.CurrentUser.CreateSubKey(AppKey & "\Application\Integrate")
+        integrate.SetValue("ToolbarTask", 1)
+        Try
+            F.App.ShowTaskList()
+            F.App.ShowDetailView("Contact")
+            F.App.ShowTaskList()
+            Assert.Single(F.App.Explorer.CommandBarCollection("Task List Toolbar").ControlCollection.Where(Function(c) c.Urn = Urn))
+        Finally
+            integrate.DeleteValue("ToolbarTask", False)
+            F.App.ShowDetailView("Contact")
         End Try
     End Sub
 End Class
