@@ -223,7 +223,7 @@ Public Class Plugin
 
             ACTAPP.Explorer.CommandBarCollection("Connected Menus").ControlCollection.Item(GetParentControlURN(urn)).RemoveSubItem(MenuItem)
             Dim i As Integer
-            Dim Icon() As String = {"Contact Detail Toolbar", "Company Detail Toolbar", "Group Detail Toolbar", "Contact List Toolbar", "Opportunity List Toolbar", "Calendar Toolbar"}
+            Dim Icon() As String = {"Contact Detail Toolbar", "Company Detail Toolbar", "Group Detail Toolbar", "Contact List Toolbar", "Opportunity List Toolbar", "CalendarToolbar", "Company List Toolbar", "Group List Toolbar", "Task List Toolbar"}
 
             ' Repeat for several toolbars
             For i = 0 To Icon.GetUpperBound(0)
