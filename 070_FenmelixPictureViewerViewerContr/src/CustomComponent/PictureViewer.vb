@@ -848,6 +848,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
                 End If
                 Dim frmView As New frmView(tmpImage, imageTitle, imageSize, GetControlIndex)
                 frmView.ShowDialog()
+                frmView.Dispose()
             Else
                 Try
                     ' tmpFile is set only for local paths, so in external mode a web picture opens
@@ -861,6 +862,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
                     MessageBox.Show("Unable to launch the program associated with: " & tmpFile.FullName, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End Try
             End If
+            tmpImage.Dispose()
         End If
     End Sub
 
@@ -898,6 +900,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
             LoadImageByPosition(vImages.Length)
         End If
         UpdateField()
+        frmImage.Dispose()
     End Sub
 
     Private Sub mnuRemove_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
