@@ -69,6 +69,7 @@ Public Class ViewerControlTests
     <Fact>
     Public Sub AddFromTheWebDownloadsThePictureAndKeepsItsAddress()
         Dim url = "http://localhost:" & FreePort() & "/"
+        Dim asked As Form = Nothing
         Using server As New HttpListener()
             server.Prefixes.Add(url)
             server.Start()
@@ -88,6 +89,7 @@ Public Class ViewerControlTests
                                          End Sub
             serve(Nothing)
             Run("frmImageFromWeb", Sub(f)
+                                       asked = f
                                        Find(Of TextBox)(f, "txtURL").Text = url & "d.png"
                                        Find(Of Button)(f, "btnOK").PerformClick()
                                    End Sub, Sub() Menu(Launched, "mnuAddFromWeb").PerformClick())
@@ -95,6 +97,7 @@ Public Class ViewerControlTests
         Assert.EndsWith("|" & url & "d.png" & vbTab & vbTab & "0", Field)
         Assert.Equal("3 of 3", Launched.lblScroller.Text)
         Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
+        Assert.True(asked.IsDisposed)
     End Sub
 
     <Fact>
@@ -126,16 +129,18 @@ Public Class ViewerControlTests
 
     <Fact>
     Public Sub PictureClickOpensTheZoomWindowOrTheProgram()
-        Dim title As String = Nothing
-        Run("frmView", Sub(f) title = f.Text, Sub() Click(Launched.img))
-        Assert.Contains("Front", title)
+        Dim view As Form = Nothing
+        Run("frmView", Sub(f) view = f, Sub() Click(Launched.img))
+        Assert.Contains("Front", view.Text)
+        Assert.True(view.IsDisposed)
     End Sub
 
     <Fact>
     Public Sub PlacedInTheDesignerItAsksForTheTextFieldThatHoldsTheList()
-        Dim designer As ActHost.LayoutDesigner = Nothing
+        Dim designer As ActHost.LayoutDesigner = Nothing, fields As Form = Nothing
         Dim offered As String() = Nothing
         Run("FormFields", Sub(f)
+                              fields = f
                               Dim list = Find(Of ListBox)(f, "ListBox1")
                               offered = list.Items.Cast(Of Object)().Select(Function(x) CStr(CObj(x).DisplayName)).ToArray()
                               list.SelectedIndex = Array.IndexOf(offered, "Pictures")
@@ -146,6 +151,7 @@ Public Class ViewerControlTests
             Assert.DoesNotContain("Photo", offered)
             Assert.DoesNotContain("Birth Date", offered)
             Assert.Equal("TBL_CONTACT.CUST_PICTURES", CObj(designer.Control).FieldDescriptor.Name)
+            Assert.True(fields.IsDisposed)
         Finally
             designer.Surface.Dispose()
         End Try
