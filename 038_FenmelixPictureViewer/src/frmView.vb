@@ -25,10 +25,10 @@ Public Class frmView
 
     Private Sub frmView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Application")
-        ' Stored geometry is applied only while the plain ViewerWidth value is absent or 0. The
-        ' default size is the image plus 10 pixels, so a 640x480 image opens at 650x490, at
-        ' 100,100.
-        If Key.GetValue("ViewerWidth", 0) = 0 Then
+        ' Stored geometry is applied to a viewer without an index, and to others only while the
+        ' plain ViewerWidth value is absent or 0. The default size is the image plus 10 pixels, so
+        ' a 640x480 image opens at 650x490, at 100,100.
+        If m_Index = "" OrElse Key.GetValue("ViewerWidth", 0) = 0 Then
             Me.Width = CInt(Key.GetValue("ViewerWidth" & m_Index, m_img.Width + 10))
             Me.Height = CInt(Key.GetValue("ViewerHeight" & m_Index, m_img.Height + 10))
             Me.Left = CInt(Key.GetValue("ViewerLeft" & m_Index, 100))
