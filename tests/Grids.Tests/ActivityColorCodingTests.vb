@@ -180,6 +180,25 @@ Public Class ActivityColorCodingTests
     End Sub
 
     <Fact>
+    Public Sub UsersListedUnderOneDisplayNameAreSavedWithTheLastColourListed()
+        ' A second user named "Chris Huffman" shows as a second line of that name.
+        Main(Sub(m)
+                 Dialogs.Find(Of CheckBox)(m, "chkOn").Checked = True
+                 Dialogs.Find(Of RadioButton)(m, "rbUsers").Checked = True
+                 Dialogs.Run("frmSettings", Sub(s)
+                                                Dim list = Dialogs.Find(Of ListView)(s, "ListView1")
+                                                list.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Chris Huffman").ForeColor = Color.Teal
+                                                list.Items.Add("Chris Huffman").ForeColor = Color.Gold
+                                                Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
+                                            End Sub, Sub() Dialogs.Find(Of Button)(m, "btnSettings").PerformClick())
+                 Dialogs.Find(Of Button)(m, "btnOK").PerformClick()
+             End Sub)
+        Dim colors = CType(Dialogs.SharedField(PluginType, "dicColors"), Dictionary(Of String, Color))
+        Assert.Equal(Color.Gold, colors("Chris Huffman"))
+        Assert.Contains("8c1d5a74-0000-4000-8000-000000000001=Gold", IO.File.ReadAllText(IO.Path.Combine(DataFolder, "ActDemo.ini")))
+    End Sub
+
+    <Fact>
     Public Sub MainWindowSetsTheSchemeAndItsColorsAndRecoloursTheExistingActivities()
         Main(Sub(m)
                  Dialogs.Find(Of CheckBox)(m, "chkOn").Checked = True
