@@ -383,7 +383,7 @@ Friend Class Plugin
                             If ap IsNot Nothing Then dicColors.Add(ap.Name, col)
                         Case frmSettings.ColorCodeTypeEnum.User
                             Dim u As User = ACTAPPL.ActFramework.Users.GetUser(New Guid(sTemp))
-                            If u IsNot Nothing Then dicColors.Add(u.DisplayName, col)
+                            If u IsNot Nothing Then dicColors(u.DisplayName) = col
                     End Select
 
 
