@@ -83,8 +83,8 @@ Public Class ToggleButton
 
     ''' <summary>
     ''' Setting Height or Width here raises Resize again, and that second pass goes through once the
-    ''' minimum of 20 by 16 holds. Width 81 in horizontal style gives CInt(40.5) = 40, which leaves
-    ''' a one-pixel column. Width 83 gives 42 for both halves, so rbOff ends at 84.
+    ''' minimum of 20 by 16 holds. For an odd size rbOn takes the lower half and rbOff the rest, so
+    ''' Width 81 in horizontal style gives 40 and 41 and the buttons fill the control.
     ''' </summary>
     Private Sub ToggleButton_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         If Me.Height < 20 Then Me.Height = 20
@@ -97,15 +97,15 @@ Public Class ToggleButton
         Select Case CType(Me.Style, StyleType)
             Case StyleType.Horizontal
                 Me.rbOn.Location = New System.Drawing.Point(0, 0)
-                Me.rbOn.Size = New System.Drawing.Size(CInt(Me.Width / 2), Me.Height)
-                Me.rbOff.Location = New System.Drawing.Point(CInt(Me.Width / 2), 0)
-                Me.rbOff.Size = New System.Drawing.Size(CInt(Me.Width / 2), Me.Height)
+                Me.rbOn.Size = New System.Drawing.Size(Me.Width \ 2, Me.Height)
+                Me.rbOff.Location = New System.Drawing.Point(Me.Width \ 2, 0)
+                Me.rbOff.Size = New System.Drawing.Size(Me.Width - Me.Width \ 2, Me.Height)
 
             Case StyleType.Vertical
                 Me.rbOn.Location = New System.Drawing.Point(0, 0)
-                Me.rbOn.Size = New System.Drawing.Size(Me.Width, CInt(Me.Height / 2))
-                Me.rbOff.Location = New System.Drawing.Point(0, CInt(Me.Height / 2))
-                Me.rbOff.Size = New System.Drawing.Size(Me.Width, CInt(Me.Height / 2))
+                Me.rbOn.Size = New System.Drawing.Size(Me.Width, Me.Height \ 2)
+                Me.rbOff.Location = New System.Drawing.Point(0, Me.Height \ 2)
+                Me.rbOff.Size = New System.Drawing.Size(Me.Width, Me.Height - Me.Height \ 2)
 
         End Select
     End Sub
@@ -115,7 +115,7 @@ Public Class ToggleButton
     ''' </summary>
     <CategoryAttribute("Button1"), _
     DescriptionAttribute("The back color of button1 when on."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackColorOn() As Color
         Get
             Return m_B1BackColorOn
@@ -128,7 +128,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button1"), _
     DescriptionAttribute("The back color of button1 when off."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackColorOff() As Color
         Get
             Return m_B1BackColorOff
@@ -140,7 +140,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button2"), _
     DescriptionAttribute("The back color of button2 when on."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackColorOn() As Color
         Get
             Return m_B2BackColorOn
@@ -152,7 +152,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button2"), _
     DescriptionAttribute("The back color of button2 when off."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackColorOff() As Color
         Get
             Return m_B2BackColorOff
@@ -168,7 +168,7 @@ Public Class ToggleButton
     ''' </summary>
     <CategoryAttribute("Appearance"), _
     DescriptionAttribute("The text alignement of both buttons"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Windows.Forms.Design.ContentAlignmentEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property ButtonsTextAlignment() As ContentAlignment
         Get
             Return m_TextAlign
@@ -186,7 +186,7 @@ Public Class ToggleButton
     ''' </summary>
     <CategoryAttribute("Appearance"), _
     DescriptionAttribute("The font used to display the text of the button which is on."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property FontWhenOn() As Font
         Get
             Return m_OnFont
@@ -202,7 +202,7 @@ Public Class ToggleButton
     ''' </summary>
     <CategoryAttribute("Appearance"), _
     DescriptionAttribute("The font used to display the text of the button which is off."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property FontWhenOff() As Font
         Get
             Return m_OffFont
@@ -215,7 +215,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button1"), _
     DescriptionAttribute("The forecolor used to display the text of button1 when on."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1ForeColorOn() As Color
         Get
             Return m_B1ForeColorOn
@@ -228,7 +228,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button1"), _
     DescriptionAttribute("The forecolor used to display the text of button1 when off."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1ForeColorOff() As Color
         Get
             Return m_B1ForeColorOff
@@ -240,7 +240,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button2"), _
     DescriptionAttribute("The forecolor used to display the text of button2 when on."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2ForeColorOn() As Color
         Get
             Return m_B2ForeColorOn
@@ -252,7 +252,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button2"), _
     DescriptionAttribute("The forecolor used to display the text of button2 when off."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2ForeColorOff() As Color
         Get
             Return m_B2ForeColorOff
@@ -268,7 +268,7 @@ Public Class ToggleButton
     ''' </summary>
     <CategoryAttribute("Button1"), _
     DescriptionAttribute("The background image for button1."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackgroundImage() As Image
         Get
             Return m_B1BackgroungImage
@@ -281,7 +281,7 @@ Public Class ToggleButton
 
     <CategoryAttribute("Button2"), _
     DescriptionAttribute("The background image for button2."), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackgroundImage() As Image
         Get
             Return m_B2BackgroungImage
@@ -297,8 +297,7 @@ Public Class ToggleButton
     ''' ToggleButton_Resize.
     ''' </summary>
     <CategoryAttribute("Appearance"), _
-    DescriptionAttribute("The style used to display the buttons (Button2 next to Button1 or Button2 belwo Button1"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    DescriptionAttribute("The style used to display the buttons (Button2 next to Button1 or Button2 belwo Button1")> _
     Public Property Style() As StyleType
         Get
             Return m_Type
@@ -309,15 +308,15 @@ Public Class ToggleButton
             Select Case value
                 Case StyleType.Horizontal
                     Me.rbOn.Location = New System.Drawing.Point(0, 0)
-                    Me.rbOn.Size = New System.Drawing.Size(CInt(Me.Width / 2), Me.Height)
-                    Me.rbOff.Location = New System.Drawing.Point(CInt(Me.Width / 2), 0)
-                    Me.rbOff.Size = New System.Drawing.Size(CInt(Me.Width / 2), Me.Height)
+                    Me.rbOn.Size = New System.Drawing.Size(Me.Width \ 2, Me.Height)
+                    Me.rbOff.Location = New System.Drawing.Point(Me.Width \ 2, 0)
+                    Me.rbOff.Size = New System.Drawing.Size(Me.Width - Me.Width \ 2, Me.Height)
 
                 Case StyleType.Vertical
                     Me.rbOn.Location = New System.Drawing.Point(0, 0)
-                    Me.rbOn.Size = New System.Drawing.Size(Me.Width, CInt(Me.Height / 2))
-                    Me.rbOff.Location = New System.Drawing.Point(0, CInt(Me.Height / 2))
-                    Me.rbOff.Size = New System.Drawing.Size(Me.Width, CInt(Me.Height / 2))
+                    Me.rbOn.Size = New System.Drawing.Size(Me.Width, Me.Height \ 2)
+                    Me.rbOff.Location = New System.Drawing.Point(0, Me.Height \ 2)
+                    Me.rbOff.Size = New System.Drawing.Size(Me.Width, Me.Height - Me.Height \ 2)
 
             End Select
         End Set

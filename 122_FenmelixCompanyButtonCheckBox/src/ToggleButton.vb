@@ -63,16 +63,16 @@ Partial Public Class ToggleButton
         Select Case Style
             Case StyleType.Horizontal
                 rbOn.Location = New System.Drawing.Point(0, 0)
-                ' The halves are converted to Integer with rounding to even. Width 81 gives 40.5,
-                ' so 40; Width 83 gives 41.5, so 42, and rbOff then starts at 42.
-                rbOn.Size = New System.Drawing.Size(Me.Width / 2, Me.Height)
-                rbOff.Location = New System.Drawing.Point(Me.Width / 2, 0)
-                rbOff.Size = New System.Drawing.Size(Me.Width / 2, Me.Height)
+                ' rbOn takes the lower half and rbOff the rest, so Width 81 gives 40 and 41 and
+                ' the buttons fill the control.
+                rbOn.Size = New System.Drawing.Size(Me.Width \ 2, Me.Height)
+                rbOff.Location = New System.Drawing.Point(Me.Width \ 2, 0)
+                rbOff.Size = New System.Drawing.Size(Me.Width - Me.Width \ 2, Me.Height)
             Case StyleType.Vertical
                 rbOn.Location = New System.Drawing.Point(0, 0)
-                rbOn.Size = New System.Drawing.Size(Me.Width, Me.Height / 2)
-                rbOff.Location = New System.Drawing.Point(0, Me.Height / 2)
-                rbOff.Size = New System.Drawing.Size(Me.Width, Me.Height / 2)
+                rbOn.Size = New System.Drawing.Size(Me.Width, Me.Height \ 2)
+                rbOff.Location = New System.Drawing.Point(0, Me.Height \ 2)
+                rbOff.Size = New System.Drawing.Size(Me.Width, Me.Height - Me.Height \ 2)
         End Select
     End Sub
 
@@ -95,7 +95,7 @@ Partial Public Class ToggleButton
     ''' </summary>
     Private m_Type As StyleType = StyleType.Vertical
 
-    <Category("Button1"), Description("The back color of button1 when on."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button1"), Description("The back color of button1 when on."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackColorOn() As Color
         Get
             Return m_B1BackColorOn
@@ -106,7 +106,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Button1"), Description("The back color of button1 when off."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button1"), Description("The back color of button1 when off."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackColorOff() As Color
         Get
             Return m_B1BackColorOff
@@ -116,7 +116,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Button2"), Description("The back color of button2 when on."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button2"), Description("The back color of button2 when on."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackColorOn() As Color
         Get
             Return m_B2BackColorOn
@@ -126,7 +126,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Button2"), Description("The back color of button2 when off."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button2"), Description("The back color of button2 when off."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackColorOff() As Color
         Get
             Return m_B2BackColorOff
@@ -137,7 +137,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Appearance"), Description("The text alignement of both buttons"), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The text alignement of both buttons"), Editor("System.Windows.Forms.Design.ContentAlignmentEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property ButtonsTextAlignment() As System.Drawing.ContentAlignment
         Get
             Return m_TextAlign
@@ -149,7 +149,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Appearance"), Description("The font used to display the text of the button which is on."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The font used to display the text of the button which is on."), Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property FontWhenOn() As Font
         Get
             Return m_OnFont
@@ -162,7 +162,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Appearance"), Description("The font used to display the text of the button which is off."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The font used to display the text of the button which is off."), Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property FontWhenOff() As Font
         Get
             Return m_OffFont
@@ -173,7 +173,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Button1"), Description("The forecolor used to display the text of button1 when on."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button1"), Description("The forecolor used to display the text of button1 when on."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1ForeColorOn() As Color
         Get
             Return m_B1ForeColorOn
@@ -185,7 +185,7 @@ Partial Public Class ToggleButton
 
     End Property
 
-    <Category("Button1"), Description("The forecolor used to display the text of button1 when off."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button1"), Description("The forecolor used to display the text of button1 when off."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1ForeColorOff() As Color
         Get
             Return m_B1ForeColorOff
@@ -196,7 +196,7 @@ Partial Public Class ToggleButton
     End Property
 
 
-    <Category("Button2"), Description("The forecolor used to display the text of button2 when on."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button2"), Description("The forecolor used to display the text of button2 when on."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2ForeColorOn() As Color
         Get
             Return m_B2ForeColorOn
@@ -206,7 +206,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Button2"), Description("The forecolor used to display the text of button2 when off."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button2"), Description("The forecolor used to display the text of button2 when off."), Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2ForeColorOff() As Color
         Get
             Return m_B2ForeColorOff
@@ -217,7 +217,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Button1"), Description("The background image for button1."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button1"), Description("The background image for button1."), Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackgroundImage() As System.Drawing.Image
         Get
             Return m_B1BackgroungImage
@@ -229,7 +229,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Button2"), Description("The background image for button2."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Button2"), Description("The background image for button2."), Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackgroundImage() As System.Drawing.Image
         Get
             Return m_B2BackgroungImage
@@ -240,7 +240,7 @@ Partial Public Class ToggleButton
         End Set
     End Property
 
-    <Category("Appearance"), Description("The style used to display the buttons (Button2 next to Button1 or Button2 belwo Button1"), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The style used to display the buttons (Button2 next to Button1 or Button2 belwo Button1")> _
     Public Property Style() As StyleType
         Get
             Return m_Type
@@ -252,14 +252,14 @@ Partial Public Class ToggleButton
             Select Case Value
                 Case StyleType.Horizontal
                     rbOn.Location = New System.Drawing.Point(0, 0)
-                    rbOn.Size = New System.Drawing.Size(Me.Width / 2, Me.Height)
-                    rbOff.Location = New System.Drawing.Point(Me.Width / 2, 0)
-                    rbOff.Size = New System.Drawing.Size(Me.Width / 2, Me.Height)
+                    rbOn.Size = New System.Drawing.Size(Me.Width \ 2, Me.Height)
+                    rbOff.Location = New System.Drawing.Point(Me.Width \ 2, 0)
+                    rbOff.Size = New System.Drawing.Size(Me.Width - Me.Width \ 2, Me.Height)
                 Case StyleType.Vertical
                     rbOn.Location = New System.Drawing.Point(0, 0)
-                    rbOn.Size = New System.Drawing.Size(Me.Width, Me.Height / 2)
-                    rbOff.Location = New System.Drawing.Point(0, Me.Height / 2)
-                    rbOff.Size = New System.Drawing.Size(Me.Width, Me.Height / 2)
+                    rbOn.Size = New System.Drawing.Size(Me.Width, Me.Height \ 2)
+                    rbOff.Location = New System.Drawing.Point(0, Me.Height \ 2)
+                    rbOff.Size = New System.Drawing.Size(Me.Width, Me.Height - Me.Height \ 2)
             End Select
         End Set
     End Property

@@ -339,14 +339,13 @@ Public Class ButtonCheckBox : Inherits ToggleButton
 
                 Me.rbOnReel.Location = New System.Drawing.Point(0, 0)
 
-                ' Each half is CInt(Width / 2), and CInt rounds .5 to even. With Width 101 both
-                ' halves are 50 wide, leaving 1 px uncovered. With Width 103 both are 52 wide, and
-                ' the Off button reaches x = 104.
-                Me.rbOnReel.Size = New System.Drawing.Size(CInt(Me.Width / 2), Me.Height)
+                ' The On button takes the lower half and the Off button the rest, so with Width 101
+                ' they are 50 and 51 wide and cover the whole control.
+                Me.rbOnReel.Size = New System.Drawing.Size(Me.Width \ 2, Me.Height)
 
-                Me.rbOffReel.Location = New System.Drawing.Point(CInt(Me.Width / 2), 0)
+                Me.rbOffReel.Location = New System.Drawing.Point(Me.Width \ 2, 0)
 
-                Me.rbOffReel.Size = New System.Drawing.Size(CInt(Me.Width / 2), Me.Height)
+                Me.rbOffReel.Size = New System.Drawing.Size(Me.Width - Me.Width \ 2, Me.Height)
 
                 Exit Select
             Case ToggleButton.StyleType.Vertical
@@ -354,12 +353,12 @@ Public Class ButtonCheckBox : Inherits ToggleButton
 
                 Me.rbOnReel.Location = New System.Drawing.Point(0, 0)
 
-                ' The same halving and rounding applies here, using Height.
-                Me.rbOnReel.Size = New System.Drawing.Size(Me.Width, CInt(Me.Height / 2))
+                ' The same halving applies here, using Height.
+                Me.rbOnReel.Size = New System.Drawing.Size(Me.Width, Me.Height \ 2)
 
-                Me.rbOffReel.Location = New System.Drawing.Point(0, CInt(Me.Height / 2))
+                Me.rbOffReel.Location = New System.Drawing.Point(0, Me.Height \ 2)
 
-                Me.rbOffReel.Size = New System.Drawing.Size(Me.Width, CInt(Me.Height / 2))
+                Me.rbOffReel.Size = New System.Drawing.Size(Me.Width, Me.Height - Me.Height \ 2)
 
                 Exit Select
 

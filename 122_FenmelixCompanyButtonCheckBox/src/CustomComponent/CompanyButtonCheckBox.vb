@@ -445,17 +445,16 @@ Namespace CustomComponent
             Select Case MyBase.Style
                 Case StyleType.Horizontal
                     Me.rbOnReel.Location = New Point(0, 0)
-                    ' Width / 2 is rounded to Integer with banker's rounding. Width 101 gives
-                    ' 50.5, which becomes 50, so both halves are 50 wide. Width 103 gives 51.5,
-                    ' which becomes 52, so the Off button ends at 104.
-                    Me.rbOnReel.Size = New Size(Me.Width / 2, Me.Height)
-                    Me.rbOffReel.Location = New Point(Me.Width / 2, 0)
-                    Me.rbOffReel.Size = New Size(Me.Width / 2, Me.Height)
+                    ' The On button takes the lower half and the Off button the rest, so
+                    ' Width 101 gives 50 and 51 and the buttons fill the control.
+                    Me.rbOnReel.Size = New Size(Me.Width \ 2, Me.Height)
+                    Me.rbOffReel.Location = New Point(Me.Width \ 2, 0)
+                    Me.rbOffReel.Size = New Size(Me.Width - Me.Width \ 2, Me.Height)
                 Case StyleType.Vertical
                     Me.rbOnReel.Location = New Point(0, 0)
-                    Me.rbOnReel.Size = New Size(Me.Width, Me.Height / 2)
-                    Me.rbOffReel.Location = New Point(0, Me.Height / 2)
-                    Me.rbOffReel.Size = New Size(Me.Width, Me.Height / 2)
+                    Me.rbOnReel.Size = New Size(Me.Width, Me.Height \ 2)
+                    Me.rbOffReel.Location = New Point(0, Me.Height \ 2)
+                    Me.rbOffReel.Size = New Size(Me.Width, Me.Height - Me.Height \ 2)
             End Select
             Me.Controls.Add(Me.Panel1)
 
