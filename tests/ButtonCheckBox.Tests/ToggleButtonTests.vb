@@ -35,6 +35,16 @@ Public Class ToggleButtonTests
     End Sub
 
     <Fact>
+    Public Sub BothLayoutsSplitAnOddSizeWithoutGapOrOverlap()
+        Using t As New ToggleButton With {.Size = New Size(101, 41), .Style = ToggleButton.StyleType.Horizontal}
+            Assert.Equal(New Rectangle(50, 0, 51, 41), Part(t, "rbOff").Bounds)
+            t.Style = ToggleButton.StyleType.Vertical
+            t.Size = New Size(103, 43)
+            Assert.Equal(New Rectangle(0, 21, 103, 22), Part(t, "rbOff").Bounds)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ResizeKeepsAtLeast16By20()
         Using t As New ToggleButton With {.Size = New Size(5, 5)}
             Assert.Equal(New Size(16, 20), t.Size)
