@@ -495,6 +495,8 @@ Partial Public Class ContactPictureViewer
         Catch ex As Exception
         End Try
 
+        ' The lock is released in the Finally below, also when a picture fails to load.
+        Try
         Try
             Me.Controls.Remove(img)
             Me.Controls.Remove(lblScroller)
@@ -600,8 +602,10 @@ Partial Public Class ContactPictureViewer
 
         Me.img.Focus()
 
-        ' Lets the form update again.
-        LockWindowUpdate(0)
+        Finally
+            ' Lets the form update again.
+            LockWindowUpdate(0)
+        End Try
     End Sub
 
     Public Sub AddImage()
@@ -824,20 +828,21 @@ Partial Public Class ContactPictureViewer
 
     Private Sub CopyImage(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim oImage As Image
-        If vImages(currentPosition - 1) Is Nothing = False Then
+        ' A missing file, which the panel names instead of showing, copies nothing.
+        If vImages(currentPosition - 1) Is Nothing = False AndAlso System.IO.File.Exists(vImages(currentPosition - 1).FullPath) Then
             oImage = Image.FromFile(vImages(currentPosition - 1).FullPath)
             If Not vImages(currentPosition - 1).Rotation = 0 Then
                 oImage.RotateFlip(vImages(currentPosition - 1).Rotation)
             End If
+            Clipboard.SetDataObject(oImage)
         End If
-
-        Clipboard.SetDataObject(oImage)
     End Sub
 
     Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If ImageCount = 0 Then Exit Sub
         If Not txtTitle.Text = vImages(currentPosition - 1).Title Then
-            vImages(currentPosition - 1).Title = txtTitle.Text
+            ' "|" and tabs are the field's separators.
+            vImages(currentPosition - 1).Title = txtTitle.Text.Replace("|", "").Replace(vbTab, "")
             UpdateField()
         End If
     End Sub

@@ -600,7 +600,7 @@ Imports Act.Framework.MutableEntities
 
         Try
             ' Painting of the parent is locked while the picture, title and counter controls are
-            ' rebuilt. It is released by LockWindowUpdate(0) at the end.
+            ' rebuilt. It is released in the Finally at the end, also when a picture fails to load.
             LockWindowUpdate(Me.Parent.Handle.ToInt32())
             Me.Controls.Remove(Me.img)
             Me.Controls.Remove(Me.lblScroller)
@@ -610,6 +610,7 @@ Imports Act.Framework.MutableEntities
         Catch ex As Exception
         End Try
 
+        Try
         Me.img = New ScaleImage()
 
 
@@ -707,7 +708,9 @@ Imports Act.Framework.MutableEntities
         Me.img.Focus()
 
 
+        Finally
           LockWindowUpdate(0)
+        End Try
 
     End Sub
 
@@ -911,10 +914,11 @@ Imports Act.Framework.MutableEntities
     End Function
 
     Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not vImages Is Nothing Then
-            ' The field is rewritten only when the typed title differs from the stored one.
+        If ImageCount > 0 Then
+            ' The field is rewritten only when the typed title differs from the stored one. "|" and
+            ' tabs, the field's separators, are dropped from it.
             If Me.txtTitle.Text <> vImages(Me.currentPosition - 1).Title Then
-                vImages(Me.currentPosition - 1).Title = Me.txtTitle.Text
+                vImages(Me.currentPosition - 1).Title = Me.txtTitle.Text.Replace("|", "").Replace(vbTab, "")
                 UpdateField()
             End If
         End If

@@ -25,6 +25,7 @@ Public Class frmView
         Me.Height = Key.GetValue("ViewerHeight" & m_Index, m_img.Height + 10)
         Me.Left = Key.GetValue("ViewerLeft" & m_Index, 100)
         Me.Top = Key.GetValue("ViewerTop" & m_Index, 100)
+        Key.Close()
 
         ScaleImage1.Image = m_img
     End Sub
@@ -37,6 +38,7 @@ Public Class frmView
         Key.SetValue("ViewerHeight" & m_Index, Me.Height)
         Key.SetValue("ViewerTop" & m_Index, Me.Top)
         Key.SetValue("ViewerLeft" & m_Index, Me.Left)
+        Key.Close()
     End Sub
 
 

@@ -677,8 +677,9 @@ Public Class ContactPictureFieldViewer
         End If
 
         Try
-            ' Parent redraw is frozen while child controls are rebuilt and released at the
-            ' end. If Parent is Nothing, the exception also skips the removals below.
+            ' Parent redraw is frozen while child controls are rebuilt and released in the
+            ' Finally at the end, also when a picture fails to load. If Parent is Nothing, the
+            ' exception also skips the removals below.
             LockWindowUpdate(CInt(Me.Parent.Handle.ToInt32)) 'Bloque la videoplay
             Me.Controls.Remove(img)
             Me.Controls.Remove(lblScroller)
@@ -687,6 +688,7 @@ Public Class ContactPictureFieldViewer
         Catch ex As Exception
         End Try
 
+        Try
         ' 
         'img
         ' 
@@ -765,7 +767,9 @@ Public Class ContactPictureFieldViewer
         Me.Controls.Add(Me.lblScroller)
 
         Me.img.Focus()
-        LockWindowUpdate(0)
+        Finally
+            LockWindowUpdate(0)
+        End Try
     End Sub
 
     Private Function GetParams(ByVal Index As Integer) As String()
@@ -915,8 +919,10 @@ Public Class ContactPictureFieldViewer
 
     Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Comparing first avoids rewriting the field when the text is set to the same title.
+        ' "|" and tabs, the field's separators, are dropped.
+        If ImageCount = 0 Then Exit Sub
         If txtTitle.Text <> vImages(currentPosition - 1).Title Then
-            vImages(currentPosition - 1).Title = txtTitle.Text
+            vImages(currentPosition - 1).Title = txtTitle.Text.Replace("|", "").Replace(vbTab, "")
             UpdateField()
         End If
     End Sub

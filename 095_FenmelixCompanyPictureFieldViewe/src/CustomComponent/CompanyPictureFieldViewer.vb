@@ -683,7 +683,7 @@ Namespace CustomComponent
 
             Try
                 ' Suspends redrawing of the parent while the image, title and scroller controls
-                ' are swapped; LockWindowUpdate(0) at the end releases it.
+                ' are swapped; the Finally at the end releases it, also when a picture fails to load.
                 LockWindowUpdate(Me.Parent.Handle.ToInt32)
                 Me.Controls.Remove(img)
                 Me.Controls.Remove(lblScroller)
@@ -693,6 +693,7 @@ Namespace CustomComponent
             End Try
 
 
+            Try
             img = New ScaleImage
             With img
                 .BackColor = BackgroundColor
@@ -771,7 +772,9 @@ Namespace CustomComponent
                 Me.Controls.Add(lblScroller)
             End With
             img.Focus()
-            LockWindowUpdate(0)
+            Finally
+                LockWindowUpdate(0)
+            End Try
         End Sub
 
         Private Function GetParams(ByVal Index As Integer) As String()
@@ -921,9 +924,11 @@ Namespace CustomComponent
 
         Private Sub txtTitle_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
             ' The comparison skips a write when the text already equals the stored title;
-            ' otherwise every keystroke rewrites the company field.
+            ' otherwise every keystroke rewrites the company field. "|" and tabs, the field's
+            ' separators, are dropped.
+            If ImgCount = 0 Then Exit Sub
             If txtTitle.Text <> vImages(currentPosition - 1).Title Then
-                vImages(currentPosition - 1).Title = txtTitle.Text
+                vImages(currentPosition - 1).Title = txtTitle.Text.Replace("|", "").Replace(vbTab, "")
                 UpdateField()
             End If
         End Sub
