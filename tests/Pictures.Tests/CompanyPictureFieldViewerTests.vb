@@ -60,6 +60,9 @@ Public Class CompanyPictureFieldViewerTests
         Assert.Equal("^^TBL_COMPANY.LOGO" & vbTab & "Our logo" & vbTab & "2|TBL_COMPANY.BUILDING" & vbTab & vbTab & "0", Titles)
         Show(Titles)
         Assert.Equal("Our logo", Launched.txtTitle.Text)
+        ' "|" and tabs, the field's separators, are dropped from a typed title.
+        Launched.txtTitle.Text = "Our|logo" & vbTab
+        Assert.Equal("^^TBL_COMPANY.LOGO" & vbTab & "Ourlogo" & vbTab & "2|TBL_COMPANY.BUILDING" & vbTab & vbTab & "0", Titles)
     End Sub
 
     <Fact>

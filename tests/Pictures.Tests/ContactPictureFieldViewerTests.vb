@@ -63,6 +63,13 @@ Public Class ContactPictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub AContactWithoutPicturesTakesATitle()
+        Fixture.App.ApplicationState.CurrentContact = Contacts(1)
+        Launched.txtTitle.Text = "Portrait"
+        Assert.Null(Contacts(1).Fields("Picture Titles"))
+    End Sub
+
+    <Fact>
     Public Sub PictureClickOpensTheViewer()
         Dim shown As Image = Nothing
         Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a, Sub() Click(Launched.img))
