@@ -169,8 +169,7 @@ Public Class ThreadScan
                 ' Cancel is checked once per record, after its fields are scanned, and before the
                 ' progress is shown on the window that Cancel closes.
                 If bCancel Then Return Nothing
-                ' Percentage of records done. 3 of 8 gives 37.5, which CInt rounds to 38.
-                frm.Invoke(New ShowProgressHandler(AddressOf ShowProgress), i, nTotalRecordCount)
+                frm.Invoke(New Action(Of Integer, Integer)(AddressOf ShowProgress), i, nTotalRecordCount)
             Next
         Else
             For i = 0 To nTotalRecordCount - 1    ' rows
@@ -200,7 +199,7 @@ Public Class ThreadScan
                 End If
 
                 If bCancel Then Return Nothing
-                frm.Invoke(New ShowProgressHandler(AddressOf ShowProgress), i, nTotalRecordCount)
+                frm.Invoke(New Action(Of Integer, Integer)(AddressOf ShowProgress), i, nTotalRecordCount)
             Next
         End If
 
@@ -225,9 +224,8 @@ Public Class ThreadScan
         Return Nothing
     End Function
 
-    Private Delegate Sub ShowProgressHandler(ByVal i As Integer, ByVal nTotalRecordCount As Integer)
-
     Private Sub ShowProgress(ByVal i As Integer, ByVal nTotalRecordCount As Integer)
+        ' Percentage of records done. 3 of 8 gives 37.5, which CInt rounds to 38.
         frm.ProgressBar1.Value = CInt(100 * (i + 1) / nTotalRecordCount)
         frm.lbMessage.Text = CStr(i + 1) & " records processed out of " & CStr(nTotalRecordCount)
         frm.lbCount.Text = CStr(Count) & " phone numbers scanned"
