@@ -119,6 +119,14 @@ Public Class DatabaseRules
         If Not RuleExists(rule.Name, rule.TableType) Then
             RuleDictionary()(rule.TableType).Add(rule.Name, rule)
         Else
+            Dim existingNames As New List(Of String)(RuleDictionary()(rule.TableType).Keys)
+            For Each existingName As String In existingNames
+                If existingName.ToLower() = rule.Name.ToLower() Then
+                    ' Rule sets name the replaced rule by its old key; they are pointed at the new one.
+                    If existingName <> rule.Name Then UpdateRuleSetsAfterRuleRenaming(rule, existingName)
+                    RuleDictionary()(rule.TableType).Remove(existingName)
+                End If
+            Next
             RuleDictionary()(rule.TableType)(rule.Name) = rule
         End If
         Return Save()
