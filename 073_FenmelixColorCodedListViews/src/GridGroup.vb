@@ -375,7 +375,7 @@ Public Class GridGroup
           End If
         Next
         If colIndex = -1 Then
-          Return
+          Continue For
         End If
         Dim colType As RuleManager.DataTypeEnum = RuleManager.GetColumnType(CType(Me.Grid, C1.Win.C1FlexGrid.C1FlexGrid).Cols(colIndex))
 
