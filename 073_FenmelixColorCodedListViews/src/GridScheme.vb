@@ -79,7 +79,7 @@ Imports Plugin
                 writer = New StreamWriter(GetFileName())
             Catch exc As Exception
                 MessageBox.Show(String.Format("Unable to open data file:{0}{1}{2}{3}Please verify that this path exists and is accessible to the current user or modify the location of the data folder under Options>Preferences.", vbCrLf, exc.Message, vbCrLf, vbCrLf), ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                success = False
+                Return False
             End Try
 
             Try
