@@ -236,6 +236,7 @@ Class Plugin
                 e.Graphics.DrawRectangle(borderPen, k)
             End If
         Next
+        borderPen.Dispose()
     End Sub
     Private Sub ViewWithGrid_GridPaint(view As ViewWithGrid, group As GridGroup, e As PaintEventArgs)
     End Sub
@@ -315,6 +316,9 @@ Class Plugin
                 sbdevent.Graphics.DrawRectangle(p, sbdevent.Bounds)
                 sbdevent.Graphics.FillRectangle(b, sbdevent.Bounds)
                 sbdevent.Graphics.DrawString(definition.Text, StatusBarExtended.Bar.Font, fColor, x)
+                p.Dispose()
+                b.Dispose()
+                fColor.Dispose()
             End If
         End If
     End Sub
