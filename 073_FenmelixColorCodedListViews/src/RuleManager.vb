@@ -98,6 +98,7 @@ Public Class RuleManager
 
 		'Get current database name
 		zDatabasename = CType(subKey.GetValue(ACTFunctions.GetCoreDatabaseName(ACTAPPL), ACTFunctions.GetCoreDatabaseName(ACTAPPL)), String)
+		subKey.Close()
 		zDataPath = ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.DATAPATH)
 		' For a database named "Sales" this gives "Sales_Rules.set" in the data path.
 		zRuleFile = System.IO.Path.Combine(zDataPath, String.Format("{0}_Rules.set", zDatabasename))
@@ -229,15 +230,14 @@ Public Class RuleManager
 			Case RuleManager.DataTypeEnum.Time
 				Select Case fieldOperator
 					Case OperatorEnum.Greater
-						' Times are compared as short-time text, not as time values, so "9:00"
-						' sorts after "10:00".
-						Return CType(value, Date).ToShortTimeString > compare
+						' Ordering compares the short-time values as times of day.
+						Return CType(CType(value, Date).ToShortTimeString, Date).TimeOfDay > CType(compare, Date).TimeOfDay
 					Case OperatorEnum.GreaterEqual
-						Return CType(value, Date).ToShortTimeString >= compare
+						Return CType(CType(value, Date).ToShortTimeString, Date).TimeOfDay >= CType(compare, Date).TimeOfDay
 					Case OperatorEnum.Less
-						Return CType(value, Date).ToShortTimeString < compare
+						Return CType(CType(value, Date).ToShortTimeString, Date).TimeOfDay < CType(compare, Date).TimeOfDay
 					Case OperatorEnum.LessEqual
-						Return CType(value, Date).ToShortTimeString <= compare
+						Return CType(CType(value, Date).ToShortTimeString, Date).TimeOfDay <= CType(compare, Date).TimeOfDay
 					Case OperatorEnum.Equal
 						Return CType(value, Date).ToShortTimeString = compare
 					Case OperatorEnum.NotEqual
