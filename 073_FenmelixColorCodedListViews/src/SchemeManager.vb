@@ -283,7 +283,7 @@ Public Class SchemeManager
         Dim l As Integer
         Dim n As String
         l = [Enum].GetValues(GetType(ContactTabsEnum)).Length
-        For i = 0 To l
+        For i = 0 To l - 1
             n = GetDefault(ACTFunctions.ViewType.Contact, i)
             ' GetDefault returns the data folder joined with the stored name, so oldFileName
             ' must be a full path in that folder to match; the comparison is an exact string
@@ -293,28 +293,28 @@ Public Class SchemeManager
             End If
         Next
         l = [Enum].GetValues(GetType(CompanyGroupTabsEnum)).Length
-        For i = 0 To l
+        For i = 0 To l - 1
             n = GetDefault(ACTFunctions.ViewType.Company, i)
             If n = oldFileName Then
                 SetDefault(newFileName, ACTFunctions.ViewType.Company, i)
             End If
         Next
         l = [Enum].GetValues(GetType(CompanyGroupTabsEnum)).Length
-        For i = 0 To l
+        For i = 0 To l - 1
             n = GetDefault(ACTFunctions.ViewType.Group, i)
             If n = oldFileName Then
                 SetDefault(newFileName, ACTFunctions.ViewType.Group, i)
             End If
         Next
         l = [Enum].GetValues(GetType(OppTabsEnum)).Length
-        For i = 0 To l
+        For i = 0 To l - 1
             n = GetDefault(ACTFunctions.ViewType.Opportunity, i)
             If n = oldFileName Then
                 SetDefault(newFileName, ACTFunctions.ViewType.Opportunity, i)
             End If
         Next
         l = [Enum].GetValues(GetType(ListviewsEnum)).Length
-        For i = 0 To l
+        For i = 0 To l - 1
             n = GetDefault(ACTFunctions.ViewType.None, i)
             If n = oldFileName Then
                 SetDefault(newFileName, ACTFunctions.ViewType.None, i)
