@@ -22,8 +22,12 @@ Public Class ViewWithGrid
             If Not GridGroupDictionary.ContainsKey(gtsp.Name) Then
                 GridGroupDictionary.Add(gtsp.Name, New GridGroup(gtsp, vt))
             Else
-                ' A repeated toolstrip name gets "1" appended so both grids keep an entry.
-                GridGroupDictionary.Add(String.Format("{0}1", gtsp.Name), New GridGroup(gtsp, vt))
+                ' A repeated toolstrip name gets the first free number, starting at "1", appended so every grid keeps an entry.
+                Dim suffix As Integer = 1
+                While GridGroupDictionary.ContainsKey(String.Format("{0}{1}", gtsp.Name, suffix))
+                    suffix += 1
+                End While
+                GridGroupDictionary.Add(String.Format("{0}{1}", gtsp.Name, suffix), New GridGroup(gtsp, vt))
             End If
         Next
         ViewType = vt
@@ -137,10 +141,17 @@ Public Class ViewWithGrid
 
     Private Sub AddControlsToToolstrip(group As GridGroup)
         If group.Toolstrip IsNot Nothing Then
-            For Each control As Control In group.Toolstrip.Controls
-                ' The toolstrip may already carry the selector from an earlier view instance;
-                ' adding it again would duplicate the controls.
-                If control.Name = "ExpoLVWCombo" Then Return
+            For Each control As ToolStripItem In group.Toolstrip.Items
+                ' The toolstrip may already carry the selector of an earlier view instance. Its
+                ' five items (separator, "...", combo, label, add-on button) still act for that
+                ' instance's group, so they are removed and added again for this group.
+                If control.Name = "ExpoLVWCombo" AndAlso Not GridGroupDictionary.ContainsValue(control.Tag) Then
+                    Dim first As Integer = group.Toolstrip.Items.IndexOf(control) - 2
+                    For i As Integer = 1 To 5
+                        group.Toolstrip.Items.RemoveAt(first)
+                    Next
+                    Exit For
+                End If
             Next
 
             Dim itemSeparator As New ToolStripSeparator
@@ -303,7 +314,7 @@ Public Class ViewWithGrid
                 End Try
             End If
 
-            If tabName <> String.Empty Then
+            If tabName <> String.Empty AndAlso Plugin.ViewsWithGrid(viewType) IsNot Nothing Then
                 For Each gridGroup In Plugin.ViewsWithGrid(viewType).GridGroupDictionary
                     If gridGroup.Key = tabName Then
                         group = gridGroup.Value
