@@ -16,7 +16,7 @@ Public Class frmFont
 
 
     Private Sub frmFont_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ifc As New InstalledFontCollection
+        Using ifc As New InstalledFontCollection
         For i As Integer = 0 To ifc.Families.GetUpperBound(0)
             Dim index = cboFont.Items.Add(ifc.Families(i))
             If ifc.Families(i).Name = _currentFont Then
@@ -25,6 +25,7 @@ Public Class frmFont
                 cboFont.SelectedIndex = i
             End If
         Next i
+        End Using
         cboFont.DisplayMember = "Name"
     End Sub
 
