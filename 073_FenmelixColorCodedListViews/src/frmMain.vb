@@ -114,7 +114,7 @@ Public Class frmMain
          Else
             If visibleGroup.DefaultScheme Is Nothing Then
                MessageBox.Show("Please restart Act! to reset this view to its original state.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            ElseIf visibleGroup.CurrentScheme.Name = visibleGroup.DefaultScheme.Name Then
+            ElseIf visibleGroup.CurrentScheme IsNot Nothing AndAlso visibleGroup.CurrentScheme.Name = visibleGroup.DefaultScheme.Name Then
                MessageBox.Show("The scheme currently applied to the view is the default scheme for the view. If you want to remove this scheme, please click the Defaults... button and remove the default scheme for the view, then restart Act!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
             ElseIf Not visibleGroup.DefaultScheme Is Nothing Then
                visibleGroup.ApplySchemeAndRuleSet(visibleGroup.DefaultScheme, Nothing, False)
@@ -227,6 +227,7 @@ Public Class frmMain
             Me.Close()
          End If
       End If
+      regKey.Close()
    End Sub
 
    Private Sub IntegrateWithActToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IntegrateWithActToolStripMenuItem.Click
@@ -251,7 +252,7 @@ Public Class frmMain
    ''' With nothing selected, the button creates a new scheme instead of editing one.
    ''' </summary>
    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
-      If cboSchemes.SelectedItem IsNot Nothing Then
+      If cboSchemes.SelectedIndex > 0 Then
          mnuEdit_Click(Nothing, Nothing)
       Else
          mnuNew_Click(Nothing, Nothing)
@@ -339,7 +340,7 @@ Public Class frmMain
          Dim oldDisplayName As String = cboRules.SelectedItem.DisplayName
          Dim frm As New frmRuleSet(CType(cboRules.SelectedItem, RuleSet), visibleGroup)
          If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            If oldDisplayName <> frm.newRuleSet.Name Then
+            If oldDisplayName <> frm.newRuleSet.DisplayName Then
                RuleManager.UpdateAllComboBoxes(frm.newRuleSet.TableType, frm.newRuleSet.DisplayName, oldDisplayName)
             Else
                RuleManager.UpdateAllComboBoxes(frm.newRuleSet.TableType, frm.newRuleSet.DisplayName, Nothing)
