@@ -55,7 +55,7 @@ Public Class frmRule
             ' False, so no default field is set.
             If _currentField <> String.Empty Then
                 SetFieldDefault(_currentField)
-                PopulateValueBox()
+                If cboField.SelectedIndex > 0 Then PopulateValueBox()
             End If
         End If
     End Sub
@@ -179,12 +179,15 @@ Public Class frmRule
         ElseIf cboField.SelectedIndex < 1 Then 'first element is blank
             MessageBox.Show("You need to select a field!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             cboField.Focus()
+        ElseIf cboOperator.SelectedItem Is Nothing Then
+            MessageBox.Show("No operator is available for this field!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            cboField.Focus()
         ElseIf cboValue.Enabled AndAlso cboValue.Text.Trim = String.Empty Then
             MessageBox.Show("You need to enter a value!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             cboValue.Focus()
         Else
-            ' Only new rules are checked for a name clash. The overwrite prompt defaults to No.
-            If _currentRule Is Nothing Then
+            ' New rules and renamed rules are checked for a name clash. The overwrite prompt defaults to No.
+            If _currentRule Is Nothing OrElse _currentRule.Name.ToLower <> txtName.Text.Trim.ToLower Then
                 If Plugin.databaseRules.RuleExists(txtName.Text.Trim, tableType) Then
                     If MessageBox.Show("A rule with the same name already exists! Do you want overwrite it?", ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                         txtName.Focus()
@@ -385,6 +388,7 @@ Public Class frmRule
         ' The type is read through the field combo, not from cboOperator.Tag.
         Dim fieldType As String = dicColumnName_FieldType.Item(cboField.SelectedItem)
         Dim currentOperator As CriteriaOperator = cboOperator.SelectedItem
+        If currentOperator Is Nothing Then Exit Sub
         Select Case currentOperator.Operator
             ' Operators with an empty case body keep the free-text box set up by the reset.
             Case CType(0, OperatorEnum), CType(14, OperatorEnum) 'no change of value box
@@ -446,9 +450,8 @@ Public Class frmRule
     End Sub
 
     Private Sub cboValueLimitedToNumeric_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        ' Only the top-row digit keys D0 to D9 pass. Numeric keypad digits, Backspace and Delete
-        ' fall outside that range and are suppressed too.
-        If e.KeyValue > Keys.D9 OrElse e.KeyValue < Keys.D0 Then e.SuppressKeyPress = True
+        ' Only the digit keys D0 to D9, numeric keypad digits, Backspace and Delete pass.
+        If (e.KeyValue > Keys.D9 OrElse e.KeyValue < Keys.D0) AndAlso (e.KeyValue > Keys.NumPad9 OrElse e.KeyValue < Keys.NumPad0) AndAlso e.KeyValue <> Keys.Back AndAlso e.KeyValue <> Keys.Delete Then e.SuppressKeyPress = True
     End Sub
 
 #End Region
