@@ -57,6 +57,7 @@ Public Class frmScheme
         cboBorderType.SelectedIndex = IIf(_currentScheme.BorderStyle > 1, _currentScheme.BorderStyle - 1, 0)
 
         txtBorderColorHtml.Text = _currentScheme.BorderColorHtml
+        cpBorderColorHtml.HTMLColor = _currentScheme.BorderColorHtml
         ' None is shown by its radio button, not by the combo, so the combo keeps index 0 in that
         ' case.
         If _currentScheme.BorderStyle = C1.Win.C1FlexGrid.BorderStyleEnum.None Then
@@ -197,6 +198,7 @@ Public Class frmScheme
         newScheme = GetModifiedScheme()
         If Not newScheme.Save() Then
             MessageBox.Show("Unable to save the scheme to the data folder. Please check that the data folder exists as set under Options>Preferences and that you have read/write permissions to it.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         Else
             ' Rename handling and re-applying only concern an edited scheme; a new one is not in
             ' use by any grid yet.
@@ -383,6 +385,7 @@ Public Class frmScheme
             currentGroup.ApplySchemeAndRuleSet(templScheme, Nothing, True)
         Else
             MessageBox.Show("No list appears to be visible!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
         End If
 
         appliedTempScheme = True
