@@ -58,6 +58,9 @@ Imports System.Linq
                 Next
             Else
                 RuleNames.Add(rule.Name)
+                If _rules IsNot Nothing Then
+                    _rules.Add(rule)
+                End If
             End If
         End Sub
     End Class
