@@ -30,11 +30,12 @@ Public Class ActivityTypesEditor
             Return Nothing
         End Try
 
-        Dim frm As New frmSelect(cal)
+        Using frm As New frmSelect(cal)
 
-        If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Return frm.ReturnedValue
-        End If
+            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Return frm.ReturnedValue
+            End If
+        End Using
 
         Return Nothing
     End Function
