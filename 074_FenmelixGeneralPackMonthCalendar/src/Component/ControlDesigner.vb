@@ -120,7 +120,7 @@ Public Class ControlDesigner
         ' attribute. Any other control type fails the cast.
         Dim cal As Component.MonthCalendar = CType(Me.Control, Component.MonthCalendar)
 
-        Dim frm As New frmSelect(cal)
+        Using frm As New frmSelect(cal)
 
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The property is set directly rather than through its descriptor. This notification
@@ -128,6 +128,7 @@ Public Class ControlDesigner
             cal.DefaultActivityType = frm.ReturnedValue
             MyBase.RaiseComponentChanged(Nothing, Nothing, Nothing)
         End If
+        End Using
     End Sub
 
 End Class
