@@ -46,10 +46,10 @@ Public Class MonthCalendar
         Dim DtStartWhenNoTimeSelected As DateTime = SelectionStart.AddHours(8)
         Dim DtEndWhenNoTimeSelected As DateTime
 
-        ' A single day gives zero duration. A longer range ends seven hours before SelectionEnd's
-        ' midnight, e.g. 3–5 May gives 3 May 08:00 to 4 May 17:00.
+        ' A single day gives zero duration. A longer range ends at 17:00 on SelectionEnd's
+        ' day, e.g. 3–5 May gives 3 May 08:00 to 5 May 17:00.
         If DateAndTime.DateDiff(Microsoft.VisualBasic.DateInterval.Hour, SelectionStart, SelectionEnd) > 23 Then
-            DtEndWhenNoTimeSelected = SelectionEnd.AddHours(-7)
+            DtEndWhenNoTimeSelected = SelectionEnd.AddHours(17)
         Else
             DtEndWhenNoTimeSelected = DtStartWhenNoTimeSelected
         End If
