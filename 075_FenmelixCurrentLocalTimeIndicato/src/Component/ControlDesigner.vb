@@ -76,16 +76,17 @@ Namespace Component
 
         Private Sub SelectRefFields(ByVal sender As Object, ByVal e As EventArgs)
             Dim clt As Component.CurrentLocalTimeIndicator = DirectCast(Me.Control, Component.CurrentLocalTimeIndicator)
-            Dim dlg As New frmSelectRefFields(clt, clt.TableType)
-            ' Any result other than OK leaves the stored field names unchanged.
-            Select Case dlg.ShowDialog
-                Case Windows.Forms.DialogResult.OK
-                    clt.FirstReferenceFieldName = dlg.ReturnedRefField1.Name
-                    ' An unpicked second or third field is cleared to an empty string, so an
-                    ' earlier choice does not linger.
-                    If dlg.ReturnedRefField2 IsNot Nothing Then clt.SecondReferenceFieldName = dlg.ReturnedRefField2.Name Else clt.SecondReferenceFieldName = ""
-                    If dlg.ReturnedRefField3 IsNot Nothing Then clt.ThirdReferenceFieldName = dlg.ReturnedRefField3.Name Else clt.ThirdReferenceFieldName = ""
-            End Select
+            Using dlg As New frmSelectRefFields(clt, clt.TableType)
+                ' Any result other than OK leaves the stored field names unchanged.
+                Select Case dlg.ShowDialog
+                    Case Windows.Forms.DialogResult.OK
+                        clt.FirstReferenceFieldName = dlg.ReturnedRefField1.Name
+                        ' An unpicked second or third field is cleared to an empty string, so an
+                        ' earlier choice does not linger.
+                        If dlg.ReturnedRefField2 IsNot Nothing Then clt.SecondReferenceFieldName = dlg.ReturnedRefField2.Name Else clt.SecondReferenceFieldName = ""
+                        If dlg.ReturnedRefField3 IsNot Nothing Then clt.ThirdReferenceFieldName = dlg.ReturnedRefField3.Name Else clt.ThirdReferenceFieldName = ""
+                End Select
+            End Using
         End Sub
 
     End Class
