@@ -95,6 +95,7 @@ Namespace Component
     ''' offsets come from whole-hour differences and stay well below 99.
     ''' </summary>
     Dim CurrentRecordHourOffset As Integer = 99
+    Dim CurrentRecordMinuteOffset As Integer = 0
 
     <Browsable(False)>
     Public Property TableType As ACTExpo.ACTFunctions.TableType
@@ -234,6 +235,7 @@ Namespace Component
       End If
 
       'Set the timer interval to a refresh every minute
+      If Timer IsNot Nothing Then Timer.Dispose()
       Timer = New System.Windows.Forms.Timer
       Timer.Enabled = True
       ' Each tick is timed to land on the next full minute. At 10:15:42 the interval is
@@ -257,7 +259,7 @@ Namespace Component
 
           'Look for a previous indicator working with the same field
           For Each ind As CurrentLocalTimeIndicator In Indicators
-            If ind.FirstReferenceField IsNot Nothing Then
+            If ind.FirstReferenceField IsNot Nothing AndAlso Me.FirstReferenceField IsNot Nothing Then
               If ind.FirstReferenceField.Name = Me.FirstReferenceField.Name Then
                 Indicators.Remove(ind)
                 Exit For
@@ -422,7 +424,7 @@ Namespace Component
     End Sub
 
     Public Function GetTimeToDisplay() As String
-      Dim t As Date = DateAdd("h", CurrentRecordHourOffset, Now)
+      Dim t As Date = DateAdd("n", CurrentRecordMinuteOffset, DateAdd("h", CurrentRecordHourOffset, Now))
 
       ' When the shifted time falls on another calendar day, the weekday name is put in front,
       ' e.g. "Tuesday-09:30".
@@ -485,6 +487,7 @@ Namespace Component
 
       'Compare the current computer time zone with the contact/company ones
       Dim CurrentTimeZoneInfo As TimeZoneInfo = TimeZoneInfo.Local
+      CurrentRecordMinuteOffset = 0
 
       If CurrentTimeZoneInfo.Id <> id Then
         Dim contactTimeZoneInfo As TimeZoneInfo = Nothing
@@ -495,9 +498,10 @@ Namespace Component
         End Try
 
         If contactTimeZoneInfo IsNot Nothing Then
-          ' Only the whole-hour part of each UTC offset is used. A zone at UTC+9 with a local zone
-          ' at UTC+1 gives 9-1 = 8.
+          ' The hour and minute parts of each UTC offset are kept apart. A zone at UTC+9 with a
+          ' local zone at UTC+1 gives 9-1 = 8 hours and 0 minutes.
           CurrentRecordHourOffset = contactTimeZoneInfo.GetUtcOffset(Now).Hours - CurrentTimeZoneInfo.GetUtcOffset(Now).Hours
+          CurrentRecordMinuteOffset = contactTimeZoneInfo.GetUtcOffset(Now).Minutes - CurrentTimeZoneInfo.GetUtcOffset(Now).Minutes
           Me.Text = GetTimeToDisplay()
         Else
           ' An Id this system does not recognise gives offset 0, so the local time is shown.
