@@ -207,9 +207,10 @@ Public Class frmAddTimeZone
                 SecondValue = CType(cboThirdField.SelectedItem, String)
             End If
 
+            Me.DialogResult = DialogResult.OK
         Catch ex As Exception
+            MessageBox.Show(ex.Message, ThisAddon.SubProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
