@@ -56,6 +56,7 @@ Public Class MyControlDesigner : Inherits LayoutControlDesigner
                         c = CType(Designer.CreateComponent(Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
                     Catch
                     End Try
+                    If c Is Nothing Then frm.Dispose() : Exit Sub
                     If Not Changer Is Nothing Then Changer.OnComponentChanging(c, Nothing)
                     c.SuspendLayout()
                     c.Text = bfc.ContactFieldDescriptor.DisplayName
