@@ -35,6 +35,7 @@ Partial Public Class frmSelectUsers
         '
         Me.ListBox1.Location = New System.Drawing.Point(24, 32)
         Me.ListBox1.Name = "ListBox1"
+        Me.ListBox1.SelectionMode = System.Windows.Forms.SelectionMode.MultiSimple
         Me.ListBox1.Size = New System.Drawing.Size(208, 186)
         Me.ListBox1.TabIndex = 0
         '
