@@ -133,6 +133,8 @@ Partial Public Class frmSelectUsers
                     Key.SetValue(CStr(Index), DBPath)
                 End If
 
+                Key.Close()
+
                 'REM Plugin Specific
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & CStr(Index))
                 'REM End
@@ -140,6 +142,7 @@ Partial Public Class frmSelectUsers
                 Key.SetValue(User, Crypto.EncryptString(LogonForm.ReturnedPassword))
 
                 Key.SetValue("TruePath", LogonForm.ReturnedDB)
+                Key.Close()
 
             End If
 
