@@ -119,21 +119,23 @@ Class Plugin
     End Sub
 
     ''' <summary>
-    ''' These three handlers are detached so that the next logon's AfterLogon can attach them again
+    ''' These four handlers are detached so that the next logon's AfterLogon can attach them again
     ''' without duplicates.
     ''' </summary>
     Private Sub ACTAPP_BeforeLogoff(ByVal sender As Object, ByVal e As System.EventArgs)
         RemoveHandler ACTAPPL.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
         RemoveHandler ACTAPPL.ViewLoaded, AddressOf ACTAPP_ViewLoaded
         RemoveHandler ACTAPPL.UIClosing, AddressOf ACTAPP_UIClosing
+        RemoveHandler ACTAPPL.CurrentViewChanged, AddressOf ACTAPP_CurrentViewChanged
         ThisAddon.Registration.ResetUser()
     End Sub
 
     Public Sub ShowInterface(ByVal Text As String)
         ' Without cleared access the command silently does nothing.
         If Not ThisAddon.Registration.HasUserClearedAccess Then Return
-        Dim mainForm As New frmMain
-        mainForm.ShowDialog()
+        Using mainForm As New frmMain
+            mainForm.ShowDialog()
+        End Using
     End Sub
 
     Public Sub ACTAPP_CurrentViewChanged(ByVal sender As Object, ByVal e As System.EventArgs)
