@@ -82,6 +82,8 @@ Module modGroupDetailNavBar
                 If chkIncludeSubGroups.Checked Then
                     Create_Buttons(True)
                 Else
+                    curList = GetGroupsTopLevel(curList)
+                    ACTAPPL.ApplicationState.CurrentGroupList = curList
                     Create_Buttons(False)
                 End If
 
@@ -133,12 +135,14 @@ Module modGroupDetailNavBar
 
     Private Function GetGroupsTopLevel(gList As GroupList) As GroupList
         Dim x As Integer
+        gList.TaggedItems.Clear()
         For x = 0 To gList.Count - 1
-            ' Tags the top-level entries on the list passed in, so the caller's list keeps these
-            ' tags.
+            ' Tags the top-level entries on the list passed in. The tags are cleared again once
+            ' the tagged list has been read.
             If gList(x).HierarchyLevel = 0 Then gList.TaggedItems.Add(gList(x))
         Next
         Dim NewGroupList As GroupList = ACTAPPL.ActFramework.Groups.GetTaggedGroups(scGroups, gList)
+        gList.TaggedItems.Clear()
         If Not NewGroupList Is Nothing Then
             Return NewGroupList
         Else
