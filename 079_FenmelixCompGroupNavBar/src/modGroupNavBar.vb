@@ -131,8 +131,10 @@ Module modGroupNavBar
 
         Else
             newPos = 0
-            ' This needs curList to hold at least one group, and no Try surrounds this call.
-            ACTAPPL.UIGroupManager.ShowGroup(curList(0))
+            ' A group is shown only when curList holds at least one.
+            If curList.Count > 0 Then
+                ACTAPPL.UIGroupManager.ShowGroup(curList(0))
+            End If
         End If
 
         Update_NavCounter(newPos)
@@ -376,8 +378,9 @@ Module modGroupNavBar
             PreviousPos = newPos
         End If
         curGroupPosFromDetailView = newPos + 1
-        ' Only the counter is updated here, and the button states are left as they were.
+        ' The counter and the button states are updated here.
         Update_NavCounter(newPos)
+        UpdateButtons(newPos)
     End Sub
 #End Region
 
@@ -386,7 +389,9 @@ Module modGroupNavBar
         ' This shows a 1-based position, so pos 0 in a list of 5 reads "1  of 5". A top-level
         ' group (HierarchyLevel 0) shows as "Level 1".
         liPosition.Text = "   " & (NewPos + 1) & "  of " & curList.Count & "   "
-        liLevel.Text = "   Level " & ACTAPPL.ApplicationState.CurrentGroup.HierarchyLevel + 1 & " "
+        If Not ACTAPPL.ApplicationState.CurrentGroup Is Nothing Then
+            liLevel.Text = "   Level " & ACTAPPL.ApplicationState.CurrentGroup.HierarchyLevel + 1 & " "
+        End If
     End Sub
 
     Private Sub UpdateButtons(ByVal pos As Integer)
