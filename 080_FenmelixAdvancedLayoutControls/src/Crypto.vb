@@ -27,7 +27,13 @@ Public Class Crypto
 
         Dim out1 As Byte
         Dim reader As New BinaryReader(File.OpenRead(PlainFilePath))
-        Dim writer As FileStream = File.OpenWrite(EncryptedFilePath)
+        Dim writer As FileStream
+        Try
+            writer = File.Create(EncryptedFilePath)
+        Catch
+            reader.Close()
+            Throw
+        End Try
 
         cstream = New CryptoStream(writer, encryptor, CryptoStreamMode.Write)
 
@@ -53,19 +59,19 @@ Public Class Crypto
 
         Dim out1 As Byte
         Dim reader2 As New BinaryReader(cstream2)
-        Dim writer2 As New BinaryWriter(File.OpenWrite(DecryptedFilePath))
+        Dim writer2 As New BinaryWriter(File.Create(DecryptedFilePath))
 
         Try
             While True
                 out1 = reader2.ReadByte
                 writer2.Write(out1)
             End While
-        Catch
+        Catch ex As EndOfStreamException
             writer2.Flush()
+        Finally
+            writer2.Close()
+            reader2.Close()
         End Try
-
-        writer2.Close()
-        reader2.Close()
     End Sub
     Public Shared Function EncryptString(ByVal AString As String) As String
 
