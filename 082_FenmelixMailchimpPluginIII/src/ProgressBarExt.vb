@@ -21,10 +21,13 @@ Public Class ProgressBarExt
 		barRectangle.Height = barRectangle.Height - 4
 
 		' Draw the progress meter.
-		innerLinearGradientBrush = New LinearGradientBrush(barRectangle, Me.ForeColor, Me.BackColor, LinearGradientMode.Vertical)
-		' Offset 2 plus the 4 taken off leaves a 2-pixel margin each side; 0.5 of a 100-wide bar
-		' fills 46 pixels.
-		e.Graphics.FillRectangle(innerLinearGradientBrush, 2, 2, barRectangle.Width, barRectangle.Height)
+		If barRectangle.Width > 0 Then
+			innerLinearGradientBrush = New LinearGradientBrush(barRectangle, Me.ForeColor, Me.BackColor, LinearGradientMode.Vertical)
+			' Offset 2 plus the 4 taken off leaves a 2-pixel margin each side; 0.5 of a 100-wide bar
+			' fills 46 pixels.
+			e.Graphics.FillRectangle(innerLinearGradientBrush, 2, 2, barRectangle.Width, barRectangle.Height)
+			innerLinearGradientBrush.Dispose()
+		End If
 
 	End Sub
 
