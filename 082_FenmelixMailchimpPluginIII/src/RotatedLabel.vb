@@ -16,6 +16,7 @@ Inherits Label
 		e.Graphics.TranslateTransform(CSng(Me.Width / 2), CSng(Me.Height / 2))
 		e.Graphics.RotateTransform(CSng(Me.RotateAngle))
 		e.Graphics.DrawString(Me.NewText, Me.Font, fgb, 0.0F, 0.0F)
+		fgb.Dispose()
 
 		' Base painting then draws the ordinary Text, unrotated.
 		MyBase.OnPaint(e)
