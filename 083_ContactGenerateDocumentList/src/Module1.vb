@@ -40,6 +40,7 @@ Namespace JalriBex
             ' time the property list is filtered.
             Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
             cTemplatesPath = Key.GetValue("TemplatesPath")
+            Key.Close()
             ' These removals hide the inherited list-box members from the layout designer's
             ' property grid. Removing a name that is not in the dictionary leaves the dictionary
             ' unchanged.
