@@ -15,10 +15,10 @@ Public Class Template
         Get
             ' When no file is stored, the getter returns Nothing.
             If Not _File Is Nothing Then
-                ' This tests whether the stored value occurs inside cTemplatesPath, not the
-                ' reverse. With path "C:\T" and file "C:\T\a.tpl", InStr gives 0, so "a.tpl" is
-                ' returned. A Nothing path also gives 0.
-                If InStr(cTemplatesPath, _File) = 0 Then
+                ' This tests whether cTemplatesPath occurs inside the stored value. With path
+                ' "C:\T" and file "C:\T\a.tpl", "a.tpl" is returned; a file elsewhere keeps its
+                ' full path. A Nothing path gives 1, so the file name is returned.
+                If InStr(_File, cTemplatesPath) > 0 Then
                     Dim f As New FileInfoExt(_File)
                     Return f.Name
                 Else
