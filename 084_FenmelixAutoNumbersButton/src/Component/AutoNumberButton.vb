@@ -59,6 +59,7 @@ Namespace Component
             '
             ' Contextmenu version
             '
+            If Not ContextMenu1 Is Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New ContextMenu()
             mnuEditScheme = New MenuItem()
 
