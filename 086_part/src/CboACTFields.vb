@@ -182,6 +182,7 @@ Partial Public Class CboACTFields
                 intCurrentIndex = 0
                 For lngCtr = 0 To arrCompanyFieldDescriptors.GetLength(0) - 1
                     objCoFieldDescriptor = arrCompanyFieldDescriptors(lngCtr)
+                    intCurrentIndex = -1
                     If m_bShowDropDownFieldsOnly Then
                         If Not ACTAPP.ActFramework.PickLists.GetPickList(objCoFieldDescriptor) Is Nothing Then
                             ' The returned index is the item's sorted position. It is used when
@@ -194,21 +195,21 @@ Partial Public Class CboACTFields
                         End If
                     Else
                         intCurrentIndex = Me.Items.Add(objCoFieldDescriptor)
-                        ' Sorted is on, so a new item can land at or before the selected default
-                        ' and push it down one place; when the selection has not moved with it,
-                        ' both the selection and the tracked index step up by one. For example,
-                        ' with the default at index 2, an item inserted at index 1 leaves the
-                        ' default at 3, so SelectedIndex becomes 3.
-                        If intCurrentIndex <= intLastSelectIndex Then
-                            If Me.SelectedIndex = intLastSelectIndex Then
-                                Me.SelectedIndex = Me.SelectedIndex + 1
-                                intLastSelectIndex = intLastSelectIndex + 1
-                            End If
+                    End If
+                    ' Sorted is on, so a new item can land at or before the selected default
+                    ' and push it down one place; when the selection has not moved with it,
+                    ' both the selection and the tracked index step up by one. For example,
+                    ' with the default at index 2, an item inserted at index 1 leaves the
+                    ' default at 3, so SelectedIndex becomes 3.
+                    If intCurrentIndex >= 0 AndAlso intCurrentIndex <= intLastSelectIndex Then
+                        If Me.SelectedIndex = intLastSelectIndex Then
+                            Me.SelectedIndex = Me.SelectedIndex + 1
+                            intLastSelectIndex = intLastSelectIndex + 1
                         End If
                     End If
                     ' Name is matched against DefaultTableNameValue. When no field matches,
                     ' nothing is selected.
-                    If objCoFieldDescriptor.Name = DefaultTableNameValue Then
+                    If intCurrentIndex >= 0 AndAlso objCoFieldDescriptor.Name = DefaultTableNameValue Then
                         ' Setting SelectedIndex raises SelectedIndexChanged while the list is
                         ' still being filled, so a handler sees a partial list.
                         Me.SelectedIndex = intCurrentIndex
@@ -427,6 +428,7 @@ Partial Public Class CboACTFields
                 intCurrentIndex = 0
                 For lngCtr = 0 To arrCompanyFieldDescriptors.GetLength(0) - 1
                     objCoFieldDescriptor = arrCompanyFieldDescriptors(lngCtr)
+                    intCurrentIndex = -1
                     ' Excluded fields are never added. Matching uses ToString inside pipe
                     ' delimiters, as above.
                     If strReadFieldName.IndexOf("|" & objCoFieldDescriptor.ToString & "|") = -1 Then
@@ -443,7 +445,7 @@ Partial Public Class CboACTFields
 
                     ' Name is matched against DefaultFieldFullName. When nothing matches, no item
                     ' is selected.
-                    If objCoFieldDescriptor.Name = DefaultFieldFullName Then
+                    If intCurrentIndex >= 0 AndAlso objCoFieldDescriptor.Name = DefaultFieldFullName Then
                         Me.SelectedIndex = intCurrentIndex
                         intLastSelectIndex = intCurrentIndex
                     End If
@@ -509,11 +511,11 @@ Partial Public Class CboACTFields
                     objOppFieldDescriptor = arrACTOpportunityFieldDescriptors(lngCtr)
                     If strReadFieldName.IndexOf("|" & objOppFieldDescriptor.ToString & "|") = -1 Then
                         intCurrentIndex = Me.Items.Add(objOppFieldDescriptor)
-                    End If
-                    If intCurrentIndex <= intLastSelectIndex Then
-                        If Me.SelectedIndex = intLastSelectIndex Then
-                            Me.SelectedIndex = Me.SelectedIndex + 1
-                            intLastSelectIndex = intLastSelectIndex + 1
+                        If intCurrentIndex <= intLastSelectIndex Then
+                            If Me.SelectedIndex = intLastSelectIndex Then
+                                Me.SelectedIndex = Me.SelectedIndex + 1
+                                intLastSelectIndex = intLastSelectIndex + 1
+                            End If
                         End If
                     End If
 
