@@ -61,7 +61,7 @@ Public Class cboACTUsers
     End Sub
 
     Private Function GetIncludedRolesList() As String
-        Dim sIncludedRoles As String
+        Dim sIncludedRoles As String = String.Empty
 
         If m_bBrowseRole Then sIncludedRoles &= "|Browse|Bladeren|Durchsuchen|Parcourir|"
         If m_bRestrictedRole Then sIncludedRoles &= "|Restricted|Beperkte|Eingeschränkt|Restreint|"
@@ -77,7 +77,7 @@ Public Class cboACTUsers
     ''' Only the English status names are listed, unlike lbACTUsers.
     ''' </summary>
     Private Function GetIncludedStatusesList() As String
-        Dim sIncludedStatuses As String
+        Dim sIncludedStatuses As String = String.Empty
 
         If m_bActive Then sIncludedStatuses &= "|Active|"
         If m_bInactive Then sIncludedStatuses &= "|Inactive|"
