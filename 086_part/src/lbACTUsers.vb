@@ -65,7 +65,7 @@ Public Class lbACTUsers
     ''' matches. Adjacent groups join as "||", which does not affect the search.
     ''' </summary>
     Private Function GetIncludedRolesList() As String
-        Dim sIncludedRoles As String
+        Dim sIncludedRoles As String = String.Empty
 
         If m_bBrowseRole Then sIncludedRoles &= "|Browse|Bladeren|Durchsuchen|Parcourir|"
         If m_bRestrictedRole Then sIncludedRoles &= "|Restricted|Beperkte|Eingeschränkt|Restreint|"
@@ -78,7 +78,7 @@ Public Class lbACTUsers
     End Function
 
     Private Function GetIncludedStatusesList() As String
-        Dim sIncludedStatuses As String
+        Dim sIncludedStatuses As String = String.Empty
 
         ' Status names also come in several languages. The pipe-wrapped search in Populate keeps
         ' Active from matching Inactive.
