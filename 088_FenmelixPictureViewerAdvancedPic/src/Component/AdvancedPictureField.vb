@@ -240,6 +240,7 @@ Namespace Component
                     [dO].SetFileDropList(fileList)
 
                     Me.DoDragDrop([dO], DragDropEffects.Copy)
+                    Me.DeleteFile(tempF)
                 End If
             End If
 
@@ -453,7 +454,7 @@ Namespace Component
             Me.mnuSep.Text = "-"
 
 
-            Me.mnuSep1.Index = 1
+            Me.mnuSep1.Index = 2
             Me.mnuSep1.Text = "-"
 
 
@@ -523,6 +524,7 @@ Namespace Component
                     If Not _fileSizeMeetsCriteria Then
 
                         newImg = CompressImageToMeetWeight(newImg)
+                        Me.DeleteFile(tmpF)
                         tmpF = CreateTempFile(newImg)
                         _fileSizeMeetsCriteria = Me.MeetsWeight(tmpF)
                         If Not _fileSizeMeetsCriteria Then
@@ -580,6 +582,8 @@ Namespace Component
 
 
                         End If
+
+                        Me.DeleteFile(tmpF)
 
                         ' Reset so the flag again marks only whether the dimension step changed
                         ' the image.
@@ -701,7 +705,7 @@ Namespace Component
 
                 ' Returned whether or not the last attempt met MaxWeight; callers measure the
                 ' result again.
-                CompressImageToMeetWeight = System.Drawing.Image.FromFile(tmpFI.FullName)
+                CompressImageToMeetWeight = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(tmpFI.FullName)))
 
             Catch ex As Exception
 
@@ -778,7 +782,7 @@ Namespace Component
                 tmpF.Delete()
                 currentPercentage -= 5
 
-            Loop While currentPercentage >= 0
+            Loop While currentPercentage > 0
 
             ' No step met MaxWeight; SetImage treats Nothing as failure.
             Return Nothing
@@ -1016,8 +1020,8 @@ Namespace Component
             If ListManager IsNot Nothing Then
 
 
-                ' Any failure while storing is swallowed, so the picture can stay on screen
-                ' without having been saved to the record.
+                ' Any failure while storing is reported to the user, as the picture can stay on
+                ' screen without having been saved to the record.
                 Try
 
 
@@ -1050,7 +1054,7 @@ Namespace Component
 
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, modAddon.ThisAddon.SubProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
 
