@@ -97,11 +97,14 @@ Public Class frmAddLookupToFavorites
     Dim l As New Lookup
     If rbStaticLookup.Checked Then
       b.Type = Bookmark.BookmarkType.Lookup
-      For Each lk In ACTFunctions.GetCurrentRecordList(Plugin.ACTAPPL).Keys
-        ' Record list keys are Guids, stored as strings.
-        Dim g As Guid = CType(lk, Guid)
-        l.IDList.Add(g.ToString)
-      Next
+      Dim srl = ACTFunctions.GetCurrentRecordList(Plugin.ACTAPPL)
+      If srl Is Nothing = False Then
+        For Each lk In srl.Keys
+          ' Record list keys are Guids, stored as strings.
+          Dim g As Guid = CType(lk, Guid)
+          l.IDList.Add(g.ToString)
+        Next
+      End If
 
       If Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.APPENDCOUNT_LOOKUP(tt), ACTExpo.ApplicationSettings.Location.Classic) Then
         ' With the count setting on, a name of "Leads" with 25 IDs becomes "Leads (25)".
@@ -139,7 +142,7 @@ Public Class frmAddLookupToFavorites
 
     ' Sort order of the current list is kept for every lookup kind.
     Dim rl = ACTFunctions.GetCurrentRecordList(Plugin.ACTAPPL)
-    If rl.SortCriteria Is Nothing = False Then
+    If rl Is Nothing = False AndAlso rl.SortCriteria Is Nothing = False Then
       For Each sc As Act.Shared.Collections.SortCriteria In rl.SortCriteria
         l.SortCriteriaList.Add(New Fenmelix.Favorites.SortCriteria(sc.Property.Name, sc.Order))
       Next
