@@ -109,6 +109,9 @@ Public Class frmArrange
                 n.ImageIndex = FolderImageIndex
                 n.SelectedImageIndex = n.ImageIndex
 
+                n.ForeColor = Color.FromArgb(b.Style.Color)
+                If b.Style.Bold Then n.NodeFont = New Font(tvw.Font, FontStyle.Bold)
+
                 LoopChildren(b, n, curNode)
             Else
                 Select Case b.Type
@@ -235,6 +238,7 @@ Public Class frmArrange
 
         ' A node cannot be dropped on itself or on one of its children.
         Dim checkNode As TreeNode = newSelected
+        If dragNode Is TopNode Then Exit Sub
         ' Same ancestor check as in DragOver, since the move below acts on SelectedNode.
         While checkNode IsNot Nothing
             If checkNode Is dragNode Then Exit Sub
@@ -352,7 +356,7 @@ Public Class frmArrange
 
         'Add a node after the current one if possible
         If tvw.SelectedNode Is Nothing Then
-            tvw.Nodes.Add(n)
+            TopNode.Nodes.Add(n)
         Else
             ' The new folder goes before the selected node, or inside it when the selected node is
             ' the root.
@@ -408,6 +412,7 @@ Public Class frmArrange
                 Dim ctxMenu As New ContextMenuStrip
                 ' The node travels in the menu's Tag and is read back in mnuProperties_Click.
                 ctxMenu.Tag = n
+                AddHandler ctxMenu.Closed, Sub(s, a) BeginInvoke(New MethodInvoker(AddressOf ctxMenu.Dispose))
 
                 Dim mnuProperties As New ToolStripMenuItem("Properties...", Nothing, AddressOf mnuProperties_Click)
 
