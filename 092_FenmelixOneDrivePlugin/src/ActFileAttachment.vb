@@ -55,16 +55,17 @@ Public Class ActFileAttachment
 
     Function isOneDriveShortcut() As Boolean
 
-        Dim file As New IO.FileInfo(GetValue(Field.AttachmentFileName))
+        Dim file As New IO.FileInfo(Filename)
 
         If file.Exists Then
 
             If file.Extension.ToLower = ".url" Then
 
-                Dim sr As New StreamReader(file.FullName)
+                Using sr As New StreamReader(file.FullName)
 
-                Dim header As String = sr.ReadLine
-                Dim URL As String = sr.ReadLine
+                    Dim header As String = sr.ReadLine
+                    Dim URL As String = sr.ReadLine
+                End Using
 
             End If
 
