@@ -16,24 +16,24 @@ Public Class AccessTokenAuthenticator
     ''' </summary>
     Public Overrides Sub Authenticate(client As IRestClient, request As IRestRequest)
 
-        If request.Resource.IndexOf("?access_token=") > -1 Then
-            Dim r As New Regex("\?access_token=[^&]+", RegexOptions.IgnoreCase)
+        If Regex.IsMatch(request.Resource, "[?&]access_token=") Then
+            Dim r As New Regex("([?&])access_token=[^&]+", RegexOptions.IgnoreCase)
             Dim m = r.Match(request.Resource)
             If m.Success Then
-                request.Resource = request.Resource.Replace(m.Value, String.Format("?access_token={0}", AccessToken))
+                request.Resource = request.Resource.Replace(m.Value, String.Format("{0}access_token={1}", m.Groups(1).Value, AccessToken))
             Else
                 ' Handles the parameter present with an empty value, which the first pattern
                 ' misses because it needs one character.
-                r = New Regex("\?access_token=", RegexOptions.IgnoreCase)
+                r = New Regex("([?&])access_token=", RegexOptions.IgnoreCase)
                 m = r.Match(request.Resource)
                 If m.Success Then
-                    request.Resource = request.Resource.Replace(m.Value, String.Format("?access_token={0}", AccessToken))
+                    request.Resource = request.Resource.Replace(m.Value, String.Format("{0}access_token={1}", m.Groups(1).Value, AccessToken))
                 End If
 
             End If
         Else
 
-            request.Resource += String.Format("?access_token={0}", AccessToken)
+            request.Resource += String.Format("{0}access_token={1}", If(request.Resource.Contains("?"), "&", "?"), AccessToken)
 
         End If
 
