@@ -95,6 +95,8 @@ Partial Module Plugin
 
                     End If
 
+                Else
+                    viewContext.LinkedFiles.Remove(linkedFile)
                 End If
 
             End While
