@@ -87,9 +87,13 @@ Partial Module Plugin
             Return file
 
         Catch ex As Exceptions.OneDriveException
-            ' Status "0" is the only code that shows a message; for any other the function returns
-            ' Nothing silently.
-            If ex.StatusCode = "0" Then DisplayNotConnectedMessage()
+            ' Status "0" shows the not-connected message; any other code shows the error message.
+            ' The function then returns Nothing.
+            If ex.StatusCode = "0" Then
+                DisplayNotConnectedMessage()
+            Else
+                ShowExceptionMessage("UploadFile", ex)
+            End If
         End Try
     End Function
 
