@@ -165,7 +165,11 @@ Public Class frmMain
 
                 ' If this sets DialogResult to No, the lines after it still run before the form
                 ' closes.
-                LoadingPath(DefaultUploadFolderID)
+                If DefaultUploadFolderID <> String.Empty Then
+                    LoadingPath(DefaultUploadFolderID)
+                Else
+                    txtDefaultRemoteFolderPath.Text = "OneDrive Root"
+                End If
                 folderID = DefaultUploadFolderID
 
                 lbContacting.Visible = False
