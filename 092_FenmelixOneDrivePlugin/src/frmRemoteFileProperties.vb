@@ -18,6 +18,7 @@ Public Class frmRemoteFileProperties
         tmr.Enabled = True
         AddHandler tmr.Tick, AddressOf timer_tick
         Cursor = Cursors.WaitCursor
+        txtName.ReadOnly = True
     End Sub
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.DialogResult = Windows.Forms.DialogResult.OK
