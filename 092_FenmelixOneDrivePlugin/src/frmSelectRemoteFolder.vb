@@ -57,7 +57,7 @@ Public Class frmSelectRemoteFolder
 				' Children are fetched only while the node has none, so a folder with no
 				' sub-folders is queried again on every click.
 				If (fileObj.Type = "folder" Or fileObj.Type = "album") And e.Node.Nodes.Count = 0 Then 'avoids delete and recreate sub-tree
-					For Each SubFolder As Model.File In Plugin.CurrentClient.GetContents(fileObj.Id)
+					For Each SubFolder As Model.File In If(Plugin.CurrentClient.GetContents(fileObj.Id), New List(Of Model.File))
 						If SubFolder.Type = "folder" Or SubFolder.Type = "album" Then
 							Dim tmpNode As Object = e.Node.Nodes.Add(String.Format("{0} ({1})", SubFolder.Name, SubFolder.Shared_With.Access))
 							tmpNode.Tag = SubFolder
@@ -120,5 +120,6 @@ Public Class frmSelectRemoteFolder
 
 	Private Sub txtCurrentDefault_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtCurrentDefault.KeyDown
 		e.Handled = True
+		e.SuppressKeyPress = True
 	End Sub
 End Class
