@@ -12,6 +12,7 @@ Public Class frmUpload
     Private remoteFolder As Model.File
     Private webClient As WebClient
     Private userCancelled As Boolean
+    Private remoteFileExisted As Boolean
 
     Public Sub New(ByVal file As FileInfo)
         InitializeComponent()
@@ -57,6 +58,12 @@ Public Class frmUpload
             Return
         End If
 
+        Try
+            remoteFileExisted = Plugin.GetRemoteFile(remoteFolder.Id, _file.Name) IsNot Nothing
+        Catch ex As Exception
+            remoteFileExisted = False
+        End Try
+
         UploadWithNET(_file.FullName)
     End Sub
 
@@ -83,6 +90,7 @@ Public Class frmUpload
             End Using
         Catch ex As Exception
             MsgBox("Error: " & ex.Message)
+            DialogResult = DialogResult.No
         End Try
     End Sub
     Private Sub UploadProgressChanged(ByVal sender As Object, ByVal e As UploadProgressChangedEventArgs)
@@ -114,14 +122,23 @@ Public Class frmUpload
         End Try
 
         If Not remotefile Is Nothing Then
-            ' A cancelled upload can still leave a partial copy, so it is removed.
+            ' A cancelled upload can still leave a partial copy, so it is removed unless a file of
+            ' that name was there before the upload.
             If userCancelled Then
                 ' Delete the part transfered file
-                Plugin.CurrentClient.Delete(remotefile.Id)
+                If Not remoteFileExisted Then
+                    Plugin.CurrentClient.Delete(remotefile.Id)
+                End If
                 DialogResult = DialogResult.No
-            Else
+            ElseIf e.Error Is Nothing Then
                 returnedURL = remotefile.Link
                 DialogResult = DialogResult.Yes
+            Else
+                MessageBox.Show("File Upload failed.",
+                                Plugin.thisAddon.Name,
+                                MessageBoxButtons.OK,
+                                MessageBoxIcon.Error)
+                DialogResult = DialogResult.No
             End If
         Else
             ' No error box after a cancel, since the user asked for it.
