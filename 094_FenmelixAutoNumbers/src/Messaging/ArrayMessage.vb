@@ -95,11 +95,14 @@ Namespace Messaging
       Me.New()
       Dim bytes As Byte()
       Dim fs As IO.FileStream = IO.File.OpenRead(File)
-      ' An upper bound of Length - 1 gives exactly Length bytes, and an empty file gives an empty
-      ' array. CInt limits the file to Integer range.
-      ReDim bytes(CInt(fs.Length - 1))
-      fs.Read(bytes, 0, CInt(fs.Length))
-      fs.Close()
+      Try
+        ' An upper bound of Length - 1 gives exactly Length bytes, and an empty file gives an empty
+        ' array. CInt limits the file to Integer range.
+        ReDim bytes(CInt(fs.Length - 1))
+        fs.Read(bytes, 0, CInt(fs.Length))
+      Finally
+        fs.Close()
+      End Try
       LValue = bytes
     End Sub
 
