@@ -38,8 +38,8 @@ Public Class ThreadProgressBar
     End Sub
     Private Sub Start()
         _frm.Cursor = Cursors.WaitCursor
-        TreatRecordList()
         If Not _RecordList Is Nothing Then _frm.ProgressBar1.Maximum = _RecordList.count
+        TreatRecordList()
         _frm.btnClose.Text = "Close"
         _frm.Cursor = Cursors.Default
         _frm.TopMost = True
