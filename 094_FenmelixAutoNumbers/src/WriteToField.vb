@@ -230,7 +230,7 @@ Friend Module WriteToField
         Dim ctrl As ACTFieldControl = CType(LayoutFieldManager.GetControl(Field.TableName, Field.ColumnName), ACTFieldControl)
         If (ctrl Is Nothing) = False Then
             '' Set the control value (if required)
-            If ctrl.Value <> Value Then
+            If ctrl.Value <> ValueToString Then
                 ctrl.Value = ValueToString
             End If
             If FlashControlAfterUpdate Then
