@@ -85,6 +85,7 @@ Friend Class frmAutoNumbersList
                 Me.Populate_List(frmEdit.ReturnedValue)
                 Exit Select
         End Select
+        frmEdit.Dispose
         Me.lstAutoNumbers.Focus
 		
     End Sub
@@ -99,6 +100,7 @@ Friend Class frmAutoNumbersList
                 Me.Populate_List(frmEdit.ReturnedValue)
                 Exit Select
         End Select
+        frmEdit.Dispose
         Me.lstAutoNumbers.Focus
 		
     End Sub
