@@ -69,7 +69,7 @@ Public Class ImgCtrl
     ''' Applied to both the group box and the control itself, since the group box covers the whole
     ''' control.
     ''' </summary>
-    <Category("Appearance"), Description("The background color used to display text and graphics in the control."), EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The background color used to display text and graphics in the control.")> _
     Public Property [BackgroundColor]() As Color
         Get
             Return m_Backcolor
@@ -84,7 +84,7 @@ Public Class ImgCtrl
     ''' <summary>
     ''' Only stored; this class does not draw the title itself.
     ''' </summary>
-    <Category("Appearance"), Description("The color used to display the title."), EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The color used to display the title.")> _
     Public Property [TitleForeColor]() As Color
         Get
             Return m_TitleForeColor
@@ -97,7 +97,7 @@ Public Class ImgCtrl
     ''' <summary>
     ''' Only stored; this class does not draw the title itself.
     ''' </summary>
-    <Category("Appearance"), Description("The font used to display the title."), EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The font used to display the title.")> _
     Public Property [TitleFont]() As Font
         Get
             Return m_TitleFont
@@ -110,7 +110,7 @@ Public Class ImgCtrl
     ''' <summary>
     ''' Also applied to lblName at once, and again on Load.
     ''' </summary>
-    <Category("Appearance"), Description("The color used to display text and graphics in the control."), EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The color used to display text and graphics in the control.")> _
     Public Property [ControlForeColor]() As Color
         Get
             Return m_ControlForeColor
@@ -124,7 +124,7 @@ Public Class ImgCtrl
     ''' <summary>
     ''' Only stored; lblName does not take this font.
     ''' </summary>
-    <Category("Appearance"), Description("The font used to display the title."), EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Appearance"), Description("The font used to display the title.")> _
     Public Property [ControlFont]() As Font
         Get
             Return m_ControlFont
@@ -138,7 +138,7 @@ Public Class ImgCtrl
     ''' Only stored; nothing in this class acts on it. Defaults to InternalViewer, the enum's zero
     ''' value.
     ''' </summary>
-    <Category("Behavior"), Description("The font used to display the title."), EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Behavior"), Description("The font used to display the title.")> _
     Public Property [ImageClick]() As ImageClickBehavior
         Get
             Return m_Behavior
@@ -151,7 +151,7 @@ Public Class ImgCtrl
     ''' <summary>
     ''' Only stored; defaults to True.
     ''' </summary>
-    <Category("Behavior"), Description("Whether or not to display the field name as title for the image if no other title is set."), EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    <Category("Behavior"), Description("Whether or not to display the field name as title for the image if no other title is set.")> _
     Public Property [UseFieldName]() As Boolean
         Get
             Return m_UseFieldName
@@ -402,6 +402,7 @@ Public Class ImgCtrl
                     m_Fields(a) = FM.ReturnedFields(a)
                 Next a
             End If
+            FM.Dispose()
         End If
         Painted = True
     End Sub
@@ -441,6 +442,7 @@ Public Class ImgCtrl
                     Next a
 
                 End If
+                FM.Dispose()
             End If
         End Set
     End Property
