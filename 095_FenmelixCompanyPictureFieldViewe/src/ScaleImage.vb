@@ -53,7 +53,9 @@ Public Class ScaleImage
             Dim picY As Integer = 0
             Dim picX As Integer = 0
 
-            pe.Graphics.FillRectangle(New SolidBrush(Me.BackColor), dest)
+            Using backBrush As New SolidBrush(Me.BackColor)
+                pe.Graphics.FillRectangle(backBrush, dest)
+            End Using
 
             ' Fits the picture into the control minus 10 pixels, which the centring below turns
             ' into a border of at least 5 pixels per side.
@@ -63,8 +65,8 @@ Public Class ScaleImage
             picX = CInt((Width / 2) - (imageWidth / 2))
 
             pe.Graphics.DrawImage(scale_image, picX, picY, imageWidth, imageHeigt)
-            grafik.Dispose()
-            bmp.Dispose()
+            If grafik IsNot Nothing Then grafik.Dispose()
+            If bmp IsNot Nothing Then bmp.Dispose()
         Catch
         End Try
 
