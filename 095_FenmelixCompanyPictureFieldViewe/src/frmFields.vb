@@ -111,9 +111,11 @@ Public Class FrmFields
                 End If
                 ' The index i from above must match, so the DB<i> subkey pairs with its path
                 ' value.
+                Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & i)
                 Key.SetValue(User, Crypto.EncryptString(FormLogon.ReturnedPassword))
                 Key.SetValue("TruePath", FormLogon.ReturnedDB)
+                Key.Close()
             End If
         End Try
         ' The result comes from the session state, not from the dialog result, so it covers both
