@@ -156,6 +156,7 @@ Namespace Component
 
             ' The menu and its items are rebuilt on every right-click. Each new item gets its
             ' handler exactly once.
+            If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New ContextMenu
             mnuSep = New MenuItem
             mnuAbout = New MenuItem
