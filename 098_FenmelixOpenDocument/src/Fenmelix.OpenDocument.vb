@@ -30,7 +30,7 @@ Module Module1
     ''' </summary>
     Public Function GetDatabaseIndex(ByVal Path As String)
 
-        Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
+        Key = ReplaceKey("Software\Fenmelix\DBs")
         Dim i As Integer
         Dim valNames() As String = Key.GetValueNames
 
@@ -54,7 +54,7 @@ Module Module1
     ''' </summary>
     Public Function GetNextIndex() As Integer
 
-        Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
+        Key = ReplaceKey("Software\Fenmelix\DBs")
 
         Return Key.GetValueNames.GetUpperBound(0) + 1
 
@@ -68,7 +68,7 @@ Module Module1
         Dim index As Integer
         Dim Path As String
 
-        Key = Registry.CurrentUser.CreateSubKey(cPluginKey & "\Current")
+        Key = ReplaceKey(cPluginKey & "\Current")
         sCurrentUserName = DecryptString(Key.GetValue("UserN"))
 
         If sCurrentUserName IsNot Nothing Then
@@ -86,7 +86,7 @@ Module Module1
         ' An empty or missing DBPath leaves sDatabasePath untouched; FrmFields then shows the
         ' logon dialog.
         If Path <> "" Then
-            Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
+            Key = ReplaceKey("Software\Fenmelix\DBs")
 
             fACTdbFile = New FileInfoExt(Path)
 
@@ -100,7 +100,7 @@ Module Module1
 
                 ' An unregistered path leaves sPassword as it was.
                 If index <> -1 Then
-                    Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & index)
+                    Key = ReplaceKey("Software\Fenmelix\DBs\DB" & index)
                     sPassword = DecryptString(Key.GetValue(sCurrentUserName))
                 End If
 
@@ -113,7 +113,7 @@ Module Module1
 
                 If index <> -1 Then
 
-                    Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & index)
+                    Key = ReplaceKey("Software\Fenmelix\DBs\DB" & index)
                     sDatabasePath = Key.GetValue("TruePath")
                     sPassword = DecryptString(Key.GetValue(sCurrentUserName))
 
@@ -134,6 +134,11 @@ Module Module1
         Else
             Return "\"
         End If
+    End Function
+
+    Private Function ReplaceKey(ByVal subKey As String) As RegistryKey
+        If Key IsNot Nothing Then Key.Close()
+        Return Registry.CurrentUser.CreateSubKey(subKey)
     End Function
 
 End Module
