@@ -96,7 +96,7 @@ Public Class FrmFields
 
                 DBName = New FileInfoExt(logon.ReturnedDB) 'Creo il file
 
-                Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
+                If Key IsNot Nothing Then Key.Close()
 
                 Dim index As Integer
 
@@ -106,20 +106,24 @@ Public Class FrmFields
                 If Bug Then
                     index = GetDatabaseIndex(OriginalName)
                     If index = -1 Then index = GetNextIndex()
+                    Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
                     Key.SetValue(CStr(index), OriginalName)
                     sDatabasePath = OriginalName
 
                 Else
                     index = GetDatabaseIndex(DBPath)
                     If index = -1 Then index = GetNextIndex()
+                    Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
                     Key.SetValue(CStr(index), DBPath)
                 End If
 
 
+                Key.Close()
                 Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & index)
                 ' Initialize_DBData reads this back under the value named sCurrentUserName.
                 Key.SetValue(User, EncryptString(logon.ReturnedPassword))
                 Key.SetValue("TruePath", logon.ReturnedDB)
+                Key.Close()
 
 
             End If
