@@ -137,6 +137,7 @@ Public Class frmInterface
                 strInClause = "'" & strInClause.Replace("|", "','") & "'"
             Catch ex As Exception
                 MessageBox.Show("Unable to parse emails. PLease check your email address list.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                act.CloseConnection()
                 Return contactsTable
             End Try
 
@@ -148,7 +149,7 @@ Public Class frmInterface
                 MessageBox.Show("Your e-mail list is not correctly formatted. Make sure that each e-mail is on a separate line.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
 
-            If readerC.HasRows Then
+            If readerC IsNot Nothing AndAlso readerC.HasRows Then
                 While readerC.Read()
                     If contactsTable Is Nothing Then
                         ReDim contactsTable(0)
@@ -159,6 +160,8 @@ Public Class frmInterface
                     End If
                 End While
             End If
+            If readerC IsNot Nothing Then readerC.Close()
+            act.CloseConnection()
         Else
             MessageBox.Show("Unable to establish the OLE/DB connection!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -172,7 +175,7 @@ Public Class frmInterface
         OpenFileDialog1.FileName = ""
         If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Dim objReader As System.IO.StreamReader = Nothing
-            ' Errors while reading are ignored, and lines read before the error are kept.
+            ' Errors while reading are reported, and lines read before the error are kept.
             Try
                 objReader = New System.IO.StreamReader(OpenFileDialog1.FileName)
                 Dim sLine As String = objReader.ReadLine
@@ -183,7 +186,7 @@ Public Class frmInterface
                     sLine = objReader.ReadLine
                 Loop
             Catch ex As Exception
-                'nop
+                MessageBox.Show(ex.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 Try
                     If objReader IsNot Nothing Then objReader.Close()
