@@ -57,9 +57,9 @@ Module Module1
         If Not Key Is Nothing Then Key.Close()
         Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Try
-            ' String.Replace is case-sensitive. "C:\DB\Sales.ADF" becomes "C:\DB\Sales.PAD", but a
-            ' path ending in ".adf" is left unchanged.
-            fACTdbFile = New FileInfoExt(ACTAPP.ActFramework.ActDatabase.DatabasePath.Replace(".ADF", ".PAD"))
+            ' The extension is matched in any case. "C:\DB\Sales.ADF" and "C:\DB\Sales.adf" both
+            ' become "C:\DB\Sales.PAD".
+            fACTdbFile = New FileInfoExt(Replace(ACTAPP.ActFramework.ActDatabase.DatabasePath, ".ADF", ".PAD", 1, -1, CompareMethod.Text))
         Catch ex As Exception
             MessageBox.Show("Unable to find the database path.", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -122,16 +122,19 @@ Module Module1
 
         ' Check whether an instance of the application is already running
         '--------------------------------------------------------------------------------------------------
-        If Key.GetValue("Loaded", "0") = "1" Then
-            MessageBox.Show("An instance of the application is already running!", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Exit Sub
-        Else
-            frmMain = New frmMain
-            frmMain.ShowDialog()
+        Try
+            If Key.GetValue("Loaded", "0") = "1" Then
+                MessageBox.Show("An instance of the application is already running!", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Exit Sub
+            Else
+                frmMain = New frmMain
+                frmMain.ShowDialog()
+            End If
+        Finally
             ' ShowDialog blocks until the form closes, so the logoff runs only after the tool is
             ' finished.
             Module1.ACTFM.LogOff()
-        End If
+        End Try
 
     End Sub
 
