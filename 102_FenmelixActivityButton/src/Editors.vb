@@ -42,20 +42,21 @@ Public Class ActivityTypesEditor
             btn = DirectCast(context.Instance, Component.ActivityButton)
         Catch ex As Exception
             MsgBox("Unable to get the button's instance)")
-            Return Nothing
+            Return value
         End Try
 
         ' The button is passed so the dialog can preselect the value the property holds now.
-        Dim form As New frmSelectActivityType(btn)
+        Using form As New frmSelectActivityType(btn)
 
-        ' ShowDialog blocks until the dialog sets DialogResult through its OK or Cancel handler.
-        If form.ShowDialog() = DialogResult.OK Then
-            Return form.returnedValue
-        Else
-            ' Cancel or closing the window returns the button's current Type, so the property
-            ' keeps its value.
-            Return DirectCast(btn, Component.ActivityButton).Type
-        End If
+            ' ShowDialog blocks until the dialog sets DialogResult through its OK or Cancel handler.
+            If form.ShowDialog() = DialogResult.OK Then
+                Return form.returnedValue
+            Else
+                ' Cancel or closing the window returns the button's current Type, so the property
+                ' keeps its value.
+                Return DirectCast(btn, Component.ActivityButton).Type
+            End If
+        End Using
 
     End Function
 End Class
@@ -94,21 +95,22 @@ Public Class ActivityTimeEditor
             btn = DirectCast(context.Instance, Component.ActivityButton)
         Catch ex As Exception
             MsgBox("Unable to get the button's instance)")
-            Return Nothing
+            Return value
         End Try
 
-        Dim form As New frmSelectActivityTime(btn)
+        Using form As New frmSelectActivityTime(btn)
 
-        If form.ShowDialog = DialogResult.OK Then
-            ' returnedValue holds a boxed DateTime. Only its short time in the current culture is
-            ' stored, so 14:30 becomes "2:30 PM" under en-US and the date part is dropped.
-            ' frmSelectActivityTime parses this string back, so both sides have to use the same
-            ' culture.
-            Return CDate(form.returnedValue).ToShortTimeString
-        Else
-            ' Cancel returns the current Time string unchanged.
-            Return DirectCast(btn, Component.ActivityButton).Time
-        End If
+            If form.ShowDialog = DialogResult.OK Then
+                ' returnedValue holds a boxed DateTime. Only its short time in the current culture is
+                ' stored, so 14:30 becomes "2:30 PM" under en-US and the date part is dropped.
+                ' frmSelectActivityTime parses this string back, so both sides have to use the same
+                ' culture.
+                Return CDate(form.returnedValue).ToShortTimeString
+            Else
+                ' Cancel returns the current Time string unchanged.
+                Return DirectCast(btn, Component.ActivityButton).Time
+            End If
+        End Using
 
     End Function
 
@@ -146,19 +148,20 @@ Public Class ActivityPriorityEditor
             btn = DirectCast(context.Instance, Component.ActivityButton)
         Catch ex As Exception
             MsgBox("Unable to get the button's instance)")
-            Return Nothing
+            Return value
         End Try
 
-        Dim form As New frmSelectActivityPriority(btn)
+        Using form As New frmSelectActivityPriority(btn)
 
-        If form.ShowDialog() = DialogResult.OK Then
-            ' The stored value is the priority's Name, not an ID. frmSelectActivityPriority
-            ' matches against Name when it preselects.
-            Return form.returnedValue
-        Else
-            ' Cancel returns the current Priority unchanged.
-            Return DirectCast(btn, Component.ActivityButton).Priority
-        End If
+            If form.ShowDialog() = DialogResult.OK Then
+                ' The stored value is the priority's Name, not an ID. frmSelectActivityPriority
+                ' matches against Name when it preselects.
+                Return form.returnedValue
+            Else
+                ' Cancel returns the current Priority unchanged.
+                Return DirectCast(btn, Component.ActivityButton).Priority
+            End If
+        End Using
 
     End Function
 
