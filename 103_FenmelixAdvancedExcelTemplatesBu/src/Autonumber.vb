@@ -13,9 +13,13 @@ Public Class Autonumber
 
     'Opens/Creates a new AutoNumber
     Public Sub New(ByVal Table As ACTFunctions.TableType, ByVal NameWithoutPrefix As String, ByVal AutonumberFile As OldIniFile)
-        ' _Prefix is left unset here, so isForTable returns False for an object built this way.
+        ' The prefix is the text before the first "_" of the full section name.
         _NameWithPrefix = AutonumberManager.GetPrefix(Table) & NameWithoutPrefix
         _AutonumberFile = AutonumberFile
+        If _NameWithPrefix <> String.Empty AndAlso _
+        _NameWithPrefix.IndexOf(AutonumberManager.IDENTIFICATOR_SUFFIX) > -1 Then
+            _Prefix = _NameWithPrefix.Substring(0, _NameWithPrefix.IndexOf(AutonumberManager.IDENTIFICATOR_SUFFIX))
+        End If
     End Sub
 
     'Opens an AutoNumber
