@@ -79,8 +79,8 @@ Public Class ControlDesigner   'Associated with the control itself:
 
         Dim templateButton As AdvExcelTemplatesButton = CType(Me.Control, AdvExcelTemplatesButton)
         Dim ofd As New OpenFileDialog
-        ' The table of the current view selects the template extension used in the file filter.
-        Dim CurrentView As ACTFunctions.TableType = ACTFunctions.GetTableTypeFromView(templateButton.ACTAPPL)
+        ' The layout type of the control selects the template extension used in the file filter.
+        Dim CurrentView As ACTFunctions.TableType = templateButton.LayoutType
 
         ofd.Filter = "Excel " & CurrentView.ToString() & " Templates for ACT! " & _
              "(*" & AdvExcelTemplatesButton.EXTENSIONS(CurrentView) & ")|*" & _
