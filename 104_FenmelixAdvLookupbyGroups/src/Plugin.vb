@@ -153,8 +153,9 @@ Public Class Plugin
             Exit Sub
         End If
 
-        Dim NewfrmMain As New frmMain
-        NewfrmMain.ShowDialog()
+        Using NewfrmMain As New frmMain
+            NewfrmMain.ShowDialog()
+        End Using
 
     End Sub
 
