@@ -37,10 +37,12 @@ Public Class frmPreferences
 
 			If Me.chkAllUsers.Checked Then
 				Me.newAppSettingsLocation = ApplicationSettings.Location.ForAllUsersOfThisComputer
-				' Moving to all users first deletes the per-user folder; if that delete fails,
-				' everything is saved for the current user only and the per-user options are left
-				' in place.
-				If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.SCHEMEFOLDER, ApplicationSettings.Location.ForCurrentUserOnly) Then
+				' Moving to all users first writes the all-users folder, then deletes the per-user
+				' folder; if that delete fails, everything is saved for the current user only and
+				' the per-user options are left in place.
+				If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.SCHEMEFOLDER, Me.txtFolder.Text, ApplicationSettings.Location.ForAllUsersOfThisComputer) Then
+					' The failed all-users write is reported by the save below.
+				ElseIf Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.SCHEMEFOLDER, ApplicationSettings.Location.ForCurrentUserOnly) Then
 					ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.ForCurrentUserOnly, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
 					Me.newAppSettingsLocation = ApplicationSettings.Location.ForCurrentUserOnly
 				Else
@@ -92,7 +94,7 @@ Public Class frmPreferences
 		' The test uses its own connection object and closes it whatever the result.
 		Dim olebase As New ActOLE(Plugin.ACTAPPL)
 		If olebase.OpenConnection() = ConnectionState.Open Then
-			MessageBox.Show("Connection was successful!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+			MessageBox.Show("Connection was successful!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
 		Else
 			MessageBox.Show("Unable to connect!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End If
