@@ -63,11 +63,11 @@ Friend Class ActivityThread
             Case "Act.Framework.Contacts.Contact"
               allActivities = _ACTAPPL.ActFramework.Activities.GetActivitiesForContact(ASC_regarding, AFC_regarding, _CurrentRecord, FirstInstanceRestriction.firFirstOccurrences)
             Case "Act.Framework.Companies.Company"
-              allActivities = _ACTAPPL.ActFramework.Activities.GetActivitiesForCompany(ASC_regarding, AFC_regarding, _CurrentRecord, DateSerial(2000, 1, 1), DateSerial(2020, 12, 31), FirstInstanceRestriction.firFirstOccurrences, False)
+              allActivities = _ACTAPPL.ActFramework.Activities.GetActivitiesForCompany(ASC_regarding, AFC_regarding, _CurrentRecord, DateSerial(2000, 1, 1), Date.MaxValue, FirstInstanceRestriction.firFirstOccurrences, False)
             Case "Act.Framework.Groups.Group"
-              allActivities = _ACTAPPL.ActFramework.Activities.GetActivitiesForGroups(ASC_regarding, AFC_regarding, _CurrentRecord, DateSerial(2000, 1, 1), DateSerial(2020, 12, 31), FirstInstanceRestriction.firFirstOccurrences, False)
+              allActivities = _ACTAPPL.ActFramework.Activities.GetActivitiesForGroups(ASC_regarding, AFC_regarding, _CurrentRecord, DateSerial(2000, 1, 1), Date.MaxValue, FirstInstanceRestriction.firFirstOccurrences, False)
             Case "Act.Framework.Opportunities.Opportunity"
-              allActivities = _ACTAPPL.ActFramework.Activities.GetActivitiesForOpportunities(ASC_regarding, AFC_regarding, _CurrentRecord, DateSerial(2000, 1, 1), DateSerial(2020, 12, 31), FirstInstanceRestriction.firFirstOccurrences, False)
+              allActivities = _ACTAPPL.ActFramework.Activities.GetActivitiesForOpportunities(ASC_regarding, AFC_regarding, _CurrentRecord, DateSerial(2000, 1, 1), Date.MaxValue, FirstInstanceRestriction.firFirstOccurrences, False)
           End Select
         Catch ex As Exception
 
