@@ -24,14 +24,15 @@ Public Class ActivityTypesEditor
       Return Nothing
     End Try
 
-    Dim frmSel As New frmSelect(pn)
+    Using frmSel As New frmSelect(pn)
 
-    Dim dres As System.Windows.Forms.DialogResult = frmSel.ShowDialog
-    ' Cancel returns Nothing, not the value that was passed in.
-    If dres = System.Windows.Forms.DialogResult.OK Then
-      Return frmSel.ReturnedValue
-    Else
-      Return Nothing
-    End If
+      Dim dres As System.Windows.Forms.DialogResult = frmSel.ShowDialog
+      ' Cancel returns the value that was passed in.
+      If dres = System.Windows.Forms.DialogResult.OK Then
+        Return frmSel.ReturnedValue
+      Else
+        Return value
+      End If
+    End Using
   End Function
 End Class
