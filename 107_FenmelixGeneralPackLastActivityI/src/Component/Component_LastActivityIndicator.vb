@@ -238,6 +238,10 @@ Public Class LastActivityIndicator
 
         ' Stops any running dots animation before the new state is set.
         Timer.Enabled = False
+        If ThisAddon.Registration Is Nothing Then
+            ThisAddon.InitializeRegistration()
+            ThisAddon.Registration.InitializationAfterLogon()
+        End If
         If ThisAddon.Registration.IsCurrentUserAuthorized = False Then
             mnuEdit.Text = REGISTER_NOW
             Me.Text = "Click to register"
@@ -245,7 +249,7 @@ Public Class LastActivityIndicator
 
             ' Requires a current row. With an empty list or no position, the text is left as it
             ' is.
-            If (Me.ListManager.Count > 0 And Me.ListManager.Position > -1) Then 'Get meeting name
+            If (Me.ListManager IsNot Nothing AndAlso (Me.ListManager.Count > 0 And Me.ListManager.Position > -1)) Then 'Get meeting name
 
                 Dim k As Object = Nothing
                 Try
@@ -285,6 +289,10 @@ Public Class LastActivityIndicator
 
         Else
 
+            If ThisAddon.Registration Is Nothing Then
+                ThisAddon.InitializeRegistration()
+                ThisAddon.Registration.InitializationAfterLogon()
+            End If
             ' Users without cleared access get no action from Edit.
             If ThisAddon.Registration.HasUserClearedAccess = False Then Return
 
@@ -557,13 +565,14 @@ Public Class ControlDesigner
 
     Private Sub SelectFilters(ByVal sender As Object, ByVal e As EventArgs)
         Dim myControl = CType(Me.Control, LastActivityIndicator)
-        Dim F As New frmSelect(myControl)
+        Using F As New frmSelect(myControl)
 
-        If F.ShowDialog = Windows.Forms.DialogResult.OK Then
-            myControl.ActivityFilter = F.ReturnedValue
-            ' Tells the designer the component changed so the layout keeps the new filter.
-            MyBase.RaiseComponentChanged(Nothing, Nothing, Nothing)
-        End If
+            If F.ShowDialog = Windows.Forms.DialogResult.OK Then
+                myControl.ActivityFilter = F.ReturnedValue
+                ' Tells the designer the component changed so the layout keeps the new filter.
+                MyBase.RaiseComponentChanged(Nothing, Nothing, Nothing)
+            End If
+        End Using
 
     End Sub
 
