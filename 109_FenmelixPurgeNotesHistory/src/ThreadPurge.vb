@@ -77,6 +77,7 @@ Public Class ThreadPurge
         Else
             Dim i As Integer
             For i = 0 To sSelectedUsers.GetUpperBound(0)
+                If i > 0 Then sUT &= ", "
                 sUT &= sSelectedUsers(i)
             Next
         End If
@@ -224,6 +225,32 @@ Public Class ThreadPurge
                         Else
                             DeleteHistories(tt, aRecord, sRegardingSearched)
 
+                        End If
+                        If i + 1 > 1 Then
+                            frm.UpdatelblContactCount(i + 1 & " " & tt.ToString & " records scanned.")
+                        Else
+                            frm.UpdatelblContactCount(i + 1 & " " & tt.ToString & " record scanned.")
+                        End If
+                        frm.UpdatePB(CInt((100 * (i + 1)) / t))
+                        If OperationCancelled Then Exit For
+                    Next
+                Case Lookup.All
+                    ACTFunctions.LookupAllRecords(ACTAPPL) 'on execute le lookup de tous les enregistrements, et ensuite on purge
+                    Dim rl As Object = ACTFunctions.GetCurrentRecordList(ACTAPPL)
+                    t = rl.Count
+                    If t > 1 Then
+                        fs.WriteLine("Current lookup processed: " & t & " " & tt.ToString & " records processed.")
+                    Else
+                        fs.WriteLine("Current lookup processed: " & t & " " & tt.ToString & " record processed.")
+                    End If
+                    For i = 0 To t - 1
+                        aRecord = rl(i)
+                        If sRegardingSearched = "" Then
+                            DeleteHistories(tt, aRecord)
+                        ElseIf bStartRegarding = False Then
+                            DeleteHistories(tt, aRecord, sRegardingSearched, True)
+                        Else
+                            DeleteHistories(tt, aRecord, sRegardingSearched)
                         End If
                         If i + 1 > 1 Then
                             frm.UpdatelblContactCount(i + 1 & " " & tt.ToString & " records scanned.")
