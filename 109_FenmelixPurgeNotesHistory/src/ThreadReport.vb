@@ -75,7 +75,7 @@ Partial Public Class ThreadReport
 
                 Case Plugin.Lookup.CurrentLookup
                     Dim rl As Object = GetCurrentRecordList(Plugin.ACTAPPL)
-                    iTotal = rl.Count
+                    If rl Is Nothing Then iTotal = 0 Else iTotal = rl.Count
                     For iRec = 0 To iTotal - 1
                         aRecord = rl(iRec)
 
@@ -112,7 +112,7 @@ Partial Public Class ThreadReport
                     ' switch to all records.
                     frm.ShowAllRecords()
                     Dim rl As Object = GetCurrentRecordList(Plugin.ACTAPPL)
-                    iTotal = rl.Count
+                    If rl Is Nothing Then iTotal = 0 Else iTotal = rl.Count
 
                     For iRec = 0 To iTotal - 1
                         aRecord = rl(iRec)
