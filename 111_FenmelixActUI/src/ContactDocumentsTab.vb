@@ -29,6 +29,7 @@ Public Class ContactDocumentsTab
                 Exit For
             End If
         Next
+        If _Page Is Nothing Then _Page = _Tab
         For ci = 0 To _Page.Controls.Count - 1
             ' Two grid types are accepted; the second is compared in lower case.
             If _Page.Controls(ci).GetType.ToString = "C1.Win.C1FlexGrid.C1FlexGrid" OrElse _
