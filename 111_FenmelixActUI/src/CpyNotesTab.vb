@@ -53,6 +53,7 @@ Public Class CpyNotesTab
 			End If
 		Next
 		'Enumerate buttons
+		If Not _filterBar Is Nothing Then
 		For n = 0 To _filterBar.Items.Count - 1
 			Select Case _filterBar.Items(n).Name.ToLower
 				Case "selectuserbutton"
@@ -66,6 +67,7 @@ Public Class CpyNotesTab
 					_dateCombo = _filterBar.Items(n)
 			End Select
 		Next
+		End If
 	End Sub
 
 #End Region
