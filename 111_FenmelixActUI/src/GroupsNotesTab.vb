@@ -60,6 +60,7 @@ Public Class GroupsNotesTab
         Next
 
         'Get Filter buttons
+        If _filterBar IsNot Nothing Then
         For a As Integer = 0 To _filterBar.Items.Count - 1
             ' The names are lower-cased, and each button has two accepted names to cover the two
             ' toolbar kinds. A button whose name matches nothing leaves its property as Nothing.
@@ -74,6 +75,7 @@ Public Class GroupsNotesTab
                     _dateCombo = _filterBar.Items(a)
             End Select
         Next
+        End If
     End Sub
 
     ''' <summary>
