@@ -125,6 +125,9 @@ Public Class OpportunityView
     ''' </summary>
     Public ReadOnly Property FilterBar() As OpportunityFilterBar
         Get
+            If _FilterArea Is Nothing Then
+                Return Nothing
+            End If
             Return New OpportunityFilterBar(_FilterArea)
         End Get
     End Property
