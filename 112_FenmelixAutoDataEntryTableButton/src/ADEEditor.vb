@@ -38,8 +38,9 @@ Public Class ADEEditor
         If frm.ShowDialog() = DialogResult.OK Then
             EditValue = frm.ReturnedValue
         Else
-            EditValue = Nothing
+            EditValue = value
         End If
+        frm.Dispose()
     End Function
 
 End Class
