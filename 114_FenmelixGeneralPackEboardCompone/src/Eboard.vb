@@ -101,6 +101,7 @@ Public Class EBoard
                 ' restarted for it.
                 RecordChanged(Nothing, Nothing)
             End If
+            textboxForm.Dispose()
         Else
             Register(sender, e)
         End If
@@ -290,6 +291,7 @@ Public Class EBoard
             DisplayText = ""
             ' Timer1 is declared WithEvents, so assigning a new Timer moves the Timer1_Tick
             ' handler onto the new instance. This runs on every record change.
+            If Timer1 IsNot Nothing Then Timer1.Dispose()
             Timer1 = New Timer
             ' Without scrolling the timer stays off, and Refresh_Bar writes the full text
             ' directly.
@@ -379,10 +381,10 @@ Public Class EBoard
                                 Dim NewVal As Decimal
                                 If decNbrDec <> -1 Then
                                     ' The value is rounded to the field's decimal places
-                                    ' before saving. For example, with 2 places and "." as the
-                                    ' separator, the pattern is "0.00" and 3.14159 becomes
+                                    ' before saving. For example, with 2 places the pattern is
+                                    ' "0.00" and 3.14159 becomes
                                     ' 3.14.
-                                    NewVal = CDec(Format(CDec(Value), "0" & sDecimal & StrDup(decNbrDec, "0")))
+                                    NewVal = CDec(Format(CDec(Value), "0." & StrDup(decNbrDec, "0")))
                                 Else
                                     NewVal = CDec(Value)
                                 End If
@@ -396,6 +398,7 @@ Public Class EBoard
                                 'acDataBase gives an error when assigning a strangely formatted string to _Field.SetValue (Like 15/04/20030)
                                 Dim StrVal As Integer = CInt(CDec(Value).ToString("0"))
                                 _Field.SetValue(c, StrVal)
+                                c.Update()
                             ElseIf Value = "" Then
                                 _Field.SetValue(c, "")
                                 c.Update()
@@ -429,6 +432,7 @@ Public Class EBoard
 
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
         ' Initialize context menu
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New ContextMenu
         mnuSep = New MenuItem()
         mnuAbout = New MenuItem()
