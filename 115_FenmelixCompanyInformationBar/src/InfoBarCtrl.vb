@@ -43,7 +43,7 @@ Partial Public Class InfoBarCtrl
     ''' Kept in a field and also pushed to BackColor, so the getter returns the last value set here
     ''' even if BackColor is changed elsewhere.
     ''' </summary>
-    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), System.ComponentModel.DescriptionAttribute("The background color used to display text and graphics in the control.")> _
+    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.EditorAttribute("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), System.ComponentModel.DescriptionAttribute("The background color used to display text and graphics in the control.")> _
     Public Property BackgroundColor() As System.Drawing.Color
         Get
             Return m_Backcolor
@@ -88,7 +88,7 @@ Partial Public Class InfoBarCtrl
         End Set
     End Property
 
-    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.EditorAttribute("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), System.ComponentModel.DescriptionAttribute("The font used to display the information in the bar.")> _
+    <System.ComponentModel.CategoryAttribute("Appearance"), System.ComponentModel.EditorAttribute("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor)), System.ComponentModel.DescriptionAttribute("The font used to display the information in the bar.")> _
     Public Property InformationFont() As System.Drawing.Font
         Get
             Return m_Font
