@@ -213,8 +213,8 @@ Friend Class Plugin
                 Try : cboHistTypes = CType(OpenWindow.GetPropertyValue(schForm, "cboHistTypes"), ComboBox) : Catch ex As Exception : End Try
                 Try : rbClear = CType(OpenWindow.GetPropertyValue(schForm, "rbClear"), RadioButton) : Catch ex As Exception : End Try
 
-                Try : ultraDate = CType(GetPropertyValue(schForm, "ultraDate"), ActUIUltraCalendarCombo) : Catch ex As Exception : End Try
-                Try : timeSelected = CType(GetPropertyValue(schForm, "tscStartTime"), TimeSlotCombo) : Catch ex As Exception : End Try
+                Try : ultraDate = CType(OpenWindow.GetPropertyValue(schForm, "ultraDate"), ActUIUltraCalendarCombo) : Catch ex As Exception : End Try
+                Try : timeSelected = CType(OpenWindow.GetPropertyValue(schForm, "tscStartTime"), TimeSlotCombo) : Catch ex As Exception : End Try
 
                 If Not btnClear Is Nothing Then
                     AddHandler btnClear.Click, AddressOf btnClear_Click
@@ -239,9 +239,9 @@ Friend Class Plugin
             End If
 
         ElseIf e.TypeOfForm = EventOpenWindowsArgs.FormType.History Then
-            ' The history dialog is hooked once. The flag is reset only when an ActivityEdit
-            ' window opens, so further history dialogs before that are not handled.
-            If bHistoryWindowDone = False Then
+            ' Each history dialog is hooked once. The flag is also reset when an ActivityEdit
+            ' window opens; a different history dialog is hooked even while the flag is set.
+            If bHistoryWindowDone = False OrElse Not f Is e.Form Then
                 f = CType(e.Form, Act.UI.History.NuRecordHistoryDialog)
                 Dim btnOkButton As System.Windows.Forms.Button
                 btnOkButton = CType(SearchLayout.ControlByName("okButton", f), System.Windows.Forms.Button)
@@ -365,11 +365,14 @@ Friend Class Plugin
 
             ' Same rule as the history dialog: the picked day at midnight plus the time read from
             ' the time combo's first child control, so "9:15 AM" gives that day at 09:15.
-            det.ClearedDate = CDate(CType(ultraDate, ActUIUltraCalendarCombo).Value).Date
-            Dim tspan As TimeSpan = System.DateTime.Parse(CType(timeSelected, TimeSlotCombo).Controls(0).Text).TimeOfDay
-            det.ClearedDate = det.ClearedDate.Add(tspan)
+            If Not ultraDate Is Nothing Then det.ClearedDate = CDate(CType(ultraDate, ActUIUltraCalendarCombo).Value).Date
+            Try
+                Dim tspan As TimeSpan = System.DateTime.Parse(CType(timeSelected, TimeSlotCombo).Controls(0).Text).TimeOfDay
+                det.ClearedDate = det.ClearedDate.Add(tspan)
+            Catch ex As Exception
+            End Try
 
-            det.HistoryType = CType(cboHistTypes.SelectedItem, Act.Framework.Histories.HistoryType)
+            If Not cboHistTypes Is Nothing Then Try : det.HistoryType = CType(cboHistTypes.SelectedItem, Act.Framework.Histories.HistoryType) : Catch ex As Exception : End Try
             If Not curActivity Is Nothing Then SetRecordGuids(det, curActivity)
 
             Dim str As String = Nothing
