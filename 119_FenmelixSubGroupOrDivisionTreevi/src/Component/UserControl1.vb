@@ -355,7 +355,10 @@ Partial Public Class SubGroupOrDivisionTreeview
             Return dataSource
         End Get
         Set(ByVal Value As Act.Framework.ComponentModel.MutableEntityListComponent)
-            ' Every non-null assignment adds another Connected handler, and none is ever removed.
+            ' The Connected handler is moved from the previous list component to the new one.
+            If dataSource IsNot Nothing Then
+                RemoveHandler dataSource.Connected, AddressOf Me.OnConnected
+            End If
             dataSource = Value
             If dataSource IsNot Nothing Then
                 AddHandler dataSource.Connected, AddressOf Me.OnConnected
