@@ -291,7 +291,7 @@ Public Class ACTContacts
             select_cmd.Connection = conn.StartSession(ACT.UI.ActApplication.Instance)
             ' The select runs before the update so the returned list holds only rows the update
             ' will change. The Boolean is passed as its text, "True" or "False".
-            select_cmd.CommandText = String.Format("SELECT CONTACTID FROM {0} {1} AND {2}<>@value", field.TableName, whereClause, field.ColumnName)
+            select_cmd.CommandText = String.Format("SELECT CONTACTID FROM {0} {1} AND ({2}<>@value OR {2} IS NULL)", field.TableName, whereClause, field.ColumnName)
             select_cmd.Parameters.AddWithValue("@value", value.ToString())
             select_dr = select_cmd.ExecuteReader()
             If select_dr.HasRows Then
@@ -300,9 +300,10 @@ Public Class ACTContacts
                 End While
             End If
         Catch ex As Exception
+            contactIdList.Clear()
+            Return contactIdList
         Finally
-            ' A failed select is swallowed and the update still runs, so the ID list may then be
-            ' empty or partial.
+            ' A failed select returns an empty ID list and the update is not run.
             Try
                 If select_dr IsNot Nothing Then
                     select_dr.Close()
