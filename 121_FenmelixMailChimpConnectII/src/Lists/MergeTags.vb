@@ -177,6 +177,7 @@ Namespace Lists
         Return CType(m_FieldType, Fields.FieldType)
       End Get
       Set(value As Fields.FieldType)
+        m_FieldType = value
         m_FieldTypeName = value.ToString()
       End Set
     End Property
