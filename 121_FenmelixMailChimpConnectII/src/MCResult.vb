@@ -47,8 +47,9 @@ Public Class MCResult
         End Get
         Set(ByVal value As String)
             If _manager Is Nothing Then Throw New Exception("The result entity manager has not been initialized.")
-            ' Writing a new ID does not reset a list already cached by MCList.
+            ' Writing a new ID resets any list already cached by MCList.
             _manager.SetFieldValue(MCResultEntityManager.ListIdField, Me, value)
+            _list = Nothing
         End Set
     End Property
 
@@ -250,8 +251,8 @@ Public Class MCResult
                 Dim _match As DataList(Of MCList) = _manager.Manager.GetCustomEntities(Nothing, New ComparisonFilterCriteria() {New ComparisonFilterCriteria(_fdesc, ComparisonFilterCriteria.Operation.Equals, Me.ListId)})
                 ' No match leaves _list as Nothing, so the next access repeats the query.
                 If _match.Count > 0 Then
-                    ' Never cleared afterwards, so a later change of ListId still returns this
-                    ' list.
+                    ' Cleared when ListId is set, so a later change of ListId looks the list up
+                    ' again.
                     _list = _match(0)
                     ' Set manager to avoid exception and retrieve properly
                     _list.Manager = _manager
