@@ -246,7 +246,7 @@ Public Class MailingCampaign
             Dim total As Integer = report.Total
             If total > 100 Then
                 'Go to extra pages...
-                Dim calls As Integer = Int(total / 100) + 1
+                Dim calls As Integer = Int((total + 99) / 100)
                 Dim i As Integer
                 For i = 1 To calls - 1
                     ' Start is set to the page index i, not a record offset. The label treats
@@ -313,7 +313,7 @@ Public Class MailingCampaign
             Dim total As Integer = report.Total
             If total > 100 Then
                 'Go to extra pages...
-                Dim calls As Integer = Int(total / 100) + 1
+                Dim calls As Integer = Int((total + 99) / 100)
                 Dim i As Integer
                 For i = 1 To calls - 1
                     limits.Start = i
