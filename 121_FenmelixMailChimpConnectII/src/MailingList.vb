@@ -516,9 +516,9 @@ Public Class MailingList
         Dim lstEmailList As List(Of String) = Me.GetEmails
         Dim lstCleanedEmails As List(Of String) = Me.GetCleanedEmails
         Dim lstUnsubscribedEmails As List(Of String) = Me.GetUnsubscribedEmails
-        ' When the member export fails, the result is Nothing rather than an empty list, so
-        ' callers can tell a failure apart from "everyone is subscribed".
-        If Not lstEmailList Is Nothing Then
+        ' When an export fails, the result is Nothing rather than an empty list, so callers can
+        ' tell a failure apart from "everyone is subscribed".
+        If Not lstEmailList Is Nothing AndAlso Not lstCleanedEmails Is Nothing AndAlso Not lstUnsubscribedEmails Is Nothing Then
             For Each actC As Contact In contactList
                 Dim actEmail As String = Nothing
                 If Not Me.EmailField.GetValue(actC) Is Nothing Then actEmail = Me.EmailField.GetValue(actC).ToString
@@ -903,6 +903,7 @@ Public Class MailingList
                     If GetResults > 1000 Then
                         Dim intumpteen As Integer = Int(GetResults / 100) + 1
                         For i As Integer = 1 To intumpteen
+                            campaignListResult = Nothing
                             Try
                                 campaignListResult = mgr.GetCampaigns(cf, i, 1000, "create_time", "DESC")
                             Catch ex As System.Exception
@@ -1342,7 +1343,7 @@ Public Class MailingList
             emailp.Email = email
             parameterlist.Add(emailp)
         Next
-        mgr.GetMemberActivity(Me.Id, parameterlist)
+        retValue = mgr.GetMemberActivity(Me.Id, parameterlist)
         Return retValue
     End Function
 
