@@ -55,6 +55,7 @@ Public Class MailingLists
 
                     Catch ex As Exception
                         'Ignore the error for this page.
+                        r = Nothing
                     End Try
 
                     If r IsNot Nothing AndAlso r.Data IsNot Nothing Then
