@@ -42,7 +42,7 @@ Public Class SubscribeMergeVars
       Dim ar As New List(Of String)
       For Each kvp As KeyValuePair(Of String, String) In dic
          ' Each pair is written as two quoted strings, e.g. tag FNAME with value Ann gives
-         ' "FNAME":"Ann". A Nothing value renders as "".
+         ' "FNAME":"Ann". A Nothing value renders as "". MailingContact has escaped the values.
          ar.Add(String.Format("{2}{0}{2}:{2}{1}{2}", kvp.Key, kvp.Value, Chr(34)))
       Next
 
@@ -53,14 +53,14 @@ Public Class SubscribeMergeVars
             Dim igna As New List(Of String)  'interest grouping name array
             If (ig.GroupNames IsNot Nothing) Then
                For Each igm As MailChimpConnectII.Lists.InterestGrouping.InnerGroup In ig.GroupNames
-                  igna.Add(igm.Name)
+                  igna.Add(JsonEscape(igm.Name))
                Next
             End If
             ' Names are joined with "," between quotes, so A and B give ["A","B"].
-            Dim igstr As String = String.Format("[{1}{0}{1}]", Join(igna.ToArray, Chr(34) & "," & Chr(34)), Chr(34))
+            Dim igstr As String = If(igna.Count = 0, "[]", String.Format("[{1}{0}{1}]", Join(igna.ToArray, Chr(34) & "," & Chr(34)), Chr(34)))
             ' Id is written unquoted, as a number, while name is quoted, e.g.
             ' {"id":5,"name":"Size","groups":["S","M"]}.
-            igar.Add(String.Format("{4}{3}id{3}:{0},{3}name{3}:{3}{1}{3},{3}groups{3}:{2}{5}", ig.Id, ig.Name, igstr, Chr(34), "{", "}"))
+            igar.Add(String.Format("{4}{3}id{3}:{0},{3}name{3}:{3}{1}{3},{3}groups{3}:{2}{5}", ig.Id, JsonEscape(ig.Name), igstr, Chr(34), "{", "}"))
          Next
       End If
       ' The groupings key is left out entirely when Groupings is Nothing or empty.
@@ -70,6 +70,24 @@ Public Class SubscribeMergeVars
       reval = "{" & Join(ar.ToArray, ",") & "}"
 
       Return reval
+   End Function
+
+   Private Shared Function JsonEscape(ByVal s As String) As String
+      If s Is Nothing Then Return ""
+      Dim sb As New System.Text.StringBuilder()
+      For Each c As Char In s
+         Select Case c
+            Case """"c : sb.Append("\""")
+            Case "\"c : sb.Append("\\")
+            Case Else
+               If AscW(c) < 32 Then
+                  sb.Append("\u").Append(AscW(c).ToString("x4"))
+               Else
+                  sb.Append(c)
+               End If
+         End Select
+      Next
+      Return sb.ToString()
    End Function
 #End Region
 
