@@ -65,7 +65,7 @@ Partial Public Class AutosizeHelpPanel
                 ' gives 12.
                 Me.Left = _HorizontalOffset + _btn.Left + _btn.Width / 2
             Case Component.HelpButton.Position.MiddleRight
-                Me.Top = _VerticalOffset + _btn.Bottom - (Me.Height / 2)
+                Me.Top = _VerticalOffset + _btn.Top + (_btn.Height / 2) - (Me.Height / 2)
                 Me.Left = _HorizontalOffset + _btn.Left + _btn.Width
             Case Component.HelpButton.Position.BottomRight
                 Me.Top = _VerticalOffset + _btn.Bottom
@@ -74,7 +74,7 @@ Partial Public Class AutosizeHelpPanel
                 Me.Top = _VerticalOffset + _btn.Top - Me.Height
                 Me.Left = _HorizontalOffset + (_btn.Left + _btn.Width / 2) - Me.Width
             Case Component.HelpButton.Position.MiddleLeft
-                Me.Top = _VerticalOffset + _btn.Bottom - (Me.Height / 2)
+                Me.Top = _VerticalOffset + _btn.Top + (_btn.Height / 2) - (Me.Height / 2)
                 Me.Left = _HorizontalOffset + _btn.Left - Me.Width
             Case Component.HelpButton.Position.BottomLeft
                 Me.Top = _VerticalOffset + _btn.Bottom
