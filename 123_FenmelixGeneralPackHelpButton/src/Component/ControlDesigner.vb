@@ -73,14 +73,15 @@ Public Class ControlDesigner
 
     Private Sub GetText(ByVal sender As Object, ByVal e As EventArgs)
         Dim ctrl As HelpButton = CType(Control, HelpButton)
-        Dim f As New frmHelpText(ctrl.HelpText)
+        Using f As New frmHelpText(ctrl.HelpText)
 
-        ' Only OK applies the text. Cancel leaves HelpText unchanged.
-        If f.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ctrl.HelpText = f.txtHelpText.Text
-            ' Notifies the designer so that the edited text is saved with the layout.
-            RaiseComponentChanged(Nothing, Nothing, Nothing)
-        End If
+            ' Only OK applies the text. Cancel leaves HelpText unchanged.
+            If f.ShowDialog = Windows.Forms.DialogResult.OK Then
+                ctrl.HelpText = f.txtHelpText.Text
+                ' Notifies the designer so that the edited text is saved with the layout.
+                RaiseComponentChanged(Nothing, Nothing, Nothing)
+            End If
+        End Using
     End Sub
 End Class
 End Namespace
