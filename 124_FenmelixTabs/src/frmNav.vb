@@ -37,6 +37,7 @@ Public Class frmNav
     Private Sub frmNav_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         bShutNavWindowDown = False
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Temp")
+        Key.Close()
         ' With no tabs, the combo and name box stay empty, and Activated closes the form.
         If m_TabCtrl.TabCount = 0 Then
         Else
@@ -102,6 +103,7 @@ Public Class frmNav
         Key = Registry.CurrentUser.CreateSubKey(cAppKey & "\Temp")
         Key.SetValue("Left", Me.Left)
         Key.SetValue("Top", Me.Top)
+        Key.Close()
 
     End Sub
 
@@ -147,6 +149,7 @@ Public Class frmNav
                 ' placeholder, not a remaining tab. Net effect: one tab fewer, and no "New Tab"
                 ' page is left behind.
                 m_TabCtrl.TabPages.Remove(TabPage1)
+                txtName.Text = m_TabCtrl.SelectedTab.Text
                 m_TabCtrl.ResumeLayout()
             End If
             RefreshCombo()
@@ -165,6 +168,7 @@ Public Class frmNav
     Private Sub btnSort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSort.Click
         Dim frmTmp As New frmSort(m_TabCtrl)
         frmTmp.ShowDialog()
+        frmTmp.Dispose()
         RefreshCombo()
         txtName.Text = m_TabCtrl.SelectedTab.Text
     End Sub
