@@ -97,9 +97,10 @@ Public Class ControlDesigner
         ' passed to the editor.
         Dim ACTTableTYpe As ACTExpo.ACTFunctions.TableType = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
         Dim LaunchButton As CopyToClipboardButton = CType(Me.Control, CopyToClipboardButton)
-        Dim editorForm = New frmEditor(ACTTableTYpe, LaunchButton.Syntax)
-        ' Cancelling leaves the existing template unchanged.
-        If editorForm.ShowDialog() = DialogResult.OK Then LaunchButton.Syntax = editorForm.rtbSyntax.Text
+        Using editorForm = New frmEditor(ACTTableTYpe, LaunchButton.Syntax)
+            ' Cancelling leaves the existing template unchanged.
+            If editorForm.ShowDialog() = DialogResult.OK Then LaunchButton.Syntax = editorForm.rtbSyntax.Text
+        End Using
     End Sub
 
 End Class
