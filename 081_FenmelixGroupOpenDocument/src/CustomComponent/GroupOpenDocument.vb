@@ -85,7 +85,7 @@ Public Class GroupOpenDocument
         Return Nothing
     End Function
 
-    <Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), Browsable(True), Description("(Optional) Folder where program or file to launch is located.")> Public Property DefaultFolder() As String
+    <Editor("System.Windows.Forms.Design.FolderNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor)), Browsable(True), Description("(Optional) Folder where program or file to launch is located.")> Public Property DefaultFolder() As String
         Get
             Return (m_Path)
         End Get
@@ -188,6 +188,8 @@ Public Class GroupOpenDocument
                                         Catch ex As Exception
                                             MessageBox.Show("Unable to open the file " & fFile.FullName & ".  ", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                         End Try
+                                    Else
+                                        MessageBox.Show("Unable to find the specified file: " & fFile.FullName & ". ", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                     End If
                                 Else
                                     MessageBox.Show("Unable to find the specified file: " & fFile.FullName & ". ", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
