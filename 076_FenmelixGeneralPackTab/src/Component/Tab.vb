@@ -157,8 +157,8 @@ Public Class Tab
     Private Sub Tab_HandleCreated(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.HandleCreated
         authorized = True
         _images = New ImageList
-        ' Each value is cast to KnownColor, giving 139 swatches keyed by the colour's name.
-        For i = 28 To 166
+        ' Each value is cast to KnownColor, giving 140 swatches keyed by the colour's name.
+        For i = 28 To 167
             AddColor(Color.FromKnownColor(i))
         Next
         ImageList = _images
@@ -178,6 +178,8 @@ Public Class Tab
         g = Graphics.FromImage(b)
         br = New SolidBrush(c)
         g.FillRectangle(br, New Rectangle(0, 0, 16, 16))
+        br.Dispose()
+        g.Dispose()
         Return b
     End Function
 #End Region
