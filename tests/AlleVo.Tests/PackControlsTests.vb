@@ -70,11 +70,12 @@ Public Class PackControlsTests
     Public Sub TabOffersASwatchOfEachNamedColourAsTabIcons()
         Dim tab = CType(Fixture.LayoutControl("Fenmelix.GeneralPack.Tab.Component.Tab"), TabControl)
         Dim handle = tab.Handle
-        Assert.Equal(139, tab.ImageList.Images.Count)
+        Assert.Equal(140, tab.ImageList.Images.Count)
         Assert.Equal("AliceBlue", tab.ImageList.Images.Keys(0))
+        Assert.Equal("YellowGreen", tab.ImageList.Images.Keys(139))
         Assert.Contains("Red", tab.ImageList.Images.Keys.Cast(Of String)())
         CObj(tab).ImageList = New ImageList()
-        Assert.Equal(139, tab.ImageList.Images.Count)
+        Assert.Equal(140, tab.ImageList.Images.Count)
     End Sub
 
     <Fact>
