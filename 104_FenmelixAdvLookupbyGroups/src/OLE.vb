@@ -51,13 +51,13 @@ Friend Module OLE
                     End If
                 Next
 
-                If c.Command.CommandText = String.Empty Then
+                If clist IsNot Nothing AndAlso c.Command.CommandText = String.Empty Then
                     c.Command.CommandText &= "SELECT CONTACTID FROM CONTACT WHERE CONTACTID " & clist & ")"
-                Else
+                ElseIf clist IsNot Nothing Then
 
-                    ' UNION merges the listed contacts with the group members and drops duplicate
-                    ' IDs.
-                    c.Command.CommandText &= " UNION SELECT CONTACTID FROM CONTACT WHERE CONTACTID " & clist & ")"
+                    ' The group query and the listed contacts are joined with OR in one outer
+                    ' SELECT, so the exclusion clauses below apply to both.
+                    c.Command.CommandText = "SELECT CONTACTID FROM CONTACT WHERE (CONTACTID IN(" & c.Command.CommandText & ") OR CONTACTID " & clist & "))"
                 End If
             End If
 
@@ -118,6 +118,7 @@ Friend Module OLE
                 End If
             Catch ex As Exception
                 Debug.Print(ex.Message)
+            Finally
                 Try
                     If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
@@ -169,11 +170,11 @@ Friend Module OLE
                     End If
                 Next
 
-                If c.Command.CommandText = String.Empty Then
+                If clist IsNot Nothing AndAlso c.Command.CommandText = String.Empty Then
                     c.Command.CommandText &= "SELECT CONTACTID FROM CONTACT WHERE CONTACTID " & clist & ")"
-                Else
+                ElseIf clist IsNot Nothing Then
 
-                    c.Command.CommandText &= " UNION SELECT CONTACTID FROM CONTACT WHERE CONTACTID " & clist & ")"
+                    c.Command.CommandText = "SELECT CONTACTID FROM CONTACT WHERE (CONTACTID IN(" & c.Command.CommandText & ") OR CONTACTID " & clist & "))"
                 End If
             End If
 
@@ -245,6 +246,7 @@ Friend Module OLE
                 End If
             Catch ex As Exception
                 Debug.Print(ex.Message)
+            Finally
                 Try
                     If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
@@ -366,6 +368,7 @@ Friend Module OLE
                     Loop
                 End If
             Catch ex As Exception
+            Finally
                 Try
                     If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
@@ -491,6 +494,7 @@ Friend Module OLE
                     Loop
                 End If
             Catch ex As Exception
+            Finally
                 Try
                     If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()
@@ -607,6 +611,7 @@ Friend Module OLE
                 ' Debug.Print writes only in debug builds.
                 Debug.Print(CStr(i))
             Catch ex As Exception
+            Finally
                 Try
                     If drow IsNot Nothing Then drow.Close()
                     c.CloseConnection()

@@ -204,16 +204,17 @@ Public Class frmMain
     ''' frmSelectLookup, and shows it; False when cancelled.</summary>
     Friend Function ApplyLookup(ByVal ids As Guid()) As Boolean
         Dim found = Plugin.ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, ids)
-        Dim choice As New frmSelectLookup
-        If choice.ShowDialog(Me) <> DialogResult.OK Then Return False
-        Dim list As ContactList = found
-        Select Case choice.iReturnedLookup
-            Case frmSelectLookup.LookupType.Add : list = CombineLists(found, Plugin.ACTAPPL.ApplicationState.CurrentContactList, LookupType.Add)
-            Case frmSelectLookup.LookupType.Narrow : list = CombineLists(found, Plugin.ACTAPPL.ApplicationState.CurrentContactList, LookupType.Narrow)
-        End Select
-        Plugin.ACTAPPL.ApplicationState.SetCurrentContactList(list, Plugin.ACTAPPL.ActFramework.Lookups.LookupContacts(list))
-        If choice.bContactList Then Plugin.ACTAPPL.UIContactManager.ShowListView() Else Plugin.ACTAPPL.UIContactManager.ShowDetailView()
-        Return True
+        Using choice As New frmSelectLookup
+            If choice.ShowDialog(Me) <> DialogResult.OK Then Return False
+            Dim list As ContactList = found
+            Select Case choice.iReturnedLookup
+                Case frmSelectLookup.LookupType.Add : list = CombineLists(found, Plugin.ACTAPPL.ApplicationState.CurrentContactList, LookupType.Add)
+                Case frmSelectLookup.LookupType.Narrow : list = CombineLists(found, Plugin.ACTAPPL.ApplicationState.CurrentContactList, LookupType.Narrow)
+            End Select
+            Plugin.ACTAPPL.ApplicationState.SetCurrentContactList(list, Plugin.ACTAPPL.ActFramework.Lookups.LookupContacts(list))
+            If choice.bContactList Then Plugin.ACTAPPL.UIContactManager.ShowListView() Else Plugin.ACTAPPL.UIContactManager.ShowDetailView()
+            Return True
+        End Using
     End Function
 
     Private Sub SpecialLookup(ByVal ole As Func(Of Guid()), ByVal lists As Func(Of Guid()))
