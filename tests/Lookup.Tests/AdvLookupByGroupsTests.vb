@@ -35,8 +35,9 @@ Public Class AdvLookupByGroupsTests
     End Sub
 
     ''' <summary>Answers the lookup dialog: replace, add or narrow, shown in the contact list.</summary>
-    Private Shared Sub Answer(ByVal choice As String, ByVal run As Action)
+    Private Shared Sub Answer(ByVal choice As String, ByVal run As Action, Optional ByVal shown As List(Of Form) = Nothing)
         Dialogs.Run("frmSelectLookup", Sub(s)
+                                           If shown IsNot Nothing Then shown.Add(s)
                                            Dialogs.Find(Of RadioButton)(s, "rb" & choice).Checked = True
                                            Dialogs.Find(Of CheckBox)(s, "chkContactList").Checked = True
                                            Dialogs.Find(Of Button)(s, "btnOK").PerformClick()
@@ -68,13 +69,17 @@ Public Class AdvLookupByGroupsTests
         Using fixture As New HostFixture()
             Dim urn = Dialogs.CommandUrn(fixture.App, Name)
             Assert.NotNull(urn)
+            Dim shown As New List(Of Form)
             Dialogs.Run("frmMain", Sub(f)
+                                       shown.Add(f)
                                        SetPreferences(f)
                                        Pick(f, "Customers", "btnAddIn")
                                        Pick(f, "Newsletter", "btnAddOut")
-                                       Answer("Replace", Sub() Dialogs.Find(Of Button)(f, "btnLookup").PerformClick())
+                                       Answer("Replace", Sub() Dialogs.Find(Of Button)(f, "btnLookup").PerformClick(), shown)
                                    End Sub, InTrial(fixture, urn))
             Assert.Equal("Brian", Names(fixture.App.ApplicationState.CurrentContactList))
+            ' The window and its lookup dialog, once closed, are disposed.
+            Assert.True(shown.Count = 2 AndAlso shown.All(Function(x) x.IsDisposed))
             Assert.IsType(Of Act.UI.ContactViews.ContactListView)(fixture.App.CurrentView)
             Dim reopened As String = Nothing
             Dim noOle As Boolean
