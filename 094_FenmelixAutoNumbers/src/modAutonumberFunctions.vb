@@ -137,7 +137,7 @@ Module modAutonumberFunctions
                 If iStartPos <> -1 Then
                     ' Moving past the name lets the loop find every later occurrence.
                     iStartPos += arrFunctionsList(iCurPos).Length
-                    If Syntax.Substring(iStartPos, 1) = "(" AndAlso Not (arrFunctionsList(iCurPos) = "Trim" AndAlso iStartPos > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(iStartPos - 5, 1)))) Then
+                    If iStartPos < Syntax.Length AndAlso Syntax.Substring(iStartPos, 1) = "(" AndAlso Not (arrFunctionsList(iCurPos) = "Trim" AndAlso iStartPos > 4 AndAlso "lr".Contains(LCase(Syntax.Substring(iStartPos - 5, 1)))) Then
                         arrFunctions.Add(iStartPos - arrFunctionsList(iCurPos).Length, arrFunctionsList(iCurPos))
                     End If
                 End If
