@@ -42,19 +42,19 @@ Public Class AutoNumbersTests
         F.Type("CUST_RECORD_ID", "")
     End Sub
 
-    ''' <summary>Adds a contact autonumber of Record ID through its editor.</summary>
-    Public Shared Sub Add(ByVal name As String, ByVal syntax As String, ByVal digits As Integer, Optional ByVal overwrite As Boolean = False)
+    ''' <summary>Adds a contact autonumber of Record ID (or another field) through its editor.</summary>
+    Public Shared Sub Add(ByVal name As String, ByVal syntax As String, ByVal digits As Integer, Optional ByVal overwrite As Boolean = False, Optional ByVal field As String = "Record ID")
         ModalWindows.Answer(Sub()
                                 Using e As New AN.frmAutoNumbersEdit(Nothing, ACTFunctions.TableType.Contact)
                                     e.ShowDialog()
                                 End Using
-                            End Sub, New Answers From {{"frmAutoNumbersEdit", Sub(e) Fill(e, name, syntax, digits, overwrite)}})
+                            End Sub, New Answers From {{"frmAutoNumbersEdit", Sub(e) Fill(e, name, syntax, digits, overwrite, field)}})
     End Sub
 
-    Private Shared Sub Fill(ByVal e As Form, ByVal name As String, ByVal syntax As String, ByVal digits As Integer, ByVal overwrite As Boolean)
+    Private Shared Sub Fill(ByVal e As Form, ByVal name As String, ByVal syntax As String, ByVal digits As Integer, ByVal overwrite As Boolean, Optional ByVal target As String = "Record ID")
         ModalWindows.Find(Of TextBox)(e, "txtName").Text = name
         Dim field = ModalWindows.Find(Of ComboBox)(e, "cboField")
-        field.SelectedItem = field.Items.Cast(Of Object)().First(Function(i) i.DisplayName = "Record ID")
+        field.SelectedItem = field.Items.Cast(Of Object)().First(Function(i) i.DisplayName = target)
         ModalWindows.Find(Of TextBox)(e, "txtSyntax").Text = syntax
         ModalWindows.Find(Of NumericUpDown)(e, "numDigits").Value = digits
         ModalWindows.Find(Of CheckBox)(e, "chkOverwrite").Checked = overwrite
@@ -154,6 +154,7 @@ Public Class AutoNumbersTests
         Assert.Equal("ABC(1)", value("Ucase(abc)^1~", 1, 0))
         Assert.Equal("JS", value("Initials(john smith)", 1, 0))
         Assert.Equal("X", value("[Nope]X", 1, 0))
+        Assert.Equal("7 to the Right", value("[NextNumber] to the Right", 7, 0))
         Assert.Equal(F.Value("LASTNAME") & "-5", value("[TBL_CONTACT.LASTNAME]-[NextNumber]", 5, 0))
         Assert.Equal(F.App.ApplicationState.CurrentContact.ID.ToString(), value("InternalRecordID()", 1, 0))
     End Sub
@@ -175,6 +176,20 @@ Public Class AutoNumbersTests
             Assert.Equal("1", F.Value("CUST_RECORD_ID"))
         Finally
             AN.Plugin.ThisAddon.ApplicationSettings.SetSetting(New ApplicationSettings.BooleanSetting("UpdateThroughMonitor", True), True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AClassicWriteOfANumberToAnEmptyBoxShowsNoError()
+        Add("Age", "[NextNumber]", 0, False, "Age")
+        AN.Plugin.ThisAddon.ApplicationSettings.SetSetting(New ApplicationSettings.BooleanSetting("UpdateThroughMonitor", True), False)
+        Try
+            Assert.Empty(ModalWindows.Answer(Sub() Call New AN.clsButton().Clicked("Age", ACTFunctions.TableType.Contact)))
+            Assert.Equal("1", F.Value("AGE"))
+        Finally
+            AN.Plugin.ThisAddon.ApplicationSettings.SetSetting(New ApplicationSettings.BooleanSetting("UpdateThroughMonitor", True), True)
+            F.Field("AGE").SetValue(F.App.ApplicationState.CurrentContact, Nothing)
+            F.Type("AGE", "")
         End Try
     End Sub
 
