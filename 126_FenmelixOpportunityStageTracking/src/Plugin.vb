@@ -1936,8 +1936,9 @@ Friend Class Plugin
         'due to Act! oddities, ActFramework does not provide the actual stage start date: our only resort is to retrieve it via SQL code
 
         Dim result As Date? = Nothing
+        Dim cmd As New SqlCommand
+        Dim dr As SqlDataReader = Nothing
         Try
-            Dim cmd As New SqlCommand
             Dim ACTLibraryConnection As New ACTConnection
             cmd.Connection = ACTLibraryConnection.StartSession(ACTAPPL)
 
@@ -1947,7 +1948,6 @@ Friend Class Plugin
             ' The opportunity ID is passed as a parameter rather than joined into the SQL text.
             cmd.Parameters.AddWithValue("@OpportunityId", id)
 
-            Dim dr As SqlDataReader
             dr = cmd.ExecuteReader()
             If dr.HasRows Then
 
@@ -1963,6 +1963,9 @@ Friend Class Plugin
 
         Catch ex As Exception
 
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If cmd.Connection IsNot Nothing Then cmd.Connection.Close()
         End Try
 
         Return result
