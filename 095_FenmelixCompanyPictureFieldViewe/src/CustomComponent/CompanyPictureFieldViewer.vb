@@ -836,6 +836,7 @@ Namespace CustomComponent
         Private Sub img_Click(ByVal sender As Object, ByVal e As EventArgs) Handles img.Click
             Dim iHeight As Integer
             Dim iWidth As Integer
+            If ImgCount = 0 Then Exit Sub
             curImg = vImages(currentPosition - 1)
             If ImageClick = ImageClickBehavior.InternalViewer Then
                 ' Width and height stay 0 unless the picture is larger than the primary monitor in
