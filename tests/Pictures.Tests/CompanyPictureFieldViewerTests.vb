@@ -88,6 +88,14 @@ Public Class CompanyPictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub ACompanyWithoutPicturesTakesAClickAndATitle()
+        Fixture.App.ApplicationState.CurrentCompany = Companies(1)
+        Click(Launched.img)
+        Launched.txtTitle.Text = "Front"
+        Assert.Null(Companies(1).Fields("Picture Titles"))
+    End Sub
+
+    <Fact>
     Public Sub PlacedOnALayoutItAsksForThePictureFieldsWhenFirstDrawn()
         Dim d = Fixture.Designer(Viewer)
         Try
