@@ -50,6 +50,15 @@ Public Class GeneralPackMonthCalendarTests
     End Sub
 
     <Fact>
+    Public Sub PickedDaysAreScheduledFromEightOnTheFirstToFiveOnTheLast()
+        Dim first = Today.AddDays(5)
+        Assert.Equal({"Form"}, Pick(first, first.AddDays(2), "picked days"))
+        Dim activity = Scheduled("picked days")
+        Assert.Equal(first.AddHours(8), activity.OccurTime)
+        Assert.Equal(first.AddDays(2).AddHours(17), activity.EndTime)
+    End Sub
+
+    <Fact>
     Public Sub OnceTheTrialIsOverThePickSchedulesNothing()
         Try
             TrialUsed(22)
