@@ -7,6 +7,7 @@ Public Class frmSelectRemoteFolder
 	Sub New(ByVal currentDefaultPath As String)
 		InitializeComponent()
 		txtCurrentDefault.Text = currentDefaultPath
+		txtCurrentDefault.ReadOnly = True
 	End Sub
 
 	Private Sub frmSelectRemoteFolder_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
