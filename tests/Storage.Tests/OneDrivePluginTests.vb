@@ -124,6 +124,32 @@ Public Class OneDrivePluginTests
     End Sub
 
     <Fact>
+    Public Sub LoadUploadIntoAFolderGoneFromTheServiceTellsTheError()
+        Ini.SetKeyValue("OneDrive", "UploadOption", "2")
+        IO.Directory.CreateDirectory(Remote("Old"))
+        DefaultFolder("folder.me.Old")
+        IO.Directory.Delete(Remote("Old"))
+        Dim opened = StorageHost.Answer(Sub() Host.App.RunCommand(Tools & "OneDrive Load Files"), New Dictionary(Of String, Action(Of Form)) From {{"DialogForm", Sub(f) StorageHost.ChooseFile(f, StorageHost.LocalFile("lost.txt", "l"))}})
+        Assert.Contains(opened, Function(o) o.StartsWith("MessageBoxForm|UploadFile : "))
+        Assert.DoesNotContain(Host.App.ActFramework.Histories.GetHistories(Nothing, Host.App.ApplicationState.CurrentContact, Nothing, True), Function(h) h.Regarding.StartsWith("lost.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub UploadThatFailsOverAFileOfThatNameFailsAndKeepsIt()
+        StorageHost.SetMember(PluginType, "DefaultUploadFolderID", "folder.me.Docs")
+        IO.File.WriteAllText(Remote("Docs/memo.txt"), "old")
+        Dim local = StorageHost.LocalFile("memo.txt", "new")
+        IO.File.Delete(local)
+        Dim result As DialogResult
+        Using upload As New Fenmelix.OneDrivePlugin.frmUpload(New IO.FileInfo(local))
+            StorageHost.Answer(Sub() result = upload.ShowDialog())
+            Assert.Null(upload.GetType().GetField("returnedURL", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(upload))
+        End Using
+        Assert.Equal(DialogResult.No, result)
+        Assert.Equal("old", IO.File.ReadAllText(Remote("Docs/memo.txt")))
+    End Sub
+
+    <Fact>
     Public Sub UploadWindowSendsTheFileToTheDefaultFolderAndReturnsItsLink()
         StorageHost.SetMember(PluginType, "DefaultUploadFolderID", "folder.me.Docs")
         Dim upload As New Fenmelix.OneDrivePlugin.frmUpload(New IO.FileInfo(StorageHost.LocalFile("deck.txt", "deck")))
