@@ -35,6 +35,7 @@ Public Class frmRemoteFileProperties
         timer.Enabled = True
         AddHandler timer.Tick, AddressOf timer_tick
         Me.Cursor = Cursors.WaitCursor
+        txtName.ReadOnly = True
     End Sub
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs)
