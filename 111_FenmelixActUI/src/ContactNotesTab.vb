@@ -57,6 +57,7 @@ Public Class ContactNotesTab
         ' exposes Items whose entries have a Name. Names are lowercased and two spellings are
         ' accepted for some buttons. Entries with other names are skipped, and any button not
         ' found stays Nothing.
+        If _filterBar IsNot Nothing Then
         For i1 As Integer = 0 To _filterBar.Items.Count - 1
             Select Case _filterBar.Items(i1).Name.ToLower
                 Case "selectuserbutton"
@@ -69,6 +70,7 @@ Public Class ContactNotesTab
                     _dateCombo = _filterBar.Items(i1)
             End Select
         Next
+        End If
     End Sub
 
     Public ReadOnly Property Page()

@@ -20,7 +20,8 @@ Public Sub New(Tab As TabPage)
          Exit For
      End If
  Next
- ' The tab must contain a LibraryTabPage; nothing is checked here if none was found above.
+ ' Without a LibraryTabPage the tab itself is searched.
+ If _Page Is Nothing Then _Page = _Tab
  For I As Integer = 0 To _Page.Controls.Count - 1
      If _Page.Controls(I).GetType.ToString = "C1.Win.C1FlexGrid.C1FlexGrid" Then
          _grid = _Page.Controls(I)
@@ -42,6 +43,7 @@ Public Sub New(Tab As TabPage)
      End If
  Next
  ' Items and Name are late-bound, so the same loop works for both toolbar types.
+ If _filterBar IsNot Nothing Then
  For I As Integer = 0 To _filterBar.Items.Count - 1
      Select Case _filterBar.Items(I).Name.ToLower
          ' Each button is accepted under either of two names. Names are compared in lower
@@ -56,6 +58,7 @@ Public Sub New(Tab As TabPage)
              _mapdataButton = _filterBar.Items(I)
      End Select
  Next
+ End If
 End Sub
 #End Region
 #Region "Public Property Page As Object"

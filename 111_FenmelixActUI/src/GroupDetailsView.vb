@@ -28,7 +28,7 @@ Public Class GroupDetailsView
             End If
         Next
         ' With no detail view, every field except the view bar stays Nothing, and the user tab
-        ' array keeps its one empty slot.
+        ' array is left empty.
         If _View IsNot Nothing Then
             For i = 0 To _View.Controls.Count - 1
                 With _View.Controls(i)

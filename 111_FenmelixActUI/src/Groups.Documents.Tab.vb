@@ -19,12 +19,13 @@ Public Class GroupsDocumentsTab
 		Dim i, j, k As Integer
 		For i = 0 To _Tab.Controls.Count - 1
 			' Controls are matched by full type name, so no Act! types need to be referenced. If
-			' no LibraryTabPage is found, _Page stays Nothing and the loop below throws.
+			' no LibraryTabPage is found, the tab itself is searched.
 			If _Tab.Controls(i).GetType.ToString = "Act.UI.Groups.Views.LibraryTabPage" Then
 				_Page = _Tab.Controls(i)
 				Exit For
 			End If
 		Next
+		If _Page Is Nothing Then _Page = _Tab
 
 		For i = 0 To _Page.Controls.Count - 1
 			If _Page.Controls(i).GetType.ToString = "C1.Win.C1FlexGrid.C1FlexGrid" Then
@@ -49,7 +50,8 @@ Public Class GroupsDocumentsTab
 			End If
 		Next
 
-		' Throws if neither toolbar layout was found. Buttons not matched stay Nothing.
+		' With neither toolbar layout found, every button stays Nothing, as do those not matched.
+		If _filterBar IsNot Nothing Then
 		For i = 0 To _filterBar.Items.Count - 1
 			' Each button has two accepted names, one for each toolbar layout, compared in lower
 			' case.
@@ -64,6 +66,7 @@ Public Class GroupsDocumentsTab
 					_mapdataButton = _filterBar.Items(i)
 			End Select
 		Next
+		End If
 
 	End Sub
 
