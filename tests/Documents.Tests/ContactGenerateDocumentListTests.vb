@@ -46,9 +46,12 @@ Public Class ContactGenerateDocumentListTests
             Dim editor = properties("Templates").GetEditor(GetType(Drawing.Design.UITypeEditor))
             Assert.IsType(Of clsCollectionEditor)(editor)
             Assert.Equal({GetType(Template)}, CType(editor.GetType().GetMethod("CreateNewItemTypes", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor, Nothing), Type()))
-            ' A template is shown by its file's name; the file editor starts in the host's templates folder.
-            Assert.Equal("Letter.adt", New Template("/other/Letter.adt").File)
-            Assert.Equal(Fixture.Host.App.ActFramework.SupplementalFileManager.Workgroup.GetTypePath(Act.Framework.SupplementalFiles.SupplementalType.Template, True), GetType(Template).Assembly.GetType("Module1").GetField("cTemplatesPath").GetValue(Nothing))
+            ' A template in the host's templates folder is shown by its file's name, one elsewhere keeps its
+            ' path; the file editor starts in that folder.
+            Dim templates = Fixture.Host.App.ActFramework.SupplementalFileManager.Workgroup.GetTypePath(Act.Framework.SupplementalFiles.SupplementalType.Template, True)
+            Assert.Equal(templates, GetType(Template).Assembly.GetType("Module1").GetField("cTemplatesPath").GetValue(Nothing))
+            Assert.Equal("Letter.adt", New Template(IO.Path.Combine(templates, "Letter.adt")).File)
+            Assert.Equal("/other/Letter.adt", New Template("/other/Letter.adt").File)
         Finally
             designer.Surface.Dispose()
         End Try

@@ -73,7 +73,7 @@ Public Class GenerateDocumentPluginTests
         Assert.Empty(Shown(Sub() run.PerformClick()))
         Assert.True(IO.File.Exists(DocumentOf(Fixture, a)))
         Listing("/nowhere/Gone.adt")
-        Assert.Equal({"MessageBoxForm|Cannot find template." & vbCr & "Gone.adt"}, Shown(Sub() DoubleClick(list)))
+        Assert.Equal({"MessageBoxForm|Cannot find template." & vbCr & "/nowhere/Gone.adt"}, Shown(Sub() DoubleClick(list)))
     End Sub
 
     <Fact>
