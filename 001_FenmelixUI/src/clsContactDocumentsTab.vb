@@ -15,8 +15,7 @@ Public Class clsContactDocumentsTab
         Dim a, b, c As Integer
 
 
-        ' Only the first LibraryTabPage is used. The tab must contain one, because the next
-        ' loop reads its Controls.
+        ' Only the first LibraryTabPage is used. Without one, the tab itself is searched.
         For a = 0 To _Tab.Controls.Count - 1
 
             If _Tab.Controls(a).GetType.ToString = "Act.UI.ContactViews.LibraryTabPage" Then
@@ -29,6 +28,7 @@ Public Class clsContactDocumentsTab
             End If
 
         Next
+        If _Page Is Nothing Then _Page = _Tab
 
 
         For a = 0 To _Page.Controls.Count - 1

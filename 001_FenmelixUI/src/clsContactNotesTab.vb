@@ -58,21 +58,22 @@ Public Class clsContactNotesTab
             End If
         Next
 
-        ' A filter bar must have been found before this point. Items whose names match nothing
-        ' stay Nothing.
-        For x = 0 To _filterBar.Items.Count - 1
-            ' Names are compared in lower case, and two spellings are accepted for some items.
-            Select Case _filterBar.Items(x).Name.ToLower
-                Case "selectuserbutton"
-                    _selectUserButton = _filterBar.Items(x)
-                Case "insertnotebutton", "insertnotebuttonitem"
-                    _insertNoteButton = _filterBar.Items(x)
-                Case "optionsmenu", "optionsbutton"
-                    _optionsButton = _filterBar.Items(x)
-                Case "datecombobox"
-                    _dateCombo = _filterBar.Items(x)
-            End Select
-        Next
+        ' Without a filter bar, and for items whose names match nothing, the buttons stay Nothing.
+        If Not _filterBar Is Nothing Then
+            For x = 0 To _filterBar.Items.Count - 1
+                ' Names are compared in lower case, and two spellings are accepted for some items.
+                Select Case _filterBar.Items(x).Name.ToLower
+                    Case "selectuserbutton"
+                        _selectUserButton = _filterBar.Items(x)
+                    Case "insertnotebutton", "insertnotebuttonitem"
+                        _insertNoteButton = _filterBar.Items(x)
+                    Case "optionsmenu", "optionsbutton"
+                        _optionsButton = _filterBar.Items(x)
+                    Case "datecombobox"
+                        _dateCombo = _filterBar.Items(x)
+                End Select
+            Next
+        End If
     End Sub
 
     Public ReadOnly Property Page() As Object

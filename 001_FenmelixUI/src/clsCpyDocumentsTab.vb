@@ -21,8 +21,8 @@ Public Class clsCpyDocumentsTab
 
 
     ''' <summary>
-    ''' The tab must contain the library page and a filter bar. Otherwise the later loops
-    ''' dereference Nothing and throw.
+    ''' Without the library page the tab itself is searched; without a filter bar the buttons
+    ''' stay Nothing.
     ''' </summary>
     Public Sub New(ByVal Tab As TabPage)
         _Tab = Tab
@@ -35,6 +35,7 @@ Public Class clsCpyDocumentsTab
                 Exit For
             End If
         Next
+        If _Page Is Nothing Then _Page = _Tab
 
 
         ' There is no Exit For, so if several controls match, the last grid or bar found wins.
@@ -68,28 +69,30 @@ Public Class clsCpyDocumentsTab
 
 
         'Find the buttons in the filterbar
-        For i As Integer = 0 To _filterBar.Items.Count - 1
-            ' Each button has one name in the Bar form and another in the ToolStrip form, so both
-            ' are accepted. Unmatched items are ignored. A button that is absent leaves its field
-            ' Nothing.
-            Select Case _filterBar.Items(i).Name.ToLower
-                Case "addfile", "adddocumentbutton"
-                    _addFileButton = _filterBar.Items(i)
-                Case "removefile", "removedocumentbutton"
-                    _removeFileButton = _filterBar.Items(i)
-                Case "editfile", "editdocumentbutton"
-                    _editFileButton = _filterBar.Items(i)
-                Case "printfile"
-                    _printFileButton = _filterBar.Items(i)
-                Case "emaildocumentbutton"
-                    _emailDocumentButton = _filterBar.Items(i)
-                Case "mapdata", "maptoexcelbutton"
-                    _mapdataButton = _filterBar.Items(i)
-                Case "optionsmenu", "optionsbutton"
-                    _optionsButton = _filterBar.Items(i)
+        If Not _filterBar Is Nothing Then
+            For i As Integer = 0 To _filterBar.Items.Count - 1
+                ' Each button has one name in the Bar form and another in the ToolStrip form, so both
+                ' are accepted. Unmatched items are ignored. A button that is absent leaves its field
+                ' Nothing.
+                Select Case _filterBar.Items(i).Name.ToLower
+                    Case "addfile", "adddocumentbutton"
+                        _addFileButton = _filterBar.Items(i)
+                    Case "removefile", "removedocumentbutton"
+                        _removeFileButton = _filterBar.Items(i)
+                    Case "editfile", "editdocumentbutton"
+                        _editFileButton = _filterBar.Items(i)
+                    Case "printfile"
+                        _printFileButton = _filterBar.Items(i)
+                    Case "emaildocumentbutton"
+                        _emailDocumentButton = _filterBar.Items(i)
+                    Case "mapdata", "maptoexcelbutton"
+                        _mapdataButton = _filterBar.Items(i)
+                    Case "optionsmenu", "optionsbutton"
+                        _optionsButton = _filterBar.Items(i)
 
-            End Select
-        Next
+                End Select
+            Next
+        End If
 
     End Sub
 

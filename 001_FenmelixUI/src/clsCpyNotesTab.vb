@@ -60,17 +60,18 @@ Public Class clsCpyNotesTab
         Next
 
         'Reference toolstrip items
-        For i = 0 To _filterBar.Items.Count - 1
-            ' Names are compared in lower case, and a button matches under either of its
-            ' names. A button that is not found leaves its property Nothing. A filter bar must
-            ' have been found, or this loop throws.
-            Select Case _filterBar.Items(i).Name.ToLower
-                Case "selectuserbutton" : _selectUserButton = _filterBar.Items(i)
-                Case "insertnotebutton", "insertnotestripbutton" : _insertNoteButton = _filterBar.Items(i)
-                Case "optionsmenu", "optionsbutton" : _optionsButton = _filterBar.Items(i)
-                Case "datecombobox" : _dateCombo = _filterBar.Items(i)
-            End Select
-        Next
+        If Not _filterBar Is Nothing Then
+            For i = 0 To _filterBar.Items.Count - 1
+                ' Names are compared in lower case, and a button matches under either of its
+                ' names. A button that is not found leaves its property Nothing.
+                Select Case _filterBar.Items(i).Name.ToLower
+                    Case "selectuserbutton" : _selectUserButton = _filterBar.Items(i)
+                    Case "insertnotebutton", "insertnotestripbutton" : _insertNoteButton = _filterBar.Items(i)
+                    Case "optionsmenu", "optionsbutton" : _optionsButton = _filterBar.Items(i)
+                    Case "datecombobox" : _dateCombo = _filterBar.Items(i)
+                End Select
+            Next
+        End If
     End Sub
 
     Public ReadOnly Property Page()

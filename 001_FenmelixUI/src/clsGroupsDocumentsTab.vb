@@ -22,13 +22,13 @@ Public Class clsGroupsDocumentsTab
         Dim I As Integer
         _Tab = Tab
         For I = 0 To _Tab.Controls.Count - 1
-            ' Only the first LibraryTabPage is used. If none is found, _Page stays Nothing and
-            ' the next loop throws.
+            ' Only the first LibraryTabPage is used. If none is found, the tab itself is searched.
             If _Tab.Controls(I).GetType.ToString = "Act.UI.Groups.Views.LibraryTabPage" Then
                 _Page = _Tab.Controls(I)
                 Exit For
             End If
         Next
+        If _Page Is Nothing Then _Page = _Tab
 
         For I = 0 To _Page.Controls.Count - 1
             Dim J As Integer
@@ -57,30 +57,32 @@ Public Class clsGroupsDocumentsTab
             End If
         Next
 
-        ' A filter bar must have been found by now, or this line throws.
-        For I = 0 To _filterBar.Items.Count - 1
-            Dim name As Object
-            name = _filterBar.Items(I).Name.ToLower
+        ' Without a filter bar the buttons stay Nothing.
+        If Not _filterBar Is Nothing Then
+            For I = 0 To _filterBar.Items.Count - 1
+                Dim name As Object
+                name = _filterBar.Items(I).Name.ToLower
 
-            ' Names are lowercased, so matching ignores case. Each pair covers the item names
-            ' of both toolbar layouts. An item with no matching name leaves its property
-            ' Nothing.
-            If name = "addfile" OrElse name = "adddocumentbutton" Then
-                _addFileButton = _filterBar.Items(I)
-            ElseIf name = "removefile" OrElse name = "removedocumentbutton" Then
-                _removeFileButton = _filterBar.Items(I)
-            ElseIf name = "editfile" OrElse name = "editdocumentbutton" Then
-                _editFileButton = _filterBar.Items(I)
-            ElseIf name = "printfile" Then
-                _printFileButton = _filterBar.Items(I)
-            ElseIf name = "emaildocumentbutton" Then
-                _emailDocumentButton = _filterBar.Items(I)
-            ElseIf name = "mapdata" OrElse name = "maptoexcelbutton" Then
-                _mapdataButton = _filterBar.Items(I)
-            ElseIf name = "optionsmenu" OrElse name = "optionsbutton" Then
-                _optionsButton = _filterBar.Items(I)
-            End If
-        Next
+                ' Names are lowercased, so matching ignores case. Each pair covers the item names
+                ' of both toolbar layouts. An item with no matching name leaves its property
+                ' Nothing.
+                If name = "addfile" OrElse name = "adddocumentbutton" Then
+                    _addFileButton = _filterBar.Items(I)
+                ElseIf name = "removefile" OrElse name = "removedocumentbutton" Then
+                    _removeFileButton = _filterBar.Items(I)
+                ElseIf name = "editfile" OrElse name = "editdocumentbutton" Then
+                    _editFileButton = _filterBar.Items(I)
+                ElseIf name = "printfile" Then
+                    _printFileButton = _filterBar.Items(I)
+                ElseIf name = "emaildocumentbutton" Then
+                    _emailDocumentButton = _filterBar.Items(I)
+                ElseIf name = "mapdata" OrElse name = "maptoexcelbutton" Then
+                    _mapdataButton = _filterBar.Items(I)
+                ElseIf name = "optionsmenu" OrElse name = "optionsbutton" Then
+                    _optionsButton = _filterBar.Items(I)
+                End If
+            Next
+        End If
     End Sub
 
     Public ReadOnly Property Page() As Object

@@ -60,21 +60,22 @@ Public Class clsGroupsNotesTab
         Next
 
 
-        ' A filter bar must have been found, because it is used here without a check.
-        For I As Integer = 0 To _filterBar.Items.Count - 1
-            Select Case _filterBar.Items(I).Name.ToLower()
-                Case "selectuserbutton"
-                    _selectUserButton = _filterBar.Items(I)
-                ' Each case lists the Bar item name and the ToolStrip item name, compared in lower
-                ' case.
-                Case "insertnotebutton", "insertnotestripbutton"
-                    _insertNoteButton = _filterBar.Items(I)
-                Case "optionsmenu", "optionsdropdownbutton"
-                    _optionsButton = _filterBar.Items(I)
-                Case "datecombobox"
-                    _dateCombo = _filterBar.Items(I)
-            End Select
-        Next
+        If Not _filterBar Is Nothing Then
+            For I As Integer = 0 To _filterBar.Items.Count - 1
+                Select Case _filterBar.Items(I).Name.ToLower()
+                    Case "selectuserbutton"
+                        _selectUserButton = _filterBar.Items(I)
+                    ' Each case lists the Bar item name and the ToolStrip item name, compared in lower
+                    ' case.
+                    Case "insertnotebutton", "insertnotestripbutton"
+                        _insertNoteButton = _filterBar.Items(I)
+                    Case "optionsmenu", "optionsdropdownbutton"
+                        _optionsButton = _filterBar.Items(I)
+                    Case "datecombobox"
+                        _dateCombo = _filterBar.Items(I)
+                End Select
+            Next
+        End If
     End Sub
 #End Region
 

@@ -104,11 +104,14 @@ Public Class clsOpportunityView
         End If
     End Sub
     ''' <summary>
-    ''' Each read builds a new wrapper that scans the filter area again. The wrapper's constructor
-    ''' reads fa.Controls directly, so the filter area must have been found.
+    ''' Each read builds a new wrapper that scans the filter area again. Nothing when no filter
+    ''' area was found.
     ''' </summary>
     Public ReadOnly Property FilterBar() As clsOpportunityFilterBar
         Get
+            If _FilterArea Is Nothing Then
+                Return Nothing
+            End If
             Return New clsOpportunityFilterBar(_FilterArea)
         End Get
     End Property
