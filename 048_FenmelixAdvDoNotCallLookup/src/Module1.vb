@@ -85,10 +85,9 @@ Module Module1
             ' Logon the ACT!FM (only once)
             If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
-            ' String.Replace is case-sensitive, so only an upper-case ".ADF" extension is swapped
-            ' for ".PAD".
+            ' The ".ADF" extension is swapped for ".PAD" in any case.
             fACTdbFile = _
-                New FileInfoExt(ACTAPP.ActFramework.ActDatabase.DatabasePath.Replace(".ADF", ".PAD"))
+                New FileInfoExt(Replace(ACTAPP.ActFramework.ActDatabase.DatabasePath, ".ADF", ".PAD", 1, -1, CompareMethod.Text))
             ExpReg.Username = ACTAPP.ActFramework.CurrentUser.UserLogOn
             Dim iIndex As Integer
 

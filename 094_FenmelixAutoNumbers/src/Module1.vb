@@ -54,9 +54,9 @@ Module Module1
 
         'Database related local variables
         Try
-            ' The settings name comes from the .PAD file beside the database. Replace is
-            ' case-sensitive, so only an upper-case ".ADF" in the path is changed.
-            fACTdbFile = New FileInfoExt(ACTAPP.ActFramework.ActDatabase.DatabasePath.Replace(".ADF", ".PAD"))
+            ' The settings name comes from the .PAD file beside the database; ".ADF" is matched in
+            ' any case.
+            fACTdbFile = New FileInfoExt(Replace(ACTAPP.ActFramework.ActDatabase.DatabasePath, ".ADF", ".PAD", 1, -1, CompareMethod.Text))
         Catch ex As Exception
             MessageBox.Show("Unable to find the database path.", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' Leaving here skips the INI read, so every AutoRun and PromptAuto flag stays False
