@@ -426,6 +426,9 @@ Public Class ContactPictureFieldViewer
             Me.Controls.Remove(lblMissing)
         Catch ex As Exception
         End Try
+        For Each oldButton As Control In New Control() {btnFirst, btnBackward, btnForward, btnLast}
+            If Not oldButton Is Nothing Then oldButton.Dispose()
+        Next
     End Sub
 
     Private Sub Refresh_ContextMenu()
@@ -687,6 +690,11 @@ Public Class ContactPictureFieldViewer
             Me.Controls.Remove(lblMissing)
         Catch ex As Exception
         End Try
+        ' The replaced controls and the copy they showed are released, so their handles don't pile up.
+        For Each oldControl As Control In New Control() {img, lblScroller, txtTitle, lblMissing}
+            If Not oldControl Is Nothing Then oldControl.Dispose()
+        Next
+        If Not currentImage Is Nothing Then currentImage.Dispose()
 
         Try
         ' 
@@ -824,26 +832,27 @@ Public Class ContactPictureFieldViewer
     End Sub
 
     Private Sub img_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles img.Click
+        If vImages Is Nothing OrElse currentPosition < 1 OrElse currentPosition > vImages.Length Then Exit Sub
         curImg = vImages(currentPosition - 1)
         If ImageClick = ImageClickBehavior.InternalViewer Then
             Dim refHeight, refWidth As Integer
             Dim imgTopic As String
             ' Each dimension is capped at the primary monitor size and stays 0 when the image
             ' already fits.
-            If curImg.Image.Width > System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Width Then refWidth = _
+            If currentImage.Width > System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Width Then refWidth = _
                 System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Width
-            If curImg.Image.Height > System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Height Then refHeight = _
+            If currentImage.Height > System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Height Then refHeight = _
                 System.Windows.Forms.SystemInformation.PrimaryMonitorSize.Height
 
             Dim img_size As New System.Drawing.Size(refWidth, refHeight)
             imgTopic = curImg.Title
-            Dim FormImage As New frmView(curImg.Image, imgTopic, img_size, GetControlIndex)
+            Dim FormImage As New frmView(currentImage, imgTopic, img_size, GetControlIndex)
             FormImage.ShowDialog()
         Else
             Try
                 ' Temp.bmp in cAppPath is overwritten on every click. Any failure is reported
                 ' as a missing file association.
-                curImg.Image.Save(cAppPath & "\Temp.bmp")
+                currentImage.Save(cAppPath & "\Temp.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
                 System.Diagnostics.Process.Start(cAppPath & "\Temp.bmp")
             Catch ex As Exception
                 MessageBox.Show("There does not seem to be any program associated with .bmp extensions.", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
