@@ -47,8 +47,11 @@ Public Class ContactPictureFieldViewerTests
         Assert.Equal("1 of 2", Launched.lblScroller.Text)
         Assert.Equal("Photo", Launched.txtTitle.Text)
         Assert.Equal(New Size(4, 2), CType(Launched.img.a, Image).Size)
+        Dim first As Control = Launched.img
         Click(Launched.btnLast)
         Assert.Equal("2 of 2", Launched.lblScroller.Text)
+        ' The picture shown before is released, not left to hold its window.
+        Assert.True(first.IsDisposed)
         Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
     End Sub
 
@@ -67,6 +70,8 @@ Public Class ContactPictureFieldViewerTests
         Fixture.App.ApplicationState.CurrentContact = Contacts(1)
         Launched.txtTitle.Text = "Portrait"
         Assert.Null(Contacts(1).Fields("Picture Titles"))
+        ' A click on the empty picture opens nothing.
+        Click(Launched.img)
     End Sub
 
     <Fact>
@@ -74,6 +79,10 @@ Public Class ContactPictureFieldViewerTests
         Dim shown As Image = Nothing
         Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a, Sub() Click(Launched.img))
         Assert.Equal(New Size(4, 2), shown.Size)
+        ' A rotated picture opens as it is shown.
+        Menu(Launched, "mnu90R").PerformClick()
+        Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a, Sub() Click(Launched.img))
+        Assert.Equal(New Size(2, 4), shown.Size)
     End Sub
 
     <Fact>
