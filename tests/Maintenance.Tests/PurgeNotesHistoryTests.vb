@@ -133,6 +133,17 @@ Public Class PurgeNotesHistoryTests
     End Sub
 
     <Fact>
+    Public Sub AllRecordsPurgesTheHistoriesOfAContactOutsideTheCurrentLookup()
+        Dim one = F.Contact(1), two = F.Contact(2)
+        F.AddHistory(two, "Call Attempted", "Everyone purge", #11/7/2026#)
+        F.App.ApplicationState.CurrentContactList = F.App.ActFramework.Contacts.GetContactsByID(Nothing, {one.ID})
+        Criteria(Plugin.RecordType.History, Plugin.Lookup.All, "Everyone purge", True)
+        Dim log = Purge()
+        Assert.DoesNotContain("Everyone purge", F.Regardings(two))
+        Assert.Contains("Target: All records", log)
+    End Sub
+
+    <Fact>
     Public Sub ANoteSharedWithAnotherContactIsOnlyUnlinked()
         Dim c = F.Contact(3)
         Dim notes = Function(x As Act.Framework.Contacts.Contact) F.App.ActFramework.Notes.GetNotes(Nothing, x, Nothing, True).Select(Function(n) n.NoteText).ToArray()
