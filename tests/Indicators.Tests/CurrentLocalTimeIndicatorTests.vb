@@ -55,10 +55,10 @@ Public Class CurrentLocalTimeIndicatorTests
         state.CurrentContact = state.CurrentContactList(index)
     End Sub
 
-    ''' <summary>The time shown for a zone: the whole hours between it and this machine's, with the day
-    ''' of the week when it is another day there.</summary>
+    ''' <summary>The time shown for a zone: the hours and minutes between it and this machine's, with the
+    ''' day of the week when it is another day there.</summary>
     Private Shared Function TimeIn(ByVal zone As String) As String
-        Dim t = Now.AddHours(TimeZoneInfo.FindSystemTimeZoneById(zone).GetUtcOffset(Now).Hours - TimeZoneInfo.Local.GetUtcOffset(Now).Hours)
+        Dim t = Now.Add(TimeZoneInfo.FindSystemTimeZoneById(zone).GetUtcOffset(Now) - TimeZoneInfo.Local.GetUtcOffset(Now))
         Return If(t.Day <> Now.Day, t.DayOfWeek.ToString() & "-", "") & Format(t, "Short Time")
     End Function
 
@@ -74,6 +74,10 @@ Public Class CurrentLocalTimeIndicatorTests
         Assert.Equal(TimeIn("Asia/Tokyo"), Indicator.Text)
         Connect(1)
         Assert.Equal("Unknown", Indicator.Text)
+        ' A zone half an hour off the whole hours keeps its minutes.
+        IO.File.AppendAllText(IO.Path.Combine(Folder, "TimeZones.txt"), "[Canada]" & vbLf & "Ontario=Asia/Kolkata" & vbLf)
+        Connect(1)
+        Assert.Equal(TimeIn("Asia/Kolkata"), Indicator.Text)
     End Sub
 
     <Fact>
