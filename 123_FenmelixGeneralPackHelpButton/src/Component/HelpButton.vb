@@ -133,7 +133,7 @@ Public Class HelpButton
         End Set
     End Property
 
-    <Category("Appearance"), System.ComponentModel.DefaultValue(GetType(System.Drawing.Color), "Color.LightYellow")> Public Property HelpBackgroundColor() As System.Drawing.Color
+    <Category("Appearance"), System.ComponentModel.DefaultValue(GetType(System.Drawing.Color), "LightYellow")> Public Property HelpBackgroundColor() As System.Drawing.Color
         Get
             Return _HelpBackgroundColor
         End Get
