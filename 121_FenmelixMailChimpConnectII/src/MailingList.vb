@@ -956,6 +956,7 @@ Public Class MailingList
                 If GetResults > 1000 Then
                     Dim intumpteen As Integer = Int(GetResults / 100) + 1
                     For i As Integer = 1 To intumpteen
+                        campaignListResult = Nothing
                         Try
                             campaignListResult = mgr.GetCampaigns(cf, i, 1000, "create_time", "DESC")
                         Catch ex As System.Exception
