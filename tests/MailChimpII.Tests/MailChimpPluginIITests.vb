@@ -184,6 +184,34 @@ Public Class MailChimpPluginIITests
     End Sub
 
     <Fact>
+    Public Sub ExportOfAContactAndGroupWhoseNamesHoldQuotesKeepsTheNames()
+        Dim brian = Host.App.ActFramework.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact)().First(Function(c) c.ValidEmailAddress = "brian@example.org")
+        brian.Fields("TBL_CONTACT.FIRSTNAME", True) = "Brian ""Bri"""
+        brian.Update()
+        News.Groupings(0).Groups.Add("Talks ""Live""")
+        Try
+            Host.Lookup("brian@example.org")
+            Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuExport"), New Dictionary(Of String, Action(Of Form)) From {
+                {"frmExportWizard", Sub(x)
+                                        MailChimpIIHost.Choose(x, "cboMailingLists", "Newsletter")
+                                        MailChimpIIHost.Press(x, "btnNext", "rbCurrentLookup", "btnNext", "chkMailingGroup")
+                                        MailChimpIIHost.Choose(x, "cboMailingGroups", "Talks ""Live""")
+                                        MailChimpIIHost.Press(x, "btnNext", "rbUpdate", "btnExport")
+                                        MailChimpIIHost.WaitFor(Function() x.DialogResult = DialogResult.OK)
+                                    End Sub},
+                {"frmPBExport", Sub(p)
+                                    MailChimpIIHost.WaitFor(Function() Find(p, "btnCancel").Text = "Close")
+                                    MailChimpIIHost.Press(p, "btnCancel")
+                                End Sub}})
+            Assert.Equal("subscribed|Brian ""Bri""", News.Member("brian@example.org").Status & "|" & News.Member("brian@example.org").Merges("FNAME"))
+            Assert.True(News.Member("brian@example.org").InGroup(101, "Talks ""Live"""))
+        Finally
+            brian.Fields("TBL_CONTACT.FIRSTNAME", True) = "Brian"
+            brian.Update()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportAfterAListWithoutFieldMapStillReportsAndCloses()
         Host.Lookup("chris@example.com")
         Dim opened = Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuExport"), New Dictionary(Of String, Action(Of Form)) From {
