@@ -184,7 +184,7 @@ Namespace Component
             Try
                 ' Only the first dropped file is loaded. Files that cannot be read as images are
                 ' ignored silently.
-                newImg = Image.FromFile(e.Data.GetData(DataFormats.FileDrop)(0))
+                newImg = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(e.Data.GetData(DataFormats.FileDrop)(0))))
             Catch ex As Exception
 
             End Try
