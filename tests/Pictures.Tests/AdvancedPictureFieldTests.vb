@@ -83,11 +83,40 @@ Public Class AdvancedPictureFieldTests
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "PictureViewerTests", "noisy.png")
         noisy.Save(path, Imaging.ImageFormat.Png)
         Launched.MaxWeight = 20000
+        Dim before = IO.Directory.GetFiles(IO.Path.GetTempPath())
         ChooseFile(path, Sub() Command("SetImage"))
+        Assert.Empty(TempPictures(before, noisy.Size))
         Dim saved = IO.Path.GetTempFileName()
         Photo.Save(saved)
         Assert.InRange(New IO.FileInfo(saved).Length, 1, 20000)
         Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, Photo.RawFormat.Guid)
+        IO.File.Delete(saved)
+        Launched.EnforceCriterias = Fenmelix.PictureViewer.AdvancedPictureField.Component.AdvancedPictureField.Enforce.OnlyIfDoesNotMeetWeightCondition
+        ChooseFile(path, Sub() Command("SetImage"))
+        Assert.Empty(TempPictures(before, noisy.Size))
+    End Sub
+
+    ''' <summary>The temp folder's files, not in the list, that hold a picture of that size.</summary>
+    Private Function TempPictures(ByVal before As String(), ByVal size As Size) As String()
+        Return IO.Directory.GetFiles(IO.Path.GetTempPath(), "tmp*.tmp").Except(before).Where(
+            Function(f)
+                Try
+                    Using i = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(f)))
+                        Return i.Size = size
+                    End Using
+                Catch
+                    Return False
+                End Try
+            End Function).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub APictureTooHeavyAtEveryStepLeavesTheRecordsPicture()
+        Launched.MaxWeight = 50
+        Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, {PictureFile("heavy.png", 40, 20)}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        Run("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.OK, Sub() GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Launched, {e}))
+        Assert.Equal(New Size(4, 2), Photo.Size)
+        Assert.Equal(New Size(4, 2), CType(Launched.Image, Image).Size)
     End Sub
 
     <Fact>
