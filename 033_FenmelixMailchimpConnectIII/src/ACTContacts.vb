@@ -37,9 +37,9 @@ Public Class ACTContacts
         Try
             selectCmd.Connection = activeconn.StartSession(ActApplication.Instance)
             ' This runs before the update so it can capture which contacts will actually change.
-            ' value.ToString compares against "True" or "False", and rows where the column is NULL
-            ' are not returned, since <> with NULL is never true.
-            selectCmd.CommandText = String.Format("SELECT CONTACTID FROM {0} WHERE CONTACTID IN('{1}') AND {2} <> '{3}'", field.TableName, String.Join("','", contactIds), field.ColumnName, value.ToString)
+            ' value.ToString compares against "True" or "False"; rows where the column is NULL are
+            ' returned too, as the update changes them.
+            selectCmd.CommandText = String.Format("SELECT CONTACTID FROM {0} WHERE CONTACTID IN('{1}') AND ({2} <> '{3}' OR {2} IS NULL)", field.TableName, String.Join("','", contactIds), field.ColumnName, value.ToString)
 
             sqlReader = selectCmd.ExecuteReader()
 

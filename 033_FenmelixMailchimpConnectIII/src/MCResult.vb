@@ -44,6 +44,7 @@ Public Class MCResult
     Set(ByVal value As String)
       Me.CheckEntityManager()
       _manager.SetFieldValue(Fenmelix.MailchimpConnectIII.MCResultManager.ListIdField, Me, value)
+      _list = Nothing
     End Set
   End Property
 
@@ -221,7 +222,7 @@ Public Class MCResult
   End Property
 
   ''' <summary>
-  ''' Loaded on first use and cached; a later change to ListId does not refresh it.
+  ''' Loaded on first use and cached until ListId is set.
   ''' </summary>
   Public ReadOnly Property MCList() As MCList
     Get
