@@ -226,6 +226,7 @@ Partial Public Class CboACTFields
                 intCurrentIndex = 0
                 For lngCtr = 0 To arrContactFieldDescriptors.GetLength(0) - 1
                     objContFieldDescriptor = arrContactFieldDescriptors(lngCtr)
+                    intCurrentIndex = -1
                     ' Because in ACT 2007 onwards there is a field called Access with tablename VWT_CONTACTACCESS
                     '   which causes at runtime an exception 'Unable to cast object of type 
                     If arrContactFieldDescriptors(lngCtr).TableName <> "VWT_CONTACTACCESS" Then
@@ -239,18 +240,18 @@ Partial Public Class CboACTFields
                             End If
                         Else
                             intCurrentIndex = Me.Items.Add(objContFieldDescriptor)
-                            ' Same shift as the company branch: it keeps the selection on the
-                            ' default as sorted inserts land before it.
-                            If intCurrentIndex <= intLastSelectIndex Then
-                                If Me.SelectedIndex = intLastSelectIndex Then
-                                    Me.SelectedIndex = Me.SelectedIndex + 1
-                                    intLastSelectIndex = intLastSelectIndex + 1
-                                End If
+                        End If
+                        ' Same shift as the company branch: it keeps the selection on the
+                        ' default as sorted inserts land before it.
+                        If intCurrentIndex >= 0 AndAlso intCurrentIndex <= intLastSelectIndex Then
+                            If Me.SelectedIndex = intLastSelectIndex Then
+                                Me.SelectedIndex = Me.SelectedIndex + 1
+                                intLastSelectIndex = intLastSelectIndex + 1
                             End If
                         End If
                     End If
 
-                    If objContFieldDescriptor.Name = DefaultTableNameValue Then
+                    If intCurrentIndex >= 0 AndAlso objContFieldDescriptor.Name = DefaultTableNameValue Then
                         Me.SelectedIndex = intCurrentIndex
                         intLastSelectIndex = intCurrentIndex
                     End If
@@ -263,6 +264,7 @@ Partial Public Class CboACTFields
                 intCurrentIndex = 0
                 For lngCtr = 0 To arrGroupFieldDescriptors.GetLength(0) - 1
                     objGroupFieldDescriptor = arrGroupFieldDescriptors(lngCtr)
+                    intCurrentIndex = -1
                     If m_bShowDropDownFieldsOnly Then
                         If Not ACTAPP.ActFramework.PickLists.GetPickList(objGroupFieldDescriptor) Is Nothing Then
                             intCurrentIndex = Me.Items.Add(objGroupFieldDescriptor)
@@ -273,15 +275,15 @@ Partial Public Class CboACTFields
                         End If
                     Else
                         intCurrentIndex = Me.Items.Add(objGroupFieldDescriptor)
-                        ' Same shift as the company branch.
-                        If intCurrentIndex <= intLastSelectIndex Then
-                            If Me.SelectedIndex = intLastSelectIndex Then
-                                Me.SelectedIndex = Me.SelectedIndex + 1
-                                intLastSelectIndex = intLastSelectIndex + 1
-                            End If
+                    End If
+                    ' Same shift as the company branch.
+                    If intCurrentIndex >= 0 AndAlso intCurrentIndex <= intLastSelectIndex Then
+                        If Me.SelectedIndex = intLastSelectIndex Then
+                            Me.SelectedIndex = Me.SelectedIndex + 1
+                            intLastSelectIndex = intLastSelectIndex + 1
                         End If
                     End If
-                    If objGroupFieldDescriptor.Name = DefaultTableNameValue Then
+                    If intCurrentIndex >= 0 AndAlso objGroupFieldDescriptor.Name = DefaultTableNameValue Then
                         Me.SelectedIndex = intCurrentIndex
                         intLastSelectIndex = intCurrentIndex
                     End If
@@ -458,6 +460,7 @@ Partial Public Class CboACTFields
                 intCurrentIndex = 0
                 For lngCtr = 0 To arrContactFieldDescriptors.GetLength(0) - 1
                     objContFieldDescriptor = arrContactFieldDescriptors(lngCtr)
+                    intCurrentIndex = -1
                     ' Because in ACT 2007 onwards there is a field called Access with tablename VWT_CONTACTACCESS
                     '   which causes at runtime an exception 'Unable to cast object of type 
                     If arrContactFieldDescriptors(lngCtr).TableName <> "VWT_CONTACTACCESS" Then
@@ -473,7 +476,7 @@ Partial Public Class CboACTFields
                         End If
                     End If
 
-                    If objContFieldDescriptor.Name = DefaultFieldFullName Then
+                    If intCurrentIndex >= 0 AndAlso objContFieldDescriptor.Name = DefaultFieldFullName Then
                         Me.SelectedIndex = intCurrentIndex
                         intLastSelectIndex = intCurrentIndex
                     End If
@@ -486,6 +489,7 @@ Partial Public Class CboACTFields
                 intCurrentIndex = 0
                 For lngCtr = 0 To arrGroupFieldDescriptors.GetLength(0) - 1
                     objGroupFieldDescriptor = arrGroupFieldDescriptors(lngCtr)
+                    intCurrentIndex = -1
                     If strReadFieldName.IndexOf("|" & objGroupFieldDescriptor.ToString & "|") = -1 Then
                         intCurrentIndex = Me.Items.Add(objGroupFieldDescriptor)
                         ' Same shift as the company branch.
@@ -497,7 +501,7 @@ Partial Public Class CboACTFields
                         End If
                     End If
 
-                    If objGroupFieldDescriptor.Name = DefaultFieldFullName Then
+                    If intCurrentIndex >= 0 AndAlso objGroupFieldDescriptor.Name = DefaultFieldFullName Then
                         Me.SelectedIndex = intCurrentIndex
                         intLastSelectIndex = intCurrentIndex
                     End If
@@ -509,6 +513,7 @@ Partial Public Class CboACTFields
                 arrACTOpportunityFieldDescriptors = ACTAPP.ActFramework.Opportunities.GetOpportunityFieldDescriptors
                 For lngCtr = 0 To arrACTOpportunityFieldDescriptors.GetUpperBound(0)
                     objOppFieldDescriptor = arrACTOpportunityFieldDescriptors(lngCtr)
+                    intCurrentIndex = -1
                     If strReadFieldName.IndexOf("|" & objOppFieldDescriptor.ToString & "|") = -1 Then
                         intCurrentIndex = Me.Items.Add(objOppFieldDescriptor)
                         If intCurrentIndex <= intLastSelectIndex Then
@@ -522,7 +527,7 @@ Partial Public Class CboACTFields
                     ' Opportunity descriptors are matched on TableName & "." & ColumnName, not on
                     ' Name as in the other branches. Table "T" with column "C" gives "T.C", so the
                     ' default must be given in that form here.
-                    If objOppFieldDescriptor.TableName & "." & objOppFieldDescriptor.ColumnName = DefaultFieldFullName Then
+                    If intCurrentIndex >= 0 AndAlso objOppFieldDescriptor.TableName & "." & objOppFieldDescriptor.ColumnName = DefaultFieldFullName Then
                         Me.SelectedIndex = intCurrentIndex
                         intLastSelectIndex = intCurrentIndex
                     End If

@@ -50,7 +50,7 @@ Public Class ListViewEx
 	End Sub
 
 	''' <summary>
-	''' The base runs first. If it throws, the message is dropped and no event is raised.
+	''' The base runs first. If it throws, the exception is passed on and no event is raised.
 	''' </summary>
 	Protected Overrides Sub WndProc(ByRef m As Message)
 		Dim blnSkip As Boolean = True
@@ -58,7 +58,7 @@ Public Class ListViewEx
 		Try
 			MyBase.WndProc(m)
 		Catch
-			Exit Sub
+			Throw
 		End Try
 
 		Select Case m.Msg

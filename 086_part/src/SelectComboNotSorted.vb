@@ -238,6 +238,7 @@ Public Class SelectComboNotSorted
    Public Sub Clear()
       lstSource.Items.Clear()
       lstTarget.Items.Clear()
+      UpdateButtonAppearance()
    End Sub
 
    Public Sub ClearSourceList()
@@ -246,6 +247,7 @@ Public Class SelectComboNotSorted
 
    Public Sub ClearTargetList()
       lstTarget.Items.Clear()
+      UpdateButtonAppearance()
    End Sub
 
    Public Sub SetFocus()

@@ -236,6 +236,7 @@ Public Class SelectComboSorted
     Public Sub Clear()
         Me.lstSource.Items.Clear()
         Me.lstTarget.Items.Clear()
+        UpdateButtonAppearance()
     End Sub
 
     Public Sub ClearSourceList()
@@ -244,6 +245,7 @@ Public Class SelectComboSorted
 
     Public Sub ClearTargetList()
         Me.lstTarget.Items.Clear()
+        UpdateButtonAppearance()
     End Sub
 
     Public Sub SetFocus()
