@@ -44,6 +44,22 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub FieldPickerSelectsTheDefaultOnlyWhenItsFilterListsIt()
+        Dim company = Fields(CboACTFields.ACTFieldType.Company, Sub(c) c.ShowWithoutDropDownFieldsOnly = True, "TBL_COMPANY.NAME")
+        Assert.Equal("Company", company.SelectedItem.ToString())
+        company = Fields(CboACTFields.ACTFieldType.Company, Sub(c) c.ShowDropDownFieldsOnly = True, "TBL_COMPANY.BUSINESS_PHONE")
+        Assert.Equal(-1, company.SelectedIndex)
+        Dim contact = Fields(CboACTFields.ACTFieldType.Contact, Sub(c) c.ShowDropDownFieldsOnly = True, "TBL_CONTACT.EMAIL")
+        Assert.Equal(-1, contact.SelectedIndex)
+        Dim excluded As New CboACTFields With {.TypeOfField = CboACTFields.ACTFieldType.Company}
+        excluded.Populate(Fixture.App, {"Phone"}, "TBL_COMPANY.BUSINESS_PHONE")
+        Assert.Equal(-1, excluded.SelectedIndex)
+        Dim opportunity As New CboACTFields With {.TypeOfField = CboACTFields.ACTFieldType.Opportunity}
+        opportunity.Populate(Fixture.App, {"Stage"}, "TBL_OPPORTUNITY.NAME")
+        Assert.Equal("Opportunity Name", opportunity.SelectedItem.ToString())
+    End Sub
+
+    <Fact>
     Public Sub FieldPickerLeavesOutExcludedFieldsByWholeName()
         Dim cbo As New CboACTFields With {.TypeOfField = CboACTFields.ACTFieldType.Contact}
         cbo.Populate(Fixture.App, {"E-mail", "Phon", ""})
@@ -59,6 +75,12 @@ Public Class ControlsTests
         Dim lb As New lbACTUsers With {.ShowAdministratorRole = False, .ShowActiveUsers = False}
         lb.Populate(Fixture.App)
         Assert.Equal({"Brian Dunn"}, lb.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToArray())
+        Dim none As New cboACTUsers With {.ShowActiveUsers = False, .ShowInactiveUsers = False}
+        none.Populate(Fixture.App)
+        Assert.Empty(none.Items)
+        Dim noRole As New lbACTUsers With {.ShowBrowseRole = False, .ShowRestrictedRole = False, .ShowStandardRole = False, .ShowManagerRole = False, .ShowAdministratorRole = False}
+        noRole.Populate(Fixture.App)
+        Assert.Empty(noRole.Items)
     End Sub
 
     <Fact>
@@ -81,6 +103,13 @@ Public Class ControlsTests
             picker.btnClear.PerformClick()
             Assert.Equal(0, picker.SelectedCount)
             Assert.Equal("a", picker.AvailableItem(0))
+            picker.AddToTarget("d")
+            picker.AddToTarget("e")
+            picker.lstTarget.SelectedIndex = 1
+            Assert.True(picker.btnUp.Enabled)
+            picker.ClearTargetList()
+            Assert.False(picker.btnUp.Enabled)
+            Assert.False(picker.btnRemove.Enabled)
         End Using
     End Sub
 
