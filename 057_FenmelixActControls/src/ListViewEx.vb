@@ -22,7 +22,7 @@ Partial Public Class ListViewEx
 
   ''' <summary>
   ''' Calls the base first so the list view handles the message normally. If the base throws, the
-  ''' exception is swallowed and no events are raised for that message.
+  ''' exception is passed on and no events are raised for that message.
   ''' </summary>
   Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
     Dim udtHeaderInfo As NMHDR
@@ -30,7 +30,7 @@ Partial Public Class ListViewEx
     Try
       MyBase.WndProc(m)
     Catch e As Exception
-      Exit Sub
+      Throw
     End Try
 
     Select Case m.Msg

@@ -287,6 +287,7 @@ Public Class SelectComboNotSorted
         ' Clear the contents of both boxes
         Me.lstSource.Items.Clear()
         Me.lstTarget.Items.Clear()
+        UpdateButtonAppearance()
     End Sub
 
     Public Sub ClearSourceList()
@@ -297,6 +298,7 @@ Public Class SelectComboNotSorted
     Public Sub ClearTargetList()
         ' clear the contents of the right hand (list two) box
         Me.lstTarget.Items.Clear()
+        UpdateButtonAppearance()
     End Sub
 
     Public Sub SetFocus()

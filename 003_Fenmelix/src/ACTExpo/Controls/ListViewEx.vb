@@ -61,12 +61,12 @@ Public Class ListViewEx
 
     ' Mesage handler
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' If the base handler throws, the message is dropped and no event is raised for it.
+        ' If the base handler throws, the exception is passed on and no event is raised for it.
         Try
             ' The base handler runs first, so Scroll is raised after the list has already moved.
             MyBase.WndProc(m)
         Catch
-            Exit Sub
+            Throw
         End Try
 
         With m

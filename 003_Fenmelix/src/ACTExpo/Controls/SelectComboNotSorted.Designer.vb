@@ -66,7 +66,7 @@ Partial Class SelectComboNotSorted
         Me.lstTarget.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Me.lstTarget.Size = New System.Drawing.Size(136, 186)
         Me.lstTarget.TabIndex = 1
-        Me.ToolTip1.SetToolTip(Me.lstTarget, "Remove")
+        Me.ToolTip1.SetToolTip(Me.btnRemove, "Remove")
         '
         'btnAdd
         '

@@ -287,6 +287,7 @@ Public Class SelectComboNotSorted
     Public Sub Clear()
         lstSource.Items.Clear()
         lstTarget.Items.Clear()
+        UpdateButtonAppearance()
     End Sub
 
     Public Sub ClearSourceList()
@@ -295,6 +296,7 @@ Public Class SelectComboNotSorted
 
     Public Sub ClearTargetList()
         lstTarget.Items.Clear()
+        UpdateButtonAppearance()
     End Sub
 
     Public Sub SetFocus()

@@ -254,6 +254,7 @@ Partial Public Class SelectComboSorted
     Public Sub Clear()
         lstSource.Items.Clear()
         lstTarget.Items.Clear()
+        UpdateButtonAppearance()
 
     End Sub
 
@@ -264,6 +265,7 @@ Partial Public Class SelectComboSorted
 
     Public Sub ClearTargetList()
         lstTarget.Items.Clear()
+        UpdateButtonAppearance()
 
     End Sub
 
