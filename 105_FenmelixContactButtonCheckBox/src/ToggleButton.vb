@@ -49,7 +49,28 @@ Public Class ToggleButton
     ''' event is raised per switch. The sender is rbOn, not this control.
     ''' </summary>
     Private Sub rbOn_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbOn.CheckedChanged
+        ApplyColors()
         RaiseEvent CheckedChanged(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Gives each button the back and fore colours of its state: the On ones while it is checked.
+    ''' </summary>
+    Private Sub ApplyColors()
+        If rbOn.Checked Then
+            rbOn.BackColor = m_B1BackColorOn
+            rbOn.ForeColor = m_B1ForeColorOn
+        Else
+            rbOn.BackColor = m_B1BackColorOff
+            rbOn.ForeColor = m_B1ForeColorOff
+        End If
+        If rbOff.Checked Then
+            rbOff.BackColor = m_B2BackColorOn
+            rbOff.ForeColor = m_B2ForeColorOn
+        Else
+            rbOff.BackColor = m_B2BackColorOff
+            rbOff.ForeColor = m_B2ForeColorOff
+        End If
     End Sub
 #End Region
 
@@ -111,7 +132,7 @@ Public Class ToggleButton
     End Sub
 
     ''' <summary>
-    ''' Button1 is rbOn, and this colour is given to it directly whatever its checked state.
+    ''' Button1 is rbOn, and this colour is shown on it while it is checked.
     ''' </summary>
     <CategoryAttribute("Button1"), _
     DescriptionAttribute("The back color of button1 when on."), _
@@ -122,7 +143,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B1BackColorOn = value
-            rbOn.BackColor = value
+            ApplyColors()
         End Set
     End Property
 
@@ -135,6 +156,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B1BackColorOff = value
+            ApplyColors()
         End Set
     End Property
 
@@ -147,6 +169,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B2BackColorOn = value
+            ApplyColors()
         End Set
     End Property
 
@@ -159,7 +182,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B2BackColorOff = value
-            rbOff.BackColor = value
+            ApplyColors()
         End Set
     End Property
 
@@ -222,7 +245,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B1ForeColorOn = value
-            rbOn.ForeColor = value
+            ApplyColors()
         End Set
     End Property
 
@@ -235,6 +258,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B1ForeColorOff = value
+            ApplyColors()
         End Set
     End Property
 
@@ -247,6 +271,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B2ForeColorOn = value
+            ApplyColors()
         End Set
     End Property
 
@@ -259,7 +284,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal value As Color)
             m_B2ForeColorOff = value
-            rbOff.ForeColor = value
+            ApplyColors()
         End Set
     End Property
 
