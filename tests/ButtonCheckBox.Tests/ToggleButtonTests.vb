@@ -23,14 +23,16 @@ Public Class ToggleButtonTests
             Assert.Equal(New Rectangle(0, 20, 100, 20), offButton.Bounds)
 
             t.TextButton1 = "Yes" : t.TextButton2 = "No"
-            t.Button1BackColorOn = Color.Blue
+            t.Button1BackColorOn = Color.Blue : t.Button1BackColorOff = Color.Gray : t.Button2ForeColorOn = Color.White
             t.FontWhenOff = New Font(FontFamily.GenericSansSerif, 11)
             Dim image As New Bitmap(2, 2)
             t.Button2BackgroundImage = image
             Assert.Equal({"Yes", "No"}, {onButton.Text, offButton.Text})
-            Assert.Equal(Color.Blue, onButton.BackColor)
+            Assert.Equal({Color.Gray, Color.Red, Color.White}, {onButton.BackColor, offButton.BackColor, offButton.ForeColor})
             Assert.Equal(11, offButton.Font.Size)
             Assert.Same(image, offButton.BackgroundImage)
+            onButton.Checked = True
+            Assert.Equal({Color.Blue, SystemColors.Control, Color.Black}, {onButton.BackColor, offButton.BackColor, offButton.ForeColor})
         End Using
     End Sub
 
