@@ -68,12 +68,16 @@ Public Class EBoardTests
     <Fact>
     Public Sub DoubleClickEditsTheValueAndSavesIt()
         Show(1)
+        Dim edit As Form = Nothing
         Shown(Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Board, {EventArgs.Empty}),
               New Dictionary(Of String, Action(Of Form)) From {{"frmTextbox", Sub(f)
+                                                                                  edit = f
                                                                                   f.Controls.OfType(Of TextBox)().Single().Text = "Director"
                                                                                   f.DialogResult = DialogResult.OK
                                                                               End Sub}})
         Assert.Equal("Director", CObj(Board).DisplayText)
+        ' The edit window is released once closed.
+        Assert.True(edit.IsDisposed)
     End Sub
 
     <Fact>
