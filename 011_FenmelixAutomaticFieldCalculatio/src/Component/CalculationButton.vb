@@ -80,6 +80,7 @@ Namespace Component
 		''' disabled.
 		''' </summary>
 		Private Sub ShowMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+			If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
 			ContextMenu1 = New ContextMenu()
 			mnuEditCalculation = New MenuItem()
 

@@ -234,6 +234,7 @@ Namespace Component
     ''' </summary>
     Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
 
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New ContextMenu
         mnuSep = New MenuItem
         mnuAbout = New MenuItem

@@ -358,6 +358,7 @@ Public Class ActivityButton
 	Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
 		' Create a New instance of the ContextMenu. This control provides the 
 		' dropdown UI for the menu items it contains.
+		If Me.ContextMenu1 IsNot Nothing Then Me.ContextMenu1.Dispose()
 		Me.ContextMenu1 = New ContextMenu
 		Me.mnuSep = New MenuItem
 		Me.mnuAbout = New MenuItem
