@@ -134,17 +134,20 @@ Public Class BetterLastActivityDateTrackingTests
     Public Sub RecordingAHistoryStampsTheCurrentContactAtTheDialogsDateAndTime()
         SchemeFor("Meeting Not Held")
         F.App.ApplicationState.CurrentContact = Contact("Allison Mikola")
-        Dialogs.Run("NuRecordHistoryDialog", Sub(w)
-                                                 Dim types = Find(Of ComboBox)(w, "activityTypeComboBox")
-                                                 types.SelectedItem = types.Items.Cast(Of Object)().Single(Function(t) t.ToString() = "Meeting")
-                                                 Dim results = Find(Of ComboBox)(w, "typeComboBox")
-                                                 results.SelectedItem = results.Items.Cast(Of Object)().Single(Function(t) t.ToString() = "Meeting Not Held")
-                                                 Find(Of DateTimePicker)(w, "datePicker").Value = New Date(2034, 2, 3)
-                                                 Find(Of ComboBox)(w, "tscStartTime").Text = "9:15 AM"
-                                                 Dim ok = Find(Of Button)(w, "okButton")
-                                                 GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ok, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
-                                             End Sub, Sub() F.App.RunCommand("act-ui://com.act/application/menu/contacts/recordhistory"), 800)
-        Assert.Equal(New Date(2034, 2, 3, 9, 15, 0), CDate(Birth("Allison Mikola")))
+        ' Each history recorded stamps, not only the first dialog's.
+        For Each day In {New Date(2034, 2, 3), New Date(2034, 5, 6)}
+            Dialogs.Run("NuRecordHistoryDialog", Sub(w)
+                                                     Dim types = Find(Of ComboBox)(w, "activityTypeComboBox")
+                                                     types.SelectedItem = types.Items.Cast(Of Object)().Single(Function(t) t.ToString() = "Meeting")
+                                                     Dim results = Find(Of ComboBox)(w, "typeComboBox")
+                                                     results.SelectedItem = results.Items.Cast(Of Object)().Single(Function(t) t.ToString() = "Meeting Not Held")
+                                                     Find(Of DateTimePicker)(w, "datePicker").Value = day
+                                                     Find(Of ComboBox)(w, "tscStartTime").Text = "9:15 AM"
+                                                     Dim ok = Find(Of Button)(w, "okButton")
+                                                     GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ok, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+                                                 End Sub, Sub() F.App.RunCommand("act-ui://com.act/application/menu/contacts/recordhistory"), 800)
+            Assert.Equal(day.Add(New TimeSpan(9, 15, 0)), CDate(Birth("Allison Mikola")))
+        Next
     End Sub
 
     <Fact>
