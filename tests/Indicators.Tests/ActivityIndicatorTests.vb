@@ -99,7 +99,7 @@ Public Class ActivityIndicatorTests
         Assert.Equal(Expected(#3/2/2027 9:00AM#, "Quarterly review", "Chris Huffman"), Shown(last))
         Dim company = PlaceOn(LastType, "Company")
         state.CurrentCompany = state.CurrentCompanyList(0)
-        Assert.Equal(Expected(#5/6/2019 10:00AM#, "Site visit", "Allison Mikola"), Shown(company))
+        Assert.Equal(Expected(#3/4/2024 10:00AM#, "Kick-off", "Allison Mikola"), Shown(company))
         Dim group = PlaceOn(LastType, "Group")
         state.CurrentGroup = state.CurrentGroupList(0)
         Assert.Equal(Expected(#9/12/2018 4:00PM#, "Customer webinar", "Chris Huffman"), Shown(group))
