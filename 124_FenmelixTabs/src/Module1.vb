@@ -65,6 +65,7 @@ Module Module1
         ' A missing or empty DBPath leaves sDatabasePath and sPassword unchanged.
         DBPath = Key.GetValue("DBPath")
         If DBPath <> "" Then
+            If Not Key Is Nothing Then Key.Close()
             Key = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
             fACTdbFile = New FileInfoExt(DBPath)
             If fACTdbFile.Exists Then
