@@ -72,6 +72,8 @@ Public Class TabsTests
             Answer(Sub() Find(Of Button)(f, "btnRemove").PerformClick(), Sub(m) m.DialogResult = DialogResult.Yes)
             Assert.Equal({"Notes", "TabPage1"}, Titles(t))
             Assert.Equal({"Notes", "TabPage1"}, Find(Of ComboBox)(f, "ComboBox1").Items.Cast(Of String)().ToArray())
+            ' The name box shows the tab now selected, not the placeholder's "New Tab".
+            Assert.Equal(t.SelectedTab.Text, Find(Of TextBox)(f, "txtName").Text)
             ' Saved, the layout holds the tabs as edited.
             Dim saved = CType(designer.SaveTo(Fixture.App.DetailViews("Contact")), TabControl)
             Assert.Equal({"Notes", "TabPage1"}, Titles(saved))
