@@ -24,7 +24,28 @@ Partial Public Class ToggleButton
     ''' and read its Checked state to learn which side is on.
     ''' </summary>
     Private Sub rbOn_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbOn.CheckedChanged
+        ApplyColors()
         RaiseEvent CheckedChanged(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Gives each button the back and fore colours of its state: the On ones while it is checked.
+    ''' </summary>
+    Private Sub ApplyColors()
+        If rbOn.Checked Then
+            rbOn.BackColor = m_B1BackColorOn
+            rbOn.ForeColor = m_B1ForeColorOn
+        Else
+            rbOn.BackColor = m_B1BackColorOff
+            rbOn.ForeColor = m_B1ForeColorOff
+        End If
+        If rbOff.Checked Then
+            rbOff.BackColor = m_B2BackColorOn
+            rbOff.ForeColor = m_B2ForeColorOn
+        Else
+            rbOff.BackColor = m_B2BackColorOff
+            rbOff.ForeColor = m_B2ForeColorOff
+        End If
     End Sub
 
     <Category("Button1"), Description("The text displayed on button1."), Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
@@ -102,7 +123,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B1BackColorOn = Value
-            rbOn.BackColor = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -113,6 +134,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B1BackColorOff = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -123,6 +145,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B2BackColorOn = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -133,7 +156,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B2BackColorOff = Value
-            rbOff.BackColor = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -180,7 +203,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B1ForeColorOn = Value
-            rbOn.ForeColor = Value
+            ApplyColors()
         End Set
 
     End Property
@@ -192,6 +215,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B1ForeColorOff = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -203,6 +227,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B2ForeColorOn = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -213,7 +238,7 @@ Partial Public Class ToggleButton
         End Get
         Set(ByVal Value As Color)
             m_B2ForeColorOff = Value
-            rbOff.ForeColor = Value
+            ApplyColors()
         End Set
     End Property
 

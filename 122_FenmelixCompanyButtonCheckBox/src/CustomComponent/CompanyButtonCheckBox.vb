@@ -465,6 +465,9 @@ Namespace CustomComponent
             ' handlers never stack.
             AddHandler rbOnReel.CheckedChanged, _
                 AddressOf MyClass.Toggle
+            ' The buttons cover the control and take its clicks, so they carry the right-click menu.
+            AddHandler rbOnReel.MouseDown, AddressOf Me.Control_MouseDown
+            AddHandler rbOffReel.MouseDown, AddressOf Me.Control_MouseDown
             Me.ResumeLayout(False)
         End Sub
 
@@ -480,8 +483,8 @@ Namespace CustomComponent
 #Region " Register "
 
         ''' <summary>
-        ''' Builds a fresh menu on every right click. e.X and e.Y are relative to this control,
-        ''' which is what Show expects.
+        ''' Builds a fresh menu on every right click. e.X and e.Y are relative to the clicked control,
+        ''' so the menu is shown on it.
         ''' </summary>
         Private Sub ShowMenu(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
@@ -504,7 +507,7 @@ Namespace CustomComponent
             AddHandler mnuAbout.Click, AddressOf Register
 
 
-            ContextMenu1.Show(Me, New Point(e.X, e.Y))
+            ContextMenu1.Show(CType(sender, Control), New Point(e.X, e.Y))
 
         End Sub
 
