@@ -38,6 +38,29 @@ Public Class CompanyButtonCheckBoxTests
     End Sub
 
     <Fact>
+    Public Sub RightClickOnTheButtonsOffersManualAndAbout()
+        Dim view = Fixture.App.DetailViews("Company")
+        Dim c = CType(Fixture.LayoutControl(GetType(CompanyButtonCheckBox).FullName), CompanyButtonCheckBox)
+        c.CompanyFieldDescriptor = KeyAccount
+        view.ListComponent.Connect(view.ListComponent.MutableEntityList)
+        Fixture.App.ApplicationState.CurrentCompany = Fixture.App.ApplicationState.CurrentCompanyList(0)
+        Dim offButton = c.Controls.OfType(Of Panel)().Single(Function(p) p.Name <> "GroupBox1").Controls("rbOff")
+        ' The menu runs its own loop while shown, which answers no timer: another thread closes it.
+        Dim field = GetType(CompanyButtonCheckBox).GetField("_ContextMenu1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using closer As New Threading.Timer(Sub()
+                                                Dim shown = CType(field.GetValue(c), ContextMenu)
+                                                If shown Is Nothing Then Return
+                                                Dim tracker = GetType(Menu).GetProperty("Tracker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shown)
+                                                tracker.GetType().GetMethod("Deactivate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(tracker, Nothing)
+                                            End Sub, Nothing, 300, 300)
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(offButton, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+        End Using
+        Dim menu = CType(field.GetValue(c), ContextMenu)
+        Assert.NotNull(menu)
+        Assert.Equal({"User's manual", "-", "About..."}, menu.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub PlacedInTheDesignerItAsksTheFieldAndAddsACaptionLabel()
         Dim designer As LayoutDesigner = Nothing
         Dim seen = Answer(Sub() designer = New LayoutDesigner(GetType(CompanyButtonCheckBox)),
