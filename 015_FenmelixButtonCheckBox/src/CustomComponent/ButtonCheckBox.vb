@@ -428,7 +428,7 @@ Public Class ButtonCheckBox : Inherits ToggleButton
 
         AddHandler mnuAbout.Click, AddressOf Me.Register
 
-        Me.ContextMenu1.Show(Me, New Point(e.X, e.Y))
+        Me.ContextMenu1.Show(CType(sender, Control), New Point(e.X, e.Y))
     End Sub
 
     Private Sub ShowManual(ByVal sender As Object, ByVal e As System.EventArgs)
