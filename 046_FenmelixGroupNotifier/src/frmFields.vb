@@ -70,16 +70,19 @@ Public Class FrmFields
       If f.ShowDialog = Windows.Forms.DialogResult.OK Then
         DBName = New FileInfoExt(f.ReturnedDB)
         If Key IsNot Nothing Then Key.Close()
-        Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
         Dim DBIndex As Integer
+        ' The DBs key is opened after the look-ups: they close Module1's key, and under Mono that
+        ' closes every key open on the same path.
         If Bug Then
           DBIndex = GetDatabaseIndex(sDBTMP)
           If DBIndex = -1 Then DBIndex = GetNextIndex()
+          Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
           Key.SetValue(CStr(DBIndex), sDBTMP)
           sDatabasePath = sDBTMP
         Else
           DBIndex = GetDatabaseIndex(DBPath)
           If DBIndex = -1 Then DBIndex = GetNextIndex()
+          Key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs")
           Key.SetValue(CStr(DBIndex), DBPath)
         End If
         Key.Close()
