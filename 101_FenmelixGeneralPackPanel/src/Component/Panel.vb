@@ -238,7 +238,7 @@ Namespace Component
             AddHandler Me.mnuOnlineHelp.Click, AddressOf OnlineHelp
             AddHandler Me.mnuAbout.Click, AddressOf Register
 
-            ContextMenu1.Show(Me, New Drawing.Point(e.X, e.Y))
+            ContextMenu1.Show(DirectCast(sender, System.Windows.Forms.Control), New Drawing.Point(e.X, e.Y))
 
         End Sub
 
@@ -314,10 +314,11 @@ Namespace Component
             If ((Not dSource Is Nothing) And (Not BindingContext Is Nothing) And (Not DesignMode)) Then
                 Try
                     If ((Not dSource.MutableEntityList Is Nothing)) Then
-                        ' The old PositionChanged handler is detached before ListManager is
-                        ' replaced, so an earlier manager no longer relocks the panel.
+                        ' The old handlers are detached before ListManager is replaced, so an
+                        ' earlier manager no longer relocks the panel.
                         If Not ListManager Is Nothing Then
                             RemoveHandler ListManager.PositionChanged, AddressOf RecordChanged
+                            RemoveHandler ListManager.ListChanged, AddressOf ListChanged
                         End If
                         Try
                             ListManager = DirectCast(BindingContext(dSource.MutableEntityList), CurrencyManager)
