@@ -67,6 +67,15 @@ Public Class PackControlsTests
     End Sub
 
     <Fact>
+    Public Sub PanelRightClickOnTheToggleShowsTheMenuThere()
+        Dim panel = Fixture.LayoutControl("Fenmelix.GeneralPack.Panel.Component.Panel")
+        CObj(panel).ShowToogleButton = True
+        Dim toggle = panel.Controls.OfType(Of Button)().Single()
+        Assert.Same(toggle, RightClick(panel, toggle).SourceControl)
+        Assert.Same(panel, RightClick(panel, panel).SourceControl)
+    End Sub
+
+    <Fact>
     Public Sub TabOffersASwatchOfEachNamedColourAsTabIcons()
         Dim tab = CType(Fixture.LayoutControl("Fenmelix.GeneralPack.Tab.Component.Tab"), TabControl)
         Dim handle = tab.Handle
