@@ -159,7 +159,7 @@ Public Class ContactInformationBar : Implements IContactFieldBoundControl, IUpda
         mnuAbout.Index = 2 : mnuAbout.Text = "About..."
         AddHandler mnuManual.Click, AddressOf ShowManual
         AddHandler mnuAbout.Click, AddressOf Register
-        ContextMenu1.Show(Me, New Point(e.X, e.Y))
+        ContextMenu1.Show(DirectCast(sender, Control), New Point(e.X, e.Y))
     End Sub
 
     Private Sub ShowManual(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -211,7 +211,7 @@ Public Class InformationBar
         'Handling the clicks
         AddHandler mnuManual.Click, AddressOf ShowManual
         AddHandler mnuAbout.Click, AddressOf Register
-        ContextMenu1.Show(Me, New Drawing.Point(e.X, e.Y))
+        ContextMenu1.Show(DirectCast(sender, Control), New Drawing.Point(e.X, e.Y))
     End Sub
 #End Region
 

@@ -532,10 +532,11 @@ Namespace Component
                     If Me.dSource.MutableEntityList Is Nothing Then
                         Exit Sub
                     End If
-                    ' The old PositionChanged handler is removed before rebinding, so a
-                    ' reconnection does not call RecordChanged twice per move.
+                    ' The old PositionChanged and ListChanged handlers are removed before rebinding,
+                    ' so a reconnection does not call them twice per change.
                     If ListManager IsNot Nothing Then
                         RemoveHandler ListManager.PositionChanged, AddressOf RecordChanged
+                        RemoveHandler ListManager.ListChanged, AddressOf ListChanged
                     End If
 
                     Try
