@@ -166,7 +166,7 @@ Public Class ContactUserRestrictedMemoFieldInfoBar
                     End Try
                     Dim dValue As Decimal
                     If Not DecPrecision = -1 Then
-                        dValue = CDec(Format(CDec(Value), "0" & sDecimal & StrDup(DecPrecision, "0")))
+                        dValue = CDec(Format(CDec(Value), "0." & StrDup(DecPrecision, "0")))
                     Else
                         dValue = CDec(Value)
                     End If
