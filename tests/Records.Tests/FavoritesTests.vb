@@ -203,4 +203,31 @@ Public Class FavoritesTests
             Clear()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OrganizeKeepsANestedFoldersColourAndEveryFolderUnderTheTop()
+        Clear()
+        Dim inner As New Bookmark("Inner", Bookmark.BookmarkType.Folder, ACTFunctions.TableType.Contacts)
+        inner.Style.Color = Color.Red.ToArgb()
+        Dim outer As New Bookmark("Outer", Bookmark.BookmarkType.Folder, ACTFunctions.TableType.Contacts) With {.Children = New BookmarkList From {inner}}
+        Dim list As New BookmarkList From {outer}
+        list.Save(ACTFunctions.TableType.Contacts)
+        Dim roots As Integer
+        Try
+            Run("organize", Sub(f)
+                                Dim tree = Find(Of TreeView)(f, "tvw")
+                                ' The top node dragged onto an empty area of the tree, which leaves nothing selected.
+                                tree.SelectedNode = Nothing
+                                Raise(tree, "OnDragDrop", New DragEventArgs(New DataObject(tree.Nodes(0)), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                                roots = tree.Nodes.Count
+                                Find(Of Button)(f, "btnAddFolder").PerformClick()
+                                Find(Of Button)(f, "btnOK").PerformClick()
+                            End Sub)
+            Assert.Equal(1, roots)
+            Assert.Equal({"Outer", "New Folder"}, Saved().Select(Function(b) b.Text).ToArray())
+            Assert.Equal(Color.Red.ToArgb(), Saved()(0).Children.Single().Style.Color)
+        Finally
+            Clear()
+        End Try
+    End Sub
 End Class
