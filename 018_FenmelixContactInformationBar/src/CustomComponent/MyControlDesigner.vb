@@ -82,6 +82,7 @@ Namespace CustomComponent
                             lab = designerHost.CreateComponent(Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls"))
                         Catch
                         End Try
+                        If lab Is Nothing Then Exit Sub
                         If Not changeService Is Nothing Then
                             ' Wrapping the edits in Changing and Changed lets the designer record
                             ' them as a change.

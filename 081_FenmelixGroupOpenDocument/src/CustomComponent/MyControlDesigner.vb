@@ -60,6 +60,7 @@ Public Class MyControlDesigner
                         NewLabel = CType(Host.CreateComponent(Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
                     Catch ex As Exception
                     End Try
+                    If NewLabel Is Nothing Then f.Dispose() : Exit Sub
 
                     ' The Changing and Changed calls bracket every label edit, so the designer
                     ' records them.

@@ -132,6 +132,7 @@ Namespace CustomComponent
                             NewLabel = CType(Host.CreateComponent(Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
                         Catch
                         End Try
+                        If NewLabel Is Nothing Then Exit Sub
 
                         ' The Changing and Changed notifications bracket the edits below so the
                         ' designer records them and marks the layout as modified.
