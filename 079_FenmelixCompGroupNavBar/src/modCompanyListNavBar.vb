@@ -139,7 +139,7 @@ Module modCompanyListNavBar
 		  Plugin.CompanyListViewGrid.Selection.TopRow, Plugin.CompanyListViewGrid.Rows.Count - 1)
 
 		' HierarchyLevel is shown plus one, so level 0 reads "Level 1".
-		liLevel.Text = " Level " & Plugin.ACTAPPL.ApplicationState.CurrentCompany.HierarchyLevel + 1 & " "
+		If Not Plugin.ACTAPPL.ApplicationState.CurrentCompany Is Nothing Then liLevel.Text = " Level " & Plugin.ACTAPPL.ApplicationState.CurrentCompany.HierarchyLevel + 1 & " "
 
 		biFirst.Enabled = True
 		biPrevious.Enabled = True

@@ -115,6 +115,8 @@ Module modCompanyDetailNavBar
         If chkIncludeDivisions.Checked Then
           Create_Buttons(True)
         Else
+          curList = GetCompaniesTopLevel(curList)
+          ACTAPPL.ApplicationState.CurrentCompanyList = curList
           Create_Buttons(False)
         End If
       Else
@@ -165,12 +167,14 @@ Module modCompanyDetailNavBar
   Private Function GetCompaniesTopLevel(ByVal gList As CompanyList) As CompanyList
     Dim i As Integer
 
+    gList.TaggedItems.Clear()
     For i = 0 To gList.Count - 1
       ' if level=0 then include in list
       If gList(i).HierarchyLevel = 0 Then gList.TaggedItems.Add(gList(i))
     Next i
     Dim clist As CompanyList
     clist = ACTAPPL.ActFramework.Companies.GetTaggedCompanies(scCompanies, gList)
+    gList.TaggedItems.Clear()
     If Not clist Is Nothing Then
       Return clist
     Else
@@ -406,6 +410,7 @@ Module modCompanyDetailNavBar
     curCompanyPosFromDetailView = newPos + 1
 
     Update_NavCounter(newPos)
+    UpdateButtons(newPos)
 
   End Sub
   Private Sub Update_NavCounter(ByVal NewPos As Integer)
@@ -414,7 +419,7 @@ Module modCompanyDetailNavBar
     liPosition.Text = "   " & CStr(NewPos + 1) & "  of " & curList.Count & "   "
 
     ' Top-level companies have HierarchyLevel 0 and show as "Level 1".
-    liLevel.Text = " Level " & ACTAPPL.ApplicationState.CurrentCompany.HierarchyLevel + 1 & " "
+    If Not ACTAPPL.ApplicationState.CurrentCompany Is Nothing Then liLevel.Text = " Level " & ACTAPPL.ApplicationState.CurrentCompany.HierarchyLevel + 1 & " "
   End Sub
 
   ''' <summary>

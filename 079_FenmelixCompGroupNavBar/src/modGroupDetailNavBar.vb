@@ -369,6 +369,7 @@ Module modGroupDetailNavBar
         End If
         curGroupPosFromDetailView = newPos + 1
         Update_NavCounter(newPos)
+        UpdateButtons(newPos)
 
     End Sub
 
@@ -376,7 +377,7 @@ Module modGroupDetailNavBar
         ' Shown 1-based. Example: newPos 0 with 12 groups reads "1 of 12".
         liPosition.Text = "   " & (NewPos + 1) & "  of " & curList.Count & "   "
         ' HierarchyLevel is 0 for a top-level group, which is shown as "Level 1".
-        liLevel.Text = "   Level " & ACTAPPL.ApplicationState.CurrentGroup.HierarchyLevel + 1 & " "
+        If Not ACTAPPL.ApplicationState.CurrentGroup Is Nothing Then liLevel.Text = "   Level " & ACTAPPL.ApplicationState.CurrentGroup.HierarchyLevel + 1 & " "
     End Sub
 
     Private Sub UpdateButtons(ByVal pos As Integer)

@@ -138,7 +138,7 @@ Module modGroupListNavBar
 		  Plugin.GroupListViewGrid.Selection.TopRow, Plugin.GroupListViewGrid.Rows.Count - 1)
 
 		' HierarchyLevel is shown plus one, so level 0 reads "Level 1".
-		liLevel.Text = " Level " & Plugin.ACTAPPL.ApplicationState.CurrentGroup.HierarchyLevel + 1 & " "
+		If Not Plugin.ACTAPPL.ApplicationState.CurrentGroup Is Nothing Then liLevel.Text = " Level " & Plugin.ACTAPPL.ApplicationState.CurrentGroup.HierarchyLevel + 1 & " "
 
 		biFirst.Enabled = True
 		biPrevious.Enabled = True

@@ -94,6 +94,8 @@ Module modGroupNavBar
                 If chkIncludeSubGroups.Checked Then
                     Create_Buttons(True)
                 Else
+                    curList = GetGroupsTopLevel(curList)
+                    ACTAPPL.ApplicationState.CurrentGroupList = curList
                     Create_Buttons(False)
                 End If
             Else
@@ -149,12 +151,14 @@ Module modGroupNavBar
     ''' groups. If that fetch returns Nothing, it uses every top-level group instead.
     ''' </summary>
     Private Function GetGroupsTopLevel(ByVal gList As GroupList) As GroupList
+        gList.TaggedItems.Clear()
         For i As Integer = 0 To gList.Count - 1
             If gList.Item(i).HierarchyLevel = 0 Then
                 gList.TaggedItems.Add(gList.Item(i))
             End If
         Next
         Dim gl As GroupList = ACTAPPL.ActFramework.Groups.GetTaggedGroups(scGroups, gList)
+        gList.TaggedItems.Clear()
         If Not gl Is Nothing Then
             Return gl
         Else
