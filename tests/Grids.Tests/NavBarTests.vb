@@ -72,6 +72,7 @@ Public Class NavBarTests
         Assert.Equal({"Circle Services", "Demo Corp", "Westside Services"}, state.CurrentCompanyList.Select(Function(c) c.Name))
         Assert.Equal("3  of 3", Item(companyBar, "Position").Text.Trim())
         Assert.Equal("checked", Item(companyBar, "Mode1").Tag)
+        Assert.False(Item(companyBar, "Next").Enabled)
     End Sub
 
     <Fact>
@@ -84,7 +85,12 @@ Public Class NavBarTests
         Assert.False(Item(groupBar, "Last").Enabled)
         Item(groupBar, "Previous").RaiseClick()
         Assert.Equal(state.CurrentGroupList.Count - 1 & "  of " & state.CurrentGroupList.Count, Item(groupBar, "Position").Text.Trim())
-        ' The subgroup "Key Accounts" (of "Customers") goes and comes back, the list by name.
+        ' A group shown through the application, not the bar, sets the buttons for its place too.
+        F.App.UIGroupManager.ShowGroup(state.CurrentGroupList(state.CurrentGroupList.Count - 1))
+        Assert.False(Item(groupBar, "Next").Enabled)
+        ' The subgroup "Key Accounts" (of "Customers") goes and comes back, the list by name; tagged
+        ' by the user in the list, it goes as well.
+        state.CurrentGroupList.TaggedItems.Add(F.App.ActFramework.Groups.GetGroups(Nothing).Cast(Of Act.Framework.Groups.Group)().Single(Function(g) g.Name = "Key Accounts"))
         Item(groupBar, "Mode1").RaiseClick()
         Assert.Equal({"Customers", "Newsletter", "Vendors"}, state.CurrentGroupList.Select(Function(g) g.Name))
         Assert.Equal("1  of 3", Item(groupBar, "Position").Text.Trim())
