@@ -27,10 +27,12 @@ Public Class FrmFields
         ' A designer that opened its own session may have closed it since.
         If ACTFM Is Nothing Then ACTFM = New Act.Framework.ActFramework
         If sDatabasePath = "" Then
-            If New FormLogon("", "", "").ShowDialog() = DialogResult.Cancel Then
-                bClose = True
-                Exit Sub
-            End If
+            Using f As New FormLogon("", "", "")
+                If f.ShowDialog() = DialogResult.Cancel Then
+                    bClose = True
+                    Exit Sub
+                End If
+            End Using
         ElseIf Not LogonFM(fACTdbFile, sDatabasePath, sCurrentUserName, sPassword) Then
             MessageBox.Show("Unable to logon to your database. Please try again later with the correct password!", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub

@@ -30,7 +30,7 @@ Namespace CustomComponent
         Protected Overrides Sub PreFilterProperties(ByVal properties As System.Collections.IDictionary)
             properties.Remove("Cursor")
             properties.Remove("Lines")
-            properties.Remove("Scrollbars")
+            properties.Remove("ScrollBars")
             properties.Remove("Text")
             properties.Remove("AcceptsReturn")
             properties.Remove("AllowDrop")
@@ -69,11 +69,13 @@ Namespace CustomComponent
 
             ' After the dialog the code reads ContactFieldDescriptor from the control. A label is
             ' added only when a field ended up assigned.
-            Dim MyForm As New Act.Framework.ComponentModel.ContactFieldDescriptorPickerForm(BoundControl)
-
             Dim mDIalogResult As DialogResult
+            Dim AddLabel As Boolean
 
-            mDIalogResult = MyForm.ShowDialog()
+            Using MyForm As New Act.Framework.ComponentModel.ContactFieldDescriptorPickerForm(BoundControl)
+                mDIalogResult = MyForm.ShowDialog()
+                AddLabel = MyForm.ShouldAddLabel
+            End Using
             If mDIalogResult = DialogResult.OK Then
 
                 Dim S As IServiceProvider = Me.Control.Site
@@ -82,13 +84,14 @@ Namespace CustomComponent
 
                 Dim uLabel As Act.UI.Designer.Controls.Label
 
-                If MyForm.ShouldAddLabel = True And BoundControl.ContactFieldDescriptor Is Nothing = False And Me.Control.Site Is Nothing = False Then
+                If AddLabel = True And BoundControl.ContactFieldDescriptor Is Nothing = False And Me.Control.Site Is Nothing = False Then
 
                     If Not DH Is Nothing Then
                         Try
                             uLabel = CType(DH.CreateComponent(System.Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
                         Catch
                         End Try
+                        If uLabel Is Nothing Then Exit Sub
 
                         If CCS Is Nothing = False Then
                             ' OnComponentChanging and OnComponentChanged bracket the label edits
@@ -234,7 +237,7 @@ Namespace CustomComponent
             ' Position is -1 when there is no current row, so both checks guard Manager.Current.
             If Manager.Count > 0 And Manager.Position > -1 Then
                 Dim C As Act.Framework.Contacts.Contact = CType(Manager.Current, Act.Framework.Contacts.Contact)
-                If C Is Nothing = False Then
+                If C Is Nothing = False AndAlso DateField Is Nothing = False Then
                     ' A value that is not a date, including an empty one, clears the box.
                     If IsDate(DateField.GetValue(C)) Then
                         Me.Text = GetAge(CType(DateField.GetValue(C), Date))
@@ -361,10 +364,11 @@ Namespace CustomComponent
                 End If
                 'Here, Age is a limited field
                 'First, let's set it to the Date of birth data
-                Dim MyForm As New FrmFields
-                If MyForm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    DateField = MyForm.ReturnedField
-                End If
+                Using MyForm As New FrmFields
+                    If MyForm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        DateField = MyForm.ReturnedField
+                    End If
+                End Using
             End If
 
         End Sub
