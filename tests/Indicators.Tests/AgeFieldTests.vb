@@ -67,6 +67,21 @@ Public Class AgeFieldTests
         Dim caption = designer.Host.Container.Components.OfType(Of Act.UI.Designer.Controls.Label)().Single()
         Assert.Equal("Age", caption.Text)
         Assert.Equal(designer.Control.Left - 20, caption.Right)
+        Assert.Null(ComponentModel.TypeDescriptor.GetProperties(designer.Control)("ScrollBars"))
+    End Sub
+
+    <Fact>
+    Public Sub ContactAgeWhoseDateFieldWasNotChosenLetsTheContactChange()
+        Dim state = Fixture.App.ApplicationState
+        state.CurrentContact = state.CurrentContactList(0)
+        Dim d As LayoutDesigner = Nothing
+        Answer(Sub()
+                   d = Fixture.Designer(ContactAge)
+                   d.SaveTo(Fixture.App.DetailViews("Contact"))
+               End Sub, [When]("ContactFieldDescriptorPickerForm", Pick("Age", "lstFields")))
+        Designers.Add(d)
+        state.CurrentContact = state.CurrentContactList(1)
+        Assert.Equal(YearsSince(#11/2/1985#), Fixture.LayoutControl(ContactAge).Text)
     End Sub
 
     <Fact>

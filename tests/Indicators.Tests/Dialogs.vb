@@ -32,7 +32,7 @@ Module Dialogs
     End Function
 
     ''' <summary>The ContactAgeField the launcher placed asks for its date field once its window is
-    ''' made; Birth Date is picked (until then a change of contact fails in it).</summary>
+    ''' made; Birth Date is picked.</summary>
     Public Sub ContactAgeAsksForItsDateField(ByVal fixture As HostFixture)
         Dim launched As Object = fixture.LayoutControl("Fenmelix.Contact_AgeField.CustomComponent.ContactAgeField")
         If launched.DateFieldDescriptor IsNot Nothing Then Return
