@@ -27,7 +27,7 @@ Public Class MyControlDesigner : Inherits LayoutControlDesigner
     Protected Overrides Sub PreFilterProperties(ByVal properties As System.Collections.IDictionary)
         properties.Remove("Cursor")
         properties.Remove("Lines")
-        properties.Remove("Scrollbars")
+        properties.Remove("ScrollBars")
         properties.Remove("AcceptsReturn")
         properties.Remove("AllowDrop")
         properties.Remove("CharacterCasing")

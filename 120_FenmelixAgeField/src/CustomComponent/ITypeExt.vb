@@ -48,7 +48,7 @@ Namespace CustomComponent
             ' a duplicate entry does no harm.
             properties.Remove("Cursor")
             properties.Remove("Lines")
-            properties.Remove("Scrollbars")
+            properties.Remove("ScrollBars")
             properties.Remove("Text")
             properties.Remove("AcceptsReturn")
             properties.Remove("AllowDrop")

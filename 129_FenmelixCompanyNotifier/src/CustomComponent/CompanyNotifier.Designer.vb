@@ -57,6 +57,7 @@ Public Class MyControlDesigner
 						newLabel = CType(DesignerHost.CreateComponent(System.Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
 					Catch
 					End Try
+					If newLabel Is Nothing Then Exit Sub
 
 					If Not changeed Is Nothing Then changeed.OnComponentChanging(newLabel, Nothing)
 					newLabel.SuspendLayout()
