@@ -210,7 +210,7 @@ Class Plugin
             Dim old As String = rrs.DisplayName
             Dim frm As New frmRuleSet(rrs, group)
             If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                If old <> frm.newRuleSet.Name Then
+                If old <> frm.newRuleSet.DisplayName Then
                     RuleManager.UpdateAllComboBoxes(frm.newRuleSet.TableType, frm.newRuleSet.DisplayName, old)
                 Else
                     RuleManager.UpdateAllComboBoxes(frm.newRuleSet.TableType, frm.newRuleSet.DisplayName, Nothing)
