@@ -81,6 +81,60 @@ Public Class ColorCodedListViewsTests
         F.App.ShowDetailView("Contact")
         grid = ContactGrid()
         Assert.Equal({"Chris Huffman", "Allison Mikola"}, Styled(grid, "TBL_CONTACT.COMPANYNAME", "Demo"))
+        ' Its tool strip keeps one rule set selector.
+        Dim toolStrip = CType(F.App.ListViews("Contact").Controls.Find("toolStrip", True).Single(), ToolStrip)
+        Assert.Single(toolStrip.Items.Find("ExpoLVWCombo", False))
+    End Sub
+
+    <Fact>
+    Public Sub ARuleOnAColumnTheGridLacksLeavesTheOtherRulesOfItsSetApplied()
+        Dim grid = ContactGrid()
+        Dim db = CType(Dialogs.SharedField("Fenmelix.ColorCodedListViews.Plugin", "databaseRules"), DatabaseRules)
+        Dim table = ColoringRule.TableTypeEnum.Contact
+        Dim rules As New RuleSet("Mixed", table)
+        For Each r In {New Rule("Shown", table) With {.FieldDescriptorName = "TBL_CONTACT.COMPANYNAME", .FieldOperator = OperatorEnum.equalsTo, .CriteriaValue = "demo corp"},
+                       New Rule("Hidden", table) With {.FieldDescriptorName = "TBL_CONTACT.NOSUCHFIELD", .FieldOperator = OperatorEnum.equalsTo, .CriteriaValue = "x"}}
+            db.RuleDictionary()(table)(r.Name) = r
+            rules.RuleNames.Add(r.Name)
+        Next
+        Try
+            CType(grid.Tag, GridGroup).ApplySchemeAndRuleSet(Nothing, rules, False)
+            Assert.Equal({"Chris Huffman", "Allison Mikola"}, Styled(grid, "TBL_CONTACT.COMPANYNAME", "Shown"))
+            Assert.Equal("◌ 2 found", ExpoPanels().Single().Text)
+        Finally
+            db.RuleDictionary()(table).Remove("Shown")
+            db.RuleDictionary()(table).Remove("Hidden")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ARuleSavedUnderAnotherCaseOfItsNameReplacesItAlsoInItsSets()
+        Dim db = CType(Dialogs.SharedField("Fenmelix.ColorCodedListViews.Plugin", "databaseRules"), DatabaseRules)
+        Dim table = ColoringRule.TableTypeEnum.Contact
+        Dim rules As New RuleSet("VipSet", table)
+        rules.RuleNames.Add("Vip")
+        Try
+            db.AddRule(New Rule("Vip", table) With {.FieldDescriptorName = "TBL_CONTACT.COMPANYNAME", .FieldOperator = OperatorEnum.equalsTo, .CriteriaValue = "demo corp"})
+            db.AddRuleSet(rules)
+            db.AddRule(New Rule("VIP", table) With {.FieldDescriptorName = "TBL_CONTACT.COMPANYNAME", .FieldOperator = OperatorEnum.equalsTo, .CriteriaValue = "Circle"})
+            Assert.Equal({"VIP"}, db.RuleDictionary()(table).Keys.Where(Function(k) k.ToLower() = "vip").ToArray())
+            Assert.Equal("Circle", db.RuleSetDictionary()(table)("VipSet").Rules().Single().CriteriaValue)
+        Finally
+            For Each k In db.RuleDictionary()(table).Keys.Where(Function(x) x.ToLower() = "vip").ToList()
+                db.DeleteRule(New Rule(k, table))
+            Next
+            db.DeleteRuleSet(rules)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheSchemeEditButtonOnTheBlankEntryMakesANewScheme()
+        ContactGrid()
+        Main(Sub(m)
+                 Dialogs.Find(Of TabControl)(m, "TabControl1").SelectedIndex = 1
+                 Dialogs.Find(Of ComboBox)(m, "cboSchemes").SelectedIndex = 0
+                 Dialogs.Run("frmScheme", Sub(s) Assert.Equal("New Scheme", s.Text), Sub() Dialogs.Find(Of Button)(m, "btnEdit").PerformClick())
+             End Sub)
     End Sub
 
     <Fact>
@@ -244,6 +298,19 @@ Public Class ColorCodedListViewsTests
         Assert.False(RuleManager.compareValue(value, "2024-03-05", RuleManager.DataTypeEnum.Date, OperatorEnum.greaterThan))
         Assert.True(RuleManager.compareValue(value, "2024-03-04", RuleManager.DataTypeEnum.Date, OperatorEnum.greaterThan))
         Assert.True(RuleManager.compareValue(value, "2024-03-06", RuleManager.DataTypeEnum.Date, OperatorEnum.notEqualsTo))
+    End Sub
+
+    <Fact>
+    Public Sub TimesOrderAsTimesOfDay()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            Dim ten = New Date(2024, 3, 5, 10, 0, 0).ToShortTimeString()
+            Assert.True(RuleManager.compareValue(New Date(2024, 3, 5, 9, 0, 0), ten, RuleManager.DataTypeEnum.Time, OperatorEnum.lessThan))
+            Assert.False(RuleManager.compareValue(New Date(2024, 3, 5, 9, 0, 0), ten, RuleManager.DataTypeEnum.Time, OperatorEnum.greaterThanOrEqualTo))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
