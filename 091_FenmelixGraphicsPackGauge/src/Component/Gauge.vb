@@ -58,6 +58,7 @@ Namespace Component
                                 "Check that it is in the ACT! plugin folder!", ThisAddon.Name)
                         End Try
 
+                        RemoveHandler Me.MouseDown, AddressOf ShowMenu
                         AddHandler Me.MouseDown, AddressOf ShowMenu
                         If Not ListManager Is Nothing Then
                             ' Detach from the previous manager first so reconnecting does not
@@ -167,10 +168,10 @@ Namespace Component
             If ThisAddon.Registration.IsCurrentUserAuthorized Then
                 If Not Value Is Nothing Then
                     ' IsNumeric accepts decimals, and CInt rounds half to even: "12.5" gives 12
-                    ' and "13.5" gives 14. Text outside the Integer range passes IsNumeric but
-                    ' makes CInt throw OverflowException.
+                    ' and "13.5" gives 14. Text outside the Integer range is clamped to the
+                    ' Integer limits.
                     If IsNumeric(Value) Then
-                        Me.Value = CInt(Value)
+                        Me.Value = CInt(Math.Max(Integer.MinValue, Math.Min(Integer.MaxValue, CDbl(Value))))
                     Else
                         ' Empty or non-numeric values show as 0 instead of failing.
                         Me.Value = 0
@@ -197,6 +198,7 @@ Namespace Component
         Private Sub ShowMenu(ByVal sender As Object, ByVal e As MouseEventArgs)
 
             ' The menu is rebuilt on every mouse down, for any button, and shown at the pointer.
+            If Not ContextMenu1 Is Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New ContextMenu()
             Me.mnuSep = New MenuItem()
             Me.mnuAbout = New MenuItem()
@@ -340,6 +342,11 @@ Namespace Component
 #End Region
 
         Private Sub Notifier_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Disposed
+            Gauges.Remove(Me)
+            If Not ListManager Is Nothing Then
+                RemoveHandler ListManager.PositionChanged, AddressOf RecordChanged
+                RemoveHandler ListManager.ListChanged, AddressOf ListChanged
+            End If
             Try
                 ' Unhooks this gauge's plugin instance. Errors are ignored, e.g. when linking
                 ' never happened and eventInfo is Nothing.
