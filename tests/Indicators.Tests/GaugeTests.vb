@@ -40,6 +40,12 @@ Public Class GaugeTests
         Assert.Equal(42, CInt(Gauge.Value))
         state.CurrentContact = contacts(2)
         Assert.Equal(0, CInt(Gauge.Value))
+        ' A number beyond the Integer range holds the needle at the dial's end.
+        Age.SetValue(contacts(2), 3000000000D)
+        state.CurrentContact = contacts(1)
+        state.CurrentContact = contacts(2)
+        Assert.Equal(100, CInt(Gauge.Value))
+        Age.SetValue(contacts(2), Nothing)
     End Sub
 
     <Fact>
