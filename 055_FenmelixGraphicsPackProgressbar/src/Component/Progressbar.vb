@@ -395,11 +395,15 @@ Namespace Component
     End Property
 
     ''' <summary>
-    ''' Takes the bar out of the list; the last bar to go removes the monitor hook, which the next
-    ''' bar connected makes again. Any failure is ignored.
+    ''' Takes the bar out of the list and off its record list; the last bar to go removes the
+    ''' monitor hook, which the next bar connected makes again. Any failure is ignored.
     ''' </summary>
     Private Sub Notifier_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         ProgressBars.Remove(Me)
+        If Not ListManager Is Nothing Then
+            RemoveHandler ListManager.PositionChanged, AddressOf RecordChanged
+            RemoveHandler ListManager.ListChanged, AddressOf ListChanged
+        End If
         If ProgressBars.Count > 0 OrElse d Is Nothing Then Exit Sub
         ' delete changemonitor hook
         Try
