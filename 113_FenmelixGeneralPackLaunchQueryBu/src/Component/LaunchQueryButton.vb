@@ -71,26 +71,26 @@ Public Class LaunchQueryButton
                 End If
                 ' The file is only read. The criteria array is complete before the stream is
                 ' closed.
-                Dim stream As FileStream = New FileStream(QueryFile, FileMode.Open, FileAccess.Read)
                 Dim queryCriteria() As Criteria
-                queryCriteria = ActApplication.Instance.ACTFramework.Lookups.LoadLookupCriteria(stream)
-                stream.Close()
+                Using stream As FileStream = New FileStream(QueryFile, FileMode.Open, FileAccess.Read)
+                    queryCriteria = ActApplication.Instance.ACTFramework.Lookups.LoadLookupCriteria(stream)
+                End Using
 
                 ' Criteria are loaded before asking, so the user is only asked about a file that
                 ' already loaded.
-                Dim dialog As New QueryTypeDialog(ActApplication.Instance)
                 Dim [type] As TypeOfLookupEnum
-
-                ' Without the dialog, [type] keeps its default, the zero value of
-                ' TypeOfLookupEnum. Cancelling the dialog ends the click.
-                If _ShowSelectLookup Then
-                    If dialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                        [type] = dialog.LookupType
-                    Else
-                        ' user cancelled from output type dialog, let's not replace
-                        Exit Sub
+                Using dialog As New QueryTypeDialog(ActApplication.Instance)
+                    ' Without the dialog, [type] keeps its default, the zero value of
+                    ' TypeOfLookupEnum. Cancelling the dialog ends the click.
+                    If _ShowSelectLookup Then
+                        If dialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                            [type] = dialog.LookupType
+                        Else
+                            ' user cancelled from output type dialog, let's not replace
+                            Exit Sub
+                        End If
                     End If
-                End If
+                End Using
 
                 ' The record type comes from the view that is current at click time, not from the
                 ' query file's extension. Views other than these four get no lookup.
