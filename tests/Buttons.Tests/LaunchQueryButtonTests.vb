@@ -64,7 +64,7 @@ Public Class LaunchQueryButtonTests
     End Sub
 
     <Fact>
-    Public Sub AMissingFileOrTheTrialsEndRunsNoLookup()
+    Public Sub AMissingOrUnreadableFileOrTheTrialsEndRunsNoLookup()
         Assert.Equal("MessageBoxForm|Unable to locate the query file to run.|Chris Huffman,Allison Mikola,Brian Dunn", Run(Mark() & ".QRY"))
         Try
             TrialUsed(22)
@@ -72,6 +72,12 @@ Public Class LaunchQueryButtonTests
         Finally
             TrialUsed(Nothing)
         End Try
+        ' A file that is no saved lookup runs none, and is left free to be written right.
+        Dim broken = Mark() & ".QRY"
+        IO.File.WriteAllText(broken, "not a saved lookup")
+        Assert.Equal("|Chris Huffman,Allison Mikola,Brian Dunn", Run(broken))
+        IO.File.WriteAllText(broken, IO.File.ReadAllText(Query("TBL_CONTACT.JOBTITLE", "contains", "an")))
+        Assert.Equal("|Allison Mikola", Run(broken))
     End Sub
 
     <Fact>
