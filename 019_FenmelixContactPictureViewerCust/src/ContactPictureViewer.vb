@@ -298,6 +298,9 @@ Partial Public Class ContactPictureViewer
             Me.Controls.Remove(lblScroller)
             Me.Controls.Remove(txtTitle)
             Me.Controls.Remove(lblMissing)
+            For Each old As Control In New Control() {img, btnFirst, btnBackward, btnForward, btnLast, lblScroller, txtTitle, lblMissing}
+                If Not old Is Nothing Then old.Dispose()
+            Next
         Catch ex
             ' Something went wrong! Did not expect to find a control named "img"
             ' in this container!
@@ -502,6 +505,9 @@ Partial Public Class ContactPictureViewer
             Me.Controls.Remove(lblScroller)
             Me.Controls.Remove(txtTitle)
             Me.Controls.Remove(lblMissing)
+            For Each old As Control In New Control() {img, lblScroller, txtTitle, lblMissing}
+                If Not old Is Nothing Then old.Dispose()
+            Next
         Catch ex As Exception
             'Ignore this error
         End Try
@@ -759,6 +765,7 @@ Partial Public Class ContactPictureViewer
             Dim ScreenX, ScreenY As Integer
 
             If ImageClick = ImageClickBehavior.InternalViewer Then
+                If c.Rotation <> RotateFlipType.RotateNoneFlipNone Then oImage.RotateFlip(c.Rotation)
                 If oImage.Width > SystemInformation.PrimaryMonitorSize.Width Then ScreenX = SystemInformation.PrimaryMonitorSize.Width
                 If oImage.Height > SystemInformation.PrimaryMonitorSize.Height Then ScreenY = SystemInformation.PrimaryMonitorSize.Height
                 Dim screen As New Size(ScreenX, ScreenY)

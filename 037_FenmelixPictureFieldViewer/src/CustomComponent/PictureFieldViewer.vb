@@ -1085,27 +1085,27 @@ Namespace CustomComponent
             ' The internal viewer is capped at the primary monitor size. For example, a 3000×2000
             ' image on a 1920×1080 screen opens at 1920×1080.
             If ImageClick = ImgCtrl.ImageClickBehavior.InternalViewer Then
-                If curImg.Image.Width > SystemInformation.PrimaryMonitorSize.Width Then
+                If currentImage.Width > SystemInformation.PrimaryMonitorSize.Width Then
                     bWidth = SystemInformation.PrimaryMonitorSize.Width
                 Else
-                    bWidth = curImg.Image.Width
+                    bWidth = currentImage.Width
                 End If
 
-                If curImg.Image.Height > SystemInformation.PrimaryMonitorSize.Height Then
+                If currentImage.Height > SystemInformation.PrimaryMonitorSize.Height Then
                     bHeight = SystemInformation.PrimaryMonitorSize.Height
                 Else
-                    bHeight = curImg.Image.Height
+                    bHeight = currentImage.Height
                 End If
 
                 Dim sTemp As New Size(bWidth, bHeight)
                 Dim sImgTitle As String = curImg.Title
-                Dim f As New frmView(curImg.Image, sImgTitle, sTemp, GetControlIndex)
+                Dim f As New frmView(currentImage, sImgTitle, sTemp, GetControlIndex)
                 f.ShowDialog()
             Else
                 Try
                     ' Every click overwrites the same Temp.bmp in the application folder and opens
                     ' it with the program associated with .bmp.
-                    curImg.Image.Save(cAppPath & "\Temp.bmp")
+                    currentImage.Save(cAppPath & "\Temp.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
                     Process.Start(cAppPath & "\Temp.bmp")
                 Catch ex As Exception
                     MessageBox.Show("There does not seem to be any program associated with .bmp extensions.", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -1041,6 +1041,7 @@ Namespace CustomComponent
         If F.Exists Then
             Dim ImgTest As System.Drawing.Image = Image.FromFile(F.FullName)
             If ImageClick = ImgCtrl.ImageClickBehavior.InternalViewer Then
+                If curImage.Rotation <> System.Drawing.RotateFlipType.RotateNoneFlipNone Then ImgTest.RotateFlip(curImage.Rotation)
                 Dim vImgHeight As Integer
                 Dim vImgWidth As Integer
                 ' The viewer size is the image size capped to the primary monitor in each

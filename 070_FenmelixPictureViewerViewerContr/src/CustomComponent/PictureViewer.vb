@@ -296,6 +296,9 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
             Me.Controls.Remove(Me.lblScroller)
             Me.Controls.Remove(Me.txtTitle)
             Me.Controls.Remove(Me.lblMissing)
+            For Each old As Control In New Control() {Me.img, Me.btnFirst, Me.btnBackward, Me.btnForward, Me.btnLast, Me.lblScroller, Me.txtTitle, Me.lblMissing}
+                If Not old Is Nothing Then old.Dispose()
+            Next
         Catch ex As Exception
         End Try
     End Sub
@@ -497,6 +500,9 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
             Me.Controls.Remove(Me.lblScroller)
             Me.Controls.Remove(Me.txtTitle)
             Me.Controls.Remove(Me.lblMissing)
+            For Each old As Control In New Control() {Me.img, Me.lblScroller, Me.txtTitle, Me.lblMissing}
+                If Not old Is Nothing Then old.Dispose()
+            Next
         Catch ex As Exception
         End Try
 
@@ -525,6 +531,7 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
                                 Fenmelix.ACTExpo.Windows.Windows.GetImageFromURL(vImages(Index).FullPath)
 
                         If tmpImage Is Nothing = False Then
+                            m_Shown = tmpImage
                             If vImages(Index).Rotation <> 0 Then
                                 tmpImage.RotateFlip(vImages(Index).Rotation)
                             End If

@@ -427,6 +427,9 @@ Namespace CustomComponent
                 Me.Controls.Remove(lblScroller)
                 Me.Controls.Remove(txtTitle)
                 Me.Controls.Remove(lblMissing)
+                For Each old As Control In New Control() {btnFirst, btnBackward, btnForward, btnLast}
+                    If Not old Is Nothing Then old.Dispose()
+                Next
             Catch ex As Exception
 
             End Try
@@ -692,6 +695,11 @@ Namespace CustomComponent
             Catch ex As Exception
             End Try
 
+            ' The replaced controls and the copy they showed are released.
+            For Each old As Control In New Control() {img, lblScroller, txtTitle, lblMissing}
+                If Not old Is Nothing Then old.Dispose()
+            Next
+            If Not currentImage Is Nothing Then currentImage.Dispose()
 
             Try
             img = New ScaleImage
@@ -841,16 +849,16 @@ Namespace CustomComponent
             If ImageClick = ImageClickBehavior.InternalViewer Then
                 ' Width and height stay 0 unless the picture is larger than the primary monitor in
                 ' that direction, in which case they are capped at the monitor size.
-                If curImg.Image.Width > SystemInformation.PrimaryMonitorSize.Width Then iWidth = SystemInformation.PrimaryMonitorSize.Width
-                If curImg.Image.Height > SystemInformation.PrimaryMonitorSize.Height Then iHeight = SystemInformation.PrimaryMonitorSize.Height
+                If currentImage.Width > SystemInformation.PrimaryMonitorSize.Width Then iWidth = SystemInformation.PrimaryMonitorSize.Width
+                If currentImage.Height > SystemInformation.PrimaryMonitorSize.Height Then iHeight = SystemInformation.PrimaryMonitorSize.Height
 
-                Dim frmView As New frmView(curImg.Image, curImg.Title, New Drawing.Size(iWidth, iHeight), GetControlIndex)
+                Dim frmView As New frmView(currentImage, curImg.Title, New Drawing.Size(iWidth, iHeight), GetControlIndex)
                 frmView.ShowDialog()
             Else
                 Try
                     ' Temp.bmp in the program folder is overwritten on each click; any failure, in
                     ' saving or in starting the program, shows the association message.
-                    curImg.Image.Save(cAppPath & "\Temp.bmp")
+                    currentImage.Save(cAppPath & "\Temp.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
                     Process.Start(cAppPath & "\Temp.bmp")
                 Catch ex As Exception
                     MessageBox.Show("There does not seem to be any program associated with .bmp extensions.", cAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
