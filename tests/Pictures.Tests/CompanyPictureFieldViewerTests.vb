@@ -48,8 +48,11 @@ Public Class CompanyPictureFieldViewerTests
         Assert.Equal("1 of 2", Launched.lblScroller.Text)
         Assert.Equal("Logo", Launched.txtTitle.Text)
         Assert.Equal(New Size(4, 2), CType(Launched.img.a, Image).Size)
+        Dim first As Control = Launched.img
         Click(Launched.btnForward)
         Assert.Equal("2 of 2", Launched.lblScroller.Text)
+        ' The picture shown before is released, not left to hold its window.
+        Assert.True(first.IsDisposed)
         Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
     End Sub
 
@@ -85,6 +88,10 @@ Public Class CompanyPictureFieldViewerTests
                        End Sub, Sub() Click(Launched.img))
         Assert.Equal("Our logo", title)
         Assert.Equal(New Size(4, 2), shown.Size)
+        ' A rotated picture opens as it is shown.
+        Menu(Launched, "mnu90R").PerformClick()
+        Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a, Sub() Click(Launched.img))
+        Assert.Equal(New Size(2, 4), shown.Size)
     End Sub
 
     <Fact>

@@ -38,8 +38,11 @@ Public Class ContactPictureViewerTests
     Public Sub ShowsTheAlbumWithItsCounterAndMovesThroughIt()
         Assert.Equal("1 of 2", Launched.lblScroller.Text)
         Assert.Equal("Front", Launched.txtTitle.Text)
+        Dim first As Control = Launched.img
         Click(Launched.btnForward)
         Assert.Equal("2 of 2", Launched.lblScroller.Text)
+        ' The picture shown before is released, not left to hold its window.
+        Assert.True(first.IsDisposed)
         Assert.Equal(New Size(3, 3), CType(Launched.img.a, Image).Size)
     End Sub
 
@@ -74,6 +77,11 @@ Public Class ContactPictureViewerTests
         Dim title As String = Nothing
         Run("frmView", Sub(f) title = f.Text, Sub() Click(Launched.img))
         Assert.Equal("Front", title)
+        ' A rotated picture opens as it is shown.
+        Dim shown As Size
+        Menu(Launched, "mnu90R").PerformClick()
+        Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a.Size, Sub() Click(Launched.img))
+        Assert.Equal(New Size(2, 4), shown)
     End Sub
 
     <Fact>

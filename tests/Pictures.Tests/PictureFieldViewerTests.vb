@@ -81,6 +81,10 @@ Public Class PictureFieldViewerTests
         Dim shown As Image = Nothing
         Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a, Sub() Click(Launched.img))
         Assert.Equal(New Size(4, 2), shown.Size)
+        ' A rotated picture opens as it is shown.
+        Menu(Launched, "mnu90R").PerformClick()
+        Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a, Sub() Click(Launched.img))
+        Assert.Equal(New Size(2, 4), shown.Size)
     End Sub
 
     <Fact>

@@ -114,6 +114,11 @@ Public Class PictureViewerTests
         Dim title As String = Nothing
         Run("frmView", Sub(f) title = f.Text, Sub() Click(Launched.img))
         Assert.Contains("Front", title)
+        ' A rotated picture opens as it is shown.
+        Dim shown As Size
+        Menu(Launched, "mnu90R").PerformClick()
+        Run("frmView", Sub(f) shown = CObj(f.Controls.Find("ScaleImage1", True)(0)).a.Size, Sub() Click(Launched.img))
+        Assert.Equal(New Size(2, 4), shown)
     End Sub
 
     <Fact>

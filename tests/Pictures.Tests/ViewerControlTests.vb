@@ -47,8 +47,11 @@ Public Class ViewerControlTests
         Assert.Equal("1 of 2", Launched.lblScroller.Text)
         Assert.Equal("Front", Launched.txtTitle.Text)
         Assert.Equal(New Size(4, 2), CType(Launched.img.a, Image).Size)
+        Dim first As Control = Launched.img
         Click(Launched.btnLast)
         Assert.Equal("2 of 2", Launched.lblScroller.Text)
+        ' The picture shown before is released, not left to hold its window.
+        Assert.True(first.IsDisposed)
         Assert.False(Launched.btnForward.Enabled)
         Click(Launched.btnFirst)
         Assert.Equal("Front", Launched.txtTitle.Text)
