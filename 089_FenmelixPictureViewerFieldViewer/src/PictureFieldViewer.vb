@@ -137,8 +137,9 @@ Imports Act.Framework.MutableEntities
                         Params = Param2.Split("|")
 
                         For intCounter = 0 To Params.GetUpperBound(0)
-                            ' Each entry is expected to split into three parts, indexed by the
-                            ' Param enum.
+                            ' Each entry splits into three parts, indexed by the Param enum. One
+                            ' that doesn't (a title stored with "|" or a tab) is dropped like an
+                            ' unknown field's.
                             Param1 = Params(intCounter).Split("" & vbTab & "")
 
                             Dim strFieldName As String
@@ -148,7 +149,7 @@ Imports Act.Framework.MutableEntities
                             ' vImages holds only fields that currently have a picture. An entry
                             ' for an empty or unknown field is therefore dropped when the field is
                             ' rewritten below.
-                            If intIndex > -1 Then
+                            If intIndex > -1 AndAlso Param1.GetUpperBound(0) = Param.Rotation Then
                                 vImages(intIndex).Title = Param1(Param.Title)
                                 vImages(intIndex).Rotation = CType(Param1(Param.Rotation), System.Drawing.RotateFlipType)
                                 ' The entries' order is the pictures' order (Sort): each takes the next place.
@@ -276,6 +277,7 @@ Imports Act.Framework.MutableEntities
                     End If
                 End If
             Catch ex As Exception
+                MessageBox.Show(ex.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
         End If
 
@@ -328,11 +330,15 @@ Imports Act.Framework.MutableEntities
             Me.Controls.Remove(Me.lblScroller)
             Me.Controls.Remove(Me.txtTitle)
             Me.Controls.Remove(Me.lblMissing)
+            If Me.btnFirst IsNot Nothing Then
+                Me.btnFirst.Dispose() : Me.btnBackward.Dispose() : Me.btnForward.Dispose() : Me.btnLast.Dispose()
+            End If
         Catch ex As Exception
         End Try
     End Sub
     Private Sub Refresh_ContextMenu()
 
+        If ContextMenu1 IsNot Nothing Then ContextMenu1.Dispose()
         ContextMenu1 = New System.Windows.Forms.ContextMenu()
         mnuSep = New System.Windows.Forms.MenuItem()
         mnuSep1 = New System.Windows.Forms.MenuItem()
@@ -606,6 +612,12 @@ Imports Act.Framework.MutableEntities
             Me.Controls.Remove(Me.lblScroller)
             Me.Controls.Remove(Me.txtTitle)
             Me.Controls.Remove(Me.lblMissing)
+            If Me.img IsNot Nothing Then
+                If Me.img.Image IsNot Nothing Then Me.img.Image.Dispose()
+                Me.img.Dispose()
+            End If
+            If Me.lblScroller IsNot Nothing Then Me.lblScroller.Dispose()
+            If Me.txtTitle IsNot Nothing Then Me.txtTitle.Dispose()
 
         Catch ex As Exception
         End Try
@@ -813,6 +825,7 @@ Imports Act.Framework.MutableEntities
             Dim Viewer As New frmView(curImg.Image, strtitle, SizeViewer, GetControlIndex())
 
             Viewer.ShowDialog()
+            Viewer.Dispose()
         Else
 
             Try
