@@ -100,6 +100,21 @@ Public Class FieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub AnEntryOfATitleStoredWithATabIsDroppedFromTheField()
+        ' As the earlier release stored the typed title "Front<Tab>Left" (the contact's other viewer
+        ' of the field may tell of it: its box is closed).
+        ModalWindows.Answer(Sub() Show("^^TBL_CONTACT.PHOTO" & vbTab & "Front" & vbTab & "Left" & vbTab & "1"))
+        Assert.Equal("^^TBL_CONTACT.PHOTO" & vbTab & vbTab & "0|TBL_CONTACT.SIGNATURE" & vbTab & vbTab & "0", Titles)
+        Assert.Equal("1 of 2", Launched.lblScroller.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ATitleTheFieldCannotHoldIsReported()
+        Dim opened = ModalWindows.Answer(Sub() Launched.txtTitle.Text = New String("x"c, 4000))
+        Assert.Equal({"MessageBoxForm|The field Picture Titles holds at most 4000 characters."}, opened)
+    End Sub
+
+    <Fact>
     Public Sub OnceThePacksTrialIsOverPicturesAreWithheld()
         Dim layout = Fixture.App.DetailViews("Contact").ListComponent
         Try
