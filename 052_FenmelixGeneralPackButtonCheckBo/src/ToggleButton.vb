@@ -52,7 +52,28 @@ Public Class ToggleButton
         ' The sender passed on is rbOn, not this control. Only rbOn is handled, because both radio
         ' buttons sit in the same panel and are mutually exclusive. Any change of selection
         ' therefore flips rbOn, so one handler reports both directions.
+        ApplyColors()
         RaiseEvent CheckedChanged(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Gives each button the back and fore colours of its state: the On ones while it is checked.
+    ''' </summary>
+    Private Sub ApplyColors()
+        If rbOn.Checked Then
+            rbOn.BackColor = m_B1BackColorOn
+            rbOn.ForeColor = m_B1ForeColorOn
+        Else
+            rbOn.BackColor = m_B1BackColorOff
+            rbOn.ForeColor = m_B1ForeColorOff
+        End If
+        If rbOff.Checked Then
+            rbOff.BackColor = m_B2BackColorOn
+            rbOff.ForeColor = m_B2ForeColorOn
+        Else
+            rbOff.BackColor = m_B2BackColorOff
+            rbOff.ForeColor = m_B2ForeColorOff
+        End If
     End Sub
 
     ''' <summary>
@@ -158,9 +179,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B1BackColorOn = Value
-            ' This colour is given to rbOn whether or not it is checked. Changing the selection
-            ' does not change it.
-            rbOn.BackColor = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -181,6 +200,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B1BackColorOff = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -199,6 +219,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B2BackColorOn = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -219,9 +240,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B2BackColorOff = Value
-            ' This colour is given to rbOff whether or not it is checked. It is the colour rbOff
-            ' starts with in the designer.
-            rbOff.BackColor = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -314,8 +333,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B1ForeColorOn = Value
-            ' This fore colour is given to rbOn directly, whatever its checked state.
-            rbOn.ForeColor = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -337,6 +355,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B1ForeColorOff = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -358,6 +377,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B2ForeColorOn = Value
+            ApplyColors()
         End Set
     End Property
 
@@ -379,8 +399,7 @@ Public Class ToggleButton
         End Get
         Set(ByVal Value As System.Drawing.Color)
             m_B2ForeColorOff = Value
-            ' This fore colour is given to rbOff directly, whatever its checked state.
-            rbOff.ForeColor = Value
+            ApplyColors()
         End Set
     End Property
 
