@@ -184,7 +184,7 @@ Public Class ContactPictureFieldViewer
                                     FieldParams = FieldValues(idx).Split(CType(vbTab, Char))
                                     FieldName = FieldParams(0)
                                     imageIndex = GetImageIndexByFieldName(FieldName)
-                                    If imageIndex > -1 Then
+                                    If imageIndex > -1 AndAlso FieldParams.GetUpperBound(0) = 2 Then
                                         vImages(imageIndex).Title = FieldParams(1)
                                         ' The rotation is stored as the numeric RotateFlipType
                                         ' value, so it must parse as an integer here.
@@ -193,9 +193,10 @@ Public Class ContactPictureFieldViewer
                                         Dim moved As clsImage = vImages(imageIndex)
                                         vImages(imageIndex) = vImages(placed) : vImages(placed) = moved : placed += 1
                                     Else
-                                        ' An entry whose field has no picture on this contact
-                                        ' is stale. UpdateField rebuilds the value from
-                                        ' vImages only, which drops such entries.
+                                        ' An entry whose field has no picture on this contact,
+                                        ' or not of three parts (a title stored with a tab), is
+                                        ' stale. UpdateField rebuilds the value from vImages
+                                        ' only, which drops such entries.
                                         bUpdate = True
                                     End If
                                 Next
@@ -348,7 +349,7 @@ Public Class ContactPictureFieldViewer
     ''' Rebuilds the whole parameter string from vImages in its current order, so a sort is
     ''' saved just by calling this. Concatenating the Rotation enum writes its number, which
     ''' matches the CInt parse in ContactChanged. When there are no images it writes "". Errors
-    ''' from SetValue are swallowed.
+    ''' from SetValue are shown in a message box.
     ''' </summary>
     Private Sub UpdateField()
         Dim idx As Integer
@@ -377,7 +378,8 @@ Public Class ContactPictureFieldViewer
                 Else
                     Field.SetValue(thisContact, "^^" & fieldValue)
                 End If
-            Catch
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, cAppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
         End If
     End Sub
@@ -434,6 +436,7 @@ Public Class ContactPictureFieldViewer
     Private Sub Refresh_ContextMenu()
         ' New menu items are created on each call, and handlers are attached only to the new
         ' items.
+        If Not Me.ContextMenu1 Is Nothing Then Me.ContextMenu1.Dispose()
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu()
         Me.mnuSep = New System.Windows.Forms.MenuItem()
         Me.mnuSep1 = New System.Windows.Forms.MenuItem()
@@ -848,6 +851,7 @@ Public Class ContactPictureFieldViewer
             imgTopic = curImg.Title
             Dim FormImage As New frmView(currentImage, imgTopic, img_size, GetControlIndex)
             FormImage.ShowDialog()
+            FormImage.Dispose()
         Else
             Try
                 ' Temp.bmp in cAppPath is overwritten on every click. Any failure is reported

@@ -484,6 +484,7 @@ Namespace CustomComponent
                         End If
                     End If
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message, cAppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Try
             End If
 
@@ -570,6 +571,7 @@ Namespace CustomComponent
 
             ' All items are new objects on each call, so the handlers below attach only to these
             ' new items.
+            If Not Me.ContextMenu1 Is Nothing Then Me.ContextMenu1.Dispose()
             Me.ContextMenu1 = New System.Windows.Forms.ContextMenu()
             Me.mnuSep = New System.Windows.Forms.MenuItem
             Me.mnuSep1 = New System.Windows.Forms.MenuItem
@@ -1101,6 +1103,7 @@ Namespace CustomComponent
                 Dim sImgTitle As String = curImg.Title
                 Dim f As New frmView(currentImage, sImgTitle, sTemp, GetControlIndex)
                 f.ShowDialog()
+                f.Dispose()
             Else
                 Try
                     ' Every click overwrites the same Temp.bmp in the application folder and opens

@@ -178,13 +178,14 @@ Namespace CustomComponent
                                         Params = Params2(i).Split(New [Char]() {ChrW(9)})
                                         ScannedField = CStr(Params(0))
                                         ImageIndex = GetImageIndexByFieldName(ScannedField)
-                                        If ImageIndex > -1 Then
+                                        If ImageIndex > -1 AndAlso Params.GetUpperBound(0) = 2 Then
                                             vImages(ImageIndex).Title = Params(1)
                                             vImages(ImageIndex).Rotation = CType(CInt(Params(2)), RotateFlipType)
                                         Else
                                             ' The entry names a field that no longer holds a
-                                            ' picture, so the value is rewritten from the current
-                                            ' images and stale entries drop out.
+                                            ' picture, or doesn't split into three parts (a title
+                                            ' stored with "|" or a tab), so the value is rewritten
+                                            ' from the current images and stale entries drop out.
                                             bDirty = True
                                         End If
                                     Next i
@@ -369,7 +370,8 @@ Namespace CustomComponent
 
                         Field.SetValue(Company, "^^" & sTemp)
                     End If
-                Catch
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message, cAppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End Try
             End If
         End Sub
@@ -441,6 +443,7 @@ Namespace CustomComponent
 #Region "menus"
 
         Private Sub Refresh_ContextMenu()
+            If Not ContextMenu1 Is Nothing Then ContextMenu1.Dispose()
             ContextMenu1 = New ContextMenu
             Me.mnuSep = New System.Windows.Forms.MenuItem
             Me.mnuSep1 = New System.Windows.Forms.MenuItem
@@ -854,6 +857,7 @@ Namespace CustomComponent
 
                 Dim frmView As New frmView(currentImage, curImg.Title, New Drawing.Size(iWidth, iHeight), GetControlIndex)
                 frmView.ShowDialog()
+                frmView.Dispose()
             Else
                 Try
                     ' Temp.bmp in the program folder is overwritten on each click; any failure, in
