@@ -155,6 +155,15 @@ Public Class CompanyPictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub AnEntryOfATitleStoredWithATabIsDroppedFromTheField()
+        ' As the earlier release stored the typed title "Front<Tab>Left".
+        Dim opened = ModalWindows.Answer(Sub() Show("^^TBL_COMPANY.LOGO" & vbTab & "Front" & vbTab & "Left" & vbTab & "1"))
+        Assert.Empty(opened)
+        Assert.Equal("^^TBL_COMPANY.LOGO" & vbTab & vbTab & "0|TBL_COMPANY.BUILDING" & vbTab & vbTab & "0", Titles)
+        Assert.Equal("1 of 2", Launched.lblScroller.Text)
+    End Sub
+
+    <Fact>
     Public Sub OnceTheTrialIsOverPicturesAreWithheld()
         WithTrialOver("PVP", Sub()
                                  Dim placed As Object = PlaceLike(Launched, Fixture.App.DetailViews("Company"), "CompanyFieldDescriptor", "Field0", "Field1")

@@ -115,6 +115,15 @@ Public Class ContactPictureFieldViewerTests
     End Sub
 
     <Fact>
+    Public Sub AnEntryOfATitleStoredWithATabIsDroppedFromTheField()
+        ' As the earlier release stored the typed title "Front<Tab>Left" (the contact's other viewers
+        ' of the field rewrite it too).
+        ModalWindows.Answer(Sub() Show("^^TBL_CONTACT.PHOTO" & vbTab & "Front" & vbTab & "Left" & vbTab & "1"))
+        Assert.Equal("1 of 2", Launched.lblScroller.Text)
+        Assert.Equal("Photo", Launched.txtTitle.Text)
+    End Sub
+
+    <Fact>
     Public Sub OnceTheTrialIsOverPicturesAreWithheld()
         WithTrialOver("PVP", Sub()
                                  Dim placed As Object = PlaceLike(Launched, Fixture.App.DetailViews("Contact"), "ContactFieldDescriptor", "Field0", "Field1")
