@@ -13,7 +13,12 @@ Public Class TableManager
         Dim regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Fenmelix\Opportunity Stage Tracking Table Manager")
 
         'Check if the app location has been specifically set
-        Dim appLocation As String = CStr(regKey.GetValue("AppLocation"))
+        Dim appLocation As String
+        Try
+            appLocation = CStr(regKey.GetValue("AppLocation"))
+        Finally
+            regKey.Close()
+        End Try
         If appLocation <> String.Empty Then
             Dim appLocationFI As New IO.FileInfo(appLocation)
             If appLocationFI.Exists Then
