@@ -77,17 +77,18 @@ Public Class frmAlertManagement
             Dim SA As StageAlerts = CType(items(0).Tag, StageAlerts)
             ' The dialog starts from the first item's alerts, and its result is applied to every
             ' item passed in.
-            Dim frm As New frmAlert(SA)
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                For Each item As ListViewItem In items
+            Using frm As New frmAlert(SA)
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    For Each item As ListViewItem In items
 
-                    CType(item.Tag, StageAlerts).AddAlerts(frm.ReturnedValue.Alerts)
-                    ' ColumnEnum values match the sub-item order: Process 0, Stage 1, Medium 2,
-                    ' High 3.
-                    item.SubItems(ColumnEnum.Medium).Text = frm.ReturnedValue.GetAlert(Alert.AlertLevelEnum.Medium).DaysPassed
-                    item.SubItems(ColumnEnum.High).Text = frm.ReturnedValue.GetAlert(Alert.AlertLevelEnum.High).DaysPassed
-                Next
-            End If
+                        CType(item.Tag, StageAlerts).AddAlerts(frm.ReturnedValue.Alerts)
+                        ' ColumnEnum values match the sub-item order: Process 0, Stage 1, Medium 2,
+                        ' High 3.
+                        item.SubItems(ColumnEnum.Medium).Text = frm.ReturnedValue.GetAlert(Alert.AlertLevelEnum.Medium).DaysPassed
+                        item.SubItems(ColumnEnum.High).Text = frm.ReturnedValue.GetAlert(Alert.AlertLevelEnum.High).DaysPassed
+                    Next
+                End If
+            End Using
         End If
 
     End Sub
@@ -116,6 +117,7 @@ Public Class frmAlertManagement
             Exit Sub
         End If
         For Each item As ListViewItem In ListView1.SelectedItems
+            item.Tag = New StageAlerts(CType(item.Tag, StageAlerts).Stage)
             item.SubItems(ColumnEnum.Medium).Text = 0
             item.SubItems(ColumnEnum.High).Text = 0
         Next
