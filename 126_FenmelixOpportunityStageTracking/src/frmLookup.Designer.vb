@@ -151,7 +151,7 @@ Partial Class frmLookup
         Me.lstLevels.Items.AddRange(New Object() {"Not Set", "OK (Green)", "Medium (Yellow)", "High (Red)"})
         Me.lstLevels.Location = New System.Drawing.Point(55, 79)
         Me.lstLevels.Name = "lstLevels"
-        Me.lstLevels.SelectionMode = System.Windows.Forms.SelectionMode.None
+        Me.lstLevels.SelectionMode = System.Windows.Forms.SelectionMode.One
         Me.lstLevels.Size = New System.Drawing.Size(127, 64)
         Me.lstLevels.TabIndex = 9
         '
