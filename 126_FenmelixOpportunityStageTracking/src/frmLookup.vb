@@ -193,7 +193,7 @@ Public Class frmLookup
         Next
     End Sub
     ''' <summary>
-    ''' Only the contiguous pairs reach here. Medium + High (above) gives "over Medium days",
+    ''' Only the contiguous pairs reach here. Medium + High (above) gives "at least Medium days",
     ''' falling back to High. OK + Medium gives "under High days" as a negative number. With Medium
     ''' = 10 and High = 20, above gives "10" and the lower pair gives "-20".
     ''' </summary>
@@ -226,7 +226,7 @@ Public Class frmLookup
     End Sub
     ''' <summary>
     ''' Turns one alert level into a range string for EvaluateAgainstLimit. With Medium = 10 and
-    ''' High = 20, OK gives "-10" (under 10 days), Medium gives "10,20" and High gives "20" (over 20
+    ''' High = 20, OK gives "-10" (under 10 days), Medium gives "10,20" and High gives "20" (20 or more
     ''' days). Returning Nothing makes the caller skip the stage.
     ''' </summary>
     Private Function GetLimit_1AlertStatus(alert As StageAlerts, alertStatus As StageAlertManager.OppAlertStatusEnum) As String
@@ -257,7 +257,7 @@ Public Class frmLookup
     End Function
 
     ''' <summary>
-    ''' Each dictionary value encodes a day range for one stage. A positive "n" means more than n
+    ''' Each dictionary value encodes a day range for one stage. A positive "n" means at least n
     ''' days, a negative "-n" means fewer than n days, and "a,b" means at least a but fewer than b
     ''' days. Stages missing from the dictionary never match.
     ''' </summary>
@@ -286,7 +286,7 @@ Public Class frmLookup
                             Return True
                         End If
                     Else
-                        If intDays > kvp.Value Then
+                        If intDays >= kvp.Value Then
                             Return True
                         End If
                     End If
