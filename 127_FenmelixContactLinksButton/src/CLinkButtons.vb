@@ -23,12 +23,15 @@ Public Class CLinkButtons
 
     ''' <summary>
     ''' Clears every child control and creates fresh buttons, so anything set directly on the
-    ''' old ones is lost; a new Go button starts enabled until ContactChanged runs again. Only
-    ''' caption, flat style and back colour are applied here.
+    ''' old ones is lost; a new Go button starts enabled until ContactChanged runs again.
+    ''' Caption, flat style, back and fore colour and font are applied here.
     ''' </summary>
     Private Sub CreateButtons()
         'nuke them...
         Me.Controls.Clear()
+        If Me.btnDummyGo IsNot Nothing Then Me.btnDummyGo.Dispose()
+        If Me.btnDummyBack IsNot Nothing Then Me.btnDummyBack.Dispose()
+        If Me.btnDummyBrowse IsNot Nothing Then Me.btnDummyBrowse.Dispose()
         'and recreate them
         Me.btnDummyGo = New System.Windows.Forms.Button
         Me.btnDummyBack = New System.Windows.Forms.Button
@@ -48,6 +51,8 @@ Public Class CLinkButtons
         Me.btnDummyGo.Text = m_GoButtonText
         Me.btnDummyGo.FlatStyle = m_GoFlatStyle
         Me.btnDummyGo.BackColor = m_GoBackColor
+        Me.btnDummyGo.ForeColor = m_GoForeColor
+        Me.btnDummyGo.Font = m_GoFont
 
         '
         'btnDummyBack
@@ -62,6 +67,8 @@ Public Class CLinkButtons
         Me.btnDummyBack.Text = m_BackButtonText
         Me.btnDummyBack.FlatStyle = m_BackFlatStyle
         Me.btnDummyBack.BackColor = m_BackBackColor
+        Me.btnDummyBack.ForeColor = m_BackForeColor
+        Me.btnDummyBack.Font = m_BackFont
         '
         'btnDummyBrowse
         '
@@ -73,6 +80,8 @@ Public Class CLinkButtons
         Me.btnDummyBrowse.Text = m_BrowseButtonText
         Me.btnDummyBrowse.FlatStyle = m_BrowseFlatStyle
         Me.btnDummyBrowse.BackColor = m_BrowseBackColor
+        Me.btnDummyBrowse.ForeColor = m_BrowseForeColor
+        Me.btnDummyBrowse.Font = m_BrowseFont
 
         'and add them to the control
         Me.Controls.Add(Me.btnDummyBrowse)
@@ -163,7 +172,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The behavior when the control key is pressed while clicking the GO button."), _
        Category("Go Button"), _
-       Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+       Editor(GetType(System.Drawing.Design.UITypeEditor), GetType(System.Drawing.Design.UITypeEditor))> _
        Public Property ControlKeyBehavior() As CtrlBehavior
         Get
             Return m_CtrlBehavior
@@ -205,7 +214,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("Determines the display of the control when users move the mouse over the control and click."), _
     Category("Go Button"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor(GetType(System.Drawing.Design.UITypeEditor), GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property GoB_FlatStyle() As System.Windows.Forms.FlatStyle
         Get
             Return m_GoFlatStyle
@@ -226,7 +235,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The background color used to display text and graphics in the control."), _
        Category("Go Button"), _
-       Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+       Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
        Public Property GoB_BackColor() As System.Drawing.Color
         Get
             Return m_GoBackColor
@@ -248,7 +257,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The foreground color used to display text and graphics in the control."), _
     Category("Go Button"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property GoB_ForeColor() As System.Drawing.Color
         Get
             Return m_GoForeColor
@@ -270,7 +279,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The foreground color used to display text and graphics in the control."), _
     Category("Go Button"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property GoB_Font() As System.Drawing.Font
         Get
             Return m_GoFont
@@ -314,7 +323,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("Determines the display of the control when users move the mouse over the control and click."), _
      Category("Browse Button"), _
-     Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+     Editor(GetType(System.Drawing.Design.UITypeEditor), GetType(System.Drawing.Design.UITypeEditor))> _
      Public Property BrowseB_FlatStyle() As System.Windows.Forms.FlatStyle
         Get
             Return m_BrowseFlatStyle
@@ -337,7 +346,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The background color used to display text and graphics in the control."), _
       Category("Browse Button"), _
-      Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+      Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
        Public Property BrowseB_BackColor() As System.Drawing.Color
         Get
             Return m_BrowseBackColor
@@ -358,7 +367,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The foreground color used to display text and graphics in the control."), _
     Category("Browse Button"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property BrowseB_ForeColor() As System.Drawing.Color
         Get
             Return m_BrowseForeColor
@@ -378,7 +387,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The foreground color used to display text and graphics in the control."), _
     Category("Browse Button"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property BrowseB_Font() As System.Drawing.Font
         Get
             Return m_BrowseFont
@@ -416,7 +425,7 @@ Public Class CLinkButtons
 
     <Description("Determines the display of the control when users move the mouse over the control and click."), _
      Category("Back Button"), _
-     Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+     Editor(GetType(System.Drawing.Design.UITypeEditor), GetType(System.Drawing.Design.UITypeEditor))> _
      Public Property BackB_FlatStyle() As System.Windows.Forms.FlatStyle
         Get
             Return m_BackFlatStyle
@@ -435,7 +444,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The background color used to display text and graphics in the control."), _
       Category("Back Button"), _
-      Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+      Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
       Public Property BackB_BackColor() As System.Drawing.Color
         Get
             Return m_BackBackColor
@@ -455,7 +464,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The foreground color used to display text and graphics in the control."), _
     Category("Back Button"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.ColorEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property BackB_ForeColor() As System.Drawing.Color
         Get
             Return m_BackForeColor
@@ -475,7 +484,7 @@ Public Class CLinkButtons
     ''' </summary>
     <Description("The foreground color used to display text and graphics in the control."), _
     Category("Back Button"), _
-    Editor("System.Windows.Forms.Design.FileNameEditor, System.Design", GetType(System.Drawing.Design.UITypeEditor))> _
+    Editor("System.Drawing.Design.FontEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property BackB_Font() As System.Drawing.Font
         Get
             Return m_BackFont
