@@ -96,12 +96,13 @@ Namespace Messaging
         Public Sub New(ByVal File As String)
             Me.New()
 
-            Dim TempFS As FileStream = IO.File.OpenRead(File)
-            ' The bounds run from 0 to Length - 1, so an empty file gives an empty array.
-            Dim LTempvalue(0 To TempFS.Length - 1) As Byte
-            TempFS.Read(LTempvalue, 0, TempFS.Length)
-            TempFS.Close()
-            LValue = LTempvalue
+            Using TempFS As FileStream = IO.File.OpenRead(File)
+                ' The bounds run from 0 to Length - 1, so an empty file gives an empty array.
+                Dim LTempvalue(0 To TempFS.Length - 1) As Byte
+                TempFS.Read(LTempvalue, 0, TempFS.Length)
+                TempFS.Close()
+                LValue = LTempvalue
+            End Using
         End Sub
     End Class
 End Namespace
