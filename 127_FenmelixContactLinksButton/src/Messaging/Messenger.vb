@@ -44,6 +44,7 @@ Namespace Messaging
         Public LPort As Integer = 59169
         Private Listner As New TcpListener(LPort)
         Private Connections(0) As Connection
+        Private ConnectionsLock As New Object
         Private ListeningThread, ReceveingThread As Threading.Timer
         Public Function MakeConnection(ByVal Host As Host) As Boolean
             Dim NewConnection As New Connection, Data As MessageData, I As Short
@@ -52,13 +53,13 @@ Namespace Messaging
             NewConnection.Conector = New TcpClient
             Try
                 NewConnection.Conector.Connect(Host.Address, LPort)
-            Catch ex As SocketException : Exit Function : End Try
+            Catch ex As SocketException : NewConnection.Conector.Close() : Exit Function : End Try
             SendData(NewConnection, 0, False, Nothing, New StringArrayMessage(Crypto.ToXmlString(False)))
             Data = ReceiveMessage(NewConnection)
             If Data.Success Then
                 NewConnection.Crypto = New RSACryptoServiceProvider
                 NewConnection.Crypto.FromXmlString(Data.Message(0))
-                SyncLock Connections
+                SyncLock ConnectionsLock
                     I = UBound(Connections) + 1
                     ReDim Preserve Connections(I)
                     Connections(I) = NewConnection
@@ -66,11 +67,13 @@ Namespace Messaging
                 If ReceveingThread Is Nothing Then ReceveingThread = New Threading.Timer(AddressOf ReceiveMessages, Nothing, 500, 500)
                 RaiseEvent ConnectionMade(False, NewConnection.HostId)
                 MakeConnection = True
+            Else
+                NewConnection.Conector.Close()
             End If
         End Function
         Public Function BreakConnection(ByVal Index As Integer)
-            If Index < 0 Or Index > UBound(Connections) Then Exit Function
-            SyncLock Connections
+            If Index < 1 Or Index > UBound(Connections) Then Exit Function
+            SyncLock ConnectionsLock
                 Do While Not Connections(Index).ReadyToSend : Threading.Thread.Sleep(100) : Loop
                 Connections(Index).Conector.Close()
                 Connections(Index).Conector = Nothing
@@ -102,7 +105,8 @@ Namespace Messaging
         End Function
         Public Function SendRequest(ByVal HostId As String, ByVal Topic As MessageTopic, ByVal Message As ArrayMessage) As Reply
             Dim I As Short = 1, Connection As Connection, Data As MessageData, Count As Short
-            SyncLock Connections
+            SyncLock ConnectionsLock
+                If UBound(Connections) = 0 Then Exit Function
                 Do Until Connections(I).HostId = HostId Or I = UBound(Connections) : I += 1 : Loop
                 If Not Connections(I).HostId = HostId Then Exit Function
                 Connection = Connections(I)
@@ -129,6 +133,7 @@ Namespace Messaging
         End Function
         Public Function SendMessage(ByVal HostId As String, ByVal Topic As MessageTopic, ByVal Message As ArrayMessage) As Boolean
             Dim I As Short = 1, Connection As Connection
+            If UBound(Connections) = 0 Then Exit Function
             Do Until Connections(I).HostId = HostId Or I = UBound(Connections) : I += 1 : Loop
             If Not Connections(I).HostId = HostId Then Exit Function
             Connection = Connections(I)
@@ -136,7 +141,7 @@ Namespace Messaging
             If SendMessage Then Connection.TimeOut = TimeOut
         End Function
         Private Function SendData(ByVal Connection As Connection, ByVal Topic As Short, ByVal IsRequest As Boolean, ByVal Crypto As RSACryptoServiceProvider, ByVal Message As ArrayMessage) As Boolean
-            Dim Data() As Byte, Header As String = Topic & " ", ReplyType As Short, I As Short
+            Dim Data() As Byte, Header As String = Topic & " ", ReplyType As Integer, I As Short
             Dim RemClient As TcpClient = Connection.Conector
             Do Until Connection.ReadyToSend : Threading.Thread.Sleep(1000) : Loop
             Connection.SendingData = True
@@ -170,7 +175,7 @@ Namespace Messaging
             Array.Copy(Data, 0, Data, 3, UBound(Data) - 2)
             ReplyType = Data.Length
             Data(0) = Math.Floor(ReplyType / 65025)
-            Data(1) = Math.Floor(ReplyType / 255)
+            Data(1) = Math.Floor(ReplyType / 255) Mod 255
             Data(2) = Math.Floor(ReplyType Mod 255)
             Do
                 I += 1
@@ -183,6 +188,7 @@ Namespace Messaging
                 Try
                     RemClient.GetStream.Write(Data, (I - 1) * 1024, Math.Min(Data.Length - ((I - 1) * 1024), 1024))
                 Catch ex As Exception
+                    Connection.SendingData = False : Exit Function
                 End Try
             Loop Until UBound(Data) < (I * 1024)
             SendData = True
@@ -226,13 +232,17 @@ Namespace Messaging
                     NewClient.Crypto.FromXmlString(Data.Message(0))
                     If SendData(NewClient, 0, False, Nothing, New StringArrayMessage(Crypto.ToXmlString(False))) Then
                         RaiseEvent ConnectionMade(True, NewClient.HostId)
-                        SyncLock Connections
+                        SyncLock ConnectionsLock
                             I = UBound(Connections) + 1
                             ReDim Preserve Connections(I)
                             Connections(I) = NewClient
                         End SyncLock
                         If ReceveingThread Is Nothing Then ReceveingThread = New Threading.Timer(AddressOf ReceiveMessages, Nothing, 100, 500)
+                    Else
+                        NewClient.Conector.Close()
                     End If
+                Else
+                    NewClient.Conector.Close()
                 End If
             End If
         End Sub
@@ -278,10 +288,13 @@ Namespace Messaging
             Do Until Recever.ReadyToReceive : Threading.Thread.Sleep(1000) : Loop
             Recever.RecevingMessage = True
             Do
-                RemStream.Read(In_Buffer, 0, 1024)
                 If DataLen = 0 Then
+                    If Not ReadChunk(RemStream, In_Buffer, 0, 3) Then Recever.RecevingMessage = False : Exit Function
                     DataLen = In_Buffer(0) * 65025 + In_Buffer(1) * 255 + In_Buffer(2)
                     ReDim Data(DataLen - 1)
+                    If Not ReadChunk(RemStream, In_Buffer, 3, Math.Min(DataLen, 1024) - 3) Then Recever.RecevingMessage = False : Exit Function
+                ElseIf Not ReadChunk(RemStream, In_Buffer, 0, Math.Min(DataLen, 1024)) Then
+                    Recever.RecevingMessage = False : Exit Function
                 End If
                 Array.Copy(In_Buffer, 0, Data, Size * 1024, Math.Min(DataLen, 1024))
                 DataLen = DataLen - 1024
@@ -292,7 +305,7 @@ Namespace Messaging
                     Do Until RemStream.DataAvailable Or Timer < Microsoft.VisualBasic.Timer : Threading.Thread.Sleep(100) : Loop
                     If Not RemStream.DataAvailable Then Recever.RecevingMessage = False : Exit Function
                 End If
-            Loop While RemStream.DataAvailable
+            Loop While DataLen > 0
             Array.Copy(Data, 3, Data, 0, Data.Length - 3)
             ReDim Preserve Data(UBound(Data) - 3)
             If Not Recever.Crypto Is Nothing Then
@@ -306,14 +319,26 @@ Namespace Messaging
                 Dim DataStream As New MemoryStream(Data)
                 CryptorStream = New CryptoStream(DataStream, New RC2CryptoServiceProvider().CreateDecryptor(Key, Iv), CryptoStreamMode.Read)
                 ReDim Data(UBound(Data))
-                CryptorStream.Read(Data, 0, Data.Length)
-                DataLen = UBound(Data)
-                Do Until DataLen = 0 Or Data(DataLen) <> 0 : DataLen -= 1 : Loop
-                ReDim Preserve Data(DataLen)
+                Dim ReadLen As Integer
+                DataLen = 0
+                Do
+                    ReadLen = CryptorStream.Read(Data, DataLen, Data.Length - DataLen)
+                    DataLen += ReadLen
+                Loop Until ReadLen = 0
+                ReDim Preserve Data(DataLen - 1)
             End If
             ReceiveMessage = ParseMessage(Data)
             Recever.TimeOut = TimeOut
             Recever.RecevingMessage = False
+        End Function
+        Private Function ReadChunk(ByVal RemStream As NetworkStream, ByVal Buffer() As Byte, ByVal Offset As Integer, ByVal Count As Integer) As Boolean
+            Dim Got As Integer
+            Do While Count > 0
+                Got = RemStream.Read(Buffer, Offset, Count)
+                If Got = 0 Then Return False
+                Offset += Got : Count -= Got
+            Loop
+            Return True
         End Function
         Private Function ParseMessage(ByVal Data() As Byte) As MessageData
             Dim I As Short, Size As Integer, Header As String
