@@ -99,7 +99,7 @@ Friend Class Plugin
                             ' the stored value is looked up instead.
                             Dim min As Integer = act.LeadMinutes
                             Dim ut As String
-                            If Not AlreadyAdded AndAlso min = -1 Then
+                            If min = -1 Then
                                 min = GetLeadTime(CType(act.ActivityId, Guid))
                             End If
                             ' The text built here must match a file line word for word to be
