@@ -350,7 +350,7 @@ Public Class ListviewSettings
 
                    If FilterArenaControl.Stages.getUpperbound(0) > -1 Then
 
-                       If _StagesID.GetUpperBound(0) > -1 Then
+                       If Not _StagesID Is Nothing AndAlso _StagesID.GetUpperBound(0) > -1 Then
 
                            Dim aStages As New List(Of String)
                            For Each Stage As Stage In FilterArenaControl.Stages
