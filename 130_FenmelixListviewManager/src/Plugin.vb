@@ -271,13 +271,15 @@ Friend Class Plugin
         Dim tmr As Timer = CType(sender, Timer)
         ' Detaching the handler makes each timer apply the widths only once.
         RemoveHandler tmr.Tick, AddressOf timer_tick
+        tmr.Stop()
+        tmr.Dispose()
         RefreshColWidths(CType(tmr.Tag, ACTFunctions.TableType))
     End Sub
 
     Private Sub RefreshColWidths(ByVal curTable As ACTFunctions.TableType)
         Dim Settings As ListviewSettings = ToolStripComboBox(curTable).Tag
         Dim Grid As Act.Shared.Windows.Forms.ActFlexGrid = CType(SearchLayout.ControlByType("Act.Shared.Windows.Forms.ActFlexGrid", ACTAPPL.CurrentView), Act.Shared.Windows.Forms.ActFlexGrid)
-        If Grid Is Nothing = False Then
+        If Grid Is Nothing = False AndAlso Settings Is Nothing = False Then
             ' Widths are written only when they differ from the saved layout.
             If Settings.areColumnWidthsCorrect(Grid) = False Then
                 ' If the grid has more columns than the saved layout, the loop stops at the first
