@@ -113,6 +113,7 @@ Public Class ControlDesigner
             Dim t1 As Windows.Forms.RichTextBox = oFrmEditor.txtTitle
             sb.TitleTemplate = t1.Text
         End If
+        oFrmEditor.Dispose()
     End Sub
     ''' <summary>
     ''' This takes no parameters. VB's relaxed delegate conversion still lets it serve as the verb's
@@ -125,6 +126,7 @@ Public Class ControlDesigner
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             sb.DefaultNotebook = frm.ReturnedGuid
         End If
+        frm.Dispose()
     End Sub
 End Class
 
