@@ -34,7 +34,9 @@ Public Class ExportOperation
         End If
 
         _excelFile = ExcelFile.Load(TemplateSettings.ExcelFileInfo.FullName)
-        _ws = _excelFile.Worksheets(TemplateSettings.WorksheetIndex)
+        If IsWorksheetIndexValid() Then
+            _ws = _excelFile.Worksheets(TemplateSettings.WorksheetIndex)
+        End If
 
         ' One RichTextBox is reused to turn RTF note and history text into plain text.
         _rtf = New RichTextBox
@@ -185,6 +187,7 @@ Public Class ExportOperation
     ''' a message box. Returns True only after a successful save.
     ''' </summary>
     Public Function Save() As Boolean
+        Try
         If Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.PROMPT_FOR_NAME) Then
             Dim dlg As New SaveFileDialog
 
@@ -205,7 +208,6 @@ Public Class ExportOperation
 
         ' The template file itself is never written. The workbook loaded in memory is saved to
         ' FinalDocumentPath.
-        Try
             _excelFile.Save(FinalDocumentPath)
         Catch ex As Exception
             MessageBox.Show($"Unable to save the Exported file.{vbCrLf}{vbCrLf}{ex.Message}",
@@ -434,7 +436,7 @@ Public Class ExportOperation
             Dim start As Integer = value.IndexOf("<body>") + ("<body>").Length
             Dim [end] As Integer = value.IndexOf("</body>")
             If [end] > 0 Then
-                value = value.Substring(start + 1, [end] - start)
+                value = value.Substring(start, [end] - start)
             End If
             value = value.Replace("v\:*", "")
             value = Regex.Replace(value, "<[^>]*>", String.Empty)
@@ -670,8 +672,9 @@ Public Class ExportOperation
                     valueOfField = Format(value, "Short Time")
                 ElseIf field.DisplayName = "" Then
                     valueOfField = CType(value, Date).Date
+                Else
+                    valueOfField = value
                 End If
-                valueOfField = value
             ElseIf (myValue = Db.FieldDataType.Number OrElse myValue = Db.FieldDataType.Boolean OrElse myValue = Db.FieldDataType.Catalog OrElse myValue = Db.FieldDataType.Currency OrElse myValue = Db.FieldDataType.Integer OrElse myValue = Db.FieldDataType.BigInteger) Then
                 If value IsNot Nothing Then
                     valueOfField = value.ToString
