@@ -102,6 +102,7 @@ Friend Class Plugin
         If Not ThisAddon.Registration.HasUserClearedAccess Then Exit Sub
         Dim f As New frmMain()
         f.ShowDialog()
+        f.Dispose()
 
     End Sub
 
@@ -125,7 +126,10 @@ Friend Class Plugin
     End Sub
     Private Sub ACTAPP_AfterLogon(ByVal Sender As Object, ByVal e As EventArgs)
         ThisAddon.Registration.InitializationAfterLogon()
-        AddonIcon = New Drawing.Icon(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(System.Reflection.Assembly.GetExecutingAssembly().FullName.Split(","c)(0) & ".Icon.ico"))
+        If AddonIcon IsNot Nothing Then AddonIcon.Dispose()
+        Using iconStream As IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(System.Reflection.Assembly.GetExecutingAssembly().FullName.Split(","c)(0) & ".Icon.ico")
+            AddonIcon = New Drawing.Icon(iconStream)
+        End Using
         ' The command gets its own Icon from a second stream rather than sharing AddonIcon.
         AddonCommandInterface = New ACTExpo.Command(ACTAPPL, ThisAddon, New Drawing.Icon(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(System.Reflection.Assembly.GetExecutingAssembly().FullName.Split(","c)(0) & ".Icon.ico")), AddressOf ShowInterface)
         AddonCommandInterface.ShouldShowMenuItem(ViewType.ContactView) = False
@@ -275,6 +279,7 @@ Friend Class Plugin
         If Not ThisAddon.Registration.HasUserClearedAccess Then Exit Sub
         Dim f As New frmMain(sd)
         f.ShowDialog()
+        f.Dispose()
 
     End Sub
 
