@@ -76,7 +76,7 @@ Public Class frmSelectDate
             End If
         Next
 
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LAST_SELECTIONRANGE_FROM, String.Format(dtFrom.Value, "yyyy/MM/dd"), ACTExpo.ApplicationSettings.Location.USER)
+        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LAST_SELECTIONRANGE_FROM, dtFrom.Value.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture), ACTExpo.ApplicationSettings.Location.USER)
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LAST_SORTORDER, cboSort.SelectedIndex, ACTExpo.ApplicationSettings.Location.USER)
 
     End Sub
