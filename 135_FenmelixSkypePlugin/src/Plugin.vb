@@ -115,7 +115,7 @@ Class Plugin
     ''' is scanned again. The handler ignores its arguments, so passing Nothing is harmless.
     ''' </summary>
     Private Sub LayoutMonitor_LayoutDesignerClose() Handles LayoutMonitor.LayoutDesignerClose
-        For i = 1 To 4
+        For i = 0 To 4
             ButtonsShown(i) = False
         Next i
         ACTAPP_ViewLoaded(Nothing, Nothing)
@@ -179,6 +179,7 @@ Class Plugin
                     For Each PC In PickListControls
                         If PC.DBFieldDescriptor IsNot Nothing Then
                             If PC.DBFieldDescriptor.Name = SkypeNameField Then
+                                If PhoneControls Is Nothing Then PhoneControls = New List(Of ACTExpo.FieldControl)
                                 PhoneControls.Add(PC)
                             End If
                         End If
@@ -305,12 +306,12 @@ Class Plugin
                                     ' becomes "201234".
                                     If CallNumber.Substring(0, 1) = "0" Then CallNumber = CallNumber.Substring(1)
                                 End If
-                            End If
 
-                            ' The country code is prepended after the zero is stripped. For
-                            ' example, "44" and "201234" give "44201234", and "+" is added when
-                            ' the URI is built.
-                            CallNumber = myPhoneNumber.CountryCode & CallNumber
+                                ' The country code is prepended after the zero is stripped. For
+                                ' example, "44" and "201234" give "44201234", and "+" is added when
+                                ' the URI is built.
+                                CallNumber = myPhoneNumber.CountryCode & CallNumber
+                            End If
 
                         Else
                             MessageBox.Show("Unable to get phone number!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
