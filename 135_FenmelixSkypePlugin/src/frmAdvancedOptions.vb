@@ -72,10 +72,13 @@ Public Class frmAdvancedOptions
             If Me.chkAllUsers.Checked Then
                 Me.newAppSettingsLocation = ApplicationSettings.Location.AllUsers
 
-                ' Deleting BUTTON_GAP tests whether the Current User location is writable. If it
-                ' fails, the settings stay in Current User. The other deletes below ignore their
-                ' results.
-                If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.BUTTON_GAP, ApplicationSettings.Location.CurrentUser) Then
+                ' BUTTON_GAP is written to All Users first, so Current User keeps its settings when
+                ' All Users can't be written. Deleting it from Current User then tests whether that
+                ' location is writable. If it fails, the settings stay in Current User. The other
+                ' deletes below ignore their results.
+                If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.BUTTON_GAP, Me.txtGap.Text, ApplicationSettings.Location.AllUsers) Then
+                    ' The failed All Users write is reported by the save below.
+                ElseIf Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.BUTTON_GAP, ApplicationSettings.Location.CurrentUser) Then
                     ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.CurrentUser, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
                     Me.newAppSettingsLocation = ApplicationSettings.Location.CurrentUser
                 Else
@@ -159,7 +162,7 @@ Public Class frmAdvancedOptions
     ''' <summary>
     ''' Digits only, with no sign.
     ''' </summary>
-    Private Sub txtDelay_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDelayLayoutChange.KeyPress
+    Private Sub txtDelay_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDelayLayoutChange.KeyPress, txtDelayHistoryWindow.KeyPress
         If Not Char.IsDigit(e.KeyChar) And
            Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
