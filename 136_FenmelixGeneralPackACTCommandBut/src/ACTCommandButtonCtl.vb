@@ -188,8 +188,7 @@ Public Property ACTCommandDisplayName() As String        ' Component property.
 
     Private _Tooltip As String
     <System.ComponentModel.Category("Appearance"), _
-System.ComponentModel.Description("Tooltip text to appear when hovering the button."), _
-System.ComponentModel.Editor(GetType(ACTCommandEditor), GetType(System.Drawing.Design.UITypeEditor))> _
+System.ComponentModel.Description("Tooltip text to appear when hovering the button.")> _
 Public Property TooltipText() As String
         Get
             Return _Tooltip
