@@ -102,6 +102,7 @@ Namespace Component
             If frm.ShowDialog = DialogResult.OK Then
                 RaiseComponentChanged(Nothing, Nothing, Nothing)
             End If
+            frm.Dispose()
 
         End Sub
 
