@@ -93,7 +93,9 @@ Public Class frmSelect
                 End If
             Next
 
-            Call Populate_lstCommands(cboCategories.SelectedItem.ToString)
+            If cboCategories.SelectedItem IsNot Nothing Then
+                Call Populate_lstCommands(cboCategories.SelectedItem.ToString)
+            End If
         End If
 
     End Sub
@@ -160,7 +162,7 @@ Public Class frmSelect
                     item = CType(Act.UI.ActApplication.Instance.MenuToolbarManager.Items(i), DevComponents.DotNetBar.ButtonItem)
                 Catch ex As Exception
                 End Try
-                If Act.UI.ActApplication.Instance.MenuToolbarManager.Items(i).Category = Category Then
+                If item IsNot Nothing AndAlso Act.UI.ActApplication.Instance.MenuToolbarManager.Items(i).Category = Category Then
                     ' Items without sub-items are commands themselves. An item with sub-items is
                     ' expanded into them, each tagged with the parent name, unless its text
                     ' without ampersands equals the category ignoring case.
