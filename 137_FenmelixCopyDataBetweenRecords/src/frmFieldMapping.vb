@@ -12,6 +12,8 @@ Public Class frmFieldMapping
   ''' </summary>
   Private cColumnWithCombo As Integer = 1 'Lijst item wat editbaar maken
   Private lvItem As System.Windows.Forms.ListViewItem
+  Private origText As String
+  Private origTarget As DBFieldDescriptor
   Private colHeader As ColumnHeader
   Friend ReturnedPairs As String
   Public Sub New(ByVal cbo As Component.CopyDataBetweenRecords)
@@ -141,7 +143,10 @@ Public Class frmFieldMapping
   Private Sub cboFloating_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboFloating.KeyPress
     Select Case e.KeyChar
       Case Chr(System.Windows.Forms.Keys.Escape)
-        Me.cboFloating.Text = lvItem.SubItems(cColumnWithCombo).Text
+        Me.cboFloating.Text = origText
+        lvItem.SubItems(cColumnWithCombo).Text = origText
+        Dim ep As Pair = TryCast(lvItem.Tag, Pair)
+        If ep IsNot Nothing Then ep.TargetField = origTarget
         cboFloating.Visible = False
       Case Chr(System.Windows.Forms.Keys.Enter)
         cboFloating.Visible = False
@@ -171,6 +176,8 @@ Public Class frmFieldMapping
     lvItem = Me.ListView1.GetItemAt(X, Y)
     If Not lvItem Is Nothing Then
       rect = lvItem.Bounds
+      Dim op As Pair = TryCast(lvItem.Tag, Pair)
+      If op IsNot Nothing Then origTarget = op.TargetField Else origTarget = Nothing
       r = New Rectangle(leftOfColumn, rect.Y, Me.ListView1.Columns(cColumnWithCombo).Width, rect.Height)
       If (r.Left + Me.ListView1.Columns(cColumnWithCombo).Width) < 0 Then Exit Sub
       If r.Left < 0 Then
@@ -198,6 +205,7 @@ Public Class frmFieldMapping
       r.Height -= 3
       Me.cboFloating.Bounds = r
       Try
+        origText = lvItem.SubItems(cColumnWithCombo).Text
         cboFloating.Text = lvItem.SubItems(cColumnWithCombo).Text
         cboFloating.Text = Trim(cboFloating.Text)
 
