@@ -124,6 +124,7 @@ Public Class frmSelectContact
             curList = dlg.SelectedGroups
             PopulateTextboxWithNames(txtGroup)
         End If
+        dlg.Dispose()
 
     End Sub
 
@@ -137,6 +138,7 @@ Public Class frmSelectContact
             curList = dlg.SelectedCompanies
             PopulateTextboxWithNames(txtCompany)
         End If
+        dlg.Dispose()
     End Sub
 
     Private Sub PopulateTextboxWithNames(ByVal txt As TextBox)
@@ -170,10 +172,10 @@ Public Class frmSelectContact
     End Sub
 
     ''' <summary>
-    ''' Runs for the first four source buttons only. Outside of loading, a change clears the stored
+    ''' Runs for all source buttons. Outside of loading, a change clears the stored
     ''' field pairs and flags that mapping must be redone.
     ''' </summary>
-    Private Sub rbAssociated_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbAssociatedContacts.CheckedChanged, rbContactsFromCompany.CheckedChanged, rbContactsFromGroup.CheckedChanged, rbOpps.CheckedChanged
+    Private Sub rbAssociated_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbAssociatedContacts.CheckedChanged, rbContactsFromCompany.CheckedChanged, rbContactsFromGroup.CheckedChanged, rbOpps.CheckedChanged, rbCompany.CheckedChanged, rbGroups.CheckedChanged
         If Not bLoading Then
             _cbo.Pairs = ""
             bContinueToMapping = True
