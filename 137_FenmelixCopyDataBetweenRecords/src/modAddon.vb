@@ -38,6 +38,7 @@ Module modAddon
         Dim guidID As Guid
 
         For intCount = 0 To strID.GetUpperBound(0)
+            guidID = Guid.Empty
             Try
                 guidID = New Guid(strID(intCount))
             Catch ex As Exception
