@@ -367,12 +367,12 @@ End Class
 
 Public Class LayoutFieldManager
     ''' <summary>
-    ''' Always looks in the contact index, whatever table the descriptor names. A Nothing descriptor
+    ''' Looks in the index of the table the descriptor names. A Nothing descriptor
     ''' returns Nothing.
     ''' </summary>
     Public Shared Function GetControl(ByVal f As DBFieldDescriptor)
         If f IsNot Nothing Then
-            Return clsMon.GetControl(clsMon.LayoutType.Contact, f.TableName & "." & f.ColumnName)
+            Return GetControl(f.TableName, f.ColumnName)
         Else
         End If
 
