@@ -32,6 +32,8 @@ Namespace Component
         Private _Field As DBFieldDescriptor
         Private _CriteriaColumn As CriteriaColumn
         Private WinMonitor As OpenWindowsMonitor
+        ' The field whose lookup the last click opened, FieldDescriptor or the one named by FieldDescriptorName.
+        Private LookupField As MutableEntityFieldDescriptor
         Private _FieldName As String
         ''' <summary>
         ''' Member names are compared as text with Operator.OperatorEnum names when the lookup
@@ -193,6 +195,7 @@ Namespace Component
             End If
             WinMonitor = New OpenWindowsMonitor
             AddHandler WinMonitor.WindowOpen, AddressOf WinMonitor_WindowOpen
+            LookupField = Me.FieldDescriptor
             If Not Me.FieldDescriptor Is Nothing Then
                 ActApplication.Instance.UILookupManager.ShowLookup(Me.FieldDescriptor)
             Else
@@ -204,6 +207,7 @@ Namespace Component
                 Catch ex As Exception
                 End Try
                 If Not dbfd Is Nothing Then
+                    LookupField = CType(dbfd, MutableEntityFieldDescriptor)
                     ActApplication.Instance.UILookupManager.ShowLookup(CType(dbfd, MutableEntityFieldDescriptor))
                 End If
 
@@ -393,7 +397,7 @@ Namespace Component
                         ' on and a value exists, otherwise DefaultSearchedValue. "<empty>" in any
                         ' letter case clears the box, and an empty default leaves the window's own
                         ' text.
-                        If Me.DefaultToFieldValue AndAlso Not ob Is Nothing AndAlso Not Me.FieldDescriptor.GetValue(ob) Is Nothing Then
+                        If Me.DefaultToFieldValue AndAlso Not ob Is Nothing AndAlso Not LookupField.GetValue(ob) Is Nothing Then
                             cboValue.Text = Me.GetFieldValueWithActMonitoring
                         Else
                             If Me.DefaultSearchedValue <> String.Empty Then
@@ -452,7 +456,7 @@ Namespace Component
 
 
                 Dim values As New List(Of Object)
-                values.Add(Me.FieldDescriptor)
+                values.Add(LookupField)
                 values.Add(Nothing) 'not used
                 values.Add(Nothing) 'not used
 
