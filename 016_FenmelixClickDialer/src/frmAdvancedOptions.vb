@@ -111,10 +111,9 @@ Public Class frmAdvancedOptions
     End Sub
 
     ''' <summary>
-    ''' Only the layout-change box is filtered. The history-window box relies on the IsNumeric check
-    ''' in btnOK_Click.
+    ''' Digits only, with no sign, in both delay boxes.
     ''' </summary>
-    Private Sub txtDelay_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDelayLayoutChange.KeyPress
+    Private Sub txtDelay_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDelayLayoutChange.KeyPress, txtDelayHistoryWindow.KeyPress
         If Char.IsDigit(e.KeyChar) = False And Char.IsControl(e.KeyChar) = False Then
             e.Handled = True
         End If

@@ -22,8 +22,12 @@ Public Class frmPreferences
             ' This box is not restored on load, so it always starts checked as set in the
             ' designer.
             If (chkAllUsers.Checked) Then
-                ' The current-user copy is removed before the setting is saved for all users.
-                If (Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DATA_FOLDER, ApplicationSettings.Location.CURRENT_USER)) Then
+                ' The setting is saved for all users first, so the current-user copy is removed
+                ' only once that worked.
+                If (Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DATA_FOLDER, txtDataFolder.Text, ApplicationSettings.Location.LOCAL_MACHINE)) Then
+                    ' The failed all-users write is reported by the save below.
+                    newAppSettingsLocation = ApplicationSettings.Location.LOCAL_MACHINE
+                ElseIf (Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DATA_FOLDER, ApplicationSettings.Location.CURRENT_USER)) Then
                     ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.CURRENT_USER, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
                     ' If we are unable to delete the setting for the current user, then we can only save this new setting for the current user!
                     newAppSettingsLocation = ApplicationSettings.Location.CURRENT_USER

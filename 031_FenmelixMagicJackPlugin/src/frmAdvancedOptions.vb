@@ -44,10 +44,13 @@ Public Class frmAdvancedOptions
         End If
         If chkAllUsers.Checked Then
             newAppSettingsLocation = ApplicationSettings.Location.All_Users
-            ' Deleting the gap from Current User also tests whether that location can be written.
-            ' If it fails, nothing has been changed yet, so the dialog stays open with every
-            ' setting as it was.
-            If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.BUTTON_GAP, ApplicationSettings.Location.Current_User) Then
+            ' The gap is written to All Users first, so Current User keeps its settings when All
+            ' Users can't be written. Deleting the gap from Current User then tests whether that
+            ' location can be written. If it fails, the dialog stays open with every other setting
+            ' as it was.
+            If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.BUTTON_GAP, txtGap.Text, ApplicationSettings.Location.All_Users) Then
+                ' The failed All Users write is reported by the save below.
+            ElseIf Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.BUTTON_GAP, ApplicationSettings.Location.Current_User) Then
                 ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.Current_User, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
                 newAppSettingsLocation = ApplicationSettings.Location.Current_User
                 Exit Sub
@@ -104,7 +107,7 @@ Public Class frmAdvancedOptions
         End If
     End Sub
 
-    Private Sub txtDelay_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDelayLayoutChange.KeyPress
+    Private Sub txtDelay_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDelayLayoutChange.KeyPress, txtDelayHistoryWindow.KeyPress
         ' Control keys such as Backspace are let through.
         If Not Char.IsDigit(e.KeyChar) And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True

@@ -124,14 +124,16 @@ Public Class frmPreferences : Inherits System.Windows.Forms.Form
       Exit Sub
     End If
 
-    ' Only when the per-user folder setting is deleted does the location switch to LocalMachine.
-    ' If that delete fails, the error is shown and everything is saved for the current user
-    ' instead.
+    ' The folder is written to LocalMachine first; only when the per-user folder setting is then
+    ' deleted does the location switch to LocalMachine. If that delete fails, the error is shown
+    ' and everything is saved for the current user instead.
     If chkAllUsers.Checked Then
       'since we choosed to apply setting to all users then we MUST have succeeded to save in current user.
       Me.newAppSettingsLocation = ApplicationSettings.Location.LocalMachine
       'Neither succeeded to Delete from Current user or registry access probably denied...
-      If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.LIST_FOLDER, ApplicationSettings.Location.CurrentUser) Then
+      If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LIST_FOLDER, txtDefaultFolder.Text, ApplicationSettings.Location.LocalMachine) Then
+        ' The failed all-users write is reported by the save below.
+      ElseIf Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.LIST_FOLDER, ApplicationSettings.Location.CurrentUser) Then
         ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.CurrentUser, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
         Me.newAppSettingsLocation = ApplicationSettings.Location.CurrentUser
       Else

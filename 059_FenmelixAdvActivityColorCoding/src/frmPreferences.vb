@@ -52,9 +52,12 @@ Public Class frmPreferences
         If chkAllUsers.Checked = True Then
             Plugin.AppSettingsLocation = Fenmelix.ACTExpo.ApplicationSettings.Location.All_Users ' Forces the use of the All_Users location
 
-            ' The data path delete doubles as the access check: if it cannot be removed from
-            ' Current User, the switch to All Users is abandoned.
-            If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DATAPATH, Fenmelix.ACTExpo.ApplicationSettings.Location.Just_Me) Then ' try to delete the setting from Current User
+            ' The data path is written to All Users first, so Current User keeps its entries when
+            ' All Users can't be written. Its delete then doubles as the access check: if it
+            ' cannot be removed from Current User, the switch to All Users is abandoned.
+            If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DATAPATH, txtDataFolder.Text, Fenmelix.ACTExpo.ApplicationSettings.Location.All_Users) Then
+                ' The failed All Users write is reported by the save below.
+            ElseIf Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DATAPATH, Fenmelix.ACTExpo.ApplicationSettings.Location.Just_Me) Then ' try to delete the setting from Current User
                 ' Unable to delete Current User entry because of access denied
                 Fenmelix.ACTExpo.ApplicationSettings.ShowUnableToAccessErrorMessage(Fenmelix.ACTExpo.ApplicationSettings.Location.Just_Me, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
                 ' Falling back here means the save below writes to Current User even though the

@@ -58,9 +58,12 @@ Public Class frmPreferences
         If Me.chkAllUsers.Checked Then
             'delete registry setting in CurrentUser
             Me.newAppSettingsLocation = ApplicationSettings.Location.AllUsers
-            ' If the current-user value cannot be removed, everything is saved for the current
-            ' user instead.
-            If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DOCUMENT_FOLDER, ApplicationSettings.Location.CurrentUser) Then
+            ' The folder is written to All Users first, so the current user keeps its values when
+            ' All Users can't be written. If the current-user value cannot be removed, everything
+            ' is saved for the current user instead.
+            If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DOCUMENT_FOLDER, Me.sfDefaultDocumentFolder.Text, ApplicationSettings.Location.AllUsers) Then
+                ' The failed All Users write is reported by the save below.
+            ElseIf Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.DOCUMENT_FOLDER, ApplicationSettings.Location.CurrentUser) Then
                 ApplicationSettings.ShowUnableToAccessErrorMessage(ApplicationSettings.Location.CurrentUser, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
                 Me.newAppSettingsLocation = ApplicationSettings.Location.CurrentUser
             Else

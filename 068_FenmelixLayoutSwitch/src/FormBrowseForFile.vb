@@ -110,8 +110,11 @@ Public Class FormBrowseForFile
 
                 ' in case this was run under the HKCU before
 
-                ' Treat TracingON in a special way
-                If Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.TRACING_ON, ACTExpo.ApplicationSettings.Location.Registry) Then
+                ' Treat TracingON in a special way: written for all users first, so the per-user
+                ' store keeps its values when that fails
+                If Not Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.TRACING_ON, chkTracingOn.Checked, ACTExpo.ApplicationSettings.Location.All) Then
+                    ' The failed all-users write is reported by the save below.
+                ElseIf Not Plugin.ThisAddon.ApplicationSettings.DeleteSetting(AppSettings.TRACING_ON, ACTExpo.ApplicationSettings.Location.Registry) Then
                     ' The TRACING_ON delete from the per-user store decides the switch. If it
                     ' fails, the user is told and saving continues in the per-user location.
                     ACTExpo.ApplicationSettings.ShowUnableToAccessErrorMessage(ACTExpo.ApplicationSettings.Location.Registry, Plugin.ThisAddon, "Can't change the preferences from Current User to All Users.")
