@@ -580,7 +580,7 @@ Public Class NotifierControl
               If oFile.Exists Then
                 Try
                   ' Image.FromStream needs its stream to stay open for as long as the returned
-                  ' image is drawn, so s is not closed in this method.
+                  ' image is drawn, so s is closed only when decoding fails.
                   s = New FileStream(CustomImageNone, FileMode.Open, FileAccess.Read)
                   GetImage = System.Drawing.Image.FromStream(s)
                 Catch ex As Exception

@@ -41,42 +41,43 @@ Public Class MyControlDesigner
 	Private Sub SelectField(ByVal sender As Object, ByVal E As System.EventArgs)
 		RemoveHandler Control.HandleCreated, AddressOf SelectField
 		Dim MyControl As Act.Framework.ComponentModel.ICompanyFieldBoundControl = DirectCast(Control, Act.Framework.ComponentModel.ICompanyFieldBoundControl)
-		Dim frmField As New FrmFields
+		Using frmField As New FrmFields
 
-		If "" = sDatabasePath Then Initialize_DBData()
+			If "" = sDatabasePath Then Initialize_DBData()
 
-		If DialogResult.OK = frmField.ShowDialog Then
-			MyControl.CompanyFieldDescriptor = frmField.ReturnedField
-			Dim aSite As IServiceProvider = Control.Site
-			Dim DesignerHost As IDesignerHost = CType(aSite.GetService(GetType(IDesignerHost)), IDesignerHost)
-			Dim changeed As IComponentChangeService = CType(aSite.GetService(GetType(IComponentChangeService)), IComponentChangeService)
-			Dim newLabel As Act.UI.Designer.Controls.Label
-			If frmField.ShouldAddLabel And MyControl.CompanyFieldDescriptor IsNot Nothing And Control.Site IsNot Nothing Then
-				If Not DesignerHost Is Nothing Then
-					Try
-						newLabel = CType(DesignerHost.CreateComponent(System.Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
-					Catch
-					End Try
-					If newLabel Is Nothing Then Exit Sub
+			If DialogResult.OK = frmField.ShowDialog Then
+				MyControl.CompanyFieldDescriptor = frmField.ReturnedField
+				Dim aSite As IServiceProvider = Control.Site
+				Dim DesignerHost As IDesignerHost = CType(aSite.GetService(GetType(IDesignerHost)), IDesignerHost)
+				Dim changeed As IComponentChangeService = CType(aSite.GetService(GetType(IComponentChangeService)), IComponentChangeService)
+				Dim newLabel As Act.UI.Designer.Controls.Label
+				If frmField.ShouldAddLabel And MyControl.CompanyFieldDescriptor IsNot Nothing And Control.Site IsNot Nothing Then
+					If Not DesignerHost Is Nothing Then
+						Try
+							newLabel = CType(DesignerHost.CreateComponent(System.Type.GetType("Act.UI.Designer.Controls.Label, Act.UI.Designer.Controls")), Act.UI.Designer.Controls.Label)
+						Catch
+						End Try
+						If newLabel Is Nothing Then Exit Sub
 
-					If Not changeed Is Nothing Then changeed.OnComponentChanging(newLabel, Nothing)
-					newLabel.SuspendLayout()
-					newLabel.Text = (CType(MyControl.CompanyFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor)).DisplayName
-					newLabel.Left = Control.Left - (newLabel.Width + 20)
-					newLabel.Top = Control.Top
-					newLabel.Parent = Control.Parent
-					newLabel.BringToFront()
-					newLabel.ResumeLayout()
-					If Not changeed Is Nothing Then changeed.OnComponentChanged(newLabel, Nothing, Nothing, Nothing)
+						If Not changeed Is Nothing Then changeed.OnComponentChanging(newLabel, Nothing)
+						newLabel.SuspendLayout()
+						newLabel.Text = (CType(MyControl.CompanyFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor)).DisplayName
+						newLabel.Left = Control.Left - (newLabel.Width + 20)
+						newLabel.Top = Control.Top
+						newLabel.Parent = Control.Parent
+						newLabel.BringToFront()
+						newLabel.ResumeLayout()
+						If Not changeed Is Nothing Then changeed.OnComponentChanged(newLabel, Nothing, Nothing, Nothing)
 
-					Dim sel As System.Windows.Forms.PropertyGrid = CType(aSite.GetService(GetType(PropertyGrid)), PropertyGrid)
-					If Not sel Is Nothing Then
-						sel.SelectedObjects = New Object() {Control, newLabel}
+						Dim sel As System.Windows.Forms.PropertyGrid = CType(aSite.GetService(GetType(PropertyGrid)), PropertyGrid)
+						If Not sel Is Nothing Then
+							sel.SelectedObjects = New Object() {Control, newLabel}
+						End If
+
 					End If
-
 				End If
 			End If
-		End If
+		End Using
 	End Sub
 
 End Class
