@@ -380,9 +380,8 @@ Friend Class Plugin
                 If file.Extension = DATAFILE_EXT Then
                     Dim sf As SavedFile = Nothing
                     Try
-                        ' Replace removes every ".lvw" in the name, not just the ending:
-                        ' "a.lvw.lvw" gives "a". Names that SavedFile rejects are skipped.
-                        sf = New SavedFile(file.Name.Replace(file.Extension, ""))
+                        ' Names that SavedFile rejects are skipped.
+                        sf = New SavedFile(file.Name.Substring(0, file.Name.Length - file.Extension.Length))
                     Catch ex As Exception
                         'Not a Valid SavedFile
                     End Try
@@ -415,7 +414,7 @@ Friend Class Plugin
                 If file.Extension = DATAFILE_EXT Then
                     Dim sf As SavedFile = Nothing
                     Try
-                        sf = New SavedFile(file.Name.Replace(file.Extension, ""))
+                        sf = New SavedFile(file.Name.Substring(0, file.Name.Length - file.Extension.Length))
                     Catch ex As Exception
                         'Not a Valid SavedFile
 
