@@ -121,6 +121,10 @@ Public Class ListviewManagerTests
         grid.Cols(3).Width = 60
         grid.Sort(SortFlags.Ascending, 1)
         Assert.Equal("(Not a Saved View)", combo.Text)
+        ' The widths' delayed timer, firing after that, leaves them alone.
+        Dim tick = plugin.GetType().GetMethod("timer_tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        tick.Invoke(plugin, {New Timer With {.Tag = Fenmelix.ACTExpo.ACTFunctions.TableType.Contacts}, EventArgs.Empty})
+        Assert.Equal(60, grid.Cols(3).Width)
         ' Picked in the combo, the view's columns, widths and sort come back.
         combo.SelectedIndex = -1
         combo.SelectedIndex = combo.Items.IndexOf("By last name")
@@ -219,6 +223,9 @@ Public Class ListviewManagerTests
         Assert.False(saved().isCurrentView(arena))
         other = saved() : other.ProcessID = arena.Process.ID.ToString()
         Assert.True(other.isCurrentView(arena))
+        ' Stages on screen differ from a view saved with none.
+        arena.Stages = {arena.Process.Stages(0)}
+        Assert.False(other.isCurrentView(arena))
     End Sub
 
     <Fact>
@@ -233,12 +240,15 @@ Public Class ListviewManagerTests
         Assert.Equal(Fenmelix.ACTExpo.ACTFunctions.TableType.None, New SavedFile("ZZ,ActDemo,x").TableType)
         Assert.ThrowsAny(Of Exception)(Function() New SavedFile("CT,ActDemo,a,b"))
         ' The manager lists a record type's views of this database only.
-        For Each name In {"CY,ActDemo,Firms", "CY,Other,Elsewhere", "GP,ActDemo,Teams"}
+        For Each name In {"CY,ActDemo,Firms", "CY,Other,Elsewhere", "GP,ActDemo,Teams", "CY,ActDemo,Q1.lvw old"}
             IO.File.WriteAllText(IO.Path.Combine(ListviewFixture.DataFolder, name & ".lvw"), "")
         Next
         Dim lst As New ListBox
         Dim plugin = GetType(SavedFile).Assembly.GetType(PluginType)
         plugin.GetMethod("LoadFiles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, {GetType(ListBox), GetType(Fenmelix.ACTExpo.ACTFunctions.TableType)}, Nothing).Invoke(Nothing, {lst, Fenmelix.ACTExpo.ACTFunctions.TableType.Company})
-        Assert.Equal({"Firms"}, lst.Items.Cast(Of SavedFile)().Select(Function(s) s.Name))
+        Assert.Equal({"Firms", "Q1.lvw old"}, lst.Items.Cast(Of SavedFile)().Select(Function(s) s.Name).OrderBy(Function(n) n))
+        ' A view is found by its whole name, the extension's text in it too.
+        Dim find = GetType(SavedFile).GetMethod("GetSavedFile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Assert.NotNull(find.Invoke(Nothing, {"CY,ActDemo,Q1.lvw old"}))
     End Sub
 End Class
