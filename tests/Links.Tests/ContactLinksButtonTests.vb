@@ -41,4 +41,20 @@ Public Class ContactLinksButtonTests
         Assert.True(button.btnDummyGo.Enabled)
         Assert.Equal({False, True}, seen)
     End Sub
+
+    <Fact>
+    Public Sub ButtonsTakeTheirForeColourAndFontThroughARebuildThatDisposesTheOldOnes()
+        Dim font As New Font("Microsoft Sans Serif", 12.0!)
+        Using links As New ContactLinksButton()
+            Dim window = links.Handle
+            links.GoB_ForeColor = Color.Red
+            links.BackB_Font = font
+            Dim replaced = links.btnDummyBack
+            links.Width = 200
+            Assert.True(replaced.IsDisposed)
+            Assert.Equal(Color.Red, links.btnDummyGo.ForeColor)
+            Assert.Same(font, links.btnDummyBack.Font)
+            Assert.True(font.GetHeight() > 0)
+        End Using
+    End Sub
 End Class
