@@ -119,9 +119,12 @@ Public Class ByteArrayMessage
 
         ' The upper bound is Length - 1, so a 10-byte file gives 10 elements and an empty file
         ' gives none.
-        ReDim FileByte(CInt(FStream.Length - 1))
-        FStream.Read(FileByte, 0, CInt(FStream.Length))
-        FStream.Close()
+        Try
+            ReDim FileByte(CInt(FStream.Length - 1))
+            FStream.Read(FileByte, 0, CInt(FStream.Length))
+        Finally
+            FStream.Close()
+        End Try
 
         LValue = FileByte
     End Sub
