@@ -107,7 +107,7 @@ Public Class ReportSettings
 
 
 	''' <summary>
-	''' A cell reference such as "AB5" gives 0 for A plus 1 + 26 for B, so 27. A reference with only
+	''' A cell reference such as "AB5" gives (0 + 1) * 26 for A plus 1 for B, so 27. A reference with only
 	''' one character, such as "C", throws on the second Substring. The exception is swallowed and
 	''' the value already set (2) is returned.
 	''' </summary>
@@ -132,7 +132,7 @@ Public Class ReportSettings
 			'if top left cell is 2 digits then second character is column not row:
 			Dim maybeRowchar = TopLeftCell.Substring(1, 1).ToUpper
 			If Not IsNumeric(maybeRowchar) Then
-				startCol = startCol + Asc(maybeRowchar) - 65 + 26
+				startCol = (startCol + 1) * 26 + Asc(maybeRowchar) - 65
 			End If
 
 		Catch ex As Exception

@@ -154,12 +154,13 @@ Public Class frmMain
                     Dim r = mine() : r.History = h : result.Add(r)
                 Next
             Case TableType.Note
-                Dim f As New frmSelectDate
-                If f.ShowDialog() <> DialogResult.OK Then Return Nothing
-                Dim notes = fw.Notes.GetNotes(f.NoteFilter.SortCriteria, record, op.TemplateSettings.NoteAggregationType, f.NoteFilter.DateFilter)
-                For Each n In notes.Cast(Of Act.Framework.Notes.Note)().Take(If(f.NoteFilter.IsLastNoteOnly, 1, Integer.MaxValue))
-                    Dim r = mine() : r.Note = n : result.Add(r)
-                Next
+                Using f As New frmSelectDate
+                    If f.ShowDialog() <> DialogResult.OK Then Return Nothing
+                    Dim notes = fw.Notes.GetNotes(f.NoteFilter.SortCriteria, record, op.TemplateSettings.NoteAggregationType, f.NoteFilter.DateFilter)
+                    For Each n In notes.Cast(Of Act.Framework.Notes.Note)().Take(If(f.NoteFilter.IsLastNoteOnly, 1, Integer.MaxValue))
+                        Dim r = mine() : r.Note = n : result.Add(r)
+                    Next
+                End Using
             Case TableType.Activity
                 If TypeOf record Is Act.Framework.Contacts.Contact Then
                     For Each a In fw.Activities.GetActivitiesForContact(CType(record, Act.Framework.Contacts.Contact), Nothing)
