@@ -132,12 +132,34 @@ Public Class AdvancedExportToExcelTests
     End Sub
 
     <Fact>
+    Public Sub AReportOfTheOlderFormatStartsAtItsTopLeftCell()
+        IO.File.WriteAllText(IO.Path.Combine(Reports, "Old.cnt"), "[Settings]" & vbCrLf & "Fields=TBL_CONTACT.FULLNAME" & vbCrLf & "ExcelFile=old.xlsx" & vbCrLf & "TopLeftCell=BC3" & vbCrLf)
+        Dim shown As String = Nothing
+        Main(Nothing, New Dictionary(Of String, Action(Of Form)) From {{"frmMain", Sub(f)
+                                                                                      Find(Of ComboBox)(f, "cboReport").Text = "Old"
+                                                                                      shown = Find(Of TextBox)(f, "txtTopLeft").Text
+                                                                                  End Sub}})
+        Assert.Equal("BC3", shown)
+    End Sub
+
+    <Fact>
     Public Sub AReportWithoutItsTemplateIsSaidAndNothingIsExported()
         Dim texts As New List(Of String)
         Export(Nothing, Define("Lost", "missing.xlsx", "A1", {"TBL_CONTACT.FULLNAME"}, False, "btnSave"), New Dictionary(Of String, Action(Of Form)) From {
             {"MessageBoxForm", Sub(f) texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))}})
         Assert.Equal({"Can't find the Excel file to be used as a template. Please adjust your report settings."}, texts)
         Assert.Empty(IO.Directory.GetFiles(Exports))
+    End Sub
+
+    <Fact>
+    Public Sub AnExportFolderThatIsMissingIsSaidAndNothingIsSaved()
+        Template("gone.xlsx")
+        Setting("EXPORT_FOLDER", IO.Path.Combine(Exports, "gone"))
+        Dim texts As New List(Of String)
+        Export(Nothing, Define("Gone", "gone.xlsx", "A3", {"TBL_CONTACT.FULLNAME"}, False, "btnSave"), New Dictionary(Of String, Action(Of Form)) From {
+            {"MessageBoxForm", Sub(f) texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))}})
+        Assert.StartsWith("Unable to save the Exported file.", texts.Single())
+        Assert.Empty(IO.Directory.GetFileSystemEntries(Exports))
     End Sub
 
     <Fact>
@@ -172,6 +194,27 @@ Public Class AdvancedExportToExcelTests
         IO.File.Delete(Exported())
         Export(source, Define("Notes", "notes.xlsx", "A3", {"Note | Regarding"}, False), New Dictionary(Of String, Action(Of Form)) From {{"frmSelectDate", filter(False)}})
         Assert.Equal({notes.Last().NoteText & "||"}, Rows(Exported()).Skip(2))
+    End Sub
+
+    <Fact>
+    Public Sub AnHtmlNoteIsExportedAsTheWholeTextOfItsBody()
+        Dim contact = Fixture.App.ApplicationState.CurrentContactList.Cast(Of Act.Framework.Contacts.Contact)().Single(Function(c) c.ID = New Guid("c0000000-0000-4000-8000-000000000002"))
+        Fixture.App.ApplicationState.CurrentContact = contact
+        Dim note = Fixture.App.ActFramework.Notes.GetNotes(Nothing, contact, Nothing, True).Cast(Of Act.Framework.Notes.Note)().OrderByDescending(Function(n) n.DisplayDate).First()
+        Dim text = note.NoteText
+        note.NoteText = "<html><body><p>Call back on Monday</p></body></html>"
+        Try
+            Template("html.xlsx")
+            Export(New Fenmelix.AdvancedExportToExcel.SourceDetails(Nothing, Fenmelix.ACTExpo.ACTFunctions.TableType.Contact, Fenmelix.ACTExpo.ACTFunctions.TableType.Note),
+                   Define("Html", "html.xlsx", "A3", {"Note | Regarding"}, False, "btnSave"), New Dictionary(Of String, Action(Of Form)) From {
+                   {"frmSelectDate", Sub(f)
+                                         Find(Of RadioButton)(f, "rbLastNote").Checked = True
+                                         Find(Of Button)(f, "btnOK").PerformClick()
+                                     End Sub}})
+            Assert.Equal({"Call back on Monday||"}, Rows(Exported()).Skip(2))
+        Finally
+            note.NoteText = text
+        End Try
     End Sub
 
     <Fact>
