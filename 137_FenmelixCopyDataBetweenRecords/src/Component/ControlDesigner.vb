@@ -144,6 +144,7 @@ Namespace Component
                 Dim frmLayoutType As New AlleVo.FormChooseLayoutType
                 frmLayoutType.ShowDialog()
                 LayoutType = frmLayoutType.Returned
+                frmLayoutType.Dispose()
             End If
 
             Select Case LayoutType
@@ -184,6 +185,7 @@ Namespace Component
                 Dim BoundControl As Act.Framework.ComponentModel.IMutableEntityFieldBoundControl = Control
                 BoundControl.FieldDescriptor = frm.ReturnedField
             End If
+            frm.Dispose()
 
         End Sub
 
@@ -218,6 +220,7 @@ Namespace Component
                 Dim frmLayoutType As New AlleVo.FormChooseLayoutType
                 frmLayoutType.ShowDialog()
                 LayoutType = frmLayoutType.Returned
+                frmLayoutType.Dispose()
             End If
 
             Select Case LayoutType
@@ -239,6 +242,7 @@ Namespace Component
                             FieldMapping(Nothing, Nothing)
                         End If
                     End If
+                    frm.Dispose()
 
 
                 Case ACTFunctions.TableType.Opportunities
@@ -253,6 +257,7 @@ Namespace Component
                             FieldMapping(Nothing, Nothing)
                         End If
                     End If
+                    frm.Dispose()
 
                 Case ACTFunctions.TableType.Groups
                     Dim frm As New frmSelectGroup(cbo, Me)
@@ -266,6 +271,7 @@ Namespace Component
                             FieldMapping(Nothing, Nothing)
                         End If
                     End If
+                    frm.Dispose()
 
                 Case ACTFunctions.TableType.Companies
                     Dim frm As New frmSelectCompany(cbo, Me)
@@ -279,6 +285,7 @@ Namespace Component
                             FieldMapping(Nothing, Nothing)
                         End If
                     End If
+                    frm.Dispose()
 
             End Select
 
@@ -325,6 +332,7 @@ Namespace Component
                 ' The mapping is replaced only on OK. Cancelling keeps the existing Pairs string.
                 cbo.Pairs = frm.ReturnedPairs
             End If
+            frm.Dispose()
 
         End Sub
 
@@ -339,6 +347,7 @@ Namespace Component
                 cbo.SecondColumnFieldName = frm.ReturnedField.Name
                 cbo.SecondColumnText = frm.ReturnedField.DisplayName
             End If
+            frm.Dispose()
 
         End Sub
 
