@@ -296,4 +296,52 @@ Public Class CopyDataBetweenRecordsTests
         Assert.Equal("Stage", c.SecondColumnText)
         designer.Surface.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub OnAContactLayoutASourceOfAnotherRecordTypeClearsTheMappingAndGoesOnToIt()
+        Dim designer As LayoutDesigner = Nothing
+        Answer(Sub() designer = New LayoutDesigner(GetType(CopyDataBetweenRecords), Fixture.App.DetailViews("Contact")),
+               Sub(f)
+                   Dim l = Find(Of ListBox)(f, "ListBox1")
+                   l.SelectedItem = l.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Title")
+                   Find(Of Button)(f, "btnOK").PerformClick()
+               End Sub)
+        Dim c = CType(designer.Control, CopyDataBetweenRecords)
+        Try
+            ' From the associated contacts to the contact's company, then on to the contact's groups.
+            For Each source In {"rbCompany", "rbGroups"}
+                c.Pairs = "TBL_CONTACT.FIRSTNAME=TBL_CONTACT.JOBTITLE"
+                Dim seen = Answer(Sub() designer.RunVerb("Select Source Type..."),
+                                  Sub(f)
+                                      If f.Name = "frmSelectContact" Then
+                                          Find(Of RadioButton)(f, source).Checked = True
+                                          Find(Of Button)(f, "btnOK").PerformClick()
+                                      Else
+                                          f.DialogResult = DialogResult.Cancel
+                                      End If
+                                  End Sub)
+                Assert.Equal({"frmSelectContact", "frmFieldMapping"}, seen.Select(Function(s) s.Split("|"c)(0)).ToArray())
+                Assert.Equal("", c.Pairs)
+            Next
+        Finally
+            designer.Surface.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EscapeInTheMappingPutsBackTheTargetThePickReplaced()
+        ' The layout's list maps the company's Company to the contact's Company; Industry is unmapped.
+        Using f As New Fenmelix.CopyDataBetweenRecords.frmFieldMapping(List)
+            f.Show()
+            Dim l = Find(Of ListView)(f, "ListView1"), combo = Find(Of ComboBox)(f, "cboFloating")
+            For Each row In {"Company", "Industry"}
+                Dim at = l.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = row).Bounds
+                Raise(l, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 200, at.Y + at.Height \ 2, 0))
+                combo.SelectedItem = combo.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Title")
+                Raise(combo, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Escape)))
+            Next
+            Find(Of Button)(f, "btnOK").PerformClick()
+            Assert.Equal("TBL_COMPANY.NAME=TBL_CONTACT.COMPANYNAME", f.GetType().GetField("ReturnedPairs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+        End Using
+    End Sub
 End Class
