@@ -403,11 +403,11 @@ Public Class ACTFieldControl
 
     Dim otk As ACTFieldControl = CType(o, ACTFieldControl)
     If otk.FieldType = _ft Then
-      ' Orders by column name when the field types match. Every other case gives 0.
+      ' Orders by field type first, then by column name. Gives 0 only when both match.
       Return String.Compare(ColumnName, otk.ColumnName)
     End If
 
-    Return 0
+    Return CInt(_ft).CompareTo(CInt(otk.FieldType))
 
   End Function
 

@@ -70,6 +70,7 @@ Public Class Plugin
     End Sub
 
     Public Sub OnUnLoad() Implements Act.UI.IPlugin.OnUnLoad
+        If Key IsNot Nothing Then Key.Close()
     End Sub
 
     Public Sub ACTAPP_AfterLogon(ByVal Sender As Object, ByVal e As System.EventArgs)
@@ -197,6 +198,7 @@ Public Class Plugin
             End If
 
         Catch ex As Exception
+            If bTracingOn Then Log.Write("Scan Problem on Timer_Tick")
         End Try
     End Sub
 
