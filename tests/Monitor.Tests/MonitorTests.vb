@@ -47,10 +47,13 @@ Public Class MonitorTests
             Assert.Equal("", lookUp("TBL_CONTACT", "CUST_LINKS").Value)
             Assert.Null(lookUp("TBL_OTHER", "NAME"))
         Next
-        ' A descriptor is looked up on the contact layout only, whatever its table.
+        ' 004 looks a descriptor up on the contact layout only, whatever its table; 138 on its table's.
+        App.ShowDetailView("Company")
+        Pump(200)
         Dim companyName = App.ActFramework.Companies.GetCompanyFieldDescriptors().First(Function(f) f.ColumnName = "NAME")
         Assert.Null(AM.LayoutFieldManager.GetControl(companyName))
         Assert.NotNull(AM.LayoutFieldManager.GetControl("TBL_COMPANY", "NAME"))
+        Assert.Equal("Demo Corp", M.LayoutFieldManager.GetControl(companyName).Value)
     End Sub
 
     ''' <summary>Subscribes to both monitors' TriggerMonitor and records "kind TABLE.COLUMN".</summary>
