@@ -360,7 +360,7 @@ Public Class ACTFieldControl : Implements System.IComparable
         If ac.FieldType = Me._ft Then
             Return String.Compare(Me.ColumnName, ac.ColumnName)
         Else
-            Return 0
+            Return CInt(Me._ft).CompareTo(CInt(ac.FieldType))
         End If
 
     End Function

@@ -4,12 +4,12 @@ Imports Act.Framework.Layout.Components
 Public Class LayoutFieldManager
    
     ''' <summary>
-    ''' Always searches the contact layout, whatever table the descriptor names; a null
+    ''' Searches the layout of the table the descriptor names; a null
     ''' descriptor returns Nothing.
     ''' </summary>
     Public Shared Function GetControl(ByVal f As Act.Framework.ComponentModel.DBFieldDescriptor)
         If Not f Is Nothing Then
-            Return Monitor.GetControl(Monitor.LayoutType.Contact, f.TableName & "." & f.ColumnName)
+            Return GetControl(f.TableName, f.ColumnName)
         End If
 End Function
 

@@ -47,11 +47,11 @@ Public Class MonitorTests
             Assert.Equal("", lookUp("TBL_CONTACT", "CUST_LINKS").Value)
             Assert.Null(lookUp("TBL_OTHER", "NAME"))
         Next
-        ' 004 looks a descriptor up on the contact layout only, whatever its table; 138 on its table's.
+        ' 004 and 138 look a descriptor up on its table's layout.
         App.ShowDetailView("Company")
         Pump(200)
         Dim companyName = App.ActFramework.Companies.GetCompanyFieldDescriptors().First(Function(f) f.ColumnName = "NAME")
-        Assert.Null(AM.LayoutFieldManager.GetControl(companyName))
+        Assert.Equal("Demo Corp", AM.LayoutFieldManager.GetControl(companyName).Value)
         Assert.NotNull(AM.LayoutFieldManager.GetControl("TBL_COMPANY", "NAME"))
         Assert.Equal("Demo Corp", M.LayoutFieldManager.GetControl(companyName).Value)
     End Sub
