@@ -26,6 +26,8 @@ Public Class FormMain
     Public cColumnWithCombo As Integer = 1
 
     Private lvItem As ListViewItem
+    ' The row's layout when the combo opened, put back by Escape.
+    Private origText As String
     Private colHeader As ColumnHeader
 
     Private bChanged As Boolean = False
@@ -127,8 +129,10 @@ Public Class FormMain
     Private Sub cboFloating_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboFloating.KeyPress
         Select Case e.KeyChar
             Case Chr(Keys.Escape) ' Escape key.
-                ' Escape key pressed. Revert and hide the ComboBox.
-                cboFloating.Text = lvItem.SubItems(Me.cColumnWithCombo).Text
+                ' Escape key pressed. Revert and hide the ComboBox. A pick has already been
+                ' written to the row and the ini file, so the layout from before is put back there.
+                cboFloating.Text = Trim(origText)
+                lvItem.SubItems(Me.cColumnWithCombo).Text = origText
                 cboFloating.Visible = False
 
             Case Chr(Keys.Enter) ' Enter key.
@@ -202,6 +206,7 @@ Public Class FormMain
 
             ' Assign the appropriate text to display.
             Try
+                origText = lvItem.SubItems(Me.cColumnWithCombo).Text
                 cboFloating.Text = lvItem.SubItems(Me.cColumnWithCombo).Text
                 ' Unassigned rows hold a single space; trimming turns it back to empty.
                 cboFloating.Text = Trim(cboFloating.Text)
