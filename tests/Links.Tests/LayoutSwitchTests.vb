@@ -64,6 +64,10 @@ Public Class LayoutSwitchTests
             Assert.True(floating.Visible)
             Assert.Contains("Customer Layout", floating.Items.Cast(Of String)())
             floating.SelectedItem = "Customer Layout"
+            ' Escape puts back the layout the row had when the combo opened.
+            Dialogs.Raise(lvw, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, lvw.Columns(0).Width + 4, row.Y + 4, 0))
+            floating.SelectedItem = "Vendor Layout"
+            Dialogs.Raise(floating, "OnKeyPress", New KeyPressEventArgs(ChrW(27)))
             Dialogs.Find(Of ComboBox)(main, "cboDefaultLayout").SelectedItem = "Vendor Layout"
             Dim asked = Dialogs.Answer(Sub() Dialogs.Find(Of Button)(main, "btnSave").PerformClick(), Trial())
             Assert.Equal(2, asked.Count)
