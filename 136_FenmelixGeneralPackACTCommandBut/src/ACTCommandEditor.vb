@@ -15,7 +15,9 @@ Public Class ACTCommandEditor
 
     Public Overrides Function EditValue(ByVal context As ITypeDescriptorContext, ByVal provider As IServiceProvider, ByVal value As Object) As Object
         Dim button As Component.ACTCommandButton = CType(context.Instance, Component.ACTCommandButton)
-        If New frmSelect(button).ShowDialog() = DialogResult.OK Then Return context.PropertyDescriptor.GetValue(button)
+        Using frm As New frmSelect(button)
+            If frm.ShowDialog() = DialogResult.OK Then Return context.PropertyDescriptor.GetValue(button)
+        End Using
         Return value
     End Function
 End Class

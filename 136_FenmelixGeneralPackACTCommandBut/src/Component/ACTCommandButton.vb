@@ -192,6 +192,7 @@ Namespace Component
             Set(ByVal value As Act.Framework.ComponentModel.MutableEntityListComponent)
                 ' Assigning Nothing stores it without subscribing. A non-null source gets
                 ' OnConnected added to its Connected event.
+                If dataSource IsNot Nothing Then RemoveHandler dataSource.Connected, AddressOf OnConnected
                 dataSource = value
 
                 If dataSource IsNot Nothing Then
