@@ -74,4 +74,33 @@ Public Class ACTCommandButtonTests
             designer.Surface.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ThePickerOpensWithAMenuItemNotAButtonOrWithoutTheMenuBar()
+        Dim label As New DevComponents.DotNetBar.LabelItem("act-ui://com.act/application/menu/contacts/label", "Label") With {.Category = "Contacts"}
+        Fixture.App.MenuToolbarManager.Items.Add(label)
+        Dim menuBar = Fixture.App.Controls("barTopDockSite")
+        Dim designer = New LayoutDesigner(Command.GetType())
+        Try
+            Assert.EndsWith("|Record History...,New Contact,New Opportunity,Relate Contact...", Picked(designer, "Contacts", "Record History..."))
+            menuBar.Name = "elsewhere"
+            Assert.Equal({"frmSelect"}, Shown(Sub() designer.RunVerb("Select ACT! Command")))
+        Finally
+            menuBar.Name = "barTopDockSite"
+            Fixture.App.MenuToolbarManager.Items.Remove(label)
+            designer.Surface.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheTooltipIsTypedTextNotTheCommandPicker()
+        Dim designer = New LayoutDesigner(Command.GetType())
+        Try
+            Dim properties = ComponentModel.TypeDescriptor.GetProperties(designer.Control)
+            Assert.IsType(Of Fenmelix.GeneralPack.ACTCommandButton.ACTCommandEditor)(properties("ACTCommand").GetEditor(GetType(Drawing.Design.UITypeEditor)))
+            Assert.IsNotType(Of Fenmelix.GeneralPack.ACTCommandButton.ACTCommandEditor)(properties("TooltipText").GetEditor(GetType(Drawing.Design.UITypeEditor)))
+        Finally
+            designer.Surface.Dispose()
+        End Try
+    End Sub
 End Class
