@@ -130,6 +130,9 @@ Friend Class Plugin
         AddHandler ACTAPPL.ViewLoaded, AddressOf ACTAPP_ViewLoaded
         AddHandler ACTAPPL.UIClosing, AddressOf ACTAPP_UIClosing
         AddHandler ACTAPPL.BeforeLogoff, AddressOf ACTAPP_BeforeLogoff
+        RemoveHandler ACTAPPL.CurrentContactChanged, AddressOf CurrentRecord_Changed
+        RemoveHandler ACTAPPL.CurrentCompanyChanged, AddressOf CurrentRecord_Changed
+        RemoveHandler ACTAPPL.CurrentGroupChanged, AddressOf CurrentRecord_Changed
         AddHandler ACTAPPL.CurrentContactChanged, AddressOf CurrentRecord_Changed
         AddHandler ACTAPPL.CurrentCompanyChanged, AddressOf CurrentRecord_Changed
         AddHandler ACTAPPL.CurrentGroupChanged, AddressOf CurrentRecord_Changed
@@ -258,6 +261,7 @@ Friend Class Plugin
                 key.DeleteValue("UpdateCompleted")
             End If
         End If
+        key.Close()
 
     End Sub
     Friend Shared Sub InitializeIniFile()
@@ -291,11 +295,12 @@ Friend Class Plugin
                     Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\Opportunity Stage Tracking Table Manager")
                     key.SetValue("DbPath", ACTAPPL.PADFileToOpen)
                     If UserRoles.isAdministrator(ACTAPPL) Then key.SetValue("Username", ACTAPPL.ActFramework.CurrentUser.UserLogOn)
+                    key.Close()
 
                     Try
                         Process.Start(installerPath)
                     Catch ex As Exception
-
+                        MessageBox.Show(ex.Message, ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
 
                 End If
@@ -343,7 +348,7 @@ Friend Class Plugin
 
         ' The colour-code button is created once, and only when the list is not coloured
         ' automatically. Index 4 is the opportunity list's slot in manualColorizeOn.
-        If manualColorizeButton(4) Is Nothing AndAlso Not AlwaysColorizeListview() Then
+        If manualColorizeButton(4) Is Nothing AndAlso filterArena IsNot Nothing AndAlso Not AlwaysColorizeListview() Then
             manualColorizeButton(4) = New Button
             manualColorizeButton(4).Name = "FenmelixOSTColorizeButton"
             manualColorizeButton(4).Text = COLORIZE
@@ -357,7 +362,7 @@ Friend Class Plugin
             manualColorizeButton(4).BringToFront()
             AddHandler manualColorizeButton(4).Click, AddressOf btnManualColorize_Click
         End If
-        CType(filterArena, Control).Refresh()
+        If filterArena IsNot Nothing Then CType(filterArena, Control).Refresh()
     End Sub
 
     Private Function GetOppListviewGrid() As ActFlexGrid
@@ -398,6 +403,7 @@ Friend Class Plugin
     Private Sub tmrDisplayTab_tick(sender As Object, e As EventArgs)
         ' Removing the handler makes this run once per timer.
         RemoveHandler CType(sender, Timer).Tick, AddressOf tmrDisplayTab_tick
+        CType(sender, Timer).Dispose()
         CType(sender.tag, TabControl).SelectedIndex = 0
     End Sub
 
@@ -823,8 +829,9 @@ Friend Class Plugin
     End Sub
 
     Private Sub btnLookup_Click(sender As Object, e As EventArgs)
-        Dim lk As frmLookup = New frmLookup
-        lk.ShowDialog()
+        Using lk As frmLookup = New frmLookup
+            lk.ShowDialog()
+        End Using
     End Sub
 
     Private Sub grid_sorted(sender As Object, e As EventArgs)
@@ -851,11 +858,12 @@ Friend Class Plugin
         End Try
 
         If changedRecord IsNot Nothing Then
-            Dim form As New frmEditRecordDate(changedRecord, CType(customTableGridView.Tag, List(Of OSTHistory)))
-            Dim result = form.ShowDialog
-            If result = System.Windows.Forms.DialogResult.OK Then
-                RefreshTabContent()
-            End If
+            Using form As New frmEditRecordDate(changedRecord, CType(customTableGridView.Tag, List(Of OSTHistory)))
+                Dim result = form.ShowDialog
+                If result = System.Windows.Forms.DialogResult.OK Then
+                    RefreshTabContent()
+                End If
+            End Using
         End If
 
     End Sub
@@ -923,9 +931,10 @@ Friend Class Plugin
     End Sub
 
     Private Sub mnuCustomizeColumns_Click(sender As Object, e As EventArgs)
-        Dim form As New frmCustomizeColumns
-
-        Dim result = form.ShowDialog()
+        Dim result As DialogResult
+        Using form As New frmCustomizeColumns
+            result = form.ShowDialog()
+        End Using
         If result = DialogResult.OK Then
             customTableGridView.Columns.Clear()
             InitializeColumnsToDisplay()
@@ -1344,7 +1353,7 @@ Friend Class Plugin
 
         Dim fillWeightSum As Int32
         For Each col As DataGridViewColumn In grid.Columns
-            fillWeightSum = CInt(col.FillWeight)
+            fillWeightSum += CInt(col.FillWeight)
 
         Next
 
@@ -1498,9 +1507,8 @@ Friend Class Plugin
             ' 09:00:01.
             If sortedDic.ContainsKey(history.StartDate) Then
                 history.StartDate = Increment(history.StartDate, sortedDic)
-            Else
-                sortedDic.Add(history.StartDate, history)
             End If
+            sortedDic.Add(history.StartDate, history)
 
         Next
 
@@ -1682,6 +1690,7 @@ Friend Class Plugin
 
     Private Sub colorizeMainEntityTimer_tick(sender As Object, e As EventArgs)
         RemoveHandler CType(sender, Timer).Tick, AddressOf colorizeMainEntityTimer_tick
+        CType(sender, Timer).Dispose()
         Try
             Dim mainEntFlexGrid As ActFlexGrid = CType(sender.tag, ActFlexGrid)
             Dim mainStatus As StageAlertManager.OppAlertStatusEnum = ColorizeGrid(mainEntFlexGrid)
@@ -1694,6 +1703,7 @@ Friend Class Plugin
     Private Sub colorizeOppTimer_tick(ByVal sender As Object, ByVal e As EventArgs)
 
         RemoveHandler CType(sender, Timer).Tick, AddressOf colorizeOppTimer_tick
+        CType(sender, Timer).Dispose()
         ColorizeGrid(CType(sender.Tag, ActFlexGrid))
 
     End Sub

@@ -25,8 +25,9 @@ Public Class frmInterface
         If UserRoles.isAdministrator(Plugin.ACTAPPL) = False Then
             MessageBox.Show("Sorry! You need to be an administrator of the database to change preferences.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            Dim f As New frmPreferences
-            f.ShowDialog()
+            Using f As New frmPreferences
+                f.ShowDialog()
+            End Using
         End If
 
     End Sub
@@ -48,8 +49,9 @@ Public Class frmInterface
         If UserRoles.isAdministrator(Plugin.ACTAPPL) = False Then
             MessageBox.Show("Sorry! You need to be an administrator of the database to run this command.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            Dim f As New frmUpdate
-            f.ShowDialog()
+            Using f As New frmUpdate
+                f.ShowDialog()
+            End Using
         End If
     End Sub
 
@@ -57,7 +59,8 @@ Public Class frmInterface
     ''' Alert management opens for every user, with no administrator check.
     ''' </summary>
     Private Sub ManageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAlerts.Click
-        Dim f As New frmAlertManagement
-        f.ShowDialog()
+        Using f As New frmAlertManagement
+            f.ShowDialog()
+        End Using
     End Sub
 End Class
