@@ -1,7 +1,8 @@
 ' 126 OpportunityStageTracking: a stage picked on the opportunity layout is logged in the stage
-' history table (EXPO_OSTHIST) with its process, number and start; the add-on is made for hosts up to
-' v20, so on this host (v22) its version check refuses its window and its view hooks (stage tab,
-' colour coding, Lookup Stages, beacons), with its own message.
+' history table (EXPO_OSTHIST) with its process, number and start, and two stages started at one time
+' stay two when the days are recalculated; the add-on is made for hosts up to v20, so on this host
+' (v22) its version check refuses its window and its view hooks (stage tab, colour coding, Lookup
+' Stages, beacons), with its own message.
 Imports Act.Framework.CustomEntities
 
 <Collection("Activities")>
@@ -72,6 +73,27 @@ Public Class OpportunityStageTrackingTests
         Dim mine = History().Where(Function(h) h.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)().Any(Function(o) o.ID = opp.ID)).ToList()
         Assert.Equal(opp.Stage.ID.ToString(), mine.Single(Function(h) h.Days Is Nothing).StageID)
         Assert.Equal(New Integer?(0), mine.Last(Function(h) h.StageID = first).Days)
+    End Sub
+
+    <Fact>
+    Public Sub TwoStagesStartedAtOneTimeStayTwoWhenTheDaysAreRecalculated()
+        Dim opp = F.App.ActFramework.Opportunities.GetOpportunities(Nothing).Single(Function(o) o.Name = "Demo Corp renewal")
+        F.App.ApplicationState.CurrentOpportunity = opp
+        Dim table = F.App.ActFramework.CustomEntities.GetSubEntityManager(Of Fenmelix.OpportunityStageTracking.OSTHistory)(F.App.ActFramework.CustomEntities.GetCustomEntityDescriptor("EXPO_OSTHIST"))
+        Dim start = Now
+        For i = 1 To 2
+            Dim h = table.CreateCustomEntity()
+            h.StageID = opp.Stage.ID.ToString() : h.StartDate = start
+            h.SetOpportunities(F.App.ActFramework.Opportunities.GetOpportunityAsOpportunityList(opp))
+            h.Update()
+        Next
+        Dim mine = History().Where(Function(h) h.GetOpportunities(Nothing).Cast(Of Act.Framework.Opportunities.Opportunity)().Any(Function(o) o.ID = opp.ID)).ToList()
+        Dim earlier = mine(mine.Count - 2), later = mine.Last()
+        ' As the stage tab's edit and delete of entries run it (Friend).
+        F.Host.Plugins.Single(Function(p) p.GetType().FullName = "Fenmelix.OpportunityStageTracking.Plugin").GetType().GetMethod("RecalculateDays", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {mine})
+        Assert.Equal(later.ID, mine.Single(Function(h) h.Days Is Nothing).ID)
+        Assert.Equal(New Integer?(0), earlier.Days)
+        Assert.Equal(start.AddSeconds(1), later.StartDate)
     End Sub
 
     <Fact>

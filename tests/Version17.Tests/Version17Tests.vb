@@ -2,7 +2,8 @@
 ' 2013 to v20) accept, as the host they were made for would: 065's command opens its main window and
 ' merges the current record from a list view too, its Opportunities tab button merges the opportunity
 ' picked in the tab's grid, a new opportunity made by the host's new-opportunity command gets 126's
-' first stage in its stage history, and 126's stage alerts on contact changes leave the views whole.
+' first stage in its stage history, 126's stage alerts on contact changes leave the views whole, its
+' alert manager saves alerts cleared, and its lookup of High alerts takes the High limit's day.
 ' (Their refusal of v22 is tested where the launcher runs on the database's version.) 065's templates
 ' and documents go to folders of this run's own (QuoteInvoice.Tests' helpers).
 
@@ -76,6 +77,80 @@ Public Class Version17Tests
             App.ApplicationState.CurrentContact = first
             App.ShowDetailView("Contact")
         End Try
+    End Sub
+
+    ''' <summary>A shared field of 126's Plugin (Friend), or what its shared method returns.</summary>
+    Private Shared Function StageTracking(ByVal name As String) As Object
+        Dim plugin = GetType(Fenmelix.OpportunityStageTracking.StageAlerts).Assembly.GetType("Fenmelix.OpportunityStageTracking.Plugin")
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        If plugin.GetField(name, flags) Is Nothing Then Return plugin.GetMethod(name, flags).Invoke(Nothing, Nothing)
+        Return plugin.GetField(name, flags).GetValue(Nothing)
+    End Function
+
+    <Fact>
+    Public Sub TheLookupOfHighAlertsFindsAnOpportunityOnItsHighLimitsDay()
+        Dim opp = App.ActFramework.Opportunities.GetOpportunities(Nothing).Single(Function(o) o.Name = "Demo Corp renewal")
+        ' Its stage's High limit 3 days, its stage started 3 days ago.
+        StageTracking("iniFile").SetKeyValue("Alerts", opp.Stage.ID.ToString(), "0|3")
+        StageTracking("InitializeAlertManager")
+        Dim table = App.ActFramework.CustomEntities.GetSubEntityManager(Of Fenmelix.OpportunityStageTracking.OSTHistory)(App.ActFramework.CustomEntities.GetCustomEntityDescriptor("EXPO_OSTHIST"))
+        Dim h = table.CreateCustomEntity()
+        h.StageID = opp.Stage.ID.ToString() : h.StartDate = Now.AddDays(-3)
+        h.SetOpportunities(App.ActFramework.Opportunities.GetOpportunityAsOpportunityList(opp))
+        h.Update()
+        Try
+            App.ShowListView("Opportunity")
+            ' 126's colouring of the list, half a second after its first load (a timer), done while it shows.
+            Dim until = Now.AddSeconds(1)
+            Do While Now < until
+                Application.DoEvents() : Threading.Thread.Sleep(20)
+            Loop
+            Dim lookup = App.ListViews("Opportunity").Controls.Find("FenmelixOSTLookupButton", True).OfType(Of Button)().Single()
+            Dim opened = ModalWindows.Answer(Sub() lookup.PerformClick(), New Dictionary(Of String, Action(Of Form)) From {
+                {"frmLookup", Sub(f)
+                                  ModalWindows.Find(Of RadioButton)(f, "rbAnyStage").Checked = True
+                                  ModalWindows.Find(Of RadioButton)(f, "rbSelectedLevels").Checked = True
+                                  Dim levels = ModalWindows.Find(Of CheckedListBox)(f, "lstLevels")
+                                  For i = 0 To 3
+                                      levels.SetItemChecked(i, i = 3)
+                                  Next
+                                  ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()
+                              End Sub}})
+            Assert.Equal({"frmLookup"}, opened)
+            Assert.Equal({opp.ID}, App.ApplicationState.CurrentOpportunityList.Cast(Of Act.Framework.Opportunities.Opportunity)().Select(Function(o) o.ID))
+        Finally
+            table.DeleteCustomEntity(h)
+            StageTracking("iniFile").DeleteKey("Alerts", opp.Stage.ID.ToString())
+            StageTracking("InitializeAlertManager")
+            App.ShowDetailView("Contact")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StageAlertsClearedInTheAlertManagerAreSavedCleared()
+        ModalWindows.Answer(Sub() App.RunCommand("act-ui://com.act/application/menu/tools/Opportunity Stage Tracking"), New Dictionary(Of String, Action(Of Form)) From {{"FormTrialSubscription", Sub(f) ModalWindows.Find(Of Button)(f, "btnTry").PerformClick()}})
+        Dim main = Application.OpenForms.OfType(Of Fenmelix.OpportunityStageTracking.frmInterface)().Single()
+        Dim stage As String = Nothing
+        Try
+            ' The first stage's alerts set to 5 and 10 days (Edit...), then cleared (its menu), then OK.
+            ModalWindows.Answer(Sub() ModalWindows.Find(Of Button)(main, "btnAlerts").PerformClick(), New Dictionary(Of String, Action(Of Form)) From {
+                {"frmAlertManagement", Sub(f)
+                                           Dim list = ModalWindows.Find(Of ListView)(f, "ListView1")
+                                           stage = CType(list.Items(0).Tag, Fenmelix.OpportunityStageTracking.StageAlerts).Stage.ID.ToString()
+                                           list.Items(0).Selected = True
+                                           ModalWindows.Find(Of Button)(f, "btnEdit").PerformClick()
+                                           list.ContextMenuStrip.Items("mnuClear").PerformClick()
+                                           ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()
+                                       End Sub},
+                {"frmAlert", Sub(f)
+                                 ModalWindows.Find(Of NumericUpDown)(f, "udMedium").Value = 5
+                                 ModalWindows.Find(Of NumericUpDown)(f, "udHigh").Value = 10
+                                 ModalWindows.Find(Of Button)(f, "btnOK").PerformClick()
+                             End Sub}})
+        Finally
+            main.Close()
+        End Try
+        Assert.Equal("0|0", StageTracking("iniFile").GetKeyValue("Alerts", stage, ""))
     End Sub
 
     Private Const QuoteMaker As String = "act-ui://com.act/application/menu/tools/Excel Quote-Invoice Maker II"
