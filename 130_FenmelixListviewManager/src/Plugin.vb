@@ -381,7 +381,7 @@ Friend Class Plugin
                     Dim sf As SavedFile = Nothing
                     Try
                         ' Names that SavedFile rejects are skipped.
-                        sf = New SavedFile(file.Name.Substring(0, file.Name.Length - file.Extension.Length))
+                        sf = New SavedFile(IO.Path.GetFileNameWithoutExtension(file.Name))
                     Catch ex As Exception
                         'Not a Valid SavedFile
                     End Try
@@ -414,7 +414,7 @@ Friend Class Plugin
                 If file.Extension = DATAFILE_EXT Then
                     Dim sf As SavedFile = Nothing
                     Try
-                        sf = New SavedFile(file.Name.Substring(0, file.Name.Length - file.Extension.Length))
+                        sf = New SavedFile(IO.Path.GetFileNameWithoutExtension(file.Name))
                     Catch ex As Exception
                         'Not a Valid SavedFile
 

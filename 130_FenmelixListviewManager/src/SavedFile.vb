@@ -131,7 +131,7 @@ Public Class SavedFile
                         Dim SF As SavedFile = Nothing
                         Try
                             ' Files whose names do not parse are skipped.
-                            SF = New SavedFile(F.Name.Substring(0, F.Name.Length - F.Extension.Length))
+                            SF = New SavedFile(IO.Path.GetFileNameWithoutExtension(F.Name))
                         Catch ex As Exception
 
                         End Try
