@@ -115,7 +115,7 @@ Public Class Plugin
     Private Shared oldLastPositionUsed As Integer
     Private Shared bg As System.ComponentModel.BackgroundWorker
 
-    Private Shared stillCheckingBeyondTrusturveys As Boolean
+    Private Shared stillCheckingBeyondTrustSurveys As Boolean
 #End Region
 
 #Region "Public Methods"
@@ -2295,7 +2295,7 @@ Public Class Plugin
     Private Shared Sub CheckBeyondTrustSurveys()
         ' Guards against overlapping checks. The flag is set only once there is work to do, and
         ' cleared at the end.
-        If stillCheckingBeyondTrusturveys Then
+        If stillCheckingBeyondTrustSurveys Then
             bt_log.Write("Checking skipped, previous checking not finished.")
             Return
         End If
@@ -2305,7 +2305,7 @@ Public Class Plugin
 
         If BeyondTrustMissingSurveyDetailsList IsNot Nothing AndAlso BeyondTrustMissingSurveyDetailsList.Count > 0 Then
 
-            stillCheckingBeyondTrusturveys = True
+            stillCheckingBeyondTrustSurveys = True
             Dim token As String = Nothing
 
             Try
@@ -2351,7 +2351,7 @@ Public Class Plugin
             Beep()
         End If
 
-        stillCheckingBeyondTrusturveys = False
+        stillCheckingBeyondTrustSurveys = False
     End Sub
 
     ''' <summary>

@@ -518,11 +518,11 @@ Module PostImportTreatment
 
         ' Matches each "[...]" that contains no "]". Bracket tokens do not nest.
         Dim bracketRegex As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("\[{1}[^\]]*\]{1}")
-        Dim foundedCollection As System.Text.RegularExpressions.MatchCollection = bracketRegex.Matches(syntax)
+        Dim foundCollection As System.Text.RegularExpressions.MatchCollection = bracketRegex.Matches(syntax)
         'We will look for matching element in the results and replace them
-        For c As Integer = 0 To foundedCollection.Count - 1
+        For c As Integer = 0 To foundCollection.Count - 1
             ' The name is compared exactly, including case, with each field's DisplayName.
-            Dim searchedFieldName As String = foundedCollection.Item(c).ToString.Replace("[", "").Replace("]", "")
+            Dim searchedFieldName As String = foundCollection.Item(c).ToString.Replace("[", "").Replace("]", "")
             'Find the result value associated with the field name
             Dim res As String = Nothing
             For e As Integer = 0 To afr.FieldSchema.Data.Count - 1
@@ -534,7 +534,7 @@ Module PostImportTreatment
                 End If
             Next
             'Replace each [field name] present in the syntax by the value found in result
-            newSyntax = newSyntax.Replace(foundedCollection.Item(c).ToString, res)
+            newSyntax = newSyntax.Replace(foundCollection.Item(c).ToString, res)
         Next
 
         Return newSyntax

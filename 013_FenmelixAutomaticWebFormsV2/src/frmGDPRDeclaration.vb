@@ -172,7 +172,7 @@ Public Class frmGDPRDeclaration
                     If ShouldGenerateContract() Then
                         SubmitDataEU(details)
                     Else
-                        SubnmitDataNonEU(details)
+                        SubmitDataNonEU(details)
                     End If
                 Else
                     ' Nothing changed, so the dialog closes with OK without contacting the
@@ -259,7 +259,7 @@ Public Class frmGDPRDeclaration
         Return chkYesBusinessEU.Checked OrElse chkYesProcessEU.Checked
     End Function
 
-    Private Sub SubnmitDataNonEU(details As GdprDeclarationDetails)
+    Private Sub SubmitDataNonEU(details As GdprDeclarationDetails)
         ' les données sont envoyés au backoffice, la validation est marquée et la date envoyée
         If Plugin.ServiceClient.RegisterGDPROutsideEU(Plugin.CustomerUser.APIKey, Plugin.CustomerUser.CustomerID, details) Then
             ' Mettre à jour l'état de la déclaration dans le cache
