@@ -693,7 +693,7 @@ Public Class Plugin
     Private Shared Function GetImportGroup(ByVal Form As AutoFormV2, ByVal vfis As ValidatedImportSettings) As Act.Framework.Groups.Group
         Dim g As Act.Framework.Groups.Group = Nothing
 
-        Dim comptableFctCriteria(0) As Act.Framework.InFilterCriteria
+        Dim groupNameCriteria(0) As Act.Framework.InFilterCriteria
 
         Dim groupNameDesc As DBFieldDescriptor = Nothing
         Try
@@ -704,10 +704,10 @@ Public Class Plugin
 
         If groupNameDesc IsNot Nothing Then
             Dim groupName() As String = {vfis.GetNewGroupName(Form)}
-            comptableFctCriteria(0) = New Act.Framework.InFilterCriteria(groupNameDesc, groupName)
+            groupNameCriteria(0) = New Act.Framework.InFilterCriteria(groupNameDesc, groupName)
         End If
 
-        Dim groups As GroupList = ACTAPPL.ActFramework.Groups.GetGroups(Nothing, comptableFctCriteria)
+        Dim groups As GroupList = ACTAPPL.ActFramework.Groups.GetGroups(Nothing, groupNameCriteria)
 
         If groups.Count > 0 Then
             g = groups.Item(0)

@@ -74,10 +74,10 @@ Public Class frmAttachmentFileTypes
 
             If PartiallyClear <> String.Empty Then
                 Dim Parts As String() = PartiallyClear.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-                Dim Dudes As New List(Of String)
-                For Each Part In Parts : Dudes.Add(Trim(Part)) : Next
+                Dim fileTypes As New List(Of String)
+                For Each Part In Parts : fileTypes.Add(Trim(Part)) : Next
 
-                If Dudes.Count > 0 Then Me.txtManualTypes.Text = Join(Dudes.ToArray(), ",")
+                If fileTypes.Count > 0 Then Me.txtManualTypes.Text = Join(fileTypes.ToArray(), ",")
             End If
         End If
 
@@ -91,16 +91,16 @@ Public Class frmAttachmentFileTypes
         If Me.txtManualTypes.Text = String.Empty AndAlso Me.lvw.CheckedItems.Count = 0 Then
             MessageBox.Show("You need to select at least one type of file!", Plugin.ThisAddon.Name, MessageBoxButtons.OK)
         Else
-            Dim Dudes As New List(Of String)
-            For Each Item As ListViewItem In Me.lvw.CheckedItems : Dudes.Add(Item.Text) : Next
+            Dim fileTypes As New List(Of String)
+            For Each Item As ListViewItem In Me.lvw.CheckedItems : fileTypes.Add(Item.Text) : Next
 
             If Me.txtManualTypes.Text <> String.Empty Then
                 Dim Parts As String() = Split(Me.txtManualTypes.Text, ",")
-                For Each Part In Parts : Dudes.Add(Trim(Part)) : Next
+                For Each Part In Parts : fileTypes.Add(Trim(Part)) : Next
             End If
 
-            If Dudes.Count > 0 Then
-                Me.ReturnedTypes = Join(Dudes.ToArray(), ",")
+            If fileTypes.Count > 0 Then
+                Me.ReturnedTypes = Join(fileTypes.ToArray(), ",")
             Else
                 MessageBox.Show("You need to select at least one type of file!", Plugin.ThisAddon.Name, MessageBoxButtons.OK)
                 Exit Sub

@@ -438,40 +438,40 @@ Public Class frmDuplicateManagement
 
 
                 Dim sFields() As String = sField.Split(".")
-                Dim tadDescriptor As Object = Nothing
+                Dim descriptor As Object = Nothing
 
                 Select Case tt
                     Case ACTExpo.ACTFunctions.TableType.Contacts
                         Try
-                            tadDescriptor = Plugin.ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
+                            descriptor = Plugin.ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
                         Catch ex As Exception
                             ' If the lookup by full name throws, this falls back to the first
                             ' descriptor whose display name equals the field part alone.
                             For Each t In Plugin.ACTAPPL.ActFramework.Contacts.GetFieldDescriptors
                                 If t.DisplayName = sFields(1) Then
-                                    tadDescriptor = t
+                                    descriptor = t
                                     Exit For
                                 End If
                             Next
                         End Try
                     Case ACTExpo.ACTFunctions.TableType.Companies
                         Try
-                            tadDescriptor = Plugin.ACTAPPL.ActFramework.Companies.GetCompanyFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
+                            descriptor = Plugin.ACTAPPL.ActFramework.Companies.GetCompanyFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
                         Catch ex As Exception
                             For Each t In Plugin.ACTAPPL.ActFramework.Companies.GetFieldDescriptors
                                 If t.DisplayName = sFields(1) Then
-                                    tadDescriptor = t
+                                    descriptor = t
                                     Exit For
                                 End If
                             Next
                         End Try
                     Case ACTExpo.ACTFunctions.TableType.Groups
                         Try
-                            tadDescriptor = Plugin.ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
+                            descriptor = Plugin.ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
                         Catch ex As Exception
                             For Each t In Plugin.ACTAPPL.ActFramework.Groups.GetFieldDescriptors
                                 If t.DisplayName = sFields(1) Then
-                                    tadDescriptor = t
+                                    descriptor = t
                                     Exit For
                                 End If
                             Next
@@ -479,18 +479,18 @@ Public Class frmDuplicateManagement
 
                     Case ACTExpo.ACTFunctions.TableType.Opportunities
                         Try
-                            tadDescriptor = Plugin.ACTAPPL.ActFramework.Opportunities.GetOpportunityFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
+                            descriptor = Plugin.ACTAPPL.ActFramework.Opportunities.GetOpportunityFieldDescriptor(sField, Act.Framework.MutableEntities.FieldNameType.DisplayName)
                             ' Even after a successful lookup, the descriptor is replaced by the
                             ' last one whose display name equals the field part, if any.
                             For Each t In Plugin.ACTAPPL.ActFramework.Opportunities.GetFieldDescriptors
                                 If t.DisplayName = sFields(1) Then
-                                    tadDescriptor = t
+                                    descriptor = t
                                 End If
                             Next
                         Catch ex As Exception
                             For Each t In Plugin.ACTAPPL.ActFramework.Opportunities.GetFieldDescriptors
                                 If t.DisplayName = sFields(1) Then
-                                    tadDescriptor = t
+                                    descriptor = t
                                     Exit For
                                 End If
                             Next
@@ -499,15 +499,15 @@ Public Class frmDuplicateManagement
                         Try
                             ' Custom tables are looked up by the field part only. Any failure,
                             ' including a missing table, leaves the descriptor Nothing.
-                            tadDescriptor = ct.GetFieldDescriptor(sFields(1), False)
+                            descriptor = ct.GetFieldDescriptor(sFields(1), False)
                         Catch ex As Exception
                         End Try
                 End Select
 
                 ' Because of dropped entries, the returned count can be smaller than the number of
                 ' entries in the list.
-                If tadDescriptor IsNot Nothing Then
-                    mtFields.Add(New ACTExpo.MultiTableField(tadDescriptor, tt, Nothing))
+                If descriptor IsNot Nothing Then
+                    mtFields.Add(New ACTExpo.MultiTableField(descriptor, tt, Nothing))
                 End If
             Next
         End If
