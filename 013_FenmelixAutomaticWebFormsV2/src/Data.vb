@@ -76,7 +76,7 @@ Friend Module Data
               CInt(TableTypeId) = 7 Or _
               CInt(TableTypeId) = 8 _
             Or CInt(TableTypeId) = 0 Then
-      If Not Form.CustomTableInfo Is Nothing Then TableTypeId = CStr(Form.CustomTableInfo.MainTable)
+      If Not Form.CustomTableInfo Is Nothing Then TableTypeId = Form.CustomTableInfo.MainTable
     End If
     Return CInt(TableTypeId)
   End Function

@@ -126,7 +126,7 @@ Public Class frmEditLayout
             ' Up to six attempts are made. Failures are silent until the sixth attempt (n = 5),
             ' which is the only one that reports the error through TreatConnectionIssues.
             For n = 0 To 5 'try 6 times, display the error only on the last try
-                If ServerUpdate(_currentForm, If(n = 5, True, False)) Then
+                If ServerUpdate(_currentForm, n = 5) Then
                     bSaved = True
                     Exit For
                 End If

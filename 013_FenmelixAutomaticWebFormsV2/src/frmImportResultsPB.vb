@@ -63,7 +63,7 @@ Public Class frmImportResultsPB
 
         If Not Plugin.ServiceClient Is Nothing Then
             Dim i As Integer
-            Dim importSettings As AutoForms.FormImportSettings = CType(Plugin.ServiceClient.GetImportSettings(_currentForm.ID), AutoForms.FormImportSettings)
+            Dim importSettings As AutoForms.FormImportSettings = Plugin.ServiceClient.GetImportSettings(_currentForm.ID)
             Dim DuplicateCheckFields As String = Nothing
 
             If importSettings IsNot Nothing Then

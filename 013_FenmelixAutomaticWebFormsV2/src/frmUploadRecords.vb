@@ -270,7 +270,7 @@ Public Class frmUploadRecords
 	Private Sub ShowProgress(ByVal i As Integer)
 		pb.Value = i + 1
 		' i > 0 means at least two fields have been updated, so the plural is used.
-		lbStatus.Text = $"{i + 1} URL Validation field{CType(If(i > 0, "s", ""), String)} updated out of {curLookup.count}"
+		lbStatus.Text = $"{i + 1} URL Validation field{If(i > 0, "s", "")} updated out of {curLookup.count}"
 	End Sub
 
 	Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
