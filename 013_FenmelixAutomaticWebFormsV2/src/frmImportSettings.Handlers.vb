@@ -195,7 +195,7 @@ Partial Public Class frmImportSettings
             MessageBox.Show("An error occurred: unable to save the import settings on the Automatic Web Forms server!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End If
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DISABLE_ADMINBLOCK_IMPORTSETTINGS, chkNonAdmin.Checked, CType(1, Fenmelix.ACTExpo.ApplicationSettings.Location))
+        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DISABLE_ADMINBLOCK_IMPORTSETTINGS, chkNonAdmin.Checked, Fenmelix.ACTExpo.ApplicationSettings.Location.CurrentUser)
         bDirty = False
         Return True
     End Function

@@ -542,7 +542,7 @@ Partial Public Class frmImportSettings
             End If
 
         End If
-        chkNonAdmin.Checked = Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.DISABLE_ADMINBLOCK_IMPORTSETTINGS, CType(1, Fenmelix.ACTExpo.ApplicationSettings.Location))
+        chkNonAdmin.Checked = Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.DISABLE_ADMINBLOCK_IMPORTSETTINGS, Fenmelix.ACTExpo.ApplicationSettings.Location.CurrentUser)
         bLoading2 = False
     End Sub
 
