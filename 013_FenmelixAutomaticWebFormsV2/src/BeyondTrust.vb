@@ -88,7 +88,6 @@ Public Class BeyondTrust
    ''' Base64 of the UTF-8 bytes, e.g. "ab:cd" becomes "YWI6Y2Q=".
    ''' </summary>
    Private Shared Function Encode(ByVal text As String) As String
-      Dim result As String = Convert.ToBase64String(Encoding.UTF8.GetBytes(text))
-      Return result
+      Return Convert.ToBase64String(Encoding.UTF8.GetBytes(text))
    End Function
 End Class
