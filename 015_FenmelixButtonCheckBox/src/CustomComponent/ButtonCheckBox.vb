@@ -564,7 +564,7 @@ Public Class ButtonCheckBox : Inherits ToggleButton
             ' TypeOf is False for Nothing, so assigning Nothing leaves the current field in place.
             ' Me.Text shows the field's name.
             If TypeOf Value Is Act.Framework.Contacts.ContactFieldDescriptor Then
-                Me.Text = CType(Value, ContactFieldDescriptor).ToString
+                Me.Text = Value.ToString
                 _Field = Value
             End If
         End Set
@@ -628,7 +628,7 @@ Public Class ButtonCheckBox : Inherits ToggleButton
         End Get
         Set(ByVal Value As Act.Framework.Companies.CompanyFieldDescriptor)
             If TypeOf Value Is Act.Framework.Companies.CompanyFieldDescriptor Then
-                Me.Text = CType(Value, Companies.CompanyFieldDescriptor).ToString
+                Me.Text = Value.ToString
                 _Field = Value
             End If
         End Set
@@ -677,7 +677,7 @@ Public Class ButtonCheckBox : Inherits ToggleButton
         End Get
         Set(ByVal Value As Act.Framework.Groups.GroupFieldDescriptor)
             If TypeOf Value Is Act.Framework.Groups.GroupFieldDescriptor Then
-                Me.Text = CType(Value, Groups.GroupFieldDescriptor).ToString
+                Me.Text = Value.ToString
                 _Field = Value
             End If
         End Set
