@@ -28,8 +28,8 @@ Public Class ToggleButton
     Private m_TextAlign As System.Drawing.ContentAlignment = ContentAlignment.MiddleCenter
     Private m_OnFont As New Font("Microsoft Sans Serif", 8.25F, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
     Private m_OffFont As New Font("Microsoft Sans Serif", 8.25F)
-    Private m_B1BackgroungImage As Image
-    Private m_B2BackgroungImage As Image
+    Private m_B1BackgroundImage As Image
+    Private m_B2BackgroundImage As Image
     ''' <summary>
     ''' The designer places the buttons side by side. With Vertical as the default, they are stacked
     ''' only when Resize or the Style setter next lays them out.
@@ -416,10 +416,10 @@ Public Class ToggleButton
     Category("Button1")> _
      Public Property Button1BackgroundImage() As System.Drawing.Image
         Get
-            Return m_B1BackgroungImage
+            Return m_B1BackgroundImage
         End Get
         Set(ByVal Value As System.Drawing.Image)
-            m_B1BackgroungImage = Value
+            m_B1BackgroundImage = Value
             ' The image is kept in the field for the getter and also set on rbOn. Setting Nothing
             ' clears the image from the button.
             rbOn.BackgroundImage = Value
@@ -439,10 +439,10 @@ Public Class ToggleButton
     Category("Button2")> _
      Public Property Button2BackgroundImage() As System.Drawing.Image
         Get
-            Return m_B2BackgroungImage
+            Return m_B2BackgroundImage
         End Get
         Set(ByVal Value As System.Drawing.Image)
-            m_B2BackgroungImage = Value
+            m_B2BackgroundImage = Value
             ' The image is kept in the field for the getter and also set on rbOff. Setting Nothing
             ' clears the image from the button.
             rbOff.BackgroundImage = Value
