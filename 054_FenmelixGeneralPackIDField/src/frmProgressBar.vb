@@ -13,14 +13,14 @@ Friend Class frmProgressBar
 
 #Region "construction"
 
-    Public Sub New(ByVal Agefield2 As Fenmelix.GeneralPack.IDField.Component.IDField, curTableType As TableType)
+    Public Sub New(ByVal idField As Fenmelix.GeneralPack.IDField.Component.IDField, curTableType As TableType)
 
         MyBase.New()
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         _curTableType = curTableType
-        RecordID = Agefield2
+        RecordID = idField
 
     End Sub
 #End Region
