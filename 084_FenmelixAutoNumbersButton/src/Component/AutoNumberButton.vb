@@ -120,7 +120,7 @@ Namespace Component
                 ' The assembly is loaded once and cached for this button. While the file is
                 ' missing, Nothing is returned and the path is checked again on every read.
                 If _Plugin Is Nothing Then
-                    Dim PlugInfo As New System.IO.FileInfo(My.Application.Info.DirectoryPath.ToString & "\Plugins\" & PLUGIN_DLL)
+                    Dim PlugInfo As New System.IO.FileInfo(My.Application.Info.DirectoryPath & "\Plugins\" & PLUGIN_DLL)
                     If PlugInfo.Exists Then
 
                         _Plugin = System.Reflection.Assembly.LoadFrom(PlugInfo.FullName)
