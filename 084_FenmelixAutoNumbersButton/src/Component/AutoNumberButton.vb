@@ -135,7 +135,7 @@ Namespace Component
             Get
                 ' Zero means not yet determined. If detection throws, the error is swallowed and
                 ' zero is kept, so the next read tries again.
-                If _LayoutType = 0 Then
+                If _LayoutType = ACTFunctions.TableType.NotSet Then
                     Try
                         If Me.DesignMode Then
                             _LayoutType = Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Site.Container.Components)
