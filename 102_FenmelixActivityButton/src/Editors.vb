@@ -54,7 +54,7 @@ Public Class ActivityTypesEditor
             Else
                 ' Cancel or closing the window returns the button's current Type, so the property
                 ' keeps its value.
-                Return DirectCast(btn, Component.ActivityButton).Type
+                Return btn.Type
             End If
         End Using
 
@@ -108,7 +108,7 @@ Public Class ActivityTimeEditor
                 Return CDate(form.returnedValue).ToShortTimeString
             Else
                 ' Cancel returns the current Time string unchanged.
-                Return DirectCast(btn, Component.ActivityButton).Time
+                Return btn.Time
             End If
         End Using
 
@@ -159,7 +159,7 @@ Public Class ActivityPriorityEditor
                 Return form.returnedValue
             Else
                 ' Cancel returns the current Priority unchanged.
-                Return DirectCast(btn, Component.ActivityButton).Priority
+                Return btn.Priority
             End If
         End Using
 
