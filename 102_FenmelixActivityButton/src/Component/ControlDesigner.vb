@@ -25,7 +25,7 @@ Namespace Component
 
         Private Sub SelectField()
             Dim table As TableType = Fenmelix.AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
-            If table = 0 Then
+            If table = TableType.None Then
                 Dim frm As New Fenmelix.AlleVo.FormChooseLayoutType
                 frm.ShowDialog()
                 table = frm.Returned
