@@ -385,9 +385,7 @@ Public Class ContactPictureFieldViewer
     End Sub
 
     Private Function GetControlIndex() As String
-        Dim tmp As String = Replace(Me.Name, "New PictureFieldViewer", "")
-
-        Return tmp
+        Return Replace(Me.Name, "New PictureFieldViewer", "")
     End Function
 
     Private Function GetValueImage(ByVal Field As ContactFieldDescriptor) As Drawing.Image
