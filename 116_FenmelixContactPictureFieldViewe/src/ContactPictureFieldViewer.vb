@@ -684,7 +684,7 @@ Public Class ContactPictureFieldViewer
             ' Parent redraw is frozen while child controls are rebuilt and released in the
             ' Finally at the end, also when a picture fails to load. If Parent is Nothing, the
             ' exception also skips the removals below.
-            LockWindowUpdate(CInt(Me.Parent.Handle.ToInt32)) 'Bloque la videoplay
+            LockWindowUpdate(Me.Parent.Handle.ToInt32) 'Bloque la videoplay
             Me.Controls.Remove(img)
             Me.Controls.Remove(lblScroller)
             Me.Controls.Remove(txtTitle)
