@@ -75,7 +75,7 @@ Friend Module Data
               CInt(TableTypeId) = 7 Or _
               CInt(TableTypeId) = 8 _
             Or CInt(TableTypeId) = 0 Then
-      If Not Form.CustomTableInfo Is Nothing Then TableTypeId = CStr(Form.CustomTableInfo.MainTable)
+      If Not Form.CustomTableInfo Is Nothing Then TableTypeId = Form.CustomTableInfo.MainTable
     End If
     Return CInt(TableTypeId)
   End Function
@@ -111,7 +111,7 @@ Friend Module Data
         End Try
 
         If Not mfd Is Nothing Then
-          Dim cc As CriteriaColumn = ACTAPPL.ActFramework.Lookups.GetCriteriaColumn(CType(mfd, MutableEntityFieldDescriptor))
+          Dim cc As CriteriaColumn = ACTAPPL.ActFramework.Lookups.GetCriteriaColumn(mfd)
           Dim updCriteria As New Criteria(LogicalOperator.And, 0, 0, cc, OperatorEnum.Equals, afr.RelationToParent.ReferenceValue)
           Dim uLs(0) As Criteria : uLs(0) = updCriteria
           ' Here the type comes from the form, not from the relation. Matching on equality can
