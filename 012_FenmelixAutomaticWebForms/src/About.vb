@@ -206,7 +206,7 @@ Public Class Various
     ''' </summary>
     Public Shared Function MinutesToAddToGetToSafeNext5minuteIncrement() As Integer
         ' Steps 1 or 2 minutes away count as too close and are pushed one step further.
-        Dim safetyThreeshold As Integer = 2
+        Dim safetyThreshold As Integer = 2
         Dim nowMinutes As Integer = Now().Minute
         ' Never 0 here, because nowMinutes Mod 5 is between 0 and 4. An exact multiple of 5 gives
         ' 5 rather than 0.
@@ -214,7 +214,7 @@ Public Class Various
 
         If minutesUntil5minutesStep = 0 Then
             Return 5
-        ElseIf minutesUntil5minutesStep > safetyThreeshold Then
+        ElseIf minutesUntil5minutesStep > safetyThreshold Then
             Return minutesUntil5minutesStep
         Else
             Return minutesUntil5minutesStep + 5

@@ -91,12 +91,12 @@ Public Class frmAttachmentFileTypes
             workingTypes = Trim(workingTypes)
             If workingTypes <> String.Empty Then
                 Dim modTypes() As String = Split(workingTypes, " ")
-                Dim manuTypes As New List(Of String)
+                Dim manualTypes As New List(Of String)
                 For Each t As String In modTypes
-                    manuTypes.Add(Trim(t))
+                    manualTypes.Add(Trim(t))
                 Next
-                If manuTypes.Count > 0 Then
-                    txtManualTypes.Text = Join(manuTypes.ToArray, ",")
+                If manualTypes.Count > 0 Then
+                    txtManualTypes.Text = Join(manualTypes.ToArray, ",")
                 End If
             End If
         End If

@@ -763,10 +763,10 @@ Public Class frmEditPagesAndGroups
     End Sub
 
     Private Function isFieldBranchOut(ByVal index As Int32) As Boolean
-        Dim bBrancOut As Boolean = False
+        Dim bBranchOut As Boolean = False
         Select Case _curForm.FieldDetailsAndSchemas(index).DropdownItems
             Case "6", "12", "21", "18"
-                bBrancOut = True
+                bBranchOut = True
         End Select
 
         Return False
