@@ -958,11 +958,11 @@ Public Class Plugin
                         If childrenResults IsNot Nothing AndAlso childrenResults.Count > 0 Then
                             'Log This - Start 
                             If existingEntity IsNot Nothing Then
-                                Dim RecordRegulord As New AutoForms.ACTRecordInfo
-                                RecordRegulord.ID = existingEntity.ID.ToString
-                                RecordRegulord.TableType = tt
+                                Dim existingRecordInfo As New AutoForms.ACTRecordInfo
+                                existingRecordInfo.ID = existingEntity.ID.ToString
+                                existingRecordInfo.TableType = tt
                                 Try
-                                    ServiceClient.RegisterSuccessfulResultImportAndUpdateSubRecordNotYetImported(importSession.ID, aFormResult.ID, childrenResults, RecordRegulord)
+                                    ServiceClient.RegisterSuccessfulResultImportAndUpdateSubRecordNotYetImported(importSession.ID, aFormResult.ID, childrenResults, existingRecordInfo)
                                 Catch ex As Exception
                                     TreatConnectionIssues(ex)
                                 End Try
@@ -1010,11 +1010,11 @@ Public Class Plugin
                         'Log This - Start
                         If childrenResults IsNot Nothing AndAlso childrenResults.Count > 0 Then
                             If existingEntity IsNot Nothing Then
-                                Dim RecordRegulord As New AutoForms.ACTRecordInfo
-                                RecordRegulord.ID = existingEntity.ID.ToString
-                                RecordRegulord.TableType = tt
+                                Dim existingRecordInfo As New AutoForms.ACTRecordInfo
+                                existingRecordInfo.ID = existingEntity.ID.ToString
+                                existingRecordInfo.TableType = tt
                                 Try
-                                    ServiceClient.RegisterSuccessfulResultImportAndUpdateSubRecordNotYetImported(importSession.ID, aFormResult.ID, childrenResults, RecordRegulord)
+                                    ServiceClient.RegisterSuccessfulResultImportAndUpdateSubRecordNotYetImported(importSession.ID, aFormResult.ID, childrenResults, existingRecordInfo)
                                 Catch ex As Exception
                                     TreatConnectionIssues(ex)
                                 End Try
@@ -1032,12 +1032,12 @@ Public Class Plugin
                         PostImportTreatment.Treat(existingEntity, existingEntity2, aFormResult, form, vfis, ats, False, False)
                         childrenResults = ServiceClient.GetFormResultChildrenResults(aFormResult.ID)
                         If childrenResults IsNot Nothing AndAlso childrenResults.Count > 0 Then
-                            Dim RecordRegulord As New AutoForms.ACTRecordInfo
-                            RecordRegulord.ID = existingEntity.ID.ToString
-                            RecordRegulord.TableType = tt
+                            Dim existingRecordInfo As New AutoForms.ACTRecordInfo
+                            existingRecordInfo.ID = existingEntity.ID.ToString
+                            existingRecordInfo.TableType = tt
                             'Log This - Start
                             Try
-                                ServiceClient.RegisterSuccessfulResultImportAndUpdateSubRecordNotYetImported(importSession.ID, aFormResult.ID, childrenResults, RecordRegulord)
+                                ServiceClient.RegisterSuccessfulResultImportAndUpdateSubRecordNotYetImported(importSession.ID, aFormResult.ID, childrenResults, existingRecordInfo)
                             Catch ex As Exception
                                 TreatConnectionIssues(ex)
                             End Try
