@@ -386,10 +386,10 @@ Module modGroupDetailNavBar
 
         ' With a single group (Count 1, pos 0) all four buttons are disabled. With pos -1 (not
         ' found) all four stay enabled.
-        biNext.Enabled = If(pos <> curList.Count - 1, True, False)
-        biPrevious.Enabled = If(pos <> 0, True, False)
-        biFirst.Enabled = If(pos <> 0, True, False)
-        biLast.Enabled = If(pos <> curList.Count - 1, True, False)
+        biNext.Enabled = pos <> curList.Count - 1
+        biPrevious.Enabled = pos <> 0
+        biFirst.Enabled = pos <> 0
+        biLast.Enabled = pos <> curList.Count - 1
     End Sub
 
     Public Function GetCurrentPos(gp As Group, gpList As GroupList) As Integer
