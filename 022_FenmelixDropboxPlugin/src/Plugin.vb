@@ -297,11 +297,7 @@ Friend Class Plugin
     End Property
 
     Private Shared Function GetClientFromSavedTokens() As DropNetClient
-        Dim theNewClient As DropNetClient = Nothing
-
-        theNewClient = New DropNetClient(clientID, clientSecret, userToken, userSecret)
-
-        Return theNewClient
+        Return New DropNetClient(clientID, clientSecret, userToken, userSecret)
     End Function
 
     Private Sub AttachDropboxShortcut(uploadedFileName As String, shortcutFileName As String, tt As TableType)

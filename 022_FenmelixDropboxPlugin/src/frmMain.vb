@@ -68,8 +68,7 @@ Public Class frmMain
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         Dim frmSlctRmtFldr As New frmSelectRemoteFolder(txtDefaultRemoteFolderPath.Text)
-        Dim DialogResultaccueil As DialogResult = frmSlctRmtFldr.ShowDialog()
-        If DialogResultaccueil = Windows.Forms.DialogResult.OK Then
+        If frmSlctRmtFldr.ShowDialog() = Windows.Forms.DialogResult.OK Then
             If Not frmSlctRmtFldr.ReturnedFolder Is Nothing AndAlso Not frmSlctRmtFldr.ReturnedFolder.Path = "/" Then
                 folderPath = frmSlctRmtFldr.ReturnedFolder.Path
                 txtDefaultRemoteFolderPath.Text = frmSlctRmtFldr.ReturnedFolder.Path
