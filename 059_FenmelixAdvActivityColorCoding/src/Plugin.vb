@@ -34,7 +34,7 @@ Friend Class Plugin
     "-16711872||-16711681||-16744256||-8355648||-65281||-8372160||-32704||-16711936||-16744320||-16760704||-8355585||-8388544||-65408||-8388608||" & _
     "-32768||-16744448||-16744384||-16776961||-16777056||-8388480||-8388353||-12582912||-8372224||-16760832||-16760768||-16777088||-16777152||" & _
     "-12582848||-12582784||-16777216||-8355840||-8355776||-8355712||-12550016||-4144960||-12582848||-1|"
-    Friend Shared DEFAUT_PRIORITY_COLORS As List(Of Integer) = New List(Of Integer) From {
+    Friend Shared DEFAULT_PRIORITY_COLORS As List(Of Integer) = New List(Of Integer) From {
     -65536,
     -16776961,
     -16777216,
@@ -407,8 +407,8 @@ Friend Class Plugin
     Friend Shared Sub SetPriorityColorsBackToDefault()
         Dim pref As UserPreferences = ACTAPPL.ActFramework.Preferences.UserPreferences
         If pref IsNot Nothing Then
-            For i = 0 To DEFAUT_PRIORITY_COLORS.Count - 1
-                pref.SetIntValue($"SCHEDULING/PRIORITYCOLOR/REBMUN{i}", DEFAUT_PRIORITY_COLORS(i))
+            For i = 0 To DEFAULT_PRIORITY_COLORS.Count - 1
+                pref.SetIntValue($"SCHEDULING/PRIORITYCOLOR/REBMUN{i}", DEFAULT_PRIORITY_COLORS(i))
             Next
         End If
     End Sub

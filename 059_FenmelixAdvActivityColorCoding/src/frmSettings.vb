@@ -51,8 +51,8 @@ Public Class frmSettings
                         lvi.ForeColor = dicColors(pr.Name)
                     Else
                         ' iCounter is the position in the priority array, not the priority Id, and
-                        ' must stay below the length of DEFAUT_PRIORITY_COLORS.
-                        lvi.ForeColor = System.Drawing.Color.FromArgb(DEFAUT_PRIORITY_COLORS(iCounter))
+                        ' must stay below the length of DEFAULT_PRIORITY_COLORS.
+                        lvi.ForeColor = System.Drawing.Color.FromArgb(DEFAULT_PRIORITY_COLORS(iCounter))
                     End If
                 Next
 
@@ -171,7 +171,7 @@ Public Class frmSettings
         For Each lvi As ListViewItem In ListView1.Items
             Dim apItem As ActivityPriority = ACTAPPL.ActFramework.Activities.GetActivityPriority(lvi.Text)
             ' Here the default is looked up by priority Id, not by list position.
-            lvi.ForeColor = Drawing.Color.FromArgb(DEFAUT_PRIORITY_COLORS(apItem.Id))
+            lvi.ForeColor = Drawing.Color.FromArgb(DEFAULT_PRIORITY_COLORS(apItem.Id))
         Next
     End Sub
 
