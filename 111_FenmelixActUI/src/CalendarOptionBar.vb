@@ -5,7 +5,7 @@ Public Class CalendarOptionBar
     Private _Bar
 
     Private _optionsButton
-    Private _typeDrowdown
+    Private _typeDropdown
     Private _prioritiesDropdown
     Private _selectUsersButton
 
@@ -21,7 +21,7 @@ Public Class CalendarOptionBar
         If _Bar IsNot Nothing Then
             For i As Integer = 0 To (_Bar.Items.Count - 1)
                 Select Case _Bar.Items(i).Name.ToLower
-                    Case "typesmultiselect" : _typeDrowdown = _Bar.Items(i)
+                    Case "typesmultiselect" : _typeDropdown = _Bar.Items(i)
                     Case "prioritiesmultiselect" : _prioritiesDropdown = _Bar.Items(i)
                     Case "selectuserbutton" : _selectUsersButton = _Bar.Items(i)
                     ' Either name fills the options button.
@@ -34,7 +34,7 @@ Public Class CalendarOptionBar
 
     Public ReadOnly Property TypeDropdown
         Get
-            Return _typeDrowdown
+            Return _typeDropdown
         End Get
     End Property
 

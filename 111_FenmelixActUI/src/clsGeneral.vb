@@ -126,7 +126,7 @@ Public Class TaskListOptionBar
     Private _Bar As Object
     Private _optionsButton As Object
     Private _dateDropdown As Object
-    Private _typeDrowdown As Object
+    Private _typeDropdown As Object
     Private _prioritiesDropdown As Object
     Private _selectUsersButton As Object
 
@@ -139,7 +139,7 @@ Public Class TaskListOptionBar
                     Case "datecombobox"
                         Me._dateDropdown = _Bar.Items(i)
                     Case "typesmultiselect"
-                        Me._typeDrowdown = _Bar.Items(i)
+                        Me._typeDropdown = _Bar.Items(i)
                     Case "prioritiesmultiselect"
                         Me._prioritiesDropdown = _Bar.Items(i)
                     Case "selectuserbutton"
@@ -158,7 +158,7 @@ Public Class TaskListOptionBar
     End Property
     Public ReadOnly Property TypeDropdown() As Object
         Get
-            Return Me._typeDrowdown
+            Return Me._typeDropdown
         End Get
     End Property
     Public ReadOnly Property PrioritiesDropdown() As Object
