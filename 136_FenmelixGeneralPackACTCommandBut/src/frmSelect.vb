@@ -56,8 +56,7 @@ Public Class frmSelect
         Dim bs As DevComponents.DotNetBar.DockSite = Nothing
 
         Try
-            Dim ACTTooBar As Act.UI.ActApplication = Act.UI.ActApplication.Instance
-            bs = CType(ACTTooBar.Controls.Find("barTopDockSite", False)(0), DevComponents.DotNetBar.DockSite)
+            bs = CType(Act.UI.ActApplication.Instance.Controls.Find("barTopDockSite", False)(0), DevComponents.DotNetBar.DockSite)
         Catch ex As Exception
         End Try
 
