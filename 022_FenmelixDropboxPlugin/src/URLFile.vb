@@ -36,8 +36,7 @@ Public Class URLFile
         Dim fic = New IO.FileInfo(fileToUploadName)
         ' "a.pdf" becomes "a.url" in the temp folder, so "a.pdf" and "a.doc" share one shortcut
         ' file.
-        Dim shortcut = IO.Path.Combine(IO.Path.GetTempPath, IO.Path.ChangeExtension(fic.Name, ".url"))
-        Return shortcut
+        Return IO.Path.Combine(IO.Path.GetTempPath, IO.Path.ChangeExtension(fic.Name, ".url"))
     End Function
 
     Public Property URL As String
