@@ -470,9 +470,7 @@ Module modCompanyDetailNavBar
 #End Region
 
   Public Function GetCurrentPos(ByVal gp As Company, ByVal gpList As CompanyList) As Integer
-    Dim i As Integer
-    i = gpList.IndexOf(gp)
-    Return i
+    Return gpList.IndexOf(gp)
   End Function
 
 End Module
