@@ -59,7 +59,7 @@ Friend Class Plugin
     End Sub
 
     Private Shared Sub But_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Dim number As Act.Framework.Phones.PhoneNumber = CObj(sender.Tag).FieldDescriptor.GetValue(ACTFunctions.GetCurrentRecord(ACTAPPL))
+        Dim number As Act.Framework.Phones.PhoneNumber = sender.Tag.FieldDescriptor.GetValue(ACTFunctions.GetCurrentRecord(ACTAPPL))
         If number Is Nothing OrElse number.RawNumber = String.Empty Then
             MessageBox.Show("There is no number to call!", ThisAddon.Name)
             Exit Sub
