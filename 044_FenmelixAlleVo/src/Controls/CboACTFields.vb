@@ -66,7 +66,7 @@ Namespace Controls
                     arrDBF = ACTAPP.ActFramework.Products.GetFieldDescriptors(arrInclude)
             End Select
             ' A Nothing result leaves the list empty rather than failing.
-            If CObj(arrDBF) Is Nothing = False Then
+            If arrDBF Is Nothing = False Then
                 For Each f As Act.Framework.ComponentModel.DBFieldDescriptor In arrDBF
                     If m_bShowDropDownFieldsOnly Then
                         If ACTAPP.ActFramework.PickLists.GetPickList(f) Is Nothing = False Then
@@ -129,7 +129,7 @@ Namespace Controls
                 Case ACTFunctions.TableType.Note
                     arrDBF = ACTAPP.ActFramework.Notes.GetFieldDescriptors()
             End Select
-            If CObj(arrDBF) Is Nothing = False Then
+            If arrDBF Is Nothing = False Then
                 For Each f In arrDBF
                     If m_bShowDropDownFieldsOnly Then
                         If CObj(ACTAPP.ActFramework.PickLists.GetPickList(f)) Is Nothing = False Then
@@ -183,7 +183,7 @@ Namespace Controls
                 Case ACTFunctions.TableType.Note
                     arrDBF = ACTFM.Notes.GetFieldDescriptors()
             End Select
-            If CObj(arrDBF) Is Nothing = False Then
+            If arrDBF Is Nothing = False Then
                 For Each f In arrDBF
                     If m_bShowDropDownFieldsOnly Then
                         If CObj(ACTFM.PickLists.GetPickList(f)) Is Nothing = False Then
@@ -270,7 +270,7 @@ Namespace Controls
                     arrDBF = ACTAPP.ActFramework.Products.GetFieldDescriptors(arrInclude)
             End Select
 
-            If CObj(arrDBF) Is Nothing = False Then
+            If arrDBF Is Nothing = False Then
                 For Each f As Act.Framework.ComponentModel.DBFieldDescriptor In arrDBF
                     If sTmp.ToString.IndexOf("|" & f.DisplayName & "|") = -1 Then
                         AddItem(f)
