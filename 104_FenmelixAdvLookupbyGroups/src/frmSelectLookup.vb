@@ -33,9 +33,9 @@ Public Class frmSelectLookup
 
         ' The checkbox choice is saved on every OK, so the next load starts from it.
         If chkContactList.Checked Then
-            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DISPLAY_IN_LIST, True, CType(1, Location))
+            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DISPLAY_IN_LIST, True, Fenmelix.ACTExpo.ApplicationSettings.Location.ForCurrentUserOnly)
         Else
-            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DISPLAY_IN_LIST, False, CType(1, Location))
+            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.DISPLAY_IN_LIST, False, Fenmelix.ACTExpo.ApplicationSettings.Location.ForCurrentUserOnly)
         End If
         ' The designer gives btnOK DialogResult Cancel, and that is applied before this handler
         ' runs. This line replaces it with OK.
