@@ -77,7 +77,7 @@ Partial Public Class CboACTFields
 
         ' This list of field data types is passed to each GetXxxFieldDescriptors call below as the
         ' type filter.
-        mne_IncludeOnlyTheseFieldTypes = DirectCast(Me.Get_Include_List, FieldDataType())
+        mne_IncludeOnlyTheseFieldTypes = Me.Get_Include_List
 
         ' Clearing first lets Populate be called again without adding duplicate items.
         Me.Items.Clear()
@@ -168,7 +168,7 @@ Partial Public Class CboACTFields
         Dim intCurrentIndex As Int32
         Dim mne_IncludeOnlyTheseFieldTypes() As FieldDataType
 
-        mne_IncludeOnlyTheseFieldTypes = DirectCast(Me.Get_Include_List, FieldDataType())
+        mne_IncludeOnlyTheseFieldTypes = Me.Get_Include_List
         ' Items.Clear also resets SelectedIndex to -1. Until the default is found, the shift check
         ' below cannot fire, because SelectedIndex never equals intLastSelectIndex, which starts
         ' at 0.
@@ -323,7 +323,7 @@ Partial Public Class CboACTFields
         Dim strReadFieldName As String = ""
         Dim mne_IncludeOnlyTheseFieldTypes() As FieldDataType
 
-        mne_IncludeOnlyTheseFieldTypes = DirectCast(Me.Get_Include_List, FieldDataType())
+        mne_IncludeOnlyTheseFieldTypes = Me.Get_Include_List
         m_FieldType = Me.TypeOfField
 
         ' A Nothing list excludes no fields.
@@ -406,7 +406,7 @@ Partial Public Class CboACTFields
         Dim intCurrentIndex As Integer
         Dim mne_IncludeOnlyTheseFieldTypes() As FieldDataType
 
-        mne_IncludeOnlyTheseFieldTypes = DirectCast(Me.Get_Include_List, FieldDataType())
+        mne_IncludeOnlyTheseFieldTypes = Me.Get_Include_List
 
         m_FieldType = Me.TypeOfField
 
