@@ -377,12 +377,12 @@ Public Class frmScheme
     ''' btnCancel_Click uses appliedTempScheme to revert the preview.
     ''' </summary>
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
-        Dim templScheme As GridScheme = GetModifiedScheme()
+        Dim tempScheme As GridScheme = GetModifiedScheme()
         ' Only the grid group that is visible for this view type gets the preview.
         Dim currentGroup As GridGroup = ViewWithGrid.GetVisibleGridGroup(_currentViewType, Nothing)
 
         If currentGroup IsNot Nothing Then
-            currentGroup.ApplySchemeAndRuleSet(templScheme, Nothing, True)
+            currentGroup.ApplySchemeAndRuleSet(tempScheme, Nothing, True)
         Else
             MessageBox.Show("No list appears to be visible!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
