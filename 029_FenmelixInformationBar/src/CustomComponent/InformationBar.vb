@@ -387,7 +387,7 @@ Public Class InformationBar
             ' TypeOf is False for Nothing, so assigning Nothing keeps the current field.
             If TypeOf Value Is Act.Framework.Contacts.ContactFieldDescriptor Then
                 Me._Field = Value
-                Me.lblLayout.Text = "InformationBar: " + CStr(Me._Field.ToString)
+                Me.lblLayout.Text = "InformationBar: " + Me._Field.ToString
             End If
         End Set
     End Property
@@ -414,7 +414,7 @@ Public Class InformationBar
         Set(ByVal Value As Act.Framework.Companies.CompanyFieldDescriptor)
             If TypeOf Value Is Act.Framework.Companies.CompanyFieldDescriptor Then
                 Me._Field = Value
-                Me.lblLayout.Text = "InformationBar: " + CStr(Me._Field.ToString)
+                Me.lblLayout.Text = "InformationBar: " + Me._Field.ToString
             End If
         End Set
     End Property
@@ -457,7 +457,7 @@ Public Class InformationBar
         Set(ByVal Value As Act.Framework.Groups.GroupFieldDescriptor)
             If TypeOf Value Is Act.Framework.Groups.GroupFieldDescriptor Then
                 Me._Field = Value
-                Me.lblLayout.Text = "InformationBar: " + CStr(Me._Field.ToString)
+                Me.lblLayout.Text = "InformationBar: " + Me._Field.ToString
             End If
         End Set
     End Property
