@@ -18,6 +18,6 @@ Module AppSettings
     Friend LOOKUP_DAYSVALUE As New ApplicationSettings.StringSetting("LookupDays", "30")
     Friend LOOKUP_SELECTEDSTAGES As New ApplicationSettings.StringSetting("LookupStages", "")
     Friend LOOKUP_SELECTEDLEVELS As New ApplicationSettings.StringSetting("LookupLevels", "")
-    Friend ALERTPWINDOW_WIDTH As New ApplicationSettings.StringSetting("AlertWindowWidth", "520")
+    Friend ALERTWINDOW_WIDTH As New ApplicationSettings.StringSetting("AlertWindowWidth", "520")
     Friend ALERTWINDOW_HEIGHT As New ApplicationSettings.StringSetting("AlertWindowHeight", "400")
 End Module

@@ -147,7 +147,7 @@ Partial Class frmAlertManagement
         Me.Text = "Alert Management"
         Me.ContextMenuStrip1.ResumeLayout(False)
         Me.ResumeLayout(False)
-        Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.ALERTPWINDOW_WIDTH))
+        Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.ALERTWINDOW_WIDTH))
         Height = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.ALERTWINDOW_HEIGHT))
 
     End Sub

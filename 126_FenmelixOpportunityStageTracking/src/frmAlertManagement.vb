@@ -101,7 +101,7 @@ Public Class frmAlertManagement
     End Sub
     Private Sub frmAlertManagement_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Saved privately and read back at the end of InitializeComponent.
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.ALERTPWINDOW_WIDTH, Me.Width, ACTExpo.ApplicationSettings.Location.Private)
+        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.ALERTWINDOW_WIDTH, Me.Width, ACTExpo.ApplicationSettings.Location.Private)
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.ALERTWINDOW_HEIGHT, Me.Height, ACTExpo.ApplicationSettings.Location.Private)
     End Sub
 

@@ -417,14 +417,14 @@ Public Class frmLookup
             ThisAddon.ApplicationSettings.SetSetting(AppSettings.LOOKUP_SELECTEDSTAGES, "", ACTExpo.ApplicationSettings.Location.Database)
         End If
 
-        Dim lstLevelsSelctedIndexes As New List(Of String)
+        Dim lstLevelsSelectedIndexes As New List(Of String)
         For Each intIndex As Integer In lstLevels.CheckedIndices
-            lstLevelsSelctedIndexes.Add(intIndex)
+            lstLevelsSelectedIndexes.Add(intIndex)
         Next
-        If lstLevelsSelctedIndexes.Count > 0 Then
+        If lstLevelsSelectedIndexes.Count > 0 Then
             ' Checked level indexes are stored as text joined with "|", matching the parser in
             ' frmLookup_Load.
-            ThisAddon.ApplicationSettings.SetSetting(AppSettings.LOOKUP_SELECTEDLEVELS, String.Join("|", lstLevelsSelctedIndexes.ToArray), ACTExpo.ApplicationSettings.Location.Database)
+            ThisAddon.ApplicationSettings.SetSetting(AppSettings.LOOKUP_SELECTEDLEVELS, String.Join("|", lstLevelsSelectedIndexes.ToArray), ACTExpo.ApplicationSettings.Location.Database)
         Else
             ThisAddon.ApplicationSettings.SetSetting(AppSettings.LOOKUP_SELECTEDLEVELS, "", ACTExpo.ApplicationSettings.Location.Database)
         End If
