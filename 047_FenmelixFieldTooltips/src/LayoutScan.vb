@@ -222,21 +222,21 @@ Public Class LayoutScan
         Dim TT As frmTT
 
         'Checks if TT window is allready open and closes the window if any...
-        If Not Plugin.CurrentlyOpenTootipForm Is Nothing Then
-            Dim StoredLabelName As String = CType(Plugin.CurrentlyOpenTootipForm, Control).Text
-            Plugin.CurrentlyOpenTootipForm.Close()
+        If Not Plugin.CurrentlyOpenTooltipForm Is Nothing Then
+            Dim StoredLabelName As String = CType(Plugin.CurrentlyOpenTooltipForm, Control).Text
+            Plugin.CurrentlyOpenTooltipForm.Close()
 
             'If TT window was clicked a second time on the same label, then just close.
             'Otherwise show the window...
             If StoredLabelName = Label.LabelBehind.Text Then
-                Plugin.CurrentlyOpenTootipForm = Nothing
+                Plugin.CurrentlyOpenTooltipForm = Nothing
                 Exit Sub
             End If
         End If
 
         TT = New frmTT(Label, ToolTip1)
         TT.Show()
-        Plugin.CurrentlyOpenTootipForm = TT
+        Plugin.CurrentlyOpenTooltipForm = TT
     End Sub
 #End Region
 

@@ -46,7 +46,7 @@ Partial Public Class Plugin
     Private fACTdbFile As FileInfoExt
     Private iCurrentView As modGetCurrentView.View
     Private frmMain As frmMain
-    Public Shared CurrentlyOpenTootipForm As frmTT
+    Public Shared CurrentlyOpenTooltipForm As frmTT
     Public Shared ACTAPP As ActApplication
     Public Shared ExpoUser As clsExpoUser
     ''' <summary>
