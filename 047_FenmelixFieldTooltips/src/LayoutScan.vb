@@ -223,7 +223,7 @@ Public Class LayoutScan
 
         'Checks if TT window is allready open and closes the window if any...
         If Not Plugin.CurrentlyOpenTooltipForm Is Nothing Then
-            Dim StoredLabelName As String = CType(Plugin.CurrentlyOpenTooltipForm, Control).Text
+            Dim StoredLabelName As String = Plugin.CurrentlyOpenTooltipForm.Text
             Plugin.CurrentlyOpenTooltipForm.Close()
 
             'If TT window was clicked a second time on the same label, then just close.
