@@ -70,13 +70,13 @@ Friend Module modGroupTrealList
                     ErrorLog.Write("Unable to get reference field descriptor in GroupButton_Click")
                 End Try
                 If Not (fieldDescr Is Nothing) Then
-                    Dim menaxhuesiKontrollitFushave As Monitor.ACTFieldControl
+                    Dim fieldControl As Monitor.ACTFieldControl
                     Try
-                        menaxhuesiKontrollitFushave = Monitor.LayoutFieldManager.GetControl(fieldDescr)
-                        If Not (menaxhuesiKontrollitFushave Is Nothing) Then referenceValue = menaxhuesiKontrollitFushave.Value
+                        fieldControl = Monitor.LayoutFieldManager.GetControl(fieldDescr)
+                        If Not (fieldControl Is Nothing) Then referenceValue = fieldControl.Value
                     Catch ex As Exception
                     End Try
-                    If menaxhuesiKontrollitFushave Is Nothing Then referenceValue = fieldDescr.GetValue(ACTAPPL.ApplicationState.CurrentGroup)
+                    If fieldControl Is Nothing Then referenceValue = fieldDescr.GetValue(ACTAPPL.ApplicationState.CurrentGroup)
                     slistnames = li.GetListNames(referenceValue)
                     If slistnames Is Nothing Then
                         If Not (li.DefaultList = String.Empty) Then

@@ -58,16 +58,16 @@ Module modCompanyTreatList
             ' Only the first child is checked. A field without children throws here and falls
             ' through to the log line below.
             If ctrl.Controls(0).GetType.ToString = "Act.Shared.Windows.Forms.GenericComboBox" Then
-                Dim caund As Boolean
+                Dim found As Boolean
                 For Each ctrl1 As Control In ctrl.Controls(0).Controls
                     ' The name marks the added button, so a field keeps one added button however
                     ' often this runs.
                     If ctrl1.Name = "ExpoADL" Then
-                        caund = True
+                        found = True
                         Exit For
                     End If
                 Next
-                If caund = False Then
+                If found = False Then
                     ' This is late bound, so DropDownVisible and controls(1) are resolved at run
                     ' time, and a missing member throws into the Catch below.
                     Dim ctrlb As Object = ctrl.Controls(0)
