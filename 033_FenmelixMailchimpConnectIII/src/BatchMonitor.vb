@@ -34,11 +34,11 @@ Public Class BatchMonitor
       w = New System.IO.StreamWriter($"{_dataFolder}BatchLogs.txt", True)
       Try
         Try
-          Dim student As String
+          Dim logLine As String
           ' Every logging error is swallowed, so a failed write never stops the polling loop.
-          student = $"{DateAndTime.Now.ToString()} - Name: {Name}({index + 1}) "
-          student += $"- Completed: {batch.FinishedOperations} - With Errors: {batch.ErroredOperations} - Url: {batch.ResponseBodyUrl}"
-          w.WriteLine(student)
+          logLine = $"{DateAndTime.Now.ToString()} - Name: {Name}({index + 1}) "
+          logLine += $"- Completed: {batch.FinishedOperations} - With Errors: {batch.ErroredOperations} - Url: {batch.ResponseBodyUrl}"
+          w.WriteLine(logLine)
           w.Flush()
         Catch ex As Exception
         End Try

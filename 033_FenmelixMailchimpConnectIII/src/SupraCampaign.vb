@@ -242,14 +242,14 @@ Public Class SupraCampaign
             ' Nothing is returned and the untitled copy stays.
             Dim resp = Await Manager.Campaigns.GetAsync(replicResp.Id)
             resp.Settings.Title = newTitle
-            Dim mailchampCam As Campaign = Nothing
+            Dim mailchimpCampaign As Campaign = Nothing
             Try
-                mailchampCam = Await Manager.Campaigns.UpdateAsync(resp.Id, resp, Nothing)
+                mailchimpCampaign = Await Manager.Campaigns.UpdateAsync(resp.Id, resp, Nothing)
             Catch newEx As Exception
                 LastExceptions.Add(newEx)
             End Try
-            If mailchampCam IsNot Nothing Then
-                suprCampaign = Helper.ToSupraCampaign(mailchampCam, Me.SupraList)
+            If mailchimpCampaign IsNot Nothing Then
+                suprCampaign = Helper.ToSupraCampaign(mailchimpCampaign, Me.SupraList)
             End If
         End If
         Return suprCampaign

@@ -44,35 +44,35 @@ Public Class SupraSavedSegment
         Me.LastExceptions.Clear()
 
         Dim limitCt As Integer = 1000
-        Dim unreLimt As Integer
+        Dim unreducedLimit As Integer
 
         Dim req As New SegmentMemberRequestExt(includeUnsubscribedCleaned, Me.SupraList) With {
             .Limit = limitCt,
             .Offset = 0
         }
 
-        ' This first request fills ex and unreLimt; unreLimt is then read as the total member
+        ' This first request fills ex and unreducedLimit; unreducedLimit is then read as the total member
         ' count that decides whether more pages are needed.
         Dim mcMems As IEnumerable(Of Member) = Me.SupraList.Manager.ListSegments.GetAllMembers(Me.SupraList.Entity.Id, Me.Id,
-                                                                                               ex, req, unreLimt)
+                                                                                               ex, req, unreducedLimit)
 
         If mcMems IsNot Nothing Then
             AddMember(members, mcMems, includeUnsubscribedCleaned)
 
             ' If the unreduced limit from the first call is higher than the first call limit
             ' we need to request for more
-            If unreLimt > limitCt Then
+            If unreducedLimit > limitCt Then
                 ' Integer division rounds up to whole pages: a total of 2500 with pages of 1000
                 ' gives Ceiling(2.5) = 3, so the loop fetches offsets 1000 and 2000.
-                Dim nParts As Integer = Math.Ceiling(unreLimt / limitCt)
+                Dim nParts As Integer = Math.Ceiling(unreducedLimit / limitCt)
 
                 For i = 1 To nParts - 1
                     req.Offset = i * limitCt
-                    mcMems = Me.SupraList.Manager.ListSegments.GetAllMembers(Me.SupraList.Entity.Id, Me.Id, ex, req, unreLimt)
+                    mcMems = Me.SupraList.Manager.ListSegments.GetAllMembers(Me.SupraList.Entity.Id, Me.Id, ex, req, unreducedLimit)
                     If mcMems IsNot Nothing Then
                         AddMember(members, mcMems, includeUnsubscribedCleaned)
                         If reporting IsNot Nothing Then
-                            Select Case reporting.Reporting((i + 1) * limitCt, unreLimt, Nothing)
+                            Select Case reporting.Reporting((i + 1) * limitCt, unreducedLimit, Nothing)
                                 Case ProgressReporting.OperationStatusEnum.CancelledByUser
                                     operationStatus = ProgressReporting.OperationStatusEnum.CancelledByUser
                                     Exit For

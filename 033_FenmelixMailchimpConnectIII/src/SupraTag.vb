@@ -222,12 +222,12 @@ Public Class SupraTag
         If Not emailList Is Nothing Then
             Dim members As New BatchSegmentMembers
             members.MembersToAdd = emailList.ToArray
-            Dim ListMembersBatchCreatResult As BatchSegmentMembersResponse = Me.SupraList.Manager.ListSegments.BatchMember(Me.SupraList.Entity.Id, Me.Entity.Id, members, e)
+            Dim ListMembersBatchCreateResult As BatchSegmentMembersResponse = Me.SupraList.Manager.ListSegments.BatchMember(Me.SupraList.Entity.Id, Me.Entity.Id, members, e)
             ' A Nothing result with no exception is returned as is and nothing is recorded.
-            If ListMembersBatchCreatResult Is Nothing AndAlso Not e Is Nothing Then
+            If ListMembersBatchCreateResult Is Nothing AndAlso Not e Is Nothing Then
                 Me.LastExceptions.Add(e)
             End If
-            Return ListMembersBatchCreatResult
+            Return ListMembersBatchCreateResult
         End If
 
     End Function
@@ -244,13 +244,13 @@ Public Class SupraTag
                 emails.Add(mb.Email)
             Next
             batchSegmentMembers.MembersToAdd = emails.ToArray
-            Dim ListMembersBatchCreatResult As BatchSegmentMembersResponse = Me.SupraList.Manager.ListSegments.BatchMember(Me.SupraList.Entity.Id, Me.Entity.Id, batchSegmentMembers, e)
-            If ListMembersBatchCreatResult Is Nothing AndAlso Not e Is Nothing Then
+            Dim ListMembersBatchCreateResult As BatchSegmentMembersResponse = Me.SupraList.Manager.ListSegments.BatchMember(Me.SupraList.Entity.Id, Me.Entity.Id, batchSegmentMembers, e)
+            If ListMembersBatchCreateResult Is Nothing AndAlso Not e Is Nothing Then
                 Me.LastExceptions.Add(e)
                 ' Only a failed batch sets the status. A successful one leaves the caller's value.
                 operationStatus = ProgressReporting.OperationStatusEnum.AbortedDueToError
             End If
-            Return ListMembersBatchCreatResult
+            Return ListMembersBatchCreateResult
         End If
 
     End Function
