@@ -34,7 +34,7 @@ Module modManagementOfFieldChanges
         Dim iCounter As Integer
 
         Dim AssignType As String = "calculation"
-        Dim NoAssignement As String = "No assignment"
+        Dim NoAssignment As String = "No assignment"
         Dim FileOutput As String = Path.Combine(DataPath, "FieldAssignments.txt")
 
         ' CreateText overwrites the report from the previous run.
@@ -50,7 +50,7 @@ Module modManagementOfFieldChanges
                 oWriter.WriteLine(s.ReportDescription)
             Next
         Else
-            oWriter.WriteLine(NoAssignement)
+            oWriter.WriteLine(NoAssignment)
         End If
         oWriter.WriteLine("")
         oWriter.WriteLine("===============")
@@ -62,7 +62,7 @@ Module modManagementOfFieldChanges
                 oWriter.WriteLine(s.ReportDescription)
             Next
         Else
-            oWriter.WriteLine(NoAssignement)
+            oWriter.WriteLine(NoAssignment)
         End If
 
         ' The writer is closed before the viewer starts, so the file is complete when it is
@@ -88,8 +88,8 @@ Friend Class AssignmentManager
     Dim _DBName As String
     Dim _assignmentsForThisDB As clsDBAssignments
     Dim _assignmentsForAllDBs As clsDBAssignments
-    Dim _assignementFileForThisDB As String
-    Dim _assignementFileForAllDB As String
+    Dim _assignmentFileForThisDB As String
+    Dim _assignmentFileForAllDB As String
 
     Public Sub New(ByVal dbName As String)
         ' fm is module-level, so each new manager replaces the monitor that the change handler
@@ -102,8 +102,8 @@ Friend Class AssignmentManager
         _DBName = dbName
         ' One file per database, named by its core name. For example, a database named Sales
         ' uses DataPath\Assignments_Sales.asg.
-        _assignementFileForThisDB = plugin.DataPath & "\Assignments_" & _DBName & ".asg"
-        _assignementFileForAllDB = plugin.DataPath & "\Assignments_All.asg"
+        _assignmentFileForThisDB = plugin.DataPath & "\Assignments_" & _DBName & ".asg"
+        _assignmentFileForAllDB = plugin.DataPath & "\Assignments_All.asg"
         LoadAllAssignments()
         Log.Write("New AssignmentManager completed")
     End Sub
@@ -120,7 +120,7 @@ Friend Class AssignmentManager
         ' leaves an empty assignment set rather than Nothing.
         Try
             'Read _assignmentsForThisDB objects.
-            oStreamReader = File.Open(_assignementFileForThisDB, FileMode.Open)
+            oStreamReader = File.Open(_assignmentFileForThisDB, FileMode.Open)
 
             Dim oDeserializer As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             oDeserializer.Binder = New AssignmentsSerializationBinder()
@@ -154,7 +154,7 @@ Friend Class AssignmentManager
         End Try
         Try
             'Read _assignmentsForAllDBs objects.
-            oStreamReader = File.Open(_assignementFileForAllDB, FileMode.Open)
+            oStreamReader = File.Open(_assignmentFileForAllDB, FileMode.Open)
 
             Dim oDeserializer As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             oDeserializer.Binder = New AssignmentsSerializationBinder()
@@ -179,16 +179,16 @@ Friend Class AssignmentManager
     End Sub
 
     Public Sub SaveAllAssignments()
-        SaveAssignementsForThisDB()
-        SaveAssignementsForAllDBs()
+        SaveAssignmentsForThisDB()
+        SaveAssignmentsForAllDBs()
     End Sub
 
-    Private Sub SaveAssignementsForThisDB()
+    Private Sub SaveAssignmentsForThisDB()
         Try
             Dim oStreamWriter As System.IO.Stream
             ' FileMode.Create truncates an existing file, so the saved set fully replaces the
             ' previous one.
-            oStreamWriter = File.Open(_assignementFileForThisDB, FileMode.Create)
+            oStreamWriter = File.Open(_assignmentFileForThisDB, FileMode.Create)
 
             Dim oSerializer As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             oSerializer.Serialize(oStreamWriter, _assignmentsForThisDB)
@@ -198,10 +198,10 @@ Friend Class AssignmentManager
         End Try
     End Sub
 
-    Private Sub SaveAssignementsForAllDBs()
+    Private Sub SaveAssignmentsForAllDBs()
         Try
             Dim oStreamWriter As System.IO.Stream
-            oStreamWriter = File.Open(_assignementFileForAllDB, FileMode.Create)
+            oStreamWriter = File.Open(_assignmentFileForAllDB, FileMode.Create)
 
             Dim oSerializer As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             oSerializer.Serialize(oStreamWriter, _assignmentsForAllDBs)
