@@ -76,7 +76,7 @@ Friend Class Plugin
         ElseIf TypeOf ACTAPPL.CurrentView Is ICompanyDetailView Then
             modCompanyTreatList.DisplayCompanyDDList()
         ElseIf TypeOf ACTAPPL.CurrentView Is IGroupDetailView Then
-            modGroupTrealList.DisplayGroupDDList()
+            modGroupTreatList.DisplayGroupDDList()
         End If
     End Sub
 End Class

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Microsoft.Win32
 #Region "clsGroupTreeList"
-Friend Module modGroupTrealList
+Friend Module modGroupTreatList
     Private dd As frmDD
     Private Structure RECT
         Dim Left As Integer
