@@ -83,8 +83,7 @@ Partial Public Class SupraList
 #Region "Interests"
     Public Async Function GetInterestAsync(ByVal interestCategoryId As String, ByVal interestId As String) As Task(Of SupraInterest)
         Dim supraInterest As SupraInterest = Await Task.Run(Function()
-                                                                Dim interest As SupraInterest = Me.GetInterest(interestCategoryId, interestId)
-                                                                Return interest
+                                                                Return Me.GetInterest(interestCategoryId, interestId)
                                                             End Function)
 
         Return supraInterest
@@ -94,8 +93,7 @@ Partial Public Class SupraList
 
         Dim interestCategory As Models.InterestCategory =
        Await Task.Run(Function()
-                          Dim interestCategories = Me.GetInterestCategory(interestCategoryId)
-                          Return interestCategories
+                          Return Me.GetInterestCategory(interestCategoryId)
                       End Function)
 
         Return interestCategory
@@ -115,9 +113,8 @@ Partial Public Class SupraList
         ' Perform the task in another thread
         Dim emails As List(Of String) = Await Task.Run(
             Function()
-                Dim allEmails = GetEmails(Nothing, emailResponse.Status, reporting)
                 ' Return filtered data
-                Return allEmails
+                Return GetEmails(Nothing, emailResponse.Status, reporting)
             End Function)
 
         ' Outputs
@@ -136,8 +133,7 @@ Partial Public Class SupraList
         ' Application du filtre
         Dim emails As List(Of String) = Await Task.Run(
                Function()
-                   Dim allEmails = GetEmails(status, response.Status, reporting)
-                   Return allEmails
+                   Return GetEmails(status, response.Status, reporting)
                End Function)
 
         ' Outputs
