@@ -64,8 +64,7 @@ Public Class URLFile
                 Dim queryString = Web.HttpUtility.ParseQueryString(fileUri.Query)
                 ' For a query like ?cid=A1&resid=A1!5 this gives file.A1.A1!5; missing keys leave
                 ' empty parts.
-                Dim result = String.Format("file.{0}.{1}", queryString("cid"), queryString("resid"))
-                Return result
+                Return String.Format("file.{0}.{1}", queryString("cid"), queryString("resid"))
             End If
             Return Nothing
         End Get
