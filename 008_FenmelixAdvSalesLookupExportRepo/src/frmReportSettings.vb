@@ -705,7 +705,7 @@ Partial Public Class frmReportSettings
 
 		' The three title-format buttons share this handler. A name that matches none of them
 		' leaves the index at 0.
-		Select Case CType(sender, Object).Name
+		Select Case sender.Name
 			Case "btnTitleFormat1"
 				iIndex = 0
 			Case "btnTitleFormat2"
