@@ -225,7 +225,7 @@ Friend Class frmProgressBar
                 .afcFiles = _afcFile
                 ' The form's target is converted to ThreadCalc.Target by its numeric value.
                 .tTarget = CType(_iTarget, ThreadCalc.Target)
-                .curRecordID = CType(o, Object).ID.ToString
+                .curRecordID = o.ID.ToString
                 .Go()
             End With
 
