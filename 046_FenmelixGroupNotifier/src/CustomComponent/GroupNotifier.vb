@@ -88,10 +88,10 @@ Namespace CustomComponent
                         Catch
                         End Try
                         If LabeledField Is Nothing Then Exit Sub
-                        If (CType(changer, System.ComponentModel.Design.IComponentChangeService)) IsNot Nothing Then
+                        If changer IsNot Nothing Then
                             ' The changing/changed pair around the edits tells the designer the
                             ' label was modified.
-                            CType(changer, System.ComponentModel.Design.IComponentChangeService).OnComponentChanging(LabeledField, Nothing)
+                            changer.OnComponentChanging(LabeledField, Nothing)
                         End If
                         LabeledField.SuspendLayout()
                         LabeledField.Text = cBinder.GroupFieldDescriptor.DisplayName
@@ -105,8 +105,8 @@ Namespace CustomComponent
                         LabeledField.BringToFront()
                         LabeledField.ResumeLayout()
 
-                        If Not (CType(changer, IComponentChangeService)) Is Nothing Then
-                            CType(changer, IComponentChangeService).OnComponentChanged(LabeledField, Nothing, Nothing, Nothing)
+                        If Not changer Is Nothing Then
+                            changer.OnComponentChanged(LabeledField, Nothing, Nothing, Nothing)
                         End If
 
 
