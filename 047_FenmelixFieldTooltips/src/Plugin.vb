@@ -305,7 +305,7 @@ Partial Public Class Plugin
 
         ' Only the three detail views, values 0 to 2, go on. List, calendar, task and opportunity
         ' views do nothing.
-        If CInt(CurrentView) < 3 Then
+        If CurrentView < 3 Then
             Select Case Action
 
                 Case action.Admin
