@@ -365,9 +365,9 @@ Friend Class Plugin
 
             ' Same rule as the history dialog: the picked day at midnight plus the time read from
             ' the time combo's first child control, so "9:15 AM" gives that day at 09:15.
-            If Not ultraDate Is Nothing Then det.ClearedDate = CDate(CType(ultraDate, ActUIUltraCalendarCombo).Value).Date
+            If Not ultraDate Is Nothing Then det.ClearedDate = CDate(ultraDate.Value).Date
             Try
-                Dim tspan As TimeSpan = System.DateTime.Parse(CType(timeSelected, TimeSlotCombo).Controls(0).Text).TimeOfDay
+                Dim tspan As TimeSpan = System.DateTime.Parse(timeSelected.Controls(0).Text).TimeOfDay
                 det.ClearedDate = det.ClearedDate.Add(tspan)
             Catch ex As Exception
             End Try
