@@ -53,7 +53,7 @@ Public Class frmReport
                 ' Types with a zero count are left out of the list but still count toward the
                 ' total.
                 If iCounts(i) > 0 Then
-                    lvwItm = New ListViewItem(CType(sHTypes(i), String))
+                    lvwItm = New ListViewItem(sHTypes(i))
                     lvwItm.SubItems.Add(CType(iCounts(i), String))
                     lvwReport.Items.Add(lvwItm)
                     total += iCounts(i)
