@@ -550,14 +550,14 @@ End Class
             SeriesOrCalc(1) = "calculation series"
 
             ' 0 and 1 are the Change and Exit values of AssignmentType.
-            If _Type = 0 Then
+            If _Type = AssignmentType.Change Then
                 Try
                     Return "When value of " & sTable(Table) & " field '" & Field.DisplayName & "' changes, the '" & CalcOrSeriesName & "' " & _
                         SeriesOrCalc(File.Type) & " is run."
                 Catch ex As Exception
                     Return ex.Message.Replace(vbCrLf, " - ")
                 End Try
-            ElseIf _Type = 1 Then
+            ElseIf _Type = AssignmentType.Exit Then
                 Try
                     Return "When " & sTable(Table) & " field '" & Field.DisplayName & "' is exited, the '" & CalcOrSeriesName & "' " & _
                         SeriesOrCalc(File.Type) & " is run."
