@@ -180,7 +180,7 @@ Namespace Component
 				' 0 means not yet determined. In design mode the layout's components are scanned;
 				' at runtime the current view is asked. On failure the value stays 0 and is
 				' retried on the next read.
-				If _LayoutType = 0 Then
+				If _LayoutType = ACTFunctions.TableType.NotSet Then
 					Try
 						If DesignMode Then
 							_LayoutType = Layouts.IdentifyTypeOfLayoutThroughScanning(Site.Container.Components)
