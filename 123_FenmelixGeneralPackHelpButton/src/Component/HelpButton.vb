@@ -33,7 +33,7 @@ Public Class HelpButton
         Cursor = Cursors.Hand
     End Sub
 
-    Private Sub LaunchButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+    Private Sub HelpButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
         ' Registration is created on first use. Register repeats the same steps, so whichever runs
         ' first initializes it.
         If ThisAddon.Registration Is Nothing Then
@@ -224,7 +224,7 @@ Public Class HelpButton
 
     End Sub
 
-    Private Sub LaunchButton_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub HelpButton_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ShowMenu(sender, e)
         End If
