@@ -102,7 +102,7 @@ Friend Class frmProgressBar
     Public sCurrentTargetFieldValue As String
     Public Total As Integer
 #Region "Handles"
-    Private Sub frmCalc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmProgressBar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
         bLoading = True
         Me.Cursor = Cursors.WaitCursor
@@ -112,7 +112,7 @@ Friend Class frmProgressBar
         Log.Write("frmPB loaded" & _File.Fullname)
     End Sub
 
-    Private Sub frmCalc_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmProgressBar_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
 
         ' Activated fires every time the form regains focus. The flag makes sure the calculations

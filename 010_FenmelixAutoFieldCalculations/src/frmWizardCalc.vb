@@ -85,7 +85,7 @@ Friend Class frmWizardCalc
         End If
     End Sub
 
-    Private Sub frmWizardTrigger_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmWizardCalc_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Activated runs each time the form regains focus. It selects the whole name so typing
         ' replaces it, and any error here is ignored.
         Try

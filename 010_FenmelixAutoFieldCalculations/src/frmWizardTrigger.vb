@@ -273,7 +273,7 @@ Friend Class frmWizardTrigger
         Me.Close()
     End Sub
 
-    Private Sub frmWizardCalc_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub frmWizardTrigger_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         iniFileTrigger = Nothing
     End Sub
 
