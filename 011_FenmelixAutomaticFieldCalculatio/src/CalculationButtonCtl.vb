@@ -13,7 +13,7 @@ Public Class CalculationButtonCtl
     ''' Keeps the inner button filling the whole control, so the control's size in the designer is
     ''' the button's size.
     ''' </summary>
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub CalculationButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Button1.Size = Me.Size
     End Sub
 
