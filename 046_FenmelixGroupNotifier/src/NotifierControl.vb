@@ -524,7 +524,7 @@ Public Class NotifierControl
 	''' Keeps the picture box the same size as the control. It runs at design time and at run
 	''' time.
 	''' </summary>
-	Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+	Private Sub NotifierControl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 		PictureBox1.Size = Me.Size
 		' Only in the designer, a preview icon replaces whatever Image was set. Index 3
 		' appears nowhere else; GetImage only uses 0 to 2.
