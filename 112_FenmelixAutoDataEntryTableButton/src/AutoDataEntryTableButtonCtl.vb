@@ -17,7 +17,7 @@ Partial Public Class AutoDataEntryTableButtonCtl
         'Add any initialization after the InitializeComponent() call
     End Sub
 
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub AutoDataEntryTableButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The inner button always fills the whole control, so it also follows the 4x4 minimum set
         ' by the derived control.
         Me.Button1.Size = Me.Size
