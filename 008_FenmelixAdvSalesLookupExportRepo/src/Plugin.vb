@@ -119,7 +119,7 @@ Friend Class Plugin
     Public Shared Function LoadDefFile(ByVal Report As String, ByVal Type As ReportType) As Boolean
         Try
             Dim ini As New xmlIniReader(DefFile(Report, Type), False)
-            If Not CBool(ini.isLoaded) Then Return False
+            If Not ini.isLoaded Then Return False
             Registry.CurrentUser.DeleteSubKeyTree(cVBAAppKey & "\Report", False)
             Key = Registry.CurrentUser.CreateSubKey(cVBAAppKey & "\Report")
             For Each name In ini.GetKeys("Report")
@@ -136,7 +136,7 @@ Friend Class Plugin
     Public Shared Function UpdateDefFile(ByVal Report As String, ByVal Type As ReportType) As Boolean
         Try
             Dim ini As New xmlIniReader(DefFile(Report, Type), True)
-            If Not CBool(ini.isLoaded) Then Return False
+            If Not ini.isLoaded Then Return False
             Key = Registry.CurrentUser.CreateSubKey(cVBAAppKey & "\Report")
             For Each name In Key.GetValueNames()
                 ini.SetKeyValue("Report", name, CStr(Key.GetValue(name)))

@@ -78,7 +78,7 @@ Partial Public Class frmReportSettings
 
 		PopulateVirtualList()
 
-		ContactTables = CStr(GetTablesString(FieldType.Contact))
+		ContactTables = GetTablesString(FieldType.Contact)
 
 		' The item order must line up with FieldType, because the handlers cast SelectedIndex to
 		' it.
