@@ -125,7 +125,7 @@ Public Class StageMonitor
         Dim t As Act.Shared.Windows.Forms.ThemedComboBoxButton = Nothing
         ' The button is expected two levels down, under the first child of the first child. An
         ' empty level throws, and a missing button returns Nothing.
-        For Each c2 As Control In CType(c.Control, Control).Controls(0).Controls(0).Controls
+        For Each c2 As Control In c.Control.Controls(0).Controls(0).Controls
             If c2.GetType.ToString = "Act.Shared.Windows.Forms.ThemedComboBoxButton" Then
                 t = c2
                 Exit For
