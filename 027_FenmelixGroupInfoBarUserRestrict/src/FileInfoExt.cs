@@ -88,13 +88,13 @@ namespace Fenmelix.Group_InfoBarUserRestrictedMemoField
             {
                 // This stays null when the path has no colon, so callers must handle a null
                 // result.
-                string GetDriveLetterRet = default;
+                string strDriveLetter = default;
                 if (m_fFile.FullName.IndexOf(":") > -1)
                 {
-                    GetDriveLetterRet = m_fFile.FullName.Substring(0, 1);
+                    strDriveLetter = m_fFile.FullName.Substring(0, 1);
                 }
 
-                return GetDriveLetterRet;
+                return strDriveLetter;
             }
         }
 
