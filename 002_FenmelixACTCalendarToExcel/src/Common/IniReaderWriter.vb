@@ -99,21 +99,21 @@ Namespace Common
             Dim i As Integer
             ' The API returns nonzero on success and zero on failure.
             i = WritePrivateProfileString(section, key, value, Me.Filename)
-            SetKeyValue = If(i <> 0, True, False)
+            SetKeyValue = i <> 0
         End Function
 
         Public Function DeleteKey(ByVal section As String, ByVal key As String) As Boolean
             Dim i As Integer
             ' Passing Nothing as the value removes the key instead of writing it.
             i = WritePrivateProfileString(section, key, Nothing, Me.Filename)
-            DeleteKey = If(i <> 0, True, False)
+            DeleteKey = i <> 0
         End Function
 
         Public Function DeleteSection(ByVal section As String) As Boolean
             Dim i As Integer
             ' Passing Nothing as the section body removes the whole section.
             i = WritePrivateProfileSection(section, Nothing, Me.Filename)
-            DeleteSection = If(i <> 0, True, False)
+            DeleteSection = i <> 0
         End Function
 
         Private Declare Ansi Function GetPrivateProfileSectionNames Lib _
