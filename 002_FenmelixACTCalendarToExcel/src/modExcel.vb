@@ -25,7 +25,7 @@ Module modExcel
     Dim sCellsWithActivityField() As String
 
     Dim sActualContactFieldsUsed() As String
-    Dim sActualGeneralFielsdUsed() As String
+    Dim sActualGeneralFieldsUsed() As String
     Dim sActualCompanyFieldsUsed() As String
     Dim sActualActivityFieldsUsed() As String
     'Constants for datafile
@@ -98,7 +98,7 @@ Module modExcel
             sActualContactFieldsUsed = GetActualFields(sCellsWithContactField, Section.Contact)
             sActualCompanyFieldsUsed = GetActualFields(sCellsWithCompanyField, Section.Company)
             sActualActivityFieldsUsed = GetActualFields(sCellsWithActivityField, Section.Activity)
-            sActualGeneralFielsdUsed = GetActualFields(sCellsWithGeneralField, Section.General)
+            sActualGeneralFieldsUsed = GetActualFields(sCellsWithGeneralField, Section.General)
 
             ' This must run after GetActualFields, since only the fields collected there are
             ' written out.
@@ -392,19 +392,19 @@ Module modExcel
         sr.WriteLine("Days=" & res)
         Try
 
-            If Not (sActualGeneralFielsdUsed Is Nothing) Then
+            If Not (sActualGeneralFieldsUsed Is Nothing) Then
                 ' Slot 0 of these arrays starts out unfilled, so an upper bound above 0 means at
                 ' least one field was actually found.
-                If (sActualGeneralFielsdUsed.GetUpperBound(0) > 0) Then
+                If (sActualGeneralFieldsUsed.GetUpperBound(0) > 0) Then
                     ' SubFunction3 - GENERAL SECTION
                     'Write to the file based on what is in sActualGeneralFields
-                    For i = 0 To sActualGeneralFielsdUsed.GetUpperBound(0)
-                        If sActualGeneralFielsdUsed(i) <> String.Empty Then
-                            Select Case sActualGeneralFielsdUsed(i)
+                    For i = 0 To sActualGeneralFieldsUsed.GetUpperBound(0)
+                        If sActualGeneralFieldsUsed(i) <> String.Empty Then
+                            Select Case sActualGeneralFieldsUsed(i)
                                 Case clsGeneralValues.gCurrentUser
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & ACTAPPL.ActFramework.CurrentUser.DisplayName)
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & ACTAPPL.ActFramework.CurrentUser.DisplayName)
                                 Case clsGeneralValues.gDBName
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & ACTAPPL.ActFramework.CurrentDatabase)
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & ACTAPPL.ActFramework.CurrentDatabase)
                                 Case clsGeneralValues.gDisplayOptions
                                     Dim sTemp As String = String.Empty
                                     If sett.DoNotPrintEmpty = True Then
@@ -417,19 +417,19 @@ Module modExcel
                                             sTemp = sTemp & ", Hide Week-Ends"
                                         End If
                                     End If
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & sTemp)
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & sTemp)
                                 Case clsGeneralValues.gEndDate
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & DateToString(sett.EndDate))
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & DateToString(sett.EndDate))
                                 Case clsGeneralValues.gPriorities
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & sett.PrioritiesForDisplay)
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & sett.PrioritiesForDisplay)
                                 Case clsGeneralValues.gStartDate
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & DateToString(sett.StartDate))
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & DateToString(sett.StartDate))
                                 Case clsGeneralValues.gTypes
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & sett.TypesForDisplay)
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & sett.TypesForDisplay)
                                 Case clsGeneralValues.gUsers
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & sett.UsersForDisplay)
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & sett.UsersForDisplay)
                                 Case clsGeneralValues.gSummary
-                                    sr.WriteLine("G:" & sActualGeneralFielsdUsed(i) & "=" & GetSummary(aCArrayOriginals))
+                                    sr.WriteLine("G:" & sActualGeneralFieldsUsed(i) & "=" & GetSummary(aCArrayOriginals))
                             End Select
 
                         End If
