@@ -45,7 +45,7 @@ Public Class DatabaseRegistryKey
 			Dim retour As System.Nullable(Of System.DateTime) = Nothing
 			' The connection is closed only when this method opened it. A connection passed in by
 			' the caller stays open.
-			Dim activateCloseConection As Boolean = connection Is Nothing
+			Dim activateCloseConnection As Boolean = connection Is Nothing
 
 			If connection Is Nothing Then connection = New ACTConnection()
 
@@ -74,7 +74,7 @@ Public Class DatabaseRegistryKey
 
 				End Try
 
-				If activateCloseConection = True Then
+				If activateCloseConnection = True Then
 					connection.CloseConexion()
 				End If
 			End Try
@@ -94,7 +94,7 @@ Public Class DatabaseRegistryKey
 	''' <returns>System.String.</returns>
 	Public Function GetValue(Optional ByVal connection As ACTConnection = Nothing) As String
 		Dim retour As String = Nothing
-		Dim activateCloseConection As Boolean = connection Is Nothing
+		Dim activateCloseConnection As Boolean = connection Is Nothing
 		If connection Is Nothing Then connection = New ACTConnection()
 
 		Dim command As New SqlClient.SqlCommand
@@ -129,7 +129,7 @@ Public Class DatabaseRegistryKey
 
 		Next
 
-		If activateCloseConection = True Then
+		If activateCloseConnection = True Then
 			Try
 				connection.CloseConexion()
 			Catch ex As Exception
@@ -170,7 +170,7 @@ Public Class DatabaseRegistryKey
 	Public Function SetValue(ByVal value As String, Optional ByVal connection As ACTConnection = Nothing) As Boolean
 		Dim retour As Boolean
 
-		Dim activateCloseConection As Boolean = connection Is Nothing
+		Dim activateCloseConnection As Boolean = connection Is Nothing
 		If connection Is Nothing Then connection = New ACTConnection()
 
 		' Chunkify throws for values over 4500 characters before any row is touched.
@@ -201,7 +201,7 @@ Public Class DatabaseRegistryKey
 		Next
 		If failed Then retour = False
 
-		If activateCloseConection = True Then
+		If activateCloseConnection = True Then
 			Try
 				connection.CloseConexion()
 			Catch ex As Exception
@@ -299,7 +299,7 @@ Public Class DatabaseRegistryKey
 	''' <returns><c>true</c> if [the specified connection] [key already exists] [the specified name]; otherwise, <c>false</c>.</returns>
 	Public Function KeyAlreadyExists(ByVal name As String, ByVal connection As ACTConnection) As Boolean
 		' Any row matching the name makes this True. Errors leave it False.
-		Dim activateCloseConection As Boolean = connection Is Nothing
+		Dim activateCloseConnection As Boolean = connection Is Nothing
 		If connection Is Nothing Then
 			connection = New ACTConnection()
 		End If
@@ -324,7 +324,7 @@ Public Class DatabaseRegistryKey
 			Catch ex As Exception
 
 			End Try
-			If activateCloseConection = True Then connection.CloseConexion()
+			If activateCloseConnection = True Then connection.CloseConexion()
 		End Try
 
 		Return retour
