@@ -5,6 +5,6 @@ Imports Fenmelix.ACTExpo
 ''' </summary>
 Module AppSettings
     Friend DATAPATH As ApplicationSettings.StringSetting = New ApplicationSettings.StringSetting("DataPath", String.Concat(ThisAddon.DataFolder, "\Data"))
-    Friend EDITOR_WITH As ApplicationSettings.StringSetting = New ApplicationSettings.StringSetting("EditorWidth", "560")
+    Friend EDITOR_WIDTH As ApplicationSettings.StringSetting = New ApplicationSettings.StringSetting("EditorWidth", "560")
     Friend EDITOR_HEIGHT As ApplicationSettings.StringSetting = New ApplicationSettings.StringSetting("EditorHeight", "400")
 End Module

@@ -35,7 +35,7 @@ Public Class frmEditor
     Private Sub frmEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         rtbSyntax.Text = _origSyntax
         ' These sizes are written back in frmEditor_Closed.
-        Me.Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.EDITOR_WITH))
+        Me.Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.EDITOR_WIDTH))
         Me.Height = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.EDITOR_HEIGHT))
 
         Dim FieldsToExclude() As String = {"Associated With", "Private Opportunity", "Product Name", "Access Level", "Private Contact", "IsUser", "IsPrivate"}
@@ -293,7 +293,7 @@ Public Class frmEditor
     End Sub
 
     Private Sub frmEditor_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EDITOR_WITH, CStr(Me.Width))
+        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EDITOR_WIDTH, CStr(Me.Width))
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EDITOR_HEIGHT, CStr(Me.Height))
     End Sub
 #End Region
