@@ -668,10 +668,10 @@ Partial Public Class PictureViewer : Implements IMutableEntityFieldBoundControl
                     ' The old length is saved before ReDim Preserve. For example, 3 existing
                     ' pictures (upper bound 2) plus 2 files gives upper bound 4, filled at indexes
                     ' 3 and 4.
-                    Dim tmpImagesLenght As Integer = vImages.Length
+                    Dim tmpImagesLength As Integer = vImages.Length
                     ReDim Preserve vImages(vImages.GetUpperBound(0) + files.Length)
                     For i = 0 To files.GetUpperBound(0)
-                        vImages(tmpImagesLenght + i) = New clsImage(files(i) & vbTab)
+                        vImages(tmpImagesLength + i) = New clsImage(files(i) & vbTab)
                     Next
                 End If
 
