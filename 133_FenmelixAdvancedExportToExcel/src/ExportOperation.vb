@@ -801,9 +801,9 @@ Public Class ExportOperation
                 Dim mergedRange As CellRange = c.MergedRange
 
                 If (mergedRange Is Nothing) Then
-                    Dim tranposedCell As ExcelCell = transposedRange(column, row)
-                    tranposedCell.Value = c.Value
-                    tranposedCell.Style = c.Style
+                    Dim transposedCell As ExcelCell = transposedRange(column, row)
+                    transposedCell.Value = c.Value
+                    transposedCell.Style = c.Style
                 ElseIf (mergedRange(0) Is c) Then
                     Dim transposedMergedRange As CellRange = transposedRange.GetSubrangeRelative(column, row, mergedRange.Height, mergedRange.Width)
                     transposedMergedRange.Merged = True
