@@ -421,14 +421,14 @@ Class Plugin
             Dim mButton As Button = TryCast(sender, Button)
             If mButton IsNot Nothing Then
                 Dim mnuOptions As New MenuItem("Advanced Options...")
-                Dim mnuSepartor As New MenuItem("-")
+                Dim mnuSeparator As New MenuItem("-")
                 Dim mnuAbout As New MenuItem("About...")
 
                 AddHandler mnuOptions.Click, AddressOf Plugin.mnuOptions_Click
                 AddHandler mnuAbout.Click, AddressOf Plugin.mnuAbout_Click
 
                 MyContextMenu.MenuItems.Add(mnuOptions)
-                MyContextMenu.MenuItems.Add(mnuSepartor)
+                MyContextMenu.MenuItems.Add(mnuSeparator)
                 MyContextMenu.MenuItems.Add(mnuAbout)
 
                 mButton.ContextMenu = MyContextMenu
