@@ -415,7 +415,7 @@ Namespace ACTExpo.Controls
                         If (toReturn IsNot Nothing) Then
                             ' This takes every field of the custom table and does not pass
                             ' aDataTypes, so the type flags do not filter it.
-                            aFieldDescriptors = DirectCast(toReturn, CustomTable).FieldDescriptors.ToArray()
+                            aFieldDescriptors = toReturn.FieldDescriptors.ToArray()
                         End If
                     End If
                 Case TableType.Activity
@@ -492,7 +492,7 @@ Namespace ACTExpo.Controls
                     If CustomTableName <> String.Empty Then
                         Dim toReturn As CustomTable = CustomTables.GetCustomTableByDisplayName(CustomTableName, ACTAPP)
                         If (toReturn IsNot Nothing) Then
-                            aFieldDescriptors = DirectCast(toReturn, CustomTable).FieldDescriptors.ToArray()
+                            aFieldDescriptors = toReturn.FieldDescriptors.ToArray()
                         End If
                     End If
                 Case TableType.Activity

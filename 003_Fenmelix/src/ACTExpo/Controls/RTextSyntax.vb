@@ -149,7 +149,7 @@ Public Class RTextSyntax
         MyBase.OnTextChanged(e)
         ' Set before any colouring so the selection and colour changes below do not re-enter this
         ' handler; the string converts to True.
-        mbInChange = CStr("True")
+        mbInChange = True
 
 
         'Add a CRLF to the end of the string
