@@ -282,8 +282,7 @@ Partial Public Class ContactPictureViewer
 #End Region
 
     Private Function GetControlIndex() As String
-        Dim sIndex As String = Replace(Me.Name, "New PictureViewer", "")
-        Return sIndex
+        Return Replace(Me.Name, "New PictureViewer", "")
     End Function
 
     Private Sub RemoveAllControls()
