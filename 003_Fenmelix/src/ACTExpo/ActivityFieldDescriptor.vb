@@ -52,7 +52,6 @@ Namespace ACTExpo
         ''' the framework's descriptor order.
         ''' </summary>
         Public Shared Function GetFieldDescriptors() As ActivityFieldDescriptor()
-            Dim descriptors() As ActivityFieldDescriptor
             Dim makeDescriptor As ActivityFieldDescriptor
             Dim libraryDescriptors() As DBFieldDescriptor = Act.UI.ActApplication.Instance.ActFramework.Activities.GetFieldDescriptors()
             Dim descriptorList As New List(Of ActivityFieldDescriptor)
@@ -69,8 +68,7 @@ Namespace ACTExpo
                         descriptorList.Add(New ActivityFieldDescriptor("End Date", fieldDescriptor))
                 End Select
             Next
-            descriptors = descriptorList.ToArray
-            Return descriptors
+            Return descriptorList.ToArray
         End Function
     End Class
     <Obsolete("Use ActivityFieldManager2 instead")> _

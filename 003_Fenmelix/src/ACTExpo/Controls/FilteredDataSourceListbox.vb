@@ -210,11 +210,9 @@ Public Class FilteredDatasourceListbox
     ''' swallows, leaving the previous list shown.
     ''' </summary>
     Public Function GetPropertyValue(obj As Object) As String
-        Dim retVal As String = Nothing
         Dim objType As Type = obj.GetType()
         Dim propertyInfo As Reflection.PropertyInfo = objType.GetProperty(Me.DisplayMember)
-        retVal = CStr(propertyInfo.GetValue(obj, Reflection.BindingFlags.GetProperty, Nothing, Nothing, Nothing))
-        Return retVal
+        Return CStr(propertyInfo.GetValue(obj, Reflection.BindingFlags.GetProperty, Nothing, Nothing, Nothing))
     End Function
 #End Region
 

@@ -362,13 +362,11 @@ ByVal cy As Integer, ByVal wFlags As Integer) As Integer
         ' This only builds a path under the temp folder and, unlike Path.GetTempFileName, does not
         ' create the file.
         Dim tempName As String
-        Dim tempFile As String = Nothing
         tempName = IO.Path.GetRandomFileName
         ' ChangeExtension replaces the random extension and accepts the extension with or without
         ' its leading dot.
         tempName = IO.Path.ChangeExtension(tempName, [extension])
-        tempFile = IO.Path.Combine(IO.Path.GetTempPath, tempName)
-        Return tempFile
+        Return IO.Path.Combine(IO.Path.GetTempPath, tempName)
     End Function
 
     ''' <summary>
