@@ -61,16 +61,16 @@ Namespace CustomComponent
             Get
                 Dim ret As New System.ComponentModel.Design.DesignerVerbCollection
 
-                Dim verbDefault, verbAbout, verbHelp As DesignerVerb
+                Dim verbThicker, verbThinner, verbOnePixel As DesignerVerb
 
-                verbDefault = New DesignerVerb("+1px thick", AddressOf Me.IncreaseHeight)
-                ret.Add(verbDefault)
+                verbThicker = New DesignerVerb("+1px thick", AddressOf Me.IncreaseHeight)
+                ret.Add(verbThicker)
 
-                verbAbout = New DesignerVerb("-1px thick", AddressOf Me.DecreaseHeight)
-                ret.Add(verbAbout)
+                verbThinner = New DesignerVerb("-1px thick", AddressOf Me.DecreaseHeight)
+                ret.Add(verbThinner)
 
-                verbHelp = New DesignerVerb("Thickness: 1px", AddressOf Me.Make1Height)
-                ret.Add(verbHelp)
+                verbOnePixel = New DesignerVerb("Thickness: 1px", AddressOf Me.Make1Height)
+                ret.Add(verbOnePixel)
 
                 Return ret
             End Get
