@@ -384,7 +384,7 @@ Public Class ExportOperation
                                 details = Regex.Replace(details, "{[^>]*}", String.Empty)
                             End If
                             If details.StartsWith("<html xmlns") Then
-                                details = details.ToString().Substring(details.IndexOf(">") + 1)
+                                details = details.Substring(details.IndexOf(">") + 1)
                             End If
                             value = StripHtml(details)
 
