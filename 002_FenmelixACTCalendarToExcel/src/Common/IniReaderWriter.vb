@@ -125,7 +125,7 @@ Namespace Common
 
         Public Function GetSectionNames() As ArrayList
             ' Upper bound 32768 gives 32769 bytes, one more than the size passed to the API.
-            Dim sectionsByte() As Byte = New [Byte](32768) {}
+            Dim sectionsByte() As Byte = New [Byte](MAX_ENTRY) {}
             Dim sections() As String
 
             GetPrivateProfileSectionNames( _
