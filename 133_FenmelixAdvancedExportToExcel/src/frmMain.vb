@@ -146,29 +146,29 @@ Public Class frmMain
             Case TableType.Group : record = state.CurrentGroup
             Case TableType.Opportunity : record = state.CurrentOpportunity
         End Select
-        Dim mine = Function() New ExportRow(op) With {.Contact = TryCast(record, Act.Framework.Contacts.Contact), .Company = TryCast(record, Act.Framework.Companies.Company),
+        Dim newRowForRecord = Function() New ExportRow(op) With {.Contact = TryCast(record, Act.Framework.Contacts.Contact), .Company = TryCast(record, Act.Framework.Companies.Company),
                                                        .Group = TryCast(record, Act.Framework.Groups.Group), .Opportunity = TryCast(record, Act.Framework.Opportunities.Opportunity)}
         Select Case Source.TabTableType
             Case TableType.History
                 For Each h In fw.Histories.GetHistories(Nothing, record, Nothing, True)
-                    Dim r = mine() : r.History = h : result.Add(r)
+                    Dim r = newRowForRecord() : r.History = h : result.Add(r)
                 Next
             Case TableType.Note
                 Using f As New frmSelectDate
                     If f.ShowDialog() <> DialogResult.OK Then Return Nothing
                     Dim notes = fw.Notes.GetNotes(f.NoteFilter.SortCriteria, record, op.TemplateSettings.NoteAggregationType, f.NoteFilter.DateFilter)
                     For Each n In notes.Cast(Of Act.Framework.Notes.Note)().Take(If(f.NoteFilter.IsLastNoteOnly, 1, Integer.MaxValue))
-                        Dim r = mine() : r.Note = n : result.Add(r)
+                        Dim r = newRowForRecord() : r.Note = n : result.Add(r)
                     Next
                 End Using
             Case TableType.Activity
                 If TypeOf record Is Act.Framework.Contacts.Contact Then
                     For Each a In fw.Activities.GetActivitiesForContact(CType(record, Act.Framework.Contacts.Contact), Nothing)
-                        Dim r = mine() : r.Activity = a : result.Add(r)
+                        Dim r = newRowForRecord() : r.Activity = a : result.Add(r)
                     Next
                 End If
             Case Else
-                result.Add(mine())
+                result.Add(newRowForRecord())
         End Select
         Return result
     End Function
