@@ -16,10 +16,10 @@ Public Class Internet
 
       Try
 
-         Using httpWebServiceClientMakeshiftFactory As New WebClient
+         Using client As New WebClient
             ' Reaching this line means the request was opened; both Using blocks then close the
             ' stream and the client.
-            Using webRequestHack As Stream = httpWebServiceClientMakeshiftFactory.OpenRead("http://clients3.google.com/generate_204")
+            Using response As Stream = client.OpenRead("http://clients3.google.com/generate_204")
                Return True
             End Using
          End Using
