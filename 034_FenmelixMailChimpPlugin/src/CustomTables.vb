@@ -183,7 +183,7 @@ Module CustomTables
     ''' name field is caught and reported, and in that case the function returns False after
     ''' unlocking.
     ''' </summary>
-    Function AddFieldstToTheListTable() As Boolean
+    Function AddFieldsToTheListTable() As Boolean
 
         If Not UserRoles.isAdministrator(ACTAPPL) Then
             MessageBox.Show("You need to be an administrator of the database to perform this action.", ThisAddon.Name, MessageBoxButtons.OK)
@@ -293,7 +293,7 @@ Module CustomTables
     ''' Each field is saved in its own Try, so a failure on one field is reported and the
     ''' remaining fields are still attempted. result becomes False if any save failed.
     ''' </summary>
-    Function AddFieldstToTheCampaignTable() As Boolean
+    Function AddFieldsToTheCampaignTable() As Boolean
 
         If Not UserRoles.isAdministrator(ACTAPPL) Then
             MessageBox.Show("You need to be an administrator of the database to perform this action.", ThisAddon.Name, MessageBoxButtons.OK)
@@ -465,7 +465,7 @@ Module CustomTables
     ''' Tries all 13 results fields one by one. A failed field shows a message and sets result
     ''' to False, and the loop goes on to the next field.
     ''' </summary>
-    Function AddFieldstToTheResultsTable() As Boolean
+    Function AddFieldsToTheResultsTable() As Boolean
 
         If Not UserRoles.isAdministrator(ACTAPPL) Then
             MessageBox.Show("You need to be an administrator of the database to perform this action.", ThisAddon.Name, MessageBoxButtons.OK)

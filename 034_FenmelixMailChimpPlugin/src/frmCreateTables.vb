@@ -23,9 +23,9 @@ Public Class frmCreateTables
     Private Sub btnCreate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCreate.Click
         Dim done = True
         Cursor = Cursors.WaitCursor
-        If chkResults.Checked Then done = If(MCResultsCustomEntity Is Nothing, CustomTables.CreateResultsTable(), CustomTables.AddFieldstToTheResultsTable()) And done
-        If chkLists.Checked Then done = If(MCListCustomEntity Is Nothing, CustomTables.CreateListTable(), CustomTables.AddFieldstToTheListTable()) And done
-        If chkCampaigns.Checked Then done = If(MCCampaignCustomEntity Is Nothing, CustomTables.CreateCampaignTable(), CustomTables.AddFieldstToTheCampaignTable()) And done
+        If chkResults.Checked Then done = If(MCResultsCustomEntity Is Nothing, CustomTables.CreateResultsTable(), CustomTables.AddFieldsToTheResultsTable()) And done
+        If chkLists.Checked Then done = If(MCListCustomEntity Is Nothing, CustomTables.CreateListTable(), CustomTables.AddFieldsToTheListTable()) And done
+        If chkCampaigns.Checked Then done = If(MCCampaignCustomEntity Is Nothing, CustomTables.CreateCampaignTable(), CustomTables.AddFieldsToTheCampaignTable()) And done
         Cursor = Cursors.Default
         If done Then MessageBox.Show("The MailChimp tables have been created or updated.", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
