@@ -108,8 +108,8 @@ Partial Public Class ToggleButton
     Private m_TextAlign As System.Drawing.ContentAlignment = ContentAlignment.MiddleCenter
     Private m_OnFont As Font = New Drawing.Font("Microsoft Sans Serif", 8.25!, Drawing.FontStyle.Bold, Drawing.GraphicsUnit.Point, CType(0, Byte))
     Private m_OffFont As Font = New Drawing.Font("Microsoft Sans Serif", 8.25!)
-    Private m_B1BackgroungImage As System.Drawing.Image
-    Private m_B2BackgroungImage As System.Drawing.Image
+    Private m_B1BackgroundImage As System.Drawing.Image
+    Private m_B2BackgroundImage As System.Drawing.Image
     ''' <summary>
     ''' Defaults to Vertical, so the side-by-side placement set in InitializeComponent lasts only
     ''' until the next Resize or Style assignment.
@@ -245,10 +245,10 @@ Partial Public Class ToggleButton
     <Category("Button1"), Description("The background image for button1."), Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackgroundImage() As System.Drawing.Image
         Get
-            Return m_B1BackgroungImage
+            Return m_B1BackgroundImage
         End Get
         Set(ByVal Value As System.Drawing.Image)
-            m_B1BackgroungImage = Value
+            m_B1BackgroundImage = Value
             ' The same Image instance is assigned to rbOn, so both refer to one object.
             rbOn.BackgroundImage = Value
         End Set
@@ -257,10 +257,10 @@ Partial Public Class ToggleButton
     <Category("Button2"), Description("The background image for button2."), Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackgroundImage() As System.Drawing.Image
         Get
-            Return m_B2BackgroungImage
+            Return m_B2BackgroundImage
         End Get
         Set(ByVal Value As System.Drawing.Image)
-            m_B2BackgroungImage = Value
+            m_B2BackgroundImage = Value
             rbOff.BackgroundImage = Value
         End Set
     End Property
