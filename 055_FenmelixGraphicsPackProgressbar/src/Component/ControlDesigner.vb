@@ -53,7 +53,7 @@ Public Class ControlDesigner
         ' could not be identified, so the user is asked to choose it.
         curTable = Layouts.IdentifyTypeOfLayoutThroughScanning(Component.Site.Container.Components)
 
-        If (curTable = CType(0, ACTFunctions.TableType)) Then
+        If (curTable = ACTFunctions.TableType.Unknown) Then
 
             Dim formChooseLayoutType As FormChooseLayoutType = New FormChooseLayoutType
 
@@ -81,7 +81,7 @@ Public Class ControlDesigner
 
         curTable = Layouts.IdentifyTypeOfLayoutThroughScanning(Component.Site.Container.Components)
 
-        If (curTable = CType(0, ACTFunctions.TableType)) Then
+        If (curTable = ACTFunctions.TableType.Unknown) Then
 
             Dim formChooseLayoutType As FormChooseLayoutType = New FormChooseLayoutType
 
