@@ -400,7 +400,7 @@ Namespace CustomComponent
 
                 If TypeOf Value Is ContactFieldDescriptor Then
                     'Got That Deedle Fella. take care of business...
-                    Me.Text = CType(Value, ContactFieldDescriptor).ToString
+                    Me.Text = Value.ToString
                     _Field = Value
                 End If
             End Set
@@ -445,7 +445,7 @@ Namespace CustomComponent
 
                 If TypeOf Value Is CompanyFieldDescriptor Then
                     'Got That Deedle Fella. take care of business...
-                    Me.Text = CType(Value, CompanyFieldDescriptor).ToString
+                    Me.Text = Value.ToString
                     _Field = Value
 
                 End If
@@ -496,7 +496,7 @@ Namespace CustomComponent
 
                 If TypeOf Value Is GroupFieldDescriptor Then
                     'Got That Deedle Fella. take care of business...
-                    Me.Text = CType(Value, GroupFieldDescriptor).ToString
+                    Me.Text = Value.ToString
                     _Field = Value
                 End If
             End Set
