@@ -224,7 +224,7 @@ Module modExcel
         aProcesses = Process.GetProcessesByName("EXCEL")
         For i = 0 To aProcesses.GetUpperBound(0)
             If aProcesses(i) IsNot Nothing Then
-                If aProcesses(i).ProcessName.ToString = "EXCEL" Then
+                If aProcesses(i).ProcessName = "EXCEL" Then
                     strHwnd = strHwnd + aProcesses(i).Id.ToString
                 End If
             End If
@@ -239,7 +239,7 @@ Module modExcel
         Dim i As Integer
         For i = 0 To aProcesses.GetUpperBound(0)
             ' A result of 1 means the process name starts with EXCEL, ignoring case.
-            If InStr(aProcesses(i).ProcessName.ToString, "EXCEL", CompareMethod.Text) = 1 Then
+            If InStr(aProcesses(i).ProcessName, "EXCEL", CompareMethod.Text) = 1 Then
                 If InStr(ExcelHwndsToLeaveOpen, aProcesses(i).Id.ToString, CompareMethod.Text) = 0 Then
                     Try
                         aProcesses(i).Kill()
@@ -256,7 +256,7 @@ Module modExcel
         aProcesses = Process.GetProcesses
         Dim i As Integer
         For i = 0 To aProcesses.GetUpperBound(0)
-            If InStr(aProcesses(i).ProcessName.ToString, "EXCEL", CompareMethod.Text) = 1 Then
+            If InStr(aProcesses(i).ProcessName, "EXCEL", CompareMethod.Text) = 1 Then
                 If InStr(FirstRunHwnds, aProcesses(i).Id.ToString, CompareMethod.Text) = 0 Then
                     If InStr(SecondRunHwnds, aProcesses(i).Id.ToString, CompareMethod.Text) > 0 Then
                         Try
