@@ -381,18 +381,18 @@ Public Class frmImportSubscriberWizard
             ' to even, so 12,500 / 5000 = 2.5 gives 2.
             For i = 0 To rounds
                 ' we limit the array items to those between 5000 * i and 5000 * (i+1) included
-                Dim emailesToBeRetrieved As List(Of String) = New List(Of String)
-                emailesToBeRetrieved.Clear()
+                Dim emailsToBeRetrieved As List(Of String) = New List(Of String)
+                emailsToBeRetrieved.Clear()
                 ' Math.Min caps the last batch at the final index, so a partial batch never reads
                 ' past the end of emailsInMailChimp.
                 For j As Integer = i * 5000 To Math.Min((i + 1) * 5000 - 1, emailsInMailChimp.Count - 1)
-                    emailesToBeRetrieved.Add(emailsInMailChimp.Item(j))
+                    emailsToBeRetrieved.Add(emailsInMailChimp.Item(j))
                 Next
                 ' real party starts here
                 ' we execute the call to MailChimp and the retrieval of the corresponding contacts
 
                 ' now let's get the acts!
-                Dim partialList As ContactList = currentList.GetContactList(emailesToBeRetrieved)
+                Dim partialList As ContactList = currentList.GetContactList(emailsToBeRetrieved)
                 ' A batch that returns Nothing or no contacts is dropped rather than treated as an
                 ' error.
                 If partialList IsNot Nothing AndAlso partialList.Count > 0 Then
@@ -452,18 +452,18 @@ Public Class frmImportSubscriberWizard
 
         End Try
 
-        ' blah is the list of emails in MailChimp that do not exist in Act!
-        Dim blah As List(Of String) = New List(Of String)
+        ' emailsNotInAct is the list of emails in MailChimp that do not exist in Act!
+        Dim emailsNotInAct As List(Of String) = New List(Of String)
         For Each email As String In emailsInMailChimp
             ' List.Contains compares strings exactly and scans the whole list, so this loop makes
             ' one comparison per pair of MailChimp address and Act! value.
             If Not emailsInActList.Contains(email) Then
-                blah.Add(email)
+                emailsNotInAct.Add(email)
             End If
         Next
 
         Try
-            Plugin.TraceLog.Write(String.Format("Emails to be added to Act!: {0}", blah.Count))
+            Plugin.TraceLog.Write(String.Format("Emails to be added to Act!: {0}", emailsNotInAct.Count))
         Catch ex As Exception
 
         End Try
@@ -474,25 +474,25 @@ Public Class frmImportSubscriberWizard
         ' we are also warning if the emailInMailChimp.Count <> emailsInActList.Count as there may be difference if 2 contacts share the same email address
         Dim checkForExistingString As String
         If chkAddExisting.Checked = True Then
-            checkForExistingString = String.Format("Of the contacts already in ACT!, {0} will be added to the group.{1}", emailsInActList.Count, IIf(emailsInMailChimp.Count <> emailsInActList.Count + blah.Count, vbCrLf & vbCrLf & "Numbers do not match because ACT! allows contact to share the same e-mail address whereas MailChimp does not allow it.", ""))
+            checkForExistingString = String.Format("Of the contacts already in ACT!, {0} will be added to the group.{1}", emailsInActList.Count, IIf(emailsInMailChimp.Count <> emailsInActList.Count + emailsNotInAct.Count, vbCrLf & vbCrLf & "Numbers do not match because ACT! allows contact to share the same e-mail address whereas MailChimp does not allow it.", ""))
         End If
 
         ' If at least a record from MailChimp does not exist in Act!, we will be creating one. This has to be asked of the user expressively in order to avoid
         ' unwanted record  to be created without user consent
-        If blah.Count > 0 Then
+        If emailsNotInAct.Count > 0 Then
             ToggleToolStripInfo(False)
             ' In the message, {0} is the line break and {1} the MailChimp count. {2} adds "s" when
             ' that count is above 1, {3} is the number of new addresses and {4} the "will be
-            ' imported" text. Inside this branch blah.Count is above 0, so {4} is always filled.
+            ' imported" text. Inside this branch emailsNotInAct.Count is above 0, so {4} is always filled.
             ' For 3 addresses, 2 of them new, the text reads "There are 3 contacts ... Of these, 2
             ' are not in ACT! and will be imported."
-            If MessageBox.Show(String.Format("There are {1} contact{2} in this MailChimp list.{0}{0}Of these, {3} are not in ACT! {4}.{0}{0}Do you want to continue?", vbCrLf, emailsInMailChimp.Count, IIf(emailsInMailChimp.Count > 1, "s", ""), blah.Count, IIf(blah.Count > 0, "and will be imported", "")), Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
+            If MessageBox.Show(String.Format("There are {1} contact{2} in this MailChimp list.{0}{0}Of these, {3} are not in ACT! {4}.{0}{0}Do you want to continue?", vbCrLf, emailsInMailChimp.Count, IIf(emailsInMailChimp.Count > 1, "s", ""), emailsNotInAct.Count, IIf(emailsNotInAct.Count > 0, "and will be imported", "")), Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
                 Try
-                    Plugin.TraceLog.Write(String.Format("Here is the list of the {0} not found in Act! while importing {1}", blah.Count, currentList.Name))
+                    Plugin.TraceLog.Write(String.Format("Here is the list of the {0} not found in Act! while importing {1}", emailsNotInAct.Count, currentList.Name))
                 Catch ex As Exception
 
                 End Try
-                For Each email As String In blah
+                For Each email As String In emailsNotInAct
                     Try
                         Plugin.TraceLog.Write(email)
                     Catch ex As Exception
@@ -528,7 +528,7 @@ Public Class frmImportSubscriberWizard
 
         ' The run is finished here only when there are no new addresses and no update was asked
         ' for. Every other combination goes on to frmImportSubscribersPB.
-        If blah.Count = 0 AndAlso Not chkUpdateExistingContacts.Checked Then
+        If emailsNotInAct.Count = 0 AndAlso Not chkUpdateExistingContacts.Checked Then
 
             ' we will add the contact to the selected group if the option is selected in the wizard
 
@@ -577,10 +577,10 @@ Public Class frmImportSubscriberWizard
 
         Else
             ' there are contacts to import or update
-            If blah.Count = 0 Then
+            If emailsNotInAct.Count = 0 Then
                 ToggleToolStripInfo(False)
             End If
-            frmNextStep = New frmImportSubscribersPB(currentList, blah, actGroup, ActC, chkAddExisting.Checked, chkUpdateExistingContacts.Checked)
+            frmNextStep = New frmImportSubscribersPB(currentList, emailsNotInAct, actGroup, ActC, chkAddExisting.Checked, chkUpdateExistingContacts.Checked)
 
         End If
 
@@ -773,12 +773,12 @@ Public Class frmImportSubscriberWizard
         End If
 
         ' the validation of the field map is being done at this stage
-        Dim ErrorMessageOuput As String = Nothing
-        If Not currentList.ValidateFieldMap(ErrorMessageOuput) Then
+        Dim ErrorMessageOutput As String = Nothing
+        If Not currentList.ValidateFieldMap(ErrorMessageOutput) Then
             If currentList.FieldMap Is Nothing Then
                 MessageBox.Show("Before you can import contacts, you need to at least map the MailChimp Email field to a field of your ACT! database under Options>Field Maps.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
-                MessageBox.Show(String.Format("Please check your field map under Options>Field Maps. It is not valid.{0}{1}", vbCrLf, ErrorMessageOuput), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(String.Format("Please check your field map under Options>Field Maps. It is not valid.{0}{1}", vbCrLf, ErrorMessageOutput), Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
             Exit Sub
         End If

@@ -20,7 +20,7 @@ Public Class frmImportSubscribersPB
     Private _addExistingContacts As Boolean
     Private _updateExistingContacts As Boolean
 
-    Private successfullImportCount As Integer
+    Private successfulImportCount As Integer
     Private updatedContactCount As Integer
     ''' <summary>
     ''' A value of -1 means the pass did not run, and the summary then leaves out its line. This is
@@ -80,7 +80,7 @@ Public Class frmImportSubscribersPB
 
         Dim addedContactIDs As New List(Of Guid)
 
-        successfullImportCount = 0
+        successfulImportCount = 0
 
         Dim targetGroupInitialCount As Integer
         If _targetGroup IsNot Nothing Then
@@ -107,7 +107,7 @@ Public Class frmImportSubscribersPB
 
                     If lActContact IsNot Nothing Then
                         addedContactIDs.Add(lActContact.ID)
-                        successfullImportCount += 1
+                        successfulImportCount += 1
                     End If
 
                 Else
@@ -116,7 +116,7 @@ Public Class frmImportSubscribersPB
 
                 ' i is zero-based, so i + 1 items are done. For example, the 3rd of 8 gives
                 ' CInt(37.5) = 38, and the last item always gives 100.
-                BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / _emailsToBeAddedToAct.Count), String.Format("{0} contacts imported out of {1}.", successfullImportCount, _emailsToBeAddedToAct.Count))
+                BackgroundWorker1.ReportProgress(CInt(100 * (i + 1) / _emailsToBeAddedToAct.Count), String.Format("{0} contacts imported out of {1}.", successfulImportCount, _emailsToBeAddedToAct.Count))
 
                 ' Checked only after the current contact is done. Exiting here skips the group
                 ' append and the flag passes, and addedToGroupCount stays -1.
@@ -230,9 +230,9 @@ Public Class frmImportSubscribersPB
         End If
 
         'If nothing was imported and nothing was added to a group, we stop there
-        If (successfullImportCount = 0) AndAlso ((Not _addExistingContacts) OrElse (_existingContactList Is Nothing) OrElse (_existingContactList.Count = 0)) Then
+        If (successfulImportCount = 0) AndAlso ((Not _addExistingContacts) OrElse (_existingContactList Is Nothing) OrElse (_existingContactList.Count = 0)) Then
 
-            If successfullImportCount = 0 Then
+            If successfulImportCount = 0 Then
                 MessageBox.Show("No contact was added to the database. Please check the log file for more details (under the Options menu).", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
@@ -240,9 +240,9 @@ Public Class frmImportSubscribersPB
 
             Dim msgNewContacts As String = Nothing
 
-            If successfullImportCount > 1 Then
-                msgNewContacts = String.Format("{0} contacts were added to the database.{1}", successfullImportCount, vbNewLine)
-            ElseIf successfullImportCount = 1 Then
+            If successfulImportCount > 1 Then
+                msgNewContacts = String.Format("{0} contacts were added to the database.{1}", successfulImportCount, vbNewLine)
+            ElseIf successfulImportCount = 1 Then
                 msgNewContacts = String.Format("1 contact was added to the database.{0}", vbNewLine)
             Else
                 msgNewContacts = String.Format("No contact was added to the database.{0}", vbNewLine)

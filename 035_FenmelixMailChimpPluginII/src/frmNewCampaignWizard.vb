@@ -268,15 +268,15 @@ Public Class frmNewCampaignWizard
     Private Sub LoadCampaignsInCombo()
         If Not _canBeTemplateCampaigns Is Nothing Then
             cboCampaigns.Items.Clear()
-            For Each kampaign As MailingCampaign In _canBeTemplateCampaigns
-                cboCampaigns.Items.Add(kampaign)
+            For Each campaign As MailingCampaign In _canBeTemplateCampaigns
+                cboCampaigns.Items.Add(campaign)
             Next
             cboCampaigns.DisplayMember = "Name"
             Dim setting As String = Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.NEWCAMPAIGN_CAMPAIGNID, ApplicationSettings.Location.User)
             If Not setting = String.Empty Then
-                For Each kampaign As MailingCampaign In cboCampaigns.Items
-                    If kampaign.Id = setting Then
-                        cboCampaigns.SelectedItem = kampaign
+                For Each campaign As MailingCampaign In cboCampaigns.Items
+                    If campaign.Id = setting Then
+                        cboCampaigns.SelectedItem = campaign
                         Exit For
                     End If
                 Next
@@ -371,8 +371,8 @@ Public Class frmNewCampaignWizard
         End If
 
         ' Names are compared case-insensitively against the list's existing campaigns.
-        For Each kaimpeign As MailingCampaign In currentList.Campaigns
-            If kaimpeign.Name.ToLower = txtName.Text.ToLower Then
+        For Each campaign As MailingCampaign In currentList.Campaigns
+            If campaign.Name.ToLower = txtName.Text.ToLower Then
                 MessageBox.Show("This name is already in use!", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtName.SelectionStart = 0
                 txtName.SelectionLength = txtName.Text.Length

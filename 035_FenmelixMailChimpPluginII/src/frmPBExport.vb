@@ -105,10 +105,10 @@ Public Class frmPBExport
                             ' The segment is only filled after the list add returned a result.
                             ' Segment errors go to the trace log only and are not added to
                             ' rejectedCount.
-                            Dim reslt As StaticSegmentMembersAddResult = _currentSegment.AddMailingContacts(list)
-                            If reslt IsNot Nothing AndAlso reslt.Errors IsNot Nothing AndAlso
-                                reslt.Errors.Count > 0 Then
-                                For Each err As ListError In reslt.Errors
+                            Dim segmentResult As StaticSegmentMembersAddResult = _currentSegment.AddMailingContacts(list)
+                            If segmentResult IsNot Nothing AndAlso segmentResult.Errors IsNot Nothing AndAlso
+                                segmentResult.Errors.Count > 0 Then
+                                For Each err As ListError In segmentResult.Errors
                                     Plugin.TraceLog.Write(String.Format("Unable to add '{0}' to the '{1}' segment: {2}:{3}",
                                                                  err.Email.Email, _currentSegment.Name,
                                                                  err.ErrorCode, err.ErrorMessage))
