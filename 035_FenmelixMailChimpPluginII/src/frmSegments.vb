@@ -140,7 +140,7 @@ Public Class frmSegments
             ' Rows are matched by Id, so the selection survives re-sorting and reloading.
             For i = 0 To grid.RowCount - 1
                 Dim id As String = CStr(DirectCast(grid.Rows(i).DataBoundItem, DataRowView).Item("Id"))
-                If id = CStr(currentSelectedId) Then
+                If id = currentSelectedId Then
                     grid.Rows(i).Selected = True
                     Exit For
                 End If

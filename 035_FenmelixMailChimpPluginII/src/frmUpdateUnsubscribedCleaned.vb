@@ -92,7 +92,7 @@ Public Class frmUpdateUnsubscribedCleaned
     Private Sub frmUpdateUnsubscribedCleaned_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If currentList IsNot Nothing Then
             ' This is saved under User only, while Load reads from User Or Local.
-            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LAST_UNSUBSCRLIST, CStr(currentList.Id), (ACTExpo.ApplicationSettings.Location.User))
+            Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.LAST_UNSUBSCRLIST, currentList.Id, (ACTExpo.ApplicationSettings.Location.User))
         End If
     End Sub
 
