@@ -27,7 +27,7 @@ Public Class frmImportPB
 #Region " Declarations "
 
     Private _FileName As String
-    Private SuccessfullImportCount As Integer
+    Private SuccessfulImportCount As Integer
     Friend lstDS As New List(Of clsDataSet)
     Private WithEvents LoadingTimer As System.Windows.Forms.Timer
 
@@ -51,7 +51,7 @@ Public Class frmImportPB
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
-        SuccessfullImportCount = 0
+        SuccessfulImportCount = 0
         Cursor = Cursors.WaitCursor
 
 
