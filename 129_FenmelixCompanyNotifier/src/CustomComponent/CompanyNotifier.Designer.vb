@@ -49,7 +49,7 @@ Public Class MyControlDesigner
 				MyControl.CompanyFieldDescriptor = frmField.ReturnedField
 				Dim aSite As IServiceProvider = Control.Site
 				Dim DesignerHost As IDesignerHost = CType(aSite.GetService(GetType(IDesignerHost)), IDesignerHost)
-				Dim changeed As IComponentChangeService = CType(aSite.GetService(GetType(IComponentChangeService)), IComponentChangeService)
+				Dim changeService As IComponentChangeService = CType(aSite.GetService(GetType(IComponentChangeService)), IComponentChangeService)
 				Dim newLabel As Act.UI.Designer.Controls.Label
 				If frmField.ShouldAddLabel And MyControl.CompanyFieldDescriptor IsNot Nothing And Control.Site IsNot Nothing Then
 					If Not DesignerHost Is Nothing Then
@@ -59,7 +59,7 @@ Public Class MyControlDesigner
 						End Try
 						If newLabel Is Nothing Then Exit Sub
 
-						If Not changeed Is Nothing Then changeed.OnComponentChanging(newLabel, Nothing)
+						If Not changeService Is Nothing Then changeService.OnComponentChanging(newLabel, Nothing)
 						newLabel.SuspendLayout()
 						newLabel.Text = (CType(MyControl.CompanyFieldDescriptor, Act.Framework.MutableEntities.MutableEntityFieldDescriptor)).DisplayName
 						newLabel.Left = Control.Left - (newLabel.Width + 20)
@@ -67,7 +67,7 @@ Public Class MyControlDesigner
 						newLabel.Parent = Control.Parent
 						newLabel.BringToFront()
 						newLabel.ResumeLayout()
-						If Not changeed Is Nothing Then changeed.OnComponentChanged(newLabel, Nothing, Nothing, Nothing)
+						If Not changeService Is Nothing Then changeService.OnComponentChanged(newLabel, Nothing, Nothing, Nothing)
 
 						Dim sel As System.Windows.Forms.PropertyGrid = CType(aSite.GetService(GetType(PropertyGrid)), PropertyGrid)
 						If Not sel Is Nothing Then
