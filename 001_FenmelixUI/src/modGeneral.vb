@@ -18,16 +18,16 @@ Module modGeneral
     ''' </summary>
     Public Function GetMenuItem(ByVal cm As Menu, ByVal Text As String) As MenuItem
         Dim i    As Integer
-        Dim sca  As MenuItem
+        Dim found As MenuItem
 
         For i = 0 To cm.MenuItems.Count - 1
             If cm.MenuItems(i).Text.ToLower.Replace("&", "").Replace("...", "").Replace("  ", " ") = Text.ToLower Then
-                sca = cm.MenuItems(i)
+                found = cm.MenuItems(i)
                 Exit For
             End If
 
         Next
-        Return sca
+        Return found
 
     End Function
 
@@ -40,7 +40,7 @@ Module modGeneral
         ' This keeps tracing on for all later Write calls, not just this call.
         TraceLog.TracingOn = True
         Dim i    As Integer
-        Dim sca  As MenuItem
+        Dim nextItem As MenuItem
         Dim j    As Integer
         Dim idx As Integer = -1
         TraceLog.Write(cm.MenuItems.Count)
@@ -64,10 +64,10 @@ Module modGeneral
             ' For the first item, the next visible item is flagged if it is a separator.
             If idx = 0 Then
                 If cm.MenuItems.Count > 1 Then
-                    sca = GetNextVisibleItem(cm, idx)
-                    If Not sca Is Nothing Then
-                        If sca.Text = "-" Then
-                            ToBeHiddenAlso = sca
+                    nextItem = GetNextVisibleItem(cm, idx)
+                    If Not nextItem Is Nothing Then
+                        If nextItem.Text = "-" Then
+                            ToBeHiddenAlso = nextItem
                         End If
                     End If
                 End If
