@@ -29,9 +29,9 @@ Public Class MailingLists
 
                 End Try
                 If Not current Is Nothing Then
-                    Dim crr As New MailingList(CType(current, listsResults.DataItem), APIKEY, log) 'create a list with my objects
-                    lsts.Add(crr)
-                    log.Write(String.Format("Mailing list '{0}' found.", crr.Name))
+                    Dim foundList As New MailingList(CType(current, listsResults.DataItem), APIKEY, log) 'create a list with my objects
+                    lsts.Add(foundList)
+                    log.Write(String.Format("Mailing list '{0}' found.", foundList.Name))
                 End If
             Next
         Else

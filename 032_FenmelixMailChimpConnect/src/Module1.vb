@@ -144,11 +144,11 @@ Module Module1
     Friend Sub LogErrors(ByVal log As TraceLog, ByVal lst As List(Of Perc.Types.Api_Error))
         If Not log Is Nothing Then
             For Each item In lst
-                Dim temp2 As Integer = item.error.IndexOf("<a href=")
+                Dim linkIndex As Integer = item.error.IndexOf("<a href=")
                 ' IndexOf gives -1 when there is no link, and a link at index 0 is also logged
                 ' whole. With the marker at index 12, only the first 12 characters are kept.
-                If temp2 > 0 Then
-                    log.Write(String.Format("{0}-{1}", item.code, item.error.ToString.Substring(0, temp2)))
+                If linkIndex > 0 Then
+                    log.Write(String.Format("{0}-{1}", item.code, item.error.ToString.Substring(0, linkIndex)))
                 Else
                     log.Write(String.Format("{0}-{1}", item.code, item.error))
                 End If
