@@ -148,7 +148,7 @@ Module Module1
                 ' IndexOf gives -1 when there is no link, and a link at index 0 is also logged
                 ' whole. With the marker at index 12, only the first 12 characters are kept.
                 If linkIndex > 0 Then
-                    log.Write(String.Format("{0}-{1}", item.code, item.error.ToString.Substring(0, linkIndex)))
+                    log.Write(String.Format("{0}-{1}", item.code, item.error.Substring(0, linkIndex)))
                 Else
                     log.Write(String.Format("{0}-{1}", item.code, item.error))
                 End If
