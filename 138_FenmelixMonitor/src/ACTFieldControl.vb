@@ -401,13 +401,13 @@ Public Class ACTFieldControl
       Return 0
     End If
 
-    Dim otk As ACTFieldControl = CType(o, ACTFieldControl)
-    If otk.FieldType = _ft Then
+    Dim other As ACTFieldControl = CType(o, ACTFieldControl)
+    If other.FieldType = _ft Then
       ' Orders by field type first, then by column name. Gives 0 only when both match.
-      Return String.Compare(ColumnName, otk.ColumnName)
+      Return String.Compare(ColumnName, other.ColumnName)
     End If
 
-    Return CInt(_ft).CompareTo(CInt(otk.FieldType))
+    Return CInt(_ft).CompareTo(CInt(other.FieldType))
 
   End Function
 
