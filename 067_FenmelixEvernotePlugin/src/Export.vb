@@ -223,17 +223,17 @@ Public Class Export
 		' On calcule la longueur du texte, puis pour chaque lettre en partant de la fin du texte
 		' on continue jusqu'à trouver le premier caractère utile. Puis ensuite on concatène le texte
 		' utile avec deux Vbcrlf.
-		Dim usefullTextEndPos As Integer = -1
+		Dim usefulTextEndPos As Integer = -1
 		' Trailing CR and LF are dropped before exactly two CRLFs are added. For example,
 		' "abc" & vbCrLf gives "abc" & vbCrLf & vbCrLf.
 		For i As Integer = text.Length - 1 To 0 Step -1
 			If (Asc(text.Substring(i, 1)) <> 10) AndAlso (Asc(text.Substring(i, 1)) <> 13) Then
-				usefullTextEndPos = i
+				usefulTextEndPos = i
 				Exit For
 			End If
 		Next
 
-		Return text.Substring(0, usefullTextEndPos + 1) & vbCrLf & vbCrLf
+		Return text.Substring(0, usefulTextEndPos + 1) & vbCrLf & vbCrLf
 	End Function
 
 	Private Shared Function GetReturnNotePlaceholders() As String
