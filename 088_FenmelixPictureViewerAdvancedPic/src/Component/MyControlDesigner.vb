@@ -87,14 +87,14 @@ Public Class MyControlDesigner
             myDialog.Dispose()
         End If
 
-        Dim myfFieldDialog As New FormFields(Act.UI.ActApplication.Instance, tableType, FormFields.FieldTypes.Picture)
+        Dim myFieldDialog As New FormFields(Act.UI.ActApplication.Instance, tableType, FormFields.FieldTypes.Picture)
 
         ' The field is bound only on OK; cancelling leaves the control unbound.
-        If myfFieldDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+        If myFieldDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim returnedField As IMutableEntityFieldBoundControl = Me.Control
-            returnedField.FieldDescriptor = myfFieldDialog.ReturnedField
+            returnedField.FieldDescriptor = myFieldDialog.ReturnedField
         End If
-        myfFieldDialog.Dispose()
+        myFieldDialog.Dispose()
     End Sub
 
 End Class
