@@ -406,7 +406,7 @@ Namespace Component
         Private Sub SelectField()
             Dim layoutType As ACTFunctions.TableType = Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
             ' When scanning returns 0, the user picks the layout type.
-            If layoutType = 0 Then
+            If layoutType = ACTFunctions.TableType.None Then
                 Dim frm As New AlleVo.FormChooseLayoutType
                 frm.ShowDialog()
                 layoutType = frm.Returned
