@@ -2,7 +2,7 @@ Imports Act.UI
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.ACTExpo.ACTFunctions
 
-' 131's button sends through this part's module and windows; its tests read them.
+' 131's button sends through this part's module and windows.
 <Assembly: Runtime.CompilerServices.InternalsVisibleTo("Fenmelix.SendToEvernoteButton")>
 <Assembly: Runtime.CompilerServices.InternalsVisibleTo("Evernote.Tests")>
 
