@@ -16,15 +16,15 @@ Public Class CreateCustomTableAction
     Public ReadOnly Property Fields As New List(Of CustomField)
 
     Public Sub New(index As String)
-        Dim su As String = String.Format("Action{0}", index)
+        Dim section As String = String.Format("Action{0}", index)
 
-        Name = ini.GetKeyValue(su, "Name")
+        Name = ini.GetKeyValue(section, "Name")
         If Name = String.Empty Then Throw New Exception("No name provided")
-        Description = ini.GetKeyValue(su, "Description")
-        DisplayName = ini.GetKeyValue(su, "DisplayName", Name)
-        Parent = CType([Enum].Parse(GetType(ParentEntity), ini.GetKeyValue(su, "Parent", "Contact"), True), ParentEntity)
+        Description = ini.GetKeyValue(section, "Description")
+        DisplayName = ini.GetKeyValue(section, "DisplayName", Name)
+        Parent = CType([Enum].Parse(GetType(ParentEntity), ini.GetKeyValue(section, "Parent", "Contact"), True), ParentEntity)
         Dim n As Integer = 1
-        Dim value As String = ini.GetKeyValue(su, "Field" & n)
+        Dim value As String = ini.GetKeyValue(section, "Field" & n)
         While value <> String.Empty
             Dim p() As String = value.Split("|"c)
             Dim cf As New CustomField(p(0), p(1), p(0), p(1), CType([Enum].Parse(GetType(FieldDataType), p(2), True), FieldDataType))
@@ -32,7 +32,7 @@ Public Class CreateCustomTableAction
             cf.AllowEmpty = p.Length <= 4 OrElse CBool(p(4))
             Fields.Add(cf)
             n += 1
-            value = ini.GetKeyValue(su, "Field" & n)
+            value = ini.GetKeyValue(section, "Field" & n)
         End While
     End Sub
 
