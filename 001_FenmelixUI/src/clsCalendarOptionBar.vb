@@ -7,7 +7,7 @@ Public Class clsCalendarOptionBar
     Private _Bar As Object
     Private _optionsButton As Object
 
-    Private _typeDrowdown As Object
+    Private _typeDropdown As Object
     Private _prioritiesDropdown As Object
     Private _selectUsersButton As Object
 
@@ -22,7 +22,7 @@ Public Class clsCalendarOptionBar
                 ' later one wins.
                 Select Case _Bar.Items(i).Name.ToLower
                     Case "typesmultiselect"
-                        _typeDrowdown = _Bar.Items(i)
+                        _typeDropdown = _Bar.Items(i)
                     Case "prioritiesmultiselect"
                         _prioritiesDropdown = _Bar.Items(i)
                     Case "selectuserbutton"
@@ -38,7 +38,7 @@ Public Class clsCalendarOptionBar
 
     Public ReadOnly Property TypeDropdown As Object
         Get
-            Return _typeDrowdown
+            Return _typeDropdown
         End Get
     End Property
     Public ReadOnly Property PrioritiesDropdown As Object

@@ -3,7 +3,7 @@
 ''' has no item with the matching name.
 ''' </summary>
 Public Class clsTaskListOptionBar
-    Dim _Bar, _optionsButton, _dateDropdown, _typeDrowdown, _prioritiesDropdown, _selectUsersButton
+    Dim _Bar, _optionsButton, _dateDropdown, _typeDropdown, _prioritiesDropdown, _selectUsersButton
 
     Public Sub New(ByVal bar)
         _Bar = bar
@@ -16,7 +16,7 @@ Public Class clsTaskListOptionBar
                 Case "datecombobox"
                     _dateDropdown = _Bar.Items(i)
                 Case "typesmultiselect"
-                    _typeDrowdown = _Bar.Items(i)
+                    _typeDropdown = _Bar.Items(i)
                 Case "prioritiesmultiselect"
                     _prioritiesDropdown = _Bar.Items(i)
                 Case "selectuserbutton"
@@ -37,7 +37,7 @@ Public Class clsTaskListOptionBar
 
     Public ReadOnly Property TypeDropdown
         Get
-            TypeDropdown = _typeDrowdown
+            TypeDropdown = _typeDropdown
         End Get
     End Property
 
