@@ -412,10 +412,10 @@ Namespace Component
                 layoutType = frm.Returned
             End If
             ' Only numeric fields are offered, matching what SetBarValue can display.
-            Dim strct As New FormFields(Act.UI.ActApplication.Instance, layoutType, FormFields.FieldTypes.Numeric, "Select a field", "Field containing the value to display in a gauge:")
-            If strct.ShowDialog = DialogResult.OK Then
+            Dim fieldDialog As New FormFields(Act.UI.ActApplication.Instance, layoutType, FormFields.FieldTypes.Numeric, "Select a field", "Field containing the value to display in a gauge:")
+            If fieldDialog.ShowDialog = DialogResult.OK Then
                 Dim obj As IMutableEntityFieldBoundControl = Me.Control
-                obj.FieldDescriptor = strct.ReturnedField
+                obj.FieldDescriptor = fieldDialog.ReturnedField
             End If
         End Sub
 
