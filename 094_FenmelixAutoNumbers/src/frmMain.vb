@@ -65,7 +65,7 @@ Public Class frmMain
 
     Private Sub btnTroubleshooting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTroubleshooting.Click
         Using frm As New frmTroubleshooting()
-            If frm.ShowDialog() = DialogResult.OK Then Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.UPDATEMETHOD_ISMONITOR, frm.UpdateThoughMonitor)
+            If frm.ShowDialog() = DialogResult.OK Then Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.UPDATEMETHOD_ISMONITOR, frm.UpdateThroughMonitor)
         End Using
     End Sub
 End Class

@@ -5,7 +5,7 @@ Public Class frmTroubleshooting
     ''' Set only when OK is pressed and stays False after Cancel, so read it only after
     ''' DialogResult.OK.
     ''' </summary>
-    Friend UpdateThoughMonitor As Boolean
+    Friend UpdateThroughMonitor As Boolean
 
     Private Sub frmTroubleshooting_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -21,7 +21,7 @@ Public Class frmTroubleshooting
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        UpdateThoughMonitor = rbMonitor.Checked
+        UpdateThroughMonitor = rbMonitor.Checked
         ' Closes the dialog when shown modally.
         DialogResult = DialogResult.OK
 
