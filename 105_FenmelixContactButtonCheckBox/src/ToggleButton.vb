@@ -25,8 +25,8 @@ Public Class ToggleButton
     Private m_TextAlign As ContentAlignment = ContentAlignment.MiddleCenter
     Private m_OnFont As Font = New Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     Private m_OffFont As Font = New Font("Microsoft Sans Serif", 8.25!)
-    Private m_B1BackgroungImage As Image
-    Private m_B2BackgroungImage As Image
+    Private m_B1BackgroundImage As Image
+    Private m_B2BackgroundImage As Image
     Private m_Type As StyleType = StyleType.Vertical
 #End Region
 
@@ -296,10 +296,10 @@ Public Class ToggleButton
     Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button1BackgroundImage() As Image
         Get
-            Return m_B1BackgroungImage
+            Return m_B1BackgroundImage
         End Get
         Set(ByVal value As Image)
-            m_B1BackgroungImage = value
+            m_B1BackgroundImage = value
             rbOn.BackgroundImage = value
         End Set
     End Property
@@ -309,10 +309,10 @@ Public Class ToggleButton
     Editor("System.Drawing.Design.ImageEditor, System.Drawing.Design", GetType(System.Drawing.Design.UITypeEditor))> _
     Public Property Button2BackgroundImage() As Image
         Get
-            Return m_B2BackgroungImage
+            Return m_B2BackgroundImage
         End Get
         Set(ByVal value As Image)
-            m_B2BackgroungImage = value
+            m_B2BackgroundImage = value
             rbOff.BackgroundImage = value
         End Set
     End Property
