@@ -115,7 +115,7 @@ Public Class ToggleButton
         Me.GroupBox1.Height = Me.Height
 
         ' This layout repeats the one in the Style setter, and the two must be changed together.
-        Select Case CType(Me.Style, StyleType)
+        Select Case Me.Style
             Case StyleType.Horizontal
                 Me.rbOn.Location = New System.Drawing.Point(0, 0)
                 Me.rbOn.Size = New System.Drawing.Size(Me.Width \ 2, Me.Height)
