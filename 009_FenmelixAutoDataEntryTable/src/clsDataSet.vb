@@ -394,23 +394,23 @@ End Sub
 ''' Removes every list with this name. When none remain, the store goes back to Nothing.
 ''' </summary>
 Public Sub Delete(ByVal ListName As String)
-    Dim newSchemes() As clsStaticList = Nothing
+    Dim newLists() As clsStaticList = Nothing
     If _StaticLists IsNot Nothing Then
         For i As Integer = 0 To _StaticLists.GetUpperBound(0)
             Dim sl As clsStaticList = _StaticLists(i)
             If sl.Name <> ListName Then
-                If newSchemes Is Nothing Then
-                    ReDim newSchemes(0)
-                    newSchemes(0) = sl
+                If newLists Is Nothing Then
+                    ReDim newLists(0)
+                    newLists(0) = sl
                 Else
-                    ReDim Preserve newSchemes(newSchemes.GetUpperBound(0) + 1)
-                    newSchemes(newSchemes.GetUpperBound(0)) = sl
+                    ReDim Preserve newLists(newLists.GetUpperBound(0) + 1)
+                    newLists(newLists.GetUpperBound(0)) = sl
 
                 End If
             End If
         Next
     End If
-    _StaticLists = newSchemes
+    _StaticLists = newLists
 End Sub
 
 
