@@ -15,8 +15,8 @@ Public Class frmChecks
 		_warningItems = campaignStatus.WarningItems
 		_tabIndexToSelect = tabIndexToSelect
 
-		Dim savedWidth = CType(Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.CHECK_WINDOW_WIDTH, 1), Integer)
-		Dim savedHeight = CType(Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.CHECK_WINDOW_HEIGHT, 1), Integer)
+		Dim savedWidth = CType(Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.CHECK_WINDOW_WIDTH, Global.Fenmelix.ACTExpo.ApplicationSettings.Location.User), Integer)
+		Dim savedHeight = CType(Plugin.ThisAddon.ApplicationSettings.GetSetting(AppSettings.CHECK_WINDOW_HEIGHT, Global.Fenmelix.ACTExpo.ApplicationSettings.Location.User), Integer)
 
 		' A stored value of zero or less keeps the designer size.
 		If savedWidth > 0 Then Me.Width = savedWidth
@@ -67,7 +67,7 @@ Public Class frmChecks
 	End Sub
 
 	Private Sub frmChecks_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-		Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.CHECK_WINDOW_WIDTH, CStr(Me.Width), 1)
-		Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.CHECK_WINDOW_HEIGHT, CStr(Me.Height), 1)
+		Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.CHECK_WINDOW_WIDTH, CStr(Me.Width), Global.Fenmelix.ACTExpo.ApplicationSettings.Location.User)
+		Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.CHECK_WINDOW_HEIGHT, CStr(Me.Height), Global.Fenmelix.ACTExpo.ApplicationSettings.Location.User)
 	End Sub
 End Class
