@@ -66,7 +66,7 @@ Module modTreatScheme
                 Catch ex As Exception
                     ' A field whose descriptor can't be read is reported and skipped; the
                     ' remaining fields are still processed.
-                    MessageBox.Show("Unable to get field descriptor '" & TargetFieldNames(i).ToString & "'.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show("Unable to get field descriptor '" & TargetFieldNames(i) & "'.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
 
