@@ -114,7 +114,7 @@ Public Class clsLayoutDesignerMonitor
         Try
             Dim Title As String = GetWindowTitle(hWnd)
             ' Matches only titles starting with "layout designer", ignoring case.
-            Return Title.ToString.ToLower.IndexOf("layout designer") = 0
+            Return Title.ToLower.IndexOf("layout designer") = 0
         Catch ex As Exception
 
         End Try
