@@ -51,9 +51,9 @@ Module modGeneral
                 TraceLog.Write("Found")
                 Exit For
             ElseIf cm.MenuItems(i).IsParent Then
-                For j = 0 To CType(cm.MenuItems(i), Menu).MenuItems.Count - 1
-                    If CType(cm.MenuItems(i), Menu).MenuItems(j).Text.ToLower.Replace("&", "").Replace("...", "").Replace("  ", " ") = Text.ToLower Then
-                        Return CType(cm.MenuItems(i), Menu).MenuItems(j)
+                For j = 0 To cm.MenuItems(i).MenuItems.Count - 1
+                    If cm.MenuItems(i).MenuItems(j).Text.ToLower.Replace("&", "").Replace("...", "").Replace("  ", " ") = Text.ToLower Then
+                        Return cm.MenuItems(i).MenuItems(j)
                     End If
                 Next
             End If
