@@ -73,7 +73,7 @@ Friend Class Plugin
 
     Private Shared Sub But_Click(ByVal sender As Object, ByVal e As EventArgs)
         If Not ThisAddon.IsCurrentlyRegistered AndAlso New FormTrial().ShowDialog() <> DialogResult.Yes Then Exit Sub
-        Dim number As Act.Framework.Phones.PhoneNumber = CObj(sender.Tag).FieldDescriptor.GetValue(ACTExpo.ACTFunctions.GetCurrentRecord(ACTAPPL))
+        Dim number As Act.Framework.Phones.PhoneNumber = sender.Tag.FieldDescriptor.GetValue(ACTExpo.ACTFunctions.GetCurrentRecord(ACTAPPL))
         If number Is Nothing OrElse number.RawNumber = String.Empty Then
             MessageBox.Show("There is no number to call!", ThisAddon.Name)
             Exit Sub
