@@ -1,5 +1,5 @@
 ''' <summary>
-''' A user name and password that opens a private form (written from frmCredentials' calls): a
+''' A user name and password that opens a private form: a
 ''' new one, or the one edited; refused when a field is empty or the user name is taken.
 ''' </summary>
 Public Class frmAddEditCredential

@@ -3,7 +3,7 @@ Imports Fenmelix.ACTExpo
 Imports Fenmelix.AutomaticWebForms.AutoForms
 
 ' The wizard's page checks, field kinds, the handlers of its controls and the saving of the form on
-' the server (written from the wizard's other code, which calls them).
+' the server.
 Partial Public Class frmAddEditFormBasicDetails
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,5 @@
 ''' <summary>
-''' A value the next page receives and the POST variable it is sent as (written from
-''' frmNextPageOptions' calls): a new row, or the row of the list it edits.
+''' A value the next page receives and the POST variable it is sent as: a new row, or the row of the list it edits.
 ''' </summary>
 Public Class frmAddPostValue
     Inherits System.Windows.Forms.Form

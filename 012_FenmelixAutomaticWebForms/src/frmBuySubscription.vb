@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The transaction code of a subscription bought on the pricing page, and the buyer's phone
-''' number (written from frmMain's calls, which register them with the service).
+''' number, which frmMain registers with the service.
 ''' </summary>
 Public Class frmBuySubscription
     Inherits System.Windows.Forms.Form

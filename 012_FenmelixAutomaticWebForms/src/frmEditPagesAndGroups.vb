@@ -872,8 +872,7 @@ Public Class frmEditPagesAndGroups
     End Sub
 End Class
 
-' The handlers of a row's last field and of the Add Page button (written from the window's other
-' code: a row's choice sets where the next row starts and what it can end at).
+' The handlers of a row's last field and of the Add Page button (a row's choice sets where the next row starts and what it can end at).
 Partial Public Class frmEditPagesAndGroups
 
     Private Sub cboLastField_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)

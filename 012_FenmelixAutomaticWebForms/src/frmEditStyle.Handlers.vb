@@ -1,7 +1,7 @@
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.AutomaticWebForms.AutoForms
 
-' The style window's handlers (written from its controls and the style classes it uses): the
+' The style window's handlers: the
 ' form's style read into the controls, colours typed or picked, sizes switched on by their
 ' values, the style saved on the server (Apply, OK), reverted, exported to and imported from a
 ' style file or the gallery, and the custom style sheet.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The editor of an e-mail's subject or message (written from the e-mail windows' calls): the
+''' The editor of an e-mail's subject or message: the
 ''' text with the form's fields (unless the message may not hold them) and the given
 ''' placeholders offered for merging, as the label editor frmEditLabel2 does.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The form results an import could not import because of an error (written from Plugin's call):
+''' The form results an import could not import because of an error:
 ''' they wait for the next import, or are skipped for good (registered as imported in the
 ''' session).
 ''' </summary>

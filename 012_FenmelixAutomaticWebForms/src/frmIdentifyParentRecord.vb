@@ -1,6 +1,6 @@
 ''' <summary>
-''' Asked when a duplicate result that other results post to is not imported (written from
-''' frmDuplicateManagement's calls): OK drops it with its sub-results, Cancel goes back to pick
+''' Asked when a duplicate result that other results post to is not imported
+''' (from frmDuplicateManagement): OK drops it with its sub-results, Cancel goes back to pick
 ''' the existing record that replaces it.
 ''' </summary>
 Public Class frmIdentifyParentRecord

@@ -2,7 +2,7 @@ Imports Fenmelix.ACTExpo
 Imports Fenmelix.AutomaticWebForms.AutoForms
 
 ''' <summary>
-''' The import settings of the account's forms (written from frmMain's calls and the settings the
+''' The import settings of the account's forms (the settings the
 ''' import reads, FormImportSettingsData and the ActivityTemplateScheme): the duplicate check (up
 ''' to three fields, and ask, ignore or update one match), the group the imported records join
 ''' (an existing one, or a new one named by a syntax), the history recorded (and the opt-in's),

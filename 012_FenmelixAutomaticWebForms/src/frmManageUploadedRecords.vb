@@ -1,6 +1,6 @@
 ''' <summary>
-''' The records uploaded for the account's pre-filled validation forms (written from frmMain's
-''' call): how many each form holds and how many are validated, and the removal of a form's
+''' The records uploaded for the account's pre-filled validation forms:
+''' how many each form holds and how many are validated, and the removal of a form's
 ''' uploaded records or of those not validated for some days.
 ''' </summary>
 Public Class frmManageUploadedRecords

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The name of a duplicated or renamed form or series (written from frmMain's calls): refused
+''' The name of a duplicated or renamed form or series: refused
 ''' when empty or when another form (or series) of the account already has it.
 ''' </summary>
 Public Class frmNewName

@@ -1,7 +1,7 @@
 Imports Fenmelix.ACTExpo
 
 ''' <summary>
-''' The add-on's account on the web-forms service (written from frmMain's calls and the login
+''' The add-on's account on the web-forms service (with the login
 ''' window frmSubscription): without an account the login opens (register a trial or find an
 ''' existing registration), and the account found is kept in the settings; then its details show.
 ''' </summary>

@@ -2,8 +2,7 @@ Imports Act.Framework.ComponentModel
 Imports Fenmelix.ACTExpo
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
-' The wizard's page switching, field kinds and the handlers of its controls (written from the
-' wizard's other code, which calls them).
+' The wizard's page switching, field kinds and the handlers of its controls.
 Partial Public Class frmAddEditFormBasicDetails
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,4 @@
-' The import settings window's helpers that its other code calls and no file held, and its handlers
-' (written from the window's other code).
+' The import settings window's helpers that its other code calls, and its handlers.
 Imports Fenmelix.AutomaticWebFormsV2.AutoForms
 
 Partial Public Class frmImportSettings

@@ -1,4 +1,4 @@
-' The add-on's start, missing from the part: its registration, data folder and Settings.ini that the
+' The add-on's start: its registration, data folder and Settings.ini that the
 ' windows read, the command that opens the settings window (frmInterface), and the hook that fills an
 ' activity's Location and Details from the templates when its schedule dialog opens.
 Imports Act.UI

@@ -7,7 +7,7 @@ Imports Fenmelix.ACTExpo.ACTFunctions
 <Assembly: Runtime.CompilerServices.InternalsVisibleTo("Evernote.Tests")>
 
 ''' <summary>
-''' Starts the add-on in the host (missing from the part, written from its module's callers): its
+''' Starts the add-on in the host: its
 ''' registration, its settings, templates and log after logon, and its commands: the main window
 ''' (AddonCommandInterface), exporting the current record of a detail view, exporting the task list's
 ''' selected activities.

@@ -11,7 +11,7 @@ Imports Fenmelix.EvernoteConnect.Evernote.EDAM.UserStore
 Imports EDAMNoteStore = Fenmelix.EvernoteConnect.Evernote.EDAM.NoteStore
 
 ''' <summary>
-''' The add-on's module, missing from the part and written from its callers: the add-on and the host,
+''' The add-on's module: the add-on and the host,
 ''' the sign-in to the note-taking service (its token, user and note store), the templates per table,
 ''' the default notebooks, the log, and the jobs its commands and windows run (export the current record
 ''' or the selected activities, import a note or the cleared activity notes).

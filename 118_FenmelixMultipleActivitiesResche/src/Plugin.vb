@@ -1,4 +1,4 @@
-' The add-on's start, missing from the part: its registration (ThisAddon, read by frmReschedule) and
+' The add-on's start: its registration (ThisAddon, read by frmReschedule) and
 ' the command of the task list that opens frmReschedule on the selected activities.
 Imports Act.UI
 Imports Act.Framework.Activities

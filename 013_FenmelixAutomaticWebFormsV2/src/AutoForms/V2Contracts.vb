@@ -1,7 +1,7 @@
 Imports System.Runtime.Serialization
 
-' Data contracts and enums of the second-generation service that 013 uses and no file held, written
-' from their callers (the service's "fenmelix" schema names them).
+' Data contracts and enums of the second-generation service (the service's "fenmelix" schema names
+' them).
 
 Namespace AutoForms
 

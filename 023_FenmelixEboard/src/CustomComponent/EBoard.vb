@@ -8,7 +8,7 @@ Imports Teroid.MultiSegmentDisplay
 
 Namespace CustomComponent
     ''' <summary>
-    ''' The electronic board (written from its designer, all this part holds of it): the bound field
+    ''' The electronic board: the bound field
     ''' of the current contact, company or group on a segment display. With Scroll on, the text runs
     ''' in from the right, one character a tick at the ScrollingSpeed, and starts again once gone.
     ''' </summary>

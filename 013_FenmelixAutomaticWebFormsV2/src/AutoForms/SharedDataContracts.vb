@@ -2,7 +2,7 @@ Imports System.CodeDom.Compiler
 Imports System.ComponentModel
 Imports System.Runtime.Serialization
 
-' The web-forms service's data contracts that 013 uses and only 012 held, ported into 013's namespace.
+' The web-forms service's data contracts that both generations of forms use.
 
 Namespace AutoForms
 
