@@ -62,7 +62,7 @@ Public Class Plugin
         ' BeforeLogoff sets Log to Nothing, so each logon creates a fresh log. Its tracing
         ' state starts from the saved TRACING_ON setting.
         If Log Is Nothing Then
-            Log = New TraceLog(ACTAPPL, ThisAddon, "MonitoringTrace.log", UserApplicationFolder & "\Fenmelix\", ThisAddon.ApplicationSettings.GetSettingFromAllLocations(TRACING_ON, CType(0, Fenmelix.ACTExpo.ApplicationSettings.Location)))
+            Log = New TraceLog(ACTAPPL, ThisAddon, "MonitoringTrace.log", UserApplicationFolder & "\Fenmelix\", ThisAddon.ApplicationSettings.GetSettingFromAllLocations(TRACING_ON, Fenmelix.ACTExpo.ApplicationSettings.Location.LocalMachine))
         End If
 
         AddHandler ACTAPPL.BeforeLogoff, AddressOf Me.ACTAPP_BeforeLogoff
@@ -303,7 +303,7 @@ Public Class Plugin
     ''' next log is created at logon.
     ''' </summary>
     Public Shared Sub SetTracing(ByVal Status As Boolean)
-        ThisAddon.ApplicationSettings.SetSetting(TRACING_ON, Status, CType(1, Fenmelix.ACTExpo.ApplicationSettings.Location))
+        ThisAddon.ApplicationSettings.SetSetting(TRACING_ON, Status, Fenmelix.ACTExpo.ApplicationSettings.Location.CurrentUser)
     End Sub
 
 End Class
