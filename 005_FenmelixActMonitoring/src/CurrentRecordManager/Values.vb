@@ -142,7 +142,7 @@ Namespace CurrentRecordManager
                         Catch ex As Exception
                         End Try
                         Try
-                            If CStr(FormattedValue) <> CStr(FieldManager.FormatValueForWritingToField(Field, OldValue)) Then
+                            If FormattedValue <> CStr(FieldManager.FormatValueForWritingToField(Field, OldValue)) Then
                                 'Raise the change event if necessary
                                 ACFC.RaiseChangeEvent()
                             End If
