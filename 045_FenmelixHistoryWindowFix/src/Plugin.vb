@@ -111,14 +111,14 @@ Class Plugin
                 If actyName.ToLower <> "appointment" Then
                     Try
 
-                        Dim tamo As ComboBox = CType(OpenWindow.GetPropertyValue(schForm, "activityTypeComboBox"), ComboBox)
-                        If tamo IsNot Nothing Then
-                            tamo.SelectedText = ""
+                        Dim cboActivityType As ComboBox = CType(OpenWindow.GetPropertyValue(schForm, "activityTypeComboBox"), ComboBox)
+                        If cboActivityType IsNot Nothing Then
+                            cboActivityType.SelectedText = ""
 
                             If actyName IsNot Nothing Then
                                 Dim index As Integer = 0
-                                For i = 0 To tamo.Items.Count - 1
-                                    If tamo.Items.Item(i).ToString.ToLower = actyName.ToLower Then
+                                For i = 0 To cboActivityType.Items.Count - 1
+                                    If cboActivityType.Items.Item(i).ToString.ToLower = actyName.ToLower Then
                                         ' Selects the item just before the match; the {DOWN}
                                         ' key sent below then moves onto the match itself.
                                         ' With no match the index stays 0, so {DOWN} lands on
@@ -127,11 +127,11 @@ Class Plugin
                                         Exit For
                                     End If
                                 Next
-                                tamo.SelectedIndex = index
+                                cboActivityType.SelectedIndex = index
                             End If
 
-                            AddHandler tamo.SelectedIndexChanged, AddressOf cbo_SelectedIndexChanged
-                            tamo.Focus()
+                            AddHandler cboActivityType.SelectedIndexChanged, AddressOf cbo_SelectedIndexChanged
+                            cboActivityType.Focus()
                             ' Set before the keystroke so that only this automated change runs
                             ' SelectResult; later changes by the user just move focus to the
                             ' regarding field.
@@ -177,14 +177,14 @@ Class Plugin
         ' here too.
         If actyResult <> String.Empty AndAlso actyResult.ToLower <> "" Then
             Try
-                Dim tamre As ComboBox = CType(OpenWindow.GetPropertyValue(schForm, "typeComboBox"), ComboBox)
-                If tamre IsNot Nothing Then
+                Dim cboResult As ComboBox = CType(OpenWindow.GetPropertyValue(schForm, "typeComboBox"), ComboBox)
+                If cboResult IsNot Nothing Then
                     If actyResult IsNot Nothing Then
-                        For i = 0 To tamre.Items.Count - 1
+                        For i = 0 To cboResult.Items.Count - 1
                             ' Items are compared through their Name member, late-bound. With
                             ' no Exit For, the last matching item wins.
-                            If tamre.Items.Item(i).Name.ToString.ToLower = actyResult.ToLower Then
-                                tamre.SelectedIndex = i
+                            If cboResult.Items.Item(i).Name.ToString.ToLower = actyResult.ToLower Then
+                                cboResult.SelectedIndex = i
                             End If
                         Next
 
