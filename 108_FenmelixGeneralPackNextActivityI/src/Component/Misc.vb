@@ -135,7 +135,7 @@ Public Class NextActivityIndicator
                 th = New ActivityThread(Act.UI.ActApplication.Instance, record, Me)
 
                 ' 100 ms per tick, so a full "" to "..." cycle takes 400 ms.
-                Me.Timer.Interval = CInt("100")
+                Me.Timer.Interval = 100
                 Me.Timer.Enabled = True
                 th.Go()
             End If
