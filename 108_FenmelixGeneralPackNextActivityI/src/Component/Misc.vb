@@ -373,7 +373,6 @@ Public Class ControlDesigner
 
     Public Overrides Sub InitializeNewComponent(ByVal defaultValues As System.Collections.IDictionary)
         MyBase.InitializeNewComponent(defaultValues)
-        Dim ctlprogress As NextActivityIndicator = CType(Me.Control, NextActivityIndicator)
         ' Gives the layout designer a sample date, shown in the current DateFormat.
         CType(Me.Control, NextActivityIndicator).curDate = Now
     End Sub
