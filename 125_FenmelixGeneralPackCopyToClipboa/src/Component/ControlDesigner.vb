@@ -96,10 +96,10 @@ Public Class ControlDesigner
         ' The layout's table type is found by scanning the components on the design surface and
         ' passed to the editor.
         Dim ACTTableTYpe As ACTExpo.ACTFunctions.TableType = AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
-        Dim LaunchButton As CopyToClipboardButton = CType(Me.Control, CopyToClipboardButton)
-        Using editorForm = New frmEditor(ACTTableTYpe, LaunchButton.Syntax)
+        Dim CopyButton As CopyToClipboardButton = CType(Me.Control, CopyToClipboardButton)
+        Using editorForm = New frmEditor(ACTTableTYpe, CopyButton.Syntax)
             ' Cancelling leaves the existing template unchanged.
-            If editorForm.ShowDialog() = DialogResult.OK Then LaunchButton.Syntax = editorForm.rtbSyntax.Text
+            If editorForm.ShowDialog() = DialogResult.OK Then CopyButton.Syntax = editorForm.rtbSyntax.Text
         End Using
     End Sub
 
