@@ -495,7 +495,7 @@ Friend Class Plugin
                     ' until a view is loaded again.
                     If Settings.isCurrentView(CType(sender, Act.Shared.Windows.Forms.ActFlexGrid)) = False Then
                         'Current view has not been Refreshed - So refresh the toolbar
-                        UpdateCurrentTooStripCombobox(ToolbarCboView, Nothing, Nothing, False)
+                        UpdateCurrentToolStripCombobox(ToolbarCboView, Nothing, Nothing, False)
                     End If
                 End If
             End If
@@ -569,7 +569,7 @@ Friend Class Plugin
         End If
     End Sub
 
-    Friend Shared Sub UpdateCurrentTooStripCombobox(ByVal curTable As ACTFunctions.TableType, ByVal sf As SavedFile, ByVal sett As ListviewSettings, ByVal Refresh As Boolean)
+    Friend Shared Sub UpdateCurrentToolStripCombobox(ByVal curTable As ACTFunctions.TableType, ByVal sf As SavedFile, ByVal sett As ListviewSettings, ByVal Refresh As Boolean)
         If ToolStripComboBox(curTable) Is Nothing = False Then
             Dim Name As String = Nothing
             If sf Is Nothing Then

@@ -170,7 +170,7 @@ Public Class frmInterface
     ''' <summary>The views combobox of the list view (the opportunity list's own) shows this view,
     ''' listing the saved views again when refresh is set.</summary>
     Private Shared Sub UpdateCombobox(ByVal table As TableType, ByVal sf As SavedFile, ByVal sett As ListviewSettings, ByVal refresh As Boolean)
-        If table = TableType.Opportunity Then UpdateOppCombobox(table, sf, sett, refresh) Else UpdateCurrentTooStripCombobox(table, sf, sett, refresh)
+        If table = TableType.Opportunity Then UpdateOppCombobox(table, sf, sett, refresh) Else UpdateCurrentToolStripCombobox(table, sf, sett, refresh)
     End Sub
 
     ''' <summary>The views combobox of a record type lists the saved views again, one selected.</summary>
