@@ -464,7 +464,6 @@ Friend Class Plugin
 
     End Sub
     Private Function GetSavedFile(ByVal DisplayName As String) As SavedFile
-        Dim ss As SavedFile = Nothing
         Dim NameFilter As String = Nothing
         Select Case GetMainEntityTypeFromView(ACTAPPL)
             Case ACTFunctions.TableType.Contact
@@ -480,8 +479,7 @@ Friend Class Plugin
         ' For example, contacts in database "Sales" with view "Mine" give "CT,Sales,Mine". For
         ' other table types the prefix stays empty, giving ",Sales,Mine".
         NameFilter = NameFilter & GetCoreDatabaseName(ACTAPPL) & "," & DisplayName
-        ss = SavedFile.GetSavedFile(NameFilter)
-        Return ss
+        Return SavedFile.GetSavedFile(NameFilter)
     End Function
 
     Public Sub Grid_AfterDataRefresh(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
