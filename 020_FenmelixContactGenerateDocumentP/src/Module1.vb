@@ -189,9 +189,9 @@ Module Module1
                 'Once read from the button, we still need to get the current username
                 Dim sCn As String = ACTAPP.ActFramework.CurrentUser.UserLogOn
                 File = File.Replace("[User]", sCn)
-                Dim toto As New System.IO.FileInfo(File)
-                If Not toto.Exists Then
-                    MessageBox.Show("Cannot find template." & vbCr & toto.FullName)
+                Dim templateFile As New System.IO.FileInfo(File)
+                If Not templateFile.Exists Then
+                    MessageBox.Show("Cannot find template." & vbCr & templateFile.FullName)
                 Else
                     ACTAPP.UICorrespondenceManager.WriteOther(File)
                 End If
@@ -242,7 +242,7 @@ Module Module1
                 If CurrentStatus = CheckStatus.Status.NotOK AndAlso Not DisplayNag() Then
                     'Do nothing
                 Else
-                    Dim toto As System.IO.FileInfo, sFileName As String
+                    Dim templateFile As System.IO.FileInfo, sFileName As String
                     If .SelectedItems.Count > 0 Then
                         For i As Int32 = 0 To .SelectedItems.Count - 1
                             Dim Template As Template = CType(.SelectedItems(i), Template)
@@ -252,16 +252,16 @@ Module Module1
                             If Not sFileName = String.Empty Then
 
                                 'Open the windows file
-                                toto = New FileInfo(sFileName)
+                                templateFile = New FileInfo(sFileName)
                                 ' The name is first tried as given, then relative to the templates
                                 ' path.
-                                If toto.Exists Then
-                                    ACTAPP.UICorrespondenceManager.WriteOther(toto.FullName)
+                                If templateFile.Exists Then
+                                    ACTAPP.UICorrespondenceManager.WriteOther(templateFile.FullName)
                                     'Try to build a filename from the templates Path
                                 Else
-                                    toto = New FileInfo(cTemplatesPath & "\" & sFileName)
-                                    If toto.Exists Then
-                                        ACTAPP.UICorrespondenceManager.WriteOther(toto.FullName)
+                                    templateFile = New FileInfo(cTemplatesPath & "\" & sFileName)
+                                    If templateFile.Exists Then
+                                        ACTAPP.UICorrespondenceManager.WriteOther(templateFile.FullName)
                                     Else
                                         MessageBox.Show("Cannot find template." & vbCr & sFileName)
                                     End If
@@ -298,13 +298,13 @@ Module Module1
                             End If
                             If Not sTempFile = String.Empty Then
                                 'Open the windows file
-                                Dim toto As New System.IO.FileInfo(sTempFile)
-                                If toto.Exists Then
-                                    ACTAPP.UICorrespondenceManager.EditTemplate(toto.FullName)
+                                Dim templateFile As New System.IO.FileInfo(sTempFile)
+                                If templateFile.Exists Then
+                                    ACTAPP.UICorrespondenceManager.EditTemplate(templateFile.FullName)
                                 Else
-                                    toto = New FileInfo(cTemplatesPath & "\" & sTempFile)
-                                    If toto.Exists Then
-                                        ACTAPP.UICorrespondenceManager.EditTemplate(toto.FullName)
+                                    templateFile = New FileInfo(cTemplatesPath & "\" & sTempFile)
+                                    If templateFile.Exists Then
+                                        ACTAPP.UICorrespondenceManager.EditTemplate(templateFile.FullName)
                                     Else
                                         MessageBox.Show("Cannot find template." & vbCr & sTempFile)
                                     End If
