@@ -45,10 +45,10 @@ Public Class ScaleImage
             'definieren des zu zeichnenden Bereiches
             Dim dest As Rectangle = New Rectangle(0, 0, Width, Height)
 
-            Dim imageHeigt, imageWidth As Integer
+            Dim imageHeight, imageWidth As Integer
             'berechnen der Bildhöhe und breite
             imageWidth = scale_image.Width
-            imageHeigt = scale_image.Height
+            imageHeight = scale_image.Height
 
             Dim picY As Integer = 0
             Dim picX As Integer = 0
@@ -59,12 +59,12 @@ Public Class ScaleImage
 
             ' Fits the picture into the control minus 10 pixels, which the centring below turns
             ' into a border of at least 5 pixels per side.
-            ImageResize(imageWidth, imageHeigt, Width - 10, Height - 10)
+            ImageResize(imageWidth, imageHeight, Width - 10, Height - 10)
 
-            picY = CInt((Height / 2) - (imageHeigt / 2))
+            picY = CInt((Height / 2) - (imageHeight / 2))
             picX = CInt((Width / 2) - (imageWidth / 2))
 
-            pe.Graphics.DrawImage(scale_image, picX, picY, imageWidth, imageHeigt)
+            pe.Graphics.DrawImage(scale_image, picX, picY, imageWidth, imageHeight)
             If grafik IsNot Nothing Then grafik.Dispose()
             If bmp IsNot Nothing Then bmp.Dispose()
         Catch
