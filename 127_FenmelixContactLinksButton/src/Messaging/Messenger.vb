@@ -42,7 +42,7 @@ Namespace Messaging
         Public TimeOut As Short = 120
         Public ReplyTimeOut As Short = 60
         Public LPort As Integer = 59169
-        Private Listner As New TcpListener(LPort)
+        Private Listener As New TcpListener(LPort)
         Private Connections(0) As Connection
         Private ConnectionsLock As New Object
         Private ListeningThread, ReceveingThread As Threading.Timer
@@ -201,9 +201,9 @@ Namespace Messaging
             Set(ByVal NewValue As Integer)
                 If LPort = NewValue Or NewValue < MinPort Or NewValue > MaxPort Then Exit Property
                 LPort = NewValue
-                If Not ListeningThread Is Nothing Then Listner.Stop()
-                Listner = New TcpListener(NewValue)
-                If Not ListeningThread Is Nothing Then Listner.Start()
+                If Not ListeningThread Is Nothing Then Listener.Stop()
+                Listener = New TcpListener(NewValue)
+                If Not ListeningThread Is Nothing Then Listener.Start()
             End Set
         End Property
         Public Property Listen() As Boolean
@@ -213,17 +213,17 @@ Namespace Messaging
             Set(ByVal NewValue As Boolean)
                 If Not NewValue Then
                     ListeningThread = Nothing
-                    Listner.Stop()
+                    Listener.Stop()
                 ElseIf ListeningThread Is Nothing Then
-                    Listner.Start()
+                    Listener.Start()
                     ListeningThread = New Threading.Timer(AddressOf ListenSub, Nothing, 100, 1000)
                 End If
             End Set
         End Property
         Private Sub ListenSub(ByVal Obj As Object)
-            If Not ListeningThread Is Nothing AndAlso Listner.Pending Then
+            If Not ListeningThread Is Nothing AndAlso Listener.Pending Then
                 Dim NewClient As New Connection, Data As MessageData, I As Short
-                NewClient.Conector = Listner.AcceptTcpClient
+                NewClient.Conector = Listener.AcceptTcpClient
                 NewClient.Conector.NoDelay = True
                 NewClient.TimeOut = TimeOut
                 Data = ReceiveMessage(NewClient)
