@@ -13,7 +13,7 @@ Friend Module AppSettings
     ''' <summary>
     ''' Editor size is stored as text, so callers must parse it.
     ''' </summary>
-    Friend EDITOR_WITH As New ApplicationSettings.StringSetting("EditorWidth", "850")
+    Friend EDITOR_WIDTH As New ApplicationSettings.StringSetting("EditorWidth", "850")
     Friend EDITOR_HEIGHT As New ApplicationSettings.StringSetting("EditorHeight", "120")
     Friend ACTION_OPEN As New ApplicationSettings.BooleanSetting("rbOpen", True)
     Friend ACTION_ATTACH As New ApplicationSettings.BooleanSetting("chkAttach", False)
