@@ -8,20 +8,20 @@ Namespace Messaging
     Public Class Messenger
         Private Class Connection
             Public HostId As String
-            Public Conector As TcpClient
+            Public Connector As TcpClient
             Public Crypto As RSACryptoServiceProvider
             Public TimeOut As Short
             Public ExpectingReply As Boolean
-            Public RecevingMessage As Boolean
+            Public ReceivingMessage As Boolean
             Public SendingData As Boolean
             Public ReadOnly Property ReadyToSend() As Boolean
                 Get
-                    Return Not (ExpectingReply Or RecevingMessage Or SendingData)
+                    Return Not (ExpectingReply Or ReceivingMessage Or SendingData)
                 End Get
             End Property
             Public ReadOnly Property ReadyToReceive() As Boolean
                 Get
-                    Return Not (RecevingMessage Or SendingData)
+                    Return Not (ReceivingMessage Or SendingData)
                 End Get
             End Property
         End Class
@@ -45,15 +45,15 @@ Namespace Messaging
         Private Listener As New TcpListener(LPort)
         Private Connections(0) As Connection
         Private ConnectionsLock As New Object
-        Private ListeningThread, ReceveingThread As Threading.Timer
+        Private ListeningThread, ReceivingThread As Threading.Timer
         Public Function MakeConnection(ByVal Host As Host) As Boolean
             Dim NewConnection As New Connection, Data As MessageData, I As Short
             NewConnection.HostId = Host.Id
             NewConnection.TimeOut = TimeOut
-            NewConnection.Conector = New TcpClient
+            NewConnection.Connector = New TcpClient
             Try
-                NewConnection.Conector.Connect(Host.Address, LPort)
-            Catch ex As SocketException : NewConnection.Conector.Close() : Exit Function : End Try
+                NewConnection.Connector.Connect(Host.Address, LPort)
+            Catch ex As SocketException : NewConnection.Connector.Close() : Exit Function : End Try
             SendData(NewConnection, 0, False, Nothing, New StringArrayMessage(Crypto.ToXmlString(False)))
             Data = ReceiveMessage(NewConnection)
             If Data.Success Then
@@ -64,19 +64,19 @@ Namespace Messaging
                     ReDim Preserve Connections(I)
                     Connections(I) = NewConnection
                 End SyncLock
-                If ReceveingThread Is Nothing Then ReceveingThread = New Threading.Timer(AddressOf ReceiveMessages, Nothing, 500, 500)
+                If ReceivingThread Is Nothing Then ReceivingThread = New Threading.Timer(AddressOf ReceiveMessages, Nothing, 500, 500)
                 RaiseEvent ConnectionMade(False, NewConnection.HostId)
                 MakeConnection = True
             Else
-                NewConnection.Conector.Close()
+                NewConnection.Connector.Close()
             End If
         End Function
         Public Function BreakConnection(ByVal Index As Integer)
             If Index < 1 Or Index > UBound(Connections) Then Exit Function
             SyncLock ConnectionsLock
                 Do While Not Connections(Index).ReadyToSend : Threading.Thread.Sleep(100) : Loop
-                Connections(Index).Conector.Close()
-                Connections(Index).Conector = Nothing
+                Connections(Index).Connector.Close()
+                Connections(Index).Connector = Nothing
                 For I As Integer = Index To UBound(Connections) - 1
                     Connections(I) = Connections(I + 1)
                 Next
@@ -113,10 +113,10 @@ Namespace Messaging
             End SyncLock
             If SendData(Connection, Topic, True, Connection.Crypto, Message) Then
                 Connection.ExpectingReply = True
-                Do Until Connection.Conector.GetStream.DataAvailable Or Count >= ReplyTimeOut * 10
+                Do Until Connection.Connector.GetStream.DataAvailable Or Count >= ReplyTimeOut * 10
                     Threading.Thread.Sleep(100) : Count += 1
                 Loop
-                If Connection.Conector.GetStream.DataAvailable Then
+                If Connection.Connector.GetStream.DataAvailable Then
                     Data = ReceiveMessage(Connection)
                     SendRequest.Success = Data.Success
                     SendRequest.Message = Data.Message
@@ -142,7 +142,7 @@ Namespace Messaging
         End Function
         Private Function SendData(ByVal Connection As Connection, ByVal Topic As Short, ByVal IsRequest As Boolean, ByVal Crypto As RSACryptoServiceProvider, ByVal Message As ArrayMessage) As Boolean
             Dim Data() As Byte, Header As String = Topic & " ", ReplyType As Integer, I As Short
-            Dim RemClient As TcpClient = Connection.Conector
+            Dim RemClient As TcpClient = Connection.Connector
             Do Until Connection.ReadyToSend : Threading.Thread.Sleep(1000) : Loop
             Connection.SendingData = True
             If Message.ArrayType = MessageType.ByteArray Then
@@ -223,8 +223,8 @@ Namespace Messaging
         Private Sub ListenSub(ByVal Obj As Object)
             If Not ListeningThread Is Nothing AndAlso Listener.Pending Then
                 Dim NewClient As New Connection, Data As MessageData, I As Short
-                NewClient.Conector = Listener.AcceptTcpClient
-                NewClient.Conector.NoDelay = True
+                NewClient.Connector = Listener.AcceptTcpClient
+                NewClient.Connector.NoDelay = True
                 NewClient.TimeOut = TimeOut
                 Data = ReceiveMessage(NewClient)
                 If Data.Success Then
@@ -237,12 +237,12 @@ Namespace Messaging
                             ReDim Preserve Connections(I)
                             Connections(I) = NewClient
                         End SyncLock
-                        If ReceveingThread Is Nothing Then ReceveingThread = New Threading.Timer(AddressOf ReceiveMessages, Nothing, 100, 500)
+                        If ReceivingThread Is Nothing Then ReceivingThread = New Threading.Timer(AddressOf ReceiveMessages, Nothing, 100, 500)
                     Else
-                        NewClient.Conector.Close()
+                        NewClient.Connector.Close()
                     End If
                 Else
-                    NewClient.Conector.Close()
+                    NewClient.Connector.Close()
                 End If
             End If
         End Sub
@@ -258,7 +258,7 @@ Namespace Messaging
                         Else
                             BreakConnection(Indexer)
                         End If
-                    ElseIf Not Snapshot(Indexer).Conector Is Nothing AndAlso Snapshot(Indexer).Conector.GetStream.DataAvailable Then
+                    ElseIf Not Snapshot(Indexer).Connector Is Nothing AndAlso Snapshot(Indexer).Connector.GetStream.DataAvailable Then
                         Dim Data As MessageData = ReceiveMessage(Snapshot(Indexer))
                         If Data.Success Then
                             If Data.IsRequest Then
@@ -283,18 +283,18 @@ Namespace Messaging
         End Sub
         Private Function ReceiveMessage(ByVal Recever As Connection) As MessageData
             Dim In_Buffer As Byte() = New Byte(1023) {}, Data() As Byte = New Byte(0) {}
-            Dim RemStream As NetworkStream = Recever.Conector.GetStream
+            Dim RemStream As NetworkStream = Recever.Connector.GetStream
             Dim DataLen As Integer, Size As Short
             Do Until Recever.ReadyToReceive : Threading.Thread.Sleep(1000) : Loop
-            Recever.RecevingMessage = True
+            Recever.ReceivingMessage = True
             Do
                 If DataLen = 0 Then
-                    If Not ReadChunk(RemStream, In_Buffer, 0, 3) Then Recever.RecevingMessage = False : Exit Function
+                    If Not ReadChunk(RemStream, In_Buffer, 0, 3) Then Recever.ReceivingMessage = False : Exit Function
                     DataLen = In_Buffer(0) * 65025 + In_Buffer(1) * 255 + In_Buffer(2)
                     ReDim Data(DataLen - 1)
-                    If Not ReadChunk(RemStream, In_Buffer, 3, Math.Min(DataLen, 1024) - 3) Then Recever.RecevingMessage = False : Exit Function
+                    If Not ReadChunk(RemStream, In_Buffer, 3, Math.Min(DataLen, 1024) - 3) Then Recever.ReceivingMessage = False : Exit Function
                 ElseIf Not ReadChunk(RemStream, In_Buffer, 0, Math.Min(DataLen, 1024)) Then
-                    Recever.RecevingMessage = False : Exit Function
+                    Recever.ReceivingMessage = False : Exit Function
                 End If
                 Array.Copy(In_Buffer, 0, Data, Size * 1024, Math.Min(DataLen, 1024))
                 DataLen = DataLen - 1024
@@ -303,7 +303,7 @@ Namespace Messaging
                     Dim Timer As Double = Microsoft.VisualBasic.Timer + (ReplyTimeOut * 10)
                     RemStream.Write(System.Text.Encoding.Unicode.GetBytes(Id), 0, Len(Id))
                     Do Until RemStream.DataAvailable Or Timer < Microsoft.VisualBasic.Timer : Threading.Thread.Sleep(100) : Loop
-                    If Not RemStream.DataAvailable Then Recever.RecevingMessage = False : Exit Function
+                    If Not RemStream.DataAvailable Then Recever.ReceivingMessage = False : Exit Function
                 End If
             Loop While DataLen > 0
             Array.Copy(Data, 3, Data, 0, Data.Length - 3)
@@ -329,7 +329,7 @@ Namespace Messaging
             End If
             ReceiveMessage = ParseMessage(Data)
             Recever.TimeOut = TimeOut
-            Recever.RecevingMessage = False
+            Recever.ReceivingMessage = False
         End Function
         Private Function ReadChunk(ByVal RemStream As NetworkStream, ByVal Buffer() As Byte, ByVal Offset As Integer, ByVal Count As Integer) As Boolean
             Dim Got As Integer
