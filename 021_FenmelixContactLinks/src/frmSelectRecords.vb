@@ -307,7 +307,7 @@ Public Class frmSelectRecords
             cboList.SelectedIndex = 0
         End If
         txtLookFor.Text = Nothing
-        txtLookFor.Enabled = CBool(IIf(lvwOut.Items.Count > 0, True, False))
+        txtLookFor.Enabled = lvwOut.Items.Count > 0
     End Sub
 
     Private Sub cboList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboList.SelectedIndexChanged
