@@ -475,8 +475,7 @@ Namespace CustomComponent
     End Sub
 
     Private Function GetControlIndex() As String
-        Dim s As String = Replace(Me.Name, "New PictureViewer", "")
-        Return s
+        Return Replace(Me.Name, "New PictureViewer", "")
     End Function
 
     Private Sub RemoveAllControls()
