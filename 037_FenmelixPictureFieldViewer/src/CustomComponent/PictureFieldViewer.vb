@@ -491,9 +491,7 @@ Namespace CustomComponent
         End Sub
 
         Private Function GetControlIndex() As String
-            Dim sTemp As String
-            sTemp = Replace(Name, "New PictureFieldViewer", "")
-            Return sTemp
+            Return Replace(Name, "New PictureFieldViewer", "")
         End Function
 
         Private Function GetValueImage(ByVal Field As DBFieldDescriptor) As System.Drawing.Image
