@@ -206,11 +206,11 @@ End Class
 
 ''' <summary>
 ''' Walks a record list one record per TreatNextRecord call. The caller keeps calling until
-''' TreatementCompleted is raised.
+''' TreatmentCompleted is raised.
 ''' </summary>
 Public Class RecordListTreatment
 
-    Public Event TreatementCompleted(ByVal th As ThreadScanTemplate)
+    Public Event TreatmentCompleted(ByVal th As ThreadScanTemplate)
     ''' <summary>
     ''' Kept as Object and used late-bound, so it must expose Count and a default indexer that
     ''' returns record IDs.
@@ -244,7 +244,7 @@ Public Class RecordListTreatment
         ' An empty list or a cancel raises completion on the first call. After completion _th is
         ' Nothing, so a further call raises the event again with Nothing.
         If _pos > (_RecordList.Count - 1) OrElse Plugin.OperationCancelled Then
-            RaiseEvent TreatementCompleted(_th)
+            RaiseEvent TreatmentCompleted(_th)
             _th = Nothing
             Exit Sub
         End If

@@ -58,7 +58,7 @@ Public Class ThreadProgressBar
   ''' Uses the singular message when Position is 1. The scanned temporary file is deleted and any
   ''' delete failure is ignored, so the button change and list refresh still happen.
   ''' </summary>
-  Private Sub curTreatment_TreatementCompleted(ByVal th As ThreadScanTemplate) Handles curTreatment.TreatementCompleted
+  Private Sub curTreatment_TreatmentCompleted(ByVal th As ThreadScanTemplate) Handles curTreatment.TreatmentCompleted
     If Not _frm Is Nothing Then _frm.ProgressBar1.Value = curTreatment.Position
     If Not curTreatment Is Nothing Then
       If curTreatment.Position = 1 Then _frm.lblMessage.Text = "1 record updated" Else _frm.lblMessage.Text = curTreatment.Position & " records processed"
