@@ -107,13 +107,13 @@ Public Class ControlDesigner   'Associated with the control itself:
 
 #Region "Select AutoNumber"
     Private Sub SelectScheme(ByVal sender As Object, ByVal e As EventArgs)
-        Dim comp2 As AdvExcelTemplatesButton
-        comp2 = CType(Me.Control, AdvExcelTemplatesButton)
+        Dim templateButton As AdvExcelTemplatesButton
+        templateButton = CType(Me.Control, AdvExcelTemplatesButton)
         ' Uses the same dialog as AutoNumberEditor. Cancel leaves the property unchanged, and an
         ' empty string means no scheme.
-        Dim f As New frmSelect(comp2.LayoutType, comp2.AutoNumber)
+        Dim f As New frmSelect(templateButton.LayoutType, templateButton.AutoNumber)
         If f.ShowDialog = DialogResult.OK Then
-            comp2.AutoNumber = CType(f.ReturnedValue, String)
+            templateButton.AutoNumber = CType(f.ReturnedValue, String)
             RaiseComponentChanged(Nothing, Nothing, Nothing)
         End If
     End Sub
