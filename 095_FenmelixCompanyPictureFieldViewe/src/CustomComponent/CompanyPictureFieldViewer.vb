@@ -176,7 +176,7 @@ Namespace CustomComponent
                                     Params2 = FieldValue.Split(New [Char]() {"|"c})
                                     For i = 0 To Params2.GetUpperBound(0)
                                         Params = Params2(i).Split(New [Char]() {ChrW(9)})
-                                        ScannedField = CStr(Params(0))
+                                        ScannedField = Params(0)
                                         ImageIndex = GetImageIndexByFieldName(ScannedField)
                                         If ImageIndex > -1 AndAlso Params.GetUpperBound(0) = 2 Then
                                             vImages(ImageIndex).Title = Params(1)
@@ -352,11 +352,11 @@ Namespace CustomComponent
             For i = 0 To ImgCount - 1
                 If sTemp Is Nothing Then
                     If Not vImages(i) Is Nothing Then
-                        sTemp = CStr(vImages(i).Field.Name) & ChrW(9) & vImages(i).Title & ChrW(9) & CStr(vImages(i).Rotation)
+                        sTemp = vImages(i).Field.Name & ChrW(9) & vImages(i).Title & ChrW(9) & CStr(vImages(i).Rotation)
                     End If
                 Else
                     If Not vImages(i) Is Nothing Then
-                        sTemp = sTemp & "|" & CStr(vImages(i).Field.Name) & ChrW(9) & vImages(i).Title & ChrW(9) & CStr(vImages(i).Rotation)
+                        sTemp = sTemp & "|" & vImages(i).Field.Name & ChrW(9) & vImages(i).Title & ChrW(9) & CStr(vImages(i).Rotation)
                     End If
                 End If
             Next i
