@@ -377,11 +377,9 @@ Namespace CustomComponent
         End Sub
 
         Private Function GetControlIndex() As String
-            Dim sTemp As String
             ' The part of the control name after "New PictureFieldViewer" is passed to the viewer
             ' window.
-            sTemp = Replace(Me.Name, "New PictureFieldViewer", "")
-            Return sTemp
+            Return Replace(Me.Name, "New PictureFieldViewer", "")
         End Function
 #End Region
 
