@@ -326,7 +326,7 @@ Module modExcel
                 If Not aProcesses(i) Is Nothing Then
                     ' This is an exact, case-sensitive match on the name without extension,
                     ' whereas Kill_Process matches any name starting with "EXCEL" in any case.
-                    If aProcesses(i).ProcessName.ToString = "EXCEL" Then
+                    If aProcesses(i).ProcessName = "EXCEL" Then
                         ' IDs are joined with no separator, e.g. 1234 and 5678 give "12345678".
                         ' Kill_Process tests membership with InStr on this string. With no Excel
                         ' running the result stays Nothing, and Kill_Process then spares no
@@ -363,7 +363,7 @@ Module modExcel
             For i = 0 To aProcesses.GetUpperBound(0)
                 ' Any process whose name starts with "EXCEL", in any case, is killed unless its ID
                 ' occurs in the given string. Failures on individual processes are ignored.
-                If InStr(aProcesses(i).ProcessName.ToString, "EXCEL", CompareMethod.Text) = 1 Then
+                If InStr(aProcesses(i).ProcessName, "EXCEL", CompareMethod.Text) = 1 Then
                     If InStr(ExcelHwndsToLeaveOpen, aProcesses(i).Id.ToString, CompareMethod.Text) = 0 Then
                         Try
                             aProcesses(i).Kill()
@@ -396,7 +396,7 @@ Module modExcel
         Try
             aProcesses = System.Diagnostics.Process.GetProcesses()
             For i = 0 To aProcesses.GetUpperBound(0)
-                If InStr(aProcesses(i).ProcessName.ToString, "EXCEL", CompareMethod.Text) = 1 Then
+                If InStr(aProcesses(i).ProcessName, "EXCEL", CompareMethod.Text) = 1 Then
                     If InStr(FirstRunHwnds, aProcesses(i).Id.ToString, CompareMethod.Text) = 0 Then
                         If InStr(SecondRunHwnds, aProcesses(i).Id.ToString, CompareMethod.Text) > 0 Then
                             Try
