@@ -158,7 +158,7 @@ Partial Public Class RTextSyntax
     ' is cleared only at the end of this method.
     If mbInChange = True Then Exit Sub
     MyBase.OnTextChanged(e)
-    mbInChange = CBool("True")
+    mbInChange = True
 
 
     '*** GET THE STRING THAT CHANGED
