@@ -76,7 +76,7 @@ Public Class NotifierControl
 
   End Sub
 
-  Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+  Private Sub NotifierControl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
     ' The picture box always takes the full size of the control, so the icon area follows any
     ' resize.
     Me.PictureBox1.Size = Me.Size

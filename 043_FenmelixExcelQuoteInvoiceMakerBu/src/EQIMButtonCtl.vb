@@ -25,7 +25,7 @@ Partial Public Class EQIMButtonCtl
     ''' The inner button must always cover the whole control, so the size limit set in SetBoundsCore
     ''' also applies to the visible button.
     ''' </summary>
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub EQIMButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Need to resize the button the same as the control
         Button1.Size = Me.Size
     End Sub

@@ -618,7 +618,7 @@ Public Class NotifierControl
     ''' This handles the control's own Resize, not a child's. It keeps the picture box filling the
     ''' control and, while the layout is edited, swaps in the preview icon of the matching size.
     ''' </summary>
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub NotifierControl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' PictureBox1 sits at 0,0, so equal sizes make it cover the whole control.
         Me.PictureBox1.Size = Me.Size
 

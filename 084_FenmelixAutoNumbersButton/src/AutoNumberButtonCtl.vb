@@ -16,7 +16,7 @@ Public Class AutoNumberButtonCtl
     ''' Stretches the button over the whole control on every resize, so the control's bounds are
     ''' also the clickable area.
     ''' </summary>
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub AutoNumberButtonCtl_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Button1.Size = Me.Size
 
     End Sub

@@ -11,7 +11,7 @@ Public Class ADEButtonCtl
     End Sub
 
 #Region "Implement the browse button"
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ADEButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Keeps the inner button covering the whole control, so every click on the control lands
         ' on Button1.
         Button1.Size = Me.Size

@@ -50,7 +50,7 @@ Public Class NotifierControl
   ''' otherwise. For example, the default 104 x 32 size picks the 32-pixel list, while 104 x 20
   ''' picks the 16-pixel list. At run time the image is left unchanged.
   ''' </summary>
-  Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+  Private Sub NotifierControl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
     PictureBox1.Size = Me.Size
     If MyBase.DesignMode Then
       If PictureBox1.Width > 31 AndAlso PictureBox1.Height > 31 Then

@@ -17,7 +17,7 @@ Public Class ACTCommandButtonCtl
         InitializeComponent()
     End Sub
 
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub ACTCommandButtonCtl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The button has to track the control's size so it fills the host area; it sits at 0,0, so
         ' without this it stays at its designer size of 104 x 32.
         Me.Button1.Size = Me.Size
