@@ -962,7 +962,7 @@ Public Class Merge
 
             For i = 0 To _pp.GetUpperBound(0)
                 If Not _pp(i) Is Nothing Then
-                    If _pp(i).ProcessName.ToString = "EXCEL" Then
+                    If _pp(i).ProcessName = "EXCEL" Then
                         ' Each Excel process ID is wrapped in its own pair of pipes, so IDs 12 and
                         ' 345 give "|12||345|". Searching for "|12|" then cannot match inside
                         ' "|123|". When no Excel is running, the result stays Nothing, which VB's
@@ -990,7 +990,7 @@ Public Class Merge
 
             For i = 0 To _pp.GetUpperBound(0)
                 If Not _pp(i) Is Nothing Then
-                    If _pp(i).ProcessName.ToString = "EXCEL" Then
+                    If _pp(i).ProcessName = "EXCEL" Then
                         If oldProcessesString = String.Empty Then
                             'No need to search any further ... this is our first Excel
                             Return _pp(i).Id.ToString
