@@ -27,7 +27,7 @@ Module Module1
             Dim MyAlreadyOpenedExcel As String = Nothing
             For i As Integer = 0 To all.GetUpperBound(0)
                 If Not all(i) Is Nothing Then  ' CheckIt's Not Nothing
-                    If all(i).ProcessName.ToString = "EXCEL" Then
+                    If all(i).ProcessName = "EXCEL" Then
                         ' Each id is wrapped in pipes, e.g. "|12||345|", so GetNewProcess matches
                         ' whole ids only: "|34|" is not found inside "|345|". If no Excel is
                         ' running, this stays Nothing.
@@ -46,7 +46,7 @@ Module Module1
             Dim all As Process() = System.Diagnostics.Process.GetProcesses()
             For i As Integer = 0 To all.GetUpperBound(0)
                 If Not all(i) Is Nothing Then  ' CheckIt's Not Nothing
-                    If all(i).ProcessName.ToString = "EXCEL" Then
+                    If all(i).ProcessName = "EXCEL" Then
                         ' In VB, Nothing equals String.Empty here, so an empty or Nothing list
                         ' makes the first Excel found count as new.
                         If (oldProcessesString = String.Empty) Then Return all(i).Id.ToString
