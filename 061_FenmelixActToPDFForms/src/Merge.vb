@@ -1238,7 +1238,7 @@ Public Class Merge
             processess = Process.GetProcesses
             For i = 0 To processess.GetUpperBound(0)
                 If Not (processess(i) Is Nothing) Then
-                    If processess(i).ProcessName.ToString = "EXCEL" Then
+                    If processess(i).ProcessName = "EXCEL" Then
                         processess_list += "|" & processess(i).Id.ToString & "|"
                     End If
                 End If
@@ -1263,7 +1263,7 @@ Public Class Merge
             processess = Process.GetProcesses
             For i = 0 To processess.GetUpperBound(0)
                 If Not (processess(i) Is Nothing) Then
-                    If processess(i).ProcessName.ToString = "EXCEL" Then
+                    If processess(i).ProcessName = "EXCEL" Then
                         If oldProcessesString = String.Empty Then
                             Return processess(i).Id.ToString
                         End If
