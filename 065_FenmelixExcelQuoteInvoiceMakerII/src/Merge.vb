@@ -1217,7 +1217,7 @@ Public Class Merge
             For i = 0 To ColProcesses.GetUpperBound(0)
 
                 If Not ColProcesses(i) Is Nothing Then
-                    If ColProcesses(i).ProcessName.ToString = "EXCEL" Then
+                    If ColProcesses(i).ProcessName = "EXCEL" Then
                         result = result + "|" + ColProcesses(i).Id.ToString + "|"
                     End If
                 End If
@@ -1248,7 +1248,7 @@ Public Class Merge
             Dim i As Integer
             For i = 0 To ColProcesses.GetUpperBound(0)
                 If Not ColProcesses(i) Is Nothing Then
-                    If ColProcesses(i).ProcessName.ToString = "EXCEL" Then
+                    If ColProcesses(i).ProcessName = "EXCEL" Then
                         If oldProcessesString = String.Empty Then
                             Return ColProcesses(i).Id.ToString
                         Else 'check if the process is not running befor searching
