@@ -1232,24 +1232,24 @@ Public Class Merge
     Public Function GetAlreadyOpenedExcel() As String
 
         Try
-            Dim processess As Process()
+            Dim processes As Process()
             Dim i As Integer
-            Dim processess_list As String = Nothing
-            processess = Process.GetProcesses
-            For i = 0 To processess.GetUpperBound(0)
-                If Not (processess(i) Is Nothing) Then
-                    If processess(i).ProcessName = "EXCEL" Then
-                        processess_list += "|" & processess(i).Id.ToString & "|"
+            Dim processes_list As String = Nothing
+            processes = Process.GetProcesses
+            For i = 0 To processes.GetUpperBound(0)
+                If Not (processes(i) Is Nothing) Then
+                    If processes(i).ProcessName = "EXCEL" Then
+                        processes_list += "|" & processes(i).Id.ToString & "|"
                     End If
                 End If
             Next i
             ' The result concatenates process IDs wrapped in "|", for example "|120||348|". It
             ' is Nothing when no EXCEL process runs.
-            If processess_list = "0" Then
-                processess_list = ""
+            If processes_list = "0" Then
+                processes_list = ""
             End If
 
-            Return processess_list
+            Return processes_list
         Catch ex As Exception
             Return ""
         End Try
@@ -1258,20 +1258,20 @@ Public Class Merge
     Public Function GetNewProcess(ByVal oldProcessesString As String) As String
 
         Try
-            Dim processess As Process()
+            Dim processes As Process()
             Dim i As Integer = 0
-            processess = Process.GetProcesses
-            For i = 0 To processess.GetUpperBound(0)
-                If Not (processess(i) Is Nothing) Then
-                    If processess(i).ProcessName = "EXCEL" Then
+            processes = Process.GetProcesses
+            For i = 0 To processes.GetUpperBound(0)
+                If Not (processes(i) Is Nothing) Then
+                    If processes(i).ProcessName = "EXCEL" Then
                         If oldProcessesString = String.Empty Then
-                            Return processess(i).Id.ToString
+                            Return processes(i).Id.ToString
                         End If
                         ' The "|" delimiters stop ID 12 from matching inside "|120|". An empty
                         ' snapshot treats the first EXCEL process found as new. The process
                         ' name comparison is case-sensitive.
-                        If oldProcessesString.IndexOf("|" & processess(i).Id.ToString & "|") = -1 Then
-                            Return processess(i).Id.ToString
+                        If oldProcessesString.IndexOf("|" & processes(i).Id.ToString & "|") = -1 Then
+                            Return processes(i).Id.ToString
                         End If
                     End If
                 End If
