@@ -1273,10 +1273,10 @@ Public Class Merge
     ''' </summary>
     Public Sub KillExcelProcess(ByVal ProcessID As String)
         Try
-            Dim SingelProcess As Process = Process.GetProcessById(ProcessID)
-            If SingelProcess Is Nothing Then
+            Dim SingleProcess As Process = Process.GetProcessById(ProcessID)
+            If SingleProcess Is Nothing Then
             Else
-                SingelProcess.Kill() 'we know we are killing the out of date process
+                SingleProcess.Kill() 'we know we are killing the out of date process
             End If
         Catch ex As Exception
         End Try
