@@ -25,8 +25,7 @@ Public Module Module1
             Else
                 lst = opp.GetProducts(Nothing)
             End If
-        Catch exu1 As Exception
-            Dim exu As Exception = exu1
+        Catch ex As Exception
             ' If the sorted fetch throws, the unsorted list is fetched and ordered by the
             ' ComboBox-based overload instead.
             lst = GetSortedListOfOppProducts(opp.GetProducts(Nothing))
