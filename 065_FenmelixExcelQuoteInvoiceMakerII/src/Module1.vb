@@ -27,7 +27,7 @@ Public Module Module1
             End If
         Catch ex As Exception
             ' If the sorted fetch throws, the unsorted list is fetched and ordered by the
-            ' ComboBox-based overload instead.
+            ' overload that takes the product list instead.
             lst = GetSortedListOfOppProducts(opp.GetProducts(Nothing))
         End Try
         Return lst
