@@ -78,8 +78,7 @@ Module Module1
     Function GetSortedListOfOppProducts(productList As Act.Framework.CustomEntities.CustomEntityList(Of OpportunityProduct)) As List(Of OpportunityProduct)
 
         ' Products are returned in CreateDate order.
-        Dim products As List(Of OpportunityProduct) = productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate).ToList()
-        Return products
+        Return productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate).ToList()
 
     End Function
 
