@@ -48,9 +48,7 @@ Module Module1
     ''' </summary>
     Friend Function GetSortedListOfOppProducts(productList As CustomEntityList(Of OpportunityProduct)) As List(Of OpportunityProduct)
 
-        Dim returnList As List(Of OpportunityProduct) = productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate).ToList()
-
-        Return returnList
+        Return productList.Cast(Of OpportunityProduct)().OrderBy(Function(p) p.CreateDate).ToList()
     End Function
 
     Friend Function ExtractFields(cellValue As String) As List(Of String)
