@@ -35,8 +35,7 @@ Public Module Module1
 
     Friend Function GetSortedListOfOppProducts(ByVal productList As Act.Framework.CustomEntities.CustomEntityList(Of Act.Framework.Opportunities.OpportunityProduct)) As Generic.List(Of Act.Framework.Opportunities.OpportunityProduct)
         ' Products are returned in CreateDate order.
-        Dim lst As Generic.List(Of Act.Framework.Opportunities.OpportunityProduct) = productList.Cast(Of Act.Framework.Opportunities.OpportunityProduct)().OrderBy(Function(x) x.CreateDate).ToList()
-        Return lst
+        Return productList.Cast(Of Act.Framework.Opportunities.OpportunityProduct)().OrderBy(Function(x) x.CreateDate).ToList()
     End Function
 
     Friend Function ConvertToProductList(ByVal list As Act.Framework.CustomEntities.CustomEntityList(Of Act.Framework.Opportunities.OpportunityProduct)) As List(Of Act.Framework.Opportunities.OpportunityProduct)

@@ -81,8 +81,7 @@ Public Class TemplateSettings
         Get
 
             ' A missing key gives "[TemplateName]" as the naming convention.
-            Dim vValue = Plugin.TemplateSettingsFile.GetKeyValue(_sectionNameForReading, "NamingConvention", "[TemplateName]")
-            Return vValue
+            Return Plugin.TemplateSettingsFile.GetKeyValue(_sectionNameForReading, "NamingConvention", "[TemplateName]")
 
 
         End Get
