@@ -202,9 +202,7 @@ Public Class MCResultEntityManager
         Public Function GetAllResultsList(ByVal contact As Act.Framework.Contacts.Contact) As CustomEntityList(Of MCResult)
             Dim campaignDateProp As DBFieldDescriptor = Me.GetFieldDescriptor(MCResultEntityManager.CampaignDateField)
             ' Oldest campaign first, because the sort is ascending on the campaign date.
-            Dim results As CustomEntityList(Of MCResult) = Me.Manager.GetCustomSubEntities(contact, New SortCriteria() {New SortCriteria(campaignDateProp, ListSortDirection.Ascending)})
-
-            Return results
+            Return Me.Manager.GetCustomSubEntities(contact, New SortCriteria() {New SortCriteria(campaignDateProp, ListSortDirection.Ascending)})
         End Function
 
         ''' <summary>
@@ -218,9 +216,7 @@ Public Class MCResultEntityManager
                 {New Act.Framework.ComparisonFilterCriteria(campaignProp, Act.Framework.ComparisonFilterCriteria.Operation.Equals, campaignId)}
             ' No sort criteria are passed, so no order is requested. A contact can have more than
             ' one entry for the same campaign ID, and all matches are returned.
-            Dim result As CustomEntityList(Of MCResult) = Me.Manager.GetCustomSubEntities(contact, Nothing, filters.ToArray)
-
-            Return result
+            Return Me.Manager.GetCustomSubEntities(contact, Nothing, filters.ToArray)
         End Function
 
 #End Region

@@ -65,8 +65,7 @@ Namespace Lists
         ElseIf (ErrorMessage1 <> String.Empty) Then
           Return ErrorMessage1
         Else
-          Dim result As String = Errors.ErrorCodes.GetErrorCodeString(m_ErrorCode)
-          Return result
+          Return Errors.ErrorCodes.GetErrorCodeString(m_ErrorCode)
         End If
 
       End Get
