@@ -68,22 +68,22 @@ Friend Class Plugin
                     If dataF.Exists Then
                         ' DataSource must be cleared before touching Items, because a bound
                         ' ComboBox does not allow Items to be changed.
-                        DirectCast(dl, ComboBox).DataSource = Nothing
-                        DirectCast(dl, ComboBox).Items.Clear()
+                        dl.DataSource = Nothing
+                        dl.Items.Clear()
 
                         ' The list is replaced only when the file exists. Index 0 ("No alarm", -1)
                         ' is selected below for a negative lead time, and "0 minute" matches the
                         ' text built for 0.
                         Dim at As New AlarmTime(CType(-1, SchedulingPrefsTime), "No alarm")
-                        DirectCast(dl, ComboBox).Items.Add(at)
+                        dl.Items.Add(at)
                         at = New AlarmTime(CType(0, SchedulingPrefsTime), "0 minute")
-                        DirectCast(dl, ComboBox).Items.Add(at)
+                        dl.Items.Add(at)
 
                         Dim sR As StreamReader = New StreamReader(dataF.FullName)
                         Try
                             Dim line As String = sR.ReadLine
                             While Not line Is Nothing
-                                DirectCast(dl, ComboBox).Items.Add(line)
+                                dl.Items.Add(line)
                                 line = sR.ReadLine
                             End While
                         Catch
@@ -140,26 +140,26 @@ Friend Class Plugin
                                 If ut <> String.Empty Then
                                     Dim idx As Integer
                                     ' The first matching item wins.
-                                    For idx = 0 To DirectCast(dl, ComboBox).Items.Count - 1
-                                        Dim ti As String = Trim(DirectCast(dl, ComboBox).Items.Item(idx).ToString.ToLower)
+                                    For idx = 0 To dl.Items.Count - 1
+                                        Dim ti As String = Trim(dl.Items.Item(idx).ToString.ToLower)
                                         Dim t2 As String = Trim(ut.ToLower)
                                         If ti = t2 Then
-                                            DirectCast(dl, ComboBox).SelectedIndex = idx
+                                            dl.SelectedIndex = idx
                                             Exit For
                                         End If
                                     Next
 
                                     ' When no line matches, the computed text is written into the
                                     ' edit portion rather than added as an item.
-                                    If DirectCast(dl, ComboBox).SelectedIndex = -1 Then
-                                        DirectCast(dl, ComboBox).Text = ut
+                                    If dl.SelectedIndex = -1 Then
+                                        dl.Text = ut
                                     End If
 
                                 End If
                             Else
                                 ' A negative lead time, including -1 from a failed lookup, selects
                                 ' "No alarm".
-                                DirectCast(dl, ComboBox).SelectedIndex = 0
+                                dl.SelectedIndex = 0
                             End If
                         End If
                     End If
