@@ -111,29 +111,29 @@ Friend Class Plugin
                                     ut = Trim(String.Format("{0} minute{1}", min, If(min > 1, "s", "")))
                                 ElseIf min < 1440 Then
                                     If ts.Minutes = 0 Then
-                                        ut = Trim(String.Format("{0} hour{1}", ts.Hours, DirectCast(IIf(ts.Hours > 1, "s", ""), System.Object)))
+                                        ut = Trim(String.Format("{0} hour{1}", ts.Hours, IIf(ts.Hours > 1, "s", "")))
                                     Else
                                         ut = Trim(String.Format("{0} hour{1} {2} minute{3}", _
-                                         ts.Hours, DirectCast(IIf(ts.Hours > 1, "s", ""), System.Object), _
-                                         ts.Minutes, DirectCast(IIf(ts.Minutes > 1, "s", ""), System.Object)))
+                                         ts.Hours, IIf(ts.Hours > 1, "s", ""), _
+                                         ts.Minutes, IIf(ts.Minutes > 1, "s", "")))
                                     End If
 
                                 Else
                                     If ts.Minutes = 0 Then
                                         If ts.Hours = 0 Then
-                                            ut = Trim(String.Format("{0} day{1}", ts.Days, DirectCast(IIf(ts.Days > 1, "s", ""), System.Object)))
+                                            ut = Trim(String.Format("{0} day{1}", ts.Days, IIf(ts.Days > 1, "s", "")))
                                         Else
                                             ut = Trim(String.Format("{0} day{1} {2} hour{3}", _
-                                             ts.Days, DirectCast(IIf(ts.Days > 1, "s", ""), System.Object), _
-                                             ts.Hours, DirectCast(IIf(ts.Hours > 1, "s", ""), System.Object)))
+                                             ts.Days, IIf(ts.Days > 1, "s", ""), _
+                                             ts.Hours, IIf(ts.Hours > 1, "s", "")))
                                         End If
                                     Else
                                         ' This branch also covers a zero hour. For example, 1445
                                         ' gives "1 day 0 hour 5 minutes".
                                         ut = Trim(String.Format("{0} day{1} {2} hour{3} {4} minute{5}", _
-                                         ts.Days, DirectCast(IIf(ts.Days > 1, "s", ""), System.Object), _
-                                         ts.Hours, DirectCast(IIf(ts.Hours > 1, "s", ""), System.Object), _
-                                         ts.Minutes, DirectCast(IIf(ts.Minutes > 1, "s", ""), System.Object)))
+                                         ts.Days, IIf(ts.Days > 1, "s", ""), _
+                                         ts.Hours, IIf(ts.Hours > 1, "s", ""), _
+                                         ts.Minutes, IIf(ts.Minutes > 1, "s", "")))
                                     End If
                                 End If
 
