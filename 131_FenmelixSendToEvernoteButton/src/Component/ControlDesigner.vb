@@ -108,10 +108,8 @@ Public Class ControlDesigner
         If oFrmEditor.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Only the plain Text of each RichTextBox is stored, so any formatting typed in the
             ' editor is dropped.
-            Dim T2 As Windows.Forms.RichTextBox = oFrmEditor.txtContent
-            sb.ContentTemplate = T2.Text
-            Dim t1 As Windows.Forms.RichTextBox = oFrmEditor.txtTitle
-            sb.TitleTemplate = t1.Text
+            sb.ContentTemplate = oFrmEditor.txtContent.Text
+            sb.TitleTemplate = oFrmEditor.txtTitle.Text
         End If
         oFrmEditor.Dispose()
     End Sub
