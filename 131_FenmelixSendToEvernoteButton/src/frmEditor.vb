@@ -23,17 +23,17 @@ Public Class frmEditor
 
 
     Private Sub frmEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ListExludedFields() As String = New String() {"Associated With", "Private Opportunity", "Product Name", "Access Level", "Private Contact", "IsUser", "IsPrivate"}
+        Dim ListExcludedFields() As String = New String() {"Associated With", "Private Opportunity", "Product Name", "Access Level", "Private Contact", "IsUser", "IsPrivate"}
         ' TypeOfField must be set before Populate, because it replaces the CONTACT value set in
         ' the designer.
         Me.CboACTFieldsContent.TypeOfField = Me._curTable
-        Me.CboACTFieldsContent.Populate(ActApplication.Instance, ListExludedFields)
+        Me.CboACTFieldsContent.Populate(ActApplication.Instance, ListExcludedFields)
         ' This is a plain string, not a DBFieldDescriptor. The selection handler tests for it by
         ' text before casting, so every other item must be a descriptor.
         Me.CboACTFieldsContent.Items.Add("InternalID")
         Me.txtContent.HighlightRefresh()
         Me.CboACTFieldsTitle.TypeOfField = Me._curTable
-        Me.CboACTFieldsTitle.Populate(ActApplication.Instance, ListExludedFields)
+        Me.CboACTFieldsTitle.Populate(ActApplication.Instance, ListExcludedFields)
         Me.txtTitle.HighlightRefresh()
 
     End Sub
