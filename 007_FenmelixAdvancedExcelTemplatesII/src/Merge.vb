@@ -674,14 +674,14 @@ Public Class Merge
             ' Any other dot count goes to the keyword branch.
             Select Case r.Replace("[", "").Replace("]", "").Split(".").GetLength(0)
                 Case 2
-                    Select Case CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)
+                    Select Case r.Replace("[", "").Replace("]", "").Split(".")(0)
                         Case ACTFunctions.GetLocalizedTableName(Plugin.ACTAPPL, ACTFunctions.TableType.Company)
                             ' A field token is filled only when its table matches the main entity
                             ' of the current view. Otherwise the bracketed text stays in the name.
                             If tt = ACTFunctions.TableType.Company Then
                                 Dim DBFieldDescriptor As DBFieldDescriptor = CType(FieldManager.GetFieldIDFromDisplayName(Plugin.ACTAPPL, ACTFunctions.TableType.Company, r.Replace("[", "").Replace("]", "").Split(".")(1)), DBFieldDescriptor)
                                 If Not DBFieldDescriptor Is Nothing Then
-                                    Dim _v As String = GetFieldValueAsString(CType(DBFieldDescriptor, DBFieldDescriptor), record)
+                                    Dim _v As String = GetFieldValueAsString(DBFieldDescriptor, record)
                                     _Name = _Name.Replace(r, _v)
                                 End If
                             End If
@@ -689,7 +689,7 @@ Public Class Merge
                             If tt = ACTFunctions.TableType.Contact Then
                                 Dim DBFieldDescriptor As DBFieldDescriptor = CType(FieldManager.GetFieldIDFromDisplayName(Plugin.ACTAPPL, ACTFunctions.TableType.Contact, r.Replace("[", "").Replace("]", "").Split(".")(1)), DBFieldDescriptor)
                                 If Not DBFieldDescriptor Is Nothing Then
-                                    Dim _v As String = GetFieldValueAsString(CType(DBFieldDescriptor, DBFieldDescriptor), record)
+                                    Dim _v As String = GetFieldValueAsString(DBFieldDescriptor, record)
                                     _Name = _Name.Replace(r, _v)
                                 End If
                             End If
@@ -697,7 +697,7 @@ Public Class Merge
                             If tt = ACTFunctions.TableType.Opportunity Then
                                 Dim DBFieldDescriptor As DBFieldDescriptor = CType(FieldManager.GetFieldIDFromDisplayName(Plugin.ACTAPPL, ACTFunctions.TableType.Opportunity, r.Replace("[", "").Replace("]", "").Split(".")(1)), DBFieldDescriptor)
                                 If Not DBFieldDescriptor Is Nothing Then
-                                    Dim _v As String = GetFieldValueAsString(CType(DBFieldDescriptor, DBFieldDescriptor), record)
+                                    Dim _v As String = GetFieldValueAsString(DBFieldDescriptor, record)
                                     _Name = _Name.Replace(r, _v)
                                 End If
                             End If
@@ -705,34 +705,34 @@ Public Class Merge
                             If tt = ACTFunctions.TableType.Group Then
                                 Dim DBFieldDescriptor As DBFieldDescriptor = CType(FieldManager.GetFieldIDFromDisplayName(Plugin.ACTAPPL, ACTFunctions.TableType.Group, r.Replace("[", "").Replace("]", "").Split(".")(1)), DBFieldDescriptor)
                                 If Not DBFieldDescriptor Is Nothing Then
-                                    Dim _v As String = GetFieldValueAsString(CType(DBFieldDescriptor, DBFieldDescriptor), record)
+                                    Dim _v As String = GetFieldValueAsString(DBFieldDescriptor, record)
                                     _Name = _Name.Replace(r, _v)
                                 End If
                             End If
                     End Select
                 Case Else
-                    Select Case CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String).ToLower
+                    Select Case r.Replace("[", "").Replace("]", "").Split(".")(0).ToLower
                         Case "templatename"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", $"{Template.CoreName}")
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", $"{Template.CoreName}")
                         Case "autonumber"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", AutoNumberValue)
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", AutoNumberValue)
                         Case "time"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Now, "Short time"))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", Format(Now, "Short time"))
                         Case "day"
                             ' Two digits are used, so day 7 becomes "07".
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(DateAndTime.Day(Now), "00"))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", Format(DateAndTime.Day(Now), "00"))
                         Case "month"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Month(Now), "00"))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", Format(Month(Now), "00"))
                         Case "monthname"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", MonthName(Month(Now), False))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", MonthName(Month(Now), False))
                         Case "year"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", CType(Year(Now), String))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", CType(Year(Now), String))
                         Case "hour"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Hour(Now), "00"))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", Format(Hour(Now), "00"))
                         Case "minute"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Minute(Now), "00"))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", Format(Minute(Now), "00"))
                         Case "second"
-                            _Name = _Name.Replace($"[{CType(r.Replace("[", "").Replace("]", "").Split(".")(0), String)}]", Format(Second(Now), "00"))
+                            _Name = _Name.Replace($"[{r.Replace("[", "").Replace("]", "").Split(".")(0)}]", Format(Second(Now), "00"))
                     End Select
             End Select
         Next
