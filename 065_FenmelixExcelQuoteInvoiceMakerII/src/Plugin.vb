@@ -339,7 +339,7 @@ Friend Class Plugin
         ' was right-clicked.
         Dim opportunityGrid As Object = CType(sender.parent, ContextMenu).SourceControl
         If Not opportunityGrid Is Nothing Then
-            If CType(opportunityGrid, Object).Rows.Selected.Count > 0 Then
+            If opportunityGrid.Rows.Selected.Count > 0 Then
                 LoadSelectedOppsInLst(opportunityGrid)
             End If
         End If
@@ -362,7 +362,7 @@ Friend Class Plugin
         If Not theWindow Is Nothing Then
             Dim opportunityGrid As Object = SearchLayout.ControlByName("theGrid", theWindow)
             If Not opportunityGrid Is Nothing Then
-                If CType(opportunityGrid, Object).Rows.Selected.Count > 0 Then
+                If opportunityGrid.Rows.Selected.Count > 0 Then
                     LoadSelectedOppsInLst(opportunityGrid)
                 End If
             End If
