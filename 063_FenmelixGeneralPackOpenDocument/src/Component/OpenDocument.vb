@@ -252,7 +252,7 @@ End Sub
         AddHandler Me.mnuOnlineHelp.Click, AddressOf Me.OnlineHelp
         AddHandler Me.mnuAbout.Click, AddressOf Me.Register
 
-        Me.ContextMenu1.Show(CType(Me, System.Windows.Forms.Control), New System.Drawing.Point(e.X, e.Y))
+        Me.ContextMenu1.Show(Me, New System.Drawing.Point(e.X, e.Y))
     End Sub
 
     Private Sub OnlineHelp(ByVal sender As Object, ByVal e As System.EventArgs)
