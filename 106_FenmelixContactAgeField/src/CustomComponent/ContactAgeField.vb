@@ -69,14 +69,14 @@ Namespace CustomComponent
 
             ' After the dialog the code reads ContactFieldDescriptor from the control. A label is
             ' added only when a field ended up assigned.
-            Dim mDIalogResult As DialogResult
+            Dim mDialogResult As DialogResult
             Dim AddLabel As Boolean
 
             Using MyForm As New Act.Framework.ComponentModel.ContactFieldDescriptorPickerForm(BoundControl)
-                mDIalogResult = MyForm.ShowDialog()
+                mDialogResult = MyForm.ShowDialog()
                 AddLabel = MyForm.ShouldAddLabel
             End Using
-            If mDIalogResult = DialogResult.OK Then
+            If mDialogResult = DialogResult.OK Then
 
                 Dim S As IServiceProvider = Me.Control.Site
                 Dim DH As System.ComponentModel.Design.IDesignerHost = CType(S.GetService(GetType(System.ComponentModel.Design.IDesignerHost)), System.ComponentModel.Design.IDesignerHost)
