@@ -41,12 +41,12 @@ Public Class frmNamingConvention
 
     Private Sub btnEditor_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEditor.Click
 
-        Using sfrmSQL As New frmSyntaxEditor(txtNamingConvention.Text)
-            sfrmSQL.rtbSyntax.Text = txtNamingConvention.Text
-            Dim result As DialogResult = sfrmSQL.ShowDialog()
+        Using syntaxEditor As New frmSyntaxEditor(txtNamingConvention.Text)
+            syntaxEditor.rtbSyntax.Text = txtNamingConvention.Text
+            Dim result As DialogResult = syntaxEditor.ShowDialog()
             ' The edited text is copied back only on OK; cancelling the editor keeps the current text.
             If result = DialogResult.OK Then
-                Me.txtNamingConvention.Text = sfrmSQL.rtbSyntax.Text
+                Me.txtNamingConvention.Text = syntaxEditor.rtbSyntax.Text
             End If
         End Using
 
