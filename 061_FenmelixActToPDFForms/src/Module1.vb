@@ -56,7 +56,7 @@ Module Module1
 
         ' The lazy match keeps each placeholder separate. "[[C:Name]] x [[Y:City]]" gives
         ' "[[C:Name]]" and "[[Y:City]]", brackets included.
-        For Each match As Match In Regex.Matches(cellValue.ToString, "\[\[(.*?)\]\]")
+        For Each match As Match In Regex.Matches(cellValue, "\[\[(.*?)\]\]")
             returnList.Add(match.Value)
         Next
         Return returnList
