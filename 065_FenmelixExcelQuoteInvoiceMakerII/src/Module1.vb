@@ -54,7 +54,7 @@ Public Module Module1
         Dim list As New Generic.List(Of String)
         ' Each lazy match stops at the first closing pair, so "[[A]] [[B]]" gives two entries, and
         ' each entry keeps its brackets.
-        For Each f As Match In System.Text.RegularExpressions.Regex.Matches(cellValue.ToString, "\[\[(.*?)\]\]")
+        For Each f As Match In System.Text.RegularExpressions.Regex.Matches(cellValue, "\[\[(.*?)\]\]")
             list.Add(f.Value)
         Next
         Return list
@@ -65,7 +65,7 @@ Public Module Module1
         Dim list As New Generic.List(Of Placeholder)
         ' The prefix goes straight into the pattern, so only "[[prefix:...]]" items for that one
         ' prefix are returned.
-        For Each f As Match In System.Text.RegularExpressions.Regex.Matches(cellValue.ToString, String.Format("\[\[{0}:(.*?)\]\]", prefix))
+        For Each f As Match In System.Text.RegularExpressions.Regex.Matches(cellValue, String.Format("\[\[{0}:(.*?)\]\]", prefix))
             list.Add(New Placeholder(f.Value))
         Next
         Return list
