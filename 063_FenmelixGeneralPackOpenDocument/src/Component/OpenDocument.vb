@@ -383,7 +383,7 @@ Public Class ControlDesigner
         Dim ltype As Fenmelix.ACTExpo.ACTFunctions.TableType
 
         ltype = Fenmelix.AlleVo.Layouts.IdentifyTypeOfLayoutThroughScanning(Me.Component.Site.Container.Components)
-        If ltype = CType(0, Fenmelix.ACTExpo.ACTFunctions.TableType) Then
+        If ltype = Fenmelix.ACTExpo.ACTFunctions.TableType.Unknown Then
             Dim Form As Fenmelix.AlleVo.FormChooseLayoutType
             Form = New Fenmelix.AlleVo.FormChooseLayoutType()
             Form.ShowDialog()
