@@ -181,7 +181,7 @@ Module Module1
     ''' database index.
     ''' </summary>
     Private Function LogonFM(ByVal DBName As FileInfoExt, ByVal DBPath As String, ByVal User As String, ByVal Password As String) As Boolean
-        Dim OpDBP As String = DBName.Fullname
+        Dim DBFullName As String = DBName.Fullname
         Try
             ACTFM.LogOn(DBPath, User, Password)
 
@@ -199,10 +199,10 @@ Module Module1
             If Bug Then
                 ' With no PAD file the entry is keyed by the PAD path itself; otherwise by the
                 ' database path.
-                DBIndex = CType(GetDatabaseIndex(OpDBP), Integer)
+                DBIndex = CType(GetDatabaseIndex(DBFullName), Integer)
                 If DBIndex = -1 Then DBIndex = GetNextIndex()
-                Key.SetValue(CStr(DBIndex), OpDBP)
-                sDatabasePath = OpDBP
+                Key.SetValue(CStr(DBIndex), DBFullName)
+                sDatabasePath = DBFullName
             Else
                 DBIndex = CType(GetDatabaseIndex(DBPath), Integer)
                 If DBIndex = -1 Then DBIndex = GetNextIndex()
