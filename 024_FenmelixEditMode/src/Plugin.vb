@@ -197,7 +197,7 @@ Class Plugin
 
     Public Sub Disable(ByVal ctrl As System.Windows.Forms.Control)
         ' Set on every visited control, so after a scan bEnabled reflects the last mode applied.
-        ' Layout_DoubleClick and test read it.
+        ' Layout_DoubleClick and Button_EnabledChanged read it.
         bEnabled = False
         If ctrl.Name = "PanelDetail" Then
             ' Remove before Add keeps exactly one handler per panel across repeated scans. Two
@@ -271,19 +271,19 @@ Class Plugin
                         End With
                     End If
                 ElseIf TypeOf ctrl Is Button Then
-                    ' Unnamed buttons are disabled. The EnabledChanged hook lets test disable them
+                    ' Unnamed buttons are disabled. The EnabledChanged hook lets Button_EnabledChanged disable them
                     ' again if something re-enables them while locked.
                     If ctrl.Name = "" Then
                         ctrl.Enabled = False
-                        RemoveHandler ctrl.EnabledChanged, AddressOf test
-                        AddHandler ctrl.EnabledChanged, AddressOf test
+                        RemoveHandler ctrl.EnabledChanged, AddressOf Button_EnabledChanged
+                        AddHandler ctrl.EnabledChanged, AddressOf Button_EnabledChanged
                     End If
                 End If
             Catch ex As Exception
             End Try
         End If
     End Sub
-    Private Sub test(ByVal Sender As Object, ByVal e As EventArgs)
+    Private Sub Button_EnabledChanged(ByVal Sender As Object, ByVal e As EventArgs)
         If bEnabled = False Then Sender.enabled = False
     End Sub
     Public Sub Unlock(ByVal text As String)
@@ -341,10 +341,10 @@ Class Plugin
                     End With
                 End If
             ElseIf TypeOf ctrl Is Button Then
-                ' This named button and the unnamed buttons are re-enabled and unhooked from test.
+                ' This named button and the unnamed buttons are re-enabled and unhooked from Button_EnabledChanged.
                 If ctrl.Name = "ButtonDetailGoWebPage" OrElse ctrl.Name = "" Then
                     ctrl.Enabled = True
-                    RemoveHandler ctrl.EnabledChanged, AddressOf test
+                    RemoveHandler ctrl.EnabledChanged, AddressOf Button_EnabledChanged
                 End If
             End If
         Catch exp As Exception
