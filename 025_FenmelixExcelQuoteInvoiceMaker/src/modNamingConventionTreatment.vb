@@ -52,21 +52,21 @@ Module modNamingConventionTreatment
 									Next
 								End If
 								If Not DBFieldDesc Is Nothing Then
-									Dim sTempt As String = Nothing
+									Dim sFieldValue As String = Nothing
 
 									If ACTF.GetCurrentViewType(Plugin.ACTAPPL) = ACTExpo.ACTFunctions.ViewType.Contact Then
-										sTempt = DBFieldDesc.GetValue(Plugin.ACTAPPL.ApplicationState.CurrentContact)
+										sFieldValue = DBFieldDesc.GetValue(Plugin.ACTAPPL.ApplicationState.CurrentContact)
 									ElseIf ACTF.GetCurrentViewType(Plugin.ACTAPPL) = ACTExpo.ACTFunctions.ViewType.History Then
 										If Not Record Is Nothing Then
-											sTempt = DBFieldDesc.GetValue(Record).ToString
+											sFieldValue = DBFieldDesc.GetValue(Record).ToString
 										Else
-											sTempt = ""
+											sFieldValue = ""
 										End If
 									End If
 
-									' In a view other than this table's or History, sTempt
+									' In a view other than this table's or History, sFieldValue
 									' stays Nothing and the token is removed.
-									sConvention = sConvention.Replace("[" & alFields(i) & "]", sTempt)
+									sConvention = sConvention.Replace("[" & alFields(i) & "]", sFieldValue)
 								End If
 							Catch ex As Exception
 							End Try
@@ -83,19 +83,19 @@ Module modNamingConventionTreatment
 									Next
 								End If
 								If Not DBFieldDesc Is Nothing Then
-									Dim sTempt As String = Nothing
+									Dim sFieldValue As String = Nothing
 
 									If ACTF.GetCurrentViewType(Plugin.ACTAPPL) = ACTExpo.ACTFunctions.ViewType.Company Then
-										sTempt = DBFieldDesc.GetValue(Plugin.ACTAPPL.ApplicationState.CurrentCompany)
+										sFieldValue = DBFieldDesc.GetValue(Plugin.ACTAPPL.ApplicationState.CurrentCompany)
 									ElseIf ACTF.GetCurrentViewType(Plugin.ACTAPPL) = ACTExpo.ACTFunctions.ViewType.History Then
 										If Not Record Is Nothing Then
-											sTempt = DBFieldDesc.GetValue(Record).ToString
+											sFieldValue = DBFieldDesc.GetValue(Record).ToString
 										Else
-											sTempt = ""
+											sFieldValue = ""
 										End If
 									End If
 
-									sConvention = sConvention.Replace("[" & alFields(i) & "]", sTempt)
+									sConvention = sConvention.Replace("[" & alFields(i) & "]", sFieldValue)
 								End If
 							Catch ex As Exception
 							End Try
@@ -112,19 +112,19 @@ Module modNamingConventionTreatment
 									Next
 								End If
 								If Not DBFieldDesc Is Nothing Then
-									Dim sTempt As String = Nothing
+									Dim sFieldValue As String = Nothing
 
 									If ACTF.GetCurrentViewType(Plugin.ACTAPPL) = ACTExpo.ACTFunctions.ViewType.Group Then
-										sTempt = DBFieldDesc.GetValue(Plugin.ACTAPPL.ApplicationState.CurrentGroup)
+										sFieldValue = DBFieldDesc.GetValue(Plugin.ACTAPPL.ApplicationState.CurrentGroup)
 									ElseIf ACTF.GetCurrentViewType(Plugin.ACTAPPL) = ACTExpo.ACTFunctions.ViewType.History Then
 										If Not Record Is Nothing Then
-											sTempt = DBFieldDesc.GetValue(Record).ToString
+											sFieldValue = DBFieldDesc.GetValue(Record).ToString
 										Else
-											sTempt = ""
+											sFieldValue = ""
 										End If
 									End If
 
-									sConvention = sConvention.Replace("[" & alFields(i) & "]", sTempt)
+									sConvention = sConvention.Replace("[" & alFields(i) & "]", sFieldValue)
 								End If
 							Catch ex As Exception
 							End Try
@@ -148,15 +148,15 @@ Module modNamingConventionTreatment
 										modExcel.OppToBeUsedForNamingConvention = CType(ACTF.GetCurrentRecord(Plugin.ACTAPPL), Act.Framework.Opportunities.Opportunity)
 									End If
 
-									Dim sTempt As String = ""
+									Dim sFieldValue As String = ""
 
 
 									If Not modExcel.OppToBeUsedForNamingConvention Is Nothing Then
-										sTempt = DBFieldDesc.GetValue(modExcel.OppToBeUsedForNamingConvention)
+										sFieldValue = DBFieldDesc.GetValue(modExcel.OppToBeUsedForNamingConvention)
 									End If
 
 
-									sConvention = sConvention.Replace("[" & alFields(i) & "]", sTempt)
+									sConvention = sConvention.Replace("[" & alFields(i) & "]", sFieldValue)
 								Else
 									' Only the opportunity branch reports an unknown field. In
 									' the other tables the token stays in the name.
