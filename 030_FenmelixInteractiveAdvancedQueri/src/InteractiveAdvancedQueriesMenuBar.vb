@@ -262,7 +262,7 @@ Public Class InteractiveAdvancedQueriesMenuBar
     Public Shared Sub ShowContextualMenu(ByVal e As System.Windows.Forms.MouseEventArgs)
         'Used to show a contextual menu on RightClick on a Favorite button
 
-        If DirectCast(curButton, BaseItem).Tag IsNot Nothing And TypeOf (DirectCast(curButton, BaseItem).Tag) Is Bookmark Then
+        If curButton.Tag IsNot Nothing And TypeOf (curButton.Tag) Is Bookmark Then
             If lastContextMenu IsNot Nothing Then lastContextMenu.Dispose()
             Dim mnuContainer As New ContextMenuStrip
             lastContextMenu = mnuContainer
@@ -278,11 +278,11 @@ Public Class InteractiveAdvancedQueriesMenuBar
     End Sub
 
     Private Shared Sub mnuEditBookmark_Click()
-        OpenEditWindow(DirectCast(DirectCast(curButton, BaseItem).Tag, Bookmark))
+        OpenEditWindow(DirectCast(curButton.Tag, Bookmark))
     End Sub
 
     Private Shared Sub mnuDeleteBookmark_Click()
-        Plugin.BookmarkList.Remove(DirectCast(DirectCast(curButton, BaseItem).Tag, Bookmark))
+        Plugin.BookmarkList.Remove(DirectCast(curButton.Tag, Bookmark))
         Plugin.BookmarkList.Save()
         LoadBar()
     End Sub
@@ -330,6 +330,6 @@ Public Class InteractiveAdvancedQueriesMenuBar
     End Sub
 
     Private Shared Sub mnuEditQuery_Click()
-        Plugin.EditQuery(DirectCast(DirectCast(curButton, BaseItem).Tag, Bookmark).File)
+        Plugin.EditQuery(DirectCast(curButton.Tag, Bookmark).File)
     End Sub
 End Class
