@@ -12,7 +12,7 @@ Module AppSettings
     Friend SHOW_ATTACH_CONFIRMATION As New BooleanSetting("ShowAttachConfirmation", True)
     Friend DONOT_DELETE_RETURNFILE As New BooleanSetting("DoNotDeleteReturnFile", False)
     Friend USE_MONITOR As New BooleanSetting("UseMonitor", False)
-    Friend EDITOR_WITH As New StringSetting("EditorWidth", "600")
+    Friend EDITOR_WIDTH As New StringSetting("EditorWidth", "600")
     Friend EDITOR_HEIGHT As New StringSetting("EditorHeight", "400")
 
     Friend ADDIN_TEMPLATE As New StringSetting("Addin_Template", "")

@@ -20,7 +20,7 @@ Module AppSettings
     ''' Sizes are kept as strings, so readers must parse them. The same applies to the other width,
     ''' height and column settings.
     ''' </summary>
-    Friend EDITOR_WITH As New ApplicationSettings.StringSetting("EditorWidth", "850")
+    Friend EDITOR_WIDTH As New ApplicationSettings.StringSetting("EditorWidth", "850")
     Friend EDITOR_HEIGHT As New ApplicationSettings.StringSetting("EditorHeight", "120")
 
     Friend ACTION_OPEN As New ApplicationSettings.BooleanSetting("rbOpen", True)

@@ -16,7 +16,7 @@ Module AppSettings
     ''' <summary>
     ''' Sizes are stored as strings, so callers must parse them, for example "930" to 930.
     ''' </summary>
-    Friend EDITOR_WITH As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("EditorWidth", "930")
+    Friend EDITOR_WIDTH As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("EditorWidth", "930")
     Friend EDITOR_HEIGHT As New Fenmelix.ACTExpo.ApplicationSettings.StringSetting("EditorHeight", "240")
     ''' <summary>
     ''' No default, so readers must handle Nothing.

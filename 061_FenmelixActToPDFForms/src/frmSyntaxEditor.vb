@@ -50,7 +50,7 @@ Friend Class frmSyntaxEditor
         Populate_cbos()
         ' The size saved by frmEditor_Closed is restored after the combos are filled. The values
         ' go through CInt, so the stored settings must be numeric.
-        Me.Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.EDITOR_WITH, ApplicationSettings.Location.Unknown))
+        Me.Width = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.EDITOR_WIDTH, ApplicationSettings.Location.Unknown))
         Me.Height = CInt(Plugin.ThisAddon.ApplicationSettings.GetSettingFromAllLocations(AppSettings.EDITOR_HEIGHT, ApplicationSettings.Location.Unknown))
         rtbSyntax.HighlightRefresh()
     End Sub
@@ -184,7 +184,7 @@ Friend Class frmSyntaxEditor
 
     Private Sub frmEditor_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         ' The size is saved on every close, Cancel included, under the User location.
-        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EDITOR_WITH, CStr(Me.Width), ApplicationSettings.Location.User)
+        Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EDITOR_WIDTH, CStr(Me.Width), ApplicationSettings.Location.User)
         Plugin.ThisAddon.ApplicationSettings.SetSetting(AppSettings.EDITOR_HEIGHT, CStr(Me.Height), ApplicationSettings.Location.User)
     End Sub
 

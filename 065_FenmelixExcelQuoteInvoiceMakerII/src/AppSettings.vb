@@ -15,7 +15,7 @@ Module AppSettings
     Friend SHOW_ATTACH_CONFIRMATION As New BooleanSetting("ShowAttachConfirmation", True)
     Friend DONOT_DELETE_RETURNFILE As New BooleanSetting("DoNotDeleteReturnFile", False)
     ''' <summary>The syntax editor's size.</summary>
-    Friend EDITOR_WITH As New StringSetting("EditorWidth", "600")
+    Friend EDITOR_WIDTH As New StringSetting("EditorWidth", "600")
     Friend EDITOR_HEIGHT As New StringSetting("EditorHeight", "400")
 
     ' What the add-in in Excel reads of the merge (or of the template opened for editing).
