@@ -8,12 +8,12 @@ Public Class DeleteCustomTableAction
     ''' DisplayName defaults to Name.
     ''' </summary>
     Public Sub New(index As String)
-        Dim su As String = String.Format("Action{0}", index)
+        Dim section As String = String.Format("Action{0}", index)
 
-        Name = ini.GetKeyValue(su, "Name")
+        Name = ini.GetKeyValue(section, "Name")
         If Name = String.Empty Then Throw New Exception("No name provided")
-        Description = ini.GetKeyValue(su, "Description")
-        DisplayName = ini.GetKeyValue(su, "DisplayName", Name)
+        Description = ini.GetKeyValue(section, "Description")
+        DisplayName = ini.GetKeyValue(section, "DisplayName", Name)
     End Sub
 
     Public Overrides Function Execute(ByRef errorMessage As String) As Boolean
