@@ -96,7 +96,7 @@ Public Class NotifierControl
     ''' <summary>
     ''' Runs on every resize of the control, both at design time and at run time.
     ''' </summary>
-    Private Sub BrowseButtonCtl_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
+    Private Sub NotifierControl_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         ' The picture box always fills the whole control, so its size follows the control's size.
         Me.PictureBox1.Size = Me.Size
         ' At run time the image is left as it is. Only the designer preview is swapped here.
