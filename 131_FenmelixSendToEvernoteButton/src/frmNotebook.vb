@@ -2,8 +2,8 @@ Imports Fenmelix.EvernotePlugin
 Imports Fenmelix.EvernoteConnect.Evernote.EDAM.Type
 
 ''' <summary>
-''' Chooses the button's default notebook among the signed-in account's notebooks (missing from the
-''' part, written from its designer's caller): ReturnedGuid is the chosen one's guid.
+''' Chooses the button's default notebook among the signed-in account's notebooks:
+''' ReturnedGuid is the chosen one's guid.
 ''' </summary>
 Public Class frmNotebook
     Inherits Form

@@ -2,7 +2,7 @@ Imports Fenmelix.EvernotePlugin
 
 Namespace Component
 ''' <summary>
-''' The layout button (missing from the part, written from its designer's and editor's callers): a click
+''' The layout button: a click
 ''' sends the current record to the note-taking service as 067 does, through its export window, with the
 ''' note's title and content from the button's templates ([field display names] and [InternalID]) and
 ''' the button's default notebook chosen.
