@@ -88,7 +88,7 @@ Friend Class frmProgressBar
         btnClose.Text = "Cancel"
     End Sub
 
-    Private Sub frmCalc_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub frmProgressBar_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Activated fires each time the dialog regains focus, so this flag runs the job only on
         ' the first activation.
         If bLoading Then
