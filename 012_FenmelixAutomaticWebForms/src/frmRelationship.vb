@@ -46,12 +46,12 @@ Public Class frmRelationship
 
     Private Sub PopulateCombos()
         ' get the relationship pick list
-        Dim asses As AssociationManager = Plugin.ACTAPPL.ActFramework.Associations.GetAssociationManager("Contact", "Contact")
+        Dim associationManager As AssociationManager = Plugin.ACTAPPL.ActFramework.Associations.GetAssociationManager("Contact", "Contact")
         ' Without a contact-to-contact manager this returns before the saved relation is shown.
-        If asses Is Nothing Then
+        If associationManager Is Nothing Then
             Exit Sub
         End If
-        Dim descriptors() As DBFieldDescriptor = asses.GetFieldDescriptors
+        Dim descriptors() As DBFieldDescriptor = associationManager.GetFieldDescriptors
 
         Dim relationField As DBFieldDescriptor = Nothing
         For Each f As DBFieldDescriptor In descriptors
