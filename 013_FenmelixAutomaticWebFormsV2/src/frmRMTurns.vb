@@ -84,7 +84,7 @@ Public Class frmRMTurns
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
-    Private Sub ucLastPosition_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ucNextPosition.ValueChanged
+    Private Sub ucNextPosition_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ucNextPosition.ValueChanged
         ' Keeps the next position within the checked users by wrapping to 1.
         If ucNextPosition.Value > lstUsers.CheckedItems.Count Then
             ucNextPosition.Value = 1
