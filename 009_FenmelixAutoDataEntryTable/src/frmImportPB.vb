@@ -72,6 +72,8 @@ Public Class frmImportPB
 
         While line IsNot Nothing
 
+            If BackgroundWorker1.CancellationPending Then e.Cancel = True : Exit Sub
+
             Dim Ds As New clsDataSet
 
             ' A row that both starts and ends with a quote is treated as fully quoted: the ","

@@ -134,6 +134,55 @@ Public Class AutoDataEntryTableTests
         Assert.Equal({"CEO=ceo.doc", "VP=vp, board.doc", "Owner=owner.doc", ""}, rows)
     End Sub
 
+    ''' <summary>Holds the import's reading where it prints the count of a row (a debug line of its own)
+    ''' until the test lets it go on.</summary>
+    Private Class RowGate
+        Inherits Diagnostics.TraceListener
+        Public ReadOnly Reached, Released As New Threading.ManualResetEventSlim
+        Public Count As String
+        Public Overrides Sub Write(ByVal message As String)
+        End Sub
+        Public Overrides Sub WriteLine(ByVal message As String)
+            If message = Count Then Reached.Set() : Released.Wait()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub CancelStopsTheImportWhileTheFileIsBeingRead()
+        Dim s = TitleScheme("CEO=ceo.doc")
+        Dim file = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"A,a", "B,b", "C,c", "D,d"})
+        Dim gate As New RowGate With {.Count = "2"}
+        Diagnostics.Debug.Listeners.Add(gate)
+        Dim rows As String() = Nothing
+        Try
+            ModalWindows.Answer(Sub()
+                                    Using w As New ADE.frmWizard(s, Nothing)
+                                        w.ShowDialog()
+                                    End Using
+                                End Sub, New Answers From {
+                {"frmWizard", Sub(w)
+                                  ModalWindows.Find(Of Button)(w, "btnImport").PerformClick()
+                                  rows = ModalWindows.Find(Of ListView)(w, "lvwData").Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("=", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text))).ToArray()
+                              End Sub},
+                {"DialogForm", Sub(d) AutoDataHost.ChooseFile(d, file)},
+                {"frmImportPB", Sub(p)
+                                    ' Cancel while the second row is read, then wait for the reading to end.
+                                    Assert.True(gate.Reached.Wait(60000))
+                                    ModalWindows.Find(Of Button)(p, "btnCancel").PerformClick()
+                                    gate.Released.Set()
+                                    Do Until p.DialogResult = DialogResult.OK
+                                        AutoDataHost.Pump(10)
+                                    Loop
+                                End Sub}})
+        Finally
+            Diagnostics.Debug.Listeners.Remove(gate)
+            gate.Released.Set()
+            IO.File.Delete(file)
+        End Try
+        Assert.Equal({"CEO=ceo.doc", "A=a", "B=b"}, rows)
+    End Sub
+
     <Fact>
     Public Sub TheRowWindowOfMoreThanThirtyTargetsShowsEveryBoxOfItsThirdColumn()
         Dim names = F.App.ActFramework.Contacts.GetContactFieldDescriptors().Select(Function(d) d.Name).Concat(F.App.ActFramework.Companies.GetCompanyFieldDescriptors().Select(Function(d) d.Name)).Take(33)
