@@ -186,6 +186,19 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub CheckingThatACalculationFileCanBeWrittenToKeepsItsContent()
+        Dim path = H.WriteCalc("Kept", "CUST_DOCUMENT", """x""")
+        Try
+            Dim before = IO.File.ReadAllText(path)
+            Dim file = Activator.CreateInstance(GetType(AFC.Plugin).Assembly.GetType("Fenmelix.AutoFieldCalculations.clsAFCFile", True), {path})
+            Assert.True(CBool(file.GetType().GetProperty("CanBeWrittenTo").GetValue(file)))
+            Assert.Equal(before, IO.File.ReadAllText(path))
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub NothingRunsOnceTheTrialIsOver()
         F.Type("CUST_DOCUMENT", "kept")
         H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", """new"""))

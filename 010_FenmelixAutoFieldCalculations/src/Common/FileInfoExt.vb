@@ -89,7 +89,7 @@ Friend Class FileInfoExt
     Get
       ' Any exception from opening the file yields False instead of propagating.
       Try
-        Dim objStreamWriter As New StreamWriter(_fFile.FullName)
+        Dim objStreamWriter As New StreamWriter(_fFile.FullName, True)
         objStreamWriter.Close()
         Return True
       Catch ex As Exception
