@@ -49,15 +49,15 @@ Public Class frmResultsWithoutParent
         For Each result In _lstRecordsWithoutParent
             Dim lvi As New ListViewItem
 
-            ' Only results with a stored relationship get a reference value and a second cell for
-            ' the assigned parent. Each result may appear only once, because Dictionary.Add throws
-            ' on a duplicate key.
+            ' Only results with a stored relationship get a reference value; every row gets a
+            ' second cell for the assigned parent. Each result may appear only once, because
+            ' Dictionary.Add throws on a duplicate key.
             Dim frLink As AutoForms.FormResultRelationship = ServiceClient.GetFormResultRelationship(result.ID)
             If frLink IsNot Nothing Then
                 lvi.Text = frLink.ReferenceValue
                 dicFormResultLinks.Add(result, frLink)
-                lvi.SubItems.Add("")
             End If
+            lvi.SubItems.Add("")
 
             lvi.Tag = result
             lvw.Items.Add(lvi)

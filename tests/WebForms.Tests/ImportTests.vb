@@ -183,6 +183,32 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub AChildResultTheServiceKeepsNoRelationshipForTakesTheParentPicked()
+        Dim user = Host.Account()
+        Dim form = Host.NewForm(user, Unique("Unlinked note "), {WebFormsHost.Field("NoteText", "Note")}, 6)
+        Dim parent = Existing("Pia", Unique("Parent"), Unique("pia") & "@example.com")
+        form.CustomTableInfo = New FormCustomTableInfo With {.MainTable = "1", .MainTableReferenceFieldSchema = WebFormsHost.Field("TBL_CONTACT.EMAIL", "E-mail")}
+        Host.Client.UpdateForm(form)
+        Host.Post(form.ID, New KeyValuePair(Of String, String)("ref", "nobody@example.com"), New KeyValuePair(Of String, String)("f0", "Unlinked"))
+        ' By the time the window lists the result, the service returns no relationship for it.
+        Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"MessageBoxForm", Function(f)
+                                   Host.Service.Results.Single(Function(r) r.FormID = form.ID).Relation = Nothing
+                                   Return True
+                               End Function}})
+        Dim orphans = Application.OpenForms.OfType(Of Fenmelix.AutomaticWebForms.frmResultsWithoutParent)().Single()
+        Host.App.ApplicationState.CurrentContact = parent
+        WebFormsHost.Answer(Sub()
+                                WebFormsHost.Find(Of Button)(orphans, "btnSelectParent").PerformClick()
+                                WebFormsHost.Find(Of Button)(Application.OpenForms.OfType(Of Fenmelix.AutomaticWebForms.frmSelectRecord)().Single(), "Button1").PerformClick()
+                                Assert.Equal(parent.FullName, WebFormsHost.Find(Of ListView)(orphans, "lvw").Items(0).SubItems(1).Text)
+                                WebFormsHost.Find(Of Button)(orphans, "btnOK").PerformClick()
+                            End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmImportResultsPB", AddressOf WebFormsHost.Ended}})
+        Dim notes = Framework.Notes.GetNotes(Nothing, parent, Nothing, True).Cast(Of Act.Framework.Notes.Note)().ToList()
+        Assert.Equal({"Unlinked"}, notes.Select(Function(n) n.NoteText))
+    End Sub
+
+    <Fact>
     Public Sub ASeriesContactJoinsTheCompanyItsFirstFormMade()
         Dim user = Host.Account()
         Dim company = Host.NewForm(user, Unique("Company step "), {WebFormsHost.Field("TBL_COMPANY.NAME", "Company")}, 2)
