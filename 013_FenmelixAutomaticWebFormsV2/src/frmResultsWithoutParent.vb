@@ -36,13 +36,13 @@ Public Class frmResultsWithoutParent
         For Each fr As AutoForms.FormResult In _lstRecordsWithoutParent
             Dim lvi As New ListViewItem
             Dim frr As AutoForms.FormResultRelationship = Plugin.ServiceClient.GetFormResultRelationship(fr.ID)
-            ' Only results with a stored relationship get reference text, a dictionary entry and a
-            ' second column cell.
+            ' Only results with a stored relationship get reference text and a dictionary entry;
+            ' every row gets a second column cell.
             If frr IsNot Nothing Then
                 lvi.Text = frr.ReferenceValue
                 dicFormResultLinks.Add(fr, frr)
-                lvi.SubItems.Add("")
             End If
+            lvi.SubItems.Add("")
             lvi.Tag = fr
             lvw.Items.Add(lvi)
         Next

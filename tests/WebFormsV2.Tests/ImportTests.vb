@@ -97,6 +97,32 @@ Public Class ImportTests
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
     End Sub
 
+    <Fact>
+    Public Sub AChildResultTheServiceKeepsNoRelationshipForTakesTheParentPicked()
+        Dim user = Host.Account()
+        Dim form = Host.NewForm(user, Unique("Unlinked note "), {WebFormsV2Host.Field("NoteText", "Note")}, 6)
+        Dim parent = Existing("Pia", Unique("Parent"))
+        form.CustomTableInfo = New FormCustomTableInfo With {.MainTable = "1", .MainTableReferenceFieldSchema = WebFormsV2Host.Field("TBL_CONTACT.EMAIL", "E-mail")}
+        Host.Client.UpdateFormV2(form)
+        Host.Post(form.ID, New KeyValuePair(Of String, String)("ref", "nobody@example.com"), New KeyValuePair(Of String, String)("f0", "Unlinked"))
+        ' By the time the window lists the result, the service returns no relationship for it.
+        Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"MessageBoxForm", Function(f)
+                                   Host.Service.Results.Single(Function(r) r.FormID = form.ID).Relation = Nothing
+                                   Return True
+                               End Function}})
+        Dim orphans = Application.OpenForms.OfType(Of Fenmelix.AutomaticWebFormsV2.frmResultsWithoutParent)().Single()
+        Host.App.ApplicationState.CurrentContact = parent
+        WebFormsV2Host.Answer(Sub()
+                                  Click(orphans, "btnSelectParent")
+                                  Click(Application.OpenForms.OfType(Of Fenmelix.AutomaticWebFormsV2.frmSelectRecord)().Single(), "Button1")
+                                  Assert.Equal(parent.FullName, WebFormsV2Host.Find(Of ListView)(orphans, "lvw").Items(0).SubItems(1).Text)
+                                  Click(orphans, "btnOK")
+                              End Sub, New Dictionary(Of String, Func(Of Form, Boolean)) From {{"frmImportResultsPB", AddressOf WebFormsV2Host.Ended}})
+        Dim notes = Framework.Notes.GetNotes(Nothing, parent, Nothing, True).Cast(Of Act.Framework.Notes.Note)().ToList()
+        Assert.Equal({"Unlinked"}, notes.Select(Function(n) n.NoteText))
+    End Sub
+
     Private Shared Function Click(ByVal f As Form, ByVal button As String) As Boolean
         WebFormsV2Host.Find(Of Button)(f, button).PerformClick()
         Return True
