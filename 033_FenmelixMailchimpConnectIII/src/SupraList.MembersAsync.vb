@@ -20,6 +20,12 @@ Partial Public Class SupraList
                                                                       ' A failure comes out wrapped in an
                                                                       ' AggregateException and, unlike the batch methods,
                                                                       ' is not caught or recorded in LastExceptions.
+                                                                      ' Unless updateExisting is set, an existing member is returned as it is and
+                                                                      ' nothing is written.
+                                                                      If updateExisting = False Then
+                                                                          Dim existing As Mailchimp.Net.Models.Member = Manager.Members.Get(Entity.Id, member.Entity.EmailAddress, Nothing, Nothing)
+                                                                          If Not existing Is Nothing Then Return existing
+                                                                      End If
                                                                       Return Manager.Members.AddOrUpdateAsync(Entity.Id, member.Entity).Result
                                                                   End Function
 

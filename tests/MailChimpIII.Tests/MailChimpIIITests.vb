@@ -325,6 +325,15 @@ Public Class MailChimpIIITests
     End Sub
 
     <Fact>
+    Public Sub AMemberAddedWithoutUpdateKeepsTheExistingMembersData()
+        Dim l = Host.List("Newsletter")
+        Dim chris As New Member With {.EmailAddress = "chris@example.com"}
+        chris.MergeFields("FNAME") = "Christopher"
+        Dim added = MailChimpIIIHost.Wait(l.AddMemberAsync(New SupraMember(chris, l), False)).OutputObject
+        Assert.Equal("Chris|Chris", CStr(added.MergeFields("FNAME")) & "|" & Host.Account.List(MailChimpIIIHost.Newsletter).Member("chris@example.com").Merges("FNAME"))
+    End Sub
+
+    <Fact>
     Public Sub ContactsNotSubscribedIgnoreTheAddressCaseAndAreAllOfAnEmptyAudience()
         Host.Settings.DatabaseDataFile.SetKeyValue("f6e5d4c3b2", "EMAIL", "TBL_CONTACT.EMAIL")
         Dim customers = Host.List("Customers")
