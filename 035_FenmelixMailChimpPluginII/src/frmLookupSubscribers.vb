@@ -212,8 +212,10 @@ Public Class frmLookupSubscribers
 			listToConvertInemails = currentList.GetEmails
 		ElseIf rbGroup.Checked Then
 			listToConvertInemails = currentList.GetGroupEmails(currentMailingGroup)
-		Else
+		ElseIf rbStaticSegment.Checked Then
 			listToConvertInemails = currentStaticSegment.GetEmails
+		Else
+			listToConvertInemails = currentSavedSegment.GetEmails
 		End If
 		If listToConvertInemails.Count = 0 Then
 			contactListNotInMC = Nothing

@@ -30,12 +30,13 @@ Public Class MailChimpPluginIITests
         Assert.Equal("0", shown)
     End Sub
     ''' <summary>Looks the list's subscribers up through the lookup window: the radio and combo of the
-    ''' group or segment ("" for all), replacing the lookup.</summary>
-    Private Sub LookupSubscribers(ByVal radio As String, ByVal box As String, ByVal item As String)
+    ''' group or segment ("" for all), replacing the lookup, reversed where asked.</summary>
+    Private Sub LookupSubscribers(ByVal radio As String, ByVal box As String, ByVal item As String, Optional ByVal reverse As Boolean = False)
         Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuLookup"), New Dictionary(Of String, Action(Of Form)) From {
             {"frmLookupSubscribers", Sub(l)
                                          MailChimpIIHost.Choose(l, "cboMailingLists", "Newsletter")
                                          MailChimpIIHost.WaitWorkers(l)
+                                         CType(Find(l, "chkReverse"), CheckBox).Checked = reverse
                                          MailChimpIIHost.Press(l, radio)
                                          If box <> "" Then MailChimpIIHost.Choose(l, box, item)
                                          MailChimpIIHost.Press(l, "btnOK")
@@ -53,6 +54,13 @@ Public Class MailChimpPluginIITests
         LookupSubscribers("rbStaticSegment", "cboStaticSegments", "VIP")
         Assert.Equal({"chris@example.com"}, Host.CurrentEmails())
         LookupSubscribers("rbSavedSegment", "cboSavedSegments", "Event Goers")
+        Assert.Equal({"allison@example.com"}, Host.CurrentEmails().Where(Function(m) m <> "evan@example.net"))
+    End Sub
+
+    <Fact>
+    Public Sub ReverseLookupOfASavedSegmentLooksUpThatSegmentsSubscribers()
+        LookupSubscribers("rbStaticSegment", "cboStaticSegments", "VIP")
+        LookupSubscribers("rbSavedSegment", "cboSavedSegments", "Event Goers", True)
         Assert.Equal({"allison@example.com"}, Host.CurrentEmails().Where(Function(m) m <> "evan@example.net"))
     End Sub
 
