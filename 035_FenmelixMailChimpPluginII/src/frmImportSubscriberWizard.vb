@@ -126,8 +126,8 @@ Public Class frmImportSubscriberWizard
 
     Private Sub frmUpdateLists_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' This lets DoWork, which runs on the worker thread, read and change controls and the
-        ' cursor without the cross-thread check throwing.
+        ' This lets DoWork, which runs on the worker thread, read controls without the
+        ' cross-thread check throwing. What it shows or changes goes to the UI thread by Invoke.
         Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
 
         gpList = ACTFunctions.GetGroupsSortedByName(Nothing)
@@ -341,23 +341,23 @@ Public Class frmImportSubscriberWizard
 
         If emailsInMailChimp.Count = 0 Then
             ' no record in the list
-            ToggleToolStripInfo(False)
+            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
             If rbAll.Checked Then
-                MessageBox.Show("This MailChimp list does not contain any subscriber.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This MailChimp list does not contain any subscriber.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)))
             ElseIf rbMailingGroup.Checked Then
-                MessageBox.Show("This MailChimp group does not contain any subscriber.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This MailChimp group does not contain any subscriber.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)))
             Else
-                MessageBox.Show("This MailChimp segment does not contain any subscriber.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This MailChimp segment does not contain any subscriber.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)))
             End If
             Exit Sub
         End If
 
         If currentList.EmailField Is Nothing Then
 
-            ToggleToolStripInfo(False)
-            MessageBox.Show("Unable to retrieve the ACT! Email field. Check your field mapping for this list under Options>Field Mapping.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("Unable to retrieve the ACT! Email field. Check your field mapping for this list under Options>Field Mapping.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)))
             ' this ends the whole process
-            DialogResult = DialogResult.Cancel
+            Me.Invoke(New MethodInvoker(Sub() DialogResult = DialogResult.Cancel))
             ' Unlike the other early exits, a missing email field also sets DialogResult to
             ' Cancel, which closes the wizard when it is shown with ShowDialog.
             Exit Sub
@@ -420,10 +420,10 @@ Public Class frmImportSubscriberWizard
 
         If ActC Is Nothing Then
 
-            ToggleToolStripInfo(False)
+            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
 
             Dim errorString As String = String.Format("Unable to retrieve the contacts from the '{0}' list already in your database!", currentList.Name)
-            Plugin.LogAndDisplayError(currentList.LastExceptions, errorString)
+            Me.Invoke(New MethodInvoker(Sub() Plugin.LogAndDisplayError(currentList.LastExceptions, errorString)))
 
             Exit Sub
 
@@ -480,13 +480,13 @@ Public Class frmImportSubscriberWizard
         ' If at least a record from MailChimp does not exist in Act!, we will be creating one. This has to be asked of the user expressively in order to avoid
         ' unwanted record  to be created without user consent
         If emailsNotInAct.Count > 0 Then
-            ToggleToolStripInfo(False)
+            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
             ' In the message, {0} is the line break and {1} the MailChimp count. {2} adds "s" when
             ' that count is above 1, {3} is the number of new addresses and {4} the "will be
             ' imported" text. Inside this branch emailsNotInAct.Count is above 0, so {4} is always filled.
             ' For 3 addresses, 2 of them new, the text reads "There are 3 contacts ... Of these, 2
             ' are not in ACT! and will be imported."
-            If MessageBox.Show(String.Format("There are {1} contact{2} in this MailChimp list.{0}{0}Of these, {3} are not in ACT! {4}.{0}{0}Do you want to continue?", vbCrLf, emailsInMailChimp.Count, IIf(emailsInMailChimp.Count > 1, "s", ""), emailsNotInAct.Count, IIf(emailsNotInAct.Count > 0, "and will be imported", "")), Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
+            If CType(Me.Invoke(New Func(Of DialogResult)(Function() MessageBox.Show(String.Format("There are {1} contact{2} in this MailChimp list.{0}{0}Of these, {3} are not in ACT! {4}.{0}{0}Do you want to continue?", vbCrLf, emailsInMailChimp.Count, IIf(emailsInMailChimp.Count > 1, "s", ""), emailsNotInAct.Count, IIf(emailsNotInAct.Count > 0, "and will be imported", "")), Plugin.ThisAddon.Name, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1))), DialogResult) = Windows.Forms.DialogResult.No Then
                 Try
                     Plugin.TraceLog.Write(String.Format("Here is the list of the {0} not found in Act! while importing {1}", emailsNotInAct.Count, currentList.Name))
                 Catch ex As Exception
@@ -564,21 +564,21 @@ Public Class frmImportSubscriberWizard
                 End If
 
                 ' and we inform the user of the choice made
-                ToggleToolStripInfo(False)
-                MessageBox.Show("We could not find any subscriber in the MailChimp list who was not already in the database. The subscribers already in the database have been added to the group.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("We could not find any subscriber in the MailChimp list who was not already in the database. The subscribers already in the database have been added to the group.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
 
 
             Else
                 ' we dont display there message because there is nothing to import
-                ToggleToolStripInfo(False)
-                MessageBox.Show("We could not find any subscriber in the MailChimp list who was not already in the database.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("We could not find any subscriber in the MailChimp list who was not already in the database.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
 
             End If
 
         Else
             ' there are contacts to import or update
             If emailsNotInAct.Count = 0 Then
-                ToggleToolStripInfo(False)
+                Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
             End If
             frmNextStep = New frmImportSubscribersPB(currentList, emailsNotInAct, actGroup, ActC, chkAddExisting.Checked, chkUpdateExistingContacts.Checked)
 

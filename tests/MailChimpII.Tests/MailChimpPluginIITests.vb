@@ -102,6 +102,29 @@ Public Class MailChimpPluginIITests
     End Sub
 
     <Fact>
+    Public Sub ImportWithNoNewSubscriberTellsSoFromTheWindowsThread()
+        Dim ui As Integer, threads As New List(Of Integer)
+        Dim opened = Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuImportList"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmImportSubscriberWizard", Sub(w)
+                                              If ui <> 0 Then Return
+                                              ui = Threading.Thread.CurrentThread.ManagedThreadId
+                                              MailChimpIIHost.Choose(w, "cboMailingLists", "Newsletter")
+                                              MailChimpIIHost.Press(w, "btnNext", "rbStaticSegment")
+                                              MailChimpIIHost.Choose(w, "cboStaticSegments", "VIP")
+                                              MailChimpIIHost.Press(w, "btnNext", "rbExistingGroup")
+                                              MailChimpIIHost.Choose(w, "cboGroups", "Customers")
+                                              MailChimpIIHost.Press(w, "btnNext")
+                                              CType(Find(w, "chkAddExisting"), CheckBox).Checked = False
+                                              CType(Find(w, "chkUpdateExistingContacts"), CheckBox).Checked = False
+                                              MailChimpIIHost.Press(w, "btnImport")
+                                              MailChimpIIHost.WaitWorkers(w)
+                                          End Sub},
+            {"MessageBoxForm", Sub(m) threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)}})
+        Assert.Contains("MessageBoxForm|We could not find any subscriber in the MailChimp list who was not already in the database.", opened)
+        Assert.Equal({ui}, threads.Distinct())
+    End Sub
+
+    <Fact>
     Public Sub ANewGroupNamePastedOrTypedKeyByKeyIsKeptWhenTheWizardRemembersAList()
         ' The list an earlier import or export left remembered; a segment of a subscriber not yet in
         ' the database.
