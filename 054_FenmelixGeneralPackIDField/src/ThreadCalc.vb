@@ -21,6 +21,10 @@ Friend Class ThreadCalc
         Dim threadstart As New Threading.ThreadStart(AddressOf Start)
         thread = New Threading.Thread(threadstart)
         thread.Start()
+        ' Returns once the job is done; meanwhile the worker's Invoke calls are let through.
+        Do Until thread.Join(50)
+            Application.DoEvents()
+        Loop
     End Sub
 
     Private Sub Start()

@@ -98,6 +98,25 @@ Public Class IDFieldTests
     End Sub
 
     <Fact>
+    Public Sub UpdateCurrentLookupShowsItselfDoneOnlyOnceEveryListedRecordIsDone()
+        Fixture.App.ApplicationState.CurrentContact = Contacts(0)
+        Dim last = Contacts.Last()
+        RecordID.SetValue(last, "")
+        Dim filled = Function() CStr(RecordID.GetValue(last)) = last.ID.ToString()
+        Dim finished = False
+        Shown(Sub() Invoke(IDField, "UpdateCurrentLookup"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmProgressBar", Sub(f)
+                                   GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                                   ' The window now says it is done: so must the last record be.
+                                   finished = Find(Of Button)(f, "btnClose").Text = "Close" AndAlso filled()
+                                   ' A worker still running ends by giving the window its Close button; the window goes after that.
+                                   WaitFor(Function() filled() AndAlso Find(Of Button)(f, "btnClose").Text = "Close")
+                                   Find(Of Button)(f, "btnClose").PerformClick()
+                               End Sub}})
+        Assert.True(finished)
+    End Sub
+
+    <Fact>
     Public Sub PlacedOnALayoutInTheDesignerItAsksAFieldLongEnoughForAnID()
         Dim designer As LayoutDesigner = Nothing
         Dim offered As String() = Nothing
