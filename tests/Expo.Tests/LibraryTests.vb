@@ -145,6 +145,40 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub StatusWindowShowsARenewalFoundByAServerCheckAfterTheExpiry()
+        Using server = ExpoServer.Start()
+            Dim account As New SubscriptionService.Account With {.Number = "AB1234", .Email = "chris@example.com"}
+            server.Subscriptions.Accounts.Add(account)
+            server.Subscriptions.Subscriptions.Add(New SubscriptionService.Subscription With {.Id = 7, .Account = account, .AddonCode = CStr(TestPart.Code), .Username = "Chris Huffman", .ValidUntil = Now.AddDays(60.5)})
+            Dim part As New TestPart(Host.App)
+            part.Addon.Subscription = New AddonSubscriptionExt With {.ValidUntil = Now.AddDays(-10.5), .Account = New ExpoSubscription.SubscriptionAccount()}
+            Dim form As New Forms.FormSubscriptionStatus(Host.App, part.Addon, New SubscriptionStatus(part.Addon), StatusNotification.DayEnum.Day0, Nothing)
+            Dim shown As New List(Of String)
+            Try
+                Answer(Sub() form.ShowDialog(), Sub(f)
+                                                    Select Case f.GetType().Name
+                                                        Case "FormSubscriptionStatus"
+                                                            Dim labels = Function() Find(Of Label)(f, "lbFriendly").Text & "|" & Find(Of Label)(f, "lbDays").Text & "|" & (Find(Of Label)(f, "lbDays").ForeColor = Drawing.Color.Red)
+                                                            shown.Add(labels())
+                                                            Click(f, "BtnServerCheck")
+                                                            shown.Add(labels())
+                                                            f.Close()
+                                                        Case "FormSubscriptionDetails"
+                                                            Find(Of TextBox)(f, "txtAccountNumber").Text = "AB1234"
+                                                            Find(Of TextBox)(f, "txtEmail").Text = "chris@example.com"
+                                                            Click(f, "btnOK")
+                                                        Case Else : f.Close()
+                                                    End Select
+                                                End Sub)
+            Finally
+                Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\[AB1234]", False)
+                Registry.CurrentUser.DeleteSubKeyTree(part.Addon.SubscriptionRegistryKey & "\Account", False)
+            End Try
+            Assert.Equal({"Your subscription expired|10 Days Ago|True", "Your subscription is current.|60 Days Left|False"}, shown)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MenuItemAndToolbarButtonRunTheCommand()
         Dim part = Start()
         Dim item = MenuItem(Host.App.MainMenuStrip.Items, part.Urn)

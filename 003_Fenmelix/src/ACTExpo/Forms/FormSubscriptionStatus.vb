@@ -48,9 +48,12 @@ Public Class FormSubscriptionStatus
                 days = Format(days / 1440, "0.0")
             End If
 
-            ' Under 6 days, including expired, the day count turns red.
+            ' Under 6 days, including expired, the day count turns red; otherwise it takes the
+            ' form's colour back.
             If days < 6 Then
                 lbDays.ForeColor = Color.Red
+            Else
+                lbDays.ResetForeColor()
             End If
             If days < 0 Then
                 lbFriendly.Text = "Your subscription expired"
@@ -63,6 +66,10 @@ Public Class FormSubscriptionStatus
                 lbFriendly.Text = "This is a friendly reminder that your subscription will be expiring soon."
                 lbFriendly.Font = New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 lbDays.Text = String.Format("{0} Day{1} Left", days, IIf(days >= 2, "s", ""))
+            Else
+                lbFriendly.Text = "Your subscription is current."
+                lbFriendly.Font = New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                lbDays.Text = String.Format("{0} Days Left", days)
             End If
             ' Adds "d" or "s" to give "Expired" or "Expires".
             lbExactDate.Text = String.Format("Expire{0} {1} at {2}", IIf(days < 0, "d", "s"), Me._addon.Subscription.ValidUntil.ToLongDateString, Me._addon.Subscription.ValidUntil.ToShortTimeString)
