@@ -341,7 +341,7 @@ Public Class frmImportSubscriberWizard
 
         If emailsInMailChimp.Count = 0 Then
             ' no record in the list
-            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+            ToggleToolStripInfo(False)
             If rbAll.Checked Then
                 Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This MailChimp list does not contain any subscriber.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)))
             ElseIf rbMailingGroup.Checked Then
@@ -354,7 +354,7 @@ Public Class frmImportSubscriberWizard
 
         If currentList.EmailField Is Nothing Then
 
-            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+            ToggleToolStripInfo(False)
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("Unable to retrieve the ACT! Email field. Check your field mapping for this list under Options>Field Mapping.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Error)))
             ' this ends the whole process
             Me.Invoke(New MethodInvoker(Sub() DialogResult = DialogResult.Cancel))
@@ -420,7 +420,7 @@ Public Class frmImportSubscriberWizard
 
         If ActC Is Nothing Then
 
-            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+            ToggleToolStripInfo(False)
 
             Dim errorString As String = String.Format("Unable to retrieve the contacts from the '{0}' list already in your database!", currentList.Name)
             Me.Invoke(New MethodInvoker(Sub() Plugin.LogAndDisplayError(currentList.LastExceptions, errorString)))
@@ -480,7 +480,7 @@ Public Class frmImportSubscriberWizard
         ' If at least a record from MailChimp does not exist in Act!, we will be creating one. This has to be asked of the user expressively in order to avoid
         ' unwanted record  to be created without user consent
         If emailsNotInAct.Count > 0 Then
-            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+            ToggleToolStripInfo(False)
             ' In the message, {0} is the line break and {1} the MailChimp count. {2} adds "s" when
             ' that count is above 1, {3} is the number of new addresses and {4} the "will be
             ' imported" text. Inside this branch emailsNotInAct.Count is above 0, so {4} is always filled.
@@ -564,13 +564,13 @@ Public Class frmImportSubscriberWizard
                 End If
 
                 ' and we inform the user of the choice made
-                Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+                ToggleToolStripInfo(False)
                 Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("We could not find any subscriber in the MailChimp list who was not already in the database. The subscribers already in the database have been added to the group.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
 
 
             Else
                 ' we dont display there message because there is nothing to import
-                Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+                ToggleToolStripInfo(False)
                 Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("We could not find any subscriber in the MailChimp list who was not already in the database.", Plugin.ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
 
             End If
@@ -578,7 +578,7 @@ Public Class frmImportSubscriberWizard
         Else
             ' there are contacts to import or update
             If emailsNotInAct.Count = 0 Then
-                Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(False)))
+                ToggleToolStripInfo(False)
             End If
             frmNextStep = New frmImportSubscribersPB(currentList, emailsNotInAct, actGroup, ActC, chkAddExisting.Checked, chkUpdateExistingContacts.Checked)
 
@@ -627,6 +627,11 @@ Public Class frmImportSubscriberWizard
     ''' </summary>
     Public Sub ToggleToolStripInfo(ByVal Show As Boolean)
         ' we hide/toggle the ToolStrip info at the bottom of the window
+        ' Called from the worker, it runs on the window's thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(Sub() ToggleToolStripInfo(Show)))
+            Return
+        End If
 
         If Show Then
             ' we show the runtime info
