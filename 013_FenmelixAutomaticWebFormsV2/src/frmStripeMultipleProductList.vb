@@ -72,9 +72,10 @@ Public Class frmStripeMultipleProductList
             End Select
         Next
         cboProductsFields.DisplayMember = "DisplayName"
-        ' Selecting index 0 raises SelectedIndexChanged, which fills the grid for the first field.
-        ' The quantity combo gets no default, so its SelectedItem stays Nothing until the user
-        ' picks one, which keeps the quantity optional.
+        ' Selecting index 0 raises SelectedIndexChanged, which fills the grid for the first field
+        ' and selects the quantity field stored with its products. With none stored, the quantity
+        ' combo's SelectedItem stays Nothing until the user picks one, which keeps the quantity
+        ' optional.
         If cboProductsFields.Items.Count > 0 Then cboProductsFields.SelectedIndex = 0
     End Sub
 
@@ -97,6 +98,12 @@ Public Class frmStripeMultipleProductList
                 Case Else
                     PopulateListviewWithDropdownField(currentField)
             End Select
+            ' The quantity combo shows this field's stored quantity field, not the one left from the
+            ' field before; showing it is no change of the settings.
+            Dim wasDirtyGlobal As Boolean = isDirtyGlobal
+            cboQtyFields.SelectedItem = cboQtyFields.Items.Cast(Of FieldDetailsAndSchema)().FirstOrDefault(Function(q) dic.ContainsKey(currentField.DisplayName) AndAlso dic.Item(currentField.DisplayName).Exists(Function(p) p.QuantityField = q.DisplayName))
+            isDirty = False
+            isDirtyGlobal = wasDirtyGlobal
         End If
     End Sub
 

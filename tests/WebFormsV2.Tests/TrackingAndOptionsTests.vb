@@ -217,6 +217,22 @@ Public Class TrackingAndOptionsTests
     End Sub
 
     <Fact>
+    Public Sub StripeProductsEditedAgainKeepTheirQuantityField()
+        Dim plan = WebFormsV2Host.Field("TBL_CONTACT.USER1", "Plan", TypeOfField.DropdownLimitedToList_Text)
+        plan.DropdownItems = "Gold~Silver"
+        Dim form As New AutoFormV2 With {.FieldDetailsAndSchemas = {plan, WebFormsV2Host.Field("TBL_CONTACT.USER2", "Seats", TypeOfField.Numeric)}.ToList()}
+        Dim gold As New StripeProduct With {.ProductField = "Plan", .ProductFieldValue = "Gold", .StripeProductId = "price_gold", .QuantityField = "Seats"}
+        Dim list As New Fenmelix.AutomaticWebFormsV2.frmStripeMultipleProductList(form, New List(Of StripeProduct) From {gold}, True)
+        WebFormsV2Host.Answer(Sub() list.ShowDialog(), New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmStripeMultipleProductList", Function(f)
+                                                 Ctl(Of ListView)(f, "lvw").Items(1).SubItems(1).Text = "price_silver"
+                                                 Click(f, "btnSave")
+                                                 Return Click(f, "btnOK")
+                                             End Function}})
+        Assert.Equal({"Seats", "Seats"}, CType(WebFormsV2Host.Field(list, "returnedProductList"), List(Of StripeProduct)).Select(Function(p) p.QuantityField))
+    End Sub
+
+    <Fact>
     Public Sub AddonTransactionCodeIsRegisteredWithTheService()
         Dim user As CustomerUser = Nothing
         PaidForm("A", user)
