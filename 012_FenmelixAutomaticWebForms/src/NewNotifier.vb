@@ -126,6 +126,10 @@ Public Class NewNotifier
     End Sub
 
     Public Sub AddNotificationItem(ByVal rn As ResultNotification)
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(Sub() AddNotificationItem(rn)))
+            Return
+        End If
         ' A notification without a result list adds nothing.
         If Not rn.lstResults Is Nothing Then
             'separate list into results that are linked to a parent and those results that aren't
@@ -191,13 +195,20 @@ Public Class NewNotifier
     End Sub
 
     Public Sub Reset()
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf Reset))
+            Return
+        End If
         ' Clears update entries as well as results.
         mnuResultsDropdown.Items.Clear()
         mnuResultsDropdown.Refresh()
     End Sub
 
     Public Sub GenerateLabel()
-        Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf GenerateLabel))
+            Return
+        End If
         Me.Text = ""
 
         ' A critical update overrides every connection status, so it is checked first.

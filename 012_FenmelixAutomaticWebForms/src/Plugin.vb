@@ -766,7 +766,7 @@ Public Class Plugin
                 If Not isServerReachable Then
                     NewNotifier.CurrentStatus = NewNotifier.Status.NotConnected
                     If StatusMessage <> String.Empty Then
-                        NewNotifier.Text = StatusMessage
+                        If NewNotifier.InvokeRequired Then NewNotifier.Invoke(New MethodInvoker(Sub() NewNotifier.Text = StatusMessage)) Else NewNotifier.Text = StatusMessage
                     End If
                     Exit Sub
                 End If

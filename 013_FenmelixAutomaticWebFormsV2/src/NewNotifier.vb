@@ -75,6 +75,10 @@ Public Class NewNotifier
         End If
     End Sub
     Public Sub AddNotificationItem(rn As ResultNotification)
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(Sub() AddNotificationItem(rn)))
+            Return
+        End If
         ' A notification without a result list adds no menu entry.
         If rn.lstResults Is Nothing Then
             Exit Sub
@@ -142,6 +146,10 @@ Public Class NewNotifier
     End Sub
 
     Public Sub Reset()
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf Reset))
+            Return
+        End If
         mnuResultsDropdown.Items.Clear()
         mnuResultsDropdown.Refresh()
     End Sub
@@ -161,7 +169,10 @@ Public Class NewNotifier
     Property CurrentSoftStatus As SoftStatus
 
     Public Sub GenerateLabel()
-        CheckForIllegalCrossThreadCalls = False
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf GenerateLabel))
+            Return
+        End If
         Me.Text = ""
         ' A critical update overrides every connection status.
         If CurrentSoftStatus = SoftStatus.CriticalUpdate Then

@@ -1082,7 +1082,7 @@ Public Class Plugin
                     NewNotifier.CurrentStatus = NewNotifier.Status.NotConnected
 
                     If exMessage <> String.Empty Then
-                        NewNotifier.Text = exMessage
+                        If NewNotifier.InvokeRequired Then NewNotifier.Invoke(New MethodInvoker(Sub() NewNotifier.Text = exMessage)) Else NewNotifier.Text = exMessage
                     End If
 
                     Exit Sub

@@ -56,6 +56,24 @@ Public Class AutomaticWebFormsTests
     End Sub
 
     <Fact>
+    Public Sub ServerCheckChangesTheNotifierOnTheWindowThread()
+        Host.Account()
+        Dim notifier = CType(WebFormsHost.Member("Plugin", "NewNotifier"), Label)
+        ' The host shows the notifier on its menu bar, which the stand-in keeps hidden: its window is
+        ' made here, on the window thread, as showing it there does.
+        Dim made As IntPtr = notifier.Handle
+        Dim threads As New Concurrent.ConcurrentBag(Of Integer)
+        Dim changed As EventHandler = Sub() threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+        AddHandler notifier.TextChanged, changed
+        Try
+            Host.CheckServer()
+        Finally
+            RemoveHandler notifier.TextChanged, changed
+        End Try
+        Assert.Equal({Threading.Thread.CurrentThread.ManagedThreadId}, threads.Distinct())
+    End Sub
+
+    <Fact>
     Public Sub NotifierImportsAFormsResultsIntoContacts()
         Dim user = Host.Account()
         Dim form = Host.NewForm(user, "Contact us", {WebFormsHost.Field("TBL_CONTACT.FIRSTNAME", "First Name"), WebFormsHost.Field("TBL_CONTACT.LASTNAME", "Last Name"), WebFormsHost.Field("TBL_CONTACT.EMAIL", "E-mail", TypeOfField.Email)})
