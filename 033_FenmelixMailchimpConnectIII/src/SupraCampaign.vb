@@ -398,7 +398,7 @@ Public Class SupraCampaign
         LastExceptions.Clear()
         Dim cond As New Condition With
         {
-            .Type = ConditionTypeEnum.Radio,
+            .Type = ConditionTypeEnum.Interests.ToString,
             .Field = interest.InterestCategory.ConditionField,
             .Operator = Mailchimp.Net.Models.OperatorEnum.InterestContains,
             .Value = New String() {interest.Entity.Id}

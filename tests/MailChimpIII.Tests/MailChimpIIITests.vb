@@ -284,6 +284,14 @@ Public Class MailChimpIIITests
     End Sub
 
     <Fact>
+    Public Sub CampaignSentToAnInterestNamesTheInterestsConditionType()
+        Dim l = Host.List("Newsletter")
+        Dim campaign = Draft(l, "Interest News")
+        Assert.True(MailChimpIIIHost.Wait(campaign.AssignToInterestAsync(MailChimpIIIHost.Wait(l.GetInterestsAsync()).First())))
+        Assert.Equal("Interests", CStr(Host.Account.Campaign(campaign.Entity.Id).SegmentOptions("conditions")(0)("condition_type")))
+    End Sub
+
+    <Fact>
     Public Sub EmailActivityAndRecipientsOfASentCampaignAreImported()
         Dim spring = MailChimpIIIHost.Wait(Host.List("Newsletter").GetCampaignByIdAsync("c0ffee0001"))
         Dim all = MailChimpIIIHost.Wait(spring.GetEmailActivityAsync(Nothing)).OutputObject
