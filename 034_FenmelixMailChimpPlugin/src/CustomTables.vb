@@ -153,28 +153,33 @@ Module CustomTables
 
         ACTAPPL.ActFramework.Database.LockDatabase(DatabaseLockReason.Storing)
 
-        ' Lists table
+        Try
+            ' Lists table
 
-        Dim MCListsCE As CustomEntityDescriptor = ACTAPPL.ActFramework.CustomEntities.CreateCustomSubEntity("EXPO_MCLISTS", "MC Lists", ParentEntity.Database, True, "MailChimp Mailing Lists")
-        If Not MCListsCE Is Nothing Then
+            Dim MCListsCE As CustomEntityDescriptor = ACTAPPL.ActFramework.CustomEntities.CreateCustomSubEntity("EXPO_MCLISTS", "MC Lists", ParentEntity.Database, True, "MailChimp Mailing Lists")
+            If Not MCListsCE Is Nothing Then
 
-            Dim fd As FieldDescriptor = GetNewFieldDescriptor(MCLists.ListIDField, MCListsCE)
-            fd.AllowEmpty = False
-            ' IDs are capped at 20 characters here and in the ListID and CampaignID fields of
-            ' the other two tables. Keep these lengths equal so an ID stored in one table fits
-            ' in the others.
-            fd.Attributes(Database.FieldProperty.MaximumLength) = New LengthAttribute(20)
-            ACTAPPL.ActFramework.Fields.Save(fd)
+                Dim fd As FieldDescriptor = GetNewFieldDescriptor(MCLists.ListIDField, MCListsCE)
+                fd.AllowEmpty = False
+                ' IDs are capped at 20 characters here and in the ListID and CampaignID fields of
+                ' the other two tables. Keep these lengths equal so an ID stored in one table fits
+                ' in the others.
+                fd.Attributes(Database.FieldProperty.MaximumLength) = New LengthAttribute(20)
+                ACTAPPL.ActFramework.Fields.Save(fd)
 
-            Dim fd2 As FieldDescriptor = GetNewFieldDescriptor(MCLists.ListNameField, MCListsCE)
-            fd2.AllowEmpty = False
-            fd2.Attributes(Database.FieldProperty.MaximumLength) = New LengthAttribute(100)
-            ACTAPPL.ActFramework.Fields.Save(fd2)
+                Dim fd2 As FieldDescriptor = GetNewFieldDescriptor(MCLists.ListNameField, MCListsCE)
+                fd2.AllowEmpty = False
+                fd2.Attributes(Database.FieldProperty.MaximumLength) = New LengthAttribute(100)
+                ACTAPPL.ActFramework.Fields.Save(fd2)
+
+                Return True
+
+            End If
+        Finally
+            ' Unlocks on every path: the Return True, no entity, and an exception, which
+            ' still reaches the caller.
             ACTAPPL.ActFramework.Database.UnlockDatabase()
-
-            Return True
-
-        End If
+        End Try
 
     End Function
 

@@ -213,6 +213,13 @@ Public Class MailChimpPluginTests
     End Sub
 
     <Fact>
+    Public Sub CreatingTheListsTableWhereItExistsLeavesTheDatabaseUnlocked()
+        Host.EnsureTables()
+        Assert.ThrowsAny(Of Exception)(Sub() Host.CallModule("Fenmelix.MailChimpPlugin.CustomTables", "CreateListTable"))
+        Assert.True(Host.App.ActFramework.Database.CanILockImmediately)
+    End Sub
+
+    <Fact>
     Public Sub FieldMapsHistoryTypesAndPreferencesAreKept()
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Dim previous = CStr(Host.Member("DataPath"))
