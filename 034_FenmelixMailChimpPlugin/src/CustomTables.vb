@@ -606,7 +606,7 @@ Module CustomTables
 
             ACTAPPL.ActFramework.Database.UnlockDatabase()
 
-            Return True
+            Return result
 
         Else
 
