@@ -197,6 +197,16 @@ Public Class frmMain
 
         End Try
 
+        ' These Status strings must match the ones compared in RunWorkerCompleted exactly.
+        If TypeOf X Is MailChimpConnectII.Errors.MailChimpAPIException Then
+            Select Case CType(X, MailChimpConnectII.Errors.MailChimpAPIException).ErrorType
+                Case MailChimpConnectII.Errors.MailChimpAPIException.ErrorTypeEnum.UnknownError
+                    Status = "No Connection"
+                Case MailChimpConnectII.Errors.MailChimpAPIException.ErrorTypeEnum.NotAuthorized
+                    Status = "Invalid API"
+            End Select
+        End If
+
         e.Result = X
 
     End Sub

@@ -29,6 +29,24 @@ Public Class MailChimpPluginIITests
         Assert.Contains("MessageBoxForm|Unable to retrieve your MailChimp Lists." & vbCrLf & "104:Invalid MailChimp API Key: 0123456789abcdef0123456789abcdef-us5", opened)
         Assert.Equal("0", shown)
     End Sub
+
+    <Fact>
+    Public Sub MainWindowSaysARejectedKeyOrAMissingServerInItsStatus()
+        Dim status As String = Nothing
+        Host.Plugin("ApiKey") = "0123456789abcdef0123456789abcdef-us5"
+        Dim opened = Host.Main(Sub(f) status = CType(Find(f, "StatusStrip1"), StatusStrip).Items(0).Text)
+        Assert.Equal("API Key is invalid.", status)
+        Assert.Contains("MessageBoxForm|Your API Key was not recognized by MailChimp Servers. Please make sure your enter a valid API Key under Options>Preferences", opened)
+        Dim url = Microsoft.Win32.Registry.GetValue(MailChimpService.MailChimpServer.SettingsKey, "MailChimpServerURL", "")
+        Microsoft.Win32.Registry.SetValue(MailChimpService.MailChimpServer.SettingsKey, "MailChimpServerURL", "http://localhost:1")
+        Try
+            Host.Plugin("ApiKey") = MailChimpIIHost.Key
+            Host.Main(Sub(f) status = CType(Find(f, "StatusStrip1"), StatusStrip).Items(0).Text)
+        Finally
+            Microsoft.Win32.Registry.SetValue(MailChimpService.MailChimpServer.SettingsKey, "MailChimpServerURL", url)
+        End Try
+        Assert.Equal("Unable to connect to MailChimp Servers.", status)
+    End Sub
     ''' <summary>Looks the list's subscribers up through the lookup window: the radio and combo of the
     ''' group or segment ("" for all), replacing the lookup, reversed where asked.</summary>
     Private Sub LookupSubscribers(ByVal radio As String, ByVal box As String, ByVal item As String, Optional ByVal reverse As Boolean = False)
