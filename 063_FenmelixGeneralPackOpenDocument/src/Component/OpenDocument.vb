@@ -108,7 +108,7 @@ Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Ha
                             FileInfo = New FileInfo(sFileName)
                         Catch ex As Exception
 
-                            If ex.Message = "URI formats are not supported." OrElse ex.Message = "The given path's format is not supported." OrElse ex.Message = "Illegal characters in path." Then
+                            If TypeOf ex Is ArgumentException OrElse TypeOf ex Is NotSupportedException Then
                                 Try
                                     System.Diagnostics.Process.Start(sFileName)
                                     Exit Sub
