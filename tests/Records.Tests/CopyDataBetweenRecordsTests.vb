@@ -127,6 +127,45 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
+    Public Sub ALoadStillRunningWhenTheRecordChangesDoesNotMixItsItemsIntoTheNextOne()
+        Show(0)
+        Dim ui = Threading.Thread.CurrentThread.ManagedThreadId
+        Dim held As New Threading.ManualResetEventSlim(False), release As New Threading.ManualResetEventSlim(False)
+        ' The first load off this thread is held as it clears the list (the list repaints).
+        Dim hold As InvalidateEventHandler = Sub(s, e)
+                                                 If Threading.Thread.CurrentThread.ManagedThreadId <> ui AndAlso Not held.IsSet Then
+                                                     held.Set()
+                                                     release.Wait(10000)
+                                                 End If
+                                             End Sub
+        Dim worker = GetType(CopyDataBetweenRecords).GetField("_bw", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        AddHandler List.Invalidated, hold
+        Try
+            Fixture.App.ApplicationState.CurrentContact = Contact(2)
+            Dim stale = CType(worker.GetValue(List), ComponentModel.BackgroundWorker)
+            Assert.True(held.Wait(10000))
+            Fixture.App.ApplicationState.CurrentContact = Contact(0)
+            Dim current = CType(worker.GetValue(List), ComponentModel.BackgroundWorker)
+            ' Unmended, the new load runs to its end meanwhile; mended, it waits for the held one
+            ' (whichever way, the list ends the same once both are done).
+            Dim until = Now.AddSeconds(3)
+            While current.IsBusy AndAlso Now < until
+                Pump(50)
+            End While
+            release.Set()
+            until = Now.AddSeconds(20)
+            While (stale.IsBusy OrElse current.IsBusy) AndAlso Now < until
+                Pump(50)
+            End While
+            Assert.Equal({"Demo Corp|Software"}, Rows(List))
+        Finally
+            release.Set()
+            RemoveHandler List.Invalidated, hold
+            Pump(700)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RightClickClearsTheTargetFieldsAndUpdatesTheList()
         Show(0)
         Try

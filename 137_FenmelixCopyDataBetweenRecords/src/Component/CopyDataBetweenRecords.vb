@@ -118,6 +118,10 @@ Namespace Component
         ''' the Handles clauses move to each new instance.
         ''' </summary>
         Private WithEvents bw As New System.ComponentModel.BackgroundWorker
+        ''' <summary>
+        ''' Held by a worker while it loads, so two workers never clear and fill the list at once.
+        ''' </summary>
+        Private bwLock As New Object
 
         Private _DoNotAutomaticallyUpdateTargetFields As Boolean
         ''' <summary>
@@ -607,7 +611,8 @@ Namespace Component
                     If _FieldForSelectedItemID IsNot Nothing Then
                         ' A running worker is not cancelled. Reassigning the WithEvents field
                         ' detaches its handlers, so only the new worker's completion is handled,
-                        ' although the old LoadRecords keeps running.
+                        ' although the old LoadRecords keeps running. The new worker loads once
+                        ' the old one's load has ended.
                         If bw.IsBusy = True Then bw = Nothing
                         bw = New System.ComponentModel.BackgroundWorker
                         bw.WorkerSupportsCancellation = True
@@ -1411,7 +1416,10 @@ Namespace Component
         Private WithEvents tmr As New Timer
 
         Private Sub bw_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bw.DoWork
-            LoadRecords()
+            ' A worker that a later record change has replaced while it waited loads nothing.
+            SyncLock bwLock
+                If sender Is bw Then LoadRecords()
+            End SyncLock
 
         End Sub
 
