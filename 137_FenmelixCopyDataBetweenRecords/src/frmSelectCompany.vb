@@ -48,9 +48,10 @@ Public Class frmSelectCompany
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
-        ' Set only after the user changes the choice, which has already cleared Pairs. Mapping is
-        ' reopened while this dialog is still shown.
+        ' Set only after the user changes the choice. Pairs is then cleared, on OK only, and mapping
+        ' is reopened while this dialog is still shown.
         If bContinueToMapping Then
+            _cbo.Pairs = ""
             Me._cd.FieldMapping(Nothing, Nothing)
         End If
     End Sub
@@ -60,12 +61,11 @@ Public Class frmSelectCompany
     End Sub
 
     ''' <summary>
-    ''' Runs for both buttons, so one switch fires twice. Pairs is cleared at once and stays cleared
-    ''' even if the user then cancels.
+    ''' Runs for both buttons, so one switch fires twice. Pairs is kept until OK, so Cancel leaves
+    ''' it as it was.
     ''' </summary>
     Private Sub rbContacts_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbContacts.CheckedChanged, rbOpps.CheckedChanged
         If Not bLoading Then
-            _cbo.Pairs = ""
             bContinueToMapping = True
         End If
 

@@ -28,7 +28,7 @@ Public Class frmSelectContact
 
     Private Sub frmSelectContact_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Set so that restoring the saved selection below does not fire the CheckedChanged
-        ' handler's reset of the field pairs.
+        ' handler's flag, on which OK resets the field pairs.
         bLoading = True
         Select Case _cbo.SourceDetailedRecordType
             Case Component.CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Contacts_FromAssociated
@@ -106,6 +106,7 @@ Public Class frmSelectContact
         End If
         ' ReturnedID is only assigned for the company and group choices. For other sources it
         ' keeps its previous value.
+        If bContinueToMapping Then _cbo.Pairs = ""
         Me.DialogResult = DialogResult.OK
     End Sub
 
@@ -172,12 +173,11 @@ Public Class frmSelectContact
     End Sub
 
     ''' <summary>
-    ''' Runs for all source buttons. Outside of loading, a change clears the stored
-    ''' field pairs and flags that mapping must be redone.
+    ''' Runs for all source buttons. Outside of loading, a change flags that mapping must be
+    ''' redone; OK then clears the stored field pairs.
     ''' </summary>
     Private Sub rbAssociated_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbAssociatedContacts.CheckedChanged, rbContactsFromCompany.CheckedChanged, rbContactsFromGroup.CheckedChanged, rbOpps.CheckedChanged, rbCompany.CheckedChanged, rbGroups.CheckedChanged
         If Not bLoading Then
-            _cbo.Pairs = ""
             bContinueToMapping = True
         End If
     End Sub

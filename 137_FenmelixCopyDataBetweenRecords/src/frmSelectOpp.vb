@@ -52,6 +52,7 @@ Public Class frmSelectOpp
             ReturnedSourceType = Component.CopyDataBetweenRecords.TypeOfRecord.Group
             ReturnedDetailedSourceType = Component.CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Groups_OfOpp
         End If
+        If bContinueToMapping Then _cbo.Pairs = ""
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
@@ -61,12 +62,11 @@ Public Class frmSelectOpp
     End Sub
 
     ''' <summary>
-    ''' Runs for all three buttons, so one switch fires twice. Pairs is cleared at once and stays
-    ''' cleared even if the user then cancels.
+    ''' Runs for all three buttons, so one switch fires twice. Pairs is kept until OK, which clears
+    ''' it, so Cancel leaves it as it was.
     ''' </summary>
     Private Sub rbContacts_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbContacts.CheckedChanged, rbCompanies.CheckedChanged, rbGroups.CheckedChanged
         If Not bLoading Then
-            _cbo.Pairs = ""
             bContinueToMapping = True
         End If
 

@@ -368,6 +368,30 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
+    Public Sub CancellingTheSourceTypeAfterPickingAnotherKeepsTheMapping()
+        Dim designer As LayoutDesigner = Nothing
+        Answer(Sub() designer = New LayoutDesigner(GetType(CopyDataBetweenRecords), Fixture.App.DetailViews("Group")),
+               Sub(f)
+                   Dim l = Find(Of ListBox)(f, "ListBox1")
+                   l.SelectedItem = l.Items.Cast(Of Object)().First(Function(x) x.ToString() = "Category")
+                   Find(Of Button)(f, "btnOK").PerformClick()
+               End Sub)
+        Dim c = CType(designer.Control, CopyDataBetweenRecords)
+        Try
+            c.Pairs = "TBL_CONTACT.JOBTITLE=TBL_GROUP.CATEGORY"
+            Dim seen = Answer(Sub() designer.RunVerb("Select Source Type..."),
+                              Sub(f)
+                                  Find(Of RadioButton)(f, If(Find(Of RadioButton)(f, "rbOpps").Checked, "rbContacts", "rbOpps")).Checked = True
+                                  Find(Of Button)(f, "btnCancel").PerformClick()
+                              End Sub)
+            Assert.Equal({"frmSelectGroup"}, seen.Select(Function(s) s.Split("|"c)(0)).ToArray())
+            Assert.Equal("TBL_CONTACT.JOBTITLE=TBL_GROUP.CATEGORY", c.Pairs)
+        Finally
+            designer.Surface.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EscapeInTheMappingPutsBackTheTargetThePickReplaced()
         ' The layout's list maps the company's Company to the contact's Company; Industry is unmapped.
         Using f As New Fenmelix.CopyDataBetweenRecords.frmFieldMapping(List)
