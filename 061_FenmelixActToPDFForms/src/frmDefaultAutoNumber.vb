@@ -47,11 +47,11 @@ Public Class frmDefaultAutoNumber
 
     Private Sub btnOK_Click(ByVal sender As System.Object,
                             ByVal e As System.EventArgs) Handles btnOK.Click
-        ' Index 0 (blank) and -1 (no selection) both leave the saved default and the settings file
-        ' unchanged.
-        If cboAutoNumbers.SelectedIndex > 0 Then
+        ' Index 0 (blank) clears the saved default; -1 (no selection) leaves it and the settings
+        ' file unchanged.
+        If cboAutoNumbers.SelectedIndex >= 0 Then
             Dim selectedAutonumber As Autonumber = TryCast(cboAutoNumbers.SelectedItem, Autonumber)
-            _currentExpoPDF.Settings.SavedSettings.DefaultAutoNumber = selectedAutonumber.Name
+            _currentExpoPDF.Settings.SavedSettings.DefaultAutoNumber = If(selectedAutonumber Is Nothing, String.Empty, selectedAutonumber.Name)
             _currentExpoPDF.Settings.SaveToFile()
         End If
         Me.DialogResult = Windows.Forms.DialogResult.OK

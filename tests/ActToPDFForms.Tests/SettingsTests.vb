@@ -119,6 +119,17 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheBlankEntryClearsTheDefaultAutoNumber()
+        Dim template = PdfHost.Form("Unnumbered")
+        PdfHost.Autonumbers("[Quotes]" & vbLf & "Syntax=Q-[#]" & vbLf)
+        Dim pdf As New ExpoPDF(template)
+        pdf.Settings.SavedSettings.DefaultAutoNumber = "Quotes"
+        pdf.Settings.SaveToFile()
+        Menu(template, "mnuAutoNumber", New Dictionary(Of String, Action(Of Form)) From {{"frmDefaultAutoNumber", Ok(Sub(f) Find(Of ComboBox)(f, "cboAutoNumbers").SelectedIndex = 0)}})
+        Assert.Equal("", New ExpoPDF(template).Settings.SavedSettings.DefaultAutoNumber)
+    End Sub
+
+    <Fact>
     Public Sub TheAutoNumbersWindowListsTheSchemesAndDeletesOneAfterAsking()
         PdfHost.Autonumbers("[Invoices]" & vbLf & "Syntax=INV-[#]" & vbLf & "[Quotes]" & vbLf & "Syntax=Q-[#]" & vbLf)
         Using list = Window("frmAutoNumbersList")
