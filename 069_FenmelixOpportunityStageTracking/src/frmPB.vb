@@ -65,6 +65,8 @@ Public Class frmPB
         Me.Cursor = Cursors.Default
         txtActions.Cursor = Cursors.Default
         txtLog.Cursor = Cursors.Default
+        ' An action that throws instead of returning False ends the worker with an error: the run failed.
+        If e.Error IsNot Nothing Then AlertSent(String.Format("Process interrupted: {0}", e.Error.Message)) : failed = True
 
         If failed Then
             ' Fills the bar, because a failed run stops before reaching the maximum.

@@ -147,6 +147,22 @@ Public Class TableManagerTests
     End Sub
 
     <Fact>
+    Public Sub ARunThatEndsWithAnErrorIsReportedAsFailedAndWritesNoCompletionFlag()
+        Const Tracking = "Software\Fenmelix\Opportunity Stage Tracking Table Manager"
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Tracking).DeleteValue("UpdateCompleted", False)
+        File.WriteAllText(Installed, "")
+        Using f As New frmMain, pb As New frmPB
+            f.Show()
+            pb.Show()
+            Dim completed = GetType(frmPB).GetMethod("BackgroundWorker1_RunWorkerCompleted", Flags)
+            Dim worker As New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, New InvalidOperationException("The database is locked."), False)
+            Assert.Equal({"Unable to complete the process!"}, Answering(Sub() completed.Invoke(pb, {Nothing, worker})))
+            Assert.Contains("Process interrupted: The database is locked.", pb.Controls("txtLog").Text)
+        End Using
+        Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Tracking).GetValue("UpdateCompleted"))
+    End Sub
+
+    <Fact>
     Public Sub IniFileKeepsKeysAndSections()
         Dim ini As New IniFile(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".ini"))
         Assert.True(ini.SetKeyValue(IniFile.SectionEnum.MailChimp, IniFile.KeyEnum.APIKey, "abc-us1"))
