@@ -428,4 +428,19 @@ Public Class QuoteInvoiceMakerTests
                                          End Function)
         Assert.StartsWith("Cannot find the '", texts.Single())
     End Sub
+
+    <Fact>
+    Public Sub On043sOpportunityLayoutTheTemplateVerbOffersTheContactCompanyAndGroupTemplates()
+        Fixture.App.ShowDetailView("Opportunity")
+        Dim button = Fixture.LayoutControl("Fenmelix.ExcelQuoteInvoiceMaker.Button.Component.ExcelQuoteInvoiceMakerButton")
+        Dim d As New ActHost.LayoutDesigner(button.GetType(), Fixture.App.DetailViews("Opportunity"))
+        Try
+            Dim filter As String = Nothing
+            Assert.Equal({"DialogForm"}, Answering(Sub() d.RunVerb("Select Template..."), New Dictionary(Of String, Action(Of Form)) From {
+                {"DialogForm", Sub(f) filter = CType(f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), FileDialog).Filter}}))
+            Assert.EndsWith("|*.XCT;*.XYT;*.XGT", filter)
+        Finally
+            d.Surface.Dispose()
+        End Try
+    End Sub
 End Class

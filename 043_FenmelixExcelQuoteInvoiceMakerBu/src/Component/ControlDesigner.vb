@@ -65,8 +65,11 @@ Public Class ControlDesigner
 
         ' Set nature of files
         Select Case Table
-            Case ACTExpo.ACTFunctions.TableType.Companies, ACTExpo.ACTFunctions.TableType.Groups, ACTExpo.ACTFunctions.TableType.Opportunities
+            Case ACTExpo.ACTFunctions.TableType.Companies, ACTExpo.ACTFunctions.TableType.Groups
                 ofd.Filter = "Excel " & Table.ToString & " Templates for ACT! (*" & ExcelQuoteInvoiceMakerButton.EXTENSIONS(Table) & ")|*" & ExcelQuoteInvoiceMakerButton.EXTENSIONS(Table)
+            Case ACTExpo.ACTFunctions.TableType.Opportunities
+                ' An opportunity merges with a template of its contact, company or group.
+                ofd.Filter = "Excel Opportunity Templates for ACT!|*.XCT;*.XYT;*.XGT"
             Case ACTExpo.ACTFunctions.TableType.Contacts
                 ofd.Filter = "Excel Contact Templates for ACT!|*.XCT;*.XYT;*.XGT"
         End Select
