@@ -23,11 +23,11 @@ Friend Module modGroupTreatList
         If Not (lists Is Nothing) Then
             For i = 0 To lists.GetUpperBound(0)
                 gFieldDescriptor = ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptor(lists(i).TargetField)
-                ctrlTarget = GetGroupControl(gv, gFieldDescriptor)
+                ctrlTarget = If(gFieldDescriptor Is Nothing, Nothing, GetGroupControl(gv, gFieldDescriptor))
                 If Not ctrlTarget Is Nothing Then
                     ShowGroupDDButton(ctrlTarget, gFieldDescriptor.Name, lists(i).IsActivated)
                 Else
-                    ErrorLog.Write("Unable to get ctrlTarget for " & gFieldDescriptor.Name)
+                    ErrorLog.Write("Unable to get ctrlTarget for " & lists(i).TargetField)
                 End If
             Next
         End If

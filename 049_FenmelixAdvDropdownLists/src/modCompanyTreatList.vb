@@ -42,11 +42,11 @@ Module modCompanyTreatList
             If Not lists Is Nothing Then
                 For i = 0 To lists.GetUpperBound(0)
                     Dim f As Act.Framework.Companies.CompanyFieldDescriptor = Plugin.ACTAPPL.ActFramework.Companies.GetCompanyFieldDescriptor(lists(i).TargetField)
-                    Dim ctrlTarget As Object = GetCompanyControl(Plugin.cyv, f)
+                    Dim ctrlTarget As Object = If(f Is Nothing, Nothing, GetCompanyControl(Plugin.cyv, f))
                     If Not ctrlTarget Is Nothing Then
                         ShowCompanyDDButton(ctrlTarget, f.Name, lists(i).IsActivated)
                     Else
-                        Plugin.ErrorLog.Write("Unable to get ctrlTarget for " & f.Name)
+                        Plugin.ErrorLog.Write("Unable to get ctrlTarget for " & lists(i).TargetField)
                     End If
                 Next i
             End If

@@ -43,11 +43,11 @@ Module modContactTreatList
             If Not lists Is Nothing Then
                 For i = 0 To lists.GetUpperBound(0)
                     Dim f As Act.Framework.Contacts.ContactFieldDescriptor = Plugin.ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor(lists(i).TargetField)
-                    Dim ctrlTarget As Object = GetContactControl(Plugin.cv, f)
+                    Dim ctrlTarget As Object = If(f Is Nothing, Nothing, GetContactControl(Plugin.cv, f))
                     If Not ctrlTarget Is Nothing Then
                         ShowContactDDButton(ctrlTarget, f.Name)
                     Else
-                        Plugin.ErrorLog.Write("Unable to get ctrlTarget for " & f.Name)
+                        Plugin.ErrorLog.Write("Unable to get ctrlTarget for " & lists(i).TargetField)
                     End If
                 Next i
             End If

@@ -78,6 +78,20 @@ Public Class DropdownListsTests
     End Sub
 
     <Fact>
+    Public Sub AListWhoseTargetFieldIsGoneLeavesTheNextListItsButton()
+        WriteLists("ActDemo", "Contact", Nothing, New clsStaticList("All", "CEO"))
+        Using w As New IO.StreamWriter(IO.Path.Combine(DataFolder, "ActDemo.Contact.xml"))
+            Call New XmlSerializer(GetType(clsListManager)).Serialize(w, New clsListManager With {.GetLists = {
+                New clsList With {.TargetField = "TBL_CONTACT.GONE", .ReferenceField = "TBL_CONTACT.ID_STATUS", .DefaultList = "All", .IsActivated = True},
+                New clsList With {.TargetField = "TBL_CONTACT.JOBTITLE", .ReferenceField = "TBL_CONTACT.ID_STATUS", .DefaultList = "All", .IsActivated = True}}})
+        End Using
+        Using f As New HostFixture()
+            f.App.Show()
+            Assert.NotNull(Box(f.App, "Contact", "JOBTITLE").Controls(0).Controls("ExpoADL"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CompanyAndGroupFieldsWithAListGetTheirButton()
         WriteLists("ActDemo", "Company", New clsList With {.TargetField = "TBL_COMPANY.INDUSTRY", .ReferenceField = "TBL_COMPANY.NAME", .DefaultList = "Industries", .IsActivated = True},
                    New clsStaticList("Industries", "Retail;Farming"))
