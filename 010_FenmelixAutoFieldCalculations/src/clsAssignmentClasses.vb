@@ -312,8 +312,8 @@ Friend Class AssignmentManager
             ' loses its assignment in both scopes.
             If a.FileName = CalcFile.File.Name Then
                 _assignmentsForThisDB.List.Remove(a)
-                _assignmentsForThisDB.ChangeAssignments.Remove(a.FieldName)
-                _assignmentsForThisDB.ExitAssignments.Remove(a.FieldName)
+                If _assignmentsForThisDB.ChangeAssignments(a.FieldName) Is a Then _assignmentsForThisDB.ChangeAssignments.Remove(a.FieldName)
+                If _assignmentsForThisDB.ExitAssignments(a.FieldName) Is a Then _assignmentsForThisDB.ExitAssignments.Remove(a.FieldName)
             End If
         Next
 
@@ -321,8 +321,8 @@ Friend Class AssignmentManager
             Dim a As clsAssignment = _assignmentsForAllDBs.List(iCounter)
             If a.FileName = CalcFile.File.Name Then
                 _assignmentsForAllDBs.List.Remove(a)
-                _assignmentsForAllDBs.ChangeAssignments.Remove(a.FieldName)
-                _assignmentsForAllDBs.ExitAssignments.Remove(a.FieldName)
+                If _assignmentsForAllDBs.ChangeAssignments(a.FieldName) Is a Then _assignmentsForAllDBs.ChangeAssignments.Remove(a.FieldName)
+                If _assignmentsForAllDBs.ExitAssignments(a.FieldName) Is a Then _assignmentsForAllDBs.ExitAssignments.Remove(a.FieldName)
             End If
         Next
     End Sub

@@ -91,9 +91,10 @@ Public Class CalculationsHost
         End Get
     End Property
 
-    ''' <summary>Assigns a calculation file to a contact field's change (0) or exit (1), for this database.</summary>
-    Public Shared Sub Assign(ByVal field As String, ByVal file As String, Optional ByVal type As Integer = 0)
-        Unassign(field)
+    ''' <summary>Assigns a calculation file to a contact field's change (0) or exit (1), for this database
+    ''' (beside the field's other assignment when kept).</summary>
+    Public Shared Sub Assign(ByVal field As String, ByVal file As String, Optional ByVal type As Integer = 0, Optional ByVal keep As Boolean = False)
+        If Not keep Then Unassign(field)
         Dim t = Part.GetType("Fenmelix.AutoFieldCalculations.clsAssignment")
         Dim a = Activator.CreateInstance(t, True)
         t.GetProperty("Type").SetValue(a, [Enum].ToObject(t.GetProperty("Type").PropertyType, type))

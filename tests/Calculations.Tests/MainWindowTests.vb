@@ -140,6 +140,20 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub DeletingTheCalculationOfAFieldsExitKeepsTheOneOfItsChange()
+        H.Assign("JOBTITLE", H.WriteCalc("Doc", "CUST_DOCUMENT", "Lcase([TBL_CONTACT.JOBTITLE])"))
+        H.Assign("JOBTITLE", H.WriteCalc("Gone", "CUST_DOCUMENT", """left"""), type:=1, keep:=True)
+        MainWindow(Sub(m)
+                       Pick(ModalWindows.Find(Of ComboBox)(m, "cboTriggers"), "Gone")
+                       Menu(m, "mnuDelete")
+                   End Sub, New Answers From {
+            {"frmDelete", Sub(d) ModalWindows.Find(Of Button)(d, "btnDelete").PerformClick()},
+            {"MessageBoxForm", Sub(b) Answer(b, "Yes")}})
+        H.Run(Sub() F.Type("JOBTITLE", "Chief Buyer"))
+        Assert.Equal("chief buyer", F.Value("CUST_DOCUMENT"))
+    End Sub
+
+    <Fact>
     Public Sub ARunOnTheCurrentLookupWritesEachOfItsRecords()
         Dim all = F.App.ActFramework.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact)().ToList()
         Dim current = F.App.ApplicationState.CurrentContact
