@@ -46,8 +46,7 @@ Friend Class clsCalcSyntax
         For Each amatch As Match In objMatches
             FieldName = amatch.Value.Replace("[", "").Replace("]", "")
             FriendlyName = ""
-            ' Any exception here leaves FriendlyName empty, so the field is written back as
-            ' "[]" rather than "[Unknown_Field]".
+            ' Any exception here keeps the field as it was written.
             Try
                 ' Contact fields are tried first, then company, then group; the first match
                 ' wins.
@@ -70,6 +69,7 @@ Friend Class clsCalcSyntax
 
 NextField:
             Catch ex As Exception
+                FriendlyName = FieldName
             End Try
             ' String.Replace rewrites every occurrence, e.g. "[X]+[X]" becomes "[Name]+[Name]"
             ' on the first match.

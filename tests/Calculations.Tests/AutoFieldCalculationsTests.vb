@@ -208,6 +208,19 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub AFieldThatCantBeLookedUpKeepsItsNameInTheFormulaShown()
+        Dim app = AFC.Plugin.ACTAPPL
+        Dim syntax As Object
+        AFC.Plugin.ACTAPPL = Nothing
+        Try
+            syntax = H.Syntax("Lcase([TBL_CONTACT.JOBTITLE])")
+        Finally
+            AFC.Plugin.ACTAPPL = app
+        End Try
+        Assert.Equal("Lcase([TBL_CONTACT.JOBTITLE])", syntax.GetType().GetProperty("SyntaxWithFieldFriendlyNames").GetValue(syntax))
+    End Sub
+
+    <Fact>
     Public Sub OperatorsFollowVisualBasicsOrderAndTextThatReadsAsANumberIsANumber()
         Assert.Equal("14", H.Eval("2 + 3 * 4"))
         Assert.Equal("20", H.Eval("(2 + 3) * 4"))

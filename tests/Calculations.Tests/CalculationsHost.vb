@@ -68,6 +68,11 @@ Public Class CalculationsHost
         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>A formula as 010's clsCalcSyntax holds it, made from the arguments of one of its constructors.</summary>
+    Public Shared Function Syntax(ByVal ParamArray args As Object()) As Object
+        Return Activator.CreateInstance(Part.GetType("Fenmelix.AutoFieldCalculations.clsCalcSyntax", True), args)
+    End Function
+
     ''' <summary>Calls a shared member of one of 010's types by name.</summary>
     Public Shared Function Invoke(ByVal typeName As String, ByVal member As String, ByVal ParamArray args As Object()) As Object
         Dim t = Part.GetType("Fenmelix.AutoFieldCalculations." & typeName, True)
