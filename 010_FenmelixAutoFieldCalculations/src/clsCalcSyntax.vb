@@ -104,8 +104,8 @@ NextField:
             Case ACTExpo.ACTFunctions.TableType.Contact
                 Try
 
-                    ' The full scan in the Catch block runs only when this lookup throws; a
-                    ' Nothing result skips it and ends as "Unknown_Field".
+                    ' The full scan after this block runs when this lookup throws or finds
+                    ' nothing.
                     Dim oContactDescriptor As Act.Framework.Contacts.ContactFieldDescriptor = _
                          Plugin.ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptor("Contact." & FieldName, False)
 
@@ -114,17 +114,17 @@ NextField:
                         Exit Function
                     End If
                 Catch ex As Exception
-                    Dim oContactDescriptors() As Act.Framework.Contacts.ContactFieldDescriptor = Plugin.ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptors()
-                    For x As Integer = 0 To oContactDescriptors.GetUpperBound(0)
-                        ' Exact, case-sensitive comparison after the sequence in oldDelimnew
-                        ' is replaced with "-" in the display name.
-                        If oContactDescriptors(x).DisplayName.Replace(oldDelimnew, "-") = FieldName Then
-
-                            GetFieldInternalName = oContactDescriptors(x).Name
-                            Exit Function
-                        End If
-                    Next
                 End Try
+                Dim oContactDescriptors() As Act.Framework.Contacts.ContactFieldDescriptor = Plugin.ACTAPPL.ActFramework.Contacts.GetContactFieldDescriptors()
+                For x As Integer = 0 To oContactDescriptors.GetUpperBound(0)
+                    ' Exact, case-sensitive comparison after the sequence in oldDelimnew
+                    ' is replaced with "-" in the display name.
+                    If oContactDescriptors(x).DisplayName.Replace(oldDelimnew, "-") = FieldName Then
+
+                        GetFieldInternalName = oContactDescriptors(x).Name
+                        Exit Function
+                    End If
+                Next
 
 
             Case ACTExpo.ACTFunctions.TableType.Company
@@ -137,14 +137,14 @@ NextField:
                         Exit Function
                     End If
                 Catch ex As Exception
-                    Dim oCompanyDescriptors() As Act.Framework.Companies.CompanyFieldDescriptor = Plugin.ACTAPPL.ActFramework.Companies.GetCompanyFieldDescriptors()
-                    For x As Integer = 0 To oCompanyDescriptors.GetUpperBound(0)
-                        If oCompanyDescriptors(x).DisplayName.Replace(oldDelimnew, "-") = FieldName Then
-                            GetFieldInternalName = oCompanyDescriptors(x).Name
-                            Exit Function
-                        End If
-                    Next
                 End Try
+                Dim oCompanyDescriptors() As Act.Framework.Companies.CompanyFieldDescriptor = Plugin.ACTAPPL.ActFramework.Companies.GetCompanyFieldDescriptors()
+                For x As Integer = 0 To oCompanyDescriptors.GetUpperBound(0)
+                    If oCompanyDescriptors(x).DisplayName.Replace(oldDelimnew, "-") = FieldName Then
+                        GetFieldInternalName = oCompanyDescriptors(x).Name
+                        Exit Function
+                    End If
+                Next
             Case ACTExpo.ACTFunctions.TableType.Group
                 Try
                     Dim oGroupDescriptor As Act.Framework.Groups.GroupFieldDescriptor = _
@@ -155,14 +155,14 @@ NextField:
                         Exit Function
                     End If
                 Catch ex As Exception
-                    Dim oGroupDescriptors() As Act.Framework.Groups.GroupFieldDescriptor = Plugin.ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptors()
-                    For x As Integer = 0 To oGroupDescriptors.GetUpperBound(0)
-                        If oGroupDescriptors(x).DisplayName.Replace(oldDelimnew, "-") = FieldName Then
-                            GetFieldInternalName = oGroupDescriptors(x).Name
-                            Exit Function
-                        End If
-                    Next
                 End Try
+                Dim oGroupDescriptors() As Act.Framework.Groups.GroupFieldDescriptor = Plugin.ACTAPPL.ActFramework.Groups.GetGroupFieldDescriptors()
+                For x As Integer = 0 To oGroupDescriptors.GetUpperBound(0)
+                    If oGroupDescriptors(x).DisplayName.Replace(oldDelimnew, "-") = FieldName Then
+                        GetFieldInternalName = oGroupDescriptors(x).Name
+                        Exit Function
+                    End If
+                Next
         End Select
         ' Only the selected table is searched, unlike ConvertToFriendly, which tries all
         ' three.

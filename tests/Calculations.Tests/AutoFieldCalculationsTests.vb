@@ -221,6 +221,14 @@ Public Class AutoFieldCalculationsTests
     End Sub
 
     <Fact>
+    Public Sub AFieldWhoseDisplayNameHoldsAReplacedDashIsFoundByThatName()
+        Dim dash = Chr(226) & Chr(128) & Chr(147)
+        F.App.ActFramework.Fields.Save(New Act.Framework.Database.FieldDescriptor("Sales " & dash & " Region", "CUST_SALES_REGION", New Act.Framework.Database.Table("TBL_CONTACT"), Act.Framework.Database.FieldDataType.Character))
+        Dim syntax = H.Syntax("Ucase([Sales - Region])", Fenmelix.ACTExpo.ACTFunctions.TableType.Contact)
+        Assert.Equal("Ucase([TBL_CONTACT.CUST_SALES_REGION])", syntax.GetType().GetProperty("SyntaxWithFieldIDs").GetValue(syntax))
+    End Sub
+
+    <Fact>
     Public Sub OperatorsFollowVisualBasicsOrderAndTextThatReadsAsANumberIsANumber()
         Assert.Equal("14", H.Eval("2 + 3 * 4"))
         Assert.Equal("20", H.Eval("(2 + 3) * 4"))
