@@ -8,8 +8,8 @@ Module modTreatScheme
     ''' <summary>
     ''' Pairs target field i with associated value i, both split on Plugin.SEPARATOR. The
     ''' reference field is written only when ValueToWriteToReferenceField is not Nothing. With
-    ''' no associated values, no target field is written and the save and refresh options are
-    ''' skipped.
+    ''' no associated values or no target fields, no target field is written and the save and
+    ''' refresh options are skipped. A target field without an associated value is left as it is.
     ''' </summary>
     Public Sub TreatScheme(ByVal Scheme As clsScheme, ByVal ds As clsDataSet, ByVal ValueToWriteToReferenceField As String)
         Dim i As Integer
@@ -46,7 +46,7 @@ Module modTreatScheme
         End If
 
         ' --- Updating other target fields
-        If Not AssociatedValues Is Nothing Then
+        If Not AssociatedValues Is Nothing AndAlso Not TargetFieldNames Is Nothing Then
             ' The save and refresh options run before any target write, so the writes apply to
             ' the saved or refreshed record.
             If Scheme.SaveRecordBeforeUpdate Then ACTFunctions.SaveCurrentRecord(Plugin.ACTAPPL)
@@ -57,8 +57,6 @@ Module modTreatScheme
                 End Try
             End If
 
-            ' TargetFieldNames must not be Nothing here, and there must be at least as many
-            ' associated values as target names.
             For i = 0 To TargetFieldNames.GetUpperBound(0)
                 fldDesc = Nothing
                 Try
@@ -100,7 +98,7 @@ Module modTreatScheme
                         Catch ex As Exception
                             Plugin.Log.Write("Error retrieving picture for value: " & ds.ReferenceValue)
                         End Try
-                    Else
+                    ElseIf i <= AssociatedValues.GetUpperBound(0) Then
                         ' ------------------------------------------------------------------------
                         ' ------------------------------------------------------------------------
                         ' - PICTURE FIELD MANAGEMENT END
