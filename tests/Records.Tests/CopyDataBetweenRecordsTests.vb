@@ -196,11 +196,13 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
-    Public Sub TheContactsGroupsSortByAClickedColumn()
+    Public Sub TheContactsGroupsTakeTheLayoutsColumnWidthsAndSortByAClickedColumn()
+        ' The layout sets the widths as it loads, before the first load makes the columns.
         Dim groups As New CopyDataBetweenRecords With {.SourceRecordType = CopyDataBetweenRecords.TypeOfRecord.Group,
             .SourceDetailedRecordType = CopyDataBetweenRecords.TypeOfDetailedSourceRecord.Groups,
             .TargetRecordType = CopyDataBetweenRecords.TypeOfRecord.Contact, .SecondColumnFieldName = "TBL_GROUP.DESCRIPTION",
-            .DoNotAutomaticallyUpdateTargetFields = True, .Size = New Size(300, 120)}
+            .DoNotAutomaticallyUpdateTargetFields = True, .Size = New Size(300, 120),
+            .AutoResizeColumns = False, .WidthOfFirstColumn = 120, .WidthOfSecondColumn = 90}
         groups.FieldDescriptor = Fixture.App.ActFramework.Contacts.GetContactFieldDescriptor("TBL_CONTACT.CUST_RECORD_ID", True)
         Dim view = Fixture.App.DetailViews("Contact")
         view.PlaceLayoutControl(groups)
@@ -208,6 +210,7 @@ Public Class CopyDataBetweenRecordsTests
             Show(0)
             Assert.Equal({"Customers", "Key Accounts", "Newsletter"}, groups.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
             Assert.Equal("Monthly newsletter", groups.Items(2).SubItems(1).Text)
+            Assert.Equal({120, 90}, groups.Columns.Cast(Of ColumnHeader)().Select(Function(h) h.Width).ToArray())
             For Each expected In New String()() {New String() {"Customers", "Key Accounts", "Newsletter"}, New String() {"Newsletter", "Key Accounts", "Customers"}}
                 Raise(groups, "OnColumnClick", New ColumnClickEventArgs(0))
                 Assert.Equal(expected, groups.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())

@@ -262,10 +262,10 @@ Namespace Component
                 Return _FirstColumnWidth
             End Get
             Set(ByVal value As Integer)
-                ' A width set before the columns exist is dropped, and RecordChanged then creates
-                ' the column with the old stored width.
+                ' A width set before the columns exist is kept, and RecordChanged then creates
+                ' the column with it.
+                _FirstColumnWidth = value
                 If Me.Columns.Count > 0 Then
-                    _FirstColumnWidth = value
                     Me.Columns(0).Width = value
                 End If
 
@@ -279,10 +279,10 @@ Namespace Component
                 Return _SecondColumnWidth
             End Get
             Set(ByVal value As Integer)
-                ' Same rule as WidthOfFirstColumn: the value is kept only once the second column
-                ' exists.
+                ' Same rule as WidthOfFirstColumn: the value is kept, and applied once the second
+                ' column exists.
+                _SecondColumnWidth = value
                 If Me.Columns.Count > 1 Then
-                    _SecondColumnWidth = value
                     Me.Columns(1).Width = value
                 End If
 
