@@ -97,7 +97,7 @@ Public Class CopyDataBetweenRecordsTests
     End Sub
 
     <Fact>
-    Public Sub TheAutomaticCopyWritesTheRecordOnTheWindowsThread()
+    Public Sub TheListIsFilledAndTheAutomaticCopyWritesTheRecordOnTheWindowsThread()
         Show(1)
         SetValue(0, "TBL_CONTACT.COMPANYNAME", "Old name")
         ' The stand-in's table behind the contacts, whose changes the layout's controls show.
@@ -108,7 +108,14 @@ Public Class CopyDataBetweenRecordsTests
                                                              If e.Column.ColumnName = "COMPANYNAME" Then writers.Add(Threading.Thread.CurrentThread.ManagedThreadId)
                                                          End SyncLock
                                                      End Sub
+        ' The list repaints as its items are cleared, added and selected.
+        Dim drawn As InvalidateEventHandler = Sub(s, e)
+                                                  SyncLock writers
+                                                      writers.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+                                                  End SyncLock
+                                              End Sub
         AddHandler table.ColumnChanged, written
+        AddHandler List.Invalidated, drawn
         Try
             Fixture.App.ApplicationState.CurrentContact = Contact(0)
             Dim until = Now.AddSeconds(10)
@@ -121,6 +128,7 @@ Public Class CopyDataBetweenRecordsTests
             End SyncLock
         Finally
             RemoveHandler table.ColumnChanged, written
+            RemoveHandler List.Invalidated, drawn
             Pump(700)
             SetValue(0, "TBL_CONTACT.COMPANYNAME", "Demo Corp")
         End Try
@@ -129,37 +137,33 @@ Public Class CopyDataBetweenRecordsTests
     <Fact>
     Public Sub ALoadStillRunningWhenTheRecordChangesDoesNotMixItsItemsIntoTheNextOne()
         Show(0)
-        Dim ui = Threading.Thread.CurrentThread.ManagedThreadId
-        Dim held As New Threading.ManualResetEventSlim(False), release As New Threading.ManualResetEventSlim(False)
-        ' The first load off this thread is held as it clears the list (the list repaints).
-        Dim hold As InvalidateEventHandler = Sub(s, e)
-                                                 If Threading.Thread.CurrentThread.ManagedThreadId <> ui AndAlso Not held.IsSet Then
-                                                     held.Set()
-                                                     release.Wait(10000)
-                                                 End If
-                                             End Sub
         Dim worker = GetType(CopyDataBetweenRecords).GetField("_bw", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim current As ComponentModel.BackgroundWorker = Nothing, changed = False
+        ' The first load is held as it has cleared the list (the list repaints): the record changes
+        ' there, and the next load is given its time before the held one goes on.
+        Dim hold As InvalidateEventHandler = Sub(s, e)
+                                                 If changed OrElse List.Items.Count > 0 Then Return
+                                                 changed = True
+                                                 Fixture.App.ApplicationState.CurrentContact = Contact(0)
+                                                 current = CType(worker.GetValue(List), ComponentModel.BackgroundWorker)
+                                                 ' Unmended, the new load runs to its end meanwhile; mended, it waits for the held one
+                                                 ' (whichever way, the list ends the same once both are done).
+                                                 Dim wait = Now.AddSeconds(3)
+                                                 While current.IsBusy AndAlso Now < wait
+                                                     Pump(50)
+                                                 End While
+                                             End Sub
+        Fixture.App.ApplicationState.CurrentContact = Contact(2)
+        Dim stale = CType(worker.GetValue(List), ComponentModel.BackgroundWorker)
         AddHandler List.Invalidated, hold
         Try
-            Fixture.App.ApplicationState.CurrentContact = Contact(2)
-            Dim stale = CType(worker.GetValue(List), ComponentModel.BackgroundWorker)
-            Assert.True(held.Wait(10000))
-            Fixture.App.ApplicationState.CurrentContact = Contact(0)
-            Dim current = CType(worker.GetValue(List), ComponentModel.BackgroundWorker)
-            ' Unmended, the new load runs to its end meanwhile; mended, it waits for the held one
-            ' (whichever way, the list ends the same once both are done).
-            Dim until = Now.AddSeconds(3)
-            While current.IsBusy AndAlso Now < until
+            Dim until = Now.AddSeconds(20)
+            While (current Is Nothing OrElse stale.IsBusy OrElse current.IsBusy) AndAlso Now < until
                 Pump(50)
             End While
-            release.Set()
-            until = Now.AddSeconds(20)
-            While (stale.IsBusy OrElse current.IsBusy) AndAlso Now < until
-                Pump(50)
-            End While
+            Assert.True(changed)
             Assert.Equal({"Demo Corp|Software"}, Rows(List))
         Finally
-            release.Set()
             RemoveHandler List.Invalidated, hold
             Pump(700)
         End Try

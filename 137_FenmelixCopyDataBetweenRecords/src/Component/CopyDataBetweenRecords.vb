@@ -159,11 +159,6 @@ Namespace Component
             ' Keeps the chosen entry highlighted when focus moves to other fields on the layout.
             Me.HideSelection = False
             bw.WorkerSupportsCancellation = True
-
-            ' LoadRecords runs on the background worker and changes Items and selection. This
-            ' turns off the cross-thread check that would otherwise throw. The setting is shared,
-            ' so it applies to every control in the process.
-            CheckForIllegalCrossThreadCalls = False
         End Sub
 
         <System.ComponentModel.Category("Appearance"), _
@@ -1480,6 +1475,8 @@ Namespace Component
 
             Dim newSelectedItem As ListViewItem = Nothing
 
+            ' The list's items and selection are changed on the window's thread.
+            Me.Invoke(Sub()
             ' The fixed-list sources keep their items once the count equals ListCount. In that
             ' case only the selection is updated, and only when auto update is on.
             If (SourceDetailedRecordType = TypeOfDetailedSourceRecord.Contacts_FromCompanies OrElse SourceDetailedRecordType = TypeOfDetailedSourceRecord.Contacts_FromGroups) AndAlso ListCount IsNot Nothing AndAlso (Items.Count = CInt(ListCount)) Then
@@ -1581,6 +1578,7 @@ Namespace Component
                     End If
                 End If
             End If
+            End Sub)
 
             If CBool(Me.AutoUpdateRecord) Then
                 ' Blocks the calling thread for AutoUpdateDelay milliseconds. That is usually the
