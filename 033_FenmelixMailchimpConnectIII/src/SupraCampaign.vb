@@ -93,8 +93,8 @@ Public Class SupraCampaign
             Dim camp = Manager.Campaigns.Get(Me.Entity.Id, ex)
             If camp IsNot Nothing AndAlso camp.UTCSendTime.HasValue Then
                 ' The schedule only counts as done when the send time read back from the
-                ' server equals sendDate; a re-read with no send time leaves the result True.
-                result = camp.UTCSendTime.Value = sendDate
+                ' server equals sendDate in UTC; a re-read with no send time leaves the result True.
+                result = camp.UTCSendTime.Value = sendDate.ToUniversalTime
             ElseIf camp Is Nothing AndAlso ex IsNot Nothing Then
                 Me.LastExceptions.Add(ex)
             End If
@@ -115,7 +115,7 @@ Public Class SupraCampaign
         If result Then
             Dim camp = Manager.Campaigns.Get(Me.Entity.Id, ex)
             If camp IsNot Nothing AndAlso camp.UTCSendTime.HasValue Then
-                result = camp.UTCSendTime.Value = sendDate
+                result = camp.UTCSendTime.Value = sendDate.ToUniversalTime
             ElseIf camp Is Nothing AndAlso ex IsNot Nothing Then
                 Me.LastExceptions.Add(ex)
             End If

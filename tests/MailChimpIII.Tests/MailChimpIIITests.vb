@@ -284,6 +284,21 @@ Public Class MailChimpIIITests
     End Sub
 
     <Fact>
+    Public Sub CampaignScheduledOutsideUtcIsReportedScheduled()
+        Dim summer = Draft(Host.List("Newsletter"), "Summer News")
+        Dim zone = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", "America/Phoenix")
+        TimeZoneInfo.ClearCachedData()
+        Try
+            Assert.True(MailChimpIIIHost.Wait(summer.ScheduleAsync(New Date(2030, 1, 1, 9, 0, 0))))
+        Finally
+            Environment.SetEnvironmentVariable("TZ", zone)
+            TimeZoneInfo.ClearCachedData()
+        End Try
+        Assert.Equal(New Date(2030, 1, 1, 16, 0, 0), Host.Account.Campaign(summer.Entity.Id).SendTime.Value)
+    End Sub
+
+    <Fact>
     Public Sub CampaignSentToAnInterestNamesTheInterestsConditionType()
         Dim l = Host.List("Newsletter")
         Dim campaign = Draft(l, "Interest News")
