@@ -170,7 +170,8 @@ Public Class SupraCampaign
 
         Dim limitperpage As Integer = 1000
         ' Report must load here; a campaign whose report can't be fetched has no EmailsSent to
-        ' page over.
+        ' page over and ends aborted, the fetch's error in LastExceptions.
+        If Me.Report Is Nothing Then Return ProgressReporting.OperationStatusEnum.AbortedDueToError
         Dim tot As Integer = Me.Report.EmailsSent
         ' One page per 1000 sent emails, e.g. 2500 sent gives 3 pages at offsets 0, 1000 and
         ' 2000; with nothing sent no request is made and the lists stay as passed in.

@@ -401,5 +401,9 @@ Public Class MailChimpIIITests
         Dim campaigns = MailChimpIIIHost.Wait(l.GetCampaignsAsync(SupraCampaign.FilterEnum.All, SupraCampaign.SortEnum.ByName, Nothing))
         Assert.Equal(ProgressReporting.OperationStatusEnum.AbortedDueToError, campaigns.Status)
         Assert.Single(l.LastExceptions)
+        Dim spring = MailChimpIIIHost.Wait(Host.List("Newsletter").GetCampaignByIdAsync("c0ffee0001"))
+        spring.Manager = l.Manager
+        Assert.Equal(ProgressReporting.OperationStatusEnum.AbortedDueToError, spring.GetCampaignMembers(Nothing, Nothing, Nothing, Nothing))
+        Assert.Single(spring.LastExceptions)
     End Sub
 End Class
