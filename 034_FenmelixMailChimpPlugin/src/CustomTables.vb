@@ -184,8 +184,8 @@ Module CustomTables
     End Function
 
     ''' <summary>
-    ''' Adds the list ID and list name fields to an existing lists table. Only a failure on the
-    ''' name field is caught and reported, and in that case the function returns False after
+    ''' Adds the list ID and list name fields to an existing lists table. A failure on either
+    ''' field is caught and reported, and in that case the function returns False after
     ''' unlocking.
     ''' </summary>
     Function AddFieldsToTheListTable() As Boolean
@@ -203,10 +203,15 @@ Module CustomTables
 
             ACTAPPL.ActFramework.Database.LockDatabase(DatabaseLockReason.Storing)
 
-            Dim fd3 As FieldDescriptor = GetNewFieldDescriptor(MCLists.ListIDField, MCListCustomEntity)
-            fd3.AllowEmpty = False
-            fd3.Attributes(Database.FieldProperty.MaximumLength) = New LengthAttribute(20)
-            ACTAPPL.ActFramework.Fields.Save(fd3)
+            Try
+                Dim fd3 As FieldDescriptor = GetNewFieldDescriptor(MCLists.ListIDField, MCListCustomEntity)
+                fd3.AllowEmpty = False
+                fd3.Attributes(Database.FieldProperty.MaximumLength) = New LengthAttribute(20)
+                ACTAPPL.ActFramework.Fields.Save(fd3)
+            Catch ex As Exception
+                MessageBox.Show("Unable to create the List ID field" + vbNewLine & ex.Message)
+                result = False
+            End Try
 
             Try
                 Dim fd4 As FieldDescriptor = GetNewFieldDescriptor(MCLists.ListNameField, MCListCustomEntity)
@@ -218,7 +223,7 @@ Module CustomTables
                 result = False
             End Try
 
-            ' Unlock runs whether or not the name field saved.
+            ' Unlock runs whether or not the fields saved.
             ACTAPPL.ActFramework.Database.UnlockDatabase()
 
         Else
