@@ -250,6 +250,28 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub APasswordWithAccentsTypedOnceLogsOnNextTimeWithoutAsking()
+        Dim pad = IO.Path.Combine(IO.Path.GetTempPath(), "Accents.pad")
+        IO.File.WriteAllText(pad, IO.File.ReadAllText(IO.Path.Combine(HostFixture.Folder, "ActDemo.pad")).Replace("Password=""secret""", "Password=""café"""))
+        Dim fm As Act.Framework.ActFramework = Nothing
+        Dim loggedOn As Boolean
+        Try
+            Answer(Sub() FrameworkLogon.Logon(fm, pad, "Allison Mikola", ""), Sub(f)
+                                                                                 Find(Of TextBox)(f, "txtPassword").Text = "café"
+                                                                                 Click(f, "btnOK")
+                                                                             End Sub)
+            fm.LogOff()
+            fm = New Act.Framework.ActFramework()
+            Assert.Empty(Answer(Sub() loggedOn = FrameworkLogon.Logon(fm, pad, "Allison Mikola"), Sub(f) f.Close()))
+            Assert.True(loggedOn)
+        Finally
+            fm.LogOff()
+            Registry.CurrentUser.DeleteSubKeyTree("Software\Fenmelix\DBs", False)
+            IO.File.Delete(pad)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ErrorDialogShowsExceptionsNamingFenmelixWithTheUpdateOffer()
         Using server = ExpoServer.Start()
             server.Published("0") = {"99.0.0.0", "http://localhost/download"}

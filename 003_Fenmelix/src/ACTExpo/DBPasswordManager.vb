@@ -58,8 +58,10 @@ Friend Class DBPasswordManager
             ' CreateSubKey also creates the key if it is absent. For an unknown user name,
             ' GetValue gives Nothing.
             regKey = Registry.CurrentUser.CreateSubKey("Software\Fenmelix\DBs\DB" & dbIndex)
-            ' Decryption must stay paired with the encryption used in SaveEncryptedPassword.
-            Return Crypto.DecryptString2(regKey.GetValue(Username))
+            ' Decryption must stay paired with the encryption used in SaveEncryptedPassword:
+            ' EncryptString stores UTF-8, which DecryptString reads back (DecryptString2 reads each
+            ' byte as a character of its own, so accented letters would come back garbled).
+            Return Crypto.DecryptString(regKey.GetValue(Username))
         Else
             Return Nothing
         End If
