@@ -23,7 +23,7 @@ Public Class frmSettings
         If _clt.ini Is Nothing OrElse Not IO.File.Exists(_clt.ini.Filename) Then Return
         For Each section As String In _clt.ini.GetSectionNames()
             For Each key As String In _clt.ini.GetSectionKeys(section)
-                ' The key list ends with an empty name (and a file without sections gives one).
+                ' A line with nothing before its "=" gives an empty name.
                 If key = "" Then Continue For
                 Dim id As String = _clt.ini.GetKeyValue(section, key)
                 Dim tzi As TimeZoneInfo = FindZone(id)

@@ -331,6 +331,19 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub IniFileListsTheKeysOfASectionAndNoneOfAMissingOne()
+        Dim path = IO.Path.GetTempFileName()
+        Try
+            IO.File.WriteAllLines(path, {"[Fields]", "Name=Contact.Name", "Phone=Contact.Phone"})
+            Dim ini As New Files.OldIniFile(path)
+            Assert.Equal({"Name", "Phone"}, ini.GetSectionKeys("Fields").Cast(Of String)())
+            Assert.Empty(ini.GetSectionKeys("Missing"))
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub VersionCheckAcceptsTheRangesThatHoldTheHostsVersion()
         Dim check = Function(v As FenmelixAddon.ActVersion) New FenmelixAddon("Expo Test", TestPart.Code, v, "", "").IsCorrectVersionOfAct(Host.App)
         Assert.Equal(FenmelixAddon.ActVersion.ACTv22, ACTFunctions.GetCurrentVersionOfACT(Host.App))

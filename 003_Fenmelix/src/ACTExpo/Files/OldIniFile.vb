@@ -147,9 +147,9 @@ Partial Public Class OldIniFile
             ln = GetPrivateProfileString(SectionName, Nothing, "", sr, MAX_ENTRY1, Filename)
         Catch ex As Exception
         End Try
-        ' Stops at the second null in a row, so "a\0b\0\0" yields "a", "b" and a trailing empty
-        ' string; a missing section yields one empty string.
-        For n As Integer = 0 To ln
+        ' ln counts the names and their nulls but not the closing null, so "a\0b\0\0" (ln 4)
+        ' yields "a" and "b"; a missing section (ln 0) yields none.
+        For n As Integer = 0 To ln - 1
             If sr(n) <> vbNullChar Then
                 numberOfNulls = 0
                 sr1.Append(sr(n))
