@@ -110,11 +110,12 @@ Public Class FieldManager
             Dim dr As SqlDataReader = Nothing
             Try
                 cmd.Connection = con.StartSession(Act.UI.ActApplication.Instance)
-                ' The lookup filters on the column name only, not the table. If several tables
-                ' share a column name, the first row returned is used.
+                ' The lookup filters on the table and the column name, so a column name that
+                ' several tables share gives the field's own table's row.
                 cmd.CommandText = "SELECT TBL_SYSCOLUMN.OLEDBNAME" & _
-                                  " FROM TBL_SYSCOLUMN " & _
-                                  "WHERE (TBL_SYSCOLUMN.COLUMNNAME = @COLUMNNAME)"
+                                  " FROM TBL_SYSCOLUMN INNER JOIN TBL_SYSTABLE ON TBL_SYSCOLUMN.TABLEID=TBL_SYSTABLE.TABLEID " & _
+                                  "WHERE (TBL_SYSTABLE.TABLENAME = @TABLENAME) AND (TBL_SYSCOLUMN.COLUMNNAME = @COLUMNNAME)"
+                cmd.Parameters.AddWithValue("@TABLENAME", f.TableName)
                 cmd.Parameters.AddWithValue("@COLUMNNAME", f.ColumnName)
                 dr = cmd.ExecuteReader()
                 If dr.HasRows Then
