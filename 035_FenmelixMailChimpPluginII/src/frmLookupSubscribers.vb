@@ -61,9 +61,9 @@ Public Class frmLookupSubscribers
 	End Sub
 
 	Private Sub frmCreateLookup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-		' The workers' DoWork handlers read and change combo boxes and radio buttons off the UI
-		' thread; this turns off the cross-thread check that would otherwise raise an
-		' InvalidOperationException there.
+		' The workers' DoWork handlers read combo boxes and radio buttons off the UI thread; this
+		' turns off the cross-thread check that would otherwise raise an InvalidOperationException
+		' there. What they show or change goes to the UI thread by Invoke.
 		System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
 		Me.cboMailingLists.Items.AddRange(mailingListsList.ToArray)
 		Me.cboMailingLists.DisplayMember = "Name"
@@ -160,48 +160,48 @@ Public Class frmLookupSubscribers
 			' On an empty result the status strip is hidden here, but RunWorkerCompleted still
 			' runs afterwards with this result.
 			If contactListInMC Is Nothing OrElse contactListInMC.Count = 0 Then
-				statusForm.Toggle(False)
-				MessageBox.Show("This list does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+				Me.Invoke(New MethodInvoker(Sub() statusForm.Toggle(False)))
+				Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This list does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
 			Else
 				' Clearing the other combos also sets their current fields to Nothing through
 				' their handlers. Their radios do not change, because those handlers act only on a
 				' non-Nothing item.
-				Me.cboGroups.SelectedIndex = -1
-				Me.cboStaticSegments.SelectedIndex = -1
-				Me.cboSavedSegments.SelectedIndex = -1
+				Me.Invoke(New MethodInvoker(Sub() Me.cboGroups.SelectedIndex = -1))
+				Me.Invoke(New MethodInvoker(Sub() Me.cboStaticSegments.SelectedIndex = -1))
+				Me.Invoke(New MethodInvoker(Sub() Me.cboSavedSegments.SelectedIndex = -1))
 			End If
 		ElseIf rbGroup.Checked Then
 			'/// Lookup by Mailing Group
 			contactListInMC = currentList.GetContactList(currentMailingGroup)
 
 			If contactListInMC Is Nothing OrElse contactListInMC.Count = 0 Then
-				statusForm.Toggle(False)
-				MessageBox.Show("This group does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+				Me.Invoke(New MethodInvoker(Sub() statusForm.Toggle(False)))
+				Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This group does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
 			Else
-				Me.cboStaticSegments.SelectedIndex = -1
-				Me.cboSavedSegments.SelectedIndex = -1
+				Me.Invoke(New MethodInvoker(Sub() Me.cboStaticSegments.SelectedIndex = -1))
+				Me.Invoke(New MethodInvoker(Sub() Me.cboSavedSegments.SelectedIndex = -1))
 			End If
 		ElseIf rbStaticSegment.Checked Then
 			'/// Lookup By a Static Segment
 			contactListInMC = currentList.GetContactList(currentStaticSegment)
 
 			If contactListInMC Is Nothing OrElse contactListInMC.Count = 0 Then
-				statusForm.Toggle(False)
-				MessageBox.Show("This segment does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+				Me.Invoke(New MethodInvoker(Sub() statusForm.Toggle(False)))
+				Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This segment does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
 			Else
-				Me.cboGroups.SelectedIndex = -1
-				Me.cboSavedSegments.SelectedIndex = -1
+				Me.Invoke(New MethodInvoker(Sub() Me.cboGroups.SelectedIndex = -1))
+				Me.Invoke(New MethodInvoker(Sub() Me.cboSavedSegments.SelectedIndex = -1))
 			End If
         ElseIf rbSavedSegment.Checked Then
             '/// Lookup By a Saved Segment
             contactListInMC = currentList.GetContactList(currentSavedSegment)
 
             If contactListInMC Is Nothing OrElse contactListInMC.Count = 0 Then
-                statusForm.Toggle(False)
-                MessageBox.Show("This segment does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Me.Invoke(New MethodInvoker(Sub() statusForm.Toggle(False)))
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("This segment does not contain any subscribers!", ThisAddon.Name, MessageBoxButtons.OK, MessageBoxIcon.Information)))
             Else
-                Me.cboGroups.SelectedIndex = -1
-                Me.cboStaticSegments.SelectedIndex = -1
+                Me.Invoke(New MethodInvoker(Sub() Me.cboGroups.SelectedIndex = -1))
+                Me.Invoke(New MethodInvoker(Sub() Me.cboStaticSegments.SelectedIndex = -1))
             End If
         End If
 	End Sub
@@ -332,25 +332,28 @@ Public Class frmLookupSubscribers
 
 	'/// I'm using this 'bwLoad' as i had a problem with the Groups not being filled before my SelectedValue changed
 	Private Sub bwLoad_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwLoad.DoWork
-		Me.cboGroups.Items.Clear()
-		Me.cboStaticSegments.Items.Clear()
+		Me.Invoke(New MethodInvoker(Sub() Me.cboGroups.Items.Clear()))
+		Me.Invoke(New MethodInvoker(Sub() Me.cboStaticSegments.Items.Clear()))
 		' This resets to All, so a group or segment from the previously chosen list is never used
 		' with the new one.
-		rbAll.Checked = True
+		Me.Invoke(New MethodInvoker(Sub() rbAll.Checked = True))
 		Me.currentList = cboMailingLists.SelectedItem
 
 		If currentList IsNot Nothing Then
-			Me.cboGroups.Items.Clear()
-			cboGroups.Items.AddRange(currentList.Groups.ToArray)
-			cboGroups.DisplayMember = "Name"
+			Me.Invoke(New MethodInvoker(Sub() Me.cboGroups.Items.Clear()))
+			Dim groups As Object() = currentList.Groups.ToArray
+			Me.Invoke(New MethodInvoker(Sub() cboGroups.Items.AddRange(groups)))
+			Me.Invoke(New MethodInvoker(Sub() cboGroups.DisplayMember = "Name"))
 
-			Me.cboStaticSegments.Items.Clear()
-			cboStaticSegments.Items.AddRange(currentList.StaticSegments.ToArray)
-			cboStaticSegments.DisplayMember = "Name"
+			Me.Invoke(New MethodInvoker(Sub() Me.cboStaticSegments.Items.Clear()))
+			Dim staticSegments As Object() = currentList.StaticSegments.ToArray
+			Me.Invoke(New MethodInvoker(Sub() cboStaticSegments.Items.AddRange(staticSegments)))
+			Me.Invoke(New MethodInvoker(Sub() cboStaticSegments.DisplayMember = "Name"))
 
-            Me.cboSavedSegments.Items.Clear()
-            cboSavedSegments.Items.AddRange(currentList.SavedSegments.ToArray)
-            cboSavedSegments.DisplayMember = "Name"
+            Me.Invoke(New MethodInvoker(Sub() Me.cboSavedSegments.Items.Clear()))
+            Dim savedSegments As Object() = currentList.SavedSegments.ToArray
+            Me.Invoke(New MethodInvoker(Sub() cboSavedSegments.Items.AddRange(savedSegments)))
+            Me.Invoke(New MethodInvoker(Sub() cboSavedSegments.DisplayMember = "Name"))
 
 			' The radio codes 1, 2 and 3 must match the strings written in FormClosing. Setting
 			' SelectedItem fires that combo's handler, which fills the matching current field.
@@ -358,7 +361,7 @@ Public Class frmLookupSubscribers
 				'/// Lookup By a Group
 				Dim rdToCheck As Integer = ThisAddon.ApplicationSettings.GetSetting(AppSettings.WINDOWLOOKUPCONTACT_LOOKUPRADIO)
 				If rdToCheck = 1 Then
-					rbGroup.Checked = True
+					Me.Invoke(New MethodInvoker(Sub() rbGroup.Checked = True))
 					'/// Populate the Group Dropdown
 					Dim ref As String = ThisAddon.ApplicationSettings.GetSetting(AppSettings.WINDOWLOOKUPCONTACT_GROUPINGID)
 					' If no item has the stored id, the radio stays checked with nothing selected,
@@ -366,7 +369,7 @@ Public Class frmLookupSubscribers
 					If ref <> String.Empty Then
 						For Each itemInList As MailChimpConnectII.MailingGroup In cboGroups.Items
 							If itemInList.GroupingID = ref Then
-								cboGroups.SelectedItem = itemInList
+								Me.Invoke(New MethodInvoker(Sub() cboGroups.SelectedItem = itemInList))
 								Exit For
 							End If
 						Next
@@ -374,25 +377,25 @@ Public Class frmLookupSubscribers
 
 					'/// Lookup By a Static Segment
 				ElseIf rdToCheck = 2 Then
-					rbStaticSegment.Checked = True
+					Me.Invoke(New MethodInvoker(Sub() rbStaticSegment.Checked = True))
 					'/// Populate the Segment Dropdown
 					Dim ref As String = ThisAddon.ApplicationSettings.GetSetting(AppSettings.WINDOWLOOKUPCONTACT_STATICSEGMENTID)
 					If ref <> String.Empty Then
 						For Each item As MailChimpConnectII.MailingStaticSegment In cboStaticSegments.Items
 							If item.Id = ref Then
-								cboStaticSegments.SelectedItem = item
+								Me.Invoke(New MethodInvoker(Sub() cboStaticSegments.SelectedItem = item))
 								Exit For
 							End If
 						Next
 					End If
                 ElseIf rdToCheck = 3 Then
-                    rbSavedSegment.Checked = True
+                    Me.Invoke(New MethodInvoker(Sub() rbSavedSegment.Checked = True))
                     '/// Populate the Segment Dropdown
                     Dim ref As String = ThisAddon.ApplicationSettings.GetSetting(AppSettings.WINDOWLOOKUPCONTACT_SAVEDSEGMENTID)
                     If ref <> String.Empty Then
                         For Each item As MailChimpConnectII.MailingSavedSegment In cboSavedSegments.Items
                             If item.Id = ref Then
-                                cboSavedSegments.SelectedItem = item
+                                Me.Invoke(New MethodInvoker(Sub() cboSavedSegments.SelectedItem = item))
                                 Exit For
                             End If
                         Next

@@ -91,6 +91,29 @@ Public Class MailChimpPluginIITests
     End Sub
 
     <Fact>
+    Public Sub LookupWindowsWorkersResetItsRadioAndGroupFromTheWindowsThread()
+        Dim ui As Integer, threads As New List(Of Integer)
+        Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuLookup"), New Dictionary(Of String, Action(Of Form)) From {
+            {"frmLookupSubscribers", Sub(l)
+                                         ui = Threading.Thread.CurrentThread.ManagedThreadId
+                                         MailChimpIIHost.WaitWorkers(l)
+                                         AddHandler CType(Find(l, "rbAll"), RadioButton).CheckedChanged, Sub() threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+                                         AddHandler CType(Find(l, "cboGroups"), ComboBox).SelectedIndexChanged, Sub() threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+                                         For Each list In {"Customers", "Newsletter"}
+                                             MailChimpIIHost.Press(l, "rbGroup")
+                                             MailChimpIIHost.Choose(l, "cboMailingLists", list)
+                                             MailChimpIIHost.WaitWorkers(l)
+                                         Next
+                                         MailChimpIIHost.Choose(l, "cboGroups", "Events")
+                                         MailChimpIIHost.Press(l, "rbAll", "btnOK")
+                                         MailChimpIIHost.WaitFor(Function() l.DialogResult = DialogResult.OK)
+                                     End Sub},
+            {"frmSelectLookup", Sub(s) MailChimpIIHost.Press(s, "rbReplace", "btnOK")}})
+        Assert.Equal({ui}, threads.Distinct())
+        Assert.Equal({"allison@example.com", "chris@example.com"}, Host.CurrentEmails().Where(Function(m) m <> "evan@example.net"))
+    End Sub
+
+    <Fact>
     Public Sub LookupOfTheUnsubscribedAndCleanedContacts()
         Dim opened = Host.Main(Sub(f) MailChimpIIHost.Click(f, "mnuLookupUnsubscribed"), New Dictionary(Of String, Action(Of Form)) From {
             {"frmLookupUnsubscribed", Sub(l)
