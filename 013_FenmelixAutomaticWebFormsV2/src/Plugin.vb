@@ -19,8 +19,9 @@ Imports System.Xml
 Imports Act.Framework.Groups
 
 ''' <summary>
-''' Add-in entry point for the CRM host. Its state is held in shared fields, including
-''' importSession, summary1 and summary2, so only one import can be in progress at a time.
+''' Add-in entry point for the CRM host. Its state is held in shared fields, including the manual
+''' import's importSession, summary1 and summary2, so only one manual import can be in progress at a
+''' time; an automatic import keeps its own.
 ''' </summary>
 Public Class Plugin
     Implements Act.UI.IPlugin
@@ -722,9 +723,9 @@ Public Class Plugin
     ''' duplicates or children without parents.
     ''' </summary>
     Public Shared Function InitiateAutoImportRecords(ByVal form As AutoFormV2, ByVal formResults As List(Of FormResult), ByRef errorMessages As List (Of String)) As Boolean
-        summary1 = New ImportSummary
+        Dim summary1 As New ImportSummary
 
-        summary2 = New ImportSummary
+        Dim summary2 As New ImportSummary
 
         ActivityScheduledForUser = Nothing
 
@@ -775,7 +776,7 @@ Public Class Plugin
         If vfis.CreateNewGroup Then
             vfis.Group = GetImportGroup(form, vfis)
         End If
-        importSession = New AutoForms.ImportSession
+        Dim importSession As New AutoForms.ImportSession
         importSession.Date = Date.Now
         importSession.FormID = form.ID
 

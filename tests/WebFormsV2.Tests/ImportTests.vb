@@ -1,5 +1,6 @@
 ' 013's import jobs beyond the plain import, on the web-forms service's stand-in: potential
-' duplicates (the Duplicate Management window; update the one match, skip, leave undecided), a
+' duplicates (the Duplicate Management window; update the one match, skip, leave undecided; an
+' automatic import meanwhile leaving the import its session), a
 ' child result whose parent is not found imported under the parent picked, records uploaded for
 ' validation forms (refused without a link field or for other tables' fields) and the uploads
 ' window, validation results updating their records (skipped once the record is gone), record
@@ -69,6 +70,39 @@ Public Class ImportTests
         Assert.Equal("Updated", Contacts(update).Single().FirstName)
         Assert.Contains("MessageBoxForm|2 records are potentially duplicates of existing records and need to be treated manually. Do you want to do this now?", opened)
         Assert.Empty(Host.Client.GetNonValidationResultsNotAlreadyImported(form.ID, user.APIKey))
+    End Sub
+
+    <Fact>
+    Public Sub AnAutomaticImportWhileTheImportWindowIsOpenLeavesTheImportItsSession()
+        Dim user = Host.Paid(Host.Account())
+        Dim form = ContactForm(user, Unique("Prompt beside automatic V2 "))
+        Host.ImportSettings(form, Sub(d)
+                                      d.DuplicateCheckFields = "Contact | Last Name"
+                                      d.DuplicateManagementAction = DuplicateManagementAction.AlwaysPrompt
+                                      d.DisplayLookup = False
+                                  End Sub)
+        Dim automatic = ContactForm(user, Unique("Automatic meanwhile V2 "))
+        Host.ImportSettings(automatic, Sub(d) d.IsAutomatic = True)
+        Dim last = Unique("Anyway")
+        Existing("First", last)
+        Host.Submit(form, "Again", last)
+        ' The timer's server check, which imports the automatic form's result, comes while the import window is open.
+        Dim meanwhile As String = Nothing
+        Host.Import(form, New Dictionary(Of String, Func(Of Form, Boolean)) From {
+            {"frmImportResultsPB", Function(f)
+                                       If meanwhile Is Nothing Then
+                                           meanwhile = Unique("Meanwhile")
+                                           Host.Submit(automatic, "Auto", meanwhile)
+                                           Host.CheckServer()
+                                       End If
+                                       Return WebFormsV2Host.Ended(f)
+                                   End Function},
+            {"frmDuplicateManagement", Function(f) Click(f, "btnImportAnyway")}})
+        Assert.Equal("Auto", Contacts(meanwhile).Single().FirstName)
+        Assert.Equal(2, Contacts(last).Count)
+        Dim ns = WebFormsService.AutomaticFormService.Ns
+        Dim session = Host.Service.Results.Single(Function(r) r.FormID = form.ID).SessionID
+        Assert.Equal(form.ID, CStr(Host.Service.Sessions.Single(Function(s) CStr(s.Element(ns + "ID")) = session).Element(ns + "FormID")))
     End Sub
 
     <Fact>
