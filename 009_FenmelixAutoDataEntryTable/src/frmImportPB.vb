@@ -76,11 +76,11 @@ Public Class frmImportPB
 
             Dim Ds As New clsDataSet
 
-            ' A row that both starts and ends with a quote is treated as fully quoted: the ","
-            ' between fields becomes "|", the outer quotes are stripped, and the row is split on
-            ' "|". For example "A","B,C" becomes A|B,C and gives A and B,C. Any other row is split
-            ' on every comma.
-            If line.Substring(line.Length - 1, 1) = """" AndAlso line.Substring(0, 1) = """" Then
+            ' A row of two characters or more that both starts and ends with a quote is treated as
+            ' fully quoted: the "," between fields becomes "|", the outer quotes are stripped, and
+            ' the row is split on "|". For example "A","B,C" becomes A|B,C and gives A and B,C. Any
+            ' other row, a blank one too, is split on every comma.
+            If line.Length > 1 AndAlso line.Substring(line.Length - 1, 1) = """" AndAlso line.Substring(0, 1) = """" Then
                 line = line.Replace("""" & "," & """", "|")
                 If line.Substring(0, 1) = """" Then line = line.Substring(1, line.Length - 1)
                 If line.Substring(line.Length - 1, 1) = """" Then line = line.Substring(0, line.Length - 1)

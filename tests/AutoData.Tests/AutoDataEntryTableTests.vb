@@ -118,7 +118,7 @@ Public Class AutoDataEntryTableTests
     Public Sub RowsImportedFromATextFileKeepQuotedCommasAndAnEmptyReferenceTakesNoValues()
         Dim s = TitleScheme("CEO=ceo.doc")
         Dim file = IO.Path.GetTempFileName()
-        IO.File.WriteAllLines(file, {"""VP"",""vp, board.doc""", "Owner,owner.doc", ",lost.doc"})
+        IO.File.WriteAllLines(file, {"""VP"",""vp, board.doc""", "", "Owner,owner.doc", """", ",lost.doc"})
         Dim rows As String() = Nothing
         ModalWindows.Answer(Sub()
                                 Using w As New ADE.frmWizard(s, Nothing)
@@ -131,7 +131,7 @@ Public Class AutoDataEntryTableTests
                           End Sub},
             {"DialogForm", Sub(d) AutoDataHost.ChooseFile(d, file)}})
         IO.File.Delete(file)
-        Assert.Equal({"CEO=ceo.doc", "VP=vp, board.doc", "Owner=owner.doc", ""}, rows)
+        Assert.Equal({"CEO=ceo.doc", "VP=vp, board.doc", "", "Owner=owner.doc", "", ""}, rows)
     End Sub
 
     ''' <summary>Holds the import's reading where it prints the count of a row (a debug line of its own)
