@@ -465,10 +465,10 @@ Module modExcel
                     sr.WriteLine("[" & count - 1 & "]")
                     If Not (sActualContactFieldsUsed Is Nothing) Then
                         ' Here we write to the file that we create
-                        If sActualContactFieldsUsed.GetUpperBound(0) > 0 Then
+                        If sActualContactFieldsUsed.GetUpperBound(0) > 0 AndAlso CA.Activity.ContactCount > 0 Then
                             Dim contIds(CA.Activity.ContactCount - 1) As System.Guid
                             ' Only the first contact of the activity is looked up. Contact and
-                            ' company fields come from that contact alone.
+                            ' company fields come from that contact alone, and an activity with no contact has none.
                             contIds(0) = CA.Activity.ActivityContacts(0).Key
                             Contact = ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, contIds)
                             If Not (Contact Is Nothing) Then
@@ -490,7 +490,7 @@ Module modExcel
                     ' SubFunction6
                     'Write Company FIELD-VALUES
                     If Not (sActualCompanyFieldsUsed Is Nothing) Then
-                        If sActualCompanyFieldsUsed.GetUpperBound(0) > 0 Then
+                        If sActualCompanyFieldsUsed.GetUpperBound(0) > 0 AndAlso CA.Activity.ContactCount > 0 Then
                             Dim contIds(CA.Activity.ContactCount - 1) As System.Guid
                             contIds(0) = CA.Activity.ActivityContacts(0).Key
                             Contact = ACTAPPL.ActFramework.Contacts.GetContactsByID(Nothing, contIds)

@@ -100,12 +100,12 @@ Public Class CalendarToExcelTests
         Return Enumerable.Range(0, s.Keys.Where(Function(k) IsNumeric(k)).Count()).Select(Function(i) s(CStr(i)).Single(Function(l) l.StartsWith(field & "=")).Substring(field.Length + 1)).ToList()
     End Function
 
-    ''' <summary>Schedules an activity with Chris Huffman on the tests' own dates; cleared when asked.</summary>
-    Private Sub Schedule(ByVal regarding As String, ByVal start As Date, ByVal [end] As Date, Optional ByVal type As String = "Meeting", Optional ByVal cleared As Boolean = False)
+    ''' <summary>Schedules an activity with Chris Huffman (with no contact when asked) on the tests' own dates; cleared when asked.</summary>
+    Private Sub Schedule(ByVal regarding As String, ByVal start As Date, ByVal [end] As Date, Optional ByVal type As String = "Meeting", Optional ByVal cleared As Boolean = False, Optional ByVal withContact As Boolean = True)
         Dim fw = Fixture.App.ActFramework
         Dim t = fw.Activities.CreateActivity()
         t.StartTime = start : t.EndTime = [end] : t.Regarding = regarding : t.Type = fw.Activities.GetActivityType(type)
-        t.ActivityContacts.Add(fw.Contacts.GetContactsByID(Nothing, {New Guid("c0000000-0000-4000-8000-000000000001")})(0))
+        If withContact Then t.ActivityContacts.Add(fw.Contacts.GetContactsByID(Nothing, {New Guid("c0000000-0000-4000-8000-000000000001")})(0))
         t.Update()
         If cleared Then fw.Activities.GetActivities(start, [end]).Single(Function(a) a.Regarding = regarding).Clear()
     End Sub
@@ -193,6 +193,15 @@ Public Class CalendarToExcelTests
         Run("btnExport", New Date(2028, 3, 6), New Date(2028, 3, 6), {}, showCleared:=True)
         Assert.Equal({"Done call", "Open call"}, Pieces("A:Regarding"))
         Assert.Equal({"True", "False"}, Pieces("A:IsCleared"))
+    End Sub
+
+    <Fact>
+    Public Sub AnActivityWithoutContactIsWrittenWithoutContactFieldsAndTheLaterOnesToo()
+        Schedule("Planning", New Date(2028, 5, 8, 9, 0, 0), New Date(2028, 5, 8, 10, 0, 0), withContact:=False)
+        Schedule("Follow-up call", New Date(2028, 5, 8, 11, 0, 0), New Date(2028, 5, 8, 11, 30, 0), "Call")
+        Run("btnExport", New Date(2028, 5, 8), New Date(2028, 5, 8), {})
+        Assert.Equal({"Planning", "Follow-up call"}, Pieces("A:Regarding"))
+        Assert.Equal({"A:Regarding=Planning"}, Sections()("0").Where(Function(l) l.StartsWith("C") OrElse l.StartsWith("A:Regarding")))
     End Sub
 
     <Fact>
