@@ -365,7 +365,7 @@ Module modNamingConventionTreatment
             Case "PROCESS.NAME"
                 GetOppFieldValue = opp.ProcessName
 
-            Case "TOTALEXTENDEDAMT"
+            Case "TBL_OPPORTUNITY.TOTALEXTENDEDAMT"
                 GetOppFieldValue = CStr(opp.ProductTotal)
 
 

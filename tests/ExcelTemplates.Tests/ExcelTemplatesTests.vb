@@ -54,7 +54,7 @@ Public Class ExcelTemplatesTests
     <Fact>
     Public Sub QuoteWritesTheChosenOpportunitysProductsAndNamesTheCopyByConventionAndAutoNumber()
         IO.File.WriteAllLines(IO.Path.Combine(H.Templates, "Autonumbers.ini"), {"[Quote]", "Syntax=Q-[#]", "Next=007"})
-        H.Preferences("[AutoNumber] Left([TBL_CONTACT.COMPANYNAME];4) Initials([TBL_CONTACT.FULLNAME])")
+        H.Preferences("[AutoNumber] Left([TBL_CONTACT.COMPANYNAME];4) Initials([TBL_CONTACT.FULLNAME]) [TBL_OPPORTUNITY.TOTALEXTENDEDAMT]")
         Dim template = H.Template("Quote", "[[C:Company]]", "[[P:ProductName.Row]]", "[[P:Quantity.Row]]")
         Dim listed As New List(Of String)
         F.Main(Sub(m)
@@ -69,7 +69,7 @@ Public Class ExcelTemplatesTests
         Assert.Equal({"Demo Corp renewal"}, listed)
         Assert.EndsWith("|[AutoNumber]|AutoNumber=Q-007|[Product1]|PRODUCTNAME=Support plan|QUANTITY=1", String.Join("|", IO.File.ReadAllLines(Temp("data.fld"))))
         Assert.Equal("Next=008", IO.File.ReadAllLines(IO.Path.Combine(H.Templates, "Autonumbers.ini")).Single(Function(l) l.StartsWith("Next")))
-        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Q-007 Demo CH.XLS")}, Excel.Application.Runs)
+        Assert.Equal({"Addin_Excel_Templates.xla!AddIn_Start() on " & AddIn & ";" & Temp("Q-007 Demo CH 12000.XLS")}, Excel.Application.Runs)
     End Sub
 
     <Fact>
