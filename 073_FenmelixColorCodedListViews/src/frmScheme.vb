@@ -428,7 +428,7 @@ Public Class frmScheme
 
     Private Sub MakeItDarkerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MakeItDarkerToolStripMenuItem.Click
         ' With no right-clicked control the shortcut was used, so the focused control is adjusted
-        ' instead.
+        ' instead; a control that holds no colour is left alone.
         If rightClickedControl IsNot Nothing Then
             ' Negative factors darken and positive ones lighten; both menu items use a step of
             ' 0.1.
@@ -446,12 +446,12 @@ Public Class frmScheme
         End If
     End Sub
     Private Sub ChangeColorBrightness(ByVal control As Control, ByVal brightnessCorrectionFactor As Single)
-        If TypeOf (control) Is TextBox Then
+        If TypeOf (control) Is TextBox AndAlso control.ContextMenuStrip Is ContextMenuStrip1 Then
             ' The text box's own text is the starting colour, not its picker's colour.
             Dim initialColor As Color = ColorTranslator.FromHtml(CType(control, TextBox).Text)
             Dim newColor As Color = Fenmelix.ACTExpo.Windows.Windows.ChangeColorBrightness(initialColor, brightnessCorrectionFactor)
             ApplyNewColorToTextbox(CType(control, TextBox), ColorTranslator.ToHtml(newColor))
-        Else
+        ElseIf TypeOf (control) Is ColorPicker Then
             Dim newColor As Color = Fenmelix.ACTExpo.Windows.Windows.ChangeColorBrightness(CType(control, ColorPicker).Color, brightnessCorrectionFactor)
             CType(control, ColorPicker).Color = newColor
         End If

@@ -190,6 +190,31 @@ Public Class ColorCodedListViewsTests
     End Sub
 
     <Fact>
+    Public Sub DarkerShortcutDarkensTheFocusedColourAndLeavesOtherControlsAlone()
+        ContactGrid()
+        Dim key = GetType(Control).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Main(Sub(m)
+                 Dialogs.Find(Of TabControl)(m, "TabControl1").SelectedIndex = 1
+                 Dialogs.Run("frmScheme", Sub(s)
+                                              Dim name = Dialogs.Find(Of TextBox)(s, "txtName")
+                                              Dim text = Dialogs.Find(Of TextBox)(s, "txtBackColor1Html")
+                                              Dim picker = Dialogs.Find(Of Fenmelix.ColorPicker)(s, "cpBackColor2Html")
+                                              name.Text = "Blue"
+                                              text.Text = "#C8C8C8"
+                                              picker.Color = Color.FromArgb(200, 200, 200)
+                                              ' Ctrl+Up, the shortcut of the colour menu's Make it Darker.
+                                              For Each c As Control In {name, Dialogs.Find(Of ComboBox)(s, "cboBorderType"), text, picker}
+                                                  s.ActiveControl = c
+                                                  Assert.True(CBool(key.Invoke(c, {New Message With {.HWnd = c.Handle, .Msg = &H100}, Keys.Control Or Keys.Up})))
+                                              Next
+                                              Assert.Equal("Blue", name.Text)
+                                              Assert.Equal("#B4B4B4", text.Text)
+                                              Assert.Equal(Color.FromArgb(180, 180, 180).ToArgb(), picker.Color.ToArgb())
+                                          End Sub, Sub() Dialogs.ClickMenu(m, "mnuNew"))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SchemesAreCreatedAppliedEditedDuplicatedAndDeletedAndDefaultsColourTheViewsGrids()
         Dim grid = ContactGrid()
         Dim file = IO.Path.Combine(ColorCodedHost.DataFolder, "Blue.sch")
