@@ -565,7 +565,7 @@ Public Class Crypto
    New BinaryReader( _
    File.OpenRead(PlainFilePath))
   Dim output As FileStream = _
-   File.OpenWrite(EncryptedFilePath)
+   File.Create(EncryptedFilePath)
   Dim cs As CryptoStream = _
    New CryptoStream( _
    output, _
@@ -601,7 +601,7 @@ Public Class Crypto
    New BinaryReader(cs)
   Dim output As BinaryWriter = _
    New BinaryWriter( _
-   File.OpenWrite(DecryptedFilePath))
+   File.Create(DecryptedFilePath))
   Try
    Do
     Dim data As Byte = input.ReadByte

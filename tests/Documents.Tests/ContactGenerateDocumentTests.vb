@@ -50,6 +50,18 @@ Public Class ContactGenerateDocumentTests
         Assert.Equal({"User's manual", "-", "About..."}, Texts(RightClickMenu(button).MenuItems))
         Assert.Equal({"FormAboutReg"}, Shown(Sub() Invoke(button, "Register")))
     End Sub
+
+    <Fact>
+    Public Sub EncryptedAndDecryptedFilesReplaceLongerFilesOfTheSameName()
+        Dim plain = IO.Path.GetTempFileName(), encrypted = IO.Path.GetTempFileName(), decrypted = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(plain, "Dear {Contact}")
+        IO.File.WriteAllText(encrypted, New String("x"c, 100))
+        IO.File.WriteAllText(decrypted, New String("x"c, 100))
+        Dim crypto As New Fenmelix.Contact_GenerateDocument.Crypto()
+        crypto.EncryptFile(plain, encrypted)
+        crypto.DecryptFile(encrypted, decrypted)
+        Assert.Equal("Dear {Contact}", IO.File.ReadAllText(decrypted))
+    End Sub
 End Class
 
 Public Module Letters
