@@ -129,10 +129,9 @@ Public Class CLinkButtons
 
     Private m_CtrlBehavior As CtrlBehavior = CtrlBehavior.CreateLookup
     ''' <summary>
-    ''' Shared: every CLinkButtons instance in the process reads and writes the same field name
-    ''' through Field.
+    ''' Each CLinkButtons instance keeps its own field name, read and written through Field.
     ''' </summary>
-    Public Shared m_field As String
+    Public m_field As String
 
 #End Region
 
@@ -501,7 +500,7 @@ Public Class CLinkButtons
 
 #Region " Linked Field "
     ''' <summary>
-    ''' Backed by the Shared m_field, so setting it on one control changes it for all.
+    ''' Backed by the control's own m_field, so setting it on one control leaves the others alone.
     ''' </summary>
     Public Property Field() As String
         Get
