@@ -55,4 +55,13 @@ Public Class HistoryButtonTests
         Assert.Equal("Call|Call Left Message|45 minutes|Voicemail", filled)
         Assert.Equal({"Call Left Message|45|Voicemail"}, rows.Select(Function(r) r("RESULT") & "|" & r("DURATION") & "|" & r("REGARDING")))
     End Sub
+
+    <Fact>
+    Public Sub FirstTickGoesOnWhenTheDialogHadNoActivityTypeBox()
+        ' A button not clicked before holds no activity type box, as after a failed lookup in the dialog.
+        Using fresh = CType(Activator.CreateInstance(Button.GetType()), Control), tick As New Timer With {.Enabled = True}
+            fresh.GetType().GetMethod("tmr1_tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fresh, {tick, EventArgs.Empty})
+            Assert.False(tick.Enabled)
+        End Using
+    End Sub
 End Class

@@ -180,16 +180,18 @@ TabableAttribute(True), CustomControlAttribute(True)> _
         End Sub
 
         ''' <summary>
-        ''' First tick. It stops its own timer so it runs once, then moves the activity type
-        ''' selection by a Down key as a user would. It then schedules tmr_tick after the same
-        ''' delay, so the whole sequence takes about twice Timer.
+        ''' First tick. It stops its own timer so it runs once, then, when the activity type box was
+        ''' found, moves its selection by a Down key as a user would. It then schedules tmr_tick
+        ''' after the same delay, so the whole sequence takes about twice Timer.
         ''' </summary>
         Private Sub tmr1_tick(ByVal sender As Object, ByVal e As EventArgs)
             Dim tmr As Timer = DirectCast(sender, Timer)
             tmr.Enabled = False
 
-            cboActivityType.Focus()
-            SendKeys.Send("{DOWN}")
+            If Not cboActivityType Is Nothing Then
+                cboActivityType.Focus()
+                SendKeys.Send("{DOWN}")
+            End If
 
             Dim tmr1 As New Timer
             tmr1.Interval = Timer
@@ -211,7 +213,7 @@ TabableAttribute(True), CustomControlAttribute(True)> _
                 cboDuration.Focus()
                 If Not regPickList Is Nothing Then
                     regPickList.Focus()
-                    If Regarding <> String.Empty Then
+                    If Regarding <> String.Empty AndAlso Not txtRegarding Is Nothing Then
                         ' Puts the caret after the preset regarding text so typing appends to it.
                         txtRegarding.SelectionStart = Regarding.Length
                     End If
