@@ -116,9 +116,12 @@ Public Class frmMain
     'is much easier to work with.
     ''''''''''''''''''''''''''''''''''''
     If aNodes.GetUpperBound(0) = 0 Then
-      For iGroup = 0 To aNodes(0).Count - 1
-        Me.tvwGroups.Nodes.Add(aNodes(0)(iGroup))
-      Next
+      ' With no groups at all, level 0 never got a list and the tree stays empty.
+      If Not aNodes(0) Is Nothing Then
+        For iGroup = 0 To aNodes(0).Count - 1
+          Me.tvwGroups.Nodes.Add(aNodes(0)(iGroup))
+        Next
+      End If
     Else
       Dim al2 As ArrayList
       Dim al3 As ArrayList

@@ -38,4 +38,15 @@ Public Class AddToGroupsTests
             Assert.Equal("Customers", GroupsOf(fixture, "Brian Dunn"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub WithNoGroupsInTheDatabaseTheWindowOpensOnAnEmptyTree()
+        Using fixture As New HostFixture()
+            Dim store = GetType(Act.Framework.ActFramework).GetField("Store", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(fixture.App.ActFramework)
+            CType(store.GetType().GetField("Tables", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(store), DataSet).Tables("TBL_GROUP").Clear()
+            Dim tree As String = Nothing
+            Dialogs.Run("frmMain", Sub(f) tree = AddToGroupsTests.Tree(Dialogs.Find(Of TreeView)(f, "tvwGroups").Nodes), Sub() fixture.App.RunCommand(Command))
+            Assert.Equal("", tree)
+        End Using
+    End Sub
 End Class
